@@ -1,0 +1,49 @@
+Partial Class DwgCompDetail
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents DwgFrm As System.Windows.Forms.GroupBox
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents Cancel As System.Windows.Forms.Button
+    Public WithEvents Accept As System.Windows.Forms.Button
+    Public WithEvents ShoHlp As System.Windows.Forms.Button
+    Public WithEvents OptFrm As System.Windows.Forms.GroupBox
+    Public WithEvents ChkLay As System.Windows.Forms.CheckBox
+    Public WithEvents ChkVar As System.Windows.Forms.CheckBox
+    Public WithEvents ChkBlk As System.Windows.Forms.CheckBox
+    Public WithEvents ChkTxt As System.Windows.Forms.CheckBox
+    Public WithEvents ChkUcs As System.Windows.Forms.CheckBox
+    Public WithEvents ChkVue As System.Windows.Forms.CheckBox
+    Public WithEvents ChkLtp As System.Windows.Forms.CheckBox
+    Public WithEvents ChkAid As System.Windows.Forms.CheckBox
+    Public WithEvents ChkGrp As System.Windows.Forms.CheckBox
+    Public WithEvents ChkDim As System.Windows.Forms.CheckBox
+    Public WithEvents ChkLyo As System.Windows.Forms.CheckBox
+    Public WithEvents ChkPcf As System.Windows.Forms.CheckBox
+    Public WithEvents RepFrm As System.Windows.Forms.GroupBox
+    Friend WithEvents OptLyo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents FrmLyo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents DwgLyo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents BtnLyo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents RepTbr As System.Windows.Forms.ToolStrip
+    Friend WithEvents TbrCpy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SepOne As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TbrPrt As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TbrExl As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TbrWrd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ResGrd As System.Windows.Forms.DataGridView
+    Friend WithEvents SepTwo As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CatLst As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents CatLbl As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents CatCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ItmCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents OldCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents NewCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ComCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ChkObj As System.Windows.Forms.CheckBox
+    Friend WithEvents NewFil As System.Windows.Forms.TextBox
+    Friend WithEvents OldFil As System.Windows.Forms.TextBox
+    Public WithEvents OldSel As System.Windows.Forms.Button
+    Public WithEvents NewSel As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,55 @@
+Partial Class PdfManager
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SplCon As System.Windows.Forms.SplitContainer
+    Friend WithEvents ImgLst As System.Windows.Forms.ImageList
+    Friend WithEvents PdfBar As System.Windows.Forms.ToolStrip
+    Friend WithEvents TooOpn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PdfTre As System.Windows.Forms.TreeView
+    Private WithEvents VueDoc As O2S.Components.PDFView4NET.PDFDocument
+    Friend WithEvents PdfTip As System.Windows.Forms.ToolTip
+    Friend WithEvents TooSrt As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PdfMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents PagMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ExpFly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PagNon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PagAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Separator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DesStd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DesAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopMnu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FmtFly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImgGif As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImgJpg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImgPng As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImgTif As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImgBmp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExtFly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PdfExtImg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PdfExtPag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PdfExtTxt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResFly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Res010 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Res025 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Res050 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Res075 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Res100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Res200 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Res400 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PdfSta As System.Windows.Forms.StatusStrip
+    Friend WithEvents ProBar As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents ProLab As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents PdfExpDwg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PdfExpImg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopPagClrAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopSep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TopPagSelAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopExpFlyout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopExpDwg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopExpImg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopExtFlyout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopExtImg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopExtPag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TopExtTxt As System.Windows.Forms.ToolStripMenuItem
+End Class

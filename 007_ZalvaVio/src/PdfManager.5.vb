@@ -1,0 +1,44 @@
+Imports O2S.Components.PDFView4NET
+
+Partial Public Class PdfManager
+    Inherits System.Windows.Forms.Form
+
+#Region "Menu Zoom"
+    Private Sub ZomWin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' This only switches the pointer to zoom mode. The current zoom level is left unchanged.
+        VueWin.WorkMode = UserInteractiveWorkMode.Zoom
+    End Sub
+
+    Private Sub ZomAct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' 100 is a percentage, so pages show at actual size instead of being fitted to the window.
+        VueWin.Zoom = 100
+    End Sub
+
+    Private Sub ZomVis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Fits the whole page in the window, unlike the width-only and height-only fits below.
+        VueWin.ZoomMode = PDFZoomMode.FitVisible
+    End Sub
+
+    Private Sub ZomWid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        VueWin.ZoomMode = PDFZoomMode.FitWidth
+    End Sub
+
+    Private Sub ZomHgt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        VueWin.ZoomMode = PDFZoomMode.FitHeight
+    End Sub
+
+    Private Sub ZomSng_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        VueWin.PageDisplayLayout = PDFPageDisplayLayout.SinglePage
+    End Sub
+
+    Private Sub ZomOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        VueWin.PageDisplayLayout = PDFPageDisplayLayout.OneColumn
+    End Sub
+
+    Private Sub ZomTwo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        VueWin.PageDisplayLayout = PDFPageDisplayLayout.TwoColumnLeft
+    End Sub
+
+#End Region
+
+End Class
