@@ -1,0 +1,163 @@
+' Stand-in's own drawing file (not DWG): plain text, one block per object, each field on a line.
+'   CADHOST-DRAWING 1
+'   HEADER <name> <handle hex>
+'   OBJECT <handle hex> <type full name>
+'   <field> <value>            (a list field repeats "<field>[] <value>" per item)
+'   END
+' Values: numbers invariant, points "x,y,z", ids by handle, strings with \\ \n \r \t escaped.
+Imports System.IO
+Imports System.Reflection
+Imports System.Globalization
+Imports Teigha.Colors
+Imports Teigha.Geometry
+
+Namespace Teigha.DatabaseServices
+
+  Partial Friend Module DrawingFile
+    Private Const Magic As String = "CADHOST-DRAWING 1"
+
+    Sub Write(db As Database, fileName As String)
+      Using w As New StreamWriter(fileName, False, New Text.UTF8Encoding(False))
+        w.WriteLine(Magic)
+        w.WriteLine("FINGERPRINT " & db.FingerprintGuid)
+        w.WriteLine("INSUNITS " & db.Insunits)
+        For Each kv In db.Header
+          w.WriteLine("HEADER " & kv.Key & " " & kv.Value.Handle.Value.ToString("X"))
+        Next
+        For Each kv In db.Slots.OrderBy(Function(x) x.Key)
+          Dim o As DBObject = kv.Value.Obj
+          If o Is Nothing Then Continue For
+          w.WriteLine("OBJECT " & kv.Key.ToString("X") & " " & o.GetType.FullName)
+          For Each f As FieldInfo In DBObject.StateFields(o.GetType)
+            Dim v As Object = f.GetValue(o)
+            If v Is Nothing Then Continue For
+            If TypeOf v Is IList AndAlso v.GetType.IsGenericType Then
+              For Each item As Object In CType(v, IList)
+                w.WriteLine(f.Name & "[] " & Encode(item))
+              Next
+            Else
+              w.WriteLine(f.Name & " " & Encode(v))
+            End If
+          Next
+          w.WriteLine("END")
+        Next
+      End Using
+    End Sub
+
+    Sub Read(db As Database, fileName As String)
+      Dim lines() As String = File.ReadAllLines(fileName, Text.Encoding.UTF8)
+      If lines.Length = 0 OrElse lines(0) <> Magic Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput, "Not a drawing of the stand-in: " & fileName)
+      db.Slots.Clear() : db.Header.Clear() : db.NextHandle = 1
+      Dim cur As DBObject = Nothing
+      Dim fields As Dictionary(Of String, FieldInfo) = Nothing
+      Dim cleared As New HashSet(Of String)
+      For n As Integer = 1 To lines.Length - 1
+        Dim line As String = lines(n)
+        If line = "" Then Continue For
+        Dim sp As Integer = line.IndexOf(" "c)
+        Dim key As String = If(sp < 0, line, line.Substring(0, sp))
+        Dim rest As String = If(sp < 0, "", line.Substring(sp + 1))
+        If cur Is Nothing Then
+          Select Case key
+            Case "FINGERPRINT"
+              GetType(Database).GetField("_FingerprintGuid", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(db, rest)
+            Case "INSUNITS"
+              db.Insunits = CInt(rest)
+            Case "HEADER"
+              Dim p() As String = rest.Split(" "c)
+              db.Header(p(0)) = db.IdOf(Long.Parse(p(1), NumberStyles.HexNumber))
+            Case "OBJECT"
+              Dim p() As String = rest.Split(" "c)
+              Dim t As Type = GetType(DBObject).Assembly.GetType(p(1), True)
+              cur = CType(Activator.CreateInstance(t, True), DBObject)
+              Dim s As DbSlot = db.SlotFor(Long.Parse(p(0), NumberStyles.HexNumber))
+              s.Obj = cur : cur.Slot = s
+              fields = DBObject.StateFields(t).ToDictionary(Function(f) f.Name)
+              cleared.Clear()
+            Case Else
+              Throw New FormatException("Line " & (n + 1) & ": " & line)
+          End Select
+        ElseIf key = "END" Then
+          cur = Nothing
+        Else
+          Dim isItem As Boolean = key.EndsWith("[]")
+          Dim f As FieldInfo = fields(If(isItem, key.Substring(0, key.Length - 2), key))
+          If isItem Then
+            Dim lst As IList = CType(f.GetValue(cur), IList)
+            If cleared.Add(f.Name) Then lst.Clear()
+            lst.Add(Decode(f.FieldType.GetGenericArguments(0), rest, db))
+          Else
+            f.SetValue(cur, Decode(f.FieldType, rest, db))
+          End If
+        End If
+      Next
+    End Sub
+
+    Private Function Esc(s As String) As String
+      Return s.Replace("\", "\\").Replace(vbLf, "\n").Replace(vbCr, "\r").Replace(vbTab, "\t")
+    End Function
+    Private Function Unesc(s As String) As String
+      Dim b As New Text.StringBuilder
+      Dim i As Integer = 0
+      While i < s.Length
+        If s(i) = "\"c AndAlso i + 1 < s.Length Then
+          i += 1
+          Select Case s(i)
+            Case "n"c : b.Append(vbLf)
+            Case "r"c : b.Append(vbCr)
+            Case "t"c : b.Append(vbTab)
+            Case Else : b.Append(s(i))
+          End Select
+        Else
+          b.Append(s(i))
+        End If
+        i += 1
+      End While
+      Return b.ToString
+    End Function
+
+    Private Function Encode(v As Object) As String
+      Select Case True
+        Case TypeOf v Is String : Return Esc(CStr(v))
+        Case TypeOf v Is Double : Return CDbl(v).ToString("R", CultureInfo.InvariantCulture)
+        Case TypeOf v Is [Enum] : Return v.ToString
+        Case TypeOf v Is IConvertible : Return Convert.ToString(v, CultureInfo.InvariantCulture)
+        Case TypeOf v Is Point3d : Return CType(v, Point3d).Serialize
+        Case TypeOf v Is Vector3d : Return CType(v, Vector3d).Serialize
+        Case TypeOf v Is Scale3d : Return CType(v, Scale3d).Serialize
+        Case TypeOf v Is Point2d : Dim p As Point2d = v : Return Fmt.D(p.X) & "," & Fmt.D(p.Y)
+        Case TypeOf v Is Vector2d : Dim p As Vector2d = v : Return Fmt.D(p.X) & "," & Fmt.D(p.Y)
+        Case TypeOf v Is ObjectId : Return CType(v, ObjectId).Handle.Value.ToString("X")
+        Case TypeOf v Is Color : Return CType(v, Color).Serialize
+        Case TypeOf v Is TypedValue
+          Dim tv As TypedValue = v
+          If tv.Value Is Nothing Then Return tv.TypeCode & " -"
+          Return tv.TypeCode & " " & tv.Value.GetType.FullName & " " & Encode(tv.Value)
+        Case Else
+          Throw New NotSupportedException("The stand-in's drawing file does not hold a " & v.GetType.FullName)
+      End Select
+    End Function
+
+    Private Function Decode(t As Type, s As String, db As Database) As Object
+      If t Is GetType(String) Then Return Unesc(s)
+      If t.IsEnum Then Return [Enum].Parse(t, s)
+      If t Is GetType(Point3d) Then Return Point3d.Parse(s)
+      If t Is GetType(Vector3d) Then Return Vector3d.Parse(s)
+      If t Is GetType(Scale3d) Then Return Scale3d.Parse(s)
+      If t Is GetType(Point2d) Then Dim p As Point3d = Point3d.Parse(s) : Return New Point2d(p.X, p.Y)
+      If t Is GetType(Vector2d) Then Dim p As Point3d = Point3d.Parse(s) : Return New Vector2d(p.X, p.Y)
+      If t Is GetType(ObjectId) Then
+        Dim h As Long = Long.Parse(s, NumberStyles.HexNumber)
+        Return If(h = 0, ObjectId.Null, db.IdOf(h))
+      End If
+      If t Is GetType(Color) Then Return Color.Parse(s)
+      If t Is GetType(TypedValue) Then
+        Dim p() As String = s.Split(New Char() {" "c}, 3)
+        If p(1) = "-" Then Return New TypedValue(CShort(p(0)))
+        Return New TypedValue(CShort(p(0)), Decode(Type.GetType(p(1), True), p(2), db))
+      End If
+      Return Convert.ChangeType(s, t, CultureInfo.InvariantCulture)
+    End Function
+  End Module
+
+End Namespace

@@ -1,0 +1,40 @@
+' The CAD host stand-in's runner: mono CadRunner.exe [--open drawing] [--save drawing] Plugin.dll
+' Opens the named drawing (else a new one), loads the plug-in (its Initialize runs), runs each
+' command line of standard input by its <CommandMethod> name (a command's prompts read the lines
+' that follow), then calls Terminate and saves the drawing if asked.
+Imports Bricscad.ApplicationServices
+Imports Teigha.DatabaseServices
+
+Module Program
+  Function Main(args() As String) As Integer
+    Dim openFile As String = Nothing, saveFile As String = Nothing, plugin As String = Nothing
+    Dim i As Integer = 0
+    While i < args.Length
+      Select Case args(i)
+        Case "--open" : i += 1 : openFile = args(i)
+        Case "--save" : i += 1 : saveFile = args(i)
+        Case Else : plugin = args(i)
+      End Select
+      i += 1
+    End While
+    If plugin Is Nothing Then
+      Console.Error.WriteLine("usage: CadRunner.exe [--open drawing] [--save drawing] Plugin.dll")
+      Return 2
+    End If
+    Dim doc As Document
+    If openFile IsNot Nothing Then
+      doc = Application.DocumentManager.Open(openFile)
+    Else
+      doc = Application.DocumentManager.Add("")
+    End If
+    Console.Out.WriteLine("Drawing: " & doc.Name)
+    CadHost.Host.LoadExtension(plugin)
+    CadHost.Host.Run()
+    CadHost.Host.Terminate()
+    If saveFile IsNot Nothing Then
+      doc.Database.SaveAs(IO.Path.GetFullPath(saveFile), DwgVersion.Current)
+      Console.Out.WriteLine("Saved: " & IO.Path.GetFullPath(saveFile))
+    End If
+    Return 0
+  End Function
+End Module

@@ -1,0 +1,24 @@
+' Stand-in for the maker's DotNetSupp library (not to be had): GenRegistry, the plug-in's settings
+' in the current user's registry (Mono's own registry under Mono), kept as the maker's updater
+' keeps them: HKEY_CURRENT_USER\Software\AlreMex\<application>\<group>, one value per key.
+
+Public Module GenRegistry
+    Private Const RegBas As String = "HKEY_CURRENT_USER\Software\AlreMex\"
+
+    ''' <summary>
+    ''' The stored value, or DefVal when the key holds none. A value is returned as it was stored
+    ''' (text for text, doubles and booleans; a number for integers).
+    ''' </summary>
+    Public Function RegGetValue(ByVal RegApp As String, ByVal RegGrp As Object, ByVal RegKey As Object, ByVal DefVal As Object) As Object
+        Dim KeyNam As String = RegBas & RegApp & "\" & CStr(RegGrp)
+        Dim RegVal As Object = Microsoft.Win32.Registry.GetValue(KeyNam, CStr(RegKey), Nothing)
+        If RegVal Is Nothing Then Return DefVal
+        Return RegVal
+    End Function
+
+    ''' <summary>Stores a value under the application's group, making the key when it is new.</summary>
+    Public Sub RegPutValue(ByVal RegApp As String, ByVal RegGrp As Object, ByVal RegKey As Object, ByVal SetVal As Object)
+        Dim KeyNam As String = RegBas & RegApp & "\" & CStr(RegGrp)
+        Microsoft.Win32.Registry.SetValue(KeyNam, CStr(RegKey), SetVal)
+    End Sub
+End Module

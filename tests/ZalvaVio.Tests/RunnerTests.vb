@@ -1,0 +1,36 @@
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+
+Public Class RunnerTests
+  ''' <summary>Runs CadRunner.exe under mono on the plug-in with the command lines given.</summary>
+  Private Shared Function RunHost(Args As String, Input As String) As String
+    Dim Dir As String = Path.GetDirectoryName(New Uri(GetType(RunnerTests).Assembly.CodeBase).LocalPath)
+    Dim Psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(Dir, "CadRunner.exe") & """ " & Args & " """ & Path.Combine(Dir, "ZalvaVio.dll") & """") With {
+      .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = Dir}
+    Using P As Diagnostics.Process = Diagnostics.Process.Start(Psi)
+      P.StandardInput.Write(Input) : P.StandardInput.Close()
+      Dim Out As String = P.StandardOutput.ReadToEnd
+      P.WaitForExit()
+      Assert.Equal(0, P.ExitCode)
+      Return Out
+    End Using
+  End Function
+
+  ''' <summary>Job 1 (host part): the runner loads the plug-in into an opened drawing file, runs a command by name and saves.</summary>
+  <Fact>
+  Public Sub RunnerOpensRunsAndSaves()
+    Dim Dwg As New Drawing
+    Dim InFil As String = Path.GetTempFileName, OutFil As String = Path.GetTempFileName
+    Dwg.Doc.Database.SaveAs(InFil, DwgVersion.Current)
+    Dim Out As String = RunHost("--open """ & InFil & """ --save """ & OutFil & """",
+      "zalvavio.scalexyz" & vbLf & Dwg.LineId.Handle.ToString & vbLf & "0,0" & vbLf & "2" & vbLf & "1" & vbLf & "1" & vbLf)
+    Assert.Contains("DS> X-Scale Factor", Out)
+    Dim Db As New Database(False, True)
+    Db.ReadDwgFile(OutFil, FileShare.Read, True, "")
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Ln As Line = Tr.GetObject(Db.GetObjectId(False, Dwg.LineId.Handle, 0), OpenMode.ForRead)
+      Assert.Equal(20.0, Ln.EndPoint.X, 6)
+    End Using
+    File.Delete(InFil) : File.Delete(OutFil)
+  End Sub
+End Class
