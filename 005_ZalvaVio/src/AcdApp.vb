@@ -7,7 +7,7 @@ Imports Autodesk.AutoCAD.DatabaseServices.Filters
 Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.Runtime
-Imports AcGe = Autodesk.AutoCAD.Geometry
+Imports AcGe = Teigha.Geometry
 
 Imports DotNetSupp
 
@@ -56,7 +56,7 @@ Public Module AcdApp
                 RetPnt.Z = PntRes.Value.Z
                 Return True
             End If
-        Catch ex As Autodesk.AutoCAD.Runtime.Exception
+        Catch ex As Teigha.Runtime.Exception
             Return False
         End Try
     End Function
@@ -214,7 +214,7 @@ Public Module AcdApp
                         Case "POINT" : EntOpt.AddAllowedClass(GetType(DBPoint), True)
                         ' POLYLINE accepts both 2D and 3D heavy polylines.
                         Case "POLYLINE" : EntOpt.AddAllowedClass(GetType(Polyline2d), True) : EntOpt.AddAllowedClass(GetType(Polyline3d), True)
-                        Case "REGION" : EntOpt.AddAllowedClass(GetType(Autodesk.AutoCAD.DatabaseServices.Region), True)
+                        Case "REGION" : EntOpt.AddAllowedClass(GetType(Teigha.DatabaseServices.Region), True)
                         Case "SOLID" : EntOpt.AddAllowedClass(GetType(Solid), True)
                         Case "SPLINE" : EntOpt.AddAllowedClass(GetType(Spline), True)
                         Case "TABLE" : EntOpt.AddAllowedClass(GetType(Table), True)
@@ -244,7 +244,7 @@ Public Module AcdApp
                 PmtGetObject = True
             End If
 
-        Catch ex As Autodesk.AutoCAD.Runtime.Exception
+        Catch ex As Teigha.Runtime.Exception
             ' Host exceptions are echoed and the function returns False.
             EchoString(ActEdt, ex.ToString, True)
         Finally
@@ -300,7 +300,7 @@ Public Module AcdApp
                 RetPnt.Z = Double.NaN
                 Return True
             End If
-        Catch ex As Autodesk.AutoCAD.Runtime.Exception
+        Catch ex As Teigha.Runtime.Exception
             Return False
         End Try
     End Function
@@ -331,7 +331,7 @@ Public Module AcdApp
     ''' </summary>
     Public Function PmtGetSelection(ByVal Prompt As String, ByVal SelTyp As Array, ByVal SelDat As Array) As List(Of Long)
         PmtGetSelection = New List(Of Long)
-        Dim Edt As Editor = Core.Application.DocumentManager.MdiActiveDocument.Editor
+        Dim Edt As Editor = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor
         Edt.WriteMessage(vbCrLf & Prompt & vbCr)
 
         Dim TypVal(CType(UBound(SelTyp), Integer)) As TypedValue

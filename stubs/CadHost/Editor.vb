@@ -428,6 +428,7 @@ Namespace Bricscad.EditorInput
       Console.Out.Flush()
     End Sub
     Public Sub Regen()
+      TempVectors.Clear()
     End Sub
     Public Sub UpdateScreen()
     End Sub
