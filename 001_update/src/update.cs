@@ -184,6 +184,7 @@ namespace update
 
         private void MainForm_Load(object sender, EventArgs e)
         {
+            StartPosition = FormStartPosition.Manual; // Mono centers the form after Load, .NET before it
             Top = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmTop", Top));
             Left = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmLft", Left));
             Width = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmWid", Width));
@@ -225,6 +226,7 @@ namespace update
                 if (FilLst.Count > 0)
                 {
 
+                    IsInit = true; // Mono's Rows.Add raises CellValueChanged
                     WrkGrd.Rows.Clear();
                     RegistryKey AcadKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"Software\Autodesk\AutoCAD");
                     bool IsAcad = (AcadKey != null);
@@ -533,8 +535,8 @@ namespace update
             }
             if (RetVal == true)
             {
-                // Bypass This Step If Not A Compressed File
-                if (Path.GetExtension(SrcFil).ToLower() == ".gz")
+                // Bypass This Step If Not A Compressed File Or One Kept Packed (GetZip)
+                if (Path.GetExtension(SrcFil).ToLower() == ".gz" && Path.GetExtension(TarFil).ToLower() != ".gz")
                 {
                     // Extracts To Target File
                     File.Delete(TarFil);

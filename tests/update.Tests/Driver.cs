@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Concurrent;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
@@ -27,14 +28,34 @@ namespace update.Tests
             catch (TargetInvocationException x) { ExceptionDispatchInfo.Capture(x.InnerException).Throw(); }
         }
 
-        // Runs a test body on its own STA thread, as a WinForms program runs
+        // Runs a test body on the one STA thread that every form lives on (Mono's WinForms posts async
+        // completions to the first UI thread), as a WinForms program runs
+        static readonly BlockingCollection<Action> Work = new BlockingCollection<Action>();
+        static readonly Thread UiThread = new Thread(() =>
+        {
+            foreach (var a in Work.GetConsumingEnumerable()) a();
+            Application.Exit();
+        }) { IsBackground = true };
+
+        static Driver()
+        {
+            UiThread.SetApartmentState(ApartmentState.STA);
+            UiThread.Start();
+        }
+
+        // Ends the UI thread before the test domain unloads
+        public static void Stop()
+        {
+            Work.CompleteAdding();
+            UiThread.Join(10000);
+        }
+
         public static void Ui(Action body)
         {
             Exception err = null;
-            var t = new Thread(() => { try { body(); } catch (Exception x) { err = x; } });
-            t.SetApartmentState(ApartmentState.STA);
-            t.Start();
-            t.Join();
+            var done = new ManualResetEventSlim();
+            Work.Add(() => { try { body(); } catch (Exception x) { err = x; } finally { done.Set(); } });
+            if (!done.Wait(60000)) throw new TimeoutException("the form did not finish");
             if (err != null) ExceptionDispatchInfo.Capture(err).Throw();
         }
 
@@ -85,6 +106,11 @@ namespace update.Tests
         static void Click(Form d, string text) => All(d).OfType<Button>().First(b => b.Text.Replace("&", "") == text).PerformClick();
 
         static IEnumerable<Control> All(Control c) => c.Controls.Cast<Control>().SelectMany(k => new[] { k }.Concat(All(k)));
+    }
+
+    public sealed class UiFixture : IDisposable
+    {
+        public void Dispose() => Driver.Stop();
     }
 
     // A web folder on 127.0.0.1 that serves the files of one folder

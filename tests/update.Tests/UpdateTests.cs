@@ -18,7 +18,7 @@ namespace update.Tests
 {
     // The updater's jobs, through its own form. Tests begin behind the licence check: they set the licence
     // string as GetLicString leaves it for a licence held (no key exists here); the source is this machine.
-    public sealed class UpdateTests : IDisposable
+    public sealed class UpdateTests : IClassFixture<UiFixture>, IDisposable
     {
         const string Key = @"HKEY_CURRENT_USER\Software\AlreMex\WebUpdApp\Settings";
         const string Lic = "TP0018-NOT-A-KEY";
@@ -162,7 +162,7 @@ namespace update.Tests
         [Fact]
         public void Licence_WithoutALicenceTheUpdaterCloses()
         {
-            var bin = Path.GetDirectoryName(typeof(update).Assembly.Location);
+            var bin = AppDomain.CurrentDomain.BaseDirectory;
             foreach (var file in Directory.GetFiles(bin, "update.exe*").Concat(Directory.GetFiles(bin, "*.dll")))
                 File.Copy(file, Path.Combine(App, Path.GetFileName(file)));
             WriteLic(Path.Combine(App, "zalvavio.lic"), "ABCDEFGHIJKLMNOPQRSTUVWX");

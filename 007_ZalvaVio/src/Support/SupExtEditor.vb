@@ -1,3 +1,4 @@
+Imports Teigha.Geometry
 Imports Teigha.DatabaseServices
 Imports Bricscad.ApplicationServices
 Imports Bricscad.EditorInput
