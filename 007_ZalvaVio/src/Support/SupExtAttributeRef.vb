@@ -1,0 +1,20 @@
+Imports Teigha.DatabaseServices
+
+''' <summary>Attribute reference helpers of the plug-in (SupGenAttributeRef points here).</summary>
+Public Module SupExtAttributeRef
+  ''' <summary>
+  ''' Points the attribute's fields at its block reference: a field's object id (%&lt;\_ObjId n&gt;%) that
+  ''' names the reference's block definition becomes the reference's own id.
+  ''' </summary>
+  Public Sub FieldUpdate(ByVal AttRef As AttributeReference, ByVal RefOid As ObjectId)
+    Dim AttTxt As String = AttRef.TextString
+    If Not AttTxt.Contains("%<\_ObjId ") Then Exit Sub
+    Dim BlkRef As BlockReference = RefOid.GetObject(OpenMode.ForRead)
+    Dim DefStr As String = BlkRef.BlockTableRecord.ToString.Trim("("c, ")"c)
+    Dim NewTxt As String = AttTxt.Replace("%<\_ObjId " & DefStr & ">%", "%<\_ObjId " & RefOid.ToString.Trim("("c, ")"c) & ">%")
+    If NewTxt <> AttTxt Then
+      If Not AttRef.IsWriteEnabled Then AttRef.UpgradeOpen()
+      AttRef.TextString = NewTxt
+    End If
+  End Sub
+End Module

@@ -1,0 +1,28 @@
+Imports System.Runtime.CompilerServices
+Imports Teigha.DatabaseServices
+
+''' <summary>The entity helpers of SupExtEntity that files call bare or as extensions of an entity; each hands on to SupExtEntity.</summary>
+Public Module SupExtEntityExt
+  ''' <summary>The text of a text, attribute, multiline text or dimension (see SupExtEntity.GetText).</summary>
+  <Extension()>
+  Public Function GetText(ByVal CurEnt As Entity, ByVal AsStored As Boolean) As String
+    Return SupExtEntity.GetText(CurEnt, AsStored)
+  End Function
+
+  ''' <summary>Replaces the text of a text, attribute, multiline text or dimension (see SupExtEntity.SetText).</summary>
+  <Extension()>
+  Public Sub SetText(ByVal CurEnt As Entity, ByVal NewTxt As String)
+    SupExtEntity.SetText(CurEnt, NewTxt)
+  End Sub
+
+  ''' <summary>Shows the entity's changes on screen now (see SupExtEntity.Update).</summary>
+  <Extension()>
+  Public Sub Update(ByVal CurEnt As Entity)
+    SupExtEntity.Update(CurEnt)
+  End Sub
+
+  ''' <summary>True for an entity with a length along it (see SupExtEntity.IsLinear).</summary>
+  Public Function IsLinear(ByVal CurEnt As Entity) As Boolean
+    Return SupExtEntity.IsLinear(CurEnt)
+  End Function
+End Module
