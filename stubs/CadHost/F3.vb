@@ -758,16 +758,6 @@ Namespace Teigha.DatabaseServices
 
 End Namespace
 
-Namespace Teigha.Geometry
-
-  ''' <summary>The host's list of 3D points (F1 and F2 add the same class: keep one).</summary>
-  Partial Public Class Point3dCollection
-    Inherits System.Collections.ObjectModel.Collection(Of Point3d)
-    Public Sub New()
-    End Sub
-  End Class
-
-End Namespace
 
 Namespace Teigha.DatabaseServices
 
