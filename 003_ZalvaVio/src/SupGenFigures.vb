@@ -123,9 +123,9 @@ Public Module SupGenFigures
                         Next
                     End If
                     For Ind = 0 To GetData.Count - 2
-                        Dim Vtx1 As Point3d = GetData(Ind + 0).Point
+                        Dim Vtx1 As Point3d = GetData.Item(Ind + 0).Point
                         Dim Prm1 As Double = .GetParameterAtPoint(Vtx1)
-                        Dim Vtx2 As Point3d = GetData(Ind + 1).Point
+                        Dim Vtx2 As Point3d = GetData.Item(Ind + 1).Point
                         Dim Prm2 As Double = .GetParameterAtPoint(Vtx2)
                         Dim PrmM As Double = (Prm1 + Prm2) * 0.5
                         Dim Pnt3D As Point3d = SupGenPoint3d.HalfWayTo(Vtx1, Vtx2)
@@ -144,7 +144,7 @@ Public Module SupGenFigures
                         If SupGenPoint3d.WhichSide(PntM, Vtx1, Vtx2) < 0 Then
                             Ratio = SupGenDouble.Inverted(Ratio)
                         End If
-                        GetData(Ind).Bulge = Ratio
+                        GetData.Item(Ind).Bulge = Ratio
                     Next
                 End With
         End Select

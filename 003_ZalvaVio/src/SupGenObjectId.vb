@@ -33,7 +33,7 @@ Public Module SupGenObjectId
         Return New List(Of ObjectId)({PrcOid})
     End Function
     Public Function ToInteger(PrcOid As ObjectId) As Integer
-        Return Convert.ToInt32(PrcOid)
+        Return System.Convert.ToInt32(PrcOid)
     End Function
     Public Function ObjHnd2ID(HndVal As Long) As Long
         Dim RtnStr As String = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database.GetObjectId(False, New Handle(HndVal), 0).ToString.Replace("(", "").Replace(")", "")

@@ -1,18 +1,23 @@
+Imports System.Runtime.CompilerServices
 Imports Teigha.Geometry
 
-''' <summary>Point helpers of the plug-in (SupGenPoint3d points here).</summary>
-Public Module SupExtPoint3d
-  ''' <summary>The point scaled about a base point by its own factor on each axis.</summary>
-  Public Function ScaleBy(ByVal CurPnt As Point3d, ByVal BasPnt As Point3d, ByVal SclFac As Scale3d) As Point3d
-    Return New Point3d(BasPnt.X + (CurPnt.X - BasPnt.X) * SclFac.X,
-                       BasPnt.Y + (CurPnt.Y - BasPnt.Y) * SclFac.Y,
-                       BasPnt.Z + (CurPnt.Z - BasPnt.Z) * SclFac.Z)
+Partial Module SupGenCircularArc
+  ''' <summary>The point without its Z (bare To2D calls on points land here, beside the arcs' To2D).</summary>
+  Public Function To2D(ByVal CurPnt As Point3d) As Point2d
+    Return SupExt.SupExtPoint3d.To2D(CurPnt)
+  End Function
+End Module
+
+Partial Module SupGenObjectId
+  ''' <summary>The points as the host's collection (bare ToCollection calls on points land here, beside the ids' ToCollection).</summary>
+  Public Function ToCollection(ByVal PntLst As List(Of Point3d)) As Point3dCollection
+    Return SupExt.SupExtPntCollection.ToCollection(PntLst)
   End Function
 
-  ''' <summary>The point without its Z.</summary>
-  Public Function To2D(ByVal CurPnt As Point3d) As Point2d
-    Return New Point2d(CurPnt.X, CurPnt.Y)
-  End Function
+  ''' <summary>Removes repeated points, in place (bare PurgeDups calls on points land here, beside the ids' PurgeDups).</summary>
+  Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use3D As Boolean)
+    SupExt.SupExtPoint3d.PurgeDups(PntLst, Use3D)
+  End Sub
 End Module
 
 ''' <summary>Scale factor helpers of the plug-in (SupGenScale3d points here).</summary>
@@ -23,28 +28,21 @@ Public Module SupExtScale3d
   End Function
 End Module
 
-''' <summary>Extents helpers of the plug-in (SupGenExtents3d points here).</summary>
-Public Module SupExtExtents3d
-  ''' <summary>The middle of the extents box.</summary>
-  Public Function Center(ByVal CurExt As Extents3d) As Point3d
-    Return New Point3d((CurExt.MinPoint.X + CurExt.MaxPoint.X) / 2,
-                       (CurExt.MinPoint.Y + CurExt.MaxPoint.Y) / 2,
-                       (CurExt.MinPoint.Z + CurExt.MaxPoint.Z) / 2)
-  End Function
-End Module
 
-''' <summary>Plan math of the plug-in.</summary>
-Public Module SupExtMath
-  ''' <summary>The angle from the first point to the second, counter-clockwise from the X axis, in radians (0 to 2 pi).</summary>
-  Public Function AngleMath(ByVal BegPnt As Point3d, ByVal EndPnt As Point3d) As Double
-    Dim AngRad As Double = Math.Atan2(EndPnt.Y - BegPnt.Y, EndPnt.X - BegPnt.X)
-    If AngRad < 0 Then AngRad += 2 * Math.PI
-    Return AngRad
+''' <summary>
+''' The files' bare IsValid: one overload set at the plug-in's own level (ahead of the imports), so that
+''' a bare IsValid of a text (DotNetSupp's GenStrings), a point or extents is never ambiguous.
+''' </summary>
+Public Module SupExtValid
+  Public Function IsValid(ByVal ChkStr As String) As Boolean
+    Return DotNetSupp.GenStrings.IsValid(ChkStr)
   End Function
 
-  ''' <summary>The distance between two points, in plan or (Use3D) in space.</summary>
-  Public Function DistanceTo(ByVal BegPnt As Point3d, ByVal EndPnt As Point3d, ByVal Use3D As Boolean) As Double
-    If Use3D Then Return BegPnt.DistanceTo(EndPnt)
-    Return Math.Sqrt((EndPnt.X - BegPnt.X) ^ 2 + (EndPnt.Y - BegPnt.Y) ^ 2)
+  Public Function IsValid(ByVal ChkPnt As Point3d) As Boolean
+    Return SupExt.SupExtPoint3d.IsValid(ChkPnt)
+  End Function
+
+  Public Function IsValid(ByVal ChkExt As Extents3d) As Boolean
+    Return SupExt.SupExtExtents3d.IsValid(ChkExt)
   End Function
 End Module
