@@ -9,15 +9,6 @@ Imports Teigha.Geometry
 Imports Teigha.Runtime
 Imports Bricscad.ApplicationServices
 
-Namespace Teigha.Geometry
-  ''' <summary>A list of points.</summary>
-  Partial Public Class Point3dCollection
-    Inherits System.Collections.ObjectModel.Collection(Of Point3d)
-    Public Sub New()
-    End Sub
-  End Class
-End Namespace
-
 Namespace Teigha.DatabaseServices
   Partial Public Class ObjectIdCollection
     Implements IDisposable

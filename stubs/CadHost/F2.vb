@@ -254,18 +254,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   ''' <summary>Points, distances and parameters along a curve. Each kind gives its own point at a parameter; the rest follows from it.</summary>
-  Partial Public MustInherit Class Entity
-    ''' <summary>Takes the other entity's layer, colour, line type, its scale, lineweight and visibility.</summary>
-    Public Sub SetPropertiesFrom(entityPointer As Entity)
-      Layer = entityPointer.Layer
-      Color = entityPointer.Color
-      Linetype = entityPointer.Linetype
-      LinetypeScale = entityPointer.LinetypeScale
-      LineWeight = entityPointer.LineWeight
-      Visible = entityPointer.Visible
-    End Sub
-  End Class
-
   Partial Public MustInherit Class Curve
     Public Overridable Function GetPointAtParameter(param As Double) As Point3d
       Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotImplementedYet)

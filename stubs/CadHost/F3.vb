@@ -798,20 +798,6 @@ End Namespace
 
 Namespace Teigha.Geometry
 
-  ''' <summary>A coordinate system: origin and axes (F2 adds the same structure: keep one).</summary>
-  Partial Public Structure CoordinateSystem3d
-    Public ReadOnly Origin As Point3d
-    Public ReadOnly Xaxis As Vector3d
-    Public ReadOnly Yaxis As Vector3d
-    Public Sub New(origin As Point3d, xAxis As Vector3d, yAxis As Vector3d)
-      Me.Origin = origin : Me.Xaxis = xAxis : Me.Yaxis = yAxis
-    End Sub
-    Public ReadOnly Property Zaxis As Vector3d
-      Get
-        Return Xaxis.CrossProduct(Yaxis).GetNormal
-      End Get
-    End Property
-  End Structure
 
 End Namespace
 
