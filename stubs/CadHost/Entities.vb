@@ -35,6 +35,7 @@ Namespace Teigha.DatabaseServices
   Public Enum AttachmentPoint
     TopLeft = 1
     TopCenter = 2
+    TopMid = 2
     TopRight = 3
     MiddleLeft = 4
     MiddleCenter = 5

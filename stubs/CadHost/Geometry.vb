@@ -1,6 +1,7 @@
 ' Stand-in for the CAD host's geometry library (Teigha.Geometry): points, vectors, matrices,
 ' scale factors and extents with real math; only the members that ZalvaVio calls.
 Imports System.Globalization
+Imports Teigha.Geometry
 
 Namespace Teigha.Geometry
 
@@ -311,6 +312,11 @@ Namespace Teigha.Geometry
                           Item(2, 0) * v.X + Item(2, 1) * v.Y + Item(2, 2) * v.Z)
     End Function
   End Structure
+
+End Namespace
+
+' The host keeps its extents in the database namespace (Teigha.DatabaseServices.Extents3d).
+Namespace Teigha.DatabaseServices
 
   Partial Public Structure Extents3d
     Private _min As Point3d

@@ -790,4 +790,9 @@ Public Module SupExtEditor
   Public Function Prefix(ByVal CurEdt As Editor) As String
     Return CStr(Application.GetSystemVariable("DWGPREFIX"))
   End Function
+
+  ''' <summary>The default text height (TEXTSIZE).</summary>
+  Public Function TextSize(ByVal CurEdt As Editor) As Double
+    Return CDbl(Application.GetSystemVariable("TEXTSIZE"))
+  End Function
 End Module
