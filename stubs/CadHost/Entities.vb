@@ -43,6 +43,7 @@ Namespace Teigha.DatabaseServices
     BottomLeft = 7
     BottomCenter = 8
     BottomRight = 9
+    BaseLeft = 10
   End Enum
 
   Public Enum MlineJustification
@@ -229,10 +230,13 @@ Namespace Teigha.DatabaseServices
         Throw New Teigha.Runtime.Exception(ErrorStatus.NotImplementedYet)
       End Get
     End Property
-    Public Overridable ReadOnly Property Closed As Boolean
+    Public Overridable Property Closed As Boolean
       Get
         Return False
       End Get
+      Set(value As Boolean)
+        Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
+      End Set
     End Property
     Public Overridable ReadOnly Property IsPlanar As Boolean
       Get
@@ -336,10 +340,13 @@ Namespace Teigha.DatabaseServices
         Return Math.PI * Radius * Radius
       End Get
     End Property
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return True
       End Get
+      Set(value As Boolean)
+        Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
+      End Set
     End Property
     Public Overrides ReadOnly Property EndParam As Double
       Get
@@ -938,10 +945,13 @@ Namespace Teigha.DatabaseServices
     Public Sub SetBulgeAt(index As Integer, bulge As Double)
       _Bulges(index) = bulge
     End Sub
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return _Closed
       End Get
+      Set(value As Boolean)
+        _Closed = value
+      End Set
     End Property
     Public Sub SetClosed(value As Boolean)
       _Closed = value
@@ -1088,10 +1098,13 @@ Namespace Teigha.DatabaseServices
     Friend Function Positions() As List(Of Point3d)
       Return Me.Select(Function(i) VertexPosition(CType(i.Slot.Obj, Entity))).ToList
     End Function
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return _Closed
       End Get
+      Set(value As Boolean)
+        _Closed = value
+      End Set
     End Property
     Public Sub SetClosed(value As Boolean)
       _Closed = value
@@ -1285,10 +1298,13 @@ Namespace Teigha.DatabaseServices
     Public Property IsPeriodic As Boolean
     Public Property IsRational As Boolean
     Friend _Closed As Boolean
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return _Closed
       End Get
+      Set(value As Boolean)
+        _Closed = value
+      End Set
     End Property
     Public ReadOnly Property HasFitData As Boolean
       Get

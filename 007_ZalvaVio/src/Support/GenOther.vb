@@ -773,4 +773,28 @@ Public Module GenOther
   Public Function Value2System(ByVal ColVal As Long) As System.Drawing.Color
     Return Value2Color(ColVal).ColorValue
   End Function
+
+  ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
+  Public Function LayerCheckAddX(ByVal LayNam As String) As String
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      LayerCheckOidX(ActDbs, CurTrn, LayNam)
+      CurTrn.Commit()
+    End Using
+    Return LayNam
+  End Function
+
+  ''' <summary>The handle of the multiline text in the dimension's block; -1 when there is none (or the object is no dimension).</summary>
+  Public Function DimGetMtextX(ByVal ObjHnd As Long) As Long
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Return -1
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurDim As Dimension = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Dimension)
+      If CurDim Is Nothing OrElse CurDim.DimBlockId.IsNull Then Return -1
+      Dim DimBlk As BlockTableRecord = CurTrn.GetObject(CurDim.DimBlockId, OpenMode.ForRead)
+      For Each EntOid As ObjectId In DimBlk
+        If TypeOf CurTrn.GetObject(EntOid, OpenMode.ForRead) Is MText Then Return EntOid.Handle.Value
+      Next
+    End Using
+    Return -1
+  End Function
 End Module

@@ -293,4 +293,23 @@ Public Module SupExtDatabase
     TrnClose(CurTrn, OwnTrn)
     Return ImgDef
   End Function
+
+  ''' <summary>
+  ''' The drawing's text styles by upper-case name; IncDep also takes the styles of attached
+  ''' references (names with "|").
+  ''' </summary>
+  Public Function StyleDictionary(ByVal CurDbs As Database, ByVal IncDep As Boolean) As Dictionary(Of String, ObjectId)
+    Dim RetDic As New Dictionary(Of String, ObjectId)
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      Dim StyTbl As TextStyleTable = CurTrn.GetObject(CurDbs.TextStyleTableId, OpenMode.ForRead)
+      For Each StyOid As ObjectId In StyTbl
+        Dim StyRec As TextStyleTableRecord = CurTrn.GetObject(StyOid, OpenMode.ForRead)
+        If StyRec.Name = "" Then Continue For
+        If Not IncDep AndAlso StyRec.Name.Contains("|") Then Continue For
+        RetDic(StyRec.Name.ToUpper) = StyOid
+      Next
+      CurTrn.Commit()
+    End Using
+    Return RetDic
+  End Function
 End Module

@@ -795,4 +795,18 @@ Public Module SupExtEditor
   Public Function TextSize(ByVal CurEdt As Editor) As Double
     Return CDbl(Application.GetSystemVariable("TEXTSIZE"))
   End Function
+
+  ''' <summary>
+  ''' Lists the items numbered from 1 on the command line and asks for one: the result's Value is the
+  ''' item's number (1-based, in list order).
+  ''' </summary>
+  Public Function ListSelect(ByVal CurEdt As Editor, ByVal ItmLst As List(Of String), ByVal PmtStr As String) As PromptIntegerResult
+    For ItmIdx As Integer = 0 To ItmLst.Count - 1
+      CurEdt.WriteMessage(vbLf & (ItmIdx + 1).ToString & ". " & ItmLst(ItmIdx))
+    Next
+    Dim IntOpt As New PromptIntegerOptions(vbLf & PmtStr)
+    IntOpt.LowerLimit = 1
+    IntOpt.UpperLimit = ItmLst.Count
+    Return CurEdt.GetInteger(IntOpt)
+  End Function
 End Module

@@ -25,4 +25,9 @@ Public Module SupExtEntityExt
   Public Function IsLinear(ByVal CurEnt As Entity) As Boolean
     Return SupExtEntity.IsLinear(CurEnt)
   End Function
+
+  ''' <summary>True for an entity that carries a text (a text, attribute, multiline text, dimension or multileader).</summary>
+  Public Function HasText(ByVal CurEnt As Entity) As Boolean
+    Return TypeOf CurEnt Is DBText OrElse TypeOf CurEnt Is MText OrElse TypeOf CurEnt Is Dimension OrElse TypeOf CurEnt Is MLeader
+  End Function
 End Module

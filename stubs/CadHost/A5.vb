@@ -1,0 +1,179 @@
+' Stand-in for the CAD host (Teigha.*, Bricscad.Runtime): the members that the plug-in's annotation,
+' field and multiline text work (AnnCmdUtils, MtxCmdUtils, SupGenObjectId ...) calls: cell texts of
+' tables, the host's distance converter, the defined height of a multiline text, hatch loops and
+' multileader vertices.
+Imports System.Globalization
+Imports Teigha.Runtime
+Imports Teigha.Geometry
+
+Namespace Teigha.DatabaseServices
+
+  ''' <summary>How a cell's text is given back (the stand-in keeps no field codes in cells, so all give the text).</summary>
+  Public Enum FormatOption
+    FormatOptionNone = 0
+    ForEditing = 1
+    ForExpression = 2
+    UseMaximumPrecision = 4
+    IgnoreMtextFormat = 8
+  End Enum
+
+  Partial Public Class Cell
+    Public Function GetTextString(nOption As FormatOption) As String
+      Return TextString
+    End Function
+  End Class
+
+  Partial Public Class Table
+    Public Sub SetTextString(row As Integer, column As Integer, value As String)
+      Cells(row, column).TextString = value
+    End Sub
+  End Class
+
+  Partial Public Class MText
+    Private _Height As Double
+    ''' <summary>The defined height of the text's box (0 for no set height).</summary>
+    Public Property Height As Double
+      Get
+        Return _Height
+      End Get
+      Set(value As Double)
+        _Height = value
+      End Set
+    End Property
+  End Class
+
+  Partial Public Class Dimension
+    ''' <summary>The block that draws the dimension (Null until one is made for it).</summary>
+    Public Property DimBlockId As ObjectId
+  End Class
+
+  Partial Public Class Hatch
+    Public Function GetPlane() As Plane
+      Return New Plane(New Point3d(0, 0, Elevation), Normal)
+    End Function
+    Public Function LoopTypeAt(loopIndex As Integer) As HatchLoopTypes
+      Return CType(_LoopTypes(loopIndex), HatchLoopTypes)
+    End Function
+    ''' <summary>The loop's boundary as bulge vertices: a polyline's own vertices, other curves by their ring of points.</summary>
+    Public Function GetLoopAt(loopIndex As Integer) As HatchLoop
+      Dim Lop As New HatchLoop
+      Dim First As Integer = _LoopSizes.Take(loopIndex).Sum
+      For i As Integer = First To First + _LoopSizes(loopIndex) - 1
+        Dim Crv As Curve = CType(_Boundary(i).Slot.Obj, Curve)
+        If TypeOf Crv Is Polyline Then
+          Dim Pl As Polyline = CType(Crv, Polyline)
+          For v As Integer = 0 To Pl.NumberOfVertices - 1
+            Lop.Polyline.Add(New BulgeVertex(Pl.GetPoint2dAt(v), Pl.GetBulgeAt(v)))
+          Next
+        Else
+          For Each p As Point3d In Region.Ring(Crv)
+            Lop.Polyline.Add(New BulgeVertex(New Point2d(p.X, p.Y), 0))
+          Next
+        End If
+      Next
+      Return Lop
+    End Function
+  End Class
+
+  Partial Public Class MLeader
+    ''' <summary>The indexes of the leaders (here one leader per leader line).</summary>
+    Public Function GetLeaderIndexes() As ArrayList
+      Return New ArrayList(Enumerable.Range(0, _LineSizes.Count).ToArray)
+    End Function
+    Public Function GetVertex(leaderLineIndex As Integer, index As Integer) As Point3d
+      If index < 0 OrElse index >= _LineSizes(leaderLineIndex) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidIndex)
+      Return _Pts(_LineSizes.Take(leaderLineIndex).Sum + index)
+    End Function
+    Public Sub SetFirstVertex(leaderLineIndex As Integer, point As Point3d)
+      _Pts(_LineSizes.Take(leaderLineIndex).Sum) = point
+    End Sub
+  End Class
+
+End Namespace
+
+Namespace Bricscad.Runtime
+
+  Public Enum DistanceUnitFormat
+    Current = 0
+    Scientific = 1
+    [Decimal] = 2
+    Engineering = 3
+    Architectural = 4
+    Fractional = 5
+  End Enum
+
+  ''' <summary>The host's conversion of distances to and from text in its unit formats (inches for architectural and engineering).</summary>
+  Public NotInheritable Class Converter
+    Private Sub New()
+    End Sub
+
+    Public Shared Function DistanceToString(value As Double, format As DistanceUnitFormat, precision As Integer) As String
+      Dim Inv As CultureInfo = CultureInfo.InvariantCulture
+      Select Case format
+        Case DistanceUnitFormat.Scientific
+          Return value.ToString("0." & New String("0"c, Math.Max(precision, 0)) & "E+00", Inv)
+        Case DistanceUnitFormat.Fractional
+          Return Fraction(value, precision)
+        Case DistanceUnitFormat.Architectural
+          Dim Sgn As String = If(value < 0, "-", "")
+          Dim Inches As Double = Math.Abs(value)
+          Dim Feet As Integer = CInt(Math.Floor(Inches / 12))
+          Dim Rest As String = Fraction(Inches - Feet * 12, precision)
+          If Rest = "12" Then Feet += 1 : Rest = "0"
+          Return Sgn & Feet & "'-" & Rest & """"
+        Case DistanceUnitFormat.Engineering
+          Dim Sgn As String = If(value < 0, "-", "")
+          Dim Inches As Double = Math.Abs(value)
+          Dim Feet As Integer = CInt(Math.Floor(Inches / 12))
+          Return Sgn & Feet & "'-" & (Inches - Feet * 12).ToString("F" & Math.Max(precision, 0), Inv) & """"
+        Case Else
+          Return value.ToString("F" & Math.Max(precision, 0), Inv)
+      End Select
+    End Function
+
+    ''' <summary>A number as whole and fraction, the fraction in steps of 1/2^precision, reduced: 1.5 gives "1 1/2".</summary>
+    Private Shared Function Fraction(value As Double, precision As Integer) As String
+      Dim Den As Integer = CInt(2 ^ Math.Max(Math.Min(precision, 8), 0))
+      Dim Sgn As String = If(value < 0, "-", "")
+      Dim Steps As Long = CLng(Math.Round(Math.Abs(value) * Den))
+      Dim Whole As Long = Steps \ Den, Num As Long = Steps Mod Den
+      If Num = 0 Then Return Sgn & Whole
+      Dim D As Long = Den
+      While Num Mod 2 = 0
+        Num \= 2 : D \= 2
+      End While
+      Return Sgn & If(Whole > 0, Whole & " ", "") & Num & "/" & D
+    End Function
+
+    ''' <summary>A distance from text: a number, a fraction ("1 1/2", "3/4"), or feet and inches ("1'-6 1/2""", "18""").</summary>
+    Public Shared Function StringToDistance(value As String, format As DistanceUnitFormat) As Double
+      Dim Txt As String = value.Trim
+      Dim Neg As Boolean = Txt.StartsWith("-")
+      If Neg Then Txt = Txt.Substring(1)
+      Dim Feet As Double = 0
+      Dim Q As Integer = Txt.IndexOf("'"c)
+      If Q >= 0 Then
+        Feet = ParseFraction(Txt.Substring(0, Q))
+        Txt = Txt.Substring(Q + 1).TrimStart("-"c, " "c)
+      End If
+      Txt = Txt.TrimEnd(""""c).Trim
+      Dim Inches As Double = If(Txt = "", 0, ParseFraction(Txt))
+      Dim Result As Double = Feet * 12 + Inches
+      Return If(Neg, -Result, Result)
+    End Function
+
+    Private Shared Function ParseFraction(txt As String) As Double
+      Dim Sum As Double = 0
+      For Each Part As String In txt.Trim.Split(New Char() {" "c, "-"c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim Sl As Integer = Part.IndexOf("/"c)
+        If Sl > 0 Then
+          Sum += Double.Parse(Part.Substring(0, Sl), CultureInfo.InvariantCulture) / Double.Parse(Part.Substring(Sl + 1), CultureInfo.InvariantCulture)
+        Else
+          Sum += Double.Parse(Part, CultureInfo.InvariantCulture)
+        End If
+      Next
+      Return Sum
+    End Function
+  End Class
+
+End Namespace
