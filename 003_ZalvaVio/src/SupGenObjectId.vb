@@ -7,7 +7,7 @@ Imports Open = Teigha.DatabaseServices.OpenMode
 ''' type. GetPoints and SetPoints must keep the same point order for each class name.
 ''' </summary>
 Public Module SupGenObjectId
-    Public Function AsString(PrcOid As ObjectId) As String
+    <Runtime.CompilerServices.Extension()> Public Function AsString(PrcOid As ObjectId) As String
         ' Strips the parentheses from the ToString text, so the result is only the inner value.
         Return PrcOid.ToString.Replace("(", "").Replace(")", "")
     End Function

@@ -312,4 +312,38 @@ Public Module SupExtDatabase
     End Using
     Return RetDic
   End Function
+
+  ''' <summary>Whether the drawing's image dictionary holds an image of the name (the file's name without extension).</summary>
+  Public Function HasImage(ByVal CurDbs As Database, ByVal ImgNam As String) As Boolean
+    Dim DicOid As ObjectId = RasterImageDef.GetImageDictionary(CurDbs)
+    If DicOid.IsNull Then Return False
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      Dim ImgDic As DBDictionary = CurTrn.GetObject(DicOid, OpenMode.ForRead)
+      Return ImgDic.Contains(ImgNam)
+    End Using
+  End Function
+
+  ''' <summary>The drawing's table styles by name; IncDep also takes the styles of attached references (names with "|").</summary>
+  Public Function TableStyleDictionary(ByVal CurDbs As Database, ByVal IncDep As Boolean) As Dictionary(Of String, ObjectId)
+    Dim RetDic As New Dictionary(Of String, ObjectId)
+    If CurDbs.TableStyleDictionaryId.IsNull Then Return RetDic
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      Dim StyDic As DBDictionary = CurTrn.GetObject(CurDbs.TableStyleDictionaryId, OpenMode.ForRead)
+      For Each DicEnt As DBDictionaryEntry In StyDic
+        If Not IncDep AndAlso DicEnt.Key.Contains("|") Then Continue For
+        RetDic(DicEnt.Key) = DicEnt.Value
+      Next
+      CurTrn.Commit()
+    End Using
+    Return RetDic
+  End Function
+
+  ''' <summary>The attribute tags of the named block, in its order; empty when the drawing has no such block.</summary>
+  Public Function BlockAttrTags(ByVal CurDbs As Database, ByVal BlkNam As String) As List(Of String)
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(CurDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return New List(Of String)
+      Return SupExtBlockRec.TagList(BlkRec)
+    End Using
+  End Function
 End Module
