@@ -265,7 +265,8 @@ Namespace Teigha.DatabaseServices
 
     ''' <summary>A cell's text height: its own, else the data row height of the table's style (0.18 without one).</summary>
     Public Function TextHeight(row As Integer, column As Integer) As Double
-      Dim h As Double = _CellHeights(CellAt(row, column))
+      Dim i As Integer = CellAt(row, column)
+      Dim h As Double = _CellHeights(i)
       If h > 0 Then Return h
       Dim sid As ObjectId = TableStyle
       If sid.IsValid Then Return CType(sid.Slot.Obj, TableStyle).TextHeight(RowType.DataRow)
@@ -273,48 +274,61 @@ Namespace Teigha.DatabaseServices
     End Function
     Public Sub SetTextHeight(row As Integer, column As Integer, height As Double)
       If height <= 0 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
-      _CellHeights(CellAt(row, column)) = height
+      Dim i As Integer = CellAt(row, column)
+      _CellHeights(i) = height
     End Sub
     Public Function TextRotation(row As Integer, column As Integer) As RotationAngle
-      Return _CellRotations(CellAt(row, column))
+      Dim i As Integer = CellAt(row, column)
+      Return _CellRotations(i)
     End Function
     Public Sub SetTextRotation(row As Integer, column As Integer, rotation As RotationAngle)
-      _CellRotations(CellAt(row, column)) = rotation
+      Dim i As Integer = CellAt(row, column)
+      _CellRotations(i) = rotation
     End Sub
     Public Function Alignment(row As Integer, column As Integer) As CellAlignment
-      Return _CellAligns(CellAt(row, column))
+      Dim i As Integer = CellAt(row, column)
+      Return _CellAligns(i)
     End Function
     Public Sub SetAlignment(row As Integer, column As Integer, align As CellAlignment)
-      _CellAligns(CellAt(row, column)) = align
+      Dim i As Integer = CellAt(row, column)
+      _CellAligns(i) = align
     End Sub
     Public Function BackgroundColor(row As Integer, column As Integer) As Color
-      Return _CellBackColors(CellAt(row, column))
+      Dim i As Integer = CellAt(row, column)
+      Return _CellBackColors(i)
     End Function
     Public Sub SetBackgroundColor(row As Integer, column As Integer, color As Color)
-      _CellBackColors(CellAt(row, column)) = color
+      Dim i As Integer = CellAt(row, column)
+      _CellBackColors(i) = color
     End Sub
     Public Function ContentColor(row As Integer, column As Integer) As Color
-      Return _CellContentColors(CellAt(row, column))
+      Dim i As Integer = CellAt(row, column)
+      Return _CellContentColors(i)
     End Function
     Public Sub SetContentColor(row As Integer, column As Integer, color As Color)
-      _CellContentColors(CellAt(row, column)) = color
+      Dim i As Integer = CellAt(row, column)
+      _CellContentColors(i) = color
     End Sub
     ''' <summary>A cell's text style: its own, else the drawing's current one.</summary>
     Public Function TextStyle(row As Integer, column As Integer) As ObjectId
-      Dim id As ObjectId = _CellStyles(CellAt(row, column))
+      Dim i As Integer = CellAt(row, column)
+      Dim id As ObjectId = _CellStyles(i)
       If id.IsNull AndAlso Database IsNot Nothing Then Return Database.Textstyle
       Return id
     End Function
     Public Sub SetTextStyle(row As Integer, column As Integer, id As ObjectId)
-      _CellStyles(CellAt(row, column)) = id
+      Dim i As Integer = CellAt(row, column)
+      _CellStyles(i) = id
     End Sub
     ''' <summary>The block shown in a cell (Null when the cell holds text).</summary>
     Public Function BlockTableRecordId(row As Integer, column As Integer) As ObjectId
-      Return _CellBlocks(CellAt(row, column))
+      Dim i As Integer = CellAt(row, column)
+      Return _CellBlocks(i)
     End Function
     Public Sub SetBlockTableRecordId(row As Integer, column As Integer, blockId As ObjectId, autoFit As Boolean)
       If Not blockId.IsNull AndAlso TypeOf blockId.Slot?.Obj IsNot BlockTableRecord Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
-      _CellBlocks(CellAt(row, column)) = blockId
+      Dim i As Integer = CellAt(row, column)
+      _CellBlocks(i) = blockId
     End Sub
     ''' <summary>Shows the block of the name given (a block of the table's drawing) in a cell.</summary>
     Public Sub SetBlock(row As Integer, column As Integer, blockName As String, contentIndex As Integer)

@@ -50,8 +50,9 @@ Public Module SupExtDataGrid
   End Sub
 
   ''' <summary>
-  ''' Places the grid as a table in the current space at a point given: the column headers in the
-  ''' first row, then the visible rows, at the drawing's text size.
+  ''' Places the grid as a table in the current space at a point given: a title row when the grid's
+  ''' Tag holds a title, the column headers when the grid shows them, then the visible rows, at the
+  ''' drawing's text size.
   ''' </summary>
   <Extension()>
   Public Sub SendToTable(ByVal Grd As DataGridView)
@@ -66,15 +67,20 @@ Public Module SupExtDataGrid
         Dim TxtHgt As Double = ActDbs.Textsize
         Dim NewTbl As New Table
         NewTbl.Position = PntRes.Value
-        NewTbl.SetSize(Rows.Count + 1, Cols.Count)
+        Dim TitStr As String = If(TypeOf Grd.Tag Is String, CStr(Grd.Tag), "")
+        Dim TopRow As Integer = If(TitStr <> "", 1, 0) + If(Grd.ColumnHeadersVisible, 1, 0)
+        NewTbl.SetSize(Rows.Count + TopRow, Cols.Count)
         NewTbl.SetRowHeight(TxtHgt * 2)
+        If TitStr <> "" Then NewTbl.Cells(0, 0).TextString = TitStr
         Dim MaxLen As Integer = 1
         For ColIdx As Integer = 0 To Cols.Count - 1
-          NewTbl.Cells(0, ColIdx).TextString = Cols(ColIdx).HeaderText
-          MaxLen = Math.Max(MaxLen, Cols(ColIdx).HeaderText.Length)
+          If Grd.ColumnHeadersVisible Then
+            NewTbl.Cells(TopRow - 1, ColIdx).TextString = Cols(ColIdx).HeaderText
+            MaxLen = Math.Max(MaxLen, Cols(ColIdx).HeaderText.Length)
+          End If
           For RowIdx As Integer = 0 To Rows.Count - 1
             Dim TxtStr As String = CellText(Rows(RowIdx).Cells(Cols(ColIdx).Index))
-            NewTbl.Cells(RowIdx + 1, ColIdx).TextString = TxtStr
+            NewTbl.Cells(RowIdx + TopRow, ColIdx).TextString = TxtStr
             MaxLen = Math.Max(MaxLen, TxtStr.Length)
           Next
         Next
