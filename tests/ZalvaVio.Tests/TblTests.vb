@@ -55,8 +55,11 @@ Public Class TblTests
   Private Shared Sub Raise(Frm As Object, Handler As String)
     Frm.GetType.GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Frm, {Frm, EventArgs.Empty})
   End Sub
+  ''' <summary>A control of a form by its field's name.</summary>
   Private Shared Function Ctl(Frm As Object, Name As String) As Object
-    Return Frm.Controls.Find(Name, True)(0)
+    Dim Flg As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
+    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, Flg)
+    Return If(Prp IsNot Nothing, Prp.GetValue(Frm), Frm.GetType.GetField(Name, Flg).GetValue(Frm))
   End Function
 
   ''' <summary>TblModJoi: the secondary table's rows go below the primary's and it is erased; tables of other column counts are left alone.</summary>
@@ -165,5 +168,176 @@ Public Class TblTests
     Assert.StartsWith(Globalization.CultureInfo.CurrentCulture.DateTimeFormat.MonthNames(1), Tbl.Cells(0, 0).TextString)
     Assert.Equal("1", Tbl.Cells(2, 0).TextString)
     Assert.Equal("28", Tbl.Cells(5, 6).TextString)
+  End Sub
+
+  ''' <summary>Answers the next modal dialog of the class named: Answer gets the open form (run from the dialog's own loop, on Application.Idle).</summary>
+  Private Shared Sub Answering(FormName As String, Answer As Action(Of Object), Act As Action)
+    Dim AppT As Type = Type.GetType("System.Windows.Forms.Application, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
+    Dim Idle As EventInfo = AppT.GetEvent("Idle")
+    Dim OnIdle As EventHandler = Nothing
+    OnIdle = Sub(s, e)
+               For Each Frm As Object In AppT.GetProperty("OpenForms").GetValue(Nothing)
+                 If Frm.GetType.Name = FormName AndAlso Frm.Visible Then
+                   Idle.RemoveEventHandler(Nothing, OnIdle)
+                   Answer(Frm)
+                   Exit For
+                 End If
+               Next
+             End Sub
+    Idle.AddEventHandler(Nothing, OnIdle)
+    Try
+      Act()
+    Finally
+      Idle.RemoveEventHandler(Nothing, OnIdle)
+    End Try
+  End Sub
+  ''' <summary>Picks the item of GenSelectCls's list and closes it with OK.</summary>
+  Private Shared Function PickItem(Item As String) As Action(Of Object)
+    Return Sub(Frm)
+             Ctl(Frm, "LstBox").SelectedItem = Item
+             Frm.DialogResult = 1
+           End Sub
+  End Function
+
+  ''' <summary>TblStyScl: the chosen style's text heights and margins are scaled; a factor of 1 says there is nothing to do.</summary>
+  <Fact>
+  Public Sub StyleScaleScalesHeightsAndMargins()
+    Dim Dwg As New TblDrawing
+    Answering("GenSelectCls", PickItem("Standard"), Sub() Drawing.Feed("2" & vbLf, AddressOf TblCmdUtils.StyleScale))
+    Dim Sty As TableStyle = Dwg.Open(Of Entity)(Dwg.TableId).Database.TransactionManager.StartTransaction.GetObject(Dwg.StyleId, OpenMode.ForRead)
+    Assert.Equal(0.36, Sty.TextHeight(RowType.HeaderRow), 6)
+    Assert.Equal(0.5, Sty.TextHeight(RowType.TitleRow), 6)
+    Assert.Equal(0.12, Sty.HorizontalCellMargin, 6)
+    Dim Out As String = ""
+    Answering("GenSelectCls", PickItem("Standard"), Sub() Out = Drawing.Feed("1" & vbLf, AddressOf TblCmdUtils.StyleScale))
+    Assert.Contains("DS> Scale factor 1.0, nothing to do !!!", Out)
+  End Sub
+
+  ''' <summary>A new entity of the drawing's model space.</summary>
+  Private Shared Function Add(Dwg As Drawing, Ent As Entity) As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Id As ObjectId = Ms.AppendEntity(Ent)
+      Tr.Commit()
+      Return Id
+    End Using
+  End Function
+
+  ''' <summary>CnvTxtMtx: each selected text becomes a multiline text of its words, place and height; the line is not taken.</summary>
+  <Fact>
+  Public Sub TextToMtextSingleReplacesText()
+    Dim Dwg As New TblDrawing
+    Drawing.Feed(Dwg.HandleList & vbLf, AddressOf Conversions.TextToMtextSingle)
+    Assert.True(Dwg.TextId.IsErased)
+    Assert.False(Dwg.LineId.IsErased)
+    Dim Mtx As MText = Dwg.Open(Of MText)(Dwg.All(Of MText).Single)
+    Assert.Equal("ABC", Mtx.Contents)
+    Assert.Equal(New Point3d(20, 0, 0), Mtx.Location)
+    Assert.Equal(1.0, Mtx.TextHeight)
+  End Sub
+
+  ''' <summary>CnvTxtDef: the text becomes an attribute definition with the tag given; a line picked is refused, an empty tag changes nothing.</summary>
+  <Fact>
+  Public Sub TextToAttDefMakesDefinition()
+    Dim Dwg As New TblDrawing
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf Conversions.TextToAttDef)
+    Assert.Contains("Select only TEXT objects !!!", Out)
+    Assert.False(Dwg.TextId.IsErased)
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "PART" & vbLf, AddressOf Conversions.TextToAttDef)
+    Dim Att As AttributeDefinition = Dwg.Open(Of AttributeDefinition)(Dwg.All(Of AttributeDefinition).Single)
+    Assert.Equal("PART", Att.Tag)
+    Assert.Equal(New Point3d(20, 0, 0), Att.Position)
+    Assert.True(Dwg.TextId.IsErased)
+  End Sub
+
+  ''' <summary>CnvTxtLea: the text becomes the text of a multileader whose arrow is at the point given.</summary>
+  <Fact>
+  Public Sub TextToLeaderMakesMleader()
+    Dim Dwg As New TblDrawing
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "10,10" & vbLf, AddressOf Conversions.TextToLeader)
+    Dim Mld As MLeader = Dwg.Open(Of MLeader)(Dwg.All(Of MLeader).Single)
+    Assert.Equal("ABC", Mld.MText.Contents)
+    Assert.Equal(New Point3d(10, 10, 0), Mld.GetVertex(0, 0))
+    Assert.True(Dwg.TextId.IsErased)
+  End Sub
+
+  ''' <summary>CnvSolPln, CnvSolFac: a 2D solid becomes a closed polyline (corners 0, 1, 3, 2) or a 3D face.</summary>
+  <Fact>
+  Public Sub SolidToOtherMakesOutlineOrFace()
+    Dim Dwg As New TblDrawing
+    Dim Sol As New Solid
+    Sol.SetPointAt(0, New Point3d(0, 0, 0)) : Sol.SetPointAt(1, New Point3d(4, 0, 0)) : Sol.SetPointAt(2, New Point3d(0, 3, 0)) : Sol.SetPointAt(3, New Point3d(4, 3, 0))
+    Dim SolId As ObjectId = Add(Dwg, Sol)
+    Drawing.Feed(SolId.Handle.ToString & " " & Dwg.LineId.Handle.ToString & vbLf, Sub() Conversions.SolidToOther(1))
+    Dim Pln As Polyline = Dwg.Open(Of Polyline)(Dwg.All(Of Polyline).Single)
+    Assert.True(Pln.Closed)
+    Assert.Equal(New Point2d(4, 3), Pln.GetPoint2dAt(2))
+    Assert.Equal(12.0, Pln.Area, 6)
+    Assert.True(SolId.IsErased)
+    Dim Sol2 As New Solid
+    Sol2.SetPointAt(3, New Point3d(1, 1, 0))
+    Dim Sol2Id As ObjectId = Add(Dwg, Sol2)
+    Drawing.Feed(Sol2Id.Handle.ToString & vbLf, Sub() Conversions.SolidToOther(2))
+    Assert.Equal(New Point3d(1, 1, 0), Dwg.Open(Of Face)(Dwg.All(Of Face).Single).GetVertexAt(2))
+  End Sub
+
+  ''' <summary>CnvRegPln: a region becomes its outline as a closed polyline in model space.</summary>
+  <Fact>
+  Public Sub RegionToPolyMakesOutline()
+    Dim Dwg As New TblDrawing
+    Dim Box As New Polyline
+    For Each P As Point2d In {New Point2d(0, 0), New Point2d(5, 0), New Point2d(5, 2), New Point2d(0, 2)}
+      Box.AddVertexAt(Box.NumberOfVertices, P, 0, 0, 0)
+    Next
+    Box.Closed = True
+    Dim RegCol As DBObjectCollection = Region.CreateFromCurves(New DBObjectCollection From {Box})
+    Dim RegId As ObjectId = Add(Dwg, RegCol(0))
+    Drawing.Feed(RegId.Handle.ToString & vbLf, AddressOf Conversions.RegionToPoly)
+    Dim Pln As Polyline = Dwg.Open(Of Polyline)(Dwg.All(Of Polyline).Single)
+    Assert.True(Pln.Closed)
+    Assert.Equal(4, Pln.NumberOfVertices)
+    Assert.Equal(10.0, Pln.Area, 6)
+    Assert.True(RegId.IsErased)
+  End Sub
+
+  ''' <summary>CnvLinLea: the line becomes an arrowed leader along its points, with the text given, under the line's own id.</summary>
+  <Fact>
+  Public Sub LinearToLeaderKeepsId()
+    Dim Dwg As New TblDrawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & "Hi" & vbLf, AddressOf Conversions.LinearToLeader)
+    Dim Ldr As Leader = Dwg.Open(Of Leader)(Dwg.LineId)
+    Assert.Equal(New Point3d(10, 0, 5), Ldr.LastVertex)
+    Dim Mtx As MText = Dwg.Open(Of MText)(Ldr.Annotation)
+    Assert.Equal("Hi", Mtx.Contents)
+    Assert.Equal(AttachmentPoint.MiddleLeft, Mtx.Attachment)
+  End Sub
+
+  ''' <summary>CnvLeaMle: a leader with its text becomes a multileader; both are erased.</summary>
+  <Fact>
+  Public Sub LeaderToMleaderTakesAnnotation()
+    Dim Dwg As New TblDrawing
+    Dim MtxId As ObjectId = Add(Dwg, New MText With {.Location = New Point3d(10, 5, 0), .TextHeight = 1, .Contents = "Note"})
+    Dim Ldr As New Leader
+    Ldr.AppendVertex(New Point3d(0, 0, 0)) : Ldr.AppendVertex(New Point3d(9, 5, 0))
+    Ldr.Annotation = MtxId
+    Dim LdrId As ObjectId = Add(Dwg, Ldr)
+    Drawing.Feed(LdrId.Handle.ToString & vbLf, AddressOf Conversions.LeaderToMleader)
+    Dim Mld As MLeader = Dwg.Open(Of MLeader)(Dwg.All(Of MLeader).Single)
+    Assert.Equal("Note", Mld.MText.Contents)
+    Assert.Equal(New Point3d(0, 0, 0), Mld.GetVertex(0, 0))
+    Assert.True(LdrId.IsErased)
+    Assert.True(MtxId.IsErased)
+  End Sub
+
+  ''' <summary>CnvTxtMmu: texts near each other become one multiline text, a line break between them; a text far off stays its own.</summary>
+  <Fact>
+  Public Sub TextToMtextMultiJoinsClusters()
+    Dim Dwg As New TblDrawing
+    Dim Near As ObjectId = Add(Dwg, New DBText With {.Position = New Point3d(20, -1.5, 0), .Height = 1, .TextString = "DEF"})
+    Dim Far As ObjectId = Add(Dwg, New DBText With {.Position = New Point3d(20, -30, 0), .Height = 1, .TextString = "XYZ"})
+    Drawing.Feed(Dwg.TextId.Handle.ToString & " " & Near.Handle.ToString & " " & Far.Handle.ToString & vbLf & "Yes" & vbLf, AddressOf Conversions.TextToMtextMulti)
+    Dim Txts As List(Of String) = Dwg.All(Of MText).Select(Function(i) Dwg.Open(Of MText)(i).Contents).ToList
+    Assert.Equal({"ABC\PDEF", "XYZ"}, Txts)
+    Assert.True(Near.IsErased)
   End Sub
 End Class
