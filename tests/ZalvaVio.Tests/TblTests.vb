@@ -340,4 +340,105 @@ Public Class TblTests
     Assert.Equal({"ABC\PDEF", "XYZ"}, Txts)
     Assert.True(Near.IsErased)
   End Sub
+
+  ''' <summary>A block "TAG" with the attributes NAME and QTY.</summary>
+  Private Shared Function AddTagBlock(Dwg As Drawing) As ObjectId
+    Dim BlkId As ObjectId = SupExtDatabase.BlockAdd(Dwg.Doc.Database, "TAG")
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(BlkId, OpenMode.ForWrite)
+      Blk.AppendEntity(New AttributeDefinition With {.Tag = "NAME", .Prompt = "Name", .Height = 1})
+      Blk.AppendEntity(New AttributeDefinition With {.Tag = "QTY", .Prompt = "Qty", .Height = 1, .Position = New Point3d(0, -2, 0)})
+      Tr.Commit()
+    End Using
+    Return BlkId
+  End Function
+
+  ''' <summary>TblCnvAtt: the attributes of the chosen block's inserts become table rows, top insert first, under the tags.</summary>
+  <Fact>
+  Public Sub ConvBlockTabulatesAttributes()
+    Dim Dwg As New TblDrawing
+    Dim BlkId As ObjectId = AddTagBlock(Dwg)
+    Dim Ins As New List(Of String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Blk As BlockTableRecord = Tr.GetObject(BlkId, OpenMode.ForRead)
+      Ins.Add(SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(0, 0, 0), 1, 0, New Dictionary(Of String, String) From {{"NAME", "Nut"}, {"QTY", "3"}}).Handle.ToString)
+      Ins.Add(SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(0, 9, 0), 1, 0, New Dictionary(Of String, String) From {{"NAME", "Bolt"}, {"QTY", "12"}}).Handle.ToString)
+      Tr.Commit()
+    End Using
+    Dim Frm As Object = NewForm("TblConvBlock")
+    Try
+      Raise(Frm, "MainForm_Load")
+      Ctl(Frm, "BlkFlt").SelectedItem = "TAG"
+      Ctl(Frm, "SrtSet").Checked = True
+      Ctl(Frm, "TopHdr").Checked = True
+      Drawing.Feed(String.Join(" ", Ins) & " " & Dwg.LineId.Handle.ToString & vbLf, Sub() Raise(Frm, "BlkSel_Click"))
+      Assert.Equal("(2) Inserts Selected", Ctl(Frm, "BlkRes").Text)
+      Drawing.Feed("0,-30" & vbLf, Sub() Raise(Frm, "Accept_Click"))
+    Finally
+      Frm.Dispose()
+    End Try
+    Assert.Equal("TAG Table|/NAME|QTY/Bolt|12/Nut|3", Dwg.Cells(Dwg.All(Of Table).Last))
+  End Sub
+
+  ''' <summary>CnvTxtAmu: each cluster of texts becomes an insert of the chosen block, its texts filling the attributes in order.</summary>
+  <Fact>
+  Public Sub TextToAttMultiInsertsBlocks()
+    Dim Dwg As New TblDrawing
+    AddTagBlock(Dwg)
+    Dim Qty As ObjectId = Add(Dwg, New DBText With {.Position = New Point3d(20, -1.5, 0), .Height = 1, .TextString = "5"})
+    Answering("GenSelectCls", PickItem("TAG"), Sub() Drawing.Feed(vbLf & Dwg.TextId.Handle.ToString & " " & Qty.Handle.ToString & vbLf, AddressOf Conversions.TextToAttMulti))
+    Dim Ref As BlockReference = Dwg.Open(Of BlockReference)(Dwg.All(Of BlockReference).Except(Dwg.All(Of Table)).Single)
+    Dim Atts As Dictionary(Of String, String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Atts = SupExtBlockRef.GetAttributes(Tr.GetObject(Ref.ObjectId, OpenMode.ForRead))
+    End Using
+    Assert.Equal("ABC", Atts("NAME"))
+    Assert.Equal("5", Atts("QTY"))
+    Assert.True(Dwg.TextId.IsErased AndAlso Qty.IsErased)
+  End Sub
+
+  ''' <summary>TblCnvTxt: a rectangular array of texts becomes a table, a row per line of texts.</summary>
+  <Fact>
+  Public Sub ConvTextTabulatesArray()
+    Dim Dwg As New TblDrawing
+    Dim Ids As New List(Of String)
+    For Each T As Tuple(Of Double, Double, String) In {Tuple.Create(0.0, 40.0, "A"), Tuple.Create(10.0, 40.0, "B"), Tuple.Create(0.0, 37.0, "C"), Tuple.Create(10.0, 37.0, "D")}
+      Ids.Add(Add(Dwg, New DBText With {.Position = New Point3d(T.Item1, T.Item2, 0), .Height = 1, .TextString = T.Item3}).Handle.ToString)
+    Next
+    Dim Frm As Object = NewForm("TblConvText")
+    Try
+      Raise(Frm, "MainForm_Load")
+      Ctl(Frm, "MthFre").Checked = True
+      Drawing.Feed(String.Join(" ", Ids) & vbLf, Sub() Raise(Frm, "ObjSel_Click"))
+      Ctl(Frm, "TblTit").Text = "Grid"
+      Drawing.Feed("0,-30" & vbLf, Sub() Raise(Frm, "Accept_Click"))
+    Finally
+      Frm.Dispose()
+    End Try
+    Assert.Contains("A|B/C|D", Dwg.Cells(Dwg.All(Of Table).Last))
+  End Sub
+
+  ''' <summary>TblSubSel: the palette's chosen process (upper case) changes only the sub-selected cells of the preselected table.</summary>
+  <Fact>
+  Public Sub SubSelectionChangesSelectedCells()
+    Dim Dwg As New TblDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Tbl As Table = Tr.GetObject(Dwg.TableId, OpenMode.ForWrite)
+      Tbl.SubSelection = CellRange.Create(Tbl, 2, 0, 3, 0)
+      Tr.Commit()
+    End Using
+    Dwg.Doc.Editor.SetImpliedSelection({Dwg.TableId})
+    Dim Pal As Object = NewForm("TblSubSelection")
+    Try
+      Raise(Pal, "MainForm_Load")
+      Ctl(Pal, "CmdLst").SelectedIndex = 1
+      Ctl(Pal, "CasUpp").Checked = True
+      Raise(Pal, "AppPrc_Click")
+      Assert.Equal("Processing (2) Rows & (1) Columns", Ctl(Pal, "StaLab").Text)
+    Finally
+      Pal.Dispose()
+    End Try
+    Assert.Equal("Parts|/Name|Qty/NUT|3/BOLT|12/Axle|7", Dwg.Cells(Dwg.TableId))
+  End Sub
 End Class
