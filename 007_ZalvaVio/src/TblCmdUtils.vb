@@ -47,7 +47,7 @@ Public Module TblCmdUtils
     Public Sub ImportFrom(ImpOpt As TblPrcFmt)
         Const IdTable As String = "DS> Table Contains ({0}) Rows x ({1}) Columns:"
         Const IdNoLoad As String = "*** No Table Data Acquired ***"
-        Using DtGrd As New DataGridView With {.AllowUserToAddRows = False, .ColumnHeadersVisible = False}
+        Using DtGrd As New DataGridView With {.AllowUserToAddRows = False, .ColumnHeadersVisible = False, .BindingContext = New BindingContext}
             Select Case ImpOpt
                 Case TblPrcFmt.Clip
                     Paste(DtGrd)

@@ -441,4 +441,81 @@ Public Class TblTests
     End Try
     Assert.Equal("Parts|/Name|Qty/NUT|3/BOLT|12/Axle|7", Dwg.Cells(Dwg.TableId))
   End Sub
+
+  Private Shared ReadOnly Clp As Type = Type.GetType("System.Windows.Forms.Clipboard, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
+
+  ''' <summary>TblImpClp: tab separated text on the clipboard becomes a table; an empty clipboard gives the no-data message.</summary>
+  <Fact>
+  Public Sub ImportClipboardMakesTable()
+    Dim Dwg As New TblDrawing
+    Clp.GetMethod("SetText", {GetType(String)}).Invoke(Nothing, {"A" & vbTab & "B" & vbCrLf & "C" & vbTab & "D"})
+    Dim Out As String = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.Clip))
+    Assert.Contains("DS> Table Contains (2) Rows x (2) Columns:", Out)
+    Assert.Equal("A|B/C|D", Dwg.Cells(Dwg.All(Of Table).Last))
+    Clp.GetMethod("Clear").Invoke(Nothing, Nothing)
+    Out = Drawing.Feed("", Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.Clip))
+    Assert.Contains("*** No Table Data Acquired ***", Out)
+  End Sub
+
+  ''' <summary>Answers the next file dialog with the file named and OK, once it has read its folder (its reader thread calls back into the window).</summary>
+  Private Shared Function PickFile(FilNam As String) As Action(Of Object)
+    Return Sub(Frm)
+             Dim AppT As Type = Clp.Assembly.GetType("System.Windows.Forms.Application")
+             For i As Integer = 1 To 20
+               Threading.Thread.Sleep(50)
+               AppT.GetMethod("DoEvents").Invoke(Nothing, Nothing)
+             Next
+             Dim Dlg As Object = Frm.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)
+             Dim Flg As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+             Dlg.GetType.BaseType.GetField("fileNameComboBox", Flg).GetValue(Dlg).Text = FilNam
+             Dlg.GetType.BaseType.GetField("openSaveButton", Flg).GetValue(Dlg).PerformClick()
+           End Sub
+  End Function
+
+  ''' <summary>TblExpFil: the picked table's cells are written to the file chosen (comma separated).</summary>
+  <Fact>
+  Public Sub ExportFileWritesCells()
+    Dim Dwg As New TblDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a7export.csv")
+    File.Delete(FilNam)
+    Answering("DialogForm", PickFile(FilNam), Sub() Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.File)))
+    Dim Txt As String = File.ReadAllText(FilNam)
+    File.Delete(FilNam)
+    Assert.Contains("Bolt,12", Txt)
+    Assert.Contains("Axle,7", Txt)
+  End Sub
+
+  ''' <summary>TblImpFil: a comma separated file becomes a table; a file of a kind it does not read gives the no-data message.</summary>
+  <Fact>
+  Public Sub ImportFileMakesTable()
+    Dim Dwg As New TblDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a7import.csv")
+    File.WriteAllText(FilNam, "Name,Qty" & vbCrLf & "Bolt,12" & vbCrLf & "Nut,3" & vbCrLf)
+    Dim Out As String = ""
+    Answering("DialogForm", PickFile(FilNam), Sub() Out = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
+    Assert.Contains("Bolt|12/Nut|3", Dwg.Cells(Dwg.All(Of Table).Last))
+    File.Move(FilNam, Path.ChangeExtension(FilNam, ".txt"))
+    Answering("DialogForm", PickFile(Path.ChangeExtension(FilNam, ".txt")), Sub() Out = Drawing.Feed("", Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
+    File.Delete(Path.ChangeExtension(FilNam, ".txt"))
+    Assert.Contains("*** No Table Data Acquired ***", Out)
+  End Sub
+
+  ''' <summary>TblInsImg: the image chosen goes, in a block of its own, into the table cell under the point picked.</summary>
+  <Fact>
+  Public Sub InsertImageFillsCell()
+    Dim Dwg As New TblDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a7logo.png")
+    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"), 4, 4)
+    Bmp.Save(FilNam)
+    Bmp.Dispose()
+    Dim Out As String = ""
+    Answering("DialogForm", PickFile(FilNam), Sub() Out = Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf & "51.5,-3.5" & vbLf, AddressOf TblCmdUtils.InsertImage))
+    File.Delete(FilNam)
+    Assert.Contains("DS> Inserting At Row: 3, Column: 1", Out)
+    Dim BlkId As ObjectId = Dwg.Open(Of Table)(Dwg.TableId).BlockTableRecordId(3, 1)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(BlkId, OpenMode.ForRead)
+      Assert.IsType(Of RasterImage)(Tr.GetObject(Blk.Cast(Of ObjectId).Single, OpenMode.ForRead))
+    End Using
+  End Sub
 End Class
