@@ -98,7 +98,7 @@ Public Module Conversions
                         BoxPnt = PntPolarX(P3D2XYZ(HalfWayTo(XYZ2P3D(BoxLst(0)), XYZ2P3D(BoxLst(1)))), AzimuthX(BoxLst(2), BoxLst(1)), DoglegLng)
                         MLdr.SetDogleg(MLdrLdn, Vector3d.XAxis)
                     Else
-                        BoxPnt = PntPolarX(P3D2XYZ(HalfWayTo(XYZ2P3D(BoxLst(2)), XYZ2P3D(BoxLst(3)))), AzimuthX(BoxLst(1), BoxLst(1)), DoglegLng)
+                        BoxPnt = PntPolarX(P3D2XYZ(HalfWayTo(XYZ2P3D(BoxLst(2)), XYZ2P3D(BoxLst(3)))), AzimuthX(BoxLst(1), BoxLst(2)), DoglegLng)
                         MLdr.SetDogleg(MLdrLdn, Vector3d.XAxis.MultiplyBy(-1))
                     End If
                     LbrPnt = XYZ2P3D(BoxPnt)
@@ -481,7 +481,7 @@ Public Module Conversions
                         BoxPnt = PntPolarX(P3D2XYZ(HalfWayTo(XYZ2P3D(BoxLst(0)), XYZ2P3D(BoxLst(1)))), AzimuthX(BoxLst(2), BoxLst(1)), DoglegLng)
                         MLdr.SetDogleg(MLdrLdn, Vector3d.XAxis)
                     Else
-                        BoxPnt = PntPolarX(P3D2XYZ(HalfWayTo(XYZ2P3D(BoxLst(2)), XYZ2P3D(BoxLst(3)))), AzimuthX(BoxLst(1), BoxLst(1)), DoglegLng)
+                        BoxPnt = PntPolarX(P3D2XYZ(HalfWayTo(XYZ2P3D(BoxLst(2)), XYZ2P3D(BoxLst(3)))), AzimuthX(BoxLst(1), BoxLst(2)), DoglegLng)
                         MLdr.SetDogleg(MLdrLdn, Vector3d.XAxis.MultiplyBy(-1))
                     End If
                     '

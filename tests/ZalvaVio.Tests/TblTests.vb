@@ -170,25 +170,27 @@ Public Class TblTests
     Assert.Equal("28", Tbl.Cells(5, 6).TextString)
   End Sub
 
-  ''' <summary>Answers the next modal dialog of the class named: Answer gets the open form (run from the dialog's own loop, on Application.Idle).</summary>
+  ''' <summary>Answers the next modal dialog of the class named: Answer gets the open form (looked for by a timer that ticks in the dialog's own loop).</summary>
   Private Shared Sub Answering(FormName As String, Answer As Action(Of Object), Act As Action)
     Dim AppT As Type = Type.GetType("System.Windows.Forms.Application, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
-    Dim Idle As EventInfo = AppT.GetEvent("Idle")
-    Dim OnIdle As EventHandler = Nothing
-    OnIdle = Sub(s, e)
-               For Each Frm As Object In AppT.GetProperty("OpenForms").GetValue(Nothing)
-                 If Frm.GetType.Name = FormName AndAlso Frm.Visible Then
-                   Idle.RemoveEventHandler(Nothing, OnIdle)
-                   Answer(Frm)
-                   Exit For
-                 End If
-               Next
-             End Sub
-    Idle.AddEventHandler(Nothing, OnIdle)
+    Dim Tmr As Object = Activator.CreateInstance(AppT.Assembly.GetType("System.Windows.Forms.Timer"))
+    Tmr.Interval = 100
+    Dim OnTick As EventHandler = Sub(s, e)
+                                   For Each Frm As Object In AppT.GetProperty("OpenForms").GetValue(Nothing)
+                                     If Frm.GetType.Name = FormName AndAlso Frm.Visible Then
+                                       Tmr.Stop()
+                                       Answer(Frm)
+                                       Exit For
+                                     End If
+                                   Next
+                                 End Sub
+    Tmr.GetType.GetEvent("Tick").AddEventHandler(Tmr, OnTick)
+    Tmr.Start()
     Try
       Act()
     Finally
-      Idle.RemoveEventHandler(Nothing, OnIdle)
+      Tmr.Stop()
+      Tmr.Dispose()
     End Try
   End Sub
   ''' <summary>Picks the item of GenSelectCls's list and closes it with OK.</summary>
@@ -457,11 +459,26 @@ Public Class TblTests
     Assert.Contains("*** No Table Data Acquired ***", Out)
   End Sub
 
+  ''' <summary>The folder of the test files: the file dialogs open there, so they read no other files.</summary>
+  Private Shared ReadOnly FilDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "ZalvaVioA7")).FullName
+  ''' <summary>Answers the file dialog that Act opens with the file named, the dialog opening in the file's folder (its last folder is set for the while).</summary>
+  Private Shared Sub AnsweringFile(FilNam As String, Act As Action)
+    Dim Cfg As Type = Clp.Assembly.GetType("System.Windows.Forms.MWFConfig")
+    Dim Old As Object = Cfg.GetMethod("GetValue", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(String), GetType(String)}, Nothing).Invoke(Nothing, {"FileDialog", "LastFolder"})
+    Dim SetVal As MethodInfo = Cfg.GetMethod("SetValue", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static)
+    SetVal.Invoke(Nothing, {"FileDialog", "LastFolder", Path.GetDirectoryName(FilNam)})
+    Try
+      Answering("DialogForm", PickFile(FilNam), Act)
+    Finally
+      If Old IsNot Nothing Then SetVal.Invoke(Nothing, {"FileDialog", "LastFolder", Old})
+    End Try
+  End Sub
+
   ''' <summary>Answers the next file dialog with the file named and OK, once it has read its folder (its reader thread calls back into the window).</summary>
   Private Shared Function PickFile(FilNam As String) As Action(Of Object)
     Return Sub(Frm)
              Dim AppT As Type = Clp.Assembly.GetType("System.Windows.Forms.Application")
-             For i As Integer = 1 To 20
+             For i As Integer = 1 To 10
                Threading.Thread.Sleep(50)
                AppT.GetMethod("DoEvents").Invoke(Nothing, Nothing)
              Next
@@ -476,9 +493,9 @@ Public Class TblTests
   <Fact>
   Public Sub ExportFileWritesCells()
     Dim Dwg As New TblDrawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a7export.csv")
+    Dim FilNam As String = Path.Combine(FilDir, "a7export.csv")
     File.Delete(FilNam)
-    Answering("DialogForm", PickFile(FilNam), Sub() Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.File)))
+    AnsweringFile(FilNam, Sub() Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.File)))
     Dim Txt As String = File.ReadAllText(FilNam)
     File.Delete(FilNam)
     Assert.Contains("Bolt,12", Txt)
@@ -489,13 +506,13 @@ Public Class TblTests
   <Fact>
   Public Sub ImportFileMakesTable()
     Dim Dwg As New TblDrawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a7import.csv")
+    Dim FilNam As String = Path.Combine(FilDir, "a7import.csv")
     File.WriteAllText(FilNam, "Name,Qty" & vbCrLf & "Bolt,12" & vbCrLf & "Nut,3" & vbCrLf)
     Dim Out As String = ""
-    Answering("DialogForm", PickFile(FilNam), Sub() Out = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
+    AnsweringFile(FilNam, Sub() Out = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
     Assert.Contains("Bolt|12/Nut|3", Dwg.Cells(Dwg.All(Of Table).Last))
     File.Move(FilNam, Path.ChangeExtension(FilNam, ".txt"))
-    Answering("DialogForm", PickFile(Path.ChangeExtension(FilNam, ".txt")), Sub() Out = Drawing.Feed("", Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
+    AnsweringFile(Path.ChangeExtension(FilNam, ".txt"), Sub() Out = Drawing.Feed("", Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
     File.Delete(Path.ChangeExtension(FilNam, ".txt"))
     Assert.Contains("*** No Table Data Acquired ***", Out)
   End Sub
@@ -504,12 +521,12 @@ Public Class TblTests
   <Fact>
   Public Sub InsertImageFillsCell()
     Dim Dwg As New TblDrawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a7logo.png")
+    Dim FilNam As String = Path.Combine(FilDir, "a7logo.png")
     Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"), 4, 4)
     Bmp.Save(FilNam)
     Bmp.Dispose()
     Dim Out As String = ""
-    Answering("DialogForm", PickFile(FilNam), Sub() Out = Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf & "51.5,-3.5" & vbLf, AddressOf TblCmdUtils.InsertImage))
+    AnsweringFile(FilNam, Sub() Out = Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf & "51.5,-3.5" & vbLf, AddressOf TblCmdUtils.InsertImage))
     File.Delete(FilNam)
     Assert.Contains("DS> Inserting At Row: 3, Column: 1", Out)
     Dim BlkId As ObjectId = Dwg.Open(Of Table)(Dwg.TableId).BlockTableRecordId(3, 1)
@@ -517,5 +534,33 @@ Public Class TblTests
       Dim Blk As BlockTableRecord = Tr.GetObject(BlkId, OpenMode.ForRead)
       Assert.IsType(Of RasterImage)(Tr.GetObject(Blk.Cast(Of ObjectId).Single, OpenMode.ForRead))
     End Using
+  End Sub
+
+  ''' <summary>The multileader's landing sits a dogleg and gap beside the text, on the side of the arrow: left of the box for an arrow on the left, right of it for one on the right.</summary>
+  <Theory>
+  <InlineData(0.0, 19.55)>
+  <InlineData(40.0, 23.45)>
+  Public Sub TextToLeaderLandsOnArrowSide(ArrowX As Double, LandX As Double)
+    Dim Dwg As New TblDrawing
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & ArrowX.ToString(Globalization.CultureInfo.InvariantCulture) & ",10" & vbLf, AddressOf Conversions.TextToLeader)
+    Dim Lnd As Point3d = Dwg.Open(Of MLeader)(Dwg.All(Of MLeader).Single).GetVertex(0, 1)
+    Assert.Equal(LandX, Lnd.X, 6)
+    Assert.Equal(0.5, Lnd.Y, 6)
+  End Sub
+
+  ''' <summary>TblImpXls: the first sheet of the workbook chosen becomes a table, its first row the column names.</summary>
+  <Fact>
+  Public Sub ImportExcelMakesTable()
+    Dim Dwg As New TblDrawing
+    Dim FilNam As String = Path.Combine(FilDir, "a7import.xlsx")
+    Using Wbk As New ClosedXML.Excel.XLWorkbook
+      Dim Sht = Wbk.Worksheets.Add("Parts")
+      Sht.Cell(1, 1).Value = "Name" : Sht.Cell(1, 2).Value = "Qty"
+      Sht.Cell(2, 1).Value = "Bolt" : Sht.Cell(2, 2).Value = "12"
+      Wbk.SaveAs(FilNam)
+    End Using
+    AnsweringFile(FilNam, Sub() Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.Excel)))
+    File.Delete(FilNam)
+    Assert.Contains("Bolt|12", Dwg.Cells(Dwg.All(Of Table).Last))
   End Sub
 End Class
