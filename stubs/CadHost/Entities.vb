@@ -12,8 +12,29 @@ Namespace Teigha.DatabaseServices
     ByBlock = -2
     ByLayer = -1
     LineWeight000 = 0
+    LineWeight005 = 5
+    LineWeight009 = 9
+    LineWeight013 = 13
+    LineWeight015 = 15
+    LineWeight018 = 18
+    LineWeight020 = 20
     LineWeight025 = 25
+    LineWeight030 = 30
+    LineWeight035 = 35
+    LineWeight040 = 40
     LineWeight050 = 50
+    LineWeight053 = 53
+    LineWeight060 = 60
+    LineWeight070 = 70
+    LineWeight080 = 80
+    LineWeight090 = 90
+    LineWeight100 = 100
+    LineWeight106 = 106
+    LineWeight120 = 120
+    LineWeight140 = 140
+    LineWeight158 = 158
+    LineWeight200 = 200
+    LineWeight211 = 211
   End Enum
 
   Public Enum TextHorizontalMode
@@ -42,6 +63,9 @@ Namespace Teigha.DatabaseServices
     BottomLeft = 7
     BottomCenter = 8
     BottomRight = 9
+    BaseLeft = 30
+    BaseCenter = 31
+    BaseRight = 32
   End Enum
 
   Public Enum MlineJustification
@@ -228,10 +252,13 @@ Namespace Teigha.DatabaseServices
         Throw New Teigha.Runtime.Exception(ErrorStatus.NotImplementedYet)
       End Get
     End Property
-    Public Overridable ReadOnly Property Closed As Boolean
+    Public Overridable Property Closed As Boolean
       Get
         Return False
       End Get
+      Set(value As Boolean)
+        Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
+      End Set
     End Property
     Public Overridable ReadOnly Property IsPlanar As Boolean
       Get
@@ -335,10 +362,13 @@ Namespace Teigha.DatabaseServices
         Return Math.PI * Radius * Radius
       End Get
     End Property
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return True
       End Get
+      Set(value As Boolean)
+        Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
+      End Set
     End Property
     Public Overrides ReadOnly Property EndParam As Double
       Get
@@ -937,10 +967,13 @@ Namespace Teigha.DatabaseServices
     Public Sub SetBulgeAt(index As Integer, bulge As Double)
       _Bulges(index) = bulge
     End Sub
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return _Closed
       End Get
+      Set(value As Boolean)
+        _Closed = value
+      End Set
     End Property
     Public Sub SetClosed(value As Boolean)
       _Closed = value
@@ -1087,10 +1120,13 @@ Namespace Teigha.DatabaseServices
     Friend Function Positions() As List(Of Point3d)
       Return Me.Select(Function(i) VertexPosition(CType(i.Slot.Obj, Entity))).ToList
     End Function
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return _Closed
       End Get
+      Set(value As Boolean)
+        _Closed = value
+      End Set
     End Property
     Public Sub SetClosed(value As Boolean)
       _Closed = value
@@ -1284,10 +1320,13 @@ Namespace Teigha.DatabaseServices
     Public Property IsPeriodic As Boolean
     Public Property IsRational As Boolean
     Friend _Closed As Boolean
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Overrides Property Closed As Boolean
       Get
         Return _Closed
       End Get
+      Set(value As Boolean)
+        _Closed = value
+      End Set
     End Property
     Public ReadOnly Property HasFitData As Boolean
       Get

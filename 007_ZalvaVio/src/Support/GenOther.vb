@@ -773,4 +773,63 @@ Public Module GenOther
   Public Function Value2System(ByVal ColVal As Long) As System.Drawing.Color
     Return Value2Color(ColVal).ColorValue
   End Function
+
+  ''' <summary>The corners of the multiline text's box: lower left, upper left, upper right, lower right.</summary>
+  Public Function MtextRectangleX(ByVal CurMtx As MText) As List(Of PointXYZ)
+    Dim BoxExt As Extents3d = CurMtx.GeometricExtents
+    Dim MinPnt As Point3d = BoxExt.MinPoint, MaxPnt As Point3d = BoxExt.MaxPoint
+    Return New List(Of PointXYZ) From {New PointXYZ(MinPnt.X, MinPnt.Y, MinPnt.Z), New PointXYZ(MinPnt.X, MaxPnt.Y, MinPnt.Z),
+      New PointXYZ(MaxPnt.X, MaxPnt.Y, MinPnt.Z), New PointXYZ(MaxPnt.X, MinPnt.Y, MinPnt.Z)}
+  End Function
+
+  ''' <summary>Fills the multiline text from the single-line text: its words, place (bottom left at the text's position), height, turn, style, layer and colour.</summary>
+  Public Sub MtextFromTextX(ByVal CurTxt As DBText, ByVal NewMtx As MText)
+    NewMtx.Contents = CurTxt.TextString
+    NewMtx.Attachment = AttachmentPoint.BottomLeft
+    NewMtx.Location = CurTxt.Position
+    NewMtx.TextHeight = CurTxt.Height
+    NewMtx.Rotation = CurTxt.Rotation
+    NewMtx.TextStyleId = CurTxt.TextStyleId
+    NewMtx.Width = 0
+    NewMtx.Layer = CurTxt.Layer
+    NewMtx.Color = CurTxt.Color
+  End Sub
+
+  ''' <summary>
+  ''' Groups texts and multiline texts that stand near each other: two join when the gap between
+  ''' their boxes is at most DstFac times the taller text's height. Each group is in reading order
+  ''' (top to bottom, then left to right), the groups in the order of their first text.
+  ''' </summary>
+  Public Function MultipleClusters(ByVal OidLst As List(Of ObjectId), ByVal DstFac As Double) As List(Of List(Of ObjectId))
+    Dim ExtLst As New List(Of Extents3d)
+    Dim HgtLst As New List(Of Double)
+    For Each CurOid As ObjectId In OidLst
+      Dim CurEnt As Entity = CurOid.GetObject(OpenMode.ForRead)
+      ExtLst.Add(CurEnt.GeometricExtents)
+      HgtLst.Add(If(TypeOf CurEnt Is MText, CType(CurEnt, MText).TextHeight, If(TypeOf CurEnt Is DBText, CType(CurEnt, DBText).Height, 0)))
+    Next
+    Dim GrpIdx As New List(Of Integer)(Enumerable.Repeat(-1, OidLst.Count))
+    Dim RetLst As New List(Of List(Of Integer))
+    For Idx As Integer = 0 To OidLst.Count - 1
+      If GrpIdx(Idx) >= 0 Then Continue For
+      Dim CurGrp As New List(Of Integer) From {Idx}
+      GrpIdx(Idx) = RetLst.Count
+      Dim Nxt As Integer = 0
+      While Nxt < CurGrp.Count
+        Dim Src As Integer = CurGrp(Nxt)
+        For Tst As Integer = 0 To OidLst.Count - 1
+          If GrpIdx(Tst) >= 0 Then Continue For
+          Dim GapX As Double = Math.Max(0, Math.Max(ExtLst(Tst).MinPoint.X - ExtLst(Src).MaxPoint.X, ExtLst(Src).MinPoint.X - ExtLst(Tst).MaxPoint.X))
+          Dim GapY As Double = Math.Max(0, Math.Max(ExtLst(Tst).MinPoint.Y - ExtLst(Src).MaxPoint.Y, ExtLst(Src).MinPoint.Y - ExtLst(Tst).MaxPoint.Y))
+          If Math.Sqrt(GapX * GapX + GapY * GapY) <= DstFac * Math.Max(HgtLst(Src), HgtLst(Tst)) Then
+            GrpIdx(Tst) = RetLst.Count
+            CurGrp.Add(Tst)
+          End If
+        Next
+        Nxt += 1
+      End While
+      RetLst.Add(CurGrp)
+    Next
+    Return RetLst.Select(Function(Grp) Grp.OrderByDescending(Function(I) ExtLst(I).MaxPoint.Y).ThenBy(Function(I) ExtLst(I).MinPoint.X).Select(Function(I) OidLst(I)).ToList).ToList
+  End Function
 End Module

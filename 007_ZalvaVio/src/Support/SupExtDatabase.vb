@@ -293,4 +293,13 @@ Public Module SupExtDatabase
     TrnClose(CurTrn, OwnTrn)
     Return ImgDef
   End Function
+
+  ''' <summary>The attribute tags of the named block, in its order; empty when the drawing has no such block.</summary>
+  Public Function BlockAttrTags(ByVal CurDbs As Database, ByVal BlkNam As String) As List(Of String)
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(CurDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return New List(Of String)
+      Return SupExtBlockRec.TagList(BlkRec)
+    End Using
+  End Function
 End Module

@@ -18,6 +18,11 @@ Partial Module SupGenObjectId
   Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use3D As Boolean)
     SupExt.SupExtPoint3d.PurgeDups(PntLst, Use3D)
   End Sub
+
+  ''' <summary>The image's corners: lower-left (its origin), upper-left, upper-right, lower-right.</summary>
+  Public Function Corners(ByVal RasImg As RasterImage) As List(Of Point3d)
+    Return New List(Of Point3d) From {RasImg.Origin, RasImg.Origin + RasImg.V, RasImg.Origin + RasImg.U + RasImg.V, RasImg.Origin + RasImg.U}
+  End Function
 End Module
 
 ''' <summary>Scale factor helpers of the plug-in (SupGenScale3d points here).</summary>
