@@ -86,4 +86,129 @@ Public Class AnnTests
     Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "3" & vbLf, AddressOf AnnCmdUtils.NumericConv)
     Assert.Equal("1'-6"" FT", Dwg.TextOf(Dwg.TextId))
   End Sub
+
+  ''' <summary>Runs the action while a timer hands the first dialog that opens to OnDlg (which closes it).</summary>
+  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
+    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
+    AddHandler Tmr.Tick, Sub()
+                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(F) F.Visible)
+                           If Dlg Is Nothing Then Return
+                           Tmr.Stop()
+                           OnDlg(Dlg)
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Stop() : Tmr.Dispose()
+    End Try
+  End Sub
+
+  ''' <summary>The dialog's control of the name (the forms keep their controls Friend).</summary>
+  Private Shared Function Ctl(Dlg As System.Windows.Forms.Control, Nam As String) As System.Windows.Forms.Control
+    Return Dlg.Controls.Find(Nam, True).First
+  End Function
+
+  Private Shared Sub SetText(Dwg As AnnDrawing, Id As ObjectId, Txt As String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      SupExtEntity.SetText(Tr.GetObject(Id, OpenMode.ForWrite), Txt)
+      Tr.Commit()
+    End Using
+  End Sub
+
+  ''' <summary>AnnNumDec: numbers with a decimal point get the places asked for, whole numbers stay; feet marks are kept.</summary>
+  <Fact>
+  Public Sub NumericDecFormatsDecimals()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "12.5"" 7 3.14159")
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "2" & vbLf & "Yes" & vbLf, AddressOf AnnCmdUtils.NumericDec)
+    Assert.Equal("12.50"" 7 3.14", Dwg.TextOf(Dwg.TextId))
+  End Sub
+
+  ''' <summary>AnnNumFac: each number is changed by the operator and value, with the decimals asked for.</summary>
+  <Fact>
+  Public Sub NumericFactorAppliesOperator()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "EL 12'")
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "*" & vbLf & "2" & vbLf & "1" & vbLf, AddressOf AnnCmdUtils.NumericFactor)
+    Assert.Equal("EL 24.0'", Dwg.TextOf(Dwg.TextId))
+  End Sub
+
+  ''' <summary>AnnNumEva: count, sum, mean, least and greatest of the numbers are shown in a message box.</summary>
+  <Fact>
+  Public Sub NumericEvalShowsSums()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "2 x 6")
+    SetText(Dwg, Dwg.MtextId, "4")
+    Dim Title As String = ""
+    WithDialog(Sub() Drawing.Feed(Dwg.Texts & vbLf, AddressOf AnnCmdUtils.NumericEval),
+               Sub(Dlg)
+                 Title = Dlg.Text
+                 Dim Msg As Reflection.FieldInfo = Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 If Msg IsNot Nothing Then Title &= "|" & CStr(Msg.GetValue(Dlg))
+                 Dlg.Close()
+               End Sub)
+    Assert.StartsWith("Numeric Evaluation", Title)
+    Assert.Contains("Sum: 12", Title)
+    Assert.Contains("Avg: 4", Title)
+  End Sub
+
+  ''' <summary>AnnChgTxt: the picked text is edited in the text dialog; OK writes it back with new lines as \P.</summary>
+  <Fact>
+  Public Sub ValueEditWritesDialogText()
+    Dim Dwg As New AnnDrawing
+    WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ValueEdit),
+               Sub(Dlg)
+                 Ctl(Dlg, "TxtBox").Text &= vbCrLf & "line 2"
+                 CType(Ctl(Dlg, "Accept"), System.Windows.Forms.Button).PerformClick()
+               End Sub)
+    Assert.Equal("two Words\Pline 2", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnCntOcc: each word is listed with how often it occurs.</summary>
+  <Fact>
+  Public Sub CountOccurancesListsWords()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "two two")
+    Dim Out As String = Drawing.Feed(Dwg.Texts & vbLf, AddressOf AnnCmdUtils.CountOccurances)
+    Assert.Matches("TWO\s+3", Out)
+    Assert.Matches("WORDS\s+1", Out)
+  End Sub
+
+  ''' <summary>AnnRotIns: texts turn about their own insertion points by the angle.</summary>
+  <Fact>
+  Public Sub RotateAtInsTurnsTexts()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.Texts & vbLf & "90" & vbLf, AddressOf AnnCmdUtils.RotateAtIns)
+    Assert.Equal(Math.PI / 2, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 6)
+    Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of DBText)(Dwg.TextId).Position)
+    Assert.Equal(Math.PI / 2, Dwg.Open(Of MText)(Dwg.MtextId).Rotation, 6)
+  End Sub
+
+  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text.</summary>
+  <Fact>
+  Public Sub SetMinSizeFitsBox()
+    Dim Dwg As New AnnDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.MtextId, OpenMode.ForWrite), MText).Width = 50
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & vbLf, AddressOf AnnCmdUtils.SetMinSize)
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.Equal(Mt.ActualWidth, Mt.Width, 6)
+    Assert.Equal(Mt.ActualHeight, Mt.Height, 6)
+  End Sub
+
+  ''' <summary>AnnStyDis: an inline font code becomes a text style of that font (made once) and leaves the text.</summary>
+  <Fact>
+  Public Sub StyleDisEmbedMakesStyle()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.MtextId, "\fArial|b1|i0|c0|p34;Note")
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.StyleDisEmbed)
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.Equal("Note", Mt.Contents)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal("ArialBold", CType(Tr.GetObject(Mt.TextStyleId, OpenMode.ForRead), TextStyleTableRecord).Name)
+    End Using
+  End Sub
 End Class
