@@ -211,4 +211,93 @@ Public Class AnnTests
       Assert.Equal("ArialBold", CType(Tr.GetObject(Mt.TextStyleId, OpenMode.ForRead), TextStyleTableRecord).Name)
     End Using
   End Sub
+
+  ''' <summary>A second multiline text in the test drawing, linked (DSTP_EXTMTXT xdata) to the file.</summary>
+  Private Shared Function LinkedMtext(Dwg As AnnDrawing, FilNam As String) As ObjectId
+    Dim Id As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Id = Ms.AppendEntity(New MText With {.Location = New Point3d(0, 20, 0), .TextHeight = 1, .Contents = "old"})
+      Tr.Commit()
+    End Using
+    GenOther.ObjXdataAddX(Id.Handle.Value, "DSTP_EXTMTXT", New Short() {1001, 1000}, New Object() {"DSTP_EXTMTXT", FilNam})
+    Return Id
+  End Function
+
+  ''' <summary>MtxExtUpd: a linked text is read again from its file; a link to a missing file is reported; unlinked texts are not taken.</summary>
+  <Fact>
+  Public Sub ExtUpdSelReadsLinkedFile()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.GetTempFileName
+    File.WriteAllText(FilNam, "from file")
+    Try
+      Dim Lnk As ObjectId = LinkedMtext(Dwg, FilNam)
+      Dim Bad As ObjectId = LinkedMtext(Dwg, FilNam & ".none")
+      Dim Out As String = Drawing.Feed(Dwg.MtextId.Handle.ToString & " " & Lnk.Handle.ToString & " " & Bad.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtUpdSel)
+      Assert.Equal("from file", Dwg.TextOf(Lnk))
+      Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
+      Assert.Contains("DS> Error [" & Bad.Handle.Value & "] Failed To Update.", Out)
+      Assert.DoesNotContain("[" & Lnk.Handle.Value & "]", Out)
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
+
+  ''' <summary>MtxExtRep: the linked path is edited (the text is not reloaded).</summary>
+  <Fact>
+  Public Sub ExtReplaceEditsLinkPath()
+    Dim Dwg As New AnnDrawing
+    Dim Lnk As ObjectId = LinkedMtext(Dwg, "/data/Old/a.txt")
+    Drawing.Feed(Lnk.Handle.ToString & vbLf & "Old" & vbLf & "New" & vbLf, AddressOf MtxCmdUtils.ExtReplace)
+    Dim Flg() As Short = Nothing, Val() As Object = Nothing
+    Assert.True(GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
+    Assert.Equal("/data/New/a.txt", CStr(Val(1)))
+    Assert.Equal("old", Dwg.TextOf(Lnk))
+  End Sub
+
+  ''' <summary>MtxExtRem: the link goes, the text stays.</summary>
+  <Fact>
+  Public Sub ExtRemoveDropsLink()
+    Dim Dwg As New AnnDrawing
+    Dim Lnk As ObjectId = LinkedMtext(Dwg, "/data/a.txt")
+    Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtRemove)
+    Dim Flg() As Short = Nothing, Val() As Object = Nothing
+    Assert.False(GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
+    Assert.Equal("old", Dwg.TextOf(Lnk))
+  End Sub
+
+  ''' <summary>MtxModCmd: Scale scales each multiline text about its insertion point; a factor of 1 has nothing to do.</summary>
+  <Fact>
+  Public Sub ModifyScalesMtext()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & "Scale" & vbLf & "2" & vbLf, AddressOf MtxCmdUtils.Modify)
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.Equal(2.0, Mt.TextHeight, 6)
+    Assert.Equal(New Point3d(0, 10, 0), Mt.Location)
+    Dim Out As String = Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & "Scale" & vbLf & "1" & vbLf, AddressOf MtxCmdUtils.Modify)
+    Assert.Contains("DS> Nothing To Do !!!", Out)
+  End Sub
+
+  ''' <summary>MtxJoiLin: picked texts join the base multiline text and are erased; the base itself is refused.</summary>
+  <Fact>
+  Public Sub JoinLinesAppendsTexts()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String = Drawing.Feed("1-Return" & vbLf & Dwg.MtextId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf MtxCmdUtils.JoinLines)
+    Assert.Contains("DS> Cannnot Use Base Mtext Object !!!", Out)
+    Assert.Equal("two Words\PABC", Dwg.TextOf(Dwg.MtextId))
+    Assert.True(Dwg.TextId.IsErased)
+  End Sub
+
+  ''' <summary>MtxMulFmt: the command says it is not supported here.</summary>
+  <Fact>
+  Public Sub MultiFormatRefuses()
+    Dim Msg As String = ""
+    WithDialog(AddressOf MtxCmdUtils.MultiFormat,
+               Sub(Dlg)
+                 Dim Fld As Reflection.FieldInfo = Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 Msg = CStr(Fld.GetValue(Dlg))
+                 Dlg.Close()
+               End Sub)
+    Assert.Equal("Function UnSupported on Current CAD Engine/Version", Msg)
+  End Sub
 End Class
