@@ -300,4 +300,75 @@ Public Class AnnTests
                End Sub)
     Assert.Equal("Function UnSupported on Current CAD Engine/Version", Msg)
   End Sub
+
+
+  ''' <summary>Answers a file dialog (Mono's own form): the file name typed in, then Open or Save.</summary>
+  Private Shared Sub AnswerFile(Dlg As System.Windows.Forms.Form, FilNam As String)
+    Dim All As New List(Of System.Windows.Forms.Control)
+    Dim Walk As Action(Of System.Windows.Forms.Control) = Nothing
+    Walk = Sub(C)
+             All.Add(C)
+             For Each Ch As System.Windows.Forms.Control In C.Controls
+               Walk(Ch)
+             Next
+           End Sub
+    Walk(Dlg)
+    All.OfType(Of System.Windows.Forms.ComboBox).First(Function(C) C.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown AndAlso C.GetType Is GetType(System.Windows.Forms.ComboBox)).Text = FilNam
+    All.OfType(Of System.Windows.Forms.Button).First(Function(B) B.Text = "Save" OrElse B.Text = "Open").PerformClick()
+  End Sub
+
+  ''' <summary>MtxExtLnk: the text is written to the file chosen and linked to it.</summary>
+  <Fact>
+  Public Sub ExtLinkWritesAndLinksFile()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5link.txt")
+    File.Delete(FilNam)
+    Try
+      WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      Assert.Equal("two Words", File.ReadAllText(FilNam))
+      Dim Flg() As Short = Nothing, Val() As Object = Nothing
+      Assert.True(GenOther.ObjXdataGetX(Dwg.MtextId.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
+      Assert.Equal(FilNam, CStr(Val(1)))
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
+
+  ''' <summary>MtxExtPlc: a new multiline text of the file's text is placed at the point, as wide as the two points are apart, and linked.</summary>
+  <Fact>
+  Public Sub ExtPlacePlacesLinkedText()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5place.txt")
+    File.WriteAllText(FilNam, "placed")
+    Try
+      WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+        Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents = "placed")
+        Assert.Equal(5.0, Mt.Width, 6)
+        Assert.Equal(Math.Atan2(4, 3), Mt.Rotation, 6)
+        Assert.Equal(FilNam, CStr(Mt.GetXDataForApplication("DSTP_EXTMTXT").AsArray(1).Value))
+      End Using
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
+
+  ''' <summary>MtxExtChg: the link is pointed at the file chosen and the text read from it.</summary>
+  <Fact>
+  Public Sub ExtChangeRepointsLink()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5change.txt")
+    File.WriteAllText(FilNam, "changed")
+    Try
+      Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetTempPath, "a5gone.txt"))
+      WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      Assert.Equal("changed", Dwg.TextOf(Lnk))
+      Dim Flg() As Short = Nothing, Val() As Object = Nothing
+      GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val)
+      Assert.Equal(FilNam, CStr(Val(1)))
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
 End Class
