@@ -371,4 +371,76 @@ Public Class AnnTests
       File.Delete(FilNam)
     End Try
   End Sub
+
+  ''' <summary>AnnAliSeg: Move/Midpoint, then the picked segment: texts turn to the segment and move to its middle.</summary>
+  <Fact>
+  Public Sub AlignSegmentAlignsToSegment()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.Texts & vbLf & "Move" & vbLf & "Midpoint" & vbLf & Dwg.LineId.Handle.ToString & " 8,0,4" & vbLf, AddressOf AnnCmdUtils.AlignSegment)
+    Dim Tx As DBText = Dwg.Open(Of DBText)(Dwg.TextId)
+    Assert.Equal(New Point3d(5, 0, 2.5), Tx.Position)
+    Assert.Equal(0.0, Tx.Rotation, 6)
+    Assert.Equal(New Point3d(5, 0, 2.5), Dwg.Open(Of MText)(Dwg.MtextId).Location)
+  End Sub
+
+  ''' <summary>AnnFndLin: a line is drawn from the base point to each annotation whose text matches.</summary>
+  <Fact>
+  Public Sub FindWithLineDrawsLinesToMatches()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.Texts & vbLf & "^tw" & vbLf & "1,1" & vbLf, AddressOf AnnCmdUtils.FindWithLine)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Lns As List(Of Line) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Line).ToList
+      Assert.Equal(2, Lns.Count)
+      Assert.Equal(New Point3d(1, 1, 0), Lns(1).StartPoint)
+      Assert.Equal(New Point3d(0, 10, 0), Lns(1).EndPoint)
+    End Using
+  End Sub
+
+  ''' <summary>AnnHndCpy: each text goes to the clipboard under its handle.</summary>
+  <Fact>
+  Public Sub HandleCopyPutsTextsOnClipboard()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
+    Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
+    ' One entry a line, ended by the system's line end (StringBuilder.AppendLine: LF alone under Mono).
+    Dim Nl As String = Environment.NewLine
+    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & Nl & "ABC" & Nl & "*" & Dwg.MtextId.Handle.Value & "*" & Nl & "two Words" & Nl,
+                 System.Windows.Forms.Clipboard.GetText)
+  End Sub
+
+  ''' <summary>AnnHndPst: the clipboard's texts go back to the objects of their handles; an unknown handle is counted as an error.</summary>
+  <Fact>
+  Public Sub HandlePasteWritesTextsBack()
+    Dim Dwg As New AnnDrawing
+    System.Windows.Forms.Clipboard.SetText("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "NEW" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "a" & vbCrLf & "b" & vbCrLf & "*99999*" & vbCrLf & "x" & vbCrLf)
+    Dim Out As String = Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
+    Assert.Equal("NEW", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("a\Pb", Dwg.TextOf(Dwg.MtextId))
+    Assert.Contains("DS> (1) Errors Occurred During Paste !!!", Out)
+  End Sub
+
+  ''' <summary>AnnCpyClp: the picked texts go to the clipboard in pick order.</summary>
+  <Fact>
+  Public Sub ValueClipCopiesInPickOrder()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String = Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf AnnCmdUtils.ValueClip)
+    Assert.Contains("ready to paste", Out)
+    Assert.Equal("two Words" & vbCrLf & "ABC" & vbCrLf, System.Windows.Forms.Clipboard.GetText)
+  End Sub
+
+  ''' <summary>AnnIncCpy: each copy of a number text placed carries the number raised by the increment again.</summary>
+  <Fact>
+  Public Sub IncrementCopyPlacesIncreasedCopies()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.MtextId, "10")
+    Drawing.Feed("Increment" & vbLf & "5" & vbLf, AddressOf AnnCmdUtils.IncrementCopy)
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & " 0,10" & vbLf & "0,20" & vbLf & "0,30" & vbLf & vbLf, AddressOf AnnCmdUtils.IncrementCopy)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mts As List(Of MText) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).ToList
+      Assert.Equal({"10", "15", "20"}, Mts.Select(Function(M) M.Contents).ToArray)
+      Assert.Equal(New Point3d(0, 30, 0), Mts(2).Location)
+    End Using
+  End Sub
 End Class
