@@ -443,4 +443,12 @@ Public Class AnnTests
       Assert.Equal(New Point3d(0, 30, 0), Mts(2).Location)
     End Using
   End Sub
+
+  ''' <summary>AnnRedAlo: the command speaks through System.Speech (Windows only): under Mono it stops before its first prompt.</summary>
+  <Fact>
+  Public Sub ReadAloudNeedsWindowsSpeech()
+    Dim Dwg As New AnnDrawing
+    Dim Ex As FileNotFoundException = Assert.Throws(Of FileNotFoundException)(Sub() Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ReadAloud))
+    Assert.Contains("System.Speech", Ex.Message)
+  End Sub
 End Class
