@@ -56,6 +56,7 @@ Namespace Teigha.DatabaseServices
   Public Enum AttachmentPoint
     TopLeft = 1
     TopCenter = 2
+    TopMid = 2
     TopRight = 3
     MiddleLeft = 4
     MiddleCenter = 5
@@ -66,6 +67,7 @@ Namespace Teigha.DatabaseServices
     BaseLeft = 30
     BaseCenter = 31
     BaseRight = 32
+    BaseLeft = 10
   End Enum
 
   Public Enum MlineJustification

@@ -831,5 +831,27 @@ Public Module GenOther
       RetLst.Add(CurGrp)
     Next
     Return RetLst.Select(Function(Grp) Grp.OrderByDescending(Function(I) ExtLst(I).MaxPoint.Y).ThenBy(Function(I) ExtLst(I).MinPoint.X).Select(Function(I) OidLst(I)).ToList).ToList
+  ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
+  Public Function LayerCheckAddX(ByVal LayNam As String) As String
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      LayerCheckOidX(ActDbs, CurTrn, LayNam)
+      CurTrn.Commit()
+    End Using
+    Return LayNam
+  End Function
+
+  ''' <summary>The handle of the multiline text in the dimension's block; -1 when there is none (or the object is no dimension).</summary>
+  Public Function DimGetMtextX(ByVal ObjHnd As Long) As Long
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Return -1
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurDim As Dimension = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Dimension)
+      If CurDim Is Nothing OrElse CurDim.DimBlockId.IsNull Then Return -1
+      Dim DimBlk As BlockTableRecord = CurTrn.GetObject(CurDim.DimBlockId, OpenMode.ForRead)
+      For Each EntOid As ObjectId In DimBlk
+        If TypeOf CurTrn.GetObject(EntOid, OpenMode.ForRead) Is MText Then Return EntOid.Handle.Value
+      Next
+    End Using
+    Return -1
   End Function
 End Module

@@ -19,6 +19,11 @@ Partial Module SupGenObjectId
     SupExt.SupExtPoint3d.PurgeDups(PntLst, Use3D)
   End Sub
 
+  ''' <summary>Parses a whole number from text (bare ToInteger calls on text land here, beside the ids' ToInteger).</summary>
+  Public Function ToInteger(ByVal ChkStr As String) As Integer
+    Return DotNetSupp.GenStrings.ToInteger(ChkStr)
+  End Function
+
   ''' <summary>The image's corners: lower-left (its origin), upper-left, upper-right, lower-right.</summary>
   Public Function Corners(ByVal RasImg As RasterImage) As List(Of Point3d)
     Return New List(Of Point3d) From {RasImg.Origin, RasImg.Origin + RasImg.V, RasImg.Origin + RasImg.U + RasImg.V, RasImg.Origin + RasImg.U}
