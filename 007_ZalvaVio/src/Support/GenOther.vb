@@ -773,4 +773,72 @@ Public Module GenOther
   Public Function Value2System(ByVal ColVal As Long) As System.Drawing.Color
     Return Value2Color(ColVal).ColorValue
   End Function
+  ''' <summary>The named dictionary under the drawing's named objects; Nothing when it is not there and Make is False.</summary>
+  Private Function XRecordDict(ByVal CurTrn As Transaction, ByVal DicNam As String, ByVal Make As Boolean) As DBDictionary
+    Dim NodDic As DBDictionary = CurTrn.GetObject(ActDbs.NamedObjectsDictionaryId, OpenMode.ForRead)
+    If NodDic.Contains(DicNam) Then Return CurTrn.GetObject(NodDic.GetAt(DicNam), OpenMode.ForWrite)
+    If Not Make Then Return Nothing
+    NodDic.UpgradeOpen()
+    Dim NewDic As New DBDictionary
+    NodDic.SetAt(DicNam, NewDic)
+    CurTrn.AddNewlyCreatedDBObject(NewDic, True)
+    Return NewDic
+  End Function
+
+  ''' <summary>Removes the named dictionary of records (see XRecordSetX) from the active drawing, with all its records.</summary>
+  Public Sub XRecordPurgeX(ByVal DicNam As String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim NodDic As DBDictionary = CurTrn.GetObject(ActDbs.NamedObjectsDictionaryId, OpenMode.ForWrite)
+      If NodDic.Contains(DicNam) Then
+        CurTrn.GetObject(NodDic.GetAt(DicNam), OpenMode.ForWrite).Erase()
+        NodDic.Remove(DicNam)
+      End If
+      CurTrn.Commit()
+    End Using
+  End Sub
+
+  ''' <summary>Writes the record of the key (group codes and values) into the named dictionary of the active drawing, made when missing; it replaces a record of that key.</summary>
+  Public Sub XRecordSetX(ByVal DicNam As String, ByVal RecKey As String, ByVal TypCod() As Short, ByVal ValStr() As String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim RecDic As DBDictionary = XRecordDict(CurTrn, DicNam, True)
+      Dim ResBuf As New ResultBuffer
+      For ValIdx As Integer = 0 To TypCod.Length - 1
+        ResBuf.Add(New TypedValue(TypCod(ValIdx), ValStr(ValIdx)))
+      Next
+      Dim NewRec As New Xrecord
+      NewRec.Data = ResBuf
+      If RecDic.Contains(RecKey) Then CurTrn.GetObject(RecDic.GetAt(RecKey), OpenMode.ForWrite).Erase()
+      RecDic.SetAt(RecKey, NewRec)
+      CurTrn.AddNewlyCreatedDBObject(NewRec, True)
+      CurTrn.Commit()
+    End Using
+  End Sub
+
+  ''' <summary>The keys of the records in the named dictionary of the active drawing; empty when it is not there.</summary>
+  Public Function XRecordKeysX(ByVal DicNam As String) As List(Of String)
+    Dim RetLst As New List(Of String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim RecDic As DBDictionary = XRecordDict(CurTrn, DicNam, False)
+      If RecDic IsNot Nothing Then
+        For Each DicEnt As DBDictionaryEntry In RecDic
+          RetLst.Add(DicEnt.Key)
+        Next
+      End If
+    End Using
+    Return RetLst
+  End Function
+
+  ''' <summary>Reads the record of the key from the named dictionary of the active drawing: its group codes and values; False when there is none.</summary>
+  Public Function XRecordGetX(ByVal DicNam As String, ByVal RecKey As String, ByRef TypCod() As Short, ByRef ValStr() As Object) As Boolean
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim RecDic As DBDictionary = XRecordDict(CurTrn, DicNam, False)
+      If RecDic Is Nothing OrElse Not RecDic.Contains(RecKey) Then Return False
+      Dim CurRec As Xrecord = TryCast(CurTrn.GetObject(RecDic.GetAt(RecKey), OpenMode.ForRead), Xrecord)
+      If CurRec Is Nothing Then Return False
+      Dim TypVal() As TypedValue = CurRec.Data.AsArray
+      TypCod = TypVal.Select(Function(T) T.TypeCode).ToArray
+      ValStr = TypVal.Select(Function(T) T.Value).ToArray
+    End Using
+    Return True
+  End Function
 End Module
