@@ -702,7 +702,7 @@ Public Module BlkCmdUtils
                         ' path; blocks with no such file are skipped.
                         Dim FileName As String = FindInPath(ActEdt, BlockName + ".dwg", True)
                         If IsValid(FileName) Then
-                            If (BlockRedefine.i(ActDwg, BlockName, FileName, True, True, True)) Then
+                            If (BlockRedefine.RedefineBlock(ActDwg, BlockName, FileName, True, True, True)) Then
                                 EchoString(ActEdt, "DS> Block [" + FileName + "] Redefined.", True)
                                 Redefined += 1
                             End If

@@ -24,6 +24,7 @@ Namespace Teigha.DatabaseServices
     Angle = 50
     Visibility = 60
     Color = 62
+    HasSubentities = 66
     Int16 = 70
     Int32 = 90
     ExtendedDataAsciiString = 1000

@@ -1,0 +1,150 @@
+' The CAD host stand-in (not the real host): the members that the plug-in's block and attribute
+' files (Blk*, Att*, BlockRedefine) call, doing their work on the stand-in's in-memory drawing.
+' The stand-in has no dynamic (parametric) blocks: a reference is never dynamic, its dynamic
+' definition is its own block and its list of dynamic properties is empty.
+Imports Teigha.Geometry
+Imports Bricscad.ApplicationServices
+Imports Teigha.DatabaseServices
+
+Namespace Teigha.DatabaseServices
+
+  Partial Public MustInherit Class Entity
+    ''' <summary>The entity's own coordinate system; the stand-in's entities lie in the world's plane, so it is the identity.</summary>
+    Public Overridable ReadOnly Property Ecs As Matrix3d
+      Get
+        Return Matrix3d.Identity
+      End Get
+    End Property
+
+    ''' <summary>Lists the entity's common properties on the command line, as the host's LIST does.</summary>
+    Public Sub List()
+      Dim ed = Application.DocumentManager.MdiActiveDocument.Editor
+      ed.WriteMessage(vbLf & "  " & DxfName & "  Layer: " & Layer & "  Handle = " & Handle.ToString)
+      ed.WriteMessage(vbLf & "  Color: " & Color.ColorIndex & "  Linetype: " & Linetype)
+      Try
+        Dim e As Extents3d = GeometricExtents
+        ed.WriteMessage(vbLf & "  Extents: " & e.MinPoint.ToString & " - " & e.MaxPoint.ToString)
+      Catch ex As Teigha.Runtime.Exception
+      End Try
+    End Sub
+  End Class
+
+  Partial Public Class BlockReference
+    Public ReadOnly Property IsDynamicBlock As Boolean
+      Get
+        Return False
+      End Get
+    End Property
+    Public ReadOnly Property DynamicBlockTableRecord As ObjectId
+      Get
+        Return BlockTableRecord
+      End Get
+    End Property
+    Public ReadOnly Property DynamicBlockReferencePropertyCollection As DynamicBlockReferencePropertyCollection
+      Get
+        Return New DynamicBlockReferencePropertyCollection
+      End Get
+    End Property
+    ''' <summary>A reference that is not dynamic is static already.</summary>
+    Public Sub ConvertToStaticBlock()
+      If Not IsDynamicBlock Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
+    End Sub
+  End Class
+
+  Partial Public Class DynamicBlockReferenceProperty
+    Public Property PropertyName As String = ""
+    Public Property Value As Object
+  End Class
+
+  Partial Public Class DynamicBlockReferencePropertyCollection
+    Inherits System.Collections.ObjectModel.Collection(Of DynamicBlockReferenceProperty)
+  End Class
+
+  Partial Public Class BlockTableRecord
+    Public ReadOnly Property IsDynamicBlock As Boolean
+      Get
+        Return False
+      End Get
+    End Property
+    ''' <summary>Moves the entities into this block: their former block no longer holds them.</summary>
+    Public Sub AssumeOwnershipOf(entitiesToMove As ObjectIdCollection)
+      For Each id As ObjectId In entitiesToMove
+        Dim ent As DBObject = id.Slot.Obj
+        Dim own As BlockTableRecord = TryCast(Database.RawObject(ent.OwnerId), BlockTableRecord)
+        If own IsNot Nothing Then own._Entities.Remove(id)
+        ent._OwnerHandle = Slot.Handle
+        _Entities.Add(id)
+      Next
+    End Sub
+  End Class
+
+  Partial Public Class AttributeReference
+    ''' <summary>A multiline attribute keeps its text as multiline text; the stand-in's attributes are single-line unless one is given.</summary>
+    Private _MText As MText
+    Public ReadOnly Property IsMTextAttribute As Boolean
+      Get
+        Return _MText IsNot Nothing
+      End Get
+    End Property
+    Public Property MTextAttribute As MText
+      Get
+        Dim m As New MText With {.Location = Position, .TextHeight = Height, .Rotation = Rotation, .Contents = TextString}
+        If _MText IsNot Nothing Then m.Width = _MText.Width
+        Return m
+      End Get
+      Set(value As MText)
+        _MText = value
+        TextString = value.Contents
+      End Set
+    End Property
+    ''' <summary>Places the text's start point from its alignment point (text that is not left and base aligned).</summary>
+    Public Sub AdjustAlignment(db As Database)
+      If IsDefaultAlignment Then Exit Sub
+      Dim w As Double = Height * WidthFactor * TextString.Length
+      Dim dx As Double = 0, dy As Double = 0
+      Select Case HorizontalMode
+        Case TextHorizontalMode.TextCenter, TextHorizontalMode.TextMid : dx = -w / 2
+        Case TextHorizontalMode.TextRight : dx = -w
+      End Select
+      If HorizontalMode = TextHorizontalMode.TextMid OrElse VerticalMode = TextVerticalMode.TextVerticalMid Then dy = -Height / 2
+      If VerticalMode = TextVerticalMode.TextTop Then dy = -Height
+      Dim off As New Vector3d(dx * Math.Cos(Rotation) - dy * Math.Sin(Rotation), dx * Math.Sin(Rotation) + dy * Math.Cos(Rotation), 0)
+      Position = AlignmentPoint + off
+    End Sub
+  End Class
+
+End Namespace
+
+Namespace Bricscad.EditorInput
+
+  Partial Public Class PromptNestedEntityResult
+    ''' <summary>
+    ''' The block references that hold the picked entity, innermost first: none for an entity of a
+    ''' layout; for an entity of a block, the reference of that block in the current space whose
+    ''' extents hold the picked point (else the first one).
+    ''' </summary>
+    Public Function GetContainers() As ObjectId()
+      Dim r As New List(Of ObjectId)
+      If ObjectId.IsNull Then Return r.ToArray
+      Dim db As Database = ObjectId.Database
+      Dim own As BlockTableRecord = TryCast(db.RawObject(CType(ObjectId.Slot.Obj, DBObject).OwnerId), BlockTableRecord)
+      If own Is Nothing OrElse own.IsLayout Then Return r.ToArray
+      Dim first As ObjectId = ObjectId.Null
+      For Each id As ObjectId In CType(db.RawObject(db.CurrentSpaceId), BlockTableRecord)
+        Dim br As BlockReference = TryCast(id.Slot.Obj, BlockReference)
+        If br Is Nothing OrElse br.BlockTableRecord <> own.ObjectId Then Continue For
+        If first.IsNull Then first = id
+        Try
+          Dim e As Extents3d = br.GeometricExtents
+          If PickedPoint.X >= e.MinPoint.X AndAlso PickedPoint.X <= e.MaxPoint.X AndAlso PickedPoint.Y >= e.MinPoint.Y AndAlso PickedPoint.Y <= e.MaxPoint.Y Then
+            first = id : Exit For
+          End If
+        Catch ex As Teigha.Runtime.Exception
+        End Try
+      Next
+      If Not first.IsNull Then r.Add(first)
+      Return r.ToArray
+    End Function
+  End Class
+
+End Namespace
