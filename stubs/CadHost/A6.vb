@@ -113,6 +113,42 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
+  Partial Public Class AttributeDefinition
+    ''' <summary>A multiline definition keeps its text as multiline text (made by UpdateMTextAttributeDefinition).</summary>
+    Private _MText As MText
+    Public Property IsMTextAttributeDefinition As Boolean
+    ''' <summary>Makes the multiline text of the definition from its text, place and height (a multiline definition only).</summary>
+    Public Sub UpdateMTextAttributeDefinition()
+      If Not IsMTextAttributeDefinition Then Exit Sub
+      Dim w As Double = If(_MText Is Nothing, 0, _MText.Width)
+      _MText = New MText With {.Location = Position, .TextHeight = Height, .Rotation = Rotation, .Contents = TextString, .Width = w}
+    End Sub
+    Public ReadOnly Property MTextAttributeDefinition As MText
+      Get
+        If _MText Is Nothing Then _MText = New MText With {.Location = Position, .TextHeight = Height, .Rotation = Rotation, .Contents = TextString}
+        Return _MText
+      End Get
+    End Property
+  End Class
+
+  Partial Public MustInherit Class DBObject
+    ''' <summary>A copy that is in no drawing (the stand-in copies entities).</summary>
+    Public Function Clone() As Object
+      If TypeOf Me Is Entity Then Return CType(Me, Entity).GetTransformedCopy(Matrix3d.Identity)
+      Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Bricscad.ApplicationServices
+  Partial Public Class Document
+    ''' <summary>Raised when the editor's implied (pick-first) selection is set.</summary>
+    Public Event ImpliedSelectionChanged As EventHandler
+    Friend Sub OnImpliedSelectionChanged()
+      RaiseEvent ImpliedSelectionChanged(Me, EventArgs.Empty)
+    End Sub
+  End Class
 End Namespace
 
 Namespace Bricscad.EditorInput

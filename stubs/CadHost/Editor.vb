@@ -673,6 +673,7 @@ Namespace Bricscad.EditorInput
     End Function
     Public Sub SetImpliedSelection(selectedObjects() As ObjectId)
       _doc.Pickfirst = If(selectedObjects, New ObjectId() {}).ToList
+      _doc.OnImpliedSelectionChanged()
     End Sub
     Friend Function RaisePointMonitor(ctx As InputPointContext) As String
       Dim e As New PointMonitorEventArgs(ctx)

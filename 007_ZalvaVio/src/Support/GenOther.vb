@@ -865,4 +865,28 @@ Public Module GenOther
     End Using
     Return -1
   End Function
+  ''' <summary>
+  ''' The selection filter (group 2) of the named block's references: its name and those of its
+  ''' anonymous copies (dynamic references), the "*" written "`*": "DOOR,`*U12".
+  ''' </summary>
+  Public Function BlockNames(ByVal BlkNam As String) As String
+    Dim RetLst As New List(Of String) From {BlkNam}
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return BlkNam
+      Dim BlkTbl As BlockTable = CurTrn.GetObject(ActDbs.BlockTableId, OpenMode.ForRead)
+      For Each BlkOid As ObjectId In BlkTbl
+        Dim AnoRec As BlockTableRecord = CurTrn.GetObject(BlkOid, OpenMode.ForRead)
+        If AnoRec.IsAnonymous AndAlso Not AnoRec.IsLayout Then
+          For Each EntOid As ObjectId In ModelSpace(ActDbs, OpenMode.ForRead)
+            Dim BlkRef As BlockReference = TryCast(CurTrn.GetObject(EntOid, OpenMode.ForRead), BlockReference)
+            If BlkRef IsNot Nothing AndAlso BlkRef.BlockTableRecord = AnoRec.ObjectId AndAlso BlkRef.DynamicBlockTableRecord = BlkRec.ObjectId Then
+              RetLst.Add("`" & AnoRec.Name) : Exit For
+            End If
+          Next
+        End If
+      Next
+    End Using
+    Return String.Join(",", RetLst)
+  End Function
 End Module
