@@ -47,47 +47,6 @@ Namespace Teigha.DatabaseServices
     Public Property DimBlockId As ObjectId
   End Class
 
-  Partial Public Class Hatch
-    Public Function GetPlane() As Plane
-      Return New Plane(New Point3d(0, 0, Elevation), Normal)
-    End Function
-    Public Function LoopTypeAt(loopIndex As Integer) As HatchLoopTypes
-      Return CType(_LoopTypes(loopIndex), HatchLoopTypes)
-    End Function
-    ''' <summary>The loop's boundary as bulge vertices: a polyline's own vertices, other curves by their ring of points.</summary>
-    Public Function GetLoopAt(loopIndex As Integer) As HatchLoop
-      Dim Lop As New HatchLoop
-      Dim First As Integer = _LoopSizes.Take(loopIndex).Sum
-      For i As Integer = First To First + _LoopSizes(loopIndex) - 1
-        Dim Crv As Curve = CType(_Boundary(i).Slot.Obj, Curve)
-        If TypeOf Crv Is Polyline Then
-          Dim Pl As Polyline = CType(Crv, Polyline)
-          For v As Integer = 0 To Pl.NumberOfVertices - 1
-            Lop.Polyline.Add(New BulgeVertex(Pl.GetPoint2dAt(v), Pl.GetBulgeAt(v)))
-          Next
-        Else
-          For Each p As Point3d In Region.Ring(Crv)
-            Lop.Polyline.Add(New BulgeVertex(New Point2d(p.X, p.Y), 0))
-          Next
-        End If
-      Next
-      Return Lop
-    End Function
-  End Class
-
-  Partial Public Class MLeader
-    ''' <summary>The indexes of the leaders (here one leader per leader line).</summary>
-    Public Function GetLeaderIndexes() As ArrayList
-      Return New ArrayList(Enumerable.Range(0, _LineSizes.Count).ToArray)
-    End Function
-    Public Function GetVertex(leaderLineIndex As Integer, index As Integer) As Point3d
-      If index < 0 OrElse index >= _LineSizes(leaderLineIndex) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidIndex)
-      Return _Pts(_LineSizes.Take(leaderLineIndex).Sum + index)
-    End Function
-    Public Sub SetFirstVertex(leaderLineIndex As Integer, point As Point3d)
-      _Pts(_LineSizes.Take(leaderLineIndex).Sum) = point
-    End Sub
-  End Class
 
 End Namespace
 

@@ -67,7 +67,6 @@ Namespace Teigha.DatabaseServices
     BaseLeft = 30
     BaseCenter = 31
     BaseRight = 32
-    BaseLeft = 10
   End Enum
 
   Public Enum MlineJustification

@@ -899,6 +899,8 @@ Public Module GenOther
       RetLst.Add(CurGrp)
     Next
     Return RetLst.Select(Function(Grp) Grp.OrderByDescending(Function(I) ExtLst(I).MaxPoint.Y).ThenBy(Function(I) ExtLst(I).MinPoint.X).Select(Function(I) OidLst(I)).ToList).ToList
+  End Function
+
   ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
   Public Function LayerCheckAddX(ByVal LayNam As String) As String
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction

@@ -301,6 +301,8 @@ Public Module SupExtDatabase
       If BlkRec Is Nothing Then Return New List(Of String)
       Return SupExtBlockRec.TagList(BlkRec)
     End Using
+  End Function
+
   ''' <summary>
   ''' The drawing's text styles by upper-case name; IncDep also takes the styles of attached
   ''' references (names with "|").
