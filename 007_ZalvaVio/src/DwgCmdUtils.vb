@@ -194,7 +194,7 @@ Public Module DwgCmdUtils
                         ' This check skips drawings already open and repeats within the file.
                         ' List.Contains compares exactly and case-sensitively.
                         If Not lstDocs.Contains(Fields(0)) Then
-                            DwgOpen(ActEdt, Fields(0), False)
+                            SupExtEditor.DwgOpen(ActEdt, Fields(0), False)
                             lstDocs.Add(Fields(0))
                             Cnt += 1
                         End If
@@ -458,7 +458,7 @@ Public Module DwgCmdUtils
                     ' The backup is renamed, not copied, so the .bak or .sv$ file is gone once
                     ' this succeeds. RenameFile takes only the new file name, not a path.
                     My.Computer.FileSystem.RenameFile(CurNam, System.IO.Path.GetFileName(DwgNam))
-                    If Not DwgOpen(ActEdt, DwgNam, True) Then MsgBox("Drawing Failed to Open!", _
+                    If Not SupExtEditor.DwgOpen(ActEdt, DwgNam, True) Then MsgBox("Drawing Failed to Open!", _
                                                           MsgBoxStyle.Exclamation, "ZalvaVio Open Backup")
                 Else
                     MsgBox("File: " & DwgNam & " already exists, couldn't rename")
@@ -512,7 +512,7 @@ Public Module DwgCmdUtils
                         If Documents(ActEdt).Contains(DwgNam) Then
                             Activate(ActEdt, DwgNam)
                         Else
-                            DwgOpen(ActEdt, DwgNam, True)
+                            SupExtEditor.DwgOpen(ActEdt, DwgNam, True)
                         End If
                     End If
 

@@ -858,7 +858,7 @@ Partial Public Class DwgProcess
                                     For Grd As Integer = 0 To RedGrd.RowCount - 1
                                         Dim RedBlk As String = RedGrd.Item(0, Grd).Value
                                         Dim RedFil As String = RedGrd.Item(1, Grd).Value
-                                        If BlockRedefine.i(BrxDwg, RedBlk, RedFil, RedAtt.Checked, RedPos.Checked, RedWid.Checked) Then
+                                        If BlockRedefine.RedefineBlock(BrxDwg, RedBlk, RedFil, RedAtt.Checked, RedPos.Checked, RedWid.Checked) Then
                                             If CreLog.Checked Then My.Computer.FileSystem.WriteAllText(LogFil, String.Format("[{0}] Block {1} redefined from drawing {2}" & vbCrLf, Now.ToString, RedBlk, RedFil), True)
                                             Drw = True
                                         Else

@@ -21,6 +21,12 @@ Namespace Teigha.DatabaseServices
         w.WriteLine(Magic)
         w.WriteLine("FINGERPRINT " & db.FingerprintGuid)
         w.WriteLine("INSUNITS " & db.Insunits)
+        For Each f As FieldInfo In GetType(DatabaseSummaryInfo).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(String))
+          w.WriteLine("SUMMARY " & f.Name & " " & Esc(CStr(f.GetValue(db.SummaryInfo))))
+        Next
+        For Each e As DictionaryEntry In db.SummaryInfo._Custom
+          w.WriteLine("SUMMARYCUSTOM " & Esc(CStr(e.Key)) & vbTab & Esc(CStr(e.Value)))
+        Next
         For Each kv In db.Header
           w.WriteLine("HEADER " & kv.Key & " " & kv.Value.Handle.Value.ToString("X"))
         Next
@@ -47,7 +53,7 @@ Namespace Teigha.DatabaseServices
     Sub Read(db As Database, fileName As String)
       Dim lines() As String = File.ReadAllLines(fileName, Text.Encoding.UTF8)
       If lines.Length = 0 OrElse lines(0) <> Magic Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput, "Not a drawing of the stand-in: " & fileName)
-      db.Slots.Clear() : db.Header.Clear() : db.NextHandle = 1
+      db.Slots.Clear() : db.Header.Clear() : db.NextHandle = 1 : db.SummaryInfo = New DatabaseSummaryInfo
       Dim cur As DBObject = Nothing
       Dim fields As Dictionary(Of String, FieldInfo) = Nothing
       Dim cleared As New HashSet(Of String)
@@ -63,6 +69,12 @@ Namespace Teigha.DatabaseServices
               GetType(Database).GetField("_FingerprintGuid", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(db, rest)
             Case "INSUNITS"
               db.Insunits = CInt(rest)
+            Case "SUMMARY"
+              Dim p() As String = rest.Split(New Char() {" "c}, 2)
+              GetType(DatabaseSummaryInfo).GetField(p(0), BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(db.SummaryInfo, Unesc(p(1)))
+            Case "SUMMARYCUSTOM"
+              Dim p() As String = rest.Split(New Char() {CChar(vbTab)}, 2)
+              db.SummaryInfo._Custom(Unesc(p(0))) = Unesc(p(1))
             Case "HEADER"
               Dim p() As String = rest.Split(" "c)
               db.Header(p(0)) = db.IdOf(Long.Parse(p(1), NumberStyles.HexNumber))

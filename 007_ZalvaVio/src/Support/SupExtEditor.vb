@@ -790,4 +790,47 @@ Public Module SupExtEditor
   Public Function Prefix(ByVal CurEdt As Editor) As String
     Return CStr(Application.GetSystemVariable("DWGPREFIX"))
   End Function
+
+  ''' <summary>Opens a drawing; with DocAct False the drawing that was active stays active. False when it fails to open.</summary>
+  <Extension()>
+  Public Function DwgOpen(ByVal CurEdt As Editor, ByVal DwgFil As String, ByVal DocAct As Boolean) As Boolean
+    Dim CurDoc As Document = Application.DocumentManager.MdiActiveDocument
+    Try
+      Application.DocumentManager.Open(DwgFil, False)
+    Catch ex As System.Exception
+      EchoString(CurEdt, "DS> " & ex.Message, True)
+      Return False
+    End Try
+    If Not DocAct AndAlso CurDoc IsNot Nothing Then Application.DocumentManager.MdiActiveDocument = CurDoc
+    Return True
+  End Function
+
+  ''' <summary>Makes the open drawing of that full name the active one.</summary>
+  <Extension()>
+  Public Sub Activate(ByVal CurEdt As Editor, ByVal DwgFil As String)
+    For Each CurDoc As Document In Application.DocumentManager
+      If String.Equals(CurDoc.Name, DwgFil, StringComparison.OrdinalIgnoreCase) Then Application.DocumentManager.MdiActiveDocument = CurDoc
+    Next
+  End Sub
+
+  ''' <summary>Attaches a drawing as an external reference at the origin of the current space, named after the file. False when it fails.</summary>
+  <Extension()>
+  Public Function Attach(ByVal CurEdt As Editor, ByVal DwgFil As String) As Boolean
+    Dim Dbs As Database = CurEdt.Document.Database
+    Try
+      Using DocLck As DocumentLock = CurEdt.Document.LockDocument
+        Using Trn As Transaction = Dbs.TransactionManager.StartTransaction
+          Dim XrfOid As ObjectId = Dbs.AttachXref(DwgFil, IO.Path.GetFileNameWithoutExtension(DwgFil))
+          Dim CurSpc As BlockTableRecord = Trn.GetObject(Dbs.CurrentSpaceId, OpenMode.ForWrite)
+          Dim BlkRef As New BlockReference(Point3d.Origin, XrfOid)
+          CurSpc.AppendEntity(BlkRef)
+          Trn.AddNewlyCreatedDBObject(BlkRef, True)
+          Trn.Commit()
+        End Using
+      End Using
+      Return True
+    Catch ex As System.Exception
+      Return False
+    End Try
+  End Function
 End Module
