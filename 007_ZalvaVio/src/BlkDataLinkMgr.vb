@@ -205,7 +205,7 @@ Public Class BlkDataLinkMgr
                 Dim tmpName As String = Path.GetFileNameWithoutExtension(.FileName)
                 ' The check ignores case and skips the new-row placeholder.
                 For x = 0 To PrcGrd.RowCount - 2
-                    If Convert.ToString(PrcGrd(0, x).Value).ToUpper = tmpName.ToUpper Then
+                    If System.Convert.ToString(PrcGrd(0, x).Value).ToUpper = tmpName.ToUpper Then
                         tmpExist = True
                         Exit For
                     End If

@@ -108,13 +108,13 @@ Namespace Teigha.DatabaseServices
     Public ReadOnly Property Root As New LayerFilter With {.Name = "All", .AllowDelete = False}
   End Class
 
-  ''' <summary>A context of annotative objects; each one has an identifier that gives back its id.</summary>
+  ''' <summary>A context of annotative objects; its identifier is its handle's value (what New ObjectId(IntPtr) reads).</summary>
   Partial Public MustInherit Class ObjectContext
     Inherits DBObject
     Public Property Name As String = ""
     Public ReadOnly Property UniqueIdentifier As Long
       Get
-        Return ObjectId.UniqueOf(Slot)
+        Return Handle.Value
       End Get
     End Property
   End Class
@@ -156,51 +156,12 @@ Namespace Teigha.DatabaseServices
     End Function
   End Class
 
-  Partial Public Structure ObjectId
-    Private Shared ReadOnly UniqueSlots As New List(Of DbSlot)
-    Friend Shared Function UniqueOf(s As DbSlot) As Long
-      SyncLock UniqueSlots
-        Dim i As Integer = UniqueSlots.IndexOf(s)
-        If i < 0 Then UniqueSlots.Add(s) : i = UniqueSlots.Count - 1
-        Return i + 1
-      End SyncLock
-    End Function
-    ''' <summary>The id of an object from its unique identifier (ObjectContext.UniqueIdentifier).</summary>
-    Public Sub New(oldId As IntPtr)
-      Dim n As Long = oldId.ToInt64
-      SyncLock UniqueSlots
-        If n >= 1 AndAlso n <= UniqueSlots.Count Then Slot = UniqueSlots(CInt(n - 1))
-      End SyncLock
-    End Sub
-  End Structure
-
   Public NotInheritable Class SymbolUtilityServices
     Private Sub New()
     End Sub
     Public Shared Function GetLinetypeContinuousId(db As Database) As ObjectId
       Return CType(db.RawObject(db.LinetypeTableId), LinetypeTable)("Continuous")
     End Function
-  End Class
-
-  Partial Public Class DBText
-    ''' <summary>Places the text for its justification: the position follows from the alignment point and the text's width and height (width = height x width factor per character, as the extents).</summary>
-    Public Sub AdjustAlignment(alignmentDb As Database)
-      If IsDefaultAlignment Then _Alignment = _Position : Return
-      Dim w As Double = Height * WidthFactor * TextString.Length
-      Dim fx As Double = 0
-      Select Case HorizontalMode
-        Case TextHorizontalMode.TextCenter, TextHorizontalMode.TextMid : fx = 0.5
-        Case TextHorizontalMode.TextRight : fx = 1
-      End Select
-      Dim fy As Double = 0
-      Select Case VerticalMode
-        Case TextVerticalMode.TextVerticalMid : fy = 0.5
-        Case TextVerticalMode.TextTop : fy = 1
-      End Select
-      If HorizontalMode = TextHorizontalMode.TextMid Then fy = 0.5
-      Dim off As Vector3d = New Vector3d(fx * w, fy * Height, 0).TransformBy(Matrix3d.Rotation(Rotation, Vector3d.ZAxis, Point3d.Origin))
-      _Position = _Alignment - off
-    End Sub
   End Class
 
   Partial Public Class BlockReference
@@ -221,12 +182,6 @@ Namespace Teigha.DatabaseServices
 
   Partial Public Class BlockTableRecord
     Public Property Explodable As Boolean = True
-    ''' <summary>The stand-in has no dynamic blocks (no parameters or actions); a record never is one.</summary>
-    Public ReadOnly Property IsDynamicBlock As Boolean
-      Get
-        Return False
-      End Get
-    End Property
   End Class
 
   Partial Public Class LayerTableRecord
@@ -288,14 +243,6 @@ Namespace Teigha.DatabaseServices
     Public Property VerticalCellMargin As Double = 0.06
     Public Property IsHeaderSuppressed As Boolean
   End Class
-
-  <Flags>
-  Public Enum FormatOption
-    ForEditing = 1
-    ForExpression = 2
-    UseMaximumPrecision = 4
-    IgnoreMtextFormat = 8
-  End Enum
 
   Partial Public Class Table
     ''' <summary>A cell's text; IgnoreMtextFormat strips the MText codes (\P is a line break, {\code;...} loses its codes).</summary>

@@ -840,6 +840,7 @@ Public Module GenOther
       ValStr = TypVal.Select(Function(T) T.Value).ToArray
     End Using
     Return True
+  End Function
 
   ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
   Public Function LayerCheckAddX(ByVal LayNam As String) As String

@@ -832,6 +832,8 @@ Public Module SupExtEditor
     Catch ex As System.Exception
       Return False
     End Try
+  End Function
+
   ''' <summary>The default text height (TEXTSIZE).</summary>
   Public Function TextSize(ByVal CurEdt As Editor) As Double
     Return CDbl(Application.GetSystemVariable("TEXTSIZE"))
