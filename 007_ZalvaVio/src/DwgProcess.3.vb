@@ -85,7 +85,7 @@ Partial Public Class DwgProcess
                     DwgSts = "Skipped, Drawing Version Higher!"
                 End If
 
-                Dim DwgFilSiz1 As Long = FileLen(DwgFil)
+                Dim DwgFilSiz1 As Long = If(IO.File.Exists(DwgFil), FileLen(DwgFil), 0)
                 ' Stays equal to the first size unless the file is rewritten.
                 Dim DwgFilSiz2 As Long = DwgFilSiz1
 

@@ -34,7 +34,7 @@ Partial Public Class DwgProcess
         End If
     End Sub
 
-    Private Sub MainForm_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub MainForm_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ParametersSave()
         ' The save format is stored here, not in ParametersSave, so it is written only when the
         ' dialog closes. MainForm_Load reads it back into DwgVer.
@@ -43,13 +43,13 @@ Partial Public Class DwgProcess
         FrmOpt = ""
     End Sub
 
-    Private Sub MainForm_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MainForm_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then
             Me.Close()
         End If
     End Sub
 
-    Private Sub MainForm_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub MainForm_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         If DarkTheme(ActEdt()) = True Then
             DotNetSupp.GenForms.SetDark(Me, AppUseBlu)
         End If
@@ -104,7 +104,7 @@ Partial Public Class DwgProcess
         IsInit = False
     End Sub
 
-    Private Sub MainForm_Resize(sender As System.Object, e As System.EventArgs)
+    Private Sub MainForm_Resize(sender As System.Object, e As System.EventArgs) Handles Me.Resize
         ' The 6-pixel margin keeps the bar inside the status strip as the form resizes.
         OvrBar.Width = Status.Width - 6
     End Sub

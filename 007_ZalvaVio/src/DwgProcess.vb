@@ -53,11 +53,11 @@ Partial Public Class DwgProcess
     ''' Count or calling Add on one that was never assigned throws NullReferenceException instead of
     ''' behaving as empty.
     ''' </summary>
-    Dim ExcLst As List(Of String)
-    Dim IncLst As List(Of String)
+    Dim ExcLst As New List(Of String)
+    Dim IncLst As New List(Of String)
 
     Dim PrcAct As Boolean
-    Dim LayerRelock As List(Of String)          'list of locked layers to relock after processing
+    Dim LayerRelock As New List(Of String)          'list of locked layers to relock after processing
     ''' <summary>
     ''' Keys stay in the order given by the default string comparer, which is culture-aware and
     ''' case-sensitive. So "Door" and "DOOR" are counted as two separate entries, and "B10" sorts
@@ -65,15 +65,15 @@ Partial Public Class DwgProcess
     ''' that is already present throws ArgumentException, while assigning through the indexer
     ''' creates the entry or overwrites its count.
     ''' </summary>
-    Dim BlocksCntDic As SortedDictionary(Of String, Integer)     'dictionary BlockName & Count
-    Dim BlocksDatLst As List(Of String)         'dim list of block reference names for category section
+    Dim BlocksCntDic As New SortedDictionary(Of String, Integer)     'dictionary BlockName & Count
+    Dim BlocksDatLst As New List(Of String)         'dim list of block reference names for category section
 
     Dim LayerDwgScn As Boolean
     ''' <summary>
     ''' List.Contains and IndexOf compare strings exactly and case-sensitively, and the list accepts
     ''' duplicates, so a name added twice is stored twice and "Walls" does not match "WALLS".
     ''' </summary>
-    Dim LayerNamLst As List(Of String)          'list of layer names
+    Dim LayerNamLst As New List(Of String)          'list of layer names
 
     Dim PropSetKey As String            'property category field key value
     ''' <summary>
@@ -87,15 +87,15 @@ Partial Public Class DwgProcess
     ''' Each of these lists is its own field with its own Nothing starting value; creating one does
     ''' not create the others.
     ''' </summary>
-    Dim RenameBlkLst As List(Of String)         'various NAME lists for the renaming of objects
-    Dim RenameDimLst As List(Of String)
-    Dim RenameGrpLst As List(Of String)
-    Dim RenameLayLst As List(Of String)
-    Dim RenameLtpLst As List(Of String)
-    Dim RenameLyoLst As List(Of String)
-    Dim RenameTxtLst As List(Of String)
-    Dim RenameUcsLst As List(Of String)
-    Dim RenameVueLst As List(Of String)
+    Dim RenameBlkLst As New List(Of String)         'various NAME lists for the renaming of objects
+    Dim RenameDimLst As New List(Of String)
+    Dim RenameGrpLst As New List(Of String)
+    Dim RenameLayLst As New List(Of String)
+    Dim RenameLtpLst As New List(Of String)
+    Dim RenameLyoLst As New List(Of String)
+    Dim RenameTxtLst As New List(Of String)
+    Dim RenameUcsLst As New List(Of String)
+    Dim RenameVueLst As New List(Of String)
 
     ''' <summary>
     ''' Starts at 0, which is also the index of the first grid row, so before any assignment the
@@ -109,9 +109,9 @@ Partial Public Class DwgProcess
     Dim ReplaceTemp As RepRec           'temp row current
     Dim ReplaceEdit As Boolean          'for grid edit/delete button display logic
     'filter and replace grid data
-    Dim ReplaceData As List(Of RepRec)
+    Dim ReplaceData As New List(Of RepRec)
 
-    Dim TablesDatLst As List(Of String) 'dim list of table reference names for category section
+    Dim TablesDatLst As New List(Of String) 'dim list of table reference names for category section
 
 #End Region
 
