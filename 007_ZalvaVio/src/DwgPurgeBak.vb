@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Deletes the drawing backup files (*.bak) and, when chosen, the automatic save files (*.sv$)
 ''' of a folder, with its subfolders when SubDir is checked. The folder starts as the drawing's
-''' own. Files go to the Recycle Bin where the system has one.
+''' own.
 ''' </summary>
 Partial Public Class DwgPurgeBak
 
@@ -29,7 +29,7 @@ Partial Public Class DwgPurgeBak
         Dim DelCnt As Integer = 0
         For Each FilNam As String In FilLst
             Try
-                My.Computer.FileSystem.DeleteFile(FilNam, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                IO.File.Delete(FilNam)
                 DelCnt += 1
             Catch ex As System.Exception
                 EchoString(ActEdt, "DS> Could not delete [" & FilNam & "]", True)

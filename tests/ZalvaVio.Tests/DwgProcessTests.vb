@@ -103,4 +103,160 @@ Public Class DwgProcessTests
     End Try
   End Sub
 
+
+  ''' <summary>Closes every open drawing, so a job that walks the open drawings sees only the test's.</summary>
+  Private Shared Sub CloseAll()
+    For Each Doc As Document In Bricscad.ApplicationServices.Application.DocumentManager.Cast(Of Document).ToList
+      Doc.CloseAndDiscard()
+    Next
+  End Sub
+
+  ''' <summary>Opens drawing files as the host does; the last one is active.</summary>
+  Private Shared Function OpenDwg(ParamArray Files() As String) As Document
+    Dim Doc As Document = Nothing
+    For Each Fil As String In Files
+      Doc = Bricscad.ApplicationServices.Application.DocumentManager.Open(Fil)
+    Next
+    Return Doc
+  End Function
+
+  Private Shared ReadOnly Property OpenNames As List(Of String)
+    Get
+      Return Bricscad.ApplicationServices.Application.DocumentManager.Cast(Of Document).Select(Function(d) Path.GetFileName(d.Name.Replace("\", "/"))).ToList
+    End Get
+  End Property
+
+  ''' <summary>DwgBakCur and DwgBakAll: the active drawing, then every open drawing, is copied to the backup folder of the settings.</summary>
+  <Fact>
+  Public Sub BackupCopiesDrawingsToFolder()
+    Dim BakDir As String = Path.Combine(WrkDir, "bak")
+    Directory.CreateDirectory(BakDir)
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "BakFol", BakDir)
+    CloseAll()
+    OpenDwg(DwgFile("bak1"), DwgFile("bak2"))
+    Dim Out As String = Drawing.Feed("", AddressOf DwgCmdUtils.BackupCur)
+    Assert.Contains("DS> Backing up current drawing to [" & BakDir & "]", Out)
+    Assert.Equal({"bak2.dwg"}, Directory.GetFiles(BakDir).Select(Function(f) Path.GetFileName(f)).ToArray)
+    Drawing.Feed("", AddressOf DwgCmdUtils.BackupAll)
+    Assert.Equal({"bak1.dwg", "bak2.dwg"}, Directory.GetFiles(BakDir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+  End Sub
+
+  ''' <summary>DwgColRel: the drawings of the last saved set are opened, those already open only once; DwgColQui saves the open drawings' set.</summary>
+  <Fact>
+  Public Sub CollectionQuickLoadOpensTheSet()
+    CloseAll()
+    Dim Fil1 As String = DwgFile("col1"), Fil2 As String = DwgFile("col2")
+    OpenDwg(Fil1)
+    Dim SetFil As String = Path.Combine(WrkDir, "set.dfc")
+    File.WriteAllLines(SetFil, {"ZalvaVio Drawing Set", "1.0", Fil1 & "¦Model", Fil2 & "¦Model"}, Text.Encoding.Default)
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "DwgColSet", "LstSet", SetFil)
+    Dim Out As String = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionQuickLoad)
+    Assert.Contains("DS> Set With (1) Drawings Loaded from " & SetFil, Out)
+    Assert.Equal({"col1.dwg", "col2.dwg"}, OpenNames.ToArray)
+  End Sub
+
+  ''' <summary>DwgOpnNxt and DwgOpnPrv: the next and the previous drawing of the folder open, wrapping at the ends; an untitled drawing gives its message.</summary>
+  <Fact>
+  Public Sub OpenMoveStepsThroughFolder()
+    CloseAll()
+    Dim Dir As String = Path.Combine(WrkDir, "move")
+    Directory.CreateDirectory(Dir)
+    Dim Fils() As String = {"m1", "m2", "m3"}.Select(Function(n) DwgFile(n)).ToArray
+    For Each Fil As String In Fils
+      File.Move(Fil, Path.Combine(Dir, Path.GetFileName(Fil)))
+    Next
+    OpenDwg(Path.Combine(Dir, "m3.dwg"))
+    Drawing.Feed("", Sub() DwgCmdUtils.OpenMove(1))
+    Assert.Equal("m1.dwg", Path.GetFileName(Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Name))
+    Drawing.Feed("", Sub() DwgCmdUtils.OpenMove(-1))
+    Assert.Equal("m3.dwg", Path.GetFileName(Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Name))
+    Assert.Equal(2, OpenNames.Count)
+    Dim Dwg As New Drawing
+    Assert.Contains("DS> Current File is Untitled !!!", Drawing.Feed("", Sub() DwgCmdUtils.OpenMove(1)))
+  End Sub
+
+  ''' <summary>DwgPrpCmd: the options typed set the drawing's properties; Esc leaves them as they were.</summary>
+  <Fact>
+  Public Sub PropsCommandSetsSummary()
+    Dim Dwg As New Drawing
+    Drawing.Feed("Title" & vbLf & "Plan" & vbLf & "Hyperlink" & vbLf & "http://127.0.0.1/" & vbLf & "eXit" & vbLf, AddressOf DwgCmdUtils.PropsCommand)
+    Dim Info As New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo)
+    Assert.Equal("Plan", Info.Title)
+    Assert.Equal("http://127.0.0.1/", Info.HyperlinkBase)
+    Drawing.Feed("Author" & vbLf & "Nobody" & vbLf & "*cancel*" & vbLf, AddressOf DwgCmdUtils.PropsCommand)
+    Assert.Equal("", New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo).Author)
+  End Sub
+
+  ''' <summary>DwgSavAll: every named open drawing is saved, as the command's own lines do.</summary>
+  <Fact>
+  Public Sub SaveAllSavesNamedDrawings()
+    CloseAll()
+    Dim Fil As String = DwgFile("savall")
+    Dim Doc As Document = OpenDwg(Fil)
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "Added"})
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Dim DwgCnt As Integer = DocumentCount(ActEdt)
+                                           Dim SavCnt As Integer = SaveAll(ActEdt)
+                                           EchoString(ActEdt, "DS> " + SavCnt.ToString + " of " + DwgCnt.ToString + " Drawing(s) Saved!", True)
+                                         End Sub)
+    Assert.Contains("DS> 1 of 2 Drawing(s) Saved!", Out)
+    Assert.Contains("Added", Layers(Fil))
+  End Sub
+
+  ''' <summary>DwgSavMul and DwgClsMul: the checked drawings are saved, then closed; none checked gives the message.</summary>
+  <Fact>
+  Public Sub SaveCloseSavesAndClosesChecked()
+    CloseAll()
+    Dim Fil1 As String = DwgFile("sc1"), Fil2 As String = DwgFile("sc2")
+    Dim Doc1 As Document = OpenDwg(Fil1)
+    OpenDwg(Fil2)
+    Using Tr As Transaction = Doc1.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Doc1.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "Added"})
+      Tr.Commit()
+    End Using
+    AppSupport.FrmOpt = "Save"
+    Using Frm As New DwgSaveClose
+      Frm.Show()
+      Dim Lst As Object = Ctl(Frm, "DwgLst")
+      Lst.SetItemChecked(1, False)
+      Dim Out As String = Drawing.Feed("", Sub() Handler(Frm, "Accept_Click"))
+      Assert.Contains("DS> 1 Drawing(s) Saved!", Out)
+    End Using
+    Assert.Contains("Added", Layers(Fil1))
+    AppSupport.FrmOpt = "Close"
+    Using Frm As New DwgSaveClose
+      Frm.Show()
+      Dim Lst As Object = Ctl(Frm, "DwgLst")
+      Lst.SetItemChecked(0, False) : Lst.SetItemChecked(1, False)
+      Assert.Contains("DS> No Drawings Selected !!!", Drawing.Feed("", Sub() Handler(Frm, "Accept_Click")))
+      Lst.SetItemChecked(1, True)
+      Drawing.Feed("", Sub() Handler(Frm, "Accept_Click"))
+    End Using
+    Assert.Equal({"sc1.dwg"}, OpenNames.ToArray)
+  End Sub
+
+  ''' <summary>DwgPurBak: the backup files of the folder go, drawings stay; a folder that is not there gives the message.</summary>
+  <Fact>
+  Public Sub PurgeBakDeletesBackups()
+    Dim Dwg As New Drawing
+    Dim Dir As String = Path.Combine(WrkDir, "purbak")
+    Directory.CreateDirectory(Path.Combine(Dir, "sub"))
+    For Each Nam As String In {"a.bak", "a.dwg", "sub/b.bak", "c.sv$"}
+      File.WriteAllText(Path.Combine(Dir, Nam), "x")
+    Next
+    Using Frm As New DwgPurgeBak
+      Frm.Show()
+      Ctl(Frm, "FolNam").Text = Path.Combine(Dir, "none")
+      Assert.Contains("DS> Folder Not Found !!!", Drawing.Feed("", Sub() Handler(Frm, "Accept_Click")))
+      Ctl(Frm, "FolNam").Text = Dir
+      Ctl(Frm, "SubDir").Checked = True
+      Assert.Contains("DS> 2 Backup File(s) Deleted.", Drawing.Feed("", Sub() Handler(Frm, "Accept_Click")))
+    End Using
+    Assert.Equal({"a.dwg", "c.sv$"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+  End Sub
+
 End Class
