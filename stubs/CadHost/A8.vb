@@ -196,6 +196,17 @@ Namespace Teigha.DatabaseServices
     End Property
   End Class
 
+  Partial Public Class LayerTableRecord
+    ''' <summary>A layer joins the drawing with the line type Continuous when it names none, as the host's layers do.</summary>
+    Friend Overrides Sub OnAdded()
+      MyBase.OnAdded()
+      If LinetypeObjectId.IsNull Then
+        Dim lt As LinetypeTable = Database.RawObject(Database.LinetypeTableId)
+        If lt.Has("Continuous") Then LinetypeObjectId = lt("Continuous")
+      End If
+    End Sub
+  End Class
+
   Partial Public Class LinetypeTableRecord
     Friend _NumDashes As Integer
     Public Property Comments As String = ""

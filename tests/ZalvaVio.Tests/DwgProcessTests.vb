@@ -14,7 +14,7 @@ Public Class DwgProcessTests
     Directory.CreateDirectory(WrkDir)
   End Sub
 
-  ''' <summary>A drawing file with a line on layer "Used", a circle on "0" and an unused layer "Unused".</summary>
+  ''' <summary>A drawing file with a line on layer "Used", a circle and the text "Hello" on "0", an unused layer "Unused", and an insert of the block "Door" (one line), and the table style Standard.</summary>
   Private Shared Function DwgFile(Name As String) As String
     Dim Fil As String = Path.Combine(WrkDir, Name & ".dwg")
     Using Db As New Database(True, True)
@@ -29,6 +29,20 @@ Public Class DwgProcessTests
         Ms.AppendEntity(Ln) : Tr.AddNewlyCreatedDBObject(Ln, True)
         Dim Ci As New Circle(New Point3d(5, 5, 0), Vector3d.ZAxis, 2)
         Ms.AppendEntity(Ci) : Tr.AddNewlyCreatedDBObject(Ci, True)
+        Dim Tx As New DBText With {.Position = New Point3d(0, 5, 0), .Height = 1, .TextString = "Hello"}
+        Ms.AppendEntity(Tx) : Tr.AddNewlyCreatedDBObject(Tx, True)
+        Dim Bt As BlockTable = Tr.GetObject(Db.BlockTableId, OpenMode.ForWrite)
+        Dim Door As New BlockTableRecord With {.Name = "Door"}
+        Dim DoorId As ObjectId = Bt.Add(Door) : Tr.AddNewlyCreatedDBObject(Door, True)
+        Dim Jamb As New Line(New Point3d(0, 0, 0), New Point3d(0, 3, 0))
+        Door.AppendEntity(Jamb) : Tr.AddNewlyCreatedDBObject(Jamb, True)
+        Dim Ins As New BlockReference(New Point3d(20, 20, 0), DoorId)
+        Ms.AppendEntity(Ins) : Tr.AddNewlyCreatedDBObject(Ins, True)
+        Dim Nod As DBDictionary = Tr.GetObject(Db.NamedObjectsDictionaryId, OpenMode.ForWrite)
+        Dim Tsd As New DBDictionary
+        Nod.SetAt("ACAD_TABLESTYLE", Tsd) : Tr.AddNewlyCreatedDBObject(Tsd, True)
+        Dim Tst As New TableStyle
+        Tsd.SetAt("Standard", Tst) : Tr.AddNewlyCreatedDBObject(Tst, True)
         Tr.Commit()
       End Using
       Db.SaveAs(Fil, DwgVersion.Current)
@@ -42,6 +56,19 @@ Public Class DwgProcessTests
       Using Tr As Transaction = Db.TransactionManager.StartTransaction
         Dim Lt As LayerTable = Tr.GetObject(Db.LayerTableId, OpenMode.ForRead)
         Return Lt.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), LayerTableRecord).Name).ToList
+      End Using
+    End Using
+  End Function
+
+  ''' <summary>The type names of the entities of a block of the drawing file, "" when it has no such block.</summary>
+  Private Shared Function BlockTypes(Fil As String, Blk As String) As String
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Bt As BlockTable = Tr.GetObject(Db.BlockTableId, OpenMode.ForRead)
+        If Not Bt.Has(Blk) Then Return ""
+        Dim Btr As BlockTableRecord = Tr.GetObject(Bt(Blk), OpenMode.ForRead)
+        Return String.Join(" ", Btr.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name))
       End Using
     End Using
   End Function
@@ -95,6 +122,7 @@ Public Class DwgProcessTests
                                        Sub(F) Ctl(F, "PurLay").Checked = True)
     Try
       Assert.DoesNotContain("Unused", Layers(Fil1))
+      Assert.Equal("Line", BlockTypes(Fil1, "Door"))
       Assert.Contains("Used", Layers(Fil2))
       Assert.DoesNotContain("Unused", Layers(Fil2))
       Assert.Equal("Skipped, Drawing File Missing!", Ctl(Ctl(Frm, "DwgLst"), "PrcLst").Rows(2).Cells(3).Value)
@@ -257,6 +285,98 @@ Public Class DwgProcessTests
       Assert.Contains("DS> 2 Backup File(s) Deleted.", Drawing.Feed("", Sub() Handler(Frm, "Accept_Click")))
     End Using
     Assert.Equal({"a.dwg", "c.sv$"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+  End Sub
+
+
+  ''' <summary>DwgExtTxt: the texts of each drawing are gathered under its name.</summary>
+  <Fact>
+  Public Sub ExtractGathersTexts()
+    Dim Fil As String = DwgFile("extract")
+    Dim Frm As DwgProcess = RunProcess("Extract", {Fil}, Sub(F) Ctl(F, "ExtTxt").Checked = True)
+    Try
+      Dim Txt As String = Ctl(Frm, "ExtractResults").Text
+      Assert.Contains(Fil & vbCrLf, Txt)
+      Assert.Contains("Hello" & vbCrLf, Txt)
+    Finally
+      Frm.Close()
+    End Try
+  End Sub
+
+  ''' <summary>DwgRenSym: a layer is renamed; a rename to a name already taken is left alone.</summary>
+  <Fact>
+  Public Sub RenameRenamesLayer()
+    Dim Fil As String = DwgFile("rename")
+    Dim Frm As DwgProcess = RunProcess("Rename", {Fil}, Sub(F)
+                                                          Ctl(F, "RenGrd").Rows.Add("Layer", "Used", "Walls")
+                                                          Ctl(F, "RenGrd").Rows.Add("Layer", "Unused", "0")
+                                                        End Sub)
+    Frm.Close()
+    Assert.Equal({"0", "Unused", "Walls"}, Layers(Fil).OrderBy(Function(n) n).ToArray)
+  End Sub
+
+  ''' <summary>DwgDelObj: the inserts of the listed block and its definition go.</summary>
+  <Fact>
+  Public Sub DeleteRemovesBlock()
+    Dim Fil As String = DwgFile("delete")
+    Dim Frm As DwgProcess = RunProcess("Delete", {Fil}, Sub(F)
+                                                          Ctl(F, "DelBlkFld").Text = "door"
+                                                          Ctl(F, "DelBlkTog").Checked = True
+                                                        End Sub)
+    Frm.Close()
+    Assert.Equal("", BlockTypes(Fil, "Door"))
+    Assert.Equal("Line Circle DBText", BlockTypes(Fil, BlockTableRecord.ModelSpace))
+  End Sub
+
+  ''' <summary>DwgBlkRed: the block takes its new definition from the drawing named for it.</summary>
+  <Fact>
+  Public Sub RedefineTakesNewDefinition()
+    Dim Fil As String = DwgFile("redefine")
+    Dim NewDef As String = Path.Combine(WrkDir, "newdoor.dwg")
+    Using Db As New Database(True, True)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+        Dim Ci As New Circle(New Point3d(0, 0, 0), Vector3d.ZAxis, 1)
+        Ms.AppendEntity(Ci) : Tr.AddNewlyCreatedDBObject(Ci, True)
+        Tr.Commit()
+      End Using
+      Db.SaveAs(NewDef, DwgVersion.Current)
+    End Using
+    Dim Frm As DwgProcess = RunProcess("Redefine", {Fil}, Sub(F) Ctl(F, "RedGrd").Rows.Add("Door", NewDef))
+    Frm.Close()
+    Assert.Equal("Circle", BlockTypes(Fil, "Door"))
+  End Sub
+
+  ''' <summary>DwgExtTbl: the table records of each drawing are listed, with the drawing's name.</summary>
+  <Fact>
+  Public Sub TablesListsRecords()
+    Dim Fil As String = DwgFile("tables")
+    Dim Frm As DwgProcess = RunProcess("Tables", {Fil}, Sub(F)
+                                                        End Sub)
+    Try
+      Dim Lst As List(Of String) = Frm.GetType.GetField("TablesDatLst", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)
+      Assert.Contains(Lst, Function(l) l.StartsWith("Layer¦Unused¦") AndAlso l.EndsWith("¦False¦" & Fil))
+      Assert.Contains(Lst, Function(l) l.StartsWith("Block¦Door¦"))
+    Finally
+      Frm.Close()
+    End Try
+  End Sub
+
+  ''' <summary>DwgSetVar: a drawing setting is set by name; a value that does not convert gives the message.</summary>
+  <Fact>
+  Public Sub SetVarSetsDrawingSetting()
+    Dim Fil As String = DwgFile("setvar")
+    Dim Out As String = Nothing
+    Dim Frm As DwgProcess = Nothing
+    Out = Drawing.Feed("", Sub() Frm = RunProcess("SetVar", {Fil}, Sub(F)
+                                                                     Ctl(F, "VarGrd").Rows.Add("Insunits", "x")
+                                                                     Ctl(F, "VarGrd").Rows.Add("Insunits", "4")
+                                                                   End Sub))
+    Frm.Close()
+    Assert.Contains("DS> Unable to set variable Insunits to x in [" & Fil & "]", Out)
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+      Assert.Equal(4, Db.Insunits)
+    End Using
   End Sub
 
 End Class
