@@ -207,6 +207,22 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
+  Partial Public Class Database
+    ''' <summary>Entities name their layer and line type: a renamed layer or line type takes its entities along, as the host's ids do.</summary>
+    Friend Sub RenameUses(rec As SymbolTableRecord, oldName As String, newName As String)
+      If Not (TypeOf rec Is LayerTableRecord OrElse TypeOf rec Is LinetypeTableRecord) Then Return
+      For Each s As DbSlot In Slots.Values
+        Dim e As Entity = TryCast(s.Obj, Entity)
+        If e Is Nothing Then Continue For
+        If TypeOf rec Is LayerTableRecord AndAlso String.Equals(e._Layer, oldName, StringComparison.OrdinalIgnoreCase) Then
+          TransactionManager.TopTransaction?.OpenForWrite(e) : e._Layer = newName
+        ElseIf TypeOf rec Is LinetypeTableRecord AndAlso String.Equals(e._Linetype, oldName, StringComparison.OrdinalIgnoreCase) Then
+          TransactionManager.TopTransaction?.OpenForWrite(e) : e._Linetype = newName
+        End If
+      Next
+    End Sub
+  End Class
+
   Partial Public Class LinetypeTableRecord
     Friend _NumDashes As Integer
     Public Property Comments As String = ""

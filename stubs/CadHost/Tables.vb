@@ -68,6 +68,7 @@ Namespace Teigha.DatabaseServices
           Dim t As SymbolTable = TryCast(OwnerId.Slot?.Obj, SymbolTable)
           Dim other As SymbolTableRecord = t?.Find(value)
           If other IsNot Nothing AndAlso other IsNot Me Then Throw New Teigha.Runtime.Exception(ErrorStatus.DuplicateRecordName)
+          If _Name <> "" Then Database.RenameUses(Me, _Name, value)
         End If
         _Name = value
       End Set

@@ -379,4 +379,60 @@ Public Class DwgProcessTests
     End Using
   End Sub
 
+
+  Private Shared Function LayerOf(Fil As String, Nam As String) As LayerTableRecord
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Return Tr.GetObject(CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForRead), LayerTable)(Nam), OpenMode.ForRead)
+      End Using
+    End Using
+  End Function
+
+  ''' <summary>DwgLayRen: a layer's properties are set from its row; a rename onto a layer that exists gives the message.</summary>
+  <Fact>
+  Public Sub LayerSetsProperties()
+    Dim Fil As String = DwgFile("layer")
+    Dim Frm As DwgProcess = Nothing
+    Dim Out As String = Drawing.Feed("", Sub() Frm = RunProcess("Layer", {Fil}, Sub(F)
+                                                                                  Ctl(F, "LayerPrcGrd").Rows.Add("Used", "", "N", "Y", "", "1", "", "0.35", "", "N", "walls")
+                                                                                  Ctl(F, "LayerPrcGrd").Rows.Add("Unused", "Used")
+                                                                                End Sub))
+    Frm.Close()
+    Assert.Contains("Layer Rename [Unused] to [Used] Failed", Out)
+    Dim Lay As LayerTableRecord = LayerOf(Fil, "Used")
+    Assert.True(Lay.IsOff AndAlso Lay.IsFrozen AndAlso Not Lay.IsPlottable)
+    Assert.Equal(1, Lay.Color.ColorIndex)
+    Assert.Equal(35, CInt(Lay.LineWeight))
+    Assert.Equal("walls", Lay.Description)
+  End Sub
+
+  ''' <summary>DwgExtAtt: the inserts of every listed drawing are counted by block name.</summary>
+  <Fact>
+  Public Sub BlocksCountsInserts()
+    Dim Frm As DwgProcess = RunProcess("Blocks", {DwgFile("blocks1"), DwgFile("blocks2")}, Sub(F)
+                                                                                            End Sub)
+    Try
+      Dim Grd As Object = Ctl(Frm, "BlocksCntGrd")
+      Assert.Equal("DOOR", Grd.Rows(0).Cells(0).Value)
+      Assert.Equal(2, CInt(Grd.Rows(0).Cells(1).Value))
+    Finally
+      Frm.Close()
+    End Try
+  End Sub
+
+  ''' <summary>DwgPrcMul: the processor runs each listed command on each drawing in one pass.</summary>
+  <Fact>
+  Public Sub ProcessorRunsCommandList()
+    Dim Fil As String = DwgFile("multi")
+    Dim Frm As DwgProcess = RunProcess("", {Fil}, Sub(F)
+                                                    Ctl(F, "CmdLst").Items.Add("Rename")
+                                                    Ctl(F, "CmdLst").Items.Add("Purge")
+                                                    Ctl(F, "RenGrd").Rows.Add("Layer", "Used", "Walls")
+                                                    Ctl(F, "PurLay").Checked = True
+                                                  End Sub)
+    Frm.Close()
+    Assert.Equal({"0", "Walls"}, Layers(Fil).OrderBy(Function(n) n).ToArray)
+  End Sub
+
 End Class
