@@ -385,10 +385,15 @@ Namespace Teigha.DatabaseServices
         Return _current
       End Get
     End Property
-    Public Shared ReadOnly Property WorkingDatabase As Database
+    Private Shared _working As Database
+    ''' <summary>The active document's drawing, unless another drawing was set as the working one.</summary>
+    Public Shared Property WorkingDatabase As Database
       Get
-        Return Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database
+        Return If(_working, Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database)
       End Get
+      Set(value As Database)
+        _working = If(value Is Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database, Nothing, value)
+      End Set
     End Property
     ''' <summary>The stand-in host's own key below HKEY_CURRENT_USER.</summary>
     Public ReadOnly Property UserRegistryProductRootKey As String

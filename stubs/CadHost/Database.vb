@@ -480,14 +480,14 @@ Namespace Teigha.DatabaseServices
     End Sub
     Public Sub New(info As DatabaseSummaryInfo)
       Title = info._Title : Subject = info._Subject : Author = info._Author : Keywords = info._Keywords
-      Comments = info._Comments : LastSavedBy = info._LastSavedBy : RevisionNumber = info._RevisionNumber
+      Comments = info._Comments : LastSavedBy = info._LastSavedBy : RevisionNumber = info._RevisionNumber : HyperlinkBase = info._HyperlinkBase
       For Each e As DictionaryEntry In info._Custom
         CustomPropertyTable.Add(e.Key, e.Value)
       Next
     End Sub
     Public Function ToDatabaseSummaryInfo() As DatabaseSummaryInfo
       Dim r As New DatabaseSummaryInfo With {._Title = Title, ._Subject = Subject, ._Author = Author, ._Keywords = Keywords,
-        ._Comments = Comments, ._LastSavedBy = LastSavedBy, ._RevisionNumber = RevisionNumber}
+        ._Comments = Comments, ._LastSavedBy = LastSavedBy, ._RevisionNumber = RevisionNumber, ._HyperlinkBase = If(HyperlinkBase, "")}
       For Each e As DictionaryEntry In CustomPropertyTable
         r._Custom.Add(e.Key, e.Value)
       Next

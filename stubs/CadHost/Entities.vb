@@ -230,6 +230,7 @@ Namespace Teigha.DatabaseServices
     End Property
     Public Overridable ReadOnly Property Closed As Boolean
       Get
+        If TypeOf Me Is Polyline Then Return CType(Me, Polyline)._Closed
         Return False
       End Get
     End Property
@@ -937,10 +938,13 @@ Namespace Teigha.DatabaseServices
     Public Sub SetBulgeAt(index As Integer, bulge As Double)
       _Bulges(index) = bulge
     End Sub
-    Public Overrides ReadOnly Property Closed As Boolean
+    Public Shadows Property Closed As Boolean
       Get
         Return _Closed
       End Get
+      Set(value As Boolean)
+        _Closed = value
+      End Set
     End Property
     Public Sub SetClosed(value As Boolean)
       _Closed = value

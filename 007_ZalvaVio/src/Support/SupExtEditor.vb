@@ -790,4 +790,8 @@ Public Module SupExtEditor
   Public Function Prefix(ByVal CurEdt As Editor) As String
     Return CStr(Application.GetSystemVariable("DWGPREFIX"))
   End Function
+  ''' <summary>The release whose format the dialogs save drawings in: the newest that the host writes.</summary>
+  Public Function SaveFormat(ByVal CurEdt As Editor) As String
+    Return SaveFormats(CurEdt).Last
+  End Function
 End Module
