@@ -336,4 +336,142 @@ Namespace Teigha.DatabaseServices
     End Property
   End Class
 
+  '--- plot settings: each layout's own, and named page setups in the "ACAD_PLOTSETTINGS" dictionary
+
+  Public Enum PlotPaperUnit
+    Inches = 0
+    Millimeters = 1
+    Pixels = 2
+  End Enum
+  Public Enum PlotRotation
+    Degrees000 = 0
+    Degrees090 = 1
+    Degrees180 = 2
+    Degrees270 = 3
+  End Enum
+  Public Enum PlotType
+    Display = 0
+    Extents = 1
+    Limits = 2
+    View = 3
+    Window = 4
+    Layout = 5
+  End Enum
+
+  ''' <summary>A page setup: the plotter, paper and how the drawing goes on it.</summary>
+  Partial Public Class PlotSettings
+    Inherits DBObject
+    Public Sub New()
+    End Sub
+    Public Sub New(modelType As Boolean)
+    End Sub
+    Public Property PlotSettingsName As String = ""
+    Public Property PlotConfigurationName As String = "None"
+    Public Property CanonicalMediaName As String = ""
+    Public Property PlotCentered As Boolean
+    Public Property PlotHidden As Boolean
+    Public Property PlotOrigin As Point2d
+    Public Property PlotPaperUnits As PlotPaperUnit = PlotPaperUnit.Millimeters
+    Public Property PlotRotation As PlotRotation = PlotRotation.Degrees000
+    Public Property PlotType As PlotType = PlotType.Layout
+    Public Property PlotViewportBorders As Boolean
+    Public Property StdScale As Double = 1
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "PLOTSETTINGS"
+      End Get
+    End Property
+  End Class
+
+  Partial Public Class Database
+    ''' <summary>The named page setups, a dictionary made in the named-objects dictionary when first asked for.</summary>
+    Public ReadOnly Property PlotSettingsDictionaryId As ObjectId
+      Get
+        Dim nod As DBDictionary = RawObject(NamedObjectsDictionaryId)
+        If nod.Contains("ACAD_PLOTSETTINGS") Then Return nod.GetAt("ACAD_PLOTSETTINGS")
+        Return nod.SetAt("ACAD_PLOTSETTINGS", New DBDictionary)
+      End Get
+    End Property
+  End Class
+
+  Partial Public Class LayoutManager
+    Implements IDisposable
+    ''' <summary>Adds a layout with its own empty paper space (a new tab at the end).</summary>
+    Public Function CreateLayout(newName As String) As ObjectId
+      Dim db As Database = WorkingDatabase
+      If String.IsNullOrEmpty(newName) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+      If Layouts.Any(Function(x) String.Equals(x.LayoutName, newName, StringComparison.OrdinalIgnoreCase)) Then Throw New Teigha.Runtime.Exception(ErrorStatus.DuplicateKey)
+      Dim bt As BlockTable = db.RawObject(db.BlockTableId)
+      Dim n As Integer = 0
+      While bt.Has(BlockTableRecord.PaperSpace & n)
+        n += 1
+      End While
+      Dim psId As ObjectId = bt.Add(New BlockTableRecord With {.Name = BlockTableRecord.PaperSpace & n})
+      Dim l As New Layout With {._LayoutName = newName, ._TabOrder = Layouts.Max(Function(x) x.TabOrder) + 1, ._BlockTableRecordId = psId}
+      Dim id As ObjectId = CType(db.RawObject(db.LayoutDictionaryId), DBDictionary).SetAt(newName, l)
+      CType(db.RawObject(psId), BlockTableRecord)._LayoutId = id
+      Return id
+    End Function
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+  End Class
+
+  Partial Public Class LayerTableRecord
+    Public Property PlotStyleName As String = "Normal"
+    ''' <summary>True when an entity of the drawing (in any block) is on the layer, or it is the current layer.</summary>
+    Public ReadOnly Property IsUsed As Boolean
+      Get
+        If Database Is Nothing Then Return False
+        If Database.Clayer = ObjectId Then Return True
+        For Each s As DbSlot In Database.Slots.Values
+          Dim e As Entity = TryCast(s.Obj, Entity)
+          If e IsNot Nothing AndAlso Not e.IsErased AndAlso String.Equals(e._Layer, Name, StringComparison.OrdinalIgnoreCase) Then Return True
+        Next
+        Return False
+      End Get
+    End Property
+  End Class
+
+  Partial Public Class TextStyleTableRecord
+    Public Property BigFontFileName As String = ""
+    ''' <summary>The height last used with the style.</summary>
+    Public Property PriorSize As Double = 0.2
+  End Class
+
+End Namespace
+
+Namespace Teigha.Colors
+  Partial Public NotInheritable Class Color
+    ''' <summary>The colour as shown to the user: ByLayer, ByBlock, the name of the first seven indexes, else the index or r,g,b.</summary>
+    Public ReadOnly Property ColorNameForDisplay As String
+      Get
+        Select Case ColorMethod
+          Case ColorMethod.ByLayer : Return "ByLayer"
+          Case ColorMethod.ByBlock : Return "ByBlock"
+          Case ColorMethod.ByColor : Return Red & "," & Green & "," & Blue
+        End Select
+        Dim Nam() As String = {"", "red", "yellow", "green", "cyan", "blue", "magenta", "white"}
+        Return If(ColorIndex >= 1 AndAlso ColorIndex <= 7, Nam(ColorIndex), ColorIndex.ToString)
+      End Get
+    End Property
+  End Class
+End Namespace
+
+Namespace Teigha.Geometry
+  Partial Public Structure Point2d
+    Public Shared Operator =(a As Point2d, b As Point2d) As Boolean
+      Return a.GetDistanceTo(b) <= Tolerance.Global.EqualPoint
+    End Operator
+    Public Shared Operator <>(a As Point2d, b As Point2d) As Boolean
+      Return Not a = b
+    End Operator
+  End Structure
+  Partial Public Structure Vector3d
+    Public Shared Operator =(a As Vector3d, b As Vector3d) As Boolean
+      Return Math.Sqrt((a.X - b.X) ^ 2 + (a.Y - b.Y) ^ 2 + (a.Z - b.Z) ^ 2) <= Tolerance.Global.EqualVector
+    End Operator
+    Public Shared Operator <>(a As Vector3d, b As Vector3d) As Boolean
+      Return Not a = b
+    End Operator
+  End Structure
 End Namespace

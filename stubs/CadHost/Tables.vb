@@ -273,7 +273,7 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Layout
-    Inherits DBObject
+    Inherits PlotSettings
     Friend _LayoutName As String = ""
     Friend _TabOrder As Integer
     Friend _BlockTableRecordId As ObjectId
