@@ -475,3 +475,62 @@ Namespace Teigha.Geometry
     End Operator
   End Structure
 End Namespace
+
+Namespace Teigha.LayerManager
+  ''' <summary>A named layer filter: its expression (such as NAME=="A*") and the filters nested in it.</summary>
+  Partial Public Class LayerFilter
+    Public Property Name As String = ""
+    Public Property FilterExpression As String = ""
+    Public ReadOnly Property NestedFilters As New LayerFilterCollection
+  End Class
+  Partial Public Class LayerFilterCollection
+    Inherits System.Collections.ObjectModel.Collection(Of LayerFilter)
+  End Class
+  ''' <summary>A drawing's layer filters under one root.</summary>
+  Partial Public Class LayerFilterTree
+    Public ReadOnly Property Root As LayerFilter
+    Public ReadOnly Property Current As LayerFilter
+    Public Sub New(root As LayerFilter, current As LayerFilter)
+      Me.Root = root : Me.Current = current
+    End Sub
+  End Class
+End Namespace
+
+Namespace Teigha.DatabaseServices
+  Partial Public Class Database
+    ''' <summary>
+    ''' The drawing's layer filters (the root's own filters), kept in the layer table's extension
+    ''' dictionary, "ACAD_LAYERFILTERS", one Xrecord (text 1: the expression) per name. Setting it
+    ''' writes the root's filters in their place.
+    ''' </summary>
+    Public Property LayerFilters As Teigha.LayerManager.LayerFilterTree
+      Get
+        Dim root As New Teigha.LayerManager.LayerFilter With {.Name = "All"}
+        Dim lt As LayerTable = RawObject(LayerTableId)
+        If Not lt.ExtensionDictionary.IsNull Then
+          Dim ext As DBDictionary = RawObject(lt.ExtensionDictionary)
+          If ext.Contains("ACAD_LAYERFILTERS") Then
+            For Each e As DBDictionaryEntry In CType(RawObject(ext.GetAt("ACAD_LAYERFILTERS")), DBDictionary)
+              Dim x As Xrecord = RawObject(e.Value)
+              root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = e.Key, .FilterExpression = CStr(x._Data.FirstOrDefault.Value)})
+            Next
+          End If
+        End If
+        Return New Teigha.LayerManager.LayerFilterTree(root, Nothing)
+      End Get
+      Set(value As Teigha.LayerManager.LayerFilterTree)
+        Dim lt As LayerTable = RawObject(LayerTableId)
+        If lt.ExtensionDictionary.IsNull Then lt.CreateExtensionDictionary()
+        Dim ext As DBDictionary = RawObject(lt.ExtensionDictionary)
+        If ext.Contains("ACAD_LAYERFILTERS") Then CType(RawObject(ext.GetAt("ACAD_LAYERFILTERS")), DBDictionary).Erase()
+        Dim d As New DBDictionary
+        ext.SetAt("ACAD_LAYERFILTERS", d)
+        For Each f As Teigha.LayerManager.LayerFilter In value.Root.NestedFilters
+          Dim x As New Xrecord
+          x._Data.Add(New TypedValue(1, f.FilterExpression))
+          d.SetAt(f.Name, x)
+        Next
+      End Set
+    End Property
+  End Class
+End Namespace
