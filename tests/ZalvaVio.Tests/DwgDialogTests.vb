@@ -1,0 +1,147 @@
+' Issue 9, the drawing dialogs: each dialog is made as its command makes it (behind the licence
+' gate), its controls set and its button handlers called as a click calls them. A file picked in
+' a modal file dialog is given to the form as that pick leaves it (its side drawing and list).
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports CadApp = Bricscad.ApplicationServices.Application
+Imports ZalvaVio
+
+Public Class DwgDialogTests
+  ''' <summary>A form's control (a WithEvents property) or field.</summary>
+  Private Shared Function Fld(Of T)(Frm As Object, Name As String) As T
+    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+    If Prp IsNot Nothing Then Return CType(Prp.GetValue(Frm), T)
+    Return CType(Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
+  End Function
+  Private Shared Sub SetFld(Frm As Object, Name As String, Value As Object)
+    Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Frm, Value)
+  End Sub
+  ''' <summary>Calls a form's event handler (a button's Click and the like) as the event does.</summary>
+  Private Shared Sub Fire(Frm As Object, Handler As String, Optional Args As Object() = Nothing)
+    Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, If(Args, {Frm, EventArgs.Empty}))
+  End Sub
+  Private Shared Function Temp(Name As String) As String
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a9tests")
+    Directory.CreateDirectory(Dir)
+    Return Path.Combine(Dir, Name)
+  End Function
+  ''' <summary>A drawing file made by the action given (in a transaction of a new drawing).</summary>
+  Private Shared Function SaveDrawing(Name As String, Fill As Action(Of Database, Transaction)) As String
+    Dim FilNam As String = Temp(Name)
+    Using Db As New Database(True, True)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Fill(Db, Tr)
+        Tr.Commit()
+      End Using
+      Db.SaveAs(FilNam, DwgVersion.Current)
+    End Using
+    Return FilNam
+  End Function
+  Private Shared Function ReadSide(FilNam As String) As Database
+    Dim Db As New Database(False, False)
+    Db.ReadDwgFile(FilNam, FileShare.ReadWrite, False, Nothing)
+    Return Db
+  End Function
+  Private Shared Function UcsNames(Db As Database) As List(Of String)
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      Return CType(Tr.GetObject(Db.UcsTableId, OpenMode.ForRead), UcsTable).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), UcsTableRecord).Name).ToList
+    End Using
+  End Function
+
+  ''' <summary>DwgImpUcs: the selected UCS of the picked drawing (its values shown) is copied into the active drawing; OK with no file picked copies nothing.</summary>
+  <Fact>
+  Public Sub ImpUcsCopiesSelectedUcs()
+    Dim Src As String = SaveDrawing("ucs.dwg", Sub(Db, Tr)
+                                                Dim Tbl As UcsTable = Tr.GetObject(Db.UcsTableId, OpenMode.ForWrite)
+                                                Tbl.Add(New UcsTableRecord With {.Name = "North", .Origin = New Point3d(1, 2, 3), .XAxis = Vector3d.YAxis, .YAxis = -Vector3d.XAxis})
+                                                Tbl.Add(New UcsTableRecord With {.Name = "South"})
+                                              End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgImpUCS
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Empty(UcsNames(Dwg.Doc.Database))
+    Using Frm As New DwgImpUCS
+      SetFld(Frm, "DatBas", ReadSide(Src))
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "UcsLst")
+      Lst.Items.AddRange({"North", "South"})
+      Lst.SetSelected(0, True)
+      Fire(Frm, "UcsLst_SelectedIndexChanged")
+      Assert.Equal("1", Fld(Of Label)(Frm, "OrgHor").Text)
+      Assert.Equal("1", Fld(Of Label)(Frm, "XaxVer").Text)
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal({"North"}, UcsNames(Dwg.Doc.Database))
+  End Sub
+
+  ''' <summary>DwgImpFlt: the picked drawing's layer filters are listed and the selected one is added to the active drawing; none selected says so.</summary>
+  <Fact>
+  Public Sub ImpFltCopiesSelectedFilter()
+    Dim Src As String = SaveDrawing("filters.dwg", Sub(Db, Tr)
+                                                    Dim Tre = Db.LayerFilters
+                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Walls", .FilterExpression = "NAME==""A-WALL*"""})
+                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Doors", .FilterExpression = "NAME==""A-DOOR*"""})
+                                                    Db.LayerFilters = Tre
+                                                  End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgImpFilter
+      Fire(Frm, "ReadFilters", {Src})
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FltLst")
+      Assert.Equal(2, Lst.Items.Count)
+      Assert.Contains("No Filter Selected!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      Lst.SetSelected(Lst.Items.IndexOf("Walls"), True)
+      Fire(Frm, "FltLst_SelectedIndexChanged")
+      Assert.Equal("NAME==""A-WALL*""", Fld(Of Label)(Frm, "FltExp").Text)
+      Assert.Contains("1 Layer Filter(s) Imported!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+    End Using
+    Dim Got = Dwg.Doc.Database.LayerFilters.Root.NestedFilters
+    Assert.Equal("Walls", Got.Single.Name)
+  End Sub
+
+  ''' <summary>DwgCmpMul: each drawing is compared with the first, names lacking or added per category; a single drawing is refused.</summary>
+  <Fact>
+  Public Sub CmpMulListsDifferencesWithFirstDrawing()
+    Dim Bas As String = SaveDrawing("base.dwg", Sub(Db, Tr)
+                                                 CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "Walls"})
+                                               End Sub)
+    Dim Oth As String = SaveDrawing("other.dwg", Sub(Db, Tr)
+                                                  CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "Doors"})
+                                                  CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForWrite), BlockTable).Add(New BlockTableRecord With {.Name = "Chair"})
+                                                End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgCompMulti
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FilLst")
+      Lst.Items.Add(Bas)
+      Assert.Contains("Select At Least Two Drawings To Compare!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      Lst.Items.Add(Oth)
+      Assert.Contains("3 Difference(s) Found!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      Dim Rows = Fld(Of DataGridView)(Frm, "ResGrd").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & ":" & r.Cells(2).Value & ":" & r.Cells(3).Value).ToList
+      Assert.Equal({"Layers:Walls:Not Found", "Layers:Doors:Added", "Blocks:Chair:Added"}, Rows)
+    End Using
+  End Sub
+
+  ''' <summary>DwgHisDia: the palette lists saved drawings as they open, the latest first.</summary>
+  <Fact>
+  Public Sub HisDiaListsOpenedDrawings()
+    Dim One As String = SaveDrawing("one.dwg", Sub(Db, Tr)
+                                               End Sub)
+    Dim Two As String = SaveDrawing("two.dwg", Sub(Db, Tr)
+                                               End Sub)
+    Dim Dwg As New Drawing
+    Using Ctl As New DwgHistory
+      Fire(Ctl, "DwgHistory_Load")
+      CadApp.DocumentManager.Open(One, False)
+      CadApp.DocumentManager.Open(Two, False)
+      Dim Lst As ListBox = Fld(Of ListBox)(Ctl, "HisLst")
+      Assert.Equal(Path.GetFullPath(Two), CStr(Lst.Items(0)))
+      Assert.Equal(Path.GetFullPath(One), CStr(Lst.Items(1)))
+      ' A double-click on the older one makes it current again.
+      Lst.SelectedIndex = 1
+      Fire(Ctl, "HisLst_DoubleClick")
+      Assert.Equal(Path.GetFullPath(One), CadApp.DocumentManager.MdiActiveDocument.Name)
+      Assert.Equal(Path.GetFullPath(One), CStr(Lst.Items(0)))
+    End Using
+  End Sub
+End Class
