@@ -136,7 +136,20 @@ Namespace Teigha.DatabaseServices
     Public Property IsLocked As Boolean
     Public Property IsPlottable As Boolean = True
     Public Property Description As String = ""
+    Friend _LinetypeObjectId As ObjectId
+    ''' <summary>The layer's line type; a layer given none has Continuous, as the host gives a new layer.</summary>
     Public Property LinetypeObjectId As ObjectId
+      Get
+        If _LinetypeObjectId.IsNull AndAlso Database IsNot Nothing Then
+          Dim c As SymbolTableRecord = CType(Database.RawObject(Database.LinetypeTableId), LinetypeTable).Find("Continuous")
+          If c IsNot Nothing Then Return c.ObjectId
+        End If
+        Return _LinetypeObjectId
+      End Get
+      Set(value As ObjectId)
+        _LinetypeObjectId = value
+      End Set
+    End Property
     Public Property LineWeight As LineWeight = LineWeight.ByLineWeightDefault
     Public Property Color As Color
       Get

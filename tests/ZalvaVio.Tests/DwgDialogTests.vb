@@ -144,4 +144,87 @@ Public Class DwgDialogTests
       Assert.Equal(Path.GetFullPath(One), CStr(Lst.Items(0)))
     End Using
   End Sub
+  Private Shared Sub AddLayer(Db As Database, Tr As Transaction, Name As String)
+    CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = Name})
+  End Sub
+  Private Shared Sub AddText(Db As Database, Tr As Transaction, Txt As String)
+    Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+    Ms.AppendEntity(New DBText With {.Position = New Point3d(1, 1, 0), .Height = 1, .TextString = Txt})
+    Ms.AppendEntity(New Line(Point3d.Origin, New Point3d(5, 5, 0)))
+  End Sub
+  Private Shared Function GridRows(Grd As DataGridView) As List(Of String)
+    Return Grd.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))).ToList
+  End Function
+
+  ''' <summary>DwgCmpDet: with Layers checked, the old drawing's layer missing from the new one and the new one's own are listed.</summary>
+  <Fact>
+  Public Sub CmpDetListsLayerDifferences()
+    Dim Old As String = SaveDrawing("old.dwg", Sub(Db, Tr) AddLayer(Db, Tr, "Walls"))
+    Dim Nw As String = SaveDrawing("new.dwg", Sub(Db, Tr) AddLayer(Db, Tr, "Doors"))
+    Dim Dwg As New Drawing
+    Using Frm As New DwgCompDetail
+      Fire(Frm, "MainForm_Load")
+      For Each Prp As PropertyInfo In Frm.GetType.GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Where(Function(p) p.Name.StartsWith("Chk") AndAlso p.PropertyType Is GetType(CheckBox))
+        CType(Prp.GetValue(Frm), CheckBox).Checked = (Prp.Name = "ChkLay")
+      Next
+      Fld(Of TextBox)(Frm, "OldFil").Text = Old
+      Fld(Of TextBox)(Frm, "NewFil").Text = Nw
+      Fire(Frm, "Accept_Click")
+      Dim Rows As List(Of String) = GridRows(Fld(Of DataGridView)(Frm, "ResGrd"))
+      Assert.Contains("Layers||Walls||Not Found", Rows)
+      Assert.Contains("Layers|||Doors|Added", Rows)
+    End Using
+  End Sub
+
+  ''' <summary>DwgSrcFil: only the drawing whose text holds the word is found; the selected result is queued to open on exit.</summary>
+  <Fact>
+  Public Sub SrcFilFindsDrawingWithWord()
+    Dim Hit As String = SaveDrawing("hit.dwg", Sub(Db, Tr) AddText(Db, Tr, "ANCHOR BOLT M8"))
+    Dim Mis As String = SaveDrawing("miss.dwg", Sub(Db, Tr) AddText(Db, Tr, "WASHER"))
+    Dim Dwg As New Drawing
+    AppSupport.OpnCol.Clear()
+    Using Frm As New DwgSearch
+      Fire(Frm, "MainForm_Load")
+      Fire(Frm, "Add2Grid", {Hit})
+      Fire(Frm, "Add2Grid", {Mis})
+      Fire(Frm, "Add2Grid", {Temp("notes.txt")})
+      Fld(Of CheckBox)(Frm, "SrcTxt").Checked = True
+      Fld(Of TextBox)(Frm, "SrcStr").Text = "bolt"
+      Fire(Frm, "StartStop_Click")
+      Dim Res As ListBox = Fld(Of ListBox)(Frm, "SrcRes")
+      Assert.Equal({Hit}, Res.Items.Cast(Of String).ToArray)
+      Assert.Equal({Hit & "|Search word(s) found in drawing.", Mis & "|"}, GridRows(Fld(Of DataGridView)(Frm, "PrcGrd")).Select(Function(r) String.Join("|", r.Split("|"c).Take(2))).ToArray)
+      Fld(Of CheckBox)(Frm, "OpnExi").Checked = True
+      Res.SetSelected(0, True)
+      Fire(Frm, "Cancel_Click")
+    End Using
+    Assert.Equal({Hit}, AppSupport.OpnCol.ToArray)
+  End Sub
+
+  ''' <summary>DwgImpVue: the selected view of the picked drawing, its values shown, is copied into the active drawing.</summary>
+  <Fact>
+  Public Sub ImpVueCopiesSelectedView()
+    Dim Src As String = SaveDrawing("views.dwg", Sub(Db, Tr)
+                                                  Dim Tbl As ViewTable = Tr.GetObject(Db.ViewTableId, OpenMode.ForWrite)
+                                                  Tbl.Add(New ViewTableRecord With {.Name = "Plan", .CenterPoint = New Point2d(5, 6), .Height = 10, .Width = 20, .Target = New Point3d(1, 2, 3)})
+                                                  Tbl.Add(New ViewTableRecord With {.Name = "Detail"})
+                                                End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgImpView
+      SetFld(Frm, "DatBas", ReadSide(Src))
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "VueLst")
+      Lst.Items.AddRange({"Plan", "Detail"})
+      Lst.SetSelected(0, True)
+      Fire(Frm, "VueLst_SelectedIndexChanged")
+      Assert.Equal("20", Fld(Of Control)(Frm, "VueWid").Text)
+      Assert.Equal("3", Fld(Of Control)(Frm, "TarElv").Text)
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Tbl As ViewTable = Tr.GetObject(Dwg.Doc.Database.ViewTableId, OpenMode.ForRead)
+      Assert.True(Tbl.Has("Plan"))
+      Assert.False(Tbl.Has("Detail"))
+      Assert.Equal(20.0, CType(Tr.GetObject(Tbl("Plan"), OpenMode.ForRead), ViewTableRecord).Width)
+    End Using
+  End Sub
 End Class
