@@ -227,4 +227,31 @@ Public Class DwgDialogTests
       Assert.Equal(20.0, CType(Tr.GetObject(Tbl("Plan"), OpenMode.ForRead), ViewTableRecord).Width)
     End Using
   End Sub
+
+  ''' <summary>DwgInsMul: each drawing of the list goes into model space as a block named after its file, placed along the array row.</summary>
+  <Fact>
+  Public Sub InsMulInsertsDrawingsAlongRow()
+    Dim One As String = SaveDrawing("part1.dwg", Sub(Db, Tr) AddText(Db, Tr, "ONE"))
+    Dim Two As String = SaveDrawing("part2.dwg", Sub(Db, Tr) AddText(Db, Tr, "TWO"))
+    Dim Dwg As New Drawing
+    Using Frm As New DwgInsMulti
+      Fire(Frm, "MainForm_Load")
+      Dim Grd As DataGridView = Fld(Of DataGridView)(Frm, "PrcGrd")
+      Grd.Rows.Add("Model", "part1.dwg", Path.GetDirectoryName(One))
+      Grd.Rows.Add("Model", "part2.dwg", Path.GetDirectoryName(Two))
+      Fld(Of TextBox)(Frm, "InsHor").Text = "0" : Fld(Of TextBox)(Frm, "InsVer").Text = "0"
+      Fld(Of TextBox)(Frm, "SclHor").Text = "2" : Fld(Of TextBox)(Frm, "SclVer").Text = "2"
+      Fld(Of CheckBox)(Frm, "InsExp").Checked = False
+      Fld(Of CheckBox)(Frm, "UseArr").Checked = True
+      Fld(Of TextBox)(Frm, "ColCnt").Text = "5" : Fld(Of TextBox)(Frm, "ColWid").Text = "100"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Refs = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).ToList
+      Assert.Equal({"part1", "part2"}, Refs.Select(Function(r) r.Name).ToArray)
+      Assert.Equal(New Point3d(100, 0, 0), Refs(1).Position)
+      Assert.Equal(2.0, Refs(0).ScaleFactors.X)
+    End Using
+  End Sub
 End Class
