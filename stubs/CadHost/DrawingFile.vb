@@ -21,6 +21,13 @@ Namespace Teigha.DatabaseServices
         w.WriteLine(Magic)
         w.WriteLine("FINGERPRINT " & db.FingerprintGuid)
         w.WriteLine("INSUNITS " & db.Insunits)
+        ' The drawing's properties: "SUMMARY <field> <text>", a custom one as "SUMMARYCUSTOM <name><tab><text>".
+        For Each f As FieldInfo In GetType(DatabaseSummaryInfo).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(String))
+          w.WriteLine("SUMMARY " & f.Name & " " & Esc(If(CStr(f.GetValue(db.SummaryInfo)), "")))
+        Next
+        For Each e As DictionaryEntry In db.SummaryInfo._Custom
+          w.WriteLine("SUMMARYCUSTOM " & Esc(CStr(e.Key)) & vbTab & Esc(CStr(e.Value)))
+        Next
         For Each kv In db.Header
           w.WriteLine("HEADER " & kv.Key & " " & kv.Value.Handle.Value.ToString("X"))
         Next
@@ -63,6 +70,12 @@ Namespace Teigha.DatabaseServices
               GetType(Database).GetField("_FingerprintGuid", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(db, rest)
             Case "INSUNITS"
               db.Insunits = CInt(rest)
+            Case "SUMMARY"
+              Dim sp2 As Integer = rest.IndexOf(" "c)
+              GetType(DatabaseSummaryInfo).GetField(rest.Substring(0, sp2), BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(db.SummaryInfo, Unesc(rest.Substring(sp2 + 1)))
+            Case "SUMMARYCUSTOM"
+              Dim kv() As String = rest.Split({vbTab}, 2, StringSplitOptions.None)
+              db.SummaryInfo._Custom(Unesc(kv(0))) = Unesc(kv(1))
             Case "HEADER"
               Dim p() As String = rest.Split(" "c)
               db.Header(p(0)) = db.IdOf(Long.Parse(p(1), NumberStyles.HexNumber))

@@ -254,4 +254,82 @@ Public Class DwgDialogTests
       Assert.Equal(2.0, Refs(0).ScaleFactors.X)
     End Using
   End Sub
+
+  ''' <summary>Points a form's folder tree at a folder, as choosing it in the tree does.</summary>
+  Private Shared Sub PickFolder(Frm As Object, Dir As String)
+    Dim Tre As DotNetSupp.DirTreeX = Fld(Of DotNetSupp.DirTreeX)(Frm, "DirTre")
+    Dim Nod As TreeNode = Tre.TreVue.Nodes.Add(Dir, Path.GetFileName(Dir))
+    Nod.Tag = Dir
+    Tre.TreVue.SelectedNode = Nod
+  End Sub
+  Private Shared Function Folder(Name As String) As String
+    Dim Dir As String = Temp(Name)
+    If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
+    Directory.CreateDirectory(Dir)
+    Return Dir
+  End Function
+
+  ''' <summary>DwgPrpEdt: the folder's drawings are listed, the chosen one's title is shown, and the edited title is saved into the file.</summary>
+  <Fact>
+  Public Sub PrpEdtSavesEditedTitle()
+    Dim Dir As String = Folder("props")
+    For Each Nam As String In {"a.dwg", "b.dwg"}
+      File.Move(SaveDrawing(Nam, Sub(Db, Tr) AddText(Db, Tr, Nam)), Path.Combine(Dir, Nam))
+    Next
+    Using Db As Database = ReadSide(Path.Combine(Dir, "b.dwg"))
+      Db.SummaryInfo = New DatabaseSummaryInfoBuilder(Db.SummaryInfo) With {.Title = "Old Title"}.ToDatabaseSummaryInfo
+      Db.SaveAs(Path.Combine(Dir, "b.dwg"), DwgVersion.Current)
+    End Using
+    Dim Dwg As New Drawing
+    Using Frm As New DwgPropsEdit
+      Fire(Frm, "MainForm_Load")
+      PickFolder(Frm, Dir)
+      Fire(Frm, "DirTre_PathSelected")
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FilLst")
+      Assert.Equal({"a.dwg", "b.dwg"}, Lst.Items.Cast(Of String).ToArray)
+      Fld(Of ToolStripButton)(Frm, "BakFil").Checked = False
+      Lst.SelectedIndex = 1
+      Fire(Frm, "FilLst_SelectedIndexChanged")
+      Dim Tit As TextBox = Fld(Of TextBox)(Frm, "SumTit")
+      Assert.Equal("Old Title", Tit.Text)
+      Tit.Text = "New Title"
+      Fire(Frm, "MasSav_Click")
+    End Using
+    Using Db As Database = ReadSide(Path.Combine(Dir, "b.dwg"))
+      Assert.Equal("New Title", Db.SummaryInfo.Title)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Assert.Equal(2, CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
+      End Using
+    End Using
+  End Sub
+
+  ''' <summary>DwgOpnFil: the Details page lists the folder's drawings with their titles; the selected one is queued to open.</summary>
+  <Fact>
+  Public Sub OpnFilQueuesSelectedDrawing()
+    Dim Dir As String = Folder("open")
+    For Each Nam As String In {"p1.dwg", "p2.dwg"}
+      Using Db As New Database(True, True)
+        Db.SummaryInfo = New DatabaseSummaryInfoBuilder With {.Title = "Title " & Nam}.ToDatabaseSummaryInfo
+        Db.SaveAs(Path.Combine(Dir, Nam), DwgVersion.Current)
+      End Using
+    Next
+    File.WriteAllText(Path.Combine(Dir, "readme.txt"), "not a drawing")
+    Dim Dwg As New Drawing
+    AppSupport.OpnCol.Clear()
+    Using Frm As New DwgOpen
+      Fire(Frm, "MainForm_Load")
+      Dim Tab As TabControl = Fld(Of TabControl)(Frm, "OptTab")
+      Tab.SelectedTab = Tab.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "Details")
+      Fld(Of CheckBox)(Frm, "PrvTog").Checked = False
+      Fld(Of CheckBox)(Frm, "TitTog").Checked = True
+      PickFolder(Frm, Dir)
+      Fire(Frm, "DirTre_PathSelected")
+      Dim Grd As DataGridView = Fld(Of DataGridView)(Frm, "FilGrd")
+      Assert.Equal({"p1.dwg|Title p1.dwg", "p2.dwg|Title p2.dwg"}, Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("_Name").Value & "|" & r.Cells("_Title").Value).OrderBy(Function(x) x).ToArray)
+      Grd.ClearSelection()
+      Grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("_Name").Value) = "p2.dwg").Selected = True
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal({Dir & "\p2.dwg"}, AppSupport.OpnCol.ToArray)
+  End Sub
 End Class
