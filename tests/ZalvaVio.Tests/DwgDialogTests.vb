@@ -332,4 +332,29 @@ Public Class DwgDialogTests
     End Using
     Assert.Equal({Dir & "\p2.dwg"}, AppSupport.OpnCol.ToArray)
   End Sub
+
+  ''' <summary>DwgPrpPst: copied drawing properties on the clipboard are pasted into the active drawing, only the checked ones; other clipboard text leaves OK off.</summary>
+  <Fact>
+  Public Sub PrpPstPastesCheckedProperties()
+    Dim Dwg As New Drawing
+    Clipboard.SetText("Title" & ChrW(166) & "Not copied properties")
+    Using Frm As New DwgPropsPaste
+      Fire(Frm, "MainForm_Load")
+      Assert.False(Fld(Of Button)(Frm, "Accept").Enabled)
+    End Using
+    Clipboard.SetText(String.Join(vbCrLf, {"ClipVers" & ChrW(166) & "1", "Title" & ChrW(166) & "Site Plan", "Author" & ChrW(166) & "JD", "LastSavedBy" & ChrW(166) & "XX", "Custom" & ChrW(166) & "Rev|B"}))
+    Using Frm As New DwgPropsPaste
+      Fire(Frm, "MainForm_Load")
+      Assert.True(Fld(Of Button)(Frm, "Accept").Enabled)
+      For Each Nam As String In {"PstTit", "PstAut", "PstCus", "PstLsb"}
+        Fld(Of CheckBox)(Frm, Nam).Checked = (Nam <> "PstLsb")
+      Next
+      Fire(Frm, "Accept_Click")
+    End Using
+    Dim Sum As New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo)
+    Assert.Equal("Site Plan", Sum.Title)
+    Assert.Equal("JD", Sum.Author)
+    Assert.NotEqual("XX", Sum.LastSavedBy)
+    Assert.Equal("B", Sum.CustomPropertyTable("Rev"))
+  End Sub
 End Class
