@@ -137,7 +137,19 @@ Namespace Teigha.DatabaseServices
     Public Property IsLocked As Boolean
     Public Property IsPlottable As Boolean = True
     Public Property Description As String = ""
+    ''' <summary>The layer's line type; a layer given none has Continuous, as the host gives a new layer.</summary>
     Public Property LinetypeObjectId As ObjectId
+      Get
+        If _LinetypeObjectId.IsNull AndAlso Database IsNot Nothing Then
+          Dim c As SymbolTableRecord = CType(Database.RawObject(Database.LinetypeTableId), LinetypeTable).Find("Continuous")
+          If c IsNot Nothing Then Return c.ObjectId
+        End If
+        Return _LinetypeObjectId
+      End Get
+      Set(value As ObjectId)
+        _LinetypeObjectId = value
+      End Set
+    End Property
     Public Property LineWeight As LineWeight = LineWeight.ByLineWeightDefault
     Public Property Color As Color
       Get
@@ -152,6 +164,7 @@ Namespace Teigha.DatabaseServices
         Return "LAYER"
       End Get
     End Property
+    Friend _LinetypeObjectId As ObjectId
   End Class
 
   Partial Public Class TextStyleTableRecord
@@ -274,6 +287,7 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Layout
+    Inherits PlotSettings
     Inherits DBObject
     Friend _LayoutName As String = ""
     Friend _TabOrder As Integer

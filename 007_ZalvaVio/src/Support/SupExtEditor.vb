@@ -852,4 +852,8 @@ Public Module SupExtEditor
     IntOpt.UpperLimit = ItmLst.Count
     Return CurEdt.GetInteger(IntOpt)
   End Function
+  ''' <summary>The release whose format the dialogs save drawings in: the newest that the host writes.</summary>
+  Public Function SaveFormat(ByVal CurEdt As Editor) As String
+    Return SaveFormats(CurEdt).Last
+  End Function
 End Module
