@@ -435,6 +435,27 @@ Public Class ImgEditor
 
     End Sub
 
+    ''' <summary>
+    ''' Starts the action of the current mode where the button goes down: the pixel under it becomes
+    ''' the current position (fill, transparency), and a line or rectangle drag begins there.
+    ''' </summary>
+    Private Sub PicBox_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicBox.MouseDown
+
+        If PicBox.Image Is Nothing Then Exit Sub
+        PanBeg = e.Location
+        CurPos = e.Location
+        If PicBox.SizeMode = PictureBoxSizeMode.Zoom Then
+            Dim Scl As Double = Math.Min(PicBox.Width / PicBox.Image.Width, PicBox.Height / PicBox.Image.Height)
+            CurPos = New Point(CInt((e.X - (PicBox.Width - PicBox.Image.Width * Scl) / 2) / Scl), CInt((e.Y - (PicBox.Height - PicBox.Image.Height * Scl) / 2) / Scl))
+        End If
+        BegPic = CurPos : EndPic = CurPos
+        BegScr = PicBox.PointToScreen(e.Location) : EndScr = BegScr
+        ScrRec = New Rectangle(BegScr, New Size(0, 0))
+        LinAct = ModLin.Checked
+        RecAct = ModRec.Checked
+
+    End Sub
+
     Private Sub PicBox_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicBox.MouseUp
 
         If ModPan.Checked = True Then

@@ -97,7 +97,7 @@ Public Class ImgSplit
 
             Close()
         Else
-            MsgBox("Nothing to do!", vbOKOnly + vbExclamation, Me.Text)
+            MsgBox("Nothing to do!", vbOKOnly Or vbExclamation, Me.Text)
         End If
 
     End Sub

@@ -1,0 +1,67 @@
+' Stand-in for the CAD host (Teigha.*, Bricscad.*): the members that the plug-in's image work
+' (ImgCmdUtils, ImgEditorObj and the image dialogs) calls.
+Imports Teigha.Geometry
+
+Namespace Bricscad.EditorInput
+
+  ''' <summary>Text typed while a selection is running.</summary>
+  Public Class SelectionTextInputEventArgs
+    Inherits EventArgs
+    Public Sub New(input As String)
+      Me.Input = input
+    End Sub
+    Public ReadOnly Property Input As String
+  End Class
+
+End Namespace
+
+Namespace Teigha.DatabaseServices
+
+  Partial Public Structure DBDictionaryEntry
+    ''' <summary>The entry as a plain dictionary entry (key, boxed object id), as a For Each over the dictionary reads it.</summary>
+    Public Shared Widening Operator CType(entry As DBDictionaryEntry) As DictionaryEntry
+      Return New DictionaryEntry(entry.Key, entry.Value)
+    End Operator
+  End Structure
+
+  Partial Public Class Solid
+    Public Sub New()
+    End Sub
+    ''' <summary>A filled shape of four corners; the third and fourth are drawn in zigzag order.</summary>
+    Public Sub New(pointer1 As Point3d, pointer2 As Point3d, pointer3 As Point3d, pointer4 As Point3d)
+      _Points = New List(Of Point3d) From {pointer1, pointer2, pointer3, pointer4}
+    End Sub
+  End Class
+
+  <Flags>
+  Public Enum ImageDisplayOptions
+    Show = 1
+    ShowUnAligned = 2
+    Clip = 4
+    Transparent = 8
+  End Enum
+
+  Partial Public Class RasterImage
+    Public Property DisplayOptions As ImageDisplayOptions = ImageDisplayOptions.Show
+    Public Property ShowImage As Boolean = True
+    ''' <summary>Ties the image to its definition.</summary>
+    Public Sub AssociateRasterDef(imageDef As RasterImageDef)
+      ImageDefId = imageDef.ObjectId
+    End Sub
+  End Class
+
+  Partial Public Class RasterImageDef
+    Friend _MMPerPixel As Vector2d
+    ''' <summary>Millimetres per pixel from the image file's resolution (dots per inch), read by Load.</summary>
+    Public ReadOnly Property ResolutionMMPerPixel As Vector2d
+      Get
+        If Not _Loaded Then Return New Vector2d(0, 0)
+        Dim fil As String = If(ActiveFileName <> "", ActiveFileName, SourceFileName)
+        Using img As System.Drawing.Image = System.Drawing.Image.FromFile(fil)
+          Return New Vector2d(25.4 / img.HorizontalResolution, 25.4 / img.VerticalResolution)
+        End Using
+      End Get
+    End Property
+  End Class
+
+End Namespace
