@@ -17,6 +17,49 @@ Public Class ImgVecSng
 
     End Sub
 
+    ''' <summary>
+    ''' Traces the image with the outside vectorizer (imagvect.exe beside the plug-in), as PdfReader
+    ''' does, draws its vectors into an anonymous block and inserts that at the point, scale and
+    ''' rotation (degrees) given. When the vectorizer writes nothing, nothing is drawn.
+    ''' </summary>
+    Private Sub Accept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim OutFil As String = IO.Path.GetTempPath & "tempvect.ivo"
+
+        ' check image file
+        If IO.File.Exists(FilTxt.Text) = False Then
+            MsgBox("Select an image file first!", MsgBoxStyle.Exclamation, Me.Text)
+            Exit Sub
+        End If
+
+        ' run vectorizer
+        IO.File.Delete(OutFil)
+        Using VecPrc As New Process
+            VecPrc.StartInfo.UseShellExecute = False
+            VecPrc.StartInfo.CreateNoWindow = True
+            VecPrc.StartInfo.Arguments = GenStrings.InQuotes(FilTxt.Text, """") & " " & GenStrings.InQuotes(OutFil, """")
+            VecPrc.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath & "\"
+            VecPrc.StartInfo.FileName = "imagvect.exe"
+            VecPrc.Start() : VecPrc.WaitForExit()
+        End Using
+        If IO.File.Exists(OutFil) = False Then
+            MsgBox("No vectors were made from this image!", MsgBoxStyle.Exclamation, Me.Text)
+            Exit Sub
+        End If
+
+        ' draw vectors in pixel units into a block and insert it
+        Dim BlkNam As String = GenOther.BlockAddAnonX()
+        GenDrawObjs.DbDrawObjects(SupExtDatabase.ActDbs, BlkNam, ExtVectorize.ReadVectFile(OutFil), "DSMW_XDATA")
+        IO.File.Delete(OutFil)
+        Dim InsObj As New GenTypeDef.DsInsertX With {.BlkNam = BlkNam, .Rotate = GenDouble.ToRadians(GenStrings.ToDouble(InsRot.Text))}
+        InsObj.InsPnt.X = GenStrings.ToDouble(InsHor.Text) : InsObj.InsPnt.Y = GenStrings.ToDouble(InsVer.Text)
+        InsObj.Scale.X = GenStrings.ToDouble(InsScl.Text) : InsObj.Scale.Y = InsObj.Scale.X : InsObj.Scale.Z = InsObj.Scale.X
+        GenDrawObjs.DbDrawObjects(SupExtDatabase.ActDbs, "Model", New List(Of Object) From {InsObj}, "DSMW_XDATA")
+
+        ' close dialog
+        Me.Close()
+
+    End Sub
+
     Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
 
         ' close dialog

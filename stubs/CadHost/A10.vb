@@ -65,3 +65,38 @@ Namespace Teigha.DatabaseServices
   End Class
 
 End Namespace
+
+Namespace Bricscad.Windows
+  Partial Public Class Window
+    ''' <summary>The native window's handle: the stand-in shows no drawing window, so it is zero.</summary>
+    Public ReadOnly Property Handle As IntPtr
+      Get
+        Return IntPtr.Zero
+      End Get
+    End Property
+  End Class
+End Namespace
+
+Namespace Bricscad.ApplicationServices
+  Partial Public Class Document
+    ''' <summary>The drawing's window; the stand-in has none on screen, so it covers the main window.</summary>
+    Public ReadOnly Property Window As Bricscad.Windows.Window
+      Get
+        Return Application.MainWindow
+      End Get
+    End Property
+  End Class
+End Namespace
+
+Namespace Bricscad.EditorInput
+  Partial Public Class Editor
+    ''' <summary>The pixel of the drawing window's client area where the current view shows the (world) point.</summary>
+    Public Function PointToScreen(pt As Point3d, viewportNumber As Integer) As System.Drawing.Point
+      Dim vue As Teigha.DatabaseServices.ViewTableRecord = GetCurrentView()
+      Dim sz As System.Drawing.Size = Bricscad.ApplicationServices.Application.MainWindow.GetSize
+      Dim x As Double = (pt.X - (vue.CenterPoint.X - vue.Width / 2)) / vue.Width * sz.Width
+      Dim y As Double = ((vue.CenterPoint.Y + vue.Height / 2) - pt.Y) / vue.Height * sz.Height
+      Return New System.Drawing.Point(CInt(Math.Round(x)), CInt(Math.Round(y)))
+    End Function
+  End Class
+End Namespace
