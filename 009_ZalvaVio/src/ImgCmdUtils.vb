@@ -189,8 +189,8 @@ Public Module ImgCmdUtils
       Dim BlkTbl As BlockTable = CurTrn.GetObject(ActDbs.BlockTableId, OpenMode.ForWrite)
       Dim RasRst As RasterImage = RasIds.GetObject(OpenMode.ForRead)
       Dim RasDef As RasterImageDef = CurTrn.GetObject(RasRst.ImageDefId, OpenMode.ForRead)
-      Dim BotPix As Point3d = PixelCoord(RasRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
-      Dim TopPix As Point3d = PixelCoord(RasRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
+      Dim BotPix As Point = PixelCoord(RasRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
+      Dim TopPix As Point = PixelCoord(RasRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
 
       Dim TstFil As String = Path.GetTempPath & "\tempfile.png"
       SaveRegion(RasRst, CnrExt, TstFil, True)
@@ -603,7 +603,7 @@ Public Module ImgCmdUtils
       Dim ImgPth As String = SfdImg.FileName
 
       'Get the scalar
-      Dim DimScl As Double = CDbl(IntelliCAD.ApplicationServices.Core.Application.GetSystemVariable("DIMSCALE"))
+      Dim DimScl As Double = CDbl(Bricscad.ApplicationServices.Application.GetSystemVariable("DIMSCALE"))
 
       Using ImgNew As Bitmap = Clipboard.GetImage
         ' The save format comes from the chosen file's extension.
@@ -970,8 +970,8 @@ Public Module ImgCmdUtils
       Dim CurRst As RasterImage = RasIds.GetObject(OpenMode.ForRead)
 
       Dim RasDef As RasterImageDef = CurRst.ImageDefId.GetObject(OpenMode.ForRead)
-      Dim BotPix As Point3d = PixelCoord(CurRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
-      Dim TopPix As Point3d = PixelCoord(CurRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
+      Dim BotPix As Point = PixelCoord(CurRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
+      Dim TopPix As Point = PixelCoord(CurRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
       Dim OrgFil As String = RasDef.ActiveFileName
       Dim NewFil As String = Path.GetDirectoryName(OrgFil) & "\" & Path.GetFileNameWithoutExtension(OrgFil)
       NewFil &= " " & DateTimeKey(Nothing) & Path.GetExtension(OrgFil)
@@ -1155,7 +1155,7 @@ Public Module ImgCmdUtils
     Dim SupMsgVal As PromptEntityResult = ActEdt.GetEntity(SupMsgPmt)
     If Not SupMsgVal.Status = PromptStatus.OK Then Exit Sub
 
-    Using ImgTrn As Transaction = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
+    Using ImgTrn As Transaction = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
       Dim TopObj As RasterImage = ImgTrn.GetObject(SupMsgVal.ObjectId, OpenMode.ForRead)
       Dim RefFil As String = CType(ImgTrn.GetObject(TopObj.ImageDefId, OpenMode.ForRead, True), RasterImageDef).SourceFileName
       If File.Exists(RefFil) Then
@@ -1545,9 +1545,9 @@ Public Module ImgCmdUtils
   ''' </summary>
   Public Sub ReloadAll()
 
-    Dim CurDwg As Database = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+    Dim CurDwg As Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
     Using CurTrn As Transaction = CurDwg.TransactionManager.StartTransaction
-      Using CurLck As DocumentLock = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.LockDocument
+      Using CurLck As DocumentLock = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.LockDocument
         Dim ImgDic As ObjectId = RasterImageDef.GetImageDictionary(CurDwg)
         Dim InpDic As DBDictionary = ImgDic.GetObject(OpenMode.ForRead)
         For Each CurDef As DictionaryEntry In InpDic
@@ -1768,7 +1768,7 @@ Public Module ImgCmdUtils
 
     'The current database
     Dim InsCnt As Integer = 0
-    Dim CurDwg As Database = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+    Dim CurDwg As Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
     Using CurTrn As Transaction = CurDwg.TransactionManager.StartTransaction
 
       'Import the world
@@ -2133,7 +2133,7 @@ Public Module ImgCmdUtils
       Exit Sub
     End If
 
-    Dim CurEdt As IntelliCAD.EditorInput.Editor = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
+    Dim CurEdt As Bricscad.EditorInput.Editor = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor
     Dim CmdHlp As String = "DS> Important: World files automatically written to the image folder ..."
     CurEdt.WriteMessage(vbCrLf & CmdHlp & vbCr)
     Dim FilLst(0) As TypedValue
@@ -2143,7 +2143,7 @@ Public Module ImgCmdUtils
 
     If SelRes.Status = PromptStatus.OK Then
       Dim Incnt As Integer = 0
-      Using CurTrn As Transaction = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
+      Using CurTrn As Transaction = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
 
         For Each RasOid As ObjectId In SelRes.Value.GetObjectIds
           Dim CurRst As RasterImage = CurTrn.GetObject(RasOid, OpenMode.ForRead)

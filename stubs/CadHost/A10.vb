@@ -100,3 +100,134 @@ Namespace Bricscad.EditorInput
     End Function
   End Class
 End Namespace
+
+Namespace Teigha.Geometry
+
+  Partial Public Structure Matrix3d
+    ''' <summary>The transform that undoes this one.</summary>
+    Public Function Inverse() As Matrix3d
+      Return Inverse(Me)
+    End Function
+    ''' <summary>Where the transform takes the world's axes: its translation and the images of the X, Y and Z unit vectors.</summary>
+    Public ReadOnly Property CoordinateSystem3d As CoordinateSystem3d
+      Get
+        Return New CoordinateSystem3d(New Point3d(Me(0, 3), Me(1, 3), Me(2, 3)), New Vector3d(Me(0, 0), Me(1, 0), Me(2, 0)), New Vector3d(Me(0, 1), Me(1, 1), Me(2, 1)))
+      End Get
+    End Property
+  End Structure
+
+  ''' <summary>A straight piece between two points.</summary>
+  Public Class LineSegment3d
+    Public ReadOnly Property StartPoint As Point3d
+    Public ReadOnly Property EndPoint As Point3d
+    Public Sub New(startPoint As Point3d, endPoint As Point3d)
+      Me.StartPoint = startPoint : Me.EndPoint = endPoint
+    End Sub
+    Public ReadOnly Property Length As Double
+      Get
+        Return StartPoint.DistanceTo(EndPoint)
+      End Get
+    End Property
+  End Class
+
+End Namespace
+
+Namespace Teigha.DatabaseServices
+
+  Public Enum ClipBoundaryType
+    Invalid = 0
+    Rect = 1
+    Poly = 2
+  End Enum
+
+  Partial Public Class RasterImage
+    Friend _ClipBoundary As Point2dCollection
+    ''' <summary>The picture's size in pixels, from its definition.</summary>
+    Private ReadOnly Property PixelSize As Vector2d
+      Get
+        Dim d As RasterImageDef = TryCast(ImageDefId.Slot?.Obj, RasterImageDef)
+        Return If(d Is Nothing, New Vector2d(0, 0), d.Size)
+      End Get
+    End Property
+    ''' <summary>The placed width (length of U) in drawing units.</summary>
+    Public ReadOnly Property Width As Double
+      Get
+        Return U.Length
+      End Get
+    End Property
+    ''' <summary>The placed height (length of V) in drawing units.</summary>
+    Public ReadOnly Property Height As Double
+      Get
+        Return V.Length
+      End Get
+    End Property
+    Public ReadOnly Property ImageWidth As Integer
+      Get
+        Return CInt(PixelSize.X)
+      End Get
+    End Property
+    Public ReadOnly Property ImageHeight As Integer
+      Get
+        Return CInt(PixelSize.Y)
+      End Get
+    End Property
+    ''' <summary>The insertion point: the lower left corner.</summary>
+    Public ReadOnly Property Position As Point3d
+      Get
+        Return Origin
+      End Get
+    End Property
+    ''' <summary>
+    ''' From pixels (column, row from the top; the picture's upper left corner is 0,0 and its lower
+    ''' right corner is width,height) to the drawing.
+    ''' </summary>
+    Public ReadOnly Property PixelToModelTransform As Matrix3d
+      Get
+        Dim sz As Vector2d = PixelSize
+        If sz.X <= 0 OrElse sz.Y <= 0 Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
+        Dim x As Vector3d = U * (1 / sz.X), y As Vector3d = V * (-1 / sz.Y), z As Vector3d = U.CrossProduct(V).GetNormal
+        Dim o As Point3d = Origin + V
+        Return New Matrix3d(New Double() {x.X, y.X, z.X, o.X, x.Y, y.Y, z.Y, o.Y, x.Z, y.Z, z.Z, o.Z, 0, 0, 0, 1})
+      End Get
+    End Property
+    ''' <summary>Sets the clip outline, in pixels (see PixelToModelTransform); a rectangle is given by two corners.</summary>
+    Public Sub SetClipBoundary(type As ClipBoundaryType, points As Point2dCollection)
+      If type = ClipBoundaryType.Rect AndAlso points.Count = 2 Then
+        Dim a As Point2d = points(0), b As Point2d = points(1)
+        _ClipBoundary = New Point2dCollection({a, New Point2d(b.X, a.Y), b, New Point2d(a.X, b.Y)})
+      ElseIf type = ClipBoundaryType.Poly AndAlso points.Count > 2 Then
+        _ClipBoundary = New Point2dCollection(points.ToArray)
+      Else
+        Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
+      End If
+    End Sub
+    ''' <summary>The clip outline in pixels; unclipped, the picture's frame from its lower left corner.</summary>
+    Public Function GetClipBoundary() As Point2dCollection
+      If _ClipBoundary IsNot Nothing Then Return New Point2dCollection(_ClipBoundary.ToArray)
+      Dim sz As Vector2d = PixelSize
+      Return New Point2dCollection({New Point2d(0, sz.Y), New Point2d(sz.X, sz.Y), New Point2d(sz.X, 0), New Point2d(0, 0)})
+    End Function
+    ''' <summary>The clip outline (or frame) in the drawing, closed: the first point repeated at the end.</summary>
+    Public Function GetVertices() As Point3dCollection
+      Dim m As Matrix3d = PixelToModelTransform
+      Dim r As New Point3dCollection
+      For Each p As Point2d In GetClipBoundary()
+        r.Add(New Point3d(p.X, p.Y, 0).TransformBy(m))
+      Next
+      r.Add(r(0))
+      Return r
+    End Function
+  End Class
+
+  Partial Public MustInherit Class Entity
+    ''' <summary>The pieces of the entity, not in any drawing: a block reference gives its block's entities; others are not broken up here.</summary>
+    Public Sub Explode(entitySet As DBObjectCollection)
+      If TypeOf Me Is BlockReference Then
+        CType(Me, BlockReference).Explode(entitySet)
+      Else
+        Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
+      End If
+    End Sub
+  End Class
+
+End Namespace

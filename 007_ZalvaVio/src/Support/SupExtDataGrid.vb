@@ -128,4 +128,9 @@ Public Module SupExtDataGrid
     Next
   End Sub
 
+  ''' <summary>Sorts the grid on the column ("D" descending, else ascending); SupGenDataGrid.Sort lands here.</summary>
+  Public Sub Sort(ByVal Grd As DataGridView, ByVal ColIdx As Integer, ByVal Order As String)
+    DotNetSupp.GenDataGrid.Sort(Grd, ColIdx, Order)
+  End Sub
+
 End Module

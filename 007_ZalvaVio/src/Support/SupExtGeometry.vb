@@ -56,3 +56,15 @@ Public Module SupExtValid
     Return SupExt.SupExtExtents3d.IsValid(ChkExt)
   End Function
 End Module
+
+Partial Module SupGenCircularArc
+  ''' <summary>An entity's outline points (bare Points calls on entities land here, beside the arcs' Points).</summary>
+  Public Function Points(ByVal CurEnt As Entity, ByVal ArcRes As Double) As List(Of Point3d)
+    Return SupExtEntity.Points(CurEnt, ArcRes)
+  End Function
+
+  ''' <summary>Text as a single (bare ToSingle calls land here, so that DotNetSupp's GenStrings and GenDouble ToSingle are not ambiguous).</summary>
+  Public Function ToSingle(ByVal ChkStr As String) As Single
+    Return DotNetSupp.GenStrings.ToSingle(ChkStr)
+  End Function
+End Module

@@ -14,4 +14,26 @@ Public Module SupExtRasterDef
     Next
     Return RefCnt
   End Function
+
+  ''' <summary>The definition's picture as a bitmap, read so that its file stays free.</summary>
+  <System.Runtime.CompilerServices.Extension()>
+  Public Function GetBitmap(ByVal CurDef As RasterImageDef) As Bitmap
+    Return DotNetSupp.GenImage.LoadByStream(CurDef.ActiveFileName)
+  End Function
+
+  ''' <summary>Points the definition at the image file and reloads it, so every image of it shows that file.</summary>
+  <System.Runtime.CompilerServices.Extension()>
+  Public Sub SetBitmap(ByVal CurDef As RasterImageDef, ByVal FilNam As String)
+    If Not CurDef.IsWriteEnabled Then CurDef.UpgradeOpen()
+    CurDef.SourceFileName = FilNam
+    CurDef.ActiveFileName = FilNam
+    CurDef.Load()
+  End Sub
+
+  ''' <summary>Replaces the definition's picture: the bitmap is written over its file (in that file's type) and reloaded.</summary>
+  <System.Runtime.CompilerServices.Extension()>
+  Public Sub SetBitmap(ByVal CurDef As RasterImageDef, ByVal NewBmp As Bitmap)
+    DotNetSupp.GenImage.SaveByStream(NewBmp, CurDef.ActiveFileName)
+    SetBitmap(CurDef, CurDef.ActiveFileName)
+  End Sub
 End Module
