@@ -13,6 +13,28 @@ Namespace Bricscad.EditorInput
     Public ReadOnly Property Input As String
   End Class
 
+  Public Delegate Sub SelectionTextInputEventHandler(sender As Object, e As SelectionTextInputEventArgs)
+
+  Partial Public Class PromptSelectionOptions
+    ''' <summary>A keyword typed at the selection prompt: the handler gets it in capitals.</summary>
+    Public Event KeywordInput As SelectionTextInputEventHandler
+    ''' <summary>Raises KeywordInput when the answer names one of the keywords; True when it did.</summary>
+    Friend Function TakeKeyword(answer As String) As Boolean
+      If Keywords.Count = 0 OrElse answer.Trim = "" Then Return False
+      Dim kw As Keyword = Keywords.Match(answer.Trim)
+      If kw Is Nothing Then Return False
+      RaiseEvent KeywordInput(Me, New SelectionTextInputEventArgs(kw.GlobalName.ToUpperInvariant))
+      Return True
+    End Function
+  End Class
+
+  Partial Public Class KeywordCollection
+    ''' <summary>The keywords as the prompt shows them, "[A/B]".</summary>
+    Public Function GetDisplayString(showNoDefault As Boolean) As String
+      Return Display()
+    End Function
+  End Class
+
 End Namespace
 
 Namespace Teigha.DatabaseServices

@@ -633,6 +633,7 @@ Namespace Bricscad.EditorInput
       Dim msg As String = If(options.Message <> "", options.Message, options.MessageForAdding)
       Dim s As String = Ask(msg.TrimEnd & " ")
       If IsCancel(s) Then Return New PromptSelectionResult(PromptStatus.Cancel, Nothing)
+      If options.TakeKeyword(s) Then Return New PromptSelectionResult(PromptStatus.Keyword, Nothing)
       Dim ids As New List(Of ObjectId)
       Dim found As Integer = 0
       For Each part As String In s.Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)

@@ -69,4 +69,66 @@ Public Class ImgTests
     Assert.Equal(255, CInt(Red.Color.Red))
     Assert.Equal(New Scale3d(1, 1, 1), Refs.Single(Function(r) r.Position = New Point3d(2, 0, 0)).ScaleFactors)
   End Sub
+
+  ''' <summary>A drawing (a line, a circle, a text) with an image of the file at each lower left corner given, 30 by 20 units.</summary>
+  Private Shared Function ImageDrawing(Fil As String, ParamArray Corners() As Point3d) As KeyValuePair(Of Drawing, List(Of ObjectId))
+    Dim Dwg As New Drawing
+    Dim Ids As New List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Def As RasterImageDef = SupExtDatabase.ImageLoad(Dwg.Doc.Database, Fil)
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each Pnt As Point3d In Corners
+        Ids.Add(SupExtBlockRec.AddImage(Ms, Def, Pnt, 30, 20).ObjectId)
+      Next
+      Tr.Commit()
+    End Using
+    Return New KeyValuePair(Of Drawing, List(Of ObjectId))(Dwg, Ids)
+  End Function
+
+  Private Shared Function HandleText(Ids As IEnumerable(Of ObjectId)) As String
+    Return String.Join(" ", Ids.Select(Function(i) i.Handle.ToString))
+  End Function
+
+  Private Shared Function ModelEntities(Of T As Entity)(Dwg As Drawing) As List(Of T)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Return (From Id As ObjectId In Ms Select Tr.GetObject(Id, OpenMode.ForRead)).OfType(Of T).ToList
+    End Using
+  End Function
+
+  ''' <summary>ImgLabNam: each selected image gets a label of its name, folder, file and pixel size at its middle; no images, a message.</summary>
+  <Fact>
+  Public Sub InfoLabelLabelsEachImage()
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Img = ImageDrawing(Fil, New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Drawing.Feed(HandleText(Img.Value) & " " & Img.Key.LineId.Handle.ToString & vbLf, AddressOf ImgCmdUtils.InfoLabel)
+    Dim Labs As List(Of MText) = ModelEntities(Of MText)(Img.Key)
+    Assert.Equal(2, Labs.Count)
+    Assert.All(Labs, Sub(m) Assert.EndsWith(Path.GetFileName(Fil) & "\P3x2", m.Contents))
+    Assert.Contains(Labs, Function(m) m.Location.DistanceTo(New Point3d(115, 10, 0)) < 0.000001)
+    Dim Empty As New Drawing
+    Assert.Contains("DS> Current Drawing Contains No Images !!!", Drawing.Feed("", AddressOf ImgCmdUtils.InfoLabel))
+  End Sub
+
+  ''' <summary>ImgInfLst: the selected images' definitions are listed on the command line with their pixel sizes.</summary>
+  <Fact>
+  Public Sub InfoListListsDefinitions()
+    Dim Fil As String = ImageFile("RRBW", "RRWW")
+    Dim Img = ImageDrawing(Fil, New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Out As String = Drawing.Feed(HandleText(Img.Value) & vbLf, AddressOf ImgCmdUtils.InfoList)
+    Assert.Contains(Path.GetFileName(Fil), Out)
+    Assert.Contains("32bpp", Out)
+  End Sub
+
+  ''' <summary>ImgLodAll: every definition reads its file again, so a file changed on disk shows its new size.</summary>
+  <Fact>
+  Public Sub ReloadAllRereadsFiles()
+    Dim Fil As String = ImageFile("RB", "RW")
+    Dim Img = ImageDrawing(Fil, New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    File.Copy(ImageFile("RRRRR"), Fil, True)
+    Drawing.Feed("", AddressOf ImgCmdUtils.ReloadAll)
+    Dim Ref As RasterImage = Img.Key.Open(Of RasterImage)(Img.Value(0))
+    Assert.Equal(5, Ref.ImageWidth)
+    Assert.Equal(1, Ref.ImageHeight)
+  End Sub
 End Class
