@@ -79,7 +79,7 @@ Namespace Teigha.DatabaseServices
       Get
         If Not _Loaded Then Return New Vector2d(0, 0)
         Dim fil As String = If(ActiveFileName <> "", ActiveFileName, SourceFileName)
-        Using img As System.Drawing.Image = System.Drawing.Image.FromFile(fil)
+        Using fs As New IO.FileStream(fil, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite), img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
           Return New Vector2d(25.4 / img.HorizontalResolution, 25.4 / img.VerticalResolution)
         End Using
       End Get
@@ -212,7 +212,7 @@ Namespace Teigha.DatabaseServices
         Return New Matrix3d(New Double() {x.X, y.X, z.X, o.X, x.Y, y.Y, z.Y, o.Y, x.Z, y.Z, z.Z, o.Z, 0, 0, 0, 1})
       End Get
     End Property
-    ''' <summary>Sets the clip outline, in pixels (see PixelToModelTransform); a rectangle is given by two corners.</summary>
+    ''' <summary>Sets the clip outline, in pixels (see PixelToModelTransform), and clips the image; a rectangle is given by two corners.</summary>
     Public Sub SetClipBoundary(type As ClipBoundaryType, points As Point2dCollection)
       If type = ClipBoundaryType.Rect AndAlso points.Count = 2 Then
         Dim a As Point2d = points(0), b As Point2d = points(1)
@@ -222,6 +222,7 @@ Namespace Teigha.DatabaseServices
       Else
         Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
       End If
+      IsClipped = True
     End Sub
     ''' <summary>The clip outline in pixels; unclipped, the picture's frame from its lower left corner.</summary>
     Public Function GetClipBoundary() As Point2dCollection

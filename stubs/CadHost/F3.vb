@@ -143,7 +143,7 @@ Namespace Teigha.DatabaseServices
       Dim fil As String = If(ActiveFileName <> "", ActiveFileName, SourceFileName)
       If Not IO.File.Exists(fil) Then Throw New Teigha.Runtime.Exception(ErrorStatus.FileNotFound)
       Try
-        Using img As System.Drawing.Image = System.Drawing.Image.FromFile(fil)
+        Using fs As New IO.FileStream(fil, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite), img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
           Size = New Vector2d(img.Width, img.Height)
           ColorDepth = System.Drawing.Image.GetPixelFormatSize(img.PixelFormat)
         End Using

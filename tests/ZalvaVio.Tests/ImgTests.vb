@@ -131,4 +131,89 @@ Public Class ImgTests
     Assert.Equal(5, Ref.ImageWidth)
     Assert.Equal(1, Ref.ImageHeight)
   End Sub
+
+  ''' <summary>The colour of a pixel of the image's file now.</summary>
+  Private Shared Function PixelOf(Dwg As Drawing, ImgId As ObjectId, x As Integer, y As Integer) As Integer
+    Dim Ref As RasterImage = Dwg.Open(Of RasterImage)(ImgId)
+    Dim Fil As String
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Fil = CType(Tr.GetObject(Ref.ImageDefId, OpenMode.ForRead), RasterImageDef).ActiveFileName
+    End Using
+    Dim Argb As Integer
+    Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
+      Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
+      Argb = Bmp.GetPixel(x, y).ToArgb
+      Bmp.Dispose()
+    End Using
+    Return Argb
+  End Function
+
+  Private Shared Function Polygon(Dwg As Drawing, ParamArray Pts() As Point2d) As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Pl As New Polyline
+      For i As Integer = 0 To Pts.Length - 1
+        Pl.AddVertexAt(i, Pts(i), 0, 0, 0)
+      Next
+      Pl.Closed = True
+      Dim Id As ObjectId = Ms.AppendEntity(Pl)
+      Tr.Commit()
+      Return Id
+    End Using
+  End Function
+
+  ''' <summary>ImgExtRec: the windowed part of the picture becomes a new file and a new image over the window.</summary>
+  <Fact>
+  Public Sub ExtractMakesImageOfWindow()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Drawing.Feed(Img.Value(0).Handle.ToString & vbLf & "0,0" & vbLf & "20,20" & vbLf, AddressOf ImgCmdUtils.Extract)
+    Dim Cut As RasterImage = ModelEntities(Of RasterImage)(Img.Key).Single(Function(r) Not Img.Value.Contains(r.ObjectId))
+    Assert.Equal(2, Cut.ImageWidth)
+    Assert.Equal(2, Cut.ImageHeight)
+    Assert.Equal(20.0, Cut.Width, 6)
+    Assert.Equal(-65536, PixelOf(Img.Key, Cut.ObjectId, 1, 1))
+  End Sub
+
+  ''' <summary>ImgClpBnd and ImgGenBnd: an outline clips the image, and the clip comes back as an outline in the drawing.</summary>
+  <Fact>
+  Public Sub BoundClipThenBoundGenGivesOutlineBack()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Bnd As ObjectId = Polygon(Img.Key, New Point2d(0, 0), New Point2d(10, 0), New Point2d(10, 10))
+    Drawing.Feed(Img.Value(0).Handle.ToString & vbLf & Bnd.Handle.ToString & vbLf, AddressOf ImgCmdUtils.BoundClip)
+    Assert.True(Img.Key.Open(Of RasterImage)(Img.Value(0)).IsClipped)
+    Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.BoundGen)
+    Dim Gen As Polyline = ModelEntities(Of Polyline)(Img.Key).Single(Function(p) p.ObjectId <> Bnd)
+    Assert.Equal(3, Gen.NumberOfVertices)
+    Assert.True(Gen.GetPoint3dAt(1).DistanceTo(New Point3d(10, 0, 0)) < 0.000001)
+    Assert.True(Gen.GetPoint3dAt(2).DistanceTo(New Point3d(10, 10, 0)) < 0.000001)
+  End Sub
+
+  ''' <summary>ImgEraAre: the picture inside the selected outline turns white, saved to a new file of the definition.</summary>
+  <Fact>
+  Public Sub ClearAreasWhitensInsideOutline()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
+    Dim Bnd As ObjectId = Polygon(Img.Key, New Point2d(-1, -1), New Point2d(12, -1), New Point2d(12, 25), New Point2d(-1, 25))
+    Dim Out As String = Drawing.Feed(Bnd.Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClearAreas)
+    Assert.Contains("Only One Image", Out)
+    Assert.Equal(-1, PixelOf(Img.Key, Img.Value(0), 0, 1))
+    Assert.Equal(-65536, PixelOf(Img.Key, Img.Value(0), 1, 1))
+  End Sub
+
+  ''' <summary>ImgDrwObj: selected objects are drawn into the picture; the Delete keyword toggles whether they are erased.</summary>
+  <Fact>
+  Public Sub DrawObjectsDrawsIntoPicture()
+    Dim Img = ImageDrawing(ImageFile("WWW", "WWW"), New Point3d(0, 0, 0))
+    Dim Ln As ObjectId
+    Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Img.Key.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim L As New Line(New Point3d(0, 15, 0), New Point3d(30, 15, 0))
+      L.Color = Teigha.Colors.Color.FromRgb(0, 0, 255)
+      Ln = Ms.AppendEntity(L)
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed("de" & vbLf & "de" & vbLf & Ln.Handle.ToString & vbLf, AddressOf ImgCmdUtils.DrawObjects)
+    Assert.Contains("Delete:True", Out)
+    Assert.Contains("Delete:False", Out)
+    Assert.Equal(-16776961, PixelOf(Img.Key, Img.Value(0), 1, 0))
+  End Sub
 End Class

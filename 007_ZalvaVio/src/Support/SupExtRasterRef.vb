@@ -41,7 +41,8 @@ Public NotInheritable Class SupExtRasterRef
   Public Shared Sub SaveRegion(ByVal RasImg As RasterImage, ByVal BndPts As List(Of Point3d), ByVal FilNam As String, Optional ByVal CutBox As Boolean = True)
     Dim ImgDef As RasterImageDef = RasImg.ImageDefId.GetObject(OpenMode.ForRead)
     Dim PixPts() As Point = PixelCoords(RasImg, BndPts).ToArray
-    Using SrcBmp As New Bitmap(ImgDef.ActiveFileName)
+    ' Read and written through streams: Mono maps a Windows path (\ separators) for streams, not for GDI+ file calls.
+    Using SrcBmp As Bitmap = DotNetSupp.GenImage.LoadByStream(ImgDef.ActiveFileName)
       Dim CutRec As New Rectangle(0, 0, SrcBmp.Width, SrcBmp.Height)
       If CutBox Then
         Dim MinX As Integer = PixPts.Min(Function(P) P.X), MinY As Integer = PixPts.Min(Function(P) P.Y)
@@ -57,7 +58,9 @@ Public NotInheritable Class SupExtRasterRef
           End Using
           NewGra.DrawImage(SrcBmp, New Rectangle(0, 0, CutRec.Width, CutRec.Height), CutRec, GraphicsUnit.Pixel)
         End Using
-        NewBmp.Save(FilNam, ImageFormatOf(FilNam))
+        Using OutStm As New IO.FileStream(FilNam, IO.FileMode.Create)
+          NewBmp.Save(OutStm, ImageFormatOf(FilNam))
+        End Using
       End Using
     End Using
   End Sub
