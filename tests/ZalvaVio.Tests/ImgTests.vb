@@ -216,4 +216,52 @@ Public Class ImgTests
     Assert.Contains("Delete:False", Out)
     Assert.Equal(-16776961, PixelOf(Img.Key, Img.Value(0), 1, 0))
   End Sub
+
+  Private Shared Sub Near(Expected As Point3d, Actual As Point3d)
+    Assert.True(Expected.DistanceTo(Actual) < 0.000001, "expected " & Expected.ToString & " got " & Actual.ToString)
+  End Sub
+
+  ''' <summary>ImgAliFlt: the selected images move, scale and turn so the base/reference pair lands on the new pair.</summary>
+  <Fact>
+  Public Sub AlignFloatMovesImagesOntoNewPair()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    ' Parallel pairs (the lines don't meet): the turn is the difference of their azimuths, 90 - 270.
+    Drawing.Feed("0,0" & vbLf & "10,0" & vbLf & "200,200" & vbLf & "180,200" & vbLf & "No" & vbLf & HandleText(Img.Value) & vbLf, AddressOf ImgCmdUtils.AlignFloat)
+    Dim Fst As RasterImage = Img.Key.Open(Of RasterImage)(Img.Value(0))
+    Near(New Point3d(200, 200, 0), Fst.Origin)
+    Assert.Equal(-60.0, Fst.U.X, 6)
+    Near(New Point3d(0, 200, 0), Img.Key.Open(Of RasterImage)(Img.Value(1)).Origin)
+  End Sub
+
+  ''' <summary>ImgSclRot: each image scales and turns about the chosen corner; 1 and 0 say there is nothing to do.</summary>
+  <Fact>
+  Public Sub ScaleRotateAboutCorner()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "upperrighT" & vbLf & "2" & vbLf & "90" & vbLf, AddressOf ImgCmdUtils.ScaleRotate)
+    Dim Snd As RasterImage = Img.Key.Open(Of RasterImage)(Img.Value(1))
+    Near(New Point3d(170, -40, 0), Snd.Origin)
+    Assert.Equal(60.0, Snd.Width, 6)
+    Assert.Contains("Nothing To Do", Drawing.Feed(HandleText(Img.Value) & vbLf & vbLf & vbLf & vbLf, AddressOf ImgCmdUtils.ScaleRotate))
+  End Sub
+
+  ''' <summary>ImgSclInd: width and height scale by their own factors about the insertion point.</summary>
+  <Fact>
+  Public Sub ScaleIndependentStretches()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "2" & vbLf & "0.5" & vbLf, AddressOf ImgCmdUtils.ScaleIndependent)
+    Dim Snd As RasterImage = Img.Key.Open(Of RasterImage)(Img.Value(1))
+    Near(New Point3d(100, 0, 0), Snd.Origin)
+    Assert.Equal(60.0, Snd.Width, 6)
+    Assert.Equal(10.0, Snd.Height, 6)
+  End Sub
+
+  ''' <summary>ImgMakBlk: the windowed part of the image becomes a block of pixel squares, inserted over the window.</summary>
+  <Fact>
+  Public Sub BlockMakesPixelBlock()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Out As String = Drawing.Feed(Img.Value(0).Handle.ToString & vbLf & "0,0" & vbLf & "30,20" & vbLf, AddressOf ImgCmdUtils.Block)
+    Assert.Contains("inserted at windowed location", Out)
+    Dim Ins As BlockReference = ModelEntities(Of BlockReference)(Img.Key).Single
+    Assert.NotEmpty(BlockRefs(Img.Key, Ins.Name))
+  End Sub
 End Class
