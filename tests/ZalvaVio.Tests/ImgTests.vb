@@ -264,4 +264,28 @@ Public Class ImgTests
     Dim Ins As BlockReference = ModelEntities(Of BlockReference)(Img.Key).Single
     Assert.NotEmpty(BlockRefs(Img.Key, Ins.Name))
   End Sub
+
+  ''' <summary>ImgFltGeo: what crosses a selected image comes above it in the draw order; what lies apart stays.</summary>
+  <Fact>
+  Public Sub FloatGeoRaisesCrossingObjects()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(-25, -10, 0))
+    Drawing.Feed(HandleText(Img.Value) & vbLf, AddressOf ImgCmdUtils.FloatGeo)
+    Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Img.Key.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ord As List(Of ObjectId) = CType(Tr.GetObject(Ms.DrawOrderTableId, OpenMode.ForRead), DrawOrderTable).GetFullDrawOrder(0).Cast(Of ObjectId).ToList
+      Assert.True(Ord.IndexOf(Img.Key.LineId) > Ord.IndexOf(Img.Value(0)))
+      Assert.True(Ord.IndexOf(Img.Key.CircleId) < Ord.IndexOf(Img.Value(0)))
+    End Using
+  End Sub
+
+  ''' <summary>ImgWldFil: each selected image gets a world file beside its picture (pixel size, turn terms, upper left corner).</summary>
+  <Fact>
+  Public Sub WorldMakeFileWritesWorldFile()
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Img = ImageDrawing(Fil, New Point3d(5, 7, 0))
+    Dim Out As String = Drawing.Feed(HandleText(Img.Value) & vbLf, AddressOf ImgCmdUtils.WorldMakeFile)
+    Assert.Contains("Total of (1) world files created.", Out)
+    Dim Lines() As Double = File.ReadAllLines(Path.ChangeExtension(Fil, ".pgw")).Select(Function(l) Double.Parse(l, Globalization.CultureInfo.InvariantCulture)).ToArray
+    Assert.Equal({10.0, 0.0, 0.0, -10.0, 5.0, 27.0}, Lines)
+  End Sub
 End Class
