@@ -32,10 +32,6 @@ Partial Public Class PdfManager
 #End Region    'Fields
 
 #Region "Properties"
-    Private Property VueDoc As PDFDocument
-
-    Private Property VueWin As PDFPageView
-
 #End Region    'Properties
 
 #Region "Methods(General)"

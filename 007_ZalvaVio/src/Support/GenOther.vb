@@ -773,4 +773,64 @@ Public Module GenOther
   Public Function Value2System(ByVal ColVal As Long) As System.Drawing.Color
     Return Value2Color(ColVal).ColorValue
   End Function
+
+  ''' <summary>Breaks the block reference of the handle into its objects, added to the space that holds it (the reference stays); False when it is no block reference.</summary>
+  Public Function InsertExplodeX(ByVal ObjHnd As Long) As Boolean
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Return False
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRef As BlockReference = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), BlockReference)
+      If BlkRef Is Nothing Then Return False
+      Dim SpcRec As BlockTableRecord = CurTrn.GetObject(BlkRef.BlockId, OpenMode.ForWrite)
+      For Each ExpEnt As Entity In SupExtBlockRef.ExplodedObjects(BlkRef, False)
+        SpcRec.AppendEntity(ExpEnt)
+        CurTrn.AddNewlyCreatedDBObject(ExpEnt, True)
+      Next
+      CurTrn.Commit()
+    End Using
+    Return True
+  End Function
+
+  ''' <summary>Erases every reference to the named block in the active drawing.</summary>
+  Public Sub InsertDeleteAll(ByVal BlkNam As String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return
+      For Each RefOid As ObjectId In BlkRec.GetBlockReferenceIds(True, False)
+        CurTrn.GetObject(RefOid, OpenMode.ForWrite).Erase()
+      Next
+      CurTrn.Commit()
+    End Using
+  End Sub
+
+  ''' <summary>Erases the named block from the active drawing when nothing refers to it.</summary>
+  Public Sub BlockPurgeX(ByVal BlkNam As String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return
+      Dim PrgCol As New ObjectIdCollection(New ObjectId() {BlkRec.ObjectId})
+      ActDbs.Purge(PrgCol)
+      If PrgCol.Count > 0 Then CurTrn.GetObject(BlkRec.ObjectId, OpenMode.ForWrite).Erase()
+      CurTrn.Commit()
+    End Using
+  End Sub
+
+  ''' <summary>The lower left and upper right corners of the named block's objects (block units); empty when there is no such block or nothing in it has extents.</summary>
+  Public Function BlockExtentsX(ByVal BlkNam As String) As List(Of PointXYZ)
+    Dim BlkExt As New DsExtents
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return New List(Of PointXYZ)
+      For Each EntOid As ObjectId In BlkRec
+        Try
+          Dim ObjExt As Extents3d = CType(CurTrn.GetObject(EntOid, OpenMode.ForRead), Entity).GeometricExtents
+          BlkExt.Apply(P3D2XYZ(ObjExt.MinPoint))
+          BlkExt.Apply(P3D2XYZ(ObjExt.MaxPoint))
+        Catch Exc As Teigha.Runtime.Exception
+        End Try
+      Next
+    End Using
+    If Not BlkExt.IsValid Then Return New List(Of PointXYZ)
+    Return New List(Of PointXYZ) From {BlkExt.MinPnt, BlkExt.MaxPnt}
+  End Function
 End Module
