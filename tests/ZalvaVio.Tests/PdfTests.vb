@@ -1,0 +1,141 @@
+Imports System.Reflection
+Imports System.Text
+Imports System.Windows.Forms
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports ZalvaVio
+
+''' <summary>
+''' PDF and plotting jobs: the PDF manager (ImpPdfFil, GenPdfMan), the PDF image import (ImgPdfImp)
+''' and the plot dialogs (GenPltFil, GenPltMrg), run behind the licence gate as the commands run them.
+''' Test PDFs are written here in plain PDF (Helvetica text, stroked and filled paths, RGB images).
+''' </summary>
+Public Class PdfTests
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "a11pdf")
+
+  ''' <summary>A PDF of US-letter pages (612 x 792) with the content streams given; Images are square RGB images /Im1, /Im2 ... of the sizes given, on every page.</summary>
+  Private Shared Function MakePdf(Name As String, Pages As String(), Optional Images As Integer() = Nothing) As String
+    Directory.CreateDirectory(WrkDir)
+    Images = If(Images, New Integer() {})
+    Dim Objs As New List(Of String) From {"<< /Type /Catalog /Pages 2 0 R >>", "", "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica >>"}
+    Dim XObj As New StringBuilder
+    For ImgIdx As Integer = 0 To Images.Length - 1
+      Dim Siz As Integer = Images(ImgIdx)
+      Dim Pix As New StringBuilder
+      For PixIdx As Integer = 1 To Siz * Siz
+        Pix.Append(ChrW(40 * (ImgIdx + 1))).Append(ChrW(PixIdx Mod 256)).Append(ChrW(200))
+      Next
+      Objs.Add("<< /Type /XObject /Subtype /Image /Width " & Siz & " /Height " & Siz & " /ColorSpace /DeviceRGB /BitsPerComponent 8 /Length " & Pix.Length & " >>" & vbLf & "stream" & vbLf & Pix.ToString & vbLf & "endstream")
+      XObj.Append("/Im" & (ImgIdx + 1) & " " & Objs.Count & " 0 R ")
+    Next
+    Dim Kids As New List(Of String)
+    For Each Content As String In Pages
+      Objs.Add("<< /Length " & Content.Length & " >>" & vbLf & "stream" & vbLf & Content & vbLf & "endstream")
+      Objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 612 792] /Contents " & Objs.Count & " 0 R /Resources << /Font << /F1 3 0 R >> /XObject << " & XObj.ToString & ">> >> >>")
+      Kids.Add(Objs.Count & " 0 R")
+    Next
+    Objs(1) = "<< /Type /Pages /Kids [" & String.Join(" ", Kids) & "] /Count " & Kids.Count & " >>"
+    Dim Pdf As New StringBuilder("%PDF-1.4" & vbLf)
+    Dim Offsets As New List(Of Integer)
+    For ObjIdx As Integer = 0 To Objs.Count - 1
+      Offsets.Add(Pdf.Length)
+      Pdf.Append(ObjIdx + 1 & " 0 obj" & vbLf & Objs(ObjIdx) & vbLf & "endobj" & vbLf)
+    Next
+    Dim XrfPos As Integer = Pdf.Length
+    Pdf.Append("xref" & vbLf & "0 " & Objs.Count + 1 & vbLf & "0000000000 65535 f " & vbLf)
+    For Each Off As Integer In Offsets
+      Pdf.Append(Off.ToString("0000000000") & " 00000 n " & vbLf)
+    Next
+    Pdf.Append("trailer" & vbLf & "<< /Size " & Objs.Count + 1 & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & XrfPos & vbLf & "%%EOF" & vbLf)
+    Dim PdfFil As String = Path.Combine(WrkDir, Name & ".pdf")
+    File.WriteAllBytes(PdfFil, Encoding.GetEncoding(28591).GetBytes(Pdf.ToString))
+    Return PdfFil
+  End Function
+
+  ''' <summary>
+  ''' Runs the action and answers the windows it opens: a message box is closed (as by Esc); a file
+  ''' dialog takes the next reply as its file name(s) and is accepted (cancelled when none is left);
+  ''' an input box takes the next reply (Nothing keeps its default) and is accepted. Returns the
+  ''' message texts, file dialog titles and input prompts in the order they came.
+  ''' </summary>
+  Private Shared Function Answer(Replies As String(), Act As Action) As List(Of String)
+    Dim Seen As New List(Of String), Done As New HashSet(Of Form), Nxt As Integer = 0
+    Dim Inst As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Using Tmr As New Timer With {.Interval = 50}
+      AddHandler Tmr.Tick,
+        Sub()
+          For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Done.Contains(Frm) OrElse Not Frm.Visible Then Continue For
+            Dim TxtFld As FieldInfo = Frm.GetType.GetField("msgbox_text", Inst)
+            Dim OwnFld As FieldInfo = Frm.GetType.GetField("owner", Inst)
+            Dim FilDlg As FileDialog = If(OwnFld Is Nothing, Nothing, TryCast(OwnFld.GetValue(Frm), FileDialog))
+            If TxtFld IsNot Nothing Then
+              Done.Add(Frm) : Seen.Add(CStr(TxtFld.GetValue(Frm))) : Frm.Close()
+            ElseIf FilDlg IsNot Nothing Then
+              Done.Add(Frm) : Seen.Add(FilDlg.Title)
+              If Nxt < Replies.Length Then
+                CType(GetType(FileDialog).GetField("fileNameComboBox", Inst).GetValue(FilDlg), ComboBox).Text = Replies(Nxt) : Nxt += 1
+                Frm.BeginInvoke(Sub() GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Inst).Invoke(FilDlg, {Nothing, EventArgs.Empty}))
+              Else
+                Frm.BeginInvoke(Sub() Frm.Close())
+              End If
+            ElseIf Frm.GetType Is GetType(Form) AndAlso Frm.AcceptButton IsNot Nothing Then
+              Done.Add(Frm) : Seen.Add(Frm.Controls.OfType(Of Label).First.Text)
+              If Nxt < Replies.Length Then
+                If Replies(Nxt) IsNot Nothing Then Frm.Controls.OfType(Of TextBox).First.Text = Replies(Nxt)
+                Nxt += 1
+              End If
+              Frm.BeginInvoke(Sub() Frm.AcceptButton.PerformClick())
+            End If
+          Next
+        End Sub
+      Tmr.Start()
+      Act()
+    End Using
+    Return Seen
+  End Function
+
+  ''' <summary>Calls the form's event handler of the name, as its control's event does.</summary>
+  Private Shared Sub Handler(Frm As Object, Name As String, Optional Args As EventArgs = Nothing)
+    Frm.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Frm, {Nothing, If(Args, EventArgs.Empty)})
+  End Sub
+
+  Private Shared Function Field(Frm As Object, Name As String) As Object
+    Return Frm.GetType.GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)?.GetValue(Frm)
+  End Function
+
+  Private Shared Function ModelObjects(Dwg As Drawing) As List(Of Entity)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Return Ms.Cast(Of ObjectId).Select(Function(Id) CType(Tr.GetObject(Id, OpenMode.ForRead), Entity)).ToList
+    End Using
+  End Function
+
+  ''' <summary>
+  ''' ImpPdfFil: the page's path and text are drawn into a block inserted at the point given, then
+  ''' exploded (the block and its reference go); Process without a file says so.
+  ''' </summary>
+  <Fact>
+  Public Sub ImportDrawsPageAtPoint()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("import", {"0 0 1 RG 2 w 72 72 m 172 72 l 172 144 l S BT /F1 10 Tf 72 300 Td (Hello PDF) Tj ET"})
+    AppSupport.FrmOpt = "TabIns"
+    Using Frm As New PdfManager
+      Frm.Show() : Application.DoEvents()
+      Assert.Equal({"No File Loaded"}, Answer({}, Sub() Handler(Frm, "Process_Click")))
+      Assert.Equal({"Select File"}, Answer({PdfFil}, Sub() Handler(Frm, "FilLod_Click")))
+      Assert.Equal(1, Frm.PagLst.SelectedIndices.Count)
+      Frm.InsHor.Text = "100" : Frm.InsVer.Text = "50" : Frm.InsScl.Text = "2"
+      Frm.InsExp.Checked = True : Frm.ZomExt.Checked = False : Frm.ImpFil.Checked = False
+      Dim Out As String = Drawing.Feed("", Sub() Handler(Frm, "Process_Click"))
+      Frm.Close()
+    End Using
+    Dim Objs As List(Of Entity) = ModelObjects(Dwg)
+    Dim Pln As Polyline = Objs.OfType(Of Polyline).Single
+    ' PDF (72,72) is 720 below the top of the page: (72,-720), doubled and moved to (100,50).
+    Assert.True(Pln.GetPoint3dAt(0).DistanceTo(New Point3d(244, -1390, 0)) < 0.001, Pln.GetPoint3dAt(0).ToString)
+    Assert.True(Pln.GetPoint3dAt(2).DistanceTo(New Point3d(444, -1246, 0)) < 0.001, Pln.GetPoint3dAt(2).ToString)
+    Assert.Contains("Hello PDF", Objs.OfType(Of MText).Single.Contents)
+    Assert.Empty(Objs.OfType(Of BlockReference))
+  End Sub
+End Class
