@@ -100,10 +100,6 @@ Public Class PdfTests
     Frm.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Frm, {Nothing, If(Args, EventArgs.Empty)})
   End Sub
 
-  Private Shared Function Field(Frm As Object, Name As String) As Object
-    Return Frm.GetType.GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)?.GetValue(Frm)
-  End Function
-
   Private Shared Function ModelObjects(Dwg As Drawing) As List(Of Entity)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
@@ -127,7 +123,7 @@ Public Class PdfTests
       Assert.Equal(1, Frm.PagLst.SelectedIndices.Count)
       Frm.InsHor.Text = "100" : Frm.InsVer.Text = "50" : Frm.InsScl.Text = "2"
       Frm.InsExp.Checked = True : Frm.ZomExt.Checked = False : Frm.ImpFil.Checked = False
-      Dim Out As String = Drawing.Feed("", Sub() Handler(Frm, "Process_Click"))
+      Drawing.Feed("", Sub() Handler(Frm, "Process_Click"))
       Frm.Close()
     End Using
     Dim Objs As List(Of Entity) = ModelObjects(Dwg)
@@ -137,5 +133,72 @@ Public Class PdfTests
     Assert.True(Pln.GetPoint3dAt(2).DistanceTo(New Point3d(444, -1246, 0)) < 0.001, Pln.GetPoint3dAt(2).ToString)
     Assert.Contains("Hello PDF", Objs.OfType(Of MText).Single.Contents)
     Assert.Empty(Objs.OfType(Of BlockReference))
+  End Sub
+
+  ''' <summary>
+  ''' GenPdfMan: files are listed (a second file of the same name is refused), a search marks the
+  ''' pages that hold the words, the marked pages are merged into a new file that joins the list,
+  ''' and the text of marked pages is written beside each file.
+  ''' </summary>
+  <Fact>
+  Public Sub ManagerSearchesMergesAndExtractsText()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("plan", {"BT /F1 10 Tf 72 700 Td (First sheet) Tj ET", "BT /F1 10 Tf 72 700 Td (Second sheet) Tj ET"})
+    Dim MrgFil As String = Path.Combine(WrkDir, "merged.pdf")
+    For Each OldFil As String In Directory.GetFiles(WrkDir, "*.txt").Concat({MrgFil})
+      File.Delete(OldFil)
+    Next
+    AppSupport.FrmOpt = "TabToo"
+    Using Frm As New PdfManager
+      Frm.Show() : Application.DoEvents()
+      Assert.Equal({"Select Files"}, Answer({PdfFil}, Sub() Handler(Frm, "TooOpn_Click")))
+      Assert.Contains("DS> File Named [plan] Already Loaded", Drawing.Feed("", Sub() Answer({PdfFil}, Sub() Handler(Frm, "TooOpn_Click"))))
+      Dim TopNod As TreeNode = CType(Frm.Controls.Find("PdfTre", True).Single, TreeView).Nodes(0)
+      Assert.Equal(1, TopNod.Nodes.Count)
+      Answer({"Second"}, Sub() Handler(Frm, "TooPagSrcTxt_Click"))
+      Assert.Equal({"PagStd", "PagFnd"}, TopNod.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(Nod) Nod.ImageKey))
+      Handler(Frm, "TooPagSelAll_Click")
+      Assert.Equal({"Designate Output File"}, Answer({MrgFil}, Sub() Handler(Frm, "TopAssPdf_Click")))
+      Assert.Equal({"plan", "merged"}, TopNod.Nodes.Cast(Of TreeNode).Select(Function(Nod) Nod.Name))
+      Assert.Equal(2, TopNod.Nodes(1).Nodes.Count)
+      Handler(Frm, "TooPagSelAll_Click")
+      Handler(Frm, "TopExtTxt_Click")
+      Frm.Close()
+    End Using
+    Assert.Equal("First sheet", File.ReadAllText(Path.Combine(WrkDir, "plan (001).txt")).Trim)
+    Assert.Equal("Second sheet", File.ReadAllText(Path.Combine(WrkDir, "merged (002).txt")).Trim)
+  End Sub
+
+  ''' <summary>
+  ''' The file menu's Export Layouts (PdfExpLyo, joined by Handles): each marked page gets a copy of
+  ''' the layout "Source" named after the file and page, holding the page scaled by the factor given
+  ''' and set on its lower edge; without a layout "Source" it says so.
+  ''' </summary>
+  <Fact>
+  Public Sub ExportLayoutsPlacesPagesOnSheets()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("sheets", {"0 0 1 RG 72 72 m 172 72 l 172 144 l S"})
+    AppSupport.FrmOpt = "TabToo"
+    Using Frm As New PdfManager
+      Frm.Show() : Application.DoEvents()
+      Answer({PdfFil}, Sub() Handler(Frm, "TooOpn_Click"))
+      Dim PdfTre As TreeView = Frm.Controls.Find("PdfTre", True).Single
+      PdfTre.SelectedNode = PdfTre.Nodes(0).Nodes(0)
+      Handler(Frm, "TooPagSelAll_Click")
+      Assert.Equal({"Layout named 'Source' not found"}, Answer({}, Sub() Handler(Frm, "PdfExpLyo_Click")))
+      LayoutManager.Current.RenameLayout("Layout1", "Source")
+      Assert.Equal({"Enter the scale factor for placing the block into the paper space sheets, this value is usually a very small number."},
+                   Answer({"0.5"}, Sub() Handler(Frm, "PdfExpLyo_Click")))
+      Assert.Equal("PagStd", PdfTre.Nodes(0).Nodes(0).Nodes(0).ImageKey)
+      Frm.Close()
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lyo As Layout = Tr.GetObject(LayoutManager.Current.GetLayoutId("sheets (001)"), OpenMode.ForRead)
+      Dim Ps As BlockTableRecord = Tr.GetObject(Lyo.BlockTableRecordId, OpenMode.ForRead)
+      Dim Pln As Polyline = Ps.Cast(Of ObjectId).Select(Function(Id) Tr.GetObject(Id, OpenMode.ForRead)).OfType(Of Polyline).Single
+      ' The page path (72,-720) (172,-720) (172,-648) is 72 high: halved and lifted by 36.
+      Assert.True(Pln.GetPoint3dAt(0).DistanceTo(New Point3d(36, -324, 0)) < 0.001, Pln.GetPoint3dAt(0).ToString)
+      Assert.True(Pln.GetPoint3dAt(2).DistanceTo(New Point3d(86, -288, 0)) < 0.001, Pln.GetPoint3dAt(2).ToString)
+    End Using
   End Sub
 End Class
