@@ -201,4 +201,31 @@ Public Class PdfTests
       Assert.True(Pln.GetPoint3dAt(2).DistanceTo(New Point3d(86, -288, 0)) < 0.001, Pln.GetPoint3dAt(2).ToString)
     End Using
   End Sub
+
+  ''' <summary>
+  ''' ImgPdfImp: the file's images of at least the minimum pixel count are listed with their page and
+  ''' name; OK without a chosen row says so, and a cancelled pick brings the dialog back with nothing
+  ''' placed. (Placing writes the PNG by Bitmap.Save with a "\" path, which Mono's native image
+  ''' writer takes as part of the file name: MONO_IOMAP does not reach it.)
+  ''' </summary>
+  <Fact>
+  Public Sub ImageImportListsImagesOfMinimumSize()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("pics", {"q 100 0 0 100 72 600 cm /Im1 Do Q q 50 0 0 50 300 600 cm /Im2 Do Q"}, {20, 10})
+    Using Frm As New ImgPdfImport
+      Frm.Show() : Application.DoEvents()
+      CType(Frm.Controls.Find("MinSiz", True).Single, TextBox).Text = "256"
+      Dim Seen As List(Of String) = Nothing
+      Drawing.Feed("", Sub() Seen = Answer({PdfFil}, Sub() Handler(Frm, "FilSel_Click")))
+      Assert.Equal({"Select Document File"}, Seen)
+      Dim WrkGrd As DataGridView = Frm.Controls.Find("WrkGrd", True).Single
+      ' The 10 x 10 image (100 pixels) is under the minimum of 256.
+      Assert.Equal({"pics-1-Im1"}, WrkGrd.Rows.Cast(Of DataGridViewRow).Select(Function(Row) CStr(Row.Cells(2).Value)))
+      Assert.Equal({"No Record Selected"}, Answer({}, Sub() Handler(Frm, "Accept_Click")))
+      WrkGrd.CurrentCell = WrkGrd(2, 0)
+      Drawing.Feed("*cancel*" & vbLf, Sub() Handler(Frm, "Accept_Click"))
+      Assert.True(Frm.Visible)
+    End Using
+    Assert.Empty(ModelObjects(Dwg).OfType(Of RasterImage))
+  End Sub
 End Class
