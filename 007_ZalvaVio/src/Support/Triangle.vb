@@ -1,0 +1,139 @@
+Imports Teigha.Geometry
+
+''' <summary>
+''' A triangle of a surface by its three corners (A, B, C) and a number of the caller's (Index). Plan
+''' measures (Encloses, Area2D, Clockwise) take X and Y only; ElevationAt, Slope and Volume use the
+''' plane through the corners.
+''' </summary>
+Public Class Triangle
+  Public PointA As Point3d
+  Public PointB As Point3d
+  Public PointC As Point3d
+  Public Index As Int32
+
+  Public Sub New(ByVal PntA As Point3d, ByVal PntB As Point3d, ByVal PntC As Point3d, ByVal TriInd As Int32)
+    PointA = PntA : PointB = PntB : PointC = PntC : Index = TriInd
+  End Sub
+
+  ''' <summary>Corner 0, 1 or 2 (A, B, C); any other index gives the centroid.</summary>
+  Default Public ReadOnly Property Item(ByVal PntInd As Int32) As Point3d
+    Get
+      Select Case PntInd
+        Case 0 : Return PointA
+        Case 1 : Return PointB
+        Case 2 : Return PointC
+        Case Else : Return New Point3d((PointA.X + PointB.X + PointC.X) / 3, (PointA.Y + PointB.Y + PointC.Y) / 3, (PointA.Z + PointB.Z + PointC.Z) / 3)
+      End Select
+    End Get
+  End Property
+
+  ''' <summary>The corners A, B, C.</summary>
+  Public ReadOnly Property Points As List(Of Point3d)
+    Get
+      Return New List(Of Point3d) From {PointA, PointB, PointC}
+    End Get
+  End Property
+
+  ''' <summary>The edges AB, BC, CA.</summary>
+  Public ReadOnly Property Segments As List(Of Segment)
+    Get
+      Return New List(Of Segment) From {New Segment(PointA, PointB), New Segment(PointB, PointC), New Segment(PointC, PointA)}
+    End Get
+  End Property
+
+  Public ReadOnly Property SideAB As Double
+    Get
+      Return PointA.DistanceTo(PointB)
+    End Get
+  End Property
+
+  Public ReadOnly Property SideBC As Double
+    Get
+      Return PointB.DistanceTo(PointC)
+    End Get
+  End Property
+
+  Public ReadOnly Property SideCA As Double
+    Get
+      Return PointC.DistanceTo(PointA)
+    End Get
+  End Property
+
+  ''' <summary>Twice the signed plan area: positive when A, B, C run counter-clockwise.</summary>
+  Private Function Cross2D() As Double
+    Return (PointB.X - PointA.X) * (PointC.Y - PointA.Y) - (PointC.X - PointA.X) * (PointB.Y - PointA.Y)
+  End Function
+
+  ''' <summary>The normal of the plane through the corners (length twice the sloped area).</summary>
+  Private Function Normal() As Vector3d
+    Return PointA.GetVectorTo(PointB).CrossProduct(PointA.GetVectorTo(PointC))
+  End Function
+
+  Public ReadOnly Property Area2D As Double
+    Get
+      Return Math.Abs(Cross2D()) / 2
+    End Get
+  End Property
+
+  Public ReadOnly Property Area3D As Double
+    Get
+      Return Normal.Length / 2
+    End Get
+  End Property
+
+  ''' <summary>True when A, B, C run clockwise in plan.</summary>
+  Public ReadOnly Property Clockwise As Boolean
+    Get
+      Return Cross2D() < 0
+    End Get
+  End Property
+
+  ''' <summary>The steepest rise over run of the triangle's plane (0 for a flat one); a vertical one gives infinity.</summary>
+  Public ReadOnly Property Slope As Double
+    Get
+      Dim NrmVec As Vector3d = Normal()
+      Return Math.Sqrt(NrmVec.X * NrmVec.X + NrmVec.Y * NrmVec.Y) / Math.Abs(NrmVec.Z)
+    End Get
+  End Property
+
+  ''' <summary>Turns the corners' order (B and C change places).</summary>
+  Public Sub Reverse()
+    Dim TmpPnt As Point3d = PointB : PointB = PointC : PointC = TmpPnt
+  End Sub
+
+  ''' <summary>True when the point lies inside the triangle or on its edges, in plan.</summary>
+  Public Function Encloses(ByVal ChkPnt As Point3d) As Boolean
+    Dim Sd1 As Double = (PointB.X - PointA.X) * (ChkPnt.Y - PointA.Y) - (ChkPnt.X - PointA.X) * (PointB.Y - PointA.Y)
+    Dim Sd2 As Double = (PointC.X - PointB.X) * (ChkPnt.Y - PointB.Y) - (ChkPnt.X - PointB.X) * (PointC.Y - PointB.Y)
+    Dim Sd3 As Double = (PointA.X - PointC.X) * (ChkPnt.Y - PointC.Y) - (ChkPnt.X - PointC.X) * (PointA.Y - PointC.Y)
+    Return (Sd1 >= 0 AndAlso Sd2 >= 0 AndAlso Sd3 >= 0) OrElse (Sd1 <= 0 AndAlso Sd2 <= 0 AndAlso Sd3 <= 0)
+  End Function
+
+  ''' <summary>The Z of the triangle's plane above the point's X and Y.</summary>
+  Public Function ElevationAt(ByVal ChkPnt As Point3d) As Double
+    Dim NrmVec As Vector3d = Normal()
+    Return PointA.Z - (NrmVec.X * (ChkPnt.X - PointA.X) + NrmVec.Y * (ChkPnt.Y - PointA.Y)) / NrmVec.Z
+  End Function
+
+  ''' <summary>The volume between this triangle and the other above the same plan (this one's plan area): positive where the other lies higher.</summary>
+  Public Function Volume(ByVal CmpTri As Triangle) As Double
+    Return Area2D * ((CmpTri.PointA.Z + CmpTri.PointB.Z + CmpTri.PointC.Z) - (PointA.Z + PointB.Z + PointC.Z)) / 3
+  End Function
+End Class
+
+''' <summary>Surfaces of triangles (issue 14 holds the rest).</summary>
+Public Module Triangulation
+  ''' <summary>Cut and fill between two surfaces: areas (plan: cut, fill, neither, total; sloped: first and second) and volumes.</summary>
+  Public Structure VolResults
+    Dim CutAre As Double
+    Dim FilAre As Double
+    Dim NonAre As Double
+    Dim TotAre As Double
+    Dim FltAre As Double
+    Dim PriAre As Double
+    Dim SecAre As Double
+    Dim CutVol As Double
+    Dim FilVol As Double
+    Dim ValRes As Boolean
+  End Structure
+End Module
