@@ -636,6 +636,7 @@ Namespace Bricscad.EditorInput
       Dim msg As String = If(options.Message <> "", options.Message, options.MessageForAdding)
       Dim s As String = Ask(msg.TrimEnd & " ")
       If IsCancel(s) Then Return New PromptSelectionResult(PromptStatus.Cancel, Nothing)
+      If options.TakeKeyword(s) Then Return New PromptSelectionResult(PromptStatus.Keyword, Nothing)
       Dim ids As New List(Of ObjectId)
       Dim found As Integer = 0
       For Each part As String In s.Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)
@@ -676,6 +677,7 @@ Namespace Bricscad.EditorInput
     End Function
     Public Sub SetImpliedSelection(selectedObjects() As ObjectId)
       _doc.Pickfirst = If(selectedObjects, New ObjectId() {}).ToList
+      _doc.OnImpliedSelectionChanged()
     End Sub
     Friend Function RaisePointMonitor(ctx As InputPointContext) As String
       Dim e As New PointMonitorEventArgs(ctx)

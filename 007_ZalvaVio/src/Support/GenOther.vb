@@ -773,29 +773,73 @@ Public Module GenOther
   Public Function Value2System(ByVal ColVal As Long) As System.Drawing.Color
     Return Value2Color(ColVal).ColorValue
   End Function
-
-  ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
-  Public Function LayerCheckAddX(ByVal LayNam As String) As String
-    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
-      LayerCheckOidX(ActDbs, CurTrn, LayNam)
-      CurTrn.Commit()
-    End Using
-    Return LayNam
+  ''' <summary>The named dictionary under the drawing's named objects; Nothing when it is not there and Make is False.</summary>
+  Private Function XRecordDict(ByVal CurTrn As Transaction, ByVal DicNam As String, ByVal Make As Boolean) As DBDictionary
+    Dim NodDic As DBDictionary = CurTrn.GetObject(ActDbs.NamedObjectsDictionaryId, OpenMode.ForRead)
+    If NodDic.Contains(DicNam) Then Return CurTrn.GetObject(NodDic.GetAt(DicNam), OpenMode.ForWrite)
+    If Not Make Then Return Nothing
+    NodDic.UpgradeOpen()
+    Dim NewDic As New DBDictionary
+    NodDic.SetAt(DicNam, NewDic)
+    CurTrn.AddNewlyCreatedDBObject(NewDic, True)
+    Return NewDic
   End Function
 
-  ''' <summary>The handle of the multiline text in the dimension's block; -1 when there is none (or the object is no dimension).</summary>
-  Public Function DimGetMtextX(ByVal ObjHnd As Long) As Long
-    Dim CurOid As ObjectId = HndOid(ObjHnd)
-    If CurOid.IsNull Then Return -1
+  ''' <summary>Removes the named dictionary of records (see XRecordSetX) from the active drawing, with all its records.</summary>
+  Public Sub XRecordPurgeX(ByVal DicNam As String)
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
-      Dim CurDim As Dimension = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Dimension)
-      If CurDim Is Nothing OrElse CurDim.DimBlockId.IsNull Then Return -1
-      Dim DimBlk As BlockTableRecord = CurTrn.GetObject(CurDim.DimBlockId, OpenMode.ForRead)
-      For Each EntOid As ObjectId In DimBlk
-        If TypeOf CurTrn.GetObject(EntOid, OpenMode.ForRead) Is MText Then Return EntOid.Handle.Value
-      Next
+      Dim NodDic As DBDictionary = CurTrn.GetObject(ActDbs.NamedObjectsDictionaryId, OpenMode.ForWrite)
+      If NodDic.Contains(DicNam) Then
+        CurTrn.GetObject(NodDic.GetAt(DicNam), OpenMode.ForWrite).Erase()
+        NodDic.Remove(DicNam)
+      End If
+      CurTrn.Commit()
     End Using
-    Return -1
+  End Sub
+
+  ''' <summary>Writes the record of the key (group codes and values) into the named dictionary of the active drawing, made when missing; it replaces a record of that key.</summary>
+  Public Sub XRecordSetX(ByVal DicNam As String, ByVal RecKey As String, ByVal TypCod() As Short, ByVal ValStr() As String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim RecDic As DBDictionary = XRecordDict(CurTrn, DicNam, True)
+      Dim ResBuf As New ResultBuffer
+      For ValIdx As Integer = 0 To TypCod.Length - 1
+        ResBuf.Add(New TypedValue(TypCod(ValIdx), ValStr(ValIdx)))
+      Next
+      Dim NewRec As New Xrecord
+      NewRec.Data = ResBuf
+      If RecDic.Contains(RecKey) Then CurTrn.GetObject(RecDic.GetAt(RecKey), OpenMode.ForWrite).Erase()
+      RecDic.SetAt(RecKey, NewRec)
+      CurTrn.AddNewlyCreatedDBObject(NewRec, True)
+      CurTrn.Commit()
+    End Using
+  End Sub
+
+  ''' <summary>The keys of the records in the named dictionary of the active drawing; empty when it is not there.</summary>
+  Public Function XRecordKeysX(ByVal DicNam As String) As List(Of String)
+    Dim RetLst As New List(Of String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim RecDic As DBDictionary = XRecordDict(CurTrn, DicNam, False)
+      If RecDic IsNot Nothing Then
+        For Each DicEnt As DBDictionaryEntry In RecDic
+          RetLst.Add(DicEnt.Key)
+        Next
+      End If
+    End Using
+    Return RetLst
+  End Function
+
+  ''' <summary>Reads the record of the key from the named dictionary of the active drawing: its group codes and values; False when there is none.</summary>
+  Public Function XRecordGetX(ByVal DicNam As String, ByVal RecKey As String, ByRef TypCod() As Short, ByRef ValStr() As Object) As Boolean
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim RecDic As DBDictionary = XRecordDict(CurTrn, DicNam, False)
+      If RecDic Is Nothing OrElse Not RecDic.Contains(RecKey) Then Return False
+      Dim CurRec As Xrecord = TryCast(CurTrn.GetObject(RecDic.GetAt(RecKey), OpenMode.ForRead), Xrecord)
+      If CurRec Is Nothing Then Return False
+      Dim TypVal() As TypedValue = CurRec.Data.AsArray
+      TypCod = TypVal.Select(Function(T) T.TypeCode).ToArray
+      ValStr = TypVal.Select(Function(T) T.Value).ToArray
+    End Using
+    Return True
   End Function
 
   ''' <summary>The corners of the multiline text's box: lower left, upper left, upper right, lower right.</summary>
@@ -855,5 +899,109 @@ Public Module GenOther
       RetLst.Add(CurGrp)
     Next
     Return RetLst.Select(Function(Grp) Grp.OrderByDescending(Function(I) ExtLst(I).MaxPoint.Y).ThenBy(Function(I) ExtLst(I).MinPoint.X).Select(Function(I) OidLst(I)).ToList).ToList
+  End Function
+
+  ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
+  Public Function LayerCheckAddX(ByVal LayNam As String) As String
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      LayerCheckOidX(ActDbs, CurTrn, LayNam)
+      CurTrn.Commit()
+    End Using
+    Return LayNam
+  End Function
+
+  ''' <summary>The handle of the multiline text in the dimension's block; -1 when there is none (or the object is no dimension).</summary>
+  Public Function DimGetMtextX(ByVal ObjHnd As Long) As Long
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Return -1
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurDim As Dimension = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Dimension)
+      If CurDim Is Nothing OrElse CurDim.DimBlockId.IsNull Then Return -1
+      Dim DimBlk As BlockTableRecord = CurTrn.GetObject(CurDim.DimBlockId, OpenMode.ForRead)
+      For Each EntOid As ObjectId In DimBlk
+        If TypeOf CurTrn.GetObject(EntOid, OpenMode.ForRead) Is MText Then Return EntOid.Handle.Value
+      Next
+    End Using
+    Return -1
+  End Function
+  ''' <summary>
+  ''' The selection filter (group 2) of the named block's references: its name and those of its
+  ''' anonymous copies (dynamic references), the "*" written "`*": "DOOR,`*U12".
+  ''' </summary>
+  Public Function BlockNames(ByVal BlkNam As String) As String
+    Dim RetLst As New List(Of String) From {BlkNam}
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return BlkNam
+      Dim BlkTbl As BlockTable = CurTrn.GetObject(ActDbs.BlockTableId, OpenMode.ForRead)
+      For Each BlkOid As ObjectId In BlkTbl
+        Dim AnoRec As BlockTableRecord = CurTrn.GetObject(BlkOid, OpenMode.ForRead)
+        If AnoRec.IsAnonymous AndAlso Not AnoRec.IsLayout Then
+          For Each EntOid As ObjectId In ModelSpace(ActDbs, OpenMode.ForRead)
+            Dim BlkRef As BlockReference = TryCast(CurTrn.GetObject(EntOid, OpenMode.ForRead), BlockReference)
+            If BlkRef IsNot Nothing AndAlso BlkRef.BlockTableRecord = AnoRec.ObjectId AndAlso BlkRef.DynamicBlockTableRecord = BlkRec.ObjectId Then
+              RetLst.Add("`" & AnoRec.Name) : Exit For
+            End If
+          Next
+        End If
+      Next
+    End Using
+    Return String.Join(",", RetLst)
+  End Function
+  ''' <summary>Breaks the block reference of the handle into its objects, added to the space that holds it (the reference stays); False when it is no block reference.</summary>
+  Public Function InsertExplodeX(ByVal ObjHnd As Long) As Boolean
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Return False
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRef As BlockReference = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), BlockReference)
+      If BlkRef Is Nothing Then Return False
+      Dim SpcRec As BlockTableRecord = CurTrn.GetObject(BlkRef.BlockId, OpenMode.ForWrite)
+      For Each ExpEnt As Entity In SupExtBlockRef.ExplodedObjects(BlkRef, False)
+        SpcRec.AppendEntity(ExpEnt)
+        CurTrn.AddNewlyCreatedDBObject(ExpEnt, True)
+      Next
+      CurTrn.Commit()
+    End Using
+    Return True
+  End Function
+  ''' <summary>Erases every reference to the named block in the active drawing.</summary>
+  Public Sub InsertDeleteAll(ByVal BlkNam As String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return
+      For Each RefOid As ObjectId In BlkRec.GetBlockReferenceIds(True, False)
+        CurTrn.GetObject(RefOid, OpenMode.ForWrite).Erase()
+      Next
+      CurTrn.Commit()
+    End Using
+  End Sub
+  ''' <summary>Erases the named block from the active drawing when nothing refers to it.</summary>
+  Public Sub BlockPurgeX(ByVal BlkNam As String)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return
+      Dim PrgCol As New ObjectIdCollection(New ObjectId() {BlkRec.ObjectId})
+      ActDbs.Purge(PrgCol)
+      If PrgCol.Count > 0 Then CurTrn.GetObject(BlkRec.ObjectId, OpenMode.ForWrite).Erase()
+      CurTrn.Commit()
+    End Using
+  End Sub
+  ''' <summary>The lower left and upper right corners of the named block's objects (block units); empty when there is no such block or nothing in it has extents.</summary>
+  Public Function BlockExtentsX(ByVal BlkNam As String) As List(Of PointXYZ)
+    Dim BlkExt As New DsExtents
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return New List(Of PointXYZ)
+      For Each EntOid As ObjectId In BlkRec
+        Try
+          Dim ObjExt As Extents3d = CType(CurTrn.GetObject(EntOid, OpenMode.ForRead), Entity).GeometricExtents
+          BlkExt.Apply(P3D2XYZ(ObjExt.MinPoint))
+          BlkExt.Apply(P3D2XYZ(ObjExt.MaxPoint))
+        Catch Exc As Teigha.Runtime.Exception
+        End Try
+      Next
+    End Using
+    If Not BlkExt.IsValid Then Return New List(Of PointXYZ)
+    Return New List(Of PointXYZ) From {BlkExt.MinPnt, BlkExt.MaxPnt}
   End Function
 End Module

@@ -1,0 +1,360 @@
+' Issue 9, the drawing dialogs: each dialog is made as its command makes it (behind the licence
+' gate), its controls set and its button handlers called as a click calls them. A file picked in
+' a modal file dialog is given to the form as that pick leaves it (its side drawing and list).
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports CadApp = Bricscad.ApplicationServices.Application
+Imports ZalvaVio
+
+Public Class DwgDialogTests
+  ''' <summary>A form's control (a WithEvents property) or field.</summary>
+  Private Shared Function Fld(Of T)(Frm As Object, Name As String) As T
+    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+    If Prp IsNot Nothing Then Return CType(Prp.GetValue(Frm), T)
+    Return CType(Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
+  End Function
+  Private Shared Sub SetFld(Frm As Object, Name As String, Value As Object)
+    Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Frm, Value)
+  End Sub
+  ''' <summary>Calls a form's event handler (a button's Click and the like) as the event does.</summary>
+  Private Shared Sub Fire(Frm As Object, Handler As String, Optional Args As Object() = Nothing)
+    Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, If(Args, {Frm, EventArgs.Empty}))
+  End Sub
+  Private Shared Function Temp(Name As String) As String
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a9tests")
+    Directory.CreateDirectory(Dir)
+    Return Path.Combine(Dir, Name)
+  End Function
+  ''' <summary>A drawing file made by the action given (in a transaction of a new drawing).</summary>
+  Private Shared Function SaveDrawing(Name As String, Fill As Action(Of Database, Transaction)) As String
+    Dim FilNam As String = Temp(Name)
+    Using Db As New Database(True, True)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Fill(Db, Tr)
+        Tr.Commit()
+      End Using
+      Db.SaveAs(FilNam, DwgVersion.Current)
+    End Using
+    Return FilNam
+  End Function
+  Private Shared Function ReadSide(FilNam As String) As Database
+    Dim Db As New Database(False, False)
+    Db.ReadDwgFile(FilNam, FileShare.ReadWrite, False, Nothing)
+    Return Db
+  End Function
+  Private Shared Function UcsNames(Db As Database) As List(Of String)
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      Return CType(Tr.GetObject(Db.UcsTableId, OpenMode.ForRead), UcsTable).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), UcsTableRecord).Name).ToList
+    End Using
+  End Function
+
+  ''' <summary>DwgImpUcs: the selected UCS of the picked drawing (its values shown) is copied into the active drawing; OK with no file picked copies nothing.</summary>
+  <Fact>
+  Public Sub ImpUcsCopiesSelectedUcs()
+    Dim Src As String = SaveDrawing("ucs.dwg", Sub(Db, Tr)
+                                                Dim Tbl As UcsTable = Tr.GetObject(Db.UcsTableId, OpenMode.ForWrite)
+                                                Tbl.Add(New UcsTableRecord With {.Name = "North", .Origin = New Point3d(1, 2, 3), .XAxis = Vector3d.YAxis, .YAxis = -Vector3d.XAxis})
+                                                Tbl.Add(New UcsTableRecord With {.Name = "South"})
+                                              End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgImpUCS
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Empty(UcsNames(Dwg.Doc.Database))
+    Using Frm As New DwgImpUCS
+      SetFld(Frm, "DatBas", ReadSide(Src))
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "UcsLst")
+      Lst.Items.AddRange({"North", "South"})
+      Lst.SetSelected(0, True)
+      Fire(Frm, "UcsLst_SelectedIndexChanged")
+      Assert.Equal("1", Fld(Of Label)(Frm, "OrgHor").Text)
+      Assert.Equal("1", Fld(Of Label)(Frm, "XaxVer").Text)
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal({"North"}, UcsNames(Dwg.Doc.Database))
+  End Sub
+
+  ''' <summary>DwgImpFlt: the picked drawing's layer filters are listed and the selected one is added to the active drawing; none selected says so.</summary>
+  <Fact>
+  Public Sub ImpFltCopiesSelectedFilter()
+    Dim Src As String = SaveDrawing("filters.dwg", Sub(Db, Tr)
+                                                    Dim Tre = Db.LayerFilters
+                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Walls", .FilterExpression = "NAME==""A-WALL*"""})
+                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Doors", .FilterExpression = "NAME==""A-DOOR*"""})
+                                                    Db.LayerFilters = Tre
+                                                  End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgImpFilter
+      Fire(Frm, "ReadFilters", {Src})
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FltLst")
+      Assert.Equal(2, Lst.Items.Count)
+      Assert.Contains("No Filter Selected!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      Lst.SetSelected(Lst.Items.IndexOf("Walls"), True)
+      Fire(Frm, "FltLst_SelectedIndexChanged")
+      Assert.Equal("NAME==""A-WALL*""", Fld(Of Label)(Frm, "FltExp").Text)
+      Assert.Contains("1 Layer Filter(s) Imported!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+    End Using
+    Dim Got = Dwg.Doc.Database.LayerFilters.Root.NestedFilters
+    Assert.Equal("Walls", Got.Single.Name)
+  End Sub
+
+  ''' <summary>DwgCmpMul: each drawing is compared with the first, names lacking or added per category; a single drawing is refused.</summary>
+  <Fact>
+  Public Sub CmpMulListsDifferencesWithFirstDrawing()
+    Dim Bas As String = SaveDrawing("base.dwg", Sub(Db, Tr)
+                                                 CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "Walls"})
+                                               End Sub)
+    Dim Oth As String = SaveDrawing("other.dwg", Sub(Db, Tr)
+                                                  CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "Doors"})
+                                                  CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForWrite), BlockTable).Add(New BlockTableRecord With {.Name = "Chair"})
+                                                End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgCompMulti
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FilLst")
+      Lst.Items.Add(Bas)
+      Assert.Contains("Select At Least Two Drawings To Compare!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      Lst.Items.Add(Oth)
+      Assert.Contains("3 Difference(s) Found!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      Dim Rows = Fld(Of DataGridView)(Frm, "ResGrd").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & ":" & r.Cells(2).Value & ":" & r.Cells(3).Value).ToList
+      Assert.Equal({"Layers:Walls:Not Found", "Layers:Doors:Added", "Blocks:Chair:Added"}, Rows)
+    End Using
+  End Sub
+
+  ''' <summary>DwgHisDia: the palette lists saved drawings as they open, the latest first.</summary>
+  <Fact>
+  Public Sub HisDiaListsOpenedDrawings()
+    Dim One As String = SaveDrawing("one.dwg", Sub(Db, Tr)
+                                               End Sub)
+    Dim Two As String = SaveDrawing("two.dwg", Sub(Db, Tr)
+                                               End Sub)
+    Dim Dwg As New Drawing
+    Using Ctl As New DwgHistory
+      Fire(Ctl, "DwgHistory_Load")
+      CadApp.DocumentManager.Open(One, False)
+      CadApp.DocumentManager.Open(Two, False)
+      Dim Lst As ListBox = Fld(Of ListBox)(Ctl, "HisLst")
+      Assert.Equal(Path.GetFullPath(Two), CStr(Lst.Items(0)))
+      Assert.Equal(Path.GetFullPath(One), CStr(Lst.Items(1)))
+      ' A double-click on the older one makes it current again.
+      Lst.SelectedIndex = 1
+      Fire(Ctl, "HisLst_DoubleClick")
+      Assert.Equal(Path.GetFullPath(One), CadApp.DocumentManager.MdiActiveDocument.Name)
+      Assert.Equal(Path.GetFullPath(One), CStr(Lst.Items(0)))
+    End Using
+  End Sub
+  Private Shared Sub AddLayer(Db As Database, Tr As Transaction, Name As String)
+    CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = Name})
+  End Sub
+  Private Shared Sub AddText(Db As Database, Tr As Transaction, Txt As String)
+    Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+    Ms.AppendEntity(New DBText With {.Position = New Point3d(1, 1, 0), .Height = 1, .TextString = Txt})
+    Ms.AppendEntity(New Line(Point3d.Origin, New Point3d(5, 5, 0)))
+  End Sub
+  Private Shared Function GridRows(Grd As DataGridView) As List(Of String)
+    Return Grd.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))).ToList
+  End Function
+
+  ''' <summary>DwgCmpDet: with Layers checked, the old drawing's layer missing from the new one and the new one's own are listed.</summary>
+  <Fact>
+  Public Sub CmpDetListsLayerDifferences()
+    Dim Old As String = SaveDrawing("old.dwg", Sub(Db, Tr) AddLayer(Db, Tr, "Walls"))
+    Dim Nw As String = SaveDrawing("new.dwg", Sub(Db, Tr) AddLayer(Db, Tr, "Doors"))
+    Dim Dwg As New Drawing
+    Using Frm As New DwgCompDetail
+      Fire(Frm, "MainForm_Load")
+      For Each Prp As PropertyInfo In Frm.GetType.GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Where(Function(p) p.Name.StartsWith("Chk") AndAlso p.PropertyType Is GetType(CheckBox))
+        CType(Prp.GetValue(Frm), CheckBox).Checked = (Prp.Name = "ChkLay")
+      Next
+      Fld(Of TextBox)(Frm, "OldFil").Text = Old
+      Fld(Of TextBox)(Frm, "NewFil").Text = Nw
+      Fire(Frm, "Accept_Click")
+      Dim Rows As List(Of String) = GridRows(Fld(Of DataGridView)(Frm, "ResGrd"))
+      Assert.Contains("Layers||Walls||Not Found", Rows)
+      Assert.Contains("Layers|||Doors|Added", Rows)
+    End Using
+  End Sub
+
+  ''' <summary>DwgSrcFil: only the drawing whose text holds the word is found; the selected result is queued to open on exit.</summary>
+  <Fact>
+  Public Sub SrcFilFindsDrawingWithWord()
+    Dim Hit As String = SaveDrawing("hit.dwg", Sub(Db, Tr) AddText(Db, Tr, "ANCHOR BOLT M8"))
+    Dim Mis As String = SaveDrawing("miss.dwg", Sub(Db, Tr) AddText(Db, Tr, "WASHER"))
+    Dim Dwg As New Drawing
+    AppSupport.OpnCol.Clear()
+    Using Frm As New DwgSearch
+      Fire(Frm, "MainForm_Load")
+      Fire(Frm, "Add2Grid", {Hit})
+      Fire(Frm, "Add2Grid", {Mis})
+      Fire(Frm, "Add2Grid", {Temp("notes.txt")})
+      Fld(Of CheckBox)(Frm, "SrcTxt").Checked = True
+      Fld(Of TextBox)(Frm, "SrcStr").Text = "bolt"
+      Fire(Frm, "StartStop_Click")
+      Dim Res As ListBox = Fld(Of ListBox)(Frm, "SrcRes")
+      Assert.Equal({Hit}, Res.Items.Cast(Of String).ToArray)
+      Assert.Equal({Hit & "|Search word(s) found in drawing.", Mis & "|"}, GridRows(Fld(Of DataGridView)(Frm, "PrcGrd")).Select(Function(r) String.Join("|", r.Split("|"c).Take(2))).ToArray)
+      Fld(Of CheckBox)(Frm, "OpnExi").Checked = True
+      Res.SetSelected(0, True)
+      Fire(Frm, "Cancel_Click")
+    End Using
+    Assert.Equal({Hit}, AppSupport.OpnCol.ToArray)
+  End Sub
+
+  ''' <summary>DwgImpVue: the selected view of the picked drawing, its values shown, is copied into the active drawing.</summary>
+  <Fact>
+  Public Sub ImpVueCopiesSelectedView()
+    Dim Src As String = SaveDrawing("views.dwg", Sub(Db, Tr)
+                                                  Dim Tbl As ViewTable = Tr.GetObject(Db.ViewTableId, OpenMode.ForWrite)
+                                                  Tbl.Add(New ViewTableRecord With {.Name = "Plan", .CenterPoint = New Point2d(5, 6), .Height = 10, .Width = 20, .Target = New Point3d(1, 2, 3)})
+                                                  Tbl.Add(New ViewTableRecord With {.Name = "Detail"})
+                                                End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgImpView
+      SetFld(Frm, "DatBas", ReadSide(Src))
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "VueLst")
+      Lst.Items.AddRange({"Plan", "Detail"})
+      Lst.SetSelected(0, True)
+      Fire(Frm, "VueLst_SelectedIndexChanged")
+      Assert.Equal("20", Fld(Of Control)(Frm, "VueWid").Text)
+      Assert.Equal("3", Fld(Of Control)(Frm, "TarElv").Text)
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Tbl As ViewTable = Tr.GetObject(Dwg.Doc.Database.ViewTableId, OpenMode.ForRead)
+      Assert.True(Tbl.Has("Plan"))
+      Assert.False(Tbl.Has("Detail"))
+      Assert.Equal(20.0, CType(Tr.GetObject(Tbl("Plan"), OpenMode.ForRead), ViewTableRecord).Width)
+    End Using
+  End Sub
+
+  ''' <summary>DwgInsMul: each drawing of the list goes into model space as a block named after its file, placed along the array row.</summary>
+  <Fact>
+  Public Sub InsMulInsertsDrawingsAlongRow()
+    Dim One As String = SaveDrawing("part1.dwg", Sub(Db, Tr) AddText(Db, Tr, "ONE"))
+    Dim Two As String = SaveDrawing("part2.dwg", Sub(Db, Tr) AddText(Db, Tr, "TWO"))
+    Dim Dwg As New Drawing
+    Using Frm As New DwgInsMulti
+      Fire(Frm, "MainForm_Load")
+      Dim Grd As DataGridView = Fld(Of DataGridView)(Frm, "PrcGrd")
+      Grd.Rows.Add("Model", "part1.dwg", Path.GetDirectoryName(One))
+      Grd.Rows.Add("Model", "part2.dwg", Path.GetDirectoryName(Two))
+      Fld(Of TextBox)(Frm, "InsHor").Text = "0" : Fld(Of TextBox)(Frm, "InsVer").Text = "0"
+      Fld(Of TextBox)(Frm, "SclHor").Text = "2" : Fld(Of TextBox)(Frm, "SclVer").Text = "2"
+      Fld(Of CheckBox)(Frm, "InsExp").Checked = False
+      Fld(Of CheckBox)(Frm, "UseArr").Checked = True
+      Fld(Of TextBox)(Frm, "ColCnt").Text = "5" : Fld(Of TextBox)(Frm, "ColWid").Text = "100"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Refs = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).ToList
+      Assert.Equal({"part1", "part2"}, Refs.Select(Function(r) r.Name).ToArray)
+      Assert.Equal(New Point3d(100, 0, 0), Refs(1).Position)
+      Assert.Equal(2.0, Refs(0).ScaleFactors.X)
+    End Using
+  End Sub
+
+  ''' <summary>Points a form's folder tree at a folder, as choosing it in the tree does.</summary>
+  Private Shared Sub PickFolder(Frm As Object, Dir As String)
+    Dim Tre As DotNetSupp.DirTreeX = Fld(Of DotNetSupp.DirTreeX)(Frm, "DirTre")
+    Dim Nod As TreeNode = Tre.TreVue.Nodes.Add(Dir, Path.GetFileName(Dir))
+    Nod.Tag = Dir
+    Tre.TreVue.SelectedNode = Nod
+  End Sub
+  Private Shared Function Folder(Name As String) As String
+    Dim Dir As String = Temp(Name)
+    If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
+    Directory.CreateDirectory(Dir)
+    Return Dir
+  End Function
+
+  ''' <summary>DwgPrpEdt: the folder's drawings are listed, the chosen one's title is shown, and the edited title is saved into the file.</summary>
+  <Fact>
+  Public Sub PrpEdtSavesEditedTitle()
+    Dim Dir As String = Folder("props")
+    For Each Nam As String In {"a.dwg", "b.dwg"}
+      File.Move(SaveDrawing(Nam, Sub(Db, Tr) AddText(Db, Tr, Nam)), Path.Combine(Dir, Nam))
+    Next
+    Using Db As Database = ReadSide(Path.Combine(Dir, "b.dwg"))
+      Db.SummaryInfo = New DatabaseSummaryInfoBuilder(Db.SummaryInfo) With {.Title = "Old Title"}.ToDatabaseSummaryInfo
+      Db.SaveAs(Path.Combine(Dir, "b.dwg"), DwgVersion.Current)
+    End Using
+    Dim Dwg As New Drawing
+    Using Frm As New DwgPropsEdit
+      Fire(Frm, "MainForm_Load")
+      PickFolder(Frm, Dir)
+      Fire(Frm, "DirTre_PathSelected")
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FilLst")
+      Assert.Equal({"a.dwg", "b.dwg"}, Lst.Items.Cast(Of String).ToArray)
+      Fld(Of ToolStripButton)(Frm, "BakFil").Checked = False
+      Lst.SelectedIndex = 1
+      Fire(Frm, "FilLst_SelectedIndexChanged")
+      Dim Tit As TextBox = Fld(Of TextBox)(Frm, "SumTit")
+      Assert.Equal("Old Title", Tit.Text)
+      Tit.Text = "New Title"
+      Fire(Frm, "MasSav_Click")
+    End Using
+    Using Db As Database = ReadSide(Path.Combine(Dir, "b.dwg"))
+      Assert.Equal("New Title", Db.SummaryInfo.Title)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Assert.Equal(2, CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
+      End Using
+    End Using
+  End Sub
+
+  ''' <summary>DwgOpnFil: the Details page lists the folder's drawings with their titles; the selected one is queued to open.</summary>
+  <Fact>
+  Public Sub OpnFilQueuesSelectedDrawing()
+    Dim Dir As String = Folder("open")
+    For Each Nam As String In {"p1.dwg", "p2.dwg"}
+      Using Db As New Database(True, True)
+        Db.SummaryInfo = New DatabaseSummaryInfoBuilder With {.Title = "Title " & Nam}.ToDatabaseSummaryInfo
+        Db.SaveAs(Path.Combine(Dir, Nam), DwgVersion.Current)
+      End Using
+    Next
+    File.WriteAllText(Path.Combine(Dir, "readme.txt"), "not a drawing")
+    Dim Dwg As New Drawing
+    AppSupport.OpnCol.Clear()
+    Using Frm As New DwgOpen
+      Fire(Frm, "MainForm_Load")
+      Dim Tab As TabControl = Fld(Of TabControl)(Frm, "OptTab")
+      Tab.SelectedTab = Tab.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "Details")
+      Fld(Of CheckBox)(Frm, "PrvTog").Checked = False
+      Fld(Of CheckBox)(Frm, "TitTog").Checked = True
+      PickFolder(Frm, Dir)
+      Fire(Frm, "DirTre_PathSelected")
+      Dim Grd As DataGridView = Fld(Of DataGridView)(Frm, "FilGrd")
+      Assert.Equal({"p1.dwg|Title p1.dwg", "p2.dwg|Title p2.dwg"}, Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("_Name").Value & "|" & r.Cells("_Title").Value).OrderBy(Function(x) x).ToArray)
+      Grd.ClearSelection()
+      Grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("_Name").Value) = "p2.dwg").Selected = True
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal({Dir & "\p2.dwg"}, AppSupport.OpnCol.ToArray)
+  End Sub
+
+  ''' <summary>DwgPrpPst: copied drawing properties on the clipboard are pasted into the active drawing, only the checked ones; other clipboard text leaves OK off.</summary>
+  <Fact>
+  Public Sub PrpPstPastesCheckedProperties()
+    Dim Dwg As New Drawing
+    Clipboard.SetText("Title" & ChrW(166) & "Not copied properties")
+    Using Frm As New DwgPropsPaste
+      Fire(Frm, "MainForm_Load")
+      Assert.False(Fld(Of Button)(Frm, "Accept").Enabled)
+    End Using
+    Clipboard.SetText(String.Join(vbCrLf, {"ClipVers" & ChrW(166) & "1", "Title" & ChrW(166) & "Site Plan", "Author" & ChrW(166) & "JD", "LastSavedBy" & ChrW(166) & "XX", "Custom" & ChrW(166) & "Rev|B"}))
+    Using Frm As New DwgPropsPaste
+      Fire(Frm, "MainForm_Load")
+      Assert.True(Fld(Of Button)(Frm, "Accept").Enabled)
+      For Each Nam As String In {"PstTit", "PstAut", "PstCus", "PstLsb"}
+        Fld(Of CheckBox)(Frm, Nam).Checked = (Nam <> "PstLsb")
+      Next
+      Fire(Frm, "Accept_Click")
+    End Using
+    Dim Sum As New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo)
+    Assert.Equal("Site Plan", Sum.Title)
+    Assert.Equal("JD", Sum.Author)
+    Assert.NotEqual("XX", Sum.LastSavedBy)
+    Assert.Equal("B", Sum.CustomPropertyTable("Rev"))
+  End Sub
+End Class
