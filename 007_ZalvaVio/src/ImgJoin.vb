@@ -62,7 +62,7 @@ Public Class ImgJoin
 
         For R As Int16 = 0 To PrcGrd.RowCount - 1
             For C As Int16 = 0 To PrcGrd.ColumnCount - 1
-                Dim TmpFle As String = Convert.ToString(PrcGrd(C, R).Value)
+                Dim TmpFle As String = System.Convert.ToString(PrcGrd(C, R).Value)
                 If IO.File.Exists(TmpFle) Then
                     SrcBmp(R, C) = Bitmap.FromFile(TmpFle)
                     ' Example: row heights 100 and 200 with column widths 300 and 150 give a 450 x

@@ -40,10 +40,6 @@ End Namespace
 Namespace Teigha.DatabaseServices
 
   Partial Public Structure DBDictionaryEntry
-    ''' <summary>The entry as a plain dictionary entry (key, boxed object id), as a For Each over the dictionary reads it.</summary>
-    Public Shared Widening Operator CType(entry As DBDictionaryEntry) As DictionaryEntry
-      Return New DictionaryEntry(entry.Key, entry.Value)
-    End Operator
   End Structure
 
   Partial Public Class Solid

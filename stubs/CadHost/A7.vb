@@ -223,9 +223,6 @@ Namespace Teigha.DatabaseServices
       Return row * _ColumnWidths.Count + column
     End Function
 
-    Public Function TextString(row As Integer, column As Integer, nOption As FormatOption) As String
-      Return Cells(row, column).TextString
-    End Function
     Public Function RowHeight(row As Integer) As Double
       CellAt(row, 0)
       Return _RowHeights(row)
@@ -393,9 +390,6 @@ Namespace Teigha.DatabaseServices
   ''' <summary>A table style's text height for each kind of row and its cell margins.</summary>
   Partial Public Class TableStyle
     Friend _TitleHeight As Double = 0.25, _HeaderHeight As Double = 0.18, _DataHeight As Double = 0.18
-    Public Property IsHeaderSuppressed As Boolean
-    Public Property HorizontalCellMargin As Double = 0.06
-    Public Property VerticalCellMargin As Double = 0.06
     Public Function TextHeight(rowType As RowType) As Double
       Select Case rowType
         Case RowType.TitleRow : Return _TitleHeight
@@ -415,83 +409,21 @@ Namespace Teigha.DatabaseServices
 
   ''' <summary>A multileader's leaders: each its dogleg direction, its leader lines added empty and given vertices at either end.</summary>
   Partial Public Class MLeader
-    Friend _Doglegs As New List(Of Vector3d)
-    Public Property DoglegLength As Double = 0.36
-    Public Property LandingGap As Double = 0.09
-    ''' <summary>A new leader (its dogleg along +X); returns its index.</summary>
-    Public Function AddLeader() As Integer
-      _Doglegs.Add(Vector3d.XAxis)
-      Return _Doglegs.Count - 1
-    End Function
-    ''' <summary>A new leader line, still without vertices, of the leader given; returns its index.</summary>
-    Public Function AddLeaderLine(leaderIndex As Integer) As Integer
-      If leaderIndex < 0 OrElse leaderIndex >= _Doglegs.Count Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidIndex)
-      _LineSizes.Add(0)
-      Return _LineSizes.Count - 1
-    End Function
-    ''' <summary>Adds a vertex at the start (the arrow end) of the leader line.</summary>
-    Public Sub AddFirstVertex(leaderLineIndex As Integer, point As Point3d)
-      _Pts.Insert(_LineSizes.Take(leaderLineIndex).Sum, point) : _LineSizes(leaderLineIndex) += 1
-    End Sub
-    Public Sub SetDogleg(leaderIndex As Integer, vector As Vector3d)
-      If vector.Length = 0 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
-      _Doglegs(leaderIndex) = vector.GetNormal
-    End Sub
-    Public Function GetDogleg(leaderIndex As Integer) As Vector3d
-      Return _Doglegs(leaderIndex)
-    End Function
   End Class
 
   Partial Public Class MText
-    Public Sub SetContents(text As String)
-      Contents = If(text, "")
-    End Sub
   End Class
 
   Partial Public Class Leader
-    ''' <summary>The arrow size factor (the drawing's DIMSCALE when made).</summary>
-    Public Property Dimscale As Double = 1
-    Public ReadOnly Property LastVertex As Point3d
-      Get
-        If _Vertices.Count = 0 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidIndex)
-        Return _Vertices(_Vertices.Count - 1)
-      End Get
-    End Property
-    ''' <summary>Checks the leader against its annotation: it must be an MText of the same drawing.</summary>
-    Public Sub EvaluateLeader()
-      If Annotation.IsNull Then Return
-      If TypeOf Annotation.Slot?.Obj IsNot MText OrElse Annotation.Database IsNot Database Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
-    End Sub
   End Class
 
   Partial Public Class Database
-    Public Property Dimscale As Double = 1
   End Class
 
   Partial Public Class Face
-    Friend _EdgeVisible As New List(Of Boolean) From {True, True, True, True}
-    Public Sub New()
-    End Sub
-    Public Sub New(pt0 As Point3d, pt1 As Point3d, pt2 As Point3d, pt3 As Point3d, edge0visibility As Boolean, edge1visibility As Boolean, edge2visibility As Boolean, edge3visibility As Boolean)
-      _Points = New List(Of Point3d) From {pt0, pt1, pt2, pt3}
-      _EdgeVisible = New List(Of Boolean) From {edge0visibility, edge1visibility, edge2visibility, edge3visibility}
-    End Sub
-    Public Function IsEdgeVisibleAt(index As Short) As Boolean
-      Return _EdgeVisible(index)
-    End Function
   End Class
 
   Partial Public Class Region
-    ''' <summary>The region's edges as lines, loop by loop, each taking the region's layer and colour.</summary>
-    Public Sub Explode(entitySet As DBObjectCollection)
-      For Each r As List(Of Point3d) In Loops()
-        For i As Integer = 0 To r.Count - 1
-          Dim ln As New Line(r(i), r((i + 1) Mod r.Count))
-          ln._Layer = _Layer : ln._Color = _Color
-          entitySet.Add(ln)
-        Next
-      Next
-    End Sub
   End Class
 
 End Namespace

@@ -10,10 +10,6 @@ Imports Teigha.Runtime
 Namespace Teigha.DatabaseServices
 
   Partial Public Structure DBDictionaryEntry
-    ''' <summary>Lets a loop read a dictionary's entries as plain key/value pairs.</summary>
-    Public Shared Widening Operator CType(e As DBDictionaryEntry) As System.Collections.DictionaryEntry
-      Return New System.Collections.DictionaryEntry(e.Key, e.Value)
-    End Operator
   End Structure
 
   Partial Public Class DBDictionary
@@ -25,41 +21,8 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Database
-    <NotState> Private _LayerFilters As New LayerFilterTree
-    Public Property RetainOriginalThumbnailBitmap As Boolean
 
-    ''' <summary>Adds a line type from a .LIN file ("*NAME,description" then "A,dash,dash..."); the file is looked for as named, then in the support path.</summary>
-    Public Sub LoadLineTypeFile(ltypeName As String, fileName As String)
-      Dim fil As String = fileName
-      If Not File.Exists(fil) Then
-        Dim pth As String = TryCast(Bricscad.ApplicationServices.Application.GetSystemVariable("SRCHPATH"), String)
-        fil = If(pth, "").Split(";"c).Select(Function(d) Path.Combine(d.Trim, fileName)).FirstOrDefault(Function(f) File.Exists(f))
-        If fil Is Nothing Then Throw New Teigha.Runtime.Exception(ErrorStatus.FileNotFound, fileName)
-      End If
-      Dim lines() As String = File.ReadAllLines(fil)
-      Dim lt As LinetypeTable = RawObject(LinetypeTableId)
-      For n As Integer = 0 To lines.Length - 2
-        If Not lines(n).StartsWith("*") Then Continue For
-        Dim head() As String = lines(n).Substring(1).Split(New Char() {","c}, 2)
-        If Not head(0).Trim.Equals(ltypeName, StringComparison.OrdinalIgnoreCase) OrElse lt.Has(head(0).Trim) Then Continue For
-        Dim dashes As List(Of Double) = lines(n + 1).Split(","c).Skip(1).Select(Function(s) Double.Parse(s.Trim, CultureInfo.InvariantCulture)).ToList
-        Dim rec As New LinetypeTableRecord With {.Name = head(0).Trim, .AsciiDescription = If(head.Length > 1, head(1).Trim, ""),
-          .PatternLength = dashes.Sum(Function(d) Math.Abs(d)), ._NumDashes = dashes.Count}
-        lt.Add(rec)
-        TransactionManager.TopTransaction?.AddNewlyCreatedDBObject(rec, True)
-        Return
-      Next
-      Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput, "No line type " & ltypeName & " in " & fil)
-    End Sub
 
-    Public Property LayerFilters As LayerFilterTree
-      Get
-        Return _LayerFilters
-      End Get
-      Set(value As LayerFilterTree)
-        _LayerFilters = value
-      End Set
-    End Property
 
     Private Function NodEntry(key As String, create As Boolean) As ObjectId
       Dim nod As DBDictionary = RawObject(NamedObjectsDictionaryId)
@@ -67,12 +30,6 @@ Namespace Teigha.DatabaseServices
       If Not create Then Return ObjectId.Null
       Return nod.SetAt(key, New DBDictionary)
     End Function
-    ''' <summary>The dictionary of named page setups, made when first asked for.</summary>
-    Public ReadOnly Property PlotSettingsDictionaryId As ObjectId
-      Get
-        Return NodEntry("ACAD_PLOTSETTINGS", True)
-      End Get
-    End Property
     ''' <summary>The drawing's object contexts: its annotation scales (ACAD_SCALELIST).</summary>
     Public ReadOnly Property ObjectContextManager As ObjectContextManager
       Get
@@ -87,26 +44,8 @@ Namespace Teigha.DatabaseServices
   ''' <summary>A named page setup.</summary>
   Partial Public Class PlotSettings
     Inherits DBObject
-    Public Property PlotSettingsName As String = ""
-    Friend Overrides ReadOnly Property DxfName As String
-      Get
-        Return "PLOTSETTINGS"
-      End Get
-    End Property
   End Class
 
-  Partial Public Class LayerFilter
-    Public Property Name As String = ""
-    Public Property AllowDelete As Boolean = True
-    Public ReadOnly Property NestedFilters As New LayerFilterCollection
-  End Class
-  Partial Public Class LayerFilterCollection
-    Inherits System.Collections.ObjectModel.Collection(Of LayerFilter)
-  End Class
-  ''' <summary>The drawing's layer filters under one root (the stand-in keeps them in memory only).</summary>
-  Partial Public Class LayerFilterTree
-    Public ReadOnly Property Root As New LayerFilter With {.Name = "All", .AllowDelete = False}
-  End Class
 
   ''' <summary>A context of annotative objects; its identifier is its handle's value (what New ObjectId(IntPtr) reads).</summary>
   Partial Public MustInherit Class ObjectContext
@@ -156,7 +95,7 @@ Namespace Teigha.DatabaseServices
     End Function
   End Class
 
-  Public NotInheritable Class SymbolUtilityServices
+  Partial Public NotInheritable Class SymbolUtilityServices
     Private Sub New()
     End Sub
     Public Shared Function GetLinetypeContinuousId(db As Database) As ObjectId
@@ -185,15 +124,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class LayerTableRecord
-    Public Property PlotStyleName As String = "Normal"
-    ''' <summary>Whether anything uses the layer (the drawing's purge rule).</summary>
-    Public ReadOnly Property IsUsed As Boolean
-      Get
-        Dim ids As New ObjectIdCollection(New ObjectId() {ObjectId})
-        Database.Purge(ids)
-        Return ids.Count = 0
-      End Get
-    End Property
   End Class
 
   Partial Public Class LayerTableRecord
@@ -235,20 +165,14 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class TextStyleTableRecord
-    Public Property BigFontFileName As String = ""
     Public Property IsShapeFile As Boolean
     Public Property IsVertical As Boolean
-    Public Property PriorSize As Double = 0.2
   End Class
 
   Partial Public Class UcsTableRecord
-    Public Property Origin As Point3d
-    Public Property XAxis As Vector3d = Vector3d.XAxis
-    Public Property YAxis As Vector3d = Vector3d.YAxis
   End Class
 
   Partial Public Class ViewTableRecord
-    Public Property Layout As ObjectId
     Public Property CategoryName As String = ""
     Public Property IsPaperspaceView As Boolean
     Public Property IsUcsAssociatedToView As Boolean
@@ -272,14 +196,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Table
-    ''' <summary>A cell's text; IgnoreMtextFormat strips the MText codes (\P is a line break, {\code;...} loses its codes).</summary>
-    Public Function TextString(row As Integer, column As Integer, nOption As FormatOption) As String
-      Dim s As String = Cells(row, column).TextString
-      If nOption.HasFlag(FormatOption.IgnoreMtextFormat) Then
-        s = System.Text.RegularExpressions.Regex.Replace(s.Replace("\P", vbCrLf), "\\[A-Za-z][^;\\{}]*;", "").Replace("{", "").Replace("}", "")
-      End If
-      Return s
-    End Function
   End Class
 
   Public Enum PlotPaperUnit
@@ -499,7 +415,6 @@ Namespace Teigha.DatabaseServices
     Friend _HyperlinkBase As String = ""
   End Class
   Partial Public Class DatabaseSummaryInfoBuilder
-    Public Property HyperlinkBase As String = ""
   End Class
 
 
@@ -520,18 +435,5 @@ End Namespace
 
 Namespace Teigha.Colors
   Partial Public NotInheritable Class Color
-    ''' <summary>The colour as the host names it: BYLAYER, BYBLOCK, a name for 1-7, the index, or "r,g,b".</summary>
-    Public ReadOnly Property ColorNameForDisplay As String
-      Get
-        Select Case ColorMethod
-          Case ColorMethod.ByLayer : Return "BYLAYER"
-          Case ColorMethod.ByBlock : Return "BYBLOCK"
-          Case ColorMethod.ByColor : Return Red & "," & Green & "," & Blue
-        End Select
-        Dim names() As String = {"red", "yellow", "green", "cyan", "blue", "magenta", "white"}
-        If ColorIndex >= 1 AndAlso ColorIndex <= 7 Then Return names(ColorIndex - 1)
-        Return ColorIndex.ToString
-      End Get
-    End Property
   End Class
 End Namespace

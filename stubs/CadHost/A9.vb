@@ -106,7 +106,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class DatabaseSummaryInfo
-    Friend _HyperlinkBase As String = ""
     Public ReadOnly Property HyperlinkBase As String
       Get
         Return _HyperlinkBase
@@ -118,7 +117,7 @@ Namespace Teigha.DatabaseServices
   End Class
 
   ''' <summary>Where the host keeps the ids of its standard blocks.</summary>
-  Public NotInheritable Class SymbolUtilityServices
+  Partial Public NotInheritable Class SymbolUtilityServices
     Public Shared Function GetBlockModelSpaceId(db As Database) As ObjectId
       Return CType(db.RawObject(db.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)
     End Function
@@ -147,17 +146,6 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
-  Partial Public Class BlockReference
-    ''' <summary>Adds the exploded pieces of the reference to the block that holds it.</summary>
-    Public Sub ExplodeToOwnerSpace()
-      Dim pieces As New DBObjectCollection
-      Explode(pieces)
-      Dim owner As BlockTableRecord = CType(Database.RawObject(OwnerId), BlockTableRecord)
-      For Each o As DBObject In pieces
-        owner.AppendEntity(CType(o, Entity))
-      Next
-    End Sub
-  End Class
 
   '--- fields: kept in the entity's extension dictionary, "ACAD_FIELD" then "TEXT"
 
@@ -239,13 +227,6 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
-  Public Enum FormatOption
-    FormatOptionNone = 0
-    ForEditing = 1
-    ForExpression = 2
-    UseMaximumPrecision = 4
-    IgnoreMtextFormat = 8
-  End Enum
 
   Partial Public Class Table
     ''' <summary>A cell's text; IgnoreMtextFormat strips the MText format codes.</summary>
@@ -338,17 +319,6 @@ Namespace Teigha.DatabaseServices
 
   '--- plot settings: each layout's own, and named page setups in the "ACAD_PLOTSETTINGS" dictionary
 
-  Public Enum PlotPaperUnit
-    Inches = 0
-    Millimeters = 1
-    Pixels = 2
-  End Enum
-  Public Enum PlotRotation
-    Degrees000 = 0
-    Degrees090 = 1
-    Degrees180 = 2
-    Degrees270 = 3
-  End Enum
   Public Enum PlotType
     Display = 0
     Extents = 1
@@ -481,6 +451,7 @@ Namespace Teigha.LayerManager
   Partial Public Class LayerFilter
     Public Property Name As String = ""
     Public Property FilterExpression As String = ""
+    Public Property AllowDelete As Boolean = True
     Public ReadOnly Property NestedFilters As New LayerFilterCollection
   End Class
   Partial Public Class LayerFilterCollection

@@ -512,8 +512,6 @@ Namespace Teigha.DatabaseServices
 
   ''' <summary>A placed PDF underlay: its insertion point.</summary>
   Partial Public Class PdfReference
-    Inherits Entity
-    Public Property Position As Point3d
     Public Overrides Sub TransformBy(transform As Matrix3d)
       Position = Position.TransformBy(transform)
     End Sub

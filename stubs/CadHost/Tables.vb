@@ -288,7 +288,6 @@ Namespace Teigha.DatabaseServices
 
   Partial Public Class Layout
     Inherits PlotSettings
-    Inherits DBObject
     Friend _LayoutName As String = ""
     Friend _TabOrder As Integer
     Friend _BlockTableRecordId As ObjectId

@@ -9,6 +9,11 @@ Partial Module SupGenCircularArc
 End Module
 
 Partial Module SupGenObjectId
+  ''' <summary>Adds the text unless the list holds it (bare CheckAdd calls on texts land here, beside the ids' CheckAdd).</summary>
+  Public Sub CheckAdd(ByVal StrLst As List(Of String), ByVal AddStr As String)
+    DotNetSupp.GenStrings.CheckAdd(StrLst, AddStr)
+  End Sub
+
   ''' <summary>The points as the host's collection (bare ToCollection calls on points land here, beside the ids' ToCollection).</summary>
   Public Function ToCollection(ByVal PntLst As List(Of Point3d)) As Point3dCollection
     Return SupExt.SupExtPntCollection.ToCollection(PntLst)

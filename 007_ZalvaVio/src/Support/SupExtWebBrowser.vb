@@ -24,6 +24,16 @@ Public Module SupExtWebBrowser
     OpenPage(WebWin, ".doc")
   End Sub
 
+  ''' <summary>The grid's rows to a spreadsheet (bare calls on grids land here, beside the pages' SendToExcel).</summary>
+  Public Sub SendToExcel(ByVal Grd As DataGridView, ByVal VisibleOnly As Boolean)
+    DotNetSupp.GenDataGrid.SendToExcel(Grd, VisibleOnly)
+  End Sub
+
+  ''' <summary>The grid's rows to a document (bare calls on grids land here, beside the pages' SendToWord).</summary>
+  Public Sub SendToWord(ByVal Grd As DataGridView, ByVal VisibleOnly As Boolean)
+    DotNetSupp.GenDataGrid.SendToWord(Grd, VisibleOnly)
+  End Sub
+
   Private Sub OpenPage(ByVal WebWin As WebBrowser, ByVal FilExt As String)
     Dim FilNam As String = Path.Combine(Path.GetTempPath, "Report " & Now.ToString("yyyyMMdd-HHmmss") & FilExt)
     File.WriteAllText(FilNam, PageHtml(WebWin))
