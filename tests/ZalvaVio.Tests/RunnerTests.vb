@@ -4,6 +4,7 @@ Imports Teigha.Geometry
 Public Class RunnerTests
   ''' <summary>Runs CadRunner.exe under mono on the plug-in with the command lines given.</summary>
   Private Shared Function RunHost(Args As String, Input As String) As String
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True) 'the one-time notice is a modal box
     Dim Dir As String = Path.GetDirectoryName(New Uri(GetType(RunnerTests).Assembly.CodeBase).LocalPath)
     Dim Psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(Dir, "CadRunner.exe") & """ " & Args & " """ & Path.Combine(Dir, "ZalvaVio.dll") & """") With {
       .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = Dir}
@@ -15,6 +16,20 @@ Public Class RunnerTests
       Return Out
     End Using
   End Function
+
+  ''' <summary>Job 1: the plug-in starts (AppStartup.Initialize) in a new drawing and in an opened drawing file.</summary>
+  <Fact>
+  Public Sub PluginStartsInNewAndOpenedDrawing()
+    Dim Dwg As New Drawing
+    Dim InFil As String = Path.GetTempFileName
+    Dwg.Doc.Database.SaveAs(InFil, DwgVersion.Current)
+    For Each Args As String In {"", "--open """ & InFil & """"}
+      Dim Out As String = RunHost(Args, "")
+      Assert.Matches("DS> AlreMex ZalvaVio \d+\.\d+ \(\d+bit\) for .* Loaded\.", Out)
+      Assert.Contains("DS> Use TPCUI Command to Reload Menus & Ribbon.", Out)
+    Next
+    File.Delete(InFil)
+  End Sub
 
   ''' <summary>Job 1 (host part): the runner loads the plug-in into an opened drawing file, runs a command by name and saves.</summary>
   <Fact>

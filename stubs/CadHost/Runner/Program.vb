@@ -6,7 +6,20 @@ Imports Bricscad.ApplicationServices
 Imports Teigha.DatabaseServices
 
 Module Program
+  ''' <summary>
+  ''' The host is a native program: a plug-in sees no managed entry assembly, so My.Application.Info
+  ''' names the plug-in itself. The runner gives it the same by running the session in a domain of its own.
+  ''' </summary>
   Function Main(args() As String) As Integer
+    Dim Dom As AppDomain = AppDomain.CreateDomain("CadHost", Nothing, AppDomain.CurrentDomain.SetupInformation)
+    Dim Ses As Session = CType(Dom.CreateInstanceAndUnwrap(GetType(Session).Assembly.FullName, GetType(Session).FullName), Session)
+    Return Ses.Run(args)
+  End Function
+End Module
+
+Public Class Session
+  Inherits MarshalByRefObject
+  Public Function Run(args() As String) As Integer
     Dim openFile As String = Nothing, saveFile As String = Nothing, plugin As String = Nothing
     Dim i As Integer = 0
     While i < args.Length
@@ -37,4 +50,4 @@ Module Program
     End If
     Return 0
   End Function
-End Module
+End Class
