@@ -10,8 +10,8 @@ pkgs=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 xunit="$pkgs/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 out=$(mktemp -d)
 status=0
-timeout 1500 xvfb-run -a mono "$xunit" tests/update.Tests/bin/Debug/net48/update.Tests.dll -xml "$out/update.xml" || status=$?
-timeout 1500 xvfb-run -a mono "$xunit" tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll -xml "$out/zalvavio.xml" || status=$?
+timeout 1500 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$xunit" tests/update.Tests/bin/Debug/net48/update.Tests.dll -xml "$out/update.xml" || status=$?
+timeout 1500 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$xunit" tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll -xml "$out/zalvavio.xml" || status=$?
 python3 - "$out"/*.xml <<'PY'
 import sys, xml.etree.ElementTree as ET
 p = f = s = 0
