@@ -357,4 +357,62 @@ Public Class DwgDialogTests
     Assert.NotEqual("XX", Sum.LastSavedBy)
     Assert.Equal("B", Sum.CustomPropertyTable("Rev"))
   End Sub
+
+  ''' <summary>
+  ''' Answers the next modal file dialog (Mono's own window) with the files given, as typing them
+  ''' and pressing Open does: a timer of the same thread fills its file name box and clicks Open.
+  ''' </summary>
+  Private Shared Function AnswerFileDialog(ParamArray Files() As String) As Timer
+    Dim Tmr As New Timer With {.Interval = 100}
+    AddHandler Tmr.Tick, Sub()
+                           For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
+                             Dim All As List(Of Control) = AllControls(Frm)
+                             Dim Box As ComboBox = All.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                             Dim Btn As Button = All.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                             If Box Is Nothing OrElse Btn Is Nothing Then Continue For
+                             Tmr.Stop()
+                             Box.Text = String.Join(" ", Files.Select(Function(f) """" & f & """"))
+                             Btn.PerformClick()
+                             Exit For
+                           Next
+                         End Sub
+    Tmr.Start()
+    Return Tmr
+  End Function
+  Private Shared Function AllControls(Ctl As Control) As List(Of Control)
+    Dim Res As New List(Of Control)
+    For Each Sub1 As Control In Ctl.Controls
+      Res.Add(Sub1)
+      Res.AddRange(AllControls(Sub1))
+    Next
+    Return Res
+  End Function
+
+  ''' <summary>DwgEdtMul: the picked drawings' entities fill the grids; an edited text is saved back into its drawing.</summary>
+  <Fact>
+  Public Sub EdtMulSavesEditedText()
+    Dim Dir As String = Folder("editor")
+    Dim One As String = Path.Combine(Dir, "e1.dwg"), Two As String = Path.Combine(Dir, "e2.dwg")
+    File.Move(SaveDrawing("e1.dwg", Sub(Db, Tr) AddText(Db, Tr, "FIRST")), One)
+    File.Move(SaveDrawing("e2.dwg", Sub(Db, Tr) AddText(Db, Tr, "SECOND")), Two)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgEditor
+      Fire(Frm, "MainForm_Load")
+      Using AnswerFileDialog(One, Two)
+        Fire(Frm, "FilOpn_Click")
+      End Using
+      Dim Txt As DataGridView = Fld(Of DataGridView)(Frm, "TxtGrd")
+      Assert.Equal(2, Txt.RowCount)
+      Assert.Equal(2, Fld(Of DataGridView)(Frm, "LinGrd").RowCount)
+      Dim Row As DataGridViewRow = Txt.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value) = "SECOND"))
+      Dim Cel As DataGridViewCell = Row.Cells.Cast(Of DataGridViewCell).First(Function(c) CStr(c.Value) = "SECOND")
+      Cel.Value = "CHANGED"
+      Fire(Frm, "CellEndEdit", {Txt, New DataGridViewCellEventArgs(Cel.ColumnIndex, Row.Index)})
+      Fire(Frm, "FilSav_Click")
+    End Using
+    Using Db As Database = ReadSide(Two), Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
+      Assert.Equal("CHANGED", Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of DBText).Single.TextString)
+    End Using
+  End Sub
 End Class
