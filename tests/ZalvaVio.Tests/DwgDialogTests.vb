@@ -15,9 +15,6 @@ Public Class DwgDialogTests
     If Prp IsNot Nothing Then Return CType(Prp.GetValue(Frm), T)
     Return CType(Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
   End Function
-  Private Shared Sub SetFld(Frm As Object, Name As String, Value As Object)
-    Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Frm, Value)
-  End Sub
   ''' <summary>Calls a form's event handler (a button's Click and the like) as the event does.</summary>
   Private Shared Sub Fire(Frm As Object, Handler As String, Optional Args As Object() = Nothing)
     Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, If(Args, {Frm, EventArgs.Empty}))
@@ -64,9 +61,11 @@ Public Class DwgDialogTests
     End Using
     Assert.Empty(UcsNames(Dwg.Doc.Database))
     Using Frm As New DwgImpUCS
-      SetFld(Frm, "DatBas", ReadSide(Src))
+      Using AnswerFileDialog(Src)
+        Fire(Frm, "FilSel_Click")
+      End Using
       Dim Lst As ListBox = Fld(Of ListBox)(Frm, "UcsLst")
-      Lst.Items.AddRange({"North", "South"})
+      Assert.Equal({"North", "South"}, Lst.Items.Cast(Of String).ToArray)
       Lst.SetSelected(0, True)
       Fire(Frm, "UcsLst_SelectedIndexChanged")
       Assert.Equal("1", Fld(Of Label)(Frm, "OrgHor").Text)
@@ -87,7 +86,9 @@ Public Class DwgDialogTests
                                                   End Sub)
     Dim Dwg As New Drawing
     Using Frm As New DwgImpFilter
-      Fire(Frm, "ReadFilters", {Src})
+      Using AnswerFileDialog(Src)
+        Fire(Frm, "FilSel_Click")
+      End Using
       Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FltLst")
       Assert.Equal(2, Lst.Items.Count)
       Assert.Contains("No Filter Selected!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
@@ -112,10 +113,13 @@ Public Class DwgDialogTests
                                                 End Sub)
     Dim Dwg As New Drawing
     Using Frm As New DwgCompMulti
-      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FilLst")
-      Lst.Items.Add(Bas)
+      Using AnswerFileDialog(Bas)
+        Fire(Frm, "FilAdd_Click")
+      End Using
       Assert.Contains("Select At Least Two Drawings To Compare!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
-      Lst.Items.Add(Oth)
+      Using AnswerFileDialog(Oth)
+        Fire(Frm, "FilAdd_Click")
+      End Using
       Assert.Contains("3 Difference(s) Found!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
       Dim Rows = Fld(Of DataGridView)(Frm, "ResGrd").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & ":" & r.Cells(2).Value & ":" & r.Cells(3).Value).ToList
       Assert.Equal({"Layers:Walls:Not Found", "Layers:Doors:Added", "Blocks:Chair:Added"}, Rows)
@@ -185,9 +189,9 @@ Public Class DwgDialogTests
     AppSupport.OpnCol.Clear()
     Using Frm As New DwgSearch
       Fire(Frm, "MainForm_Load")
-      Fire(Frm, "Add2Grid", {Hit})
-      Fire(Frm, "Add2Grid", {Mis})
-      Fire(Frm, "Add2Grid", {Temp("notes.txt")})
+      Using AnswerFileDialog(Hit, Mis)
+        Fire(Frm, "AddFiles_Click")
+      End Using
       Fld(Of CheckBox)(Frm, "SrcTxt").Checked = True
       Fld(Of TextBox)(Frm, "SrcStr").Text = "bolt"
       Fire(Frm, "StartStop_Click")
@@ -211,9 +215,11 @@ Public Class DwgDialogTests
                                                 End Sub)
     Dim Dwg As New Drawing
     Using Frm As New DwgImpView
-      SetFld(Frm, "DatBas", ReadSide(Src))
+      Using AnswerFileDialog(Src)
+        Fire(Frm, "FilSel_Click")
+      End Using
       Dim Lst As ListBox = Fld(Of ListBox)(Frm, "VueLst")
-      Lst.Items.AddRange({"Plan", "Detail"})
+      Assert.Equal({"Plan", "Detail"}, Lst.Items.Cast(Of String).ToArray)
       Lst.SetSelected(0, True)
       Fire(Frm, "VueLst_SelectedIndexChanged")
       Assert.Equal("20", Fld(Of Control)(Frm, "VueWid").Text)
@@ -237,8 +243,10 @@ Public Class DwgDialogTests
     Using Frm As New DwgInsMulti
       Fire(Frm, "MainForm_Load")
       Dim Grd As DataGridView = Fld(Of DataGridView)(Frm, "PrcGrd")
-      Grd.Rows.Add("Model", "part1.dwg", Path.GetDirectoryName(One))
-      Grd.Rows.Add("Model", "part2.dwg", Path.GetDirectoryName(Two))
+      Using AnswerFileDialog(One, Two)
+        Fire(Frm, "PrcAdd_Click")
+      End Using
+      Grd.Sort(Grd.Columns(1), System.ComponentModel.ListSortDirection.Ascending)
       Fld(Of TextBox)(Frm, "InsHor").Text = "0" : Fld(Of TextBox)(Frm, "InsVer").Text = "0"
       Fld(Of TextBox)(Frm, "SclHor").Text = "2" : Fld(Of TextBox)(Frm, "SclVer").Text = "2"
       Fld(Of CheckBox)(Frm, "InsExp").Checked = False
