@@ -7,7 +7,7 @@ Imports Open = Teigha.DatabaseServices.OpenMode
 ''' type. GetPoints and SetPoints must keep the same point order for each class name.
 ''' </summary>
 Public Module SupGenObjectId
-    Public Function AsString(PrcOid As ObjectId) As String
+    <Runtime.CompilerServices.Extension()> Public Function AsString(PrcOid As ObjectId) As String
         ' Strips the parentheses from the ToString text, so the result is only the inner value.
         Return PrcOid.ToString.Replace("(", "").Replace(")", "")
     End Function
@@ -33,7 +33,7 @@ Public Module SupGenObjectId
         Return New List(Of ObjectId)({PrcOid})
     End Function
     Public Function ToInteger(PrcOid As ObjectId) As Integer
-        Return Convert.ToInt32(PrcOid)
+        Return System.Convert.ToInt32(PrcOid)
     End Function
     Public Function ObjHnd2ID(HndVal As Long) As Long
         Dim RtnStr As String = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database.GetObjectId(False, New Handle(HndVal), 0).ToString.Replace("(", "").Replace(")", "")

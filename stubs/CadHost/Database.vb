@@ -487,7 +487,7 @@ Namespace Teigha.DatabaseServices
     End Sub
     Public Function ToDatabaseSummaryInfo() As DatabaseSummaryInfo
       Dim r As New DatabaseSummaryInfo With {._Title = Title, ._Subject = Subject, ._Author = Author, ._Keywords = Keywords,
-        ._Comments = Comments, ._LastSavedBy = LastSavedBy, ._RevisionNumber = RevisionNumber, ._HyperlinkBase = If(HyperlinkBase, "")}
+        ._Comments = Comments, ._LastSavedBy = LastSavedBy, ._RevisionNumber = RevisionNumber, ._HyperlinkBase = HyperlinkBase}
       For Each e As DictionaryEntry In CustomPropertyTable
         r._Custom.Add(e.Key, e.Value)
       Next

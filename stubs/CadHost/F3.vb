@@ -143,7 +143,7 @@ Namespace Teigha.DatabaseServices
       Dim fil As String = If(ActiveFileName <> "", ActiveFileName, SourceFileName)
       If Not IO.File.Exists(fil) Then Throw New Teigha.Runtime.Exception(ErrorStatus.FileNotFound)
       Try
-        Using img As System.Drawing.Image = System.Drawing.Image.FromFile(fil)
+        Using fs As New IO.FileStream(fil, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite), img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
           Size = New Vector2d(img.Width, img.Height)
           ColorDepth = System.Drawing.Image.GetPixelFormatSize(img.PixelFormat)
         End Using
@@ -798,20 +798,6 @@ End Namespace
 
 Namespace Teigha.Geometry
 
-  ''' <summary>A coordinate system: origin and axes (F2 adds the same structure: keep one).</summary>
-  Partial Public Structure CoordinateSystem3d
-    Public ReadOnly Origin As Point3d
-    Public ReadOnly Xaxis As Vector3d
-    Public ReadOnly Yaxis As Vector3d
-    Public Sub New(origin As Point3d, xAxis As Vector3d, yAxis As Vector3d)
-      Me.Origin = origin : Me.Xaxis = xAxis : Me.Yaxis = yAxis
-    End Sub
-    Public ReadOnly Property Zaxis As Vector3d
-      Get
-        Return Xaxis.CrossProduct(Yaxis).GetNormal
-      End Get
-    End Property
-  End Structure
 
 End Namespace
 

@@ -68,6 +68,7 @@ Namespace Teigha.DatabaseServices
           Dim t As SymbolTable = TryCast(OwnerId.Slot?.Obj, SymbolTable)
           Dim other As SymbolTableRecord = t?.Find(value)
           If other IsNot Nothing AndAlso other IsNot Me Then Throw New Teigha.Runtime.Exception(ErrorStatus.DuplicateRecordName)
+          If _Name <> "" Then Database.RenameUses(Me, _Name, value)
         End If
         _Name = value
       End Set
@@ -136,7 +137,6 @@ Namespace Teigha.DatabaseServices
     Public Property IsLocked As Boolean
     Public Property IsPlottable As Boolean = True
     Public Property Description As String = ""
-    Friend _LinetypeObjectId As ObjectId
     ''' <summary>The layer's line type; a layer given none has Continuous, as the host gives a new layer.</summary>
     Public Property LinetypeObjectId As ObjectId
       Get
@@ -164,6 +164,7 @@ Namespace Teigha.DatabaseServices
         Return "LAYER"
       End Get
     End Property
+    Friend _LinetypeObjectId As ObjectId
   End Class
 
   Partial Public Class TextStyleTableRecord
@@ -287,6 +288,7 @@ Namespace Teigha.DatabaseServices
 
   Partial Public Class Layout
     Inherits PlotSettings
+    Inherits DBObject
     Friend _LayoutName As String = ""
     Friend _TabOrder As Integer
     Friend _BlockTableRecordId As ObjectId
