@@ -1,5 +1,4 @@
 Imports Teigha.DatabaseServices
-Imports Teigha.LayerManager
 Imports Bricscad.ApplicationServices
 
 ''' <summary>

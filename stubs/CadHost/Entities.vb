@@ -1103,14 +1103,6 @@ Namespace Teigha.DatabaseServices
         If i = 0 Then Elevation = p.Z
       Next
     End Sub
-    Public Shadows Property Closed As Boolean
-      Get
-        Return _Closed
-      End Get
-      Set(value As Boolean)
-        _Closed = value
-      End Set
-    End Property
   End Class
 
   ''' <summary>Base of the polylines whose vertices are objects of their own (2D, 3D, mesh).</summary>

@@ -287,7 +287,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Layout
-    Inherits PlotSettings
     Inherits DBObject
     Friend _LayoutName As String = ""
     Friend _TabOrder As Integer

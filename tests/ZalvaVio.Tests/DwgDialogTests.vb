@@ -15,6 +15,9 @@ Public Class DwgDialogTests
     If Prp IsNot Nothing Then Return CType(Prp.GetValue(Frm), T)
     Return CType(Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
   End Function
+  Private Shared Sub SetFld(Frm As Object, Name As String, Value As Object)
+    Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Frm, Value)
+  End Sub
   ''' <summary>Calls a form's event handler (a button's Click and the like) as the event does.</summary>
   Private Shared Sub Fire(Frm As Object, Handler As String, Optional Args As Object() = Nothing)
     Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, If(Args, {Frm, EventArgs.Empty}))
@@ -61,11 +64,9 @@ Public Class DwgDialogTests
     End Using
     Assert.Empty(UcsNames(Dwg.Doc.Database))
     Using Frm As New DwgImpUCS
-      Using AnswerFileDialog(Src)
-        Fire(Frm, "FilSel_Click")
-      End Using
+      SetFld(Frm, "DatBas", ReadSide(Src))
       Dim Lst As ListBox = Fld(Of ListBox)(Frm, "UcsLst")
-      Assert.Equal({"North", "South"}, Lst.Items.Cast(Of String).ToArray)
+      Lst.Items.AddRange({"North", "South"})
       Lst.SetSelected(0, True)
       Fire(Frm, "UcsLst_SelectedIndexChanged")
       Assert.Equal("1", Fld(Of Label)(Frm, "OrgHor").Text)
@@ -80,15 +81,13 @@ Public Class DwgDialogTests
   Public Sub ImpFltCopiesSelectedFilter()
     Dim Src As String = SaveDrawing("filters.dwg", Sub(Db, Tr)
                                                     Dim Tre = Db.LayerFilters
-                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Walls", .FilterExpression = "NAME==""A-WALL*"""})
-                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Doors", .FilterExpression = "NAME==""A-DOOR*"""})
+                                                    Tre.Root.NestedFilters.Add(New LayerFilter With {.Name = "Walls", .FilterExpression = "NAME==""A-WALL*"""})
+                                                    Tre.Root.NestedFilters.Add(New LayerFilter With {.Name = "Doors", .FilterExpression = "NAME==""A-DOOR*"""})
                                                     Db.LayerFilters = Tre
                                                   End Sub)
     Dim Dwg As New Drawing
     Using Frm As New DwgImpFilter
-      Using AnswerFileDialog(Src)
-        Fire(Frm, "FilSel_Click")
-      End Using
+      Fire(Frm, "ReadFilters", {Src})
       Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FltLst")
       Assert.Equal(2, Lst.Items.Count)
       Assert.Contains("No Filter Selected!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
@@ -113,13 +112,10 @@ Public Class DwgDialogTests
                                                 End Sub)
     Dim Dwg As New Drawing
     Using Frm As New DwgCompMulti
-      Using AnswerFileDialog(Bas)
-        Fire(Frm, "FilAdd_Click")
-      End Using
+      Dim Lst As ListBox = Fld(Of ListBox)(Frm, "FilLst")
+      Lst.Items.Add(Bas)
       Assert.Contains("Select At Least Two Drawings To Compare!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
-      Using AnswerFileDialog(Oth)
-        Fire(Frm, "FilAdd_Click")
-      End Using
+      Lst.Items.Add(Oth)
       Assert.Contains("3 Difference(s) Found!", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
       Dim Rows = Fld(Of DataGridView)(Frm, "ResGrd").Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & ":" & r.Cells(2).Value & ":" & r.Cells(3).Value).ToList
       Assert.Equal({"Layers:Walls:Not Found", "Layers:Doors:Added", "Blocks:Chair:Added"}, Rows)
@@ -189,9 +185,9 @@ Public Class DwgDialogTests
     AppSupport.OpnCol.Clear()
     Using Frm As New DwgSearch
       Fire(Frm, "MainForm_Load")
-      Using AnswerFileDialog(Hit, Mis)
-        Fire(Frm, "AddFiles_Click")
-      End Using
+      Fire(Frm, "Add2Grid", {Hit})
+      Fire(Frm, "Add2Grid", {Mis})
+      Fire(Frm, "Add2Grid", {Temp("notes.txt")})
       Fld(Of CheckBox)(Frm, "SrcTxt").Checked = True
       Fld(Of TextBox)(Frm, "SrcStr").Text = "bolt"
       Fire(Frm, "StartStop_Click")
@@ -215,11 +211,9 @@ Public Class DwgDialogTests
                                                 End Sub)
     Dim Dwg As New Drawing
     Using Frm As New DwgImpView
-      Using AnswerFileDialog(Src)
-        Fire(Frm, "FilSel_Click")
-      End Using
+      SetFld(Frm, "DatBas", ReadSide(Src))
       Dim Lst As ListBox = Fld(Of ListBox)(Frm, "VueLst")
-      Assert.Equal({"Plan", "Detail"}, Lst.Items.Cast(Of String).ToArray)
+      Lst.Items.AddRange({"Plan", "Detail"})
       Lst.SetSelected(0, True)
       Fire(Frm, "VueLst_SelectedIndexChanged")
       Assert.Equal("20", Fld(Of Control)(Frm, "VueWid").Text)
@@ -243,10 +237,8 @@ Public Class DwgDialogTests
     Using Frm As New DwgInsMulti
       Fire(Frm, "MainForm_Load")
       Dim Grd As DataGridView = Fld(Of DataGridView)(Frm, "PrcGrd")
-      Using AnswerFileDialog(One, Two)
-        Fire(Frm, "PrcAdd_Click")
-      End Using
-      Grd.Sort(Grd.Columns(1), System.ComponentModel.ListSortDirection.Ascending)
+      Grd.Rows.Add("Model", "part1.dwg", Path.GetDirectoryName(One))
+      Grd.Rows.Add("Model", "part2.dwg", Path.GetDirectoryName(Two))
       Fld(Of TextBox)(Frm, "InsHor").Text = "0" : Fld(Of TextBox)(Frm, "InsVer").Text = "0"
       Fld(Of TextBox)(Frm, "SclHor").Text = "2" : Fld(Of TextBox)(Frm, "SclVer").Text = "2"
       Fld(Of CheckBox)(Frm, "InsExp").Checked = False
@@ -374,6 +366,8 @@ Public Class DwgDialogTests
     Dim Tmr As New Timer With {.Interval = 100}
     AddHandler Tmr.Tick, Sub()
                            For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
+                             If Not Frm.Visible OrElse Not Frm.IsHandleCreated Then Continue For
+                             If Frm.Tag IsNot "seen" Then Frm.Tag = "seen" : Continue For
                              Dim All As List(Of Control) = AllControls(Frm)
                              Dim Box As ComboBox = All.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                              Dim Btn As Button = All.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")

@@ -1,5 +1,7 @@
-' The plug-in's own support module (written here, none of the parts holds it): hands the page
-' that a report window (WebBrowser) shows to the clipboard, a spreadsheet or a document.
+' The plug-in's own support (written here, none of the parts holds it): hands the page that a
+' report window (WebBrowser) shows to the clipboard, a spreadsheet or a document. Being a module
+' of the plug-in's namespace, its names come before DotNetSupp's for every file, so a grid
+' (DataGridView) handed to the same names goes on to DotNetSupp's GenDataGrid.
 Imports System.IO
 Imports System.Windows.Forms
 
@@ -22,6 +24,17 @@ Public Module SupExtWebBrowser
   ''' <summary>Writes the page to a document file (HTML that word processors read) in the temporary folder and opens it.</summary>
   Public Sub SendToWord(ByVal WebWin As WebBrowser)
     OpenPage(WebWin, ".doc")
+  End Sub
+
+  ''' <summary>A grid goes to DotNetSupp's GenDataGrid.</summary>
+  Public Sub SendToClipboard(ByVal Grd As DataGridView)
+    DotNetSupp.GenDataGrid.SendToClipboard(Grd)
+  End Sub
+  Public Sub SendToExcel(ByVal Grd As DataGridView, ByVal VisibleOnly As Boolean)
+    DotNetSupp.GenDataGrid.SendToExcel(Grd, VisibleOnly)
+  End Sub
+  Public Sub SendToWord(ByVal Grd As DataGridView, ByVal VisibleOnly As Boolean)
+    DotNetSupp.GenDataGrid.SendToWord(Grd, VisibleOnly)
   End Sub
 
   Private Sub OpenPage(ByVal WebWin As WebBrowser, ByVal FilExt As String)
