@@ -15,6 +15,11 @@ Public Class DwgHistory
         AddHandler Application.DocumentManager.DocumentActivated, AddressOf DocumentChanged
     End Sub
 
+    Private Sub DwgHistory_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        RemoveHandler Application.DocumentManager.DocumentCreated, AddressOf DocumentChanged
+        RemoveHandler Application.DocumentManager.DocumentActivated, AddressOf DocumentChanged
+    End Sub
+
     Private Sub DocumentChanged(sender As Object, e As DocumentCollectionEventArgs)
         AddDrawing(e.Document)
     End Sub

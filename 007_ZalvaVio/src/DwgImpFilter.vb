@@ -1,4 +1,5 @@
 Imports Teigha.DatabaseServices
+Imports Teigha.LayerManager
 Imports Bricscad.ApplicationServices
 
 ''' <summary>

@@ -287,7 +287,7 @@ Public Class DwgPropsEdit
 
   Private Sub CusGrd_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles CusGrd.CellEndEdit
     ' Only edits to the name column (column 0) are recorded for field-code updates.
-    If (e.ColumnIndex = 0) Then : GenStrings.CheckAdd(ColLst, CusGrd.Rows(e.RowIndex).Tag) : ColChg = True : End If
+    If (e.ColumnIndex = 0) Then : CheckAdd(ColLst, CusGrd.Rows(e.RowIndex).Tag) : ColChg = True : End If
   End Sub
 
   Private Sub CusGrd_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CusGrd.CurrentCellDirtyStateChanged

@@ -22,14 +22,10 @@ Namespace Teigha.DatabaseServices
         w.WriteLine("FINGERPRINT " & db.FingerprintGuid)
         w.WriteLine("INSUNITS " & db.Insunits)
         For Each f As FieldInfo In GetType(DatabaseSummaryInfo).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(String))
-          w.WriteLine("SUMMARY " & f.Name & " " & Esc(If(CStr(f.GetValue(db.SummaryInfo)), "")))
+          w.WriteLine("SUMMARY " & f.Name & " " & Esc(CStr(f.GetValue(db.SummaryInfo))))
         Next
         For Each e As DictionaryEntry In db.SummaryInfo._Custom
           w.WriteLine("SUMMARYCUSTOM " & Esc(CStr(e.Key)) & vbTab & Esc(CStr(e.Value)))
-        Next
-        ' The layer filters: "LAYERFILTER <name><tab><expression>".
-        For Each lf As LayerFilter In db.LayerFilters.Root.NestedFilters
-          w.WriteLine("LAYERFILTER " & Esc(lf.Name) & vbTab & Esc(lf.FilterExpression))
         Next
         For Each kv In db.Header
           w.WriteLine("HEADER " & kv.Key & " " & kv.Value.Handle.Value.ToString("X"))
@@ -79,9 +75,6 @@ Namespace Teigha.DatabaseServices
             Case "SUMMARYCUSTOM"
               Dim p() As String = rest.Split(New Char() {CChar(vbTab)}, 2)
               db.SummaryInfo._Custom(Unesc(p(0))) = Unesc(p(1))
-            Case "LAYERFILTER"
-              Dim p() As String = rest.Split(New Char() {CChar(vbTab)}, 2)
-              db.LayerFilters.Root.NestedFilters.Add(New LayerFilter With {.Name = Unesc(p(0)), .FilterExpression = Unesc(p(1))})
             Case "HEADER"
               Dim p() As String = rest.Split(" "c)
               db.Header(p(0)) = db.IdOf(Long.Parse(p(1), NumberStyles.HexNumber))

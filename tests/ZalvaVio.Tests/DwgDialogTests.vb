@@ -81,8 +81,8 @@ Public Class DwgDialogTests
   Public Sub ImpFltCopiesSelectedFilter()
     Dim Src As String = SaveDrawing("filters.dwg", Sub(Db, Tr)
                                                     Dim Tre = Db.LayerFilters
-                                                    Tre.Root.NestedFilters.Add(New LayerFilter With {.Name = "Walls", .FilterExpression = "NAME==""A-WALL*"""})
-                                                    Tre.Root.NestedFilters.Add(New LayerFilter With {.Name = "Doors", .FilterExpression = "NAME==""A-DOOR*"""})
+                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Walls", .FilterExpression = "NAME==""A-WALL*"""})
+                                                    Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Doors", .FilterExpression = "NAME==""A-DOOR*"""})
                                                     Db.LayerFilters = Tre
                                                   End Sub)
     Dim Dwg As New Drawing

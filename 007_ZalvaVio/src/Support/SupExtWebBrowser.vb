@@ -1,7 +1,5 @@
-' The plug-in's own support (written here, none of the parts holds it): hands the page that a
-' report window (WebBrowser) shows to the clipboard, a spreadsheet or a document. Being a module
-' of the plug-in's namespace, its names come before DotNetSupp's for every file, so a grid
-' (DataGridView) handed to the same names goes on to DotNetSupp's GenDataGrid.
+' The plug-in's own support module (written here, none of the parts holds it): hands the page
+' that a report window (WebBrowser) shows to the clipboard, a spreadsheet or a document.
 Imports System.IO
 Imports System.Windows.Forms
 
@@ -26,13 +24,12 @@ Public Module SupExtWebBrowser
     OpenPage(WebWin, ".doc")
   End Sub
 
-  ''' <summary>A grid goes to DotNetSupp's GenDataGrid.</summary>
-  Public Sub SendToClipboard(ByVal Grd As DataGridView)
-    DotNetSupp.GenDataGrid.SendToClipboard(Grd)
-  End Sub
+  ''' <summary>The grid's rows to a spreadsheet (bare calls on grids land here, beside the pages' SendToExcel).</summary>
   Public Sub SendToExcel(ByVal Grd As DataGridView, ByVal VisibleOnly As Boolean)
     DotNetSupp.GenDataGrid.SendToExcel(Grd, VisibleOnly)
   End Sub
+
+  ''' <summary>The grid's rows to a document (bare calls on grids land here, beside the pages' SendToWord).</summary>
   Public Sub SendToWord(ByVal Grd As DataGridView, ByVal VisibleOnly As Boolean)
     DotNetSupp.GenDataGrid.SendToWord(Grd, VisibleOnly)
   End Sub
