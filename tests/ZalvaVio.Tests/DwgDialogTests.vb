@@ -417,4 +417,37 @@ Public Class DwgDialogTests
       Assert.Equal("CHANGED", Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of DBText).Single.TextString)
     End Using
   End Sub
+
+  ''' <summary>DwgRenLyo: a scan lists the title block and its tags; each paper layout is renamed to the chosen tag's value.</summary>
+  <Fact>
+  Public Sub RenLyoRenamesLayoutFromTitleBlock()
+    Dim Dwg As String = SaveDrawing("sheets.dwg", Sub(Db, Tr)
+                                                   Dim Bt As BlockTable = Tr.GetObject(Db.BlockTableId, OpenMode.ForWrite)
+                                                   Dim Blk As New BlockTableRecord With {.Name = "TITLE"}
+                                                   Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
+                                                   Blk.AppendEntity(New AttributeDefinition(New Point3d(0, 0, 0), "X", "SHEET", "Sheet", ObjectId.Null))
+                                                   Blk.AppendEntity(New AttributeDefinition(New Point3d(0, -2, 0), "Y", "DATE", "Date", ObjectId.Null))
+                                                   Dim Ps As BlockTableRecord = Tr.GetObject(Bt(BlockTableRecord.PaperSpace), OpenMode.ForWrite)
+                                                   SupExtBlockRec.AddInsert(Ps, Blk, Point3d.Origin, 1, 0, New Dictionary(Of String, String) From {{"SHEET", "A-101"}, {"DATE", "today"}})
+                                                   Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+                                                   Ms.AppendEntity(New Line(Point3d.Origin, New Point3d(1, 1, 0)))
+                                                 End Sub)
+    Dim Act As New Drawing
+    Using Frm As New DwgRenLayouts
+      Fire(Frm, "MainForm_Load")
+      Fld(Of DataGridView)(Fld(Of CtlDwgProc)(Frm, "DwgLst"), "PrcLst").Rows.Add(Dwg)
+      Fire(Frm, "ScnDwg_Click")
+      Dim Att As ComboBox = Fld(Of ComboBox)(Frm, "AttLst")
+      Assert.Equal("TITLE", Fld(Of ComboBox)(Frm, "BlkLst").Text)
+      Assert.Equal({"DATE", "SHEET"}, Att.Items.Cast(Of String).OrderBy(Function(x) x).ToArray)
+      Att.SelectedItem = "SHEET"
+      Fld(Of CheckBox)(Frm, "DwgBak").Checked = False
+      Fld(Of CheckBox)(Frm, "CreLog").Checked = False
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Db As Database = ReadSide(Dwg), Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Lyd As DBDictionary = Tr.GetObject(Db.LayoutDictionaryId, OpenMode.ForRead)
+      Assert.Equal({"A-101", "Model"}, Lyd.Cast(Of DBDictionaryEntry).Select(Function(e) CType(Tr.GetObject(e.Value, OpenMode.ForRead), Layout).LayoutName).OrderBy(Function(x) x).ToArray)
+    End Using
+  End Sub
 End Class
