@@ -450,4 +450,28 @@ Public Class DwgDialogTests
       Assert.Equal({"A-101", "Model"}, Lyd.Cast(Of DBDictionaryEntry).Select(Function(e) CType(Tr.GetObject(e.Value, OpenMode.ForRead), Layout).LayoutName).OrderBy(Function(x) x).ToArray)
     End Using
   End Sub
+
+  ''' <summary>DwgRenFil: each listed drawing is renamed from its properties by the template.</summary>
+  <Fact>
+  Public Sub RenFilRenamesDrawingsFromProperties()
+    Dim Dir As String = Folder("rename")
+    For Each Pair As String() In {New String() {"d1.dwg", "Plan"}, New String() {"d2.dwg", "Section"}}
+      Using Db As New Database(True, True)
+        Db.SummaryInfo = New DatabaseSummaryInfoBuilder With {.Title = Pair(1), .RevisionNumber = "B"}.ToDatabaseSummaryInfo
+        Db.SaveAs(Path.Combine(Dir, Pair(0)), DwgVersion.Current)
+      End Using
+    Next
+    Dim Act As New Drawing
+    Using Frm As New DwgRenFiles
+      Fire(Frm, "MainForm_Load")
+      Dim Grd As DataGridView = Fld(Of DataGridView)(Fld(Of CtlDwgProc)(Frm, "DwgLst"), "PrcLst")
+      Grd.Rows.Add(Path.Combine(Dir, "d1.dwg"))
+      Grd.Rows.Add(Path.Combine(Dir, "d2.dwg"))
+      Fld(Of RadioButton)(Frm, "OptPrp").Checked = True
+      Fld(Of RadioButton)(Frm, "TarRen").Checked = True
+      Fld(Of TextBox)(Frm, "PrpTxt").Text = "[Title]-[Revision]"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal({"Plan-B.dwg", "Section-B.dwg"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(x) x).ToArray)
+  End Sub
 End Class
