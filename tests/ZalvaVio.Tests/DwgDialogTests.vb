@@ -474,4 +474,34 @@ Public Class DwgDialogTests
     End Using
     Assert.Equal({"Plan-B.dwg", "Section-B.dwg"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(x) x).ToArray)
   End Sub
+
+  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit) come from the listed drawing into model space.</summary>
+  <Fact>
+  Public Sub QueImpBringsOnlyCheckedTypes()
+    Dim Src As String = SaveDrawing("query.dwg", Sub(Db, Tr)
+                                                  Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+                                                  Ms.AppendEntity(New Line(New Point3d(0, 0, 5), New Point3d(9, 9, 5)))
+                                                  Ms.AppendEntity(New Line(New Point3d(0, 0, -5), New Point3d(9, 9, -5)))
+                                                  Ms.AppendEntity(New Circle(New Point3d(3, 3, 5), Vector3d.ZAxis, 1))
+                                                End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgQuery
+      Fire(Frm, "MainForm_Load")
+      Fld(Of DataGridView)(Frm, "PrcGrd").Rows.Add(Src)
+      Fld(Of CheckBox)(Frm, "ObjRes").Checked = True
+      Dim Lst As CheckedListBox = Fld(Of CheckedListBox)(Frm, "ObjLst")
+      For I As Integer = 0 To Lst.Items.Count - 1
+        Lst.SetItemChecked(I, CStr(Lst.Items(I)) = "Line")
+      Next
+      Fld(Of TextBox)(Frm, "ElvMin").Text = "0"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ents = Ms.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity)).ToList
+      Assert.Equal(2, Ents.OfType(Of Line).Count)
+      Assert.Equal(5.0, Ents.OfType(Of Line).Last.StartPoint.Z)
+      Assert.Equal(1, Ents.OfType(Of Circle).Count)
+    End Using
+  End Sub
 End Class
