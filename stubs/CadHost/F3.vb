@@ -789,7 +789,8 @@ Namespace Teigha.DatabaseServices
     Public ReadOnly Property TableStyleDictionaryId As ObjectId
       Get
         Dim nod As DBDictionary = RawObject(NamedObjectsDictionaryId)
-        Return If(nod.Contains("ACAD_TABLESTYLE"), nod.GetAt("ACAD_TABLESTYLE"), ObjectId.Null)
+        ' Every drawing has one; a drawing made without it gets it when first asked for.
+        Return If(nod.Contains("ACAD_TABLESTYLE"), nod.GetAt("ACAD_TABLESTYLE"), nod.SetAt("ACAD_TABLESTYLE", New DBDictionary))
       End Get
     End Property
   End Class

@@ -504,4 +504,30 @@ Public Class DwgDialogTests
       Assert.Equal(1, Ents.OfType(Of Circle).Count)
     End Using
   End Sub
+
+  ''' <summary>DwgPusObj: a checked layer of the active drawing is copied into each listed drawing, the others not.</summary>
+  <Fact>
+  Public Sub PusObjCopiesCheckedLayer()
+    Dim Trg As String = SaveDrawing("target.dwg", Sub(Db, Tr) AddText(Db, Tr, "TARGET"))
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      AddLayer(Dwg.Doc.Database, Tr, "Walls")
+      AddLayer(Dwg.Doc.Database, Tr, "Doors")
+      Tr.Commit()
+    End Using
+    Using Frm As New DwgPushObjs
+      Fire(Frm, "MainForm_Load")
+      Dim Tre As TreeView = Fld(Of TreeView)(Frm, "ObjTre")
+      Dim Lay As TreeNode = Tre.Nodes("LayTop")
+      Lay.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Walls").Checked = True
+      Fld(Of DataGridView)(Fld(Of CtlDwgProc)(Frm, "DwgLst"), "PrcLst").Rows.Add(Trg)
+      Fld(Of CheckBox)(Frm, "DwgBak").Checked = False
+      Fire(Frm, "StartStop_Click")
+    End Using
+    Using Db As Database = ReadSide(Trg), Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Db.LayerTableId, OpenMode.ForRead)
+      Assert.True(Lt.Has("Walls"))
+      Assert.False(Lt.Has("Doors"))
+    End Using
+  End Sub
 End Class
