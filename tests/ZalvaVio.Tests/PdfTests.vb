@@ -228,4 +228,83 @@ Public Class PdfTests
     End Using
     Assert.Empty(ModelObjects(Dwg).OfType(Of RasterImage))
   End Sub
+
+  ''' <summary>Adds blocks to the drawing, each with the attribute tags given, and one reference to each; returns the references' handles.</summary>
+  Private Shared Function AddInserts(Dwg As Drawing, Blocks As Dictionary(Of String, String())) As List(Of String)
+    Dim Hnds As New List(Of String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each Blk In Blocks
+        Dim BlkRec As New BlockTableRecord With {.Name = Blk.Key}
+        Bt.Add(BlkRec) : Tr.AddNewlyCreatedDBObject(BlkRec, True)
+        BlkRec.AppendEntity(New Circle(Point3d.Origin, Vector3d.ZAxis, 1))
+        For Each Tag As String In Blk.Value
+          BlkRec.AppendEntity(New AttributeDefinition(Point3d.Origin, "?", Tag, Tag, ObjectId.Null))
+        Next
+        Hnds.Add(SupExtBlockRec.AddInsert(Ms, BlkRec, New Point3d(Hnds.Count * 10, 50, 0), 1, 0, Nothing).Handle.ToString)
+      Next
+      Tr.Commit()
+    End Using
+    Return Hnds
+  End Function
+
+  ''' <summary>
+  ''' GenPltFil's dialog (PlotFileMgr): plot files join the list with the port, copies and pause set;
+  ''' the list is saved to a file and read back; OK skips a plot file that is not there and closes.
+  ''' (Sending a file to a port runs "cmd /c copy" and lists ports with winspool.drv: Windows only.)
+  ''' </summary>
+  <Fact>
+  Public Sub PlotFileListIsSavedAndReadBack()
+    Dim Dwg As New Drawing
+    Dim PltOne As String = Path.Combine(WrkDir, "one.plt"), PltTwo As String = Path.Combine(WrkDir, "two.plt"), LstFil As String = Path.Combine(WrkDir, "plots.pfd")
+    File.WriteAllText(PltOne, "plot") : File.WriteAllText(PltTwo, "plot")
+    File.Delete(LstFil)
+    Using Frm As New PlotFileMgr
+      Frm.PrtLst.Text = "LPT1:" : Frm.NumCpy.Text = "2" : Frm.PauSec.Text = "0"
+      Dim PrcGrd As DataGridView = Frm.Controls.Find("PrcGrd", True).Single
+      Assert.Equal({"Select Files"}, Answer({"""" & PltOne & """ """ & PltTwo & """"}, Sub() Handler(Frm, "AddPlt_Click")))
+      Assert.Equal({"Designate Output File"}, Answer({LstFil}, Sub() Handler(Frm, "SavLst_Click")))
+      Handler(Frm, "NewLst_Click")
+      Assert.Equal(0, PrcGrd.Rows.Cast(Of DataGridViewRow).Count(Function(Row) Not Row.IsNewRow))
+      Assert.Equal({"Select Data Source"}, Answer({LstFil}, Sub() Handler(Frm, "OpnLst_Click")))
+      Assert.Equal({PltOne, "LPT1:", "2", "0"}, PrcGrd.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(Cel) CStr(Cel.Value)))
+      Assert.Equal(PltTwo, PrcGrd(0, 1).Value)
+      File.Delete(PltOne) : File.Delete(PltTwo)
+      Assert.Contains("Sending Plot Files", Drawing.Feed("", Sub() Handler(Frm, "Accept_Click")))
+      Assert.True(Frm.IsDisposed)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' GenPltMrg's dialog (PlotMailMerge): the blocks of the current space whose references carry
+  ''' attributes are listed; a pick of a reference chooses its block (other objects are refused);
+  ''' a data source's first table fills the grid and the file-name field list; a drawing without such
+  ''' references says so and keeps OK off.
+  ''' </summary>
+  <Fact>
+  Public Sub MailMergeListsAttributedBlocksAndData()
+    Dim Dwg As New Drawing
+    Dim Hnds As List(Of String) = AddInserts(Dwg, New Dictionary(Of String, String()) From {{"NORTH", {}}, {"TITLE", {"WELL", "DATE"}}, {"STAMP", {"BY"}}})
+    Dim CsvFil As String = Path.Combine(WrkDir, "wells.csv")
+    File.WriteAllText(CsvFil, "WellName,Depth" & vbCrLf & "W-1,120" & vbCrLf & "W-2,80" & vbCrLf)
+    Using Frm As New PlotMailMerge
+      Frm.Show() : Application.DoEvents()
+      Dim BlkLst As ComboBox = Frm.Controls.Find("BlkLst", True).Single
+      Assert.Equal({"STAMP", "TITLE"}, BlkLst.Items.Cast(Of String))
+      Assert.Equal("STAMP", BlkLst.Text)
+      Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Hnds(1) & vbLf, Sub() Handler(Frm, "InsSel_Click"))
+      Assert.Contains("Select only INSERT objects !!!", Out)
+      Assert.Equal("TITLE", BlkLst.Text)
+      Drawing.Feed("", Sub() Answer({CsvFil}, Sub() Handler(Frm, "TbrOpn_Click")))
+      Dim PltFld As ComboBox = Frm.Controls.Find("PltFld", True).Single
+      Assert.Equal({"Depth", "WellName"}, PltFld.Items.Cast(Of String))
+      Assert.Equal(2, CType(Frm.Controls.Find("PrcGrd", True).Single, DataGridView).Rows.Cast(Of DataGridViewRow).Count(Function(Row) Not Row.IsNewRow))
+    End Using
+    Dim Empty As New Drawing
+    Using Frm As New PlotMailMerge
+      Assert.Equal({"No inserts with attributes found"}, Answer({}, Sub() Frm.Show()))
+      Assert.False(Frm.Accept.Enabled)
+    End Using
+  End Sub
 End Class
