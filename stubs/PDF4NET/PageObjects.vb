@@ -149,8 +149,9 @@ Namespace O2S.Components.PDF4NET.PageObjects
             Next
             PathOperators = oprLst.ToArray
             PathPoints = pntLst.ToArray
-            If pigPth.IsFilled Then FillColor = PDFColor.FromPig(pigPth.FillColor)
-            If pigPth.IsStroked Then StrokeColor = PDFColor.FromPig(pigPth.StrokeColor)
+            ' A page that sets no color paints in the initial one, black (PdfPig gives none then).
+            If pigPth.IsFilled Then FillColor = If(PDFColor.FromPig(pigPth.FillColor), New PDFGrayColor(0.0))
+            If pigPth.IsStroked Then StrokeColor = If(PDFColor.FromPig(pigPth.StrokeColor), New PDFGrayColor(0.0))
             LineWidth = pigPth.LineWidth
         End Sub
     End Class

@@ -307,4 +307,70 @@ Public Class PdfTests
       Assert.False(Frm.Accept.Enabled)
     End Using
   End Sub
+
+  ''' <summary>What the import reads by default: paths, fills, texts and images, each of more than TotPix pixels, as PNG beside the PDF.</summary>
+  Private Shared Function Specs(Optional CnvRnd As Boolean = False, Optional BakSol As Boolean = False, Optional TotPix As Integer = 0) As PdfReader.PdfProcSpecs
+    Return New PdfReader.PdfProcSpecs With {.ImpPth = True, .ImpFil = True, .ImpTxt = True, .ImpImg = True, .ImgExt = "PNG", .SubFol = "",
+                                            .CnvRnd = CnvRnd, .BakSol = BakSol, .TotPix = TotPix}
+  End Function
+
+  Private Shared Sub Near(X As Double, Y As Double, Pnt As GenTypeDef.PointXYZ)
+    Assert.True(Math.Abs(Pnt.X - X) < 0.01 AndAlso Math.Abs(Pnt.Y - Y) < 0.01, "expected " & X & "," & Y & " got " & Pnt.X & "," & Pnt.Y)
+  End Sub
+
+  ''' <summary>
+  ''' With CnvRnd a closed round path is read as a circle (centre, mean radius) and an open one as an
+  ''' arc through its first, middle and last point; a square stays a polyline.
+  ''' </summary>
+  <Fact>
+  Public Sub RoundPathsBecomeCirclesAndArcs()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("round", {"350 400 m 350 427.614 327.614 450 300 450 c 272.386 450 250 427.614 250 400 c 250 372.386 272.386 350 300 350 c 327.614 350 350 372.386 350 400 c S " &
+                                             "400 100 m 400 127.614 422.386 150 450 150 c 477.614 150 500 127.614 500 100 c S 50 50 m 80 50 l 80 80 l 50 80 l h S"})
+    Dim Objs As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(CnvRnd:=True)))
+    ' Page Y runs up from the foot of the 792 high page, drawing Y up from its top.
+    Dim Cir As GenTypeDef.DsCircleX = Objs.OfType(Of GenTypeDef.DsCircleX).Single
+    Near(300, -392, Cir.CenPnt)
+    Assert.Equal(50, Cir.Radius, 1)
+    Dim Arc As GenTypeDef.DsArcX = Objs.OfType(Of GenTypeDef.DsArcX).Single
+    Near(450, -692, Arc.CenPnt)
+    Near(400, -692, Arc.BegPnt)
+    Near(500, -692, Arc.EndPnt)
+    Assert.Equal(50, Arc.Radius, 1)
+    Assert.True(Arc.ClkWis)
+    Assert.Equal(4, Objs.OfType(Of GenTypeDef.DsPolylineX).Single.VtxPts.Length)
+  End Sub
+
+  ''' <summary>A filled path is read as a solid hatch in its colour; a fill in the drawing's background colour only with BakSol.</summary>
+  <Fact>
+  Public Sub FillsInBackgroundColourNeedBakSol()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("fills", {"1 0 0 rg 100 100 50 50 re f 0 g 300 100 50 50 re f"})
+    Dim Objs As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs()))
+    Dim Hat As GenTypeDef.DsHatchX = Objs.OfType(Of GenTypeDef.DsHatchX).Single
+    Assert.Equal("SOLID", Hat.HpName)
+    Assert.Equal(RGB(255, 0, 0), Hat.Color)
+    Assert.Equal(5, Hat.PtsOut(0).Count)
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(BakSol:=True)))
+    Assert.Equal({RGB(255, 0, 0), 0}, Objs.OfType(Of GenTypeDef.DsHatchX).Select(Function(H) H.Color))
+  End Sub
+
+  ''' <summary>Images of more than TotPix pixels are written beside the PDF, named by page and image, and read at the box the page shows them in.</summary>
+  <Fact>
+  Public Sub ImagesOverMinimumAreWrittenBesideFile()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("tiles", {"q 100 0 0 100 72 600 cm /Im1 Do Q q 50 0 0 50 300 600 cm /Im2 Do Q"}, {20, 10})
+    Dim ImgFil As String = Path.Combine(WrkDir, "tiles (001-IM1).png")
+    File.Delete(ImgFil)
+    Dim Objs As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(TotPix:=300)))
+    Dim Img As GenTypeDef.DsImageX = Objs.OfType(Of GenTypeDef.DsImageX).Single
+    Assert.Equal(ImgFil, Img.ImgFil.Replace("\", "/"))
+    Assert.True(File.Exists(ImgFil))
+    Near(72, -192, Img.InsPnt)
+    Assert.Equal(100, Img.Width, 3)
+    Assert.Equal(100, Img.Height, 3)
+  End Sub
 End Class
