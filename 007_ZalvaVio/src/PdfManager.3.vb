@@ -32,6 +32,8 @@ Partial Public Class PdfManager
 #End Region    'Fields
 
 #Region "Properties"
+
+
 #End Region    'Properties
 
 #Region "Methods(General)"
