@@ -189,8 +189,8 @@ Public Module ImgCmdUtils
       Dim BlkTbl As BlockTable = CurTrn.GetObject(ActDbs.BlockTableId, OpenMode.ForWrite)
       Dim RasRst As RasterImage = RasIds.GetObject(OpenMode.ForRead)
       Dim RasDef As RasterImageDef = CurTrn.GetObject(RasRst.ImageDefId, OpenMode.ForRead)
-      Dim BotPix As Point3d = PixelCoord(RasRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
-      Dim TopPix As Point3d = PixelCoord(RasRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
+      Dim BotPix As Point = PixelCoord(RasRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
+      Dim TopPix As Point = PixelCoord(RasRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
 
       Dim TstFil As String = Path.GetTempPath & "\tempfile.png"
       SaveRegion(RasRst, CnrExt, TstFil, True)
@@ -603,7 +603,7 @@ Public Module ImgCmdUtils
       Dim ImgPth As String = SfdImg.FileName
 
       'Get the scalar
-      Dim DimScl As Double = CDbl(IntelliCAD.ApplicationServices.Core.Application.GetSystemVariable("DIMSCALE"))
+      Dim DimScl As Double = CDbl(Bricscad.ApplicationServices.Application.GetSystemVariable("DIMSCALE"))
 
       Using ImgNew As Bitmap = Clipboard.GetImage
         ' The save format comes from the chosen file's extension.
@@ -932,7 +932,85 @@ Public Module ImgCmdUtils
   End Function
 
   Public Sub DrawObjects()
-
+    SetCommandHelp(ActEdt(), "")
+    Dim ImgOid As ObjectId = GetOrSelectImage()
+    If ImgOid.IsValid Then
+      Dim DelObj As Boolean = CType(RegGetValue("ZalvaVio", "AppGenSet", "DelObj", True), Boolean)
+      Dim DrwCol As String = CStr(RegGetValue("ZalvaVio", "AppGenSet", "DrwCol", "Object"))
+      Dim UsrCan As Boolean = False
+      While Not UsrCan
+        Dim MsgStr As String = "DS> "
+        MsgStr &= "Color:" & DrwCol & ",  "
+        MsgStr &= "Delete:" & DelObj.ToString
+        EchoString(ActEdt, MsgStr, True)
+        Try
+          Dim SelOpt As New PromptSelectionOptions
+          SelOpt.Keywords.Add("COlor")
+          SelOpt.Keywords.Add("DElete")
+          SelOpt.MessageForAdding = vbLf & "DS> Select Objects or " & SelOpt.Keywords.GetDisplayString(True)
+          SelOpt.MessageForRemoval = vbLf & "DS> Remove Objects or " & SelOpt.Keywords.GetDisplayString(True)
+          ' A typed keyword does not end GetSelection, so the handler throws an exception
+          ' carrying the keyword to break out. The Catch below handles it and the While
+          ' loop prompts again.
+          AddHandler SelOpt.KeywordInput, AddressOf PromptKeywordInput
+          Try
+            Dim SelRes As PromptSelectionResult = ActEdt.GetSelection(SelOpt)
+            If SelRes.Status = PromptStatus.OK Then
+              Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
+                Using EdtObj As New ImgEditorObj(ImgOid)
+                  If EdtObj.IsValid Then
+                    ' Only the first letter of the color keyword is passed: B, O or
+                    ' W.
+                    EdtObj.DrawObjects(New List(Of ObjectId)(SelRes.Value.GetObjectIds), DrwCol.Substring(0, 1))
+                    EdtObj.Save()
+                  End If
+                End Using
+                ' Objects are erased after the editor has saved, inside the same
+                ' transaction.
+                If DelObj Then
+                  Dim EntOid As ObjectId
+                  For Each EntOid In SelRes.Value.GetObjectIds
+                    Dim Ent As Entity = CType(EntOid.GetObject(OpenMode.ForWrite), Entity)
+                    Ent.Erase()
+                  Next
+                End If
+                Trans.Commit()
+              End Using
+            End If
+            ' This is reached whenever GetSelection returns normally, with objects or
+            ' cancelled, and either way it ends the loop.
+            UsrCan = True
+          Catch Excep As Exception
+            ' ErrorStatus.OK marks the exception as the keyword signal rather than a
+            ' failure. The message ends with the keyword text.
+            If TypeOf Excep Is Teigha.Runtime.Exception AndAlso CType(Excep, Teigha.Runtime.Exception).ErrorStatus = Teigha.Runtime.ErrorStatus.OK Then
+              Dim ChkStr As String = Excep.Message
+              If ChkStr.EndsWith("COLOR") Then
+                Dim ColOpt As New PromptKeywordOptions(vbCrLf & "DS> Draw Color:")
+                ColOpt.Keywords.Add("Black")
+                ColOpt.Keywords.Add("Object")
+                ColOpt.Keywords.Add("White")
+                ColOpt.Keywords.Default = DrwCol
+                ColOpt.AllowNone = True
+                Dim DrwRes As PromptResult = ActEdt.GetKeywords(ColOpt)
+                If DrwRes.Status = PromptStatus.OK Or DrwRes.Status = PromptStatus.Keyword Then
+                  DrwCol = DrwRes.StringResult
+                End If
+              ElseIf ChkStr.EndsWith("DELETE") Then
+                DelObj = Not DelObj
+              End If
+            End If
+          End Try
+          RemoveHandler SelOpt.KeywordInput, AddressOf PromptKeywordInput
+        Catch Excep As Exception
+          MsgBox(Excep.Message)
+        End Try
+      End While
+      ' Settings are written back only when the loop ends, so a toggled Delete or a new
+      ' Color carries over to the next run.
+      RegPutValue("ZalvaVio", "AppGenSet", "DelObj", DelObj)
+      RegPutValue("ZalvaVio", "AppGenSet", "DrwCol", DrwCol)
+    End If
   End Sub
 
   ''' <summary>
@@ -970,8 +1048,8 @@ Public Module ImgCmdUtils
       Dim CurRst As RasterImage = RasIds.GetObject(OpenMode.ForRead)
 
       Dim RasDef As RasterImageDef = CurRst.ImageDefId.GetObject(OpenMode.ForRead)
-      Dim BotPix As Point3d = PixelCoord(CurRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
-      Dim TopPix As Point3d = PixelCoord(CurRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
+      Dim BotPix As Point = PixelCoord(CurRst, New Point3d(CnrExt.MinPoint.X, CnrExt.MaxPoint.Y, 0))
+      Dim TopPix As Point = PixelCoord(CurRst, New Point3d(CnrExt.MaxPoint.X, CnrExt.MinPoint.Y, 0))
       Dim OrgFil As String = RasDef.ActiveFileName
       Dim NewFil As String = Path.GetDirectoryName(OrgFil) & "\" & Path.GetFileNameWithoutExtension(OrgFil)
       NewFil &= " " & DateTimeKey(Nothing) & Path.GetExtension(OrgFil)
@@ -1155,7 +1233,7 @@ Public Module ImgCmdUtils
     Dim SupMsgVal As PromptEntityResult = ActEdt.GetEntity(SupMsgPmt)
     If Not SupMsgVal.Status = PromptStatus.OK Then Exit Sub
 
-    Using ImgTrn As Transaction = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
+    Using ImgTrn As Transaction = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
       Dim TopObj As RasterImage = ImgTrn.GetObject(SupMsgVal.ObjectId, OpenMode.ForRead)
       Dim RefFil As String = CType(ImgTrn.GetObject(TopObj.ImageDefId, OpenMode.ForRead, True), RasterImageDef).SourceFileName
       If File.Exists(RefFil) Then
@@ -1545,9 +1623,9 @@ Public Module ImgCmdUtils
   ''' </summary>
   Public Sub ReloadAll()
 
-    Dim CurDwg As Database = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+    Dim CurDwg As Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
     Using CurTrn As Transaction = CurDwg.TransactionManager.StartTransaction
-      Using CurLck As DocumentLock = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.LockDocument
+      Using CurLck As DocumentLock = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.LockDocument
         Dim ImgDic As ObjectId = RasterImageDef.GetImageDictionary(CurDwg)
         Dim InpDic As DBDictionary = ImgDic.GetObject(OpenMode.ForRead)
         For Each CurDef As DictionaryEntry In InpDic
@@ -1768,7 +1846,7 @@ Public Module ImgCmdUtils
 
     'The current database
     Dim InsCnt As Integer = 0
-    Dim CurDwg As Database = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database
+    Dim CurDwg As Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
     Using CurTrn As Transaction = CurDwg.TransactionManager.StartTransaction
 
       'Import the world
@@ -2133,7 +2211,7 @@ Public Module ImgCmdUtils
       Exit Sub
     End If
 
-    Dim CurEdt As IntelliCAD.EditorInput.Editor = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
+    Dim CurEdt As Bricscad.EditorInput.Editor = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor
     Dim CmdHlp As String = "DS> Important: World files automatically written to the image folder ..."
     CurEdt.WriteMessage(vbCrLf & CmdHlp & vbCr)
     Dim FilLst(0) As TypedValue
@@ -2143,7 +2221,7 @@ Public Module ImgCmdUtils
 
     If SelRes.Status = PromptStatus.OK Then
       Dim Incnt As Integer = 0
-      Using CurTrn As Transaction = IntelliCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
+      Using CurTrn As Transaction = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
 
         For Each RasOid As ObjectId In SelRes.Value.GetObjectIds
           Dim CurRst As RasterImage = CurTrn.GetObject(RasOid, OpenMode.ForRead)

@@ -374,6 +374,9 @@ Namespace Bricscad.EditorInput
             If ent.ColorIndex <> CInt(tv.Value) Then Return False
           Case DxfCode.ExtendedDataRegAppName
             If Not CStr(tv.Value).Split(","c).Any(Function(a) ent.GetXDataForApplication(a.Trim) IsNot Nothing) Then Return False
+          Case 66 ' attributes follow: 1 takes block references with attributes, 0 those without
+            Dim ar As BlockReference = TryCast(ent, BlockReference)
+            If ar Is Nothing OrElse (ar.AttributeCollection.Count > 0) <> (CInt(tv.Value) = 1) Then Return False
           Case Else
             Throw New NotSupportedException("The stand-in's selection filter does not hold DXF code " & tv.TypeCode)
         End Select
@@ -633,6 +636,7 @@ Namespace Bricscad.EditorInput
       Dim msg As String = If(options.Message <> "", options.Message, options.MessageForAdding)
       Dim s As String = Ask(msg.TrimEnd & " ")
       If IsCancel(s) Then Return New PromptSelectionResult(PromptStatus.Cancel, Nothing)
+      If options.TakeKeyword(s) Then Return New PromptSelectionResult(PromptStatus.Keyword, Nothing)
       Dim ids As New List(Of ObjectId)
       Dim found As Integer = 0
       For Each part As String In s.Split(New Char() {" "c, ","c}, StringSplitOptions.RemoveEmptyEntries)
@@ -673,6 +677,7 @@ Namespace Bricscad.EditorInput
     End Function
     Public Sub SetImpliedSelection(selectedObjects() As ObjectId)
       _doc.Pickfirst = If(selectedObjects, New ObjectId() {}).ToList
+      _doc.OnImpliedSelectionChanged()
     End Sub
     Friend Function RaisePointMonitor(ctx As InputPointContext) As String
       Dim e As New PointMonitorEventArgs(ctx)
