@@ -56,10 +56,12 @@ Public Class PdfTests
   ''' Runs the action and answers the windows it opens: a message box is closed (as by Esc); a file
   ''' dialog takes the next reply as its file name(s) and is accepted (cancelled when none is left);
   ''' an input box takes the next reply (Nothing keeps its default) and is accepted. Returns the
-  ''' message texts, file dialog titles and input prompts in the order they came.
+  ''' message texts, file dialog titles and input prompts in the order they came (also kept in Seen
+  ''' when given, for an action that throws).
   ''' </summary>
-  Private Shared Function Answer(Replies As String(), Act As Action) As List(Of String)
-    Dim Seen As New List(Of String), Done As New HashSet(Of Form), Nxt As Integer = 0
+  Private Shared Function Answer(Replies As String(), Act As Action, Optional Seen As List(Of String) = Nothing) As List(Of String)
+    If Seen Is Nothing Then Seen = New List(Of String)
+    Dim Done As New HashSet(Of Form), Nxt As Integer = 0
     Dim Inst As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
     Using Tmr As New Timer With {.Interval = 50}
       AddHandler Tmr.Tick,
@@ -372,5 +374,65 @@ Public Class PdfTests
     Near(72, -192, Img.InsPnt)
     Assert.Equal(100, Img.Width, 3)
     Assert.Equal(100, Img.Height, 3)
+  End Sub
+
+  ''' <summary>A PNG file of one pixel, beside the test PDFs.</summary>
+  Private Shared Function MakePng(Name As String) As String
+    Directory.CreateDirectory(WrkDir)
+    Dim PngFil As String = Path.Combine(WrkDir, Name & ".png")
+    File.WriteAllBytes(PngFil, Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8DwHwAFBQIAX8jx0gAAAABJRU5ErkJggg=="))
+    Return PngFil
+  End Function
+
+  ''' <summary>
+  ''' ImgPdfExp: each selected image becomes a page of the PDF named; an object that is no image is not
+  ''' taken, and with nothing taken the command stops before asking for a file.
+  ''' </summary>
+  <Fact>
+  Public Sub ImageExportMakesPagePerImage()
+    Dim Dwg As New Drawing
+    Dim OutPdf As String = Path.Combine(WrkDir, "tiles-out.pdf")
+    File.Delete(OutPdf)
+    Dim Hnds As New List(Of String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each Nam As String In {"tileA", "tileB"}
+        Dim ImgDef As RasterImageDef = SupExtDatabase.ImageLoad(Dwg.Doc.Database, MakePng(Nam))
+        Hnds.Add(SupExtBlockRec.AddImage(Ms, ImgDef, New Point3d(Hnds.Count * 10, 0, 0), 10).Handle.ToString)
+      Next
+      Tr.Commit()
+    End Using
+    Dim Seen As List(Of String) = Nothing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() Seen = Answer({OutPdf}, AddressOf ImgCmdUtils.PdfExport))
+    Assert.Empty(Seen)
+    Drawing.Feed(String.Join(" ", Hnds) & vbLf, Sub() Seen = Answer({OutPdf}, AddressOf ImgCmdUtils.PdfExport))
+    Assert.Equal({"Specify Document File"}, Seen)
+    Using PdfDoc As New O2S.Components.PDF4NET.PDFDocument(OutPdf)
+      Assert.Equal(2, PdfDoc.Pages.Count)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' ImgPdfToo, option 1: the image files chosen become the pages of the PDF named (opening it with
+  ''' the program for PDF files then fails here: there is none); an option other than 1 or 2 does nothing.
+  ''' </summary>
+  <Fact>
+  Public Sub PdfToolsBuildsFileFromImages()
+    Dim Dwg As New Drawing
+    Dim OutPdf As String = Path.Combine(WrkDir, "images-out.pdf")
+    File.Delete(OutPdf)
+    Dim ImgOne As String = MakePng("imgOne"), ImgTwo As String = MakePng("imgTwo")
+    Dim Seen As List(Of String) = Nothing
+    Drawing.Feed("3" & vbLf, Sub() Seen = Answer({}, AddressOf ImgCmdUtils.PdfTools))
+    Assert.Empty(Seen)
+    Dim Err As Exception = Nothing
+    Seen = New List(Of String)
+    Dim Out As String = Drawing.Feed("1" & vbLf, Sub() Err = Record.Exception(Sub() Answer({"""" & ImgOne & """ """ & ImgTwo & """", OutPdf}, AddressOf ImgCmdUtils.PdfTools, Seen)))
+    Assert.Equal({"Select Image Files", "Specify Document File"}, Seen)
+    Assert.Contains("DS> Building PDF File ... ", Out)
+    Using PdfDoc As New O2S.Components.PDF4NET.PDFDocument(OutPdf)
+      Assert.Equal(2, PdfDoc.Pages.Count)
+    End Using
+    Assert.IsType(Of ComponentModel.Win32Exception)(Err)
   End Sub
 End Class
