@@ -11,11 +11,10 @@ Imports ZalvaVio
 ''' Test PDFs are written here in plain PDF (Helvetica text, stroked and filled paths, RGB images).
 ''' </summary>
 Public Class PdfTests
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "a11pdf")
+  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a11pdf")).FullName
 
   ''' <summary>A PDF of US-letter pages (612 x 792) with the content streams given; Images are square RGB images /Im1, /Im2 ... of the sizes given, on every page.</summary>
   Private Shared Function MakePdf(Name As String, Pages As String(), Optional Images As Integer() = Nothing) As String
-    Directory.CreateDirectory(WrkDir)
     Images = If(Images, New Integer() {})
     Dim Objs As New List(Of String) From {"<< /Type /Catalog /Pages 2 0 R >>", "", "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica >>"}
     Dim XObj As New StringBuilder
@@ -63,6 +62,9 @@ Public Class PdfTests
     If Seen Is Nothing Then Seen = New List(Of String)
     Dim Done As New HashSet(Of Form), Nxt As Integer = 0
     Dim Inst As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    ' A file dialog that names no folder opens in Mono's last one (kept per user): the test folder,
+    ' not a crowded one that other runs left there.
+    GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", WrkDir})
     Using Tmr As New Timer With {.Interval = 50}
       AddHandler Tmr.Tick,
         Sub()
@@ -378,9 +380,8 @@ Public Class PdfTests
 
   ''' <summary>A PNG file of one pixel, beside the test PDFs.</summary>
   Private Shared Function MakePng(Name As String) As String
-    Directory.CreateDirectory(WrkDir)
     Dim PngFil As String = Path.Combine(WrkDir, Name & ".png")
-    File.WriteAllBytes(PngFil, Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8DwHwAFBQIAX8jx0gAAAABJRU5ErkJggg=="))
+    File.WriteAllBytes(PngFil, System.Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8DwHwAFBQIAX8jx0gAAAABJRU5ErkJggg=="))
     Return PngFil
   End Function
 
@@ -433,6 +434,6 @@ Public Class PdfTests
     Using PdfDoc As New O2S.Components.PDF4NET.PDFDocument(OutPdf)
       Assert.Equal(2, PdfDoc.Pages.Count)
     End Using
-    Assert.IsType(Of ComponentModel.Win32Exception)(Err)
+    Assert.IsType(Of System.ComponentModel.Win32Exception)(Err)
   End Sub
 End Class
