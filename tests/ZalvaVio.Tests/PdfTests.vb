@@ -6,8 +6,9 @@ Imports Teigha.Geometry
 Imports ZalvaVio
 
 ''' <summary>
-''' PDF and plotting jobs: the PDF manager (ImpPdfFil, GenPdfMan), the PDF image import (ImgPdfImp)
-''' and the plot dialogs (GenPltFil, GenPltMrg), run behind the licence gate as the commands run them.
+''' PDF and plotting jobs: the PDF manager (ImpPdfFil, GenPdfMan), the PDF image import (ImgPdfImp),
+''' images to PDF (ImgPdfExp, ImgPdfToo) and the plot dialogs (GenPltFil, GenPltMrg), run behind the
+''' licence gate as the commands run them.
 ''' Test PDFs are written here in plain PDF (Helvetica text, stroked and filled paths, RGB images).
 ''' </summary>
 Public Class PdfTests
@@ -100,8 +101,8 @@ Public Class PdfTests
   End Function
 
   ''' <summary>Calls the form's event handler of the name, as its control's event does.</summary>
-  Private Shared Sub Handler(Frm As Object, Name As String, Optional Args As EventArgs = Nothing)
-    Frm.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Frm, {Nothing, If(Args, EventArgs.Empty)})
+  Private Shared Sub Handler(Frm As Object, Name As String)
+    Frm.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Frm, {Nothing, EventArgs.Empty})
   End Sub
 
   Private Shared Function ModelObjects(Dwg As Drawing) As List(Of Entity)
