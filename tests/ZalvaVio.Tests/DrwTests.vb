@@ -176,4 +176,136 @@ Public Class DrwTests
       Assert.Contains("DIMTXSTY", Rep.Text)
     End Using
   End Sub
+  ''' <summary>DrwBezSpl: the four points (ends and their handles) make one cubic spline.</summary>
+  <Fact>
+  Public Sub BezierSplineDrawsSpline()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("0,0" & vbLf & "2,3" & vbLf & "10,0" & vbLf & "8,3" & vbLf, AddressOf DrawCmdUtils.BezierSpline)
+    Dim Spl As Spline = Dwg.Added(Of Spline).Single
+    Assert.Equal(4, Spl.NumControlPoints)
+    Assert.Equal(New Point3d(8, 3, 0), Spl.GetControlPointAt(2))
+  End Sub
+
+  ''' <summary>DrwBndBox: each picked object gets its bounding box (the circle of radius 2 at 10,10 a 4 square).</summary>
+  <Fact>
+  Public Sub BoundBoxDrawsBoxes()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed(H(Dwg.CircleId) & " " & H(Dwg.LineId) & vbLf & "Box" & vbLf, AddressOf DrawCmdUtils.BoundBox)
+    Dim Boxes As List(Of Polyline) = Dwg.Added(Of Polyline).Skip(1).ToList
+    Assert.Equal(2, Boxes.Count)
+    Assert.Equal(New Point2d(8, 8), Boxes(0).GetPoint2dAt(0))
+    Assert.Equal(New Point2d(12, 12), Boxes(0).GetPoint2dAt(2))
+  End Sub
+
+  ''' <summary>DrwBndCpt: a point at the centre of each picked object's box.</summary>
+  <Fact>
+  Public Sub BoundCenterAddsPoints()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed(H(Dwg.CircleId) & " " & H(Dwg.LineId) & vbLf, AddressOf DrawCmdUtils.BoundCenter)
+    Assert.Equal({New Point3d(10, 10, 0), New Point3d(5, 0, 2.5)}, Dwg.Added(Of DBPoint).Select(Function(p) p.Position))
+  End Sub
+
+  ''' <summary>DrwArcCmp: the arc's complement (the rest of its circle) is drawn; a line is refused.</summary>
+  <Fact>
+  Public Sub ComplementDrawsRestOfCircle()
+    Dim Dwg As New DrwDrawing
+    Dim ArcId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      ArcId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New Arc(New Point3d(0, 0, 0), 5, 0, Math.PI / 2))
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(H(Dwg.LineId) & vbLf & H(ArcId) & vbLf, AddressOf DrawCmdUtils.Complement)
+    Assert.Contains("DS> Selection Error !", Out)
+    Dim Cmp As Arc = Dwg.Added(Of Arc).Last
+    Assert.Equal(Math.PI / 2, Cmp.StartAngle, 9)
+    Assert.Equal(0.0, Cmp.EndAngle, 9)
+  End Sub
+
+  ''' <summary>DrwConCir: the number of circles asked, their radii growing by the spacing.</summary>
+  <Fact>
+  Public Sub ConcentricDrawsCircles()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("0,0" & vbLf & "5" & vbLf & "3" & vbLf & "2" & vbLf, AddressOf DrawCmdUtils.Concentric)
+    Assert.Equal({2.0, 5, 7, 9}, Dwg.Added(Of Circle).Select(Function(c) c.Radius))
+  End Sub
+
+  ''' <summary>DrwLinFra: a line from the first point to the fraction of the way to the second.</summary>
+  <Fact>
+  Public Sub FractionalDrawsPartLine()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("0,0" & vbLf & "8,0" & vbLf & "1" & vbLf & "4" & vbLf, AddressOf DrawCmdUtils.Fractional)
+    Assert.Equal(New Point3d(2, 0, 0), Dwg.Added(Of Line).Last.EndPoint)
+  End Sub
+
+  ''' <summary>DrwLabXyz: an ordinate label of the point's X and Y (2dimensions).</summary>
+  <Fact>
+  Public Sub CoordLabelLabelsPoint()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("2dimensions" & vbLf & "1.5,2.25,3" & vbLf & "5,5" & vbLf, AddressOf DrawCmdUtils.CoordLabel)
+    Assert.Matches("^X:1\.50*  Y:2\.250*$", Dwg.Added(Of OrdinateDimension).Single.DimensionText)
+  End Sub
+
+  ''' <summary>DrwLabCrd: an ordinate label of the point's northing over its easting.</summary>
+  <Fact>
+  Public Sub LabelCoordLabelsNorthEast()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("1.5,2.25" & vbLf & "5,5" & vbLf, AddressOf DrawCmdUtils.LabelCoord)
+    Assert.Matches("^N:2\.250*\\PE:1\.50*$", Dwg.Added(Of OrdinateDimension).Single.DimensionText)
+  End Sub
+
+  ''' <summary>DrwLeaBas: a leader from the first point to the second.</summary>
+  <Fact>
+  Public Sub LeaderBasicDrawsLeader()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("1,1" & vbLf & "4,5" & vbLf, AddressOf DrawCmdUtils.LeaderBasic)
+    Assert.Equal(New Point3d(1, 1, 0), Dwg.Added(Of MLeader).Single.GetFirstVertex(0))
+  End Sub
+
+  ''' <summary>DrwLeaCrd: a leader labelled with the point's northing and easting.</summary>
+  <Fact>
+  Public Sub LeaderCoordAddLabels()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("1.5,2.25" & vbLf & "5,5" & vbLf, AddressOf DrawCmdUtils.LeaderCoordAdd)
+    Assert.Matches("^N:2\.250*\\PE:1\.50*$", Dwg.Added(Of MLeader).Single.MText.Contents)
+  End Sub
+
+  ''' <summary>DrwLeaSpl: a splined leader with the text given.</summary>
+  <Fact>
+  Public Sub LeaderSplinedDrawsSpline()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("1,1" & vbLf & "4,5" & vbLf & "Note" & vbLf, AddressOf DrawCmdUtils.LeaderSplined)
+    Dim Ml As MLeader = Dwg.Added(Of MLeader).Single
+    Assert.Equal(LeaderType.SplineLeader, Ml.LeaderLineType)
+    Assert.Equal("Note", Ml.MText.Contents)
+  End Sub
+
+  ''' <summary>DrwLeaTxt: a leader with the text given.</summary>
+  <Fact>
+  Public Sub LeaderTextDrawsLeader()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("1,1" & vbLf & "4,5" & vbLf & "Note" & vbLf, AddressOf DrawCmdUtils.LeaderText)
+    Assert.Equal("Note", Dwg.Added(Of MLeader).Single.MText.Contents)
+  End Sub
+
+  ''' <summary>DrwLabBds: the picked segment labelled with its bearing on one side and its length on the other.</summary>
+  <Fact>
+  Public Sub LabelDirDisLabelsBearing()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed(H(Dwg.LineId) & " 3,0" & vbLf, Sub() DrawCmdUtils.LabelDirDis("B"))
+    Dim Txt As List(Of String) = Dwg.Added(Of MText).Select(Function(m) m.Contents).ToList
+    Assert.Equal(2, Txt.Count)
+    Assert.Contains("90°00'00", Txt(0))
+    Assert.StartsWith("10.0", Txt(1))
+  End Sub
+
+  ''' <summary>DrwLabDis: the picked segment gets a dimension of its length with its lines hidden; a circle is refused.</summary>
+  <Fact>
+  Public Sub LabelDistanceDimensions()
+    Dim Dwg As New DrwDrawing
+    Dim Out As String = Drawing.Feed(H(Dwg.CircleId) & vbLf & H(Dwg.LineId) & " 1,0" & vbLf, AddressOf DrawCmdUtils.LabelDistance)
+    Assert.Contains("DS> Selection Error !", Out)
+    Dim D As AlignedDimension = Dwg.Added(Of AlignedDimension).Last
+    Assert.True(D.Dimse1 AndAlso D.Dimsd2)
+    Assert.Equal(New Point3d(10, 0, 5).DistanceTo(Point3d.Origin), D.Measurement, 6)
+  End Sub
 End Class
