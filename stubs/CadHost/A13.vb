@@ -93,6 +93,8 @@ Namespace Bricscad.ApplicationServices
       If Not _vars.ContainsKey("DIMTAD") Then _vars("DIMTAD") = CShort(0)
       ' MODEMACRO: the text shown in the status bar, empty by default.
       If Not _vars.ContainsKey("MODEMACRO") Then _vars("MODEMACRO") = ""
+      ' SORTENTS: which work follows the draw order (all, 127).
+      If Not _vars.ContainsKey("SORTENTS") Then _vars("SORTENTS") = CShort(127)
       ' HPNAME, HPSCALE, HPANG: the pattern that a new hatch takes (ANSI31, 1, 0 radians in a new drawing).
       If Not _vars.ContainsKey("HPNAME") Then _vars("HPNAME") = "ANSI31"
       If Not _vars.ContainsKey("HPSCALE") Then _vars("HPSCALE") = 1.0

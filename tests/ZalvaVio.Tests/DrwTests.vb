@@ -308,4 +308,67 @@ Public Class DrwTests
     Assert.True(D.Dimse1 AndAlso D.Dimsd2)
     Assert.Equal(New Point3d(10, 0, 5).DistanceTo(Point3d.Origin), D.Measurement, 6)
   End Sub
+  ''' <summary>DrwLabDsp: a dimension from the point to each picked curve, labelled with the distance along it; a text is named as not linear.</summary>
+  <Fact>
+  Public Sub LabelDisObjLabelsCurves()
+    Dim Dwg As New DrwDrawing
+    Dim Out As String = Drawing.Feed("3,-2" & vbLf & H(Dwg.SquareId) & " " & H(Dwg.TextId) & vbLf, AddressOf DrawCmdUtils.LabelDisObj)
+    Assert.Contains("] Not Linear !!!", Out)
+    Dim D As AlignedDimension = Dwg.Added(Of AlignedDimension).Last
+    Assert.Equal("D:3.000\PO:<>", D.DimensionText)
+    Assert.Equal(2.0, D.Measurement, 6)
+  End Sub
+
+  ''' <summary>DrwLabDso: each picked point labelled with its distance along the curve and its offset; a text as the curve is refused.</summary>
+  <Fact>
+  Public Sub LabelDisOffLabelsPoints()
+    Dim Dwg As New DrwDrawing
+    Dim PntId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      PntId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New DBPoint(New Point3d(4, -3, 0)))
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(H(Dwg.TextId) & vbLf & H(PntId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
+    Assert.Contains("DS> Selected Object Not Linear !!!", Out)
+    Drawing.Feed(H(Dwg.SquareId) & vbLf & H(PntId) & " " & H(Dwg.LineId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
+    Assert.Equal("D:4.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
+  End Sub
+
+  ''' <summary>DrwPntPer: a point at each percent of the curve's length until Enter.</summary>
+  <Fact>
+  Public Sub PointsAtPercAddsPoints()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed(H(Dwg.SquareId) & vbLf & "25" & vbLf & "60" & vbLf & vbLf, AddressOf DrawCmdUtils.PointsAtPerc)
+    Dim Pts As List(Of Point3d) = Dwg.Added(Of DBPoint).Select(Function(p) p.Position).ToList
+    Assert.Equal(2, Pts.Count)
+    Assert.True(Pts(1).IsEqualTo(New Point3d(6, 10, 0)))
+  End Sub
+
+  ''' <summary>DrwMskInt: a wipeout the shape of the picked object is put under it.</summary>
+  <Fact>
+  Public Sub MaskInteriorAddsWipeout()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("Wipeout" & vbLf & H(Dwg.SquareId) & vbLf & "No" & vbLf, AddressOf DrawCmdUtils.MaskInterior)
+    Dim Wpo As Wipeout = Dwg.Added(Of Wipeout).Single
+    Assert.Equal(New Point2d(10, 10), Wpo.GetVertices(2))
+  End Sub
+
+  ''' <summary>DrwLeaCru: a leader's text is rewritten with its arrow point's northing and easting.</summary>
+  <Fact>
+  Public Sub LeaderCoordUpdRewrites()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("1.5,2.25" & vbLf & "5,5" & vbLf & "Old" & vbLf, AddressOf DrawCmdUtils.LeaderText)
+    Drawing.Feed(H(Dwg.Added(Of MLeader).Single.ObjectId) & " " & H(Dwg.LineId) & vbLf, AddressOf DrawCmdUtils.LeaderCoordUpd)
+    Assert.Matches("^N:2\.250*\\PE:1\.50*$", Dwg.Added(Of MLeader).Single.MText.Contents)
+  End Sub
+
+  ''' <summary>DrwLeaDis: a leader from the picked point labelled with the segment's length.</summary>
+  <Fact>
+  Public Sub LeaderDistLabelsLength()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed(H(Dwg.SquareId) & " 4,0" & vbLf & "4,-5" & vbLf, AddressOf DrawCmdUtils.LeaderDist)
+    Dim Ml As MLeader = Dwg.Added(Of MLeader).Single
+    Assert.Matches("^10\.0*$", Ml.MText.Contents)
+    Assert.Equal(New Point3d(4, 0, 0), Ml.GetFirstVertex(0))
+  End Sub
 End Class

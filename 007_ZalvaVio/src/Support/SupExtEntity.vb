@@ -28,6 +28,11 @@ Public NotInheritable Class SupExtEntity
       Case TypeOf CurEnt Is DBText : CType(CurEnt, DBText).TextString = NewTxt
       Case TypeOf CurEnt Is MText : CType(CurEnt, MText).Contents = NewTxt
       Case TypeOf CurEnt Is Dimension : CType(CurEnt, Dimension).DimensionText = NewTxt
+      Case TypeOf CurEnt Is MLeader AndAlso CType(CurEnt, MLeader).MText IsNot Nothing
+        ' A leader's text is a copy: it is changed and set back.
+        Dim LdrTxt As MText = CType(CurEnt, MLeader).MText
+        LdrTxt.Contents = NewTxt
+        CType(CurEnt, MLeader).MText = LdrTxt
     End Select
   End Sub
 
