@@ -371,4 +371,44 @@ Public Class DrwTests
     Assert.Matches("^10\.0*$", Ml.MText.Contents)
     Assert.Equal(New Point3d(4, 0, 0), Ml.GetFirstVertex(0))
   End Sub
+  ''' <summary>DrwShaRec: a squared shadow rectangle over the two corners (its outline and shadow as one polyline).</summary>
+  <Fact>
+  Public Sub ShadowRectangleDraws()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("Squared" & vbLf & "0.1" & vbLf & "4,3" & vbLf & "0,0" & vbLf, AddressOf DrawCmdUtils.ShadowRectangle)
+    Dim Pl As Polyline = Dwg.Added(Of Polyline).Last
+    Assert.NotEqual(Dwg.SquareId, Pl.ObjectId)
+    Dim Ext As Extents3d = Pl.GeometricExtents
+    Assert.Equal(0.0, Ext.MinPoint.X, 6)
+    Assert.Equal(3.0, Ext.MaxPoint.Y, 1)
+  End Sub
+
+  ''' <summary>DrwPlnTrv: the distances along the chosen directions make a polyline, closed by Close.</summary>
+  <Fact>
+  Public Sub TraverseDrawsPolyline()
+    Dim Dwg As New DrwDrawing
+    Drawing.Feed("0,0" & vbLf & "East" & vbLf & "5" & vbLf & "North" & vbLf & "3" & vbLf & "Close" & vbLf, AddressOf DrawCmdUtils.Traverse)
+    Dim Pl As Polyline = Dwg.Added(Of Polyline).Last
+    Assert.True(Pl.Closed)
+    Assert.Equal(3, Pl.NumberOfVertices)
+    Assert.True(Pl.GetPoint2dAt(2).IsEqualTo(New Point2d(5, 3)))
+  End Sub
+
+  ''' <summary>DrwWrpPts: a closed outline round the picked points (the inner one left inside).</summary>
+  <Fact>
+  Public Sub ShrinkPointsWraps()
+    Dim Dwg As New DrwDrawing
+    Dim Ids As New List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each P As Point3d In {New Point3d(50, 50, 0), New Point3d(60, 50, 0), New Point3d(60, 60, 0), New Point3d(50, 60, 0), New Point3d(55, 55, 0)}
+        Ids.Add(Ms.AppendEntity(New DBPoint(P)))
+      Next
+      Tr.Commit()
+    End Using
+    Drawing.Feed(String.Join(" ", Ids.Select(AddressOf H)) & vbLf, AddressOf DrawCmdUtils.ShrinkPoints)
+    Dim Pl As Polyline = Dwg.Added(Of Polyline).Last
+    Assert.True(Pl.Closed)
+    Assert.Equal(4, Pl.NumberOfVertices)
+  End Sub
 End Class
