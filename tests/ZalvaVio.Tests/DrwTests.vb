@@ -411,4 +411,29 @@ Public Class DrwTests
     Assert.True(Pl.Closed)
     Assert.Equal(4, Pl.NumberOfVertices)
   End Sub
+  ''' <summary>DrwGrdGen: Accept draws the grid (lines every interval, eastings labelled below) as one block inserted at the window's corner.</summary>
+  <Fact>
+  Public Sub GridGenDrawsGridBlock()
+    Dim Dwg As New DrwDrawing
+    Using Frm As New DrawGridGen
+      Fire(Frm, "MainForm_Load")
+      For Each Nam As String In {"LowEas=100", "HghEas=120", "LowNor=50", "HghNor=60", "HorInt=10", "VerInt=10", "TxtSiz=1", "TicSiz=1", "HorPre=", "HorSuf= E"}
+        Fld(Of TextBox)(Frm, Nam.Split("="c)(0)).Text = Nam.Split("="c)(1)
+      Next
+      Fld(Of ComboBox)(Frm, "NumDec").Text = "0"
+      Fld(Of RadioButton)(Frm, "IntLin").Checked = True
+      For Each Nam As String In {"LabTop", "LabLft", "LabRgt", "UseCom"}
+        Fld(Of CheckBox)(Frm, Nam).Checked = False
+      Next
+      Fld(Of CheckBox)(Frm, "LabBot").Checked = True
+      Fire(Frm, "Accept_Click")
+    End Using
+    Dim Ins As BlockReference = Dwg.Added(Of BlockReference).Single
+    Assert.Equal(New Point3d(100, 50, 0), Ins.Position)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ents As List(Of Entity) = CType(Tr.GetObject(Ins.BlockTableRecord, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity)).ToList
+      Assert.Equal(5, Ents.OfType(Of Line).Count)
+      Assert.Equal({"100 E", "110 E", "120 E"}, Ents.OfType(Of MText).Select(Function(m) m.Contents))
+    End Using
+  End Sub
 End Class
