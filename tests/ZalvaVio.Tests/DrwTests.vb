@@ -436,4 +436,48 @@ Public Class DrwTests
       Assert.Equal({"100 E", "110 E", "120 E"}, Ents.OfType(Of MText).Select(Function(m) m.Contents))
     End Using
   End Sub
+  ''' <summary>DrwTxtOut: Accept draws the text's outlines as polylines, a capital as tall as the size given.</summary>
+  <Fact>
+  Public Sub TextOutlineDrawsOutlines()
+    Dim Dwg As New DrwDrawing
+    Dim Before As Integer = Dwg.Added(Of Polyline).Count
+    Using Frm As New DrawTextOutline
+      Fire(Frm, "MainForm_Load")
+      Dim Fnt As ComboBox = Fld(Of ComboBox)(Frm, "FntNam")
+      Fnt.SelectedIndex = Math.Max(0, Fnt.Items.IndexOf("DejaVu Sans"))
+      Fld(Of TextBox)(Frm, "FntTxt").Text = "IO"
+      Fld(Of TextBox)(Frm, "FntSiz").Text = "10"
+      Fld(Of TextBox)(Frm, "InsHor").Text = "200"
+      Fld(Of TextBox)(Frm, "InsVer").Text = "0"
+      Fld(Of RadioButton)(Frm, "OutPln").Checked = True
+      Fld(Of CheckBox)(Frm, "GrpRes").Checked = False
+      Fire(Frm, "Accept_Click")
+    End Using
+    Dim Outs As List(Of Polyline) = Dwg.Added(Of Polyline).Skip(Before).ToList
+    Assert.True(Outs.Count >= 3)
+    Dim Hgt As Double = Outs.Max(Function(o) o.GeometricExtents.MaxPoint.Y - o.GeometricExtents.MinPoint.Y)
+    Assert.InRange(Hgt, 9.5, 10.5)
+  End Sub
+  ''' <summary>DrwTxtOut as solids: the outlines become a region extruded to the height given, and the outlines go.</summary>
+  <Fact>
+  Public Sub TextOutlineExtrudesSolid()
+    Dim Dwg As New DrwDrawing
+    Dim Before As Integer = Dwg.Added(Of Polyline).Count
+    Using Frm As New DrawTextOutline
+      Fire(Frm, "MainForm_Load")
+      Dim Fnt As ComboBox = Fld(Of ComboBox)(Frm, "FntNam")
+      Fnt.SelectedIndex = Math.Max(0, Fnt.Items.IndexOf("DejaVu Sans"))
+      Fld(Of TextBox)(Frm, "FntTxt").Text = "I"
+      Fld(Of TextBox)(Frm, "FntSiz").Text = "10"
+      Fld(Of TextBox)(Frm, "InsHor").Text = "200"
+      Fld(Of TextBox)(Frm, "InsVer").Text = "0"
+      Fld(Of RadioButton)(Frm, "OutSol").Checked = True
+      Fld(Of TextBox)(Frm, "SolHgt").Text = "5"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal(Before, Dwg.Added(Of Polyline).Count)
+    Dim Ext As Extents3d = Dwg.Added(Of Solid3d).Single.GeometricExtents
+    Assert.Equal(5.0, Ext.MaxPoint.Z - Ext.MinPoint.Z, 9)
+    Assert.InRange(Ext.MaxPoint.Y - Ext.MinPoint.Y, 9.5, 10.5)
+  End Sub
 End Class
