@@ -480,4 +480,14 @@ Public Class DrwTests
     Assert.Equal(5.0, Ext.MaxPoint.Z - Ext.MinPoint.Z, 9)
     Assert.InRange(Ext.MaxPoint.Y - Ext.MinPoint.Y, 9.5, 10.5)
   End Sub
+  ''' <summary>DrwLabPrp: the chosen property (1, Area, always offered) labels each picked object with its field until Enter.</summary>
+  <Fact>
+  Public Sub LabelPropertiesAddsField()
+    Dim Dwg As New DrwDrawing
+    Dim Out As String = Drawing.Feed("1" & vbLf & H(Dwg.SquareId) & vbLf & "5,5" & vbLf & vbLf, AddressOf DrawCmdUtils.LabelProperties)
+    Assert.Contains("DS> Field: Area", Out)
+    Dim Mt As MText = Dwg.Added(Of MText).Single
+    Assert.Equal("%<\AcObjProp Object(%<\_ObjId " & Dwg.SquareId.ToString.Trim("("c, ")"c) & ">%).Area>%", Mt.Contents)
+    Assert.Equal(New Point3d(5, 5, 0), Mt.Location)
+  End Sub
 End Class
