@@ -490,4 +490,24 @@ Public Class DrwTests
     Assert.Equal("%<\AcObjProp Object(%<\_ObjId " & Dwg.SquareId.ToString.Trim("("c, ")"c) & ">%).Area>%", Mt.Contents)
     Assert.Equal(New Point3d(5, 5, 0), Mt.Location)
   End Sub
+  ''' <summary>DrwLinJmp: a boxed jump of the gap's width is put in the picked polyline where the other crosses it.</summary>
+  <Fact>
+  Public Sub LineJumpAddsBoxedJump()
+    Dim Dwg As New DrwDrawing
+    Dim JmpId, CrsId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Jmp As New Polyline, Crs As New Polyline
+      Jmp.AddVertexAt(0, New Point2d(0, 20), 0, 0, 0) : Jmp.AddVertexAt(1, New Point2d(10, 20), 0, 0, 0)
+      Crs.AddVertexAt(0, New Point2d(5, 15), 0, 0, 0) : Crs.AddVertexAt(1, New Point2d(5, 25), 0, 0, 0)
+      JmpId = Ms.AppendEntity(Jmp) : CrsId = Ms.AppendEntity(Crs)
+      Tr.Commit()
+    End Using
+    Drawing.Feed("Gap" & vbLf & "2" & vbLf & "Style" & vbLf & "Boxed" & vbLf & "Begin" & vbLf & H(JmpId) & vbLf & H(CrsId) & vbLf, AddressOf DrawCmdUtils.LineJump)
+    Dim Pl As Polyline = Dwg.Open(Of Polyline)(JmpId)
+    Assert.Equal(6, Pl.NumberOfVertices)
+    Assert.True(Pl.GetPoint2dAt(1).IsEqualTo(New Point2d(4, 20)))
+    Assert.Equal(1.0, Math.Abs(Pl.GetPoint2dAt(2).Y - 20), 9)
+    Assert.True(Pl.GetPoint2dAt(4).IsEqualTo(New Point2d(6, 20)))
+  End Sub
 End Class

@@ -70,6 +70,13 @@ Namespace SupExt
 
     ''' <summary>A copy of the curve pressed flat onto elevation 0 (not in a database).</summary>
     <Extension()> Public Function Flattened(ByVal CurCrv As Curve) As Curve
+      ' A lightweight polyline lies in its own plane, so taking it down to elevation 0 flattens it
+      ' (it takes no squashing transform).
+      If TypeOf CurCrv Is Polyline AndAlso CType(CurCrv, Polyline).Normal.Equals(Vector3d.ZAxis) Then
+        Dim FlaPln As Polyline = CType(CurCrv.Clone, Polyline)
+        FlaPln.Elevation = 0
+        Return FlaPln
+      End If
       Return CType(CurCrv.GetTransformedCopy(Matrix3d.Scaling(New Scale3d(1, 1, 0), Point3d.Origin)), Curve)
     End Function
 
