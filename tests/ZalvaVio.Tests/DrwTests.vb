@@ -287,7 +287,7 @@ Public Class DrwTests
     Assert.Equal("Note", Dwg.Added(Of MLeader).Single.MText.Contents)
   End Sub
 
-  ''' <summary>DrwLabBds: the picked segment labelled with its bearing on one side and its length on the other.</summary>
+  ''' <summary>DrwLabBds, DrwLabAzd: the picked segment labelled with its bearing (or azimuth) on one side and its length on the other.</summary>
   <Fact>
   Public Sub LabelDirDisLabelsBearing()
     Dim Dwg As New DrwDrawing
@@ -296,6 +296,10 @@ Public Class DrwTests
     Assert.Equal(2, Txt.Count)
     Assert.Contains("90°00'00", Txt(0))
     Assert.StartsWith("10.0", Txt(1))
+    ' DrwLabAzd: the same with the direction in degrees, minutes and seconds.
+    Drawing.Feed(H(Dwg.LineId) & " 3,0" & vbLf, Sub() DrawCmdUtils.LabelDirDis("A"))
+    Assert.DoesNotContain("S ", Dwg.Added(Of MText)(2).Contents)
+    Assert.Contains("°", Dwg.Added(Of MText)(2).Contents)
   End Sub
 
   ''' <summary>DrwLabDis: the picked segment gets a dimension of its length with its lines hidden; a circle is refused.</summary>
