@@ -306,4 +306,32 @@ Namespace Teigha.DatabaseServices
     Friend _Dimtxsty As ObjectId
   End Class
 
+  Partial Public Class Region
+    ''' <summary>Unites an overlapping region into this one: the loops become the outlines (outer ones first, then holes) of the area that either covers.</summary>
+    Friend Sub UniteOverlapping(other As Region)
+      Dim toPaths = Function(r As Region) As Clipper2Lib.PathsD
+                      Dim ps As New Clipper2Lib.PathsD
+                      For Each lp As List(Of Point3d) In r.Loops
+                        Dim pd As New Clipper2Lib.PathD
+                        For Each p As Point3d In lp
+                          pd.Add(New Clipper2Lib.PointD(p.X, p.Y))
+                        Next
+                        ps.Add(pd)
+                      Next
+                      Return ps
+                    End Function
+      Dim z As Double = If(_Pts.Count > 0, _Pts(0).Z, 0)
+      Dim res As Clipper2Lib.PathsD = Clipper2Lib.Clipper.Union(toPaths(Me), toPaths(other), Clipper2Lib.FillRule.EvenOdd, 8)
+      _Pts.Clear() : _LoopSizes.Clear()
+      For Each outer As Boolean In {True, False}
+        For Each pd As Clipper2Lib.PathD In res
+          If (Clipper2Lib.Clipper.Area(pd) > 0) = outer Then
+            _Pts.AddRange(pd.Select(Function(q) New Point3d(q.x, q.y, z)))
+            _LoopSizes.Add(pd.Count)
+          End If
+        Next
+      Next
+    End Sub
+  End Class
+
 End Namespace

@@ -514,4 +514,22 @@ Public Class DrwTests
     Assert.Equal(1.0, Math.Abs(Pl.GetPoint2dAt(2).Y - 20), 9)
     Assert.True(Pl.GetPoint2dAt(4).IsEqualTo(New Point2d(6, 20)))
   End Sub
+  ''' <summary>DrwNetBuf: one outline round the picked line, the distance away from its points and its length.</summary>
+  <Fact>
+  Public Sub BufferDrawsOutline()
+    Dim Dwg As New DrwDrawing
+    Dim LinId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      LinId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New Line(New Point3d(100, 0, 0), New Point3d(110, 0, 0)))
+      Tr.Commit()
+    End Using
+    Dim Before As Integer = Dwg.Added(Of Polyline).Count
+    Drawing.Feed(H(LinId) & vbLf & "1" & vbLf, AddressOf DrawCmdUtils.Buffer)
+    Dim Outs As List(Of Polyline) = Dwg.Added(Of Polyline).Skip(Before).ToList
+    Assert.Single(Outs)
+    Dim Ext As Extents3d = Outs(0).GeometricExtents
+    Assert.Equal(99.0, Ext.MinPoint.X, 2)
+    Assert.Equal(111.0, Ext.MaxPoint.X, 2)
+    Assert.Equal(1.0, Ext.MaxPoint.Y, 2)
+  End Sub
 End Class
