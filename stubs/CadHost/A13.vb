@@ -1,5 +1,9 @@
-' Stand-in for the CAD host's .NET API (A13's additions): entity jigs. A jig's sampler asks its
-' prompts on the command line like any other prompt, so each sample is the next line of standard input.
+' Stand-in for the CAD host's .NET API (A13's additions, for the drawing aids): entity jigs (a jig's
+' sampler asks its prompts on the command line like any other prompt, so a drag is the next line of
+' standard input), the variables DIMTAD, MODEMACRO, SORTENTS, HPNAME, HPSCALE and HPANG, knot lists
+' and splines by control points, intersections of straight-edged curves, extruded solids, wipeouts,
+' splined multileaders, a dimension's own overrides, dimension style variables, and the union of
+' overlapping regions (by the Clipper2 package).
 Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports Bricscad.ApplicationServices
@@ -59,14 +63,25 @@ Namespace Bricscad.EditorInput
   Public MustInherit Class Jig
     Protected MustOverride Function Sampler(prompts As JigPrompts) As SamplerStatus
     Protected MustOverride Function Update() As Boolean
-    ''' <summary>Samples until the sampler ends; True when the jig was accepted.</summary>
-    Friend Function Run(ed As Editor) As Boolean
-      Dim p As New JigPrompts(ed)
-      Select Case Sampler(p)
-        Case SamplerStatus.Cancel : Return False
-        Case SamplerStatus.OK : Update()
+    Friend Function Sample(prompts As JigPrompts) As SamplerStatus
+      Return Sampler(prompts)
+    End Function
+    Friend Function Apply() As Boolean
+      Return Update()
+    End Function
+  End Class
+
+  Partial Public Class Editor
+    ''' <summary>
+    ''' Drags a jig: here the sampler's prompt is answered once from standard input, as the final
+    ''' click of a drag; the jig then updates its entity (unless the sample was cancelled).
+    ''' </summary>
+    Public Function Drag(jig As Jig) As PromptResult
+      Select Case jig.Sample(New JigPrompts(Me))
+        Case SamplerStatus.Cancel : Return New PromptResult(PromptStatus.Cancel, "")
+        Case SamplerStatus.OK : jig.Apply()
       End Select
-      Return True
+      Return New PromptResult(PromptStatus.OK, "")
     End Function
   End Class
 
