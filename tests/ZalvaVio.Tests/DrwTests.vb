@@ -91,15 +91,16 @@ Public Class DrwTests
     Assert.Equal(2.0, CDbl(CadApp.GetSystemVariable("HPSCALE")))
   End Sub
 
-  ''' <summary>HatPatGen: the tile's lines become a pattern file (a full line repeats whole, a short one as dash and gap); a name with a slash is refused.</summary>
+  ''' <summary>HatPatGen: the tile's lines become a pattern file (a full line repeats whole, a short one as dash and gap, a slanted one is skipped); a name with a slash is refused.</summary>
   <Fact>
   Public Sub MakePatternWritesFile()
     Dim Dwg As New DrwDrawing
-    Dim L1, L2 As ObjectId
+    Dim L1, L2, L3 As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
       L1 = Ms.AppendEntity(New Line(New Point3d(100, 105, 0), New Point3d(110, 105, 0)))
       L2 = Ms.AppendEntity(New Line(New Point3d(105, 104, 0), New Point3d(105, 100, 0)))
+      L3 = Ms.AppendEntity(New Line(New Point3d(100, 100, 0), New Point3d(101, 101, 0)))
       Tr.Commit()
     End Using
     Dim OldDir As String = Environment.CurrentDirectory
@@ -107,9 +108,10 @@ Public Class DrwTests
     Try
       Dim Out As String = Drawing.Feed("a/b" & vbLf, AddressOf HatchCmdUtils.MakePattern)
       Assert.Contains("DS> Invalid Pattern Name !", Out)
-      Out = Drawing.Feed("tee" & vbLf & "100,100" & vbLf & "10" & vbLf & H(L1) & " " & H(L2) & " " & H(Dwg.CircleId) & vbLf, AddressOf HatchCmdUtils.MakePattern)
+      Out = Drawing.Feed("tee" & vbLf & "100,100" & vbLf & "10" & vbLf & H(L1) & " " & H(L2) & " " & H(L3) & " " & H(Dwg.CircleId) & vbLf, AddressOf HatchCmdUtils.MakePattern)
+      Assert.Contains("DS> Line [" & H(L3) & "] Not Across or Up, Skipped !", Out)
       Assert.Contains("DS> Pattern File: TEE.pat", Out)
-      Assert.Equal({"*TEE, TEE (2 lines)", "0,0,5,0,10", "90,5,0,0,-10,4,-6"}, File.ReadAllLines("/tmp/a13/TEE.pat"))
+      Assert.Equal({"*TEE, TEE (3 lines)", "0,0,5,0,10", "90,5,0,0,-10,4,-6"}, File.ReadAllLines("/tmp/a13/TEE.pat"))
     Finally
       Environment.CurrentDirectory = OldDir
     End Try
@@ -531,5 +533,25 @@ Public Class DrwTests
     Assert.Equal(99.0, Ext.MinPoint.X, 2)
     Assert.Equal(111.0, Ext.MaxPoint.X, 2)
     Assert.Equal(1.0, Ext.MaxPoint.Y, 2)
+  End Sub
+  ''' <summary>DrwLinJmp with style None: the polyline is cut at the crossing into two pieces that stop half the gap short of it.</summary>
+  <Fact>
+  Public Sub LineJumpNoneSplits()
+    Dim Dwg As New DrwDrawing
+    Dim JmpId, CrsId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Jmp As New Polyline, Crs As New Polyline
+      Jmp.AddVertexAt(0, New Point2d(0, 20), 0, 0, 0) : Jmp.AddVertexAt(1, New Point2d(10, 20), 0, 0, 0)
+      Crs.AddVertexAt(0, New Point2d(5, 15), 0, 0, 0) : Crs.AddVertexAt(1, New Point2d(5, 25), 0, 0, 0)
+      JmpId = Ms.AppendEntity(Jmp) : CrsId = Ms.AppendEntity(Crs)
+      Tr.Commit()
+    End Using
+    Dim Before As Integer = Dwg.Added(Of Polyline).Count
+    Drawing.Feed("Gap" & vbLf & "2" & vbLf & "Style" & vbLf & "None" & vbLf & "Begin" & vbLf & H(JmpId) & vbLf & H(CrsId) & vbLf, AddressOf DrawCmdUtils.LineJump)
+    Dim Pcs As List(Of Polyline) = Dwg.Added(Of Polyline).Skip(Before - 1).ToList
+    Assert.Equal(2, Pcs.Count)
+    Assert.True(Pcs(0).GetPoint2dAt(1).IsEqualTo(New Point2d(4, 20)))
+    Assert.True(Pcs(1).GetPoint2dAt(0).IsEqualTo(New Point2d(6, 20)))
   End Sub
 End Class

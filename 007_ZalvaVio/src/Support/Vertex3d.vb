@@ -1,12 +1,12 @@
 Imports Teigha.Geometry
 
-''' <summary>A figure's vertex: its point, the bulge of the segment that starts there, and its kind (-1 none, 0 control, 1 fit).</summary>
+''' <summary>A figure's vertex: its point, the bulge of the segment that starts there, and its kind (0 control, 1 any other; -1 marks a break in a list of vertices).</summary>
 Public Class Vertex3d
   Public Point As Point3d
   Public Bulge As Double
   Public Type As Integer
 
-  Public Sub New(ByVal Pnt As Point3d, Optional ByVal Bul As Double = 0, Optional ByVal Typ As Integer = -1)
+  Public Sub New(ByVal Pnt As Point3d, Optional ByVal Bul As Double = 0, Optional ByVal Typ As Integer = 1)
     Point = Pnt : Bulge = Bul : Type = Typ
   End Sub
 End Class
