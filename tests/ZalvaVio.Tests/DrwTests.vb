@@ -117,17 +117,24 @@ Public Class DrwTests
     End Try
   End Sub
 
-  ''' <summary>DimObjJoi: two dimensions end to end become one over both; the same one picked twice is refused.</summary>
+  ''' <summary>DimObjJoi: two dimensions end to end become one over both; the same one picked twice, or two apart, are refused.</summary>
   <Fact>
   Public Sub JoinTwoDimsJoins()
     Dim Dwg As New DrwDrawing
     Dim Out As String = Drawing.Feed(H(Dwg.Dim1Id) & vbLf & H(Dwg.Dim1Id) & vbLf, AddressOf DimCmdUtils.JoinTwoDims)
     Assert.Contains("DS> Same Dimension Selected Twice !", Out)
+    Dim FarId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      FarId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New AlignedDimension(New Point3d(50, 0, 0), New Point3d(60, 0, 0), New Point3d(60, 2, 0), "", Dwg.Doc.Database.Dimstyle))
+      Tr.Commit()
+    End Using
+    Out = Drawing.Feed(H(Dwg.Dim1Id) & vbLf & H(FarId) & vbLf, AddressOf DimCmdUtils.JoinTwoDims)
+    Assert.Contains("DS> Dimensions Do Not Share a Point !", Out)
     Drawing.Feed(H(Dwg.Dim1Id) & vbLf & H(Dwg.Dim2Id) & vbLf, AddressOf DimCmdUtils.JoinTwoDims)
     Dim Dims As List(Of AlignedDimension) = Dwg.Added(Of AlignedDimension)
-    Assert.Single(Dims)
-    Assert.Equal(12.0, Dims(0).Measurement, 6)
-    Assert.Equal(New Point3d(12, -7, 0), Dims(0).DimLinePoint)
+    Assert.Equal(2, Dims.Count)
+    Assert.Equal(12.0, Dims(1).Measurement, 6)
+    Assert.Equal(New Point3d(12, -7, 0), Dims(1).DimLinePoint)
   End Sub
 
   ''' <summary>DimOvrFlg: only the dimension whose text replaces the measurement is flagged red.</summary>
@@ -553,5 +560,28 @@ Public Class DrwTests
     Assert.Equal(2, Pcs.Count)
     Assert.True(Pcs(0).GetPoint2dAt(1).IsEqualTo(New Point2d(4, 20)))
     Assert.True(Pcs(1).GetPoint2dAt(0).IsEqualTo(New Point2d(6, 20)))
+  End Sub
+  ''' <summary>HatBufOfs goes outward whichever way the loop runs (a clockwise loop as a counter-clockwise one).</summary>
+  <Fact>
+  Public Sub BufferOffsetOutwardForClockwiseLoop()
+    Dim Dwg As New DrwDrawing
+    Dim HatId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Sq As New Polyline
+      For Each P As Point2d In {New Point2d(20, 0), New Point2d(20, 4), New Point2d(24, 4), New Point2d(24, 0)}
+        Sq.AddVertexAt(Sq.NumberOfVertices, P, 0, 0, 0)
+      Next
+      Sq.Closed = True
+      Dim SqId As ObjectId = Ms.AppendEntity(Sq)
+      Dim Hat As New Hatch
+      HatId = Ms.AppendEntity(Hat)
+      Hat.AppendLoop(HatchLoopTypes.External, New ObjectIdCollection({SqId}))
+      Tr.Commit()
+    End Using
+    Drawing.Feed(H(HatId) & vbLf & "0.5" & vbLf, AddressOf HatchCmdUtils.BufferOffset)
+    Dim Ext As Extents3d = Dwg.Added(Of Polyline).Last.GeometricExtents
+    Assert.True(Ext.MinPoint.IsEqualTo(New Point3d(19.5, -0.5, 0)))
+    Assert.True(Ext.MaxPoint.IsEqualTo(New Point3d(24.5, 4.5, 0)))
   End Sub
 End Class
