@@ -49,4 +49,17 @@ Public Module DwgVariables
         Return New Dictionary(Of String, VariableProperties)(VarLst)
     End Function
 
+
+    ''' <summary>
+    ''' Every variable as "lowest version,highest version,read-only (Y/N),kind,name"; kind "D"
+    ''' marks one that is dropped from lists (none here).
+    ''' </summary>
+    Public Function AllVarDetails() As List(Of String)
+        Dim RetLst As New List(Of String)
+        For Each KVP As KeyValuePair(Of String, VariableProperties) In GetDbsVarNames()
+            RetLst.Add("0,99," & If(KVP.Value.RedOnl, "Y", "N") & "," & KVP.Value.VarTyp.Substring(0, 1) & "," & KVP.Key)
+        Next
+        Return RetLst
+    End Function
+
 End Module

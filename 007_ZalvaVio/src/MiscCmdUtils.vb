@@ -18,7 +18,7 @@ Partial Public Module MiscCmdUtils
         Dim AA As PromptDoubleResult
         Dim KD As System.Collections.Generic.Dictionary(Of System.String, System.String)
 
-        SupExt.SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
+        SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         FU = SupExtDatabase.ActDbs.Insunits
         ' A unitless drawing has no unit to convert into, so the command only reports it and ends.
         If FU = 0 Then

@@ -421,11 +421,7 @@ Namespace Bricscad.EditorInput
         Return _doc
       End Get
     End Property
-    Public ReadOnly Property CurrentUserCoordinateSystem As Matrix3d
-      Get
-        Return Matrix3d.Identity
-      End Get
-    End Property
+    Public Property CurrentUserCoordinateSystem As Matrix3d = Matrix3d.Identity
     Public Sub WriteMessage(message As String, ParamArray parameter() As Object)
       Console.Out.Write(If(parameter Is Nothing OrElse parameter.Length = 0, message, String.Format(message, parameter)))
       Console.Out.Flush()

@@ -157,6 +157,25 @@ Namespace SupExt
     Public Function Segment(ByVal CurCrv As Curve, ByVal PckPnt As Point3d) As Double
       Return CurCrv.GetParameterAtPoint(CurCrv.GetClosestPointTo(PckPnt, False))
     End Function
+
+    ''' <summary>The pair of points, one on each curve, where the two curves come closest (Item1 on CurCr1).</summary>
+    Public Function ClosestPoints(ByVal CurCr1 As Curve, ByVal CurCr2 As Curve) As SupExtPoint3d.Point3dPair
+      Dim BstPar As New SupExtPoint3d.Point3dPair(CurCr1.StartPoint, CurCr2.StartPoint)
+      Dim BstDis As Double = Double.MaxValue
+      For Each SmpPnt As Point3d In Sample(CurCr1, SmpCnt)
+        Dim Pnt1 As Point3d = SmpPnt, Pnt2 As Point3d = CurCr2.GetClosestPointTo(SmpPnt, False)
+        ' A few turns back and forth settle each point onto the other curve's nearest place.
+        For Trn As Integer = 1 To 8
+          Pnt1 = CurCr1.GetClosestPointTo(Pnt2, False)
+          Pnt2 = CurCr2.GetClosestPointTo(Pnt1, False)
+        Next
+        If Pnt1.DistanceTo(Pnt2) < BstDis Then
+          BstDis = Pnt1.DistanceTo(Pnt2)
+          BstPar = New SupExtPoint3d.Point3dPair(Pnt1, Pnt2)
+        End If
+      Next
+      Return BstPar
+    End Function
   End Module
 
   ''' <summary>Line helpers of the plug-in (SupGenLine points here).</summary>

@@ -344,4 +344,49 @@ Public Module SupExtDatabase
     End Using
     Return RetDic
   End Function
+
+  ''' <summary>The names of a symbol table's records, sorted; IncDep adds those of external references (name|record).</summary>
+  Private Function SymbolNames(ByVal CurDbs As Database, ByVal TblOid As ObjectId, ByVal IncDep As Boolean) As List(Of String)
+    Dim OwnTrn As Boolean
+    Dim CurTrn As Transaction = TrnOpen(CurDbs, OwnTrn)
+    Dim RetLst As New List(Of String)
+    For Each RecOid As ObjectId In CType(CurTrn.GetObject(TblOid, OpenMode.ForRead), SymbolTable)
+      Dim SymRec As SymbolTableRecord = CurTrn.GetObject(RecOid, OpenMode.ForRead)
+      If IncDep OrElse Not SymRec.IsDependent Then RetLst.Add(SymRec.Name)
+    Next
+    TrnClose(CurTrn, OwnTrn)
+    RetLst.Sort(StringComparer.OrdinalIgnoreCase)
+    Return RetLst
+  End Function
+
+  ''' <summary>The names of the active drawing's dimension styles, sorted.</summary>
+  Public Function DimStyleList(ByVal IncDep As Boolean) As List(Of String)
+    Return SymbolNames(ActDbs, ActDbs.DimStyleTableId, IncDep)
+  End Function
+
+  ''' <summary>The names of the drawing's line types, sorted.</summary>
+  Public Function LtypeList(ByVal CurDbs As Database, ByVal IncDep As Boolean) As List(Of String)
+    Return SymbolNames(CurDbs, CurDbs.LinetypeTableId, IncDep)
+  End Function
+
+  ''' <summary>The names of the drawing's text styles, sorted.</summary>
+  Public Function StyleList(ByVal CurDbs As Database, ByVal IncDep As Boolean) As List(Of String)
+    Return SymbolNames(CurDbs, CurDbs.TextStyleTableId, IncDep)
+  End Function
+
+  ''' <summary>The drawing's layouts by name, each with the id of its Layout object, in tab order.</summary>
+  Public Function LayoutDictionary(ByVal CurDbs As Database) As Dictionary(Of String, ObjectId)
+    Dim OwnTrn As Boolean
+    Dim CurTrn As Transaction = TrnOpen(CurDbs, OwnTrn)
+    Dim LyoLst As New List(Of Layout)
+    For Each Ent As DBDictionaryEntry In CType(CurTrn.GetObject(CurDbs.LayoutDictionaryId, OpenMode.ForRead), DBDictionary)
+      LyoLst.Add(CurTrn.GetObject(Ent.Value, OpenMode.ForRead))
+    Next
+    TrnClose(CurTrn, OwnTrn)
+    Dim RetDic As New Dictionary(Of String, ObjectId)(StringComparer.OrdinalIgnoreCase)
+    For Each Lyo As Layout In LyoLst.OrderBy(Function(L) L.TabOrder)
+      RetDic(Lyo.LayoutName) = Lyo.ObjectId
+    Next
+    Return RetDic
+  End Function
 End Module

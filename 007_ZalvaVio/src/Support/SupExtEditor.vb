@@ -856,4 +856,41 @@ Public Module SupExtEditor
   Public Function SaveFormat(ByVal CurEdt As Editor) As String
     Return SaveFormats(CurEdt).Last
   End Function
+
+  ''' <summary>
+  ''' The objects of the given types (DXF names, comma separated) that the fence BegPnt-EndPnt
+  ''' crosses, by the point where it crosses each (the crossing nearest BegPnt).
+  ''' </summary>
+  Public Function FencePoints(ByVal CurEdt As Editor, ByVal BegPnt As Point3d, ByVal EndPnt As Point3d, ByVal ObjTyp As String) As Dictionary(Of Point3d, ObjectId)
+    Dim RetDic As New Dictionary(Of Point3d, ObjectId)
+    Dim FncCol As New Point3dCollection From {BegPnt, EndPnt}
+    Dim SelFlt As New SelectionFilter({New TypedValue(DxfCode.Start, ObjTyp)})
+    Dim SelRes As PromptSelectionResult = CurEdt.SelectFence(FncCol, SelFlt)
+    If SelRes.Status <> PromptStatus.OK Then Return RetDic
+    Dim CurDbs As Database = CurEdt.Document.Database
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      For Each CurOid As ObjectId In SelRes.Value.GetObjectIds
+        Dim CurCrv As Curve = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Curve)
+        If CurCrv Is Nothing Then Continue For
+        Dim PntLst As List(Of Point3d) = SupExt.SupExtCurve.Points(CurCrv)
+        If CurCrv.Closed AndAlso PntLst.Count > 2 Then PntLst.Add(PntLst(0))
+        Dim BstDis As Double = Double.MaxValue, BstPnt As Point3d
+        For Ind As Integer = 0 To PntLst.Count - 2
+          Dim A As Point3d = PntLst(Ind), B As Point3d = PntLst(Ind + 1)
+          Dim D1X As Double = EndPnt.X - BegPnt.X, D1Y As Double = EndPnt.Y - BegPnt.Y
+          Dim D2X As Double = B.X - A.X, D2Y As Double = B.Y - A.Y
+          Dim Den As Double = D1X * D2Y - D1Y * D2X
+          If Math.Abs(Den) < 0.000000001 Then Continue For
+          Dim T As Double = ((A.X - BegPnt.X) * D2Y - (A.Y - BegPnt.Y) * D2X) / Den
+          Dim U As Double = ((A.X - BegPnt.X) * D1Y - (A.Y - BegPnt.Y) * D1X) / Den
+          If T < 0 OrElse T > 1 OrElse U < 0 OrElse U > 1 Then Continue For
+          Dim CrsPnt As New Point3d(A.X + U * D2X, A.Y + U * D2Y, A.Z + U * (B.Z - A.Z))
+          If T < BstDis Then BstDis = T : BstPnt = CrsPnt
+        Next
+        If BstDis < Double.MaxValue AndAlso Not RetDic.ContainsKey(BstPnt) Then RetDic.Add(BstPnt, CurOid)
+      Next
+      CurTrn.Commit()
+    End Using
+    Return RetDic
+  End Function
 End Module

@@ -1,0 +1,93 @@
+' Stand-in for the CAD host's .NET API (A16's additions): the event that tells of a changed
+' system variable, which the display palettes (object snaps, pick list) follow.
+Namespace Bricscad.ApplicationServices
+
+  Public Class SystemVariableChangedEventArgs
+    Inherits EventArgs
+    Public ReadOnly Property Name As String
+    Public ReadOnly Property Changed As Boolean
+    Public Sub New(name As String, changed As Boolean)
+      Me.Name = name
+      Me.Changed = changed
+    End Sub
+  End Class
+
+  Public Delegate Sub SystemVariableChangedEventHandler(sender As Object, e As SystemVariableChangedEventArgs)
+
+  Partial Public NotInheritable Class Application
+    Public Shared Event SystemVariableChanged As SystemVariableChangedEventHandler
+    ''' <summary>Raised after SetSystemVariable has stored a value.</summary>
+    Friend Shared Sub A16VarChanged(name As String)
+      RaiseEvent SystemVariableChanged(Nothing, New SystemVariableChangedEventArgs(name, True))
+    End Sub
+  End Class
+
+End Namespace
+
+Namespace Teigha.DatabaseServices
+
+  Partial Public MustInherit Class Entity
+    ''' <summary>Whether the entity lies in one plane: a curve answers for itself; other entities count as planar.</summary>
+    Public ReadOnly Property IsPlanar As Boolean
+      Get
+        If TypeOf Me Is Curve Then Return DirectCast(Me, Curve).IsPlanar
+        Return True
+      End Get
+    End Property
+  End Class
+
+  Partial Public Class Database
+    ''' <summary>The drawing's linear units (2 decimal, 4 architectural...) and their precision.</summary>
+    Public Property Lunits As Integer = 2
+    Public Property Luprec As Integer = 4
+  End Class
+
+  Partial Public Class Layout
+    ''' <summary>The layout's preview image; the stand-in renders none, so it is Nothing until one is set.</summary>
+    Public Property Thumbnail As System.Drawing.Bitmap
+  End Class
+
+End Namespace
+
+Namespace Teigha.Geometry
+
+  ''' <summary>LineSegment2d's Length (the class is not Partial in the geometry file, so it is given here).</summary>
+  Public Module A16LineSegment2d
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function Length(ByVal Seg As LineSegment2d) As Double
+      Return Seg.StartPoint.GetDistanceTo(Seg.EndPoint)
+    End Function
+  End Module
+
+End Namespace
+
+Namespace Bricscad.Runtime
+
+  Partial Public NotInheritable Class Converter
+    ''' <summary>A distance as text in the drawing's units (LUNITS) and precision (LUPREC).</summary>
+    Public Shared Function DistanceToString(value As Double) As String
+      Dim Db As Teigha.DatabaseServices.Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database
+      Dim Fmt As DistanceUnitFormat = DistanceUnitFormat.Decimal, Prc As Integer = 4
+      If Db IsNot Nothing Then Fmt = CType(Db.Lunits, DistanceUnitFormat) : Prc = Db.Luprec
+      Return DistanceToString(value, Fmt, Prc)
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Teigha.DatabaseServices
+
+  Partial Public Class PdfDefinition
+    ''' <summary>Whether the definition's page can be had: the file is there and holds the page that ItemName numbers.</summary>
+    Public ReadOnly Property Loaded As Boolean
+      Get
+        If Not IO.File.Exists(SourceFileName) Then Return False
+        Dim PagNum As Integer
+        If Not Integer.TryParse(ItemName, PagNum) OrElse PagNum < 1 Then Return False
+        Dim Txt As String = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(SourceFileName))
+        Return Text.RegularExpressions.Regex.Matches(Txt, "/Type\s*/Page(?![s\w])").Count >= PagNum
+      End Get
+    End Property
+  End Class
+
+End Namespace
