@@ -14,7 +14,18 @@ Namespace Bricscad.ApplicationServices
 
   Public Delegate Sub SystemVariableChangedEventHandler(sender As Object, e As SystemVariableChangedEventArgs)
 
+  Partial Public Class Document
+    ' Added when a drawing opens (as A11 does): the linear units (2 decimal, 4 architectural...)
+    ' and their precision.
+    Private ReadOnly _A16Vars As Boolean = Application.A16AddVars()
+  End Class
+
   Partial Public NotInheritable Class Application
+    Friend Shared Function A16AddVars() As Boolean
+      If Not _vars.ContainsKey("LUNITS") Then _vars("LUNITS") = CShort(2)
+      If Not _vars.ContainsKey("LUPREC") Then _vars("LUPREC") = CShort(4)
+      Return True
+    End Function
     Public Shared Event SystemVariableChanged As SystemVariableChangedEventHandler
     ''' <summary>Raised after SetSystemVariable has stored a value.</summary>
     Friend Shared Sub A16VarChanged(name As String)
@@ -34,12 +45,6 @@ Namespace Teigha.DatabaseServices
         Return True
       End Get
     End Property
-  End Class
-
-  Partial Public Class Database
-    ''' <summary>The drawing's linear units (2 decimal, 4 architectural...) and their precision.</summary>
-    Public Property Lunits As Integer = 2
-    Public Property Luprec As Integer = 4
   End Class
 
   Partial Public Class Layout
@@ -66,10 +71,9 @@ Namespace Bricscad.Runtime
   Partial Public NotInheritable Class Converter
     ''' <summary>A distance as text in the drawing's units (LUNITS) and precision (LUPREC).</summary>
     Public Shared Function DistanceToString(value As Double) As String
-      Dim Db As Teigha.DatabaseServices.Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database
-      Dim Fmt As DistanceUnitFormat = DistanceUnitFormat.Decimal, Prc As Integer = 4
-      If Db IsNot Nothing Then Fmt = CType(Db.Lunits, DistanceUnitFormat) : Prc = Db.Luprec
-      Return DistanceToString(value, Fmt, Prc)
+      Dim Fmt As Integer = CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("LUNITS"))
+      Dim Prc As Integer = CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC"))
+      Return DistanceToString(value, CType(Fmt, DistanceUnitFormat), Prc)
     End Function
   End Class
 

@@ -160,7 +160,7 @@ Namespace SupExt
 
     ''' <summary>The pair of points, one on each curve, where the two curves come closest (Item1 on CurCr1).</summary>
     Public Function ClosestPoints(ByVal CurCr1 As Curve, ByVal CurCr2 As Curve) As SupExtPoint3d.Point3dPair
-      Dim BstPar As New SupExtPoint3d.Point3dPair(CurCr1.StartPoint, CurCr2.StartPoint)
+      Dim BstPar As SupExtPoint3d.Point3dPair
       Dim BstDis As Double = Double.MaxValue
       For Each SmpPnt As Point3d In Sample(CurCr1, SmpCnt)
         Dim Pnt1 As Point3d = SmpPnt, Pnt2 As Point3d = CurCr2.GetClosestPointTo(SmpPnt, False)
