@@ -1,5 +1,7 @@
 Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports ZalvaVio
 
 ''' <summary>Inquiry, display and general jobs (issue 16), each run as AppCommands runs it, behind the licence gate.</summary>
@@ -73,6 +75,94 @@ Public Class InqTests
     Dim Out As String = Drawing.Feed(D.LineId.Handle.ToString & " " & D.CircleId.Handle.ToString & vbLf, Sub() MiscCmdUtils.AppIdList())
     Assert.Contains("ZVTEST", Out)
     Assert.Contains("DS> Object has no extended entity data", Out)
+  End Sub
+
+  ''' <summary>GenAidDel: the checked unused name is deleted, the one that xdata uses is kept; nothing checked gives a message.</summary>
+  <Fact>
+  Public Sub AppIdDeleteKeepsUsedNames()
+    Dim D As New Drawing
+    AddApp(D, "ZVUSED", True) : AddApp(D, "ZVFREE", False)
+    Using F As New AppIdDelete
+      Fire(F, "MainForm_Load")
+      Dim Lst As CheckedListBox = Fld(Of CheckedListBox)(F, "AppLst")
+      Assert.Contains("DS> No Application Names Checked", Drawing.Feed("", Sub() Fire(F, "Accept_Click")))
+      Lst.SetItemChecked(Lst.Items.IndexOf("ZVUSED"), True)
+      Lst.SetItemChecked(Lst.Items.IndexOf("ZVFREE"), True)
+      Dim Out As String = Drawing.Feed("", Sub() Fire(F, "Accept_Click"))
+      Assert.Contains("ZVUSED is in use", Out)
+      Assert.Contains("DS> 1 Application Name(s) Deleted.", Out)
+      Assert.Contains("ZVUSED", Lst.Items.Cast(Of String))
+      Assert.DoesNotContain("ZVFREE", Lst.Items.Cast(Of String))
+    End Using
+  End Sub
+
+  ''' <summary>GenAidRen: the picked name takes the typed one; an empty new name gives a message.</summary>
+  <Fact>
+  Public Sub AppIdRenameRenames()
+    Dim D As New Drawing
+    AddApp(D, "ZVOLD", False)
+    Using F As New AppIdRename
+      Fire(F, "MainForm_Load")
+      Dim Cmb As ComboBox = Fld(Of ComboBox)(F, "OldNam")
+      Cmb.SelectedItem = "ZVOLD"
+      Assert.Contains("DS> Pick an Application Name", Drawing.Feed("", Sub() Fire(F, "Accept_Click")))
+      Fld(Of TextBox)(F, "NewNam").Text = "ZVNEW"
+      Drawing.Feed("", Sub() Fire(F, "Accept_Click"))
+      Assert.Contains("ZVNEW", Cmb.Items.Cast(Of String))
+      Assert.DoesNotContain("ZVOLD", Cmb.Items.Cast(Of String))
+    End Using
+  End Sub
+
+  ''' <summary>GenPtsExp: the selected objects' points are written by the template.</summary>
+  <Fact>
+  Public Sub PntExportWritesTemplate()
+    Dim D As New Drawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16pnt.csv")
+    Using F As New PntExport
+      ' The pick shows the form again, which loads it (its saved settings) the first time.
+      Drawing.Feed(D.LineId.Handle.ToString & vbLf, Sub() Fire(F, "SelObj_Click"))
+      Fld(Of TextBox)(F, "FilNam").Text = FilNam
+      Fld(Of TextBox)(F, "FmtStr").Text = "P [X];[Y];[Z]"
+      Fld(Of ComboBox)(F, "NumDec").Text = "TrimZero"
+      Drawing.Feed("", Sub() Fire(F, "Accept_Click"))
+    End Using
+    Dim Lines As String() = File.ReadAllLines(FilNam)
+    Assert.Contains("P 0;0;0", Lines)
+    Assert.Contains("P 10;0;5", Lines)
+  End Sub
+
+  ''' <summary>InqColUse: the picked objects' colours other than ByLayer, each with its layers.</summary>
+  <Fact>
+  Public Sub ColorsUsedListsColours()
+    Dim D As New Drawing
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(D.LineId, OpenMode.ForWrite), Entity).ColorIndex = 1
+      Tr.Commit()
+    End Using
+    Using F As New InqColorsUsed
+      ' Showing the form loads it as the modal dialog does (the load shows it, then asks for the selection).
+      Drawing.Feed(D.HandleList & vbLf, Sub() F.Show())
+      Dim Grd As DataGridView = Fld(Of DataGridView)(F, "PrcGrd")
+      Assert.Equal(1, Grd.Rows.Cast(Of DataGridViewRow).Count(Function(R) Not R.IsNewRow))
+      Assert.Equal("0", CStr(Grd.Rows(0).Cells(1).Value))
+    End Using
+  End Sub
+
+  Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
+      Dim Ra As New RegAppTableRecord With {.Name = Name}
+      At.Add(Ra) : Tr.AddNewlyCreatedDBObject(Ra, True)
+      If Used Then CType(Tr.GetObject(D.CircleId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(1001, Name), New TypedValue(1000, "x"))
+      Tr.Commit()
+    End Using
+  End Sub
+  Private Shared Function Fld(Of T)(Frm As Object, Name As String) As T
+    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+    Return CType(Prp.GetValue(Frm), T)
+  End Function
+  Private Shared Sub Fire(Frm As Object, Handler As String)
+    Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {Frm, EventArgs.Empty})
   End Sub
 
   Private Shared Function CountIn(D As Drawing) As Integer
