@@ -15,8 +15,8 @@ Namespace Bricscad.ApplicationServices
   Public Delegate Sub SystemVariableChangedEventHandler(sender As Object, e As SystemVariableChangedEventArgs)
 
   Partial Public Class Document
-    ' Added when a drawing opens (as A11 does): the linear units (2 decimal, 4 architectural...)
-    ' and their precision.
+    ' Added when a drawing opens (as A11 does): the linear units (2 decimal, 4 architectural...),
+    ' their precision, and the last point.
     Private ReadOnly _A16Vars As Boolean = Application.A16AddVars()
   End Class
 
@@ -24,6 +24,7 @@ Namespace Bricscad.ApplicationServices
     Friend Shared Function A16AddVars() As Boolean
       If Not _vars.ContainsKey("LUNITS") Then _vars("LUNITS") = CShort(2)
       If Not _vars.ContainsKey("LUPREC") Then _vars("LUPREC") = CShort(4)
+      If Not _vars.ContainsKey("LASTPOINT") Then _vars("LASTPOINT") = Teigha.Geometry.Point3d.Origin
       Return True
     End Function
     Public Shared Event SystemVariableChanged As SystemVariableChangedEventHandler

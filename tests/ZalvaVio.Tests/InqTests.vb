@@ -148,6 +148,51 @@ Public Class InqTests
     End Using
   End Sub
 
+  ''' <summary>InqObjClo: the nearest of the picked curves to the point is reported and LASTPOINT set to it; the text (not linear) is passed over.</summary>
+  <Fact>
+  Public Sub ClosestObjectMeasuresNearest()
+    Dim D As New Drawing
+    Dim Out As String = Drawing.Feed("5,3,2.5" & vbLf & D.HandleList & vbLf, Sub() InqCmdUtils.ClosestObject())
+    Assert.Matches("DS> Closest Object: 3\.0+", Out)
+    Dim Lst As Point3d = CType(Bricscad.ApplicationServices.Application.GetSystemVariable("LASTPOINT"), Point3d)
+    Assert.Equal(5.0, Lst.X, 6) : Assert.Equal(0.0, Lst.Y, 6)
+  End Sub
+
+  ''' <summary>InqDisObj: the distance along the object between two points on it; OSMODE is put back after.</summary>
+  <Fact>
+  Public Sub DistOnObjectMeasuresAlong()
+    Dim D As New Drawing
+    Dim Osm As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("OSMODE")
+    Dim Out As String = Drawing.Feed(D.CircleId.Handle.ToString & vbLf & "12,10" & vbLf & "8,10" & vbLf, Sub() InqCmdUtils.DistOnObject())
+    Assert.Matches("DS> Distance Between Points: 6\.28", Out)
+    Assert.Equal(Osm, Bricscad.ApplicationServices.Application.GetSystemVariable("OSMODE"))
+  End Sub
+
+  ''' <summary>InqCrdPre and InqDisPre: a point's coordinates and a distance with 16 decimals.</summary>
+  <Fact>
+  Public Sub PrecisionShowsSixteenPlaces()
+    Dim D As New Drawing
+    Assert.Contains("DS> X: 1.5000000000000000 Y: 2.0000000000000000", Drawing.Feed("1.5,2" & vbLf, Sub() InqCmdUtils.CoordPrecision()))
+    Assert.Contains("DS> Distance: 5.0000000000000000", Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, Sub() InqCmdUtils.DistPrecision()))
+  End Sub
+
+  ''' <summary>DisSpcTog: on the Model tab there is no paper space to switch to, and it says so.</summary>
+  <Fact>
+  Public Sub SpaceToggleOnModelTabExplains()
+    Dim D As New Drawing
+    Assert.Contains("DS> Set TILEMODE Variable to 0", Drawing.Feed("", Sub() DisCmdUtils.SpaceToggle()))
+  End Sub
+
+  ''' <summary>AU: a unitless drawing has no alternate; in metres the alternate (feet) and its scale are shown.</summary>
+  <Fact>
+  Public Sub AltUnitsNeedsDrawingUnits()
+    Dim D As New Drawing
+    D.Doc.Database.Insunits = 0
+    Assert.Contains("Unitless (INSUNITS=0)", Drawing.Feed("", Sub() MiscCmdUtils.AltUnits()))
+    D.Doc.Database.Insunits = 6
+    Assert.Contains("Current (", Drawing.Feed("*cancel*" & vbLf, Sub() MiscCmdUtils.AltUnits()))
+  End Sub
+
   Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
