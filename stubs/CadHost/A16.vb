@@ -49,8 +49,17 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Layout
-    ''' <summary>The layout's preview image; the stand-in renders none, so it is Nothing until one is set.</summary>
+    Private _A16Thumb As System.Drawing.Bitmap
+    ''' <summary>The layout's preview image; the stand-in renders none, and reading one that was never set throws, as the host does.</summary>
     Public Property Thumbnail As System.Drawing.Bitmap
+      Get
+        If _A16Thumb Is Nothing Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
+        Return _A16Thumb
+      End Get
+      Set(value As System.Drawing.Bitmap)
+        _A16Thumb = value
+      End Set
+    End Property
   End Class
 
 End Namespace
@@ -91,6 +100,19 @@ Namespace Teigha.DatabaseServices
         If Not Integer.TryParse(ItemName, PagNum) OrElse PagNum < 1 Then Return False
         Dim Txt As String = Text.Encoding.GetEncoding(28591).GetString(IO.File.ReadAllBytes(SourceFileName))
         Return Text.RegularExpressions.Regex.Matches(Txt, "/Type\s*/Page(?![s\w])").Count >= PagNum
+      End Get
+    End Property
+  End Class
+
+End Namespace
+
+Namespace Teigha.DatabaseServices
+
+  Partial Public Class Polyline
+    ''' <summary>A lightweight polyline's DXF name (a selection filter on LWPOLYLINE takes it).</summary>
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "LWPOLYLINE"
       End Get
     End Property
   End Class

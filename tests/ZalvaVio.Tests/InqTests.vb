@@ -193,6 +193,50 @@ Public Class InqTests
     Assert.Contains("Current (", Drawing.Feed("*cancel*" & vbLf, Sub() MiscCmdUtils.AltUnits()))
   End Sub
 
+  ''' <summary>InqRecLst: a closed four-point polyline is listed with its area and sides; one of five points is named as not a rectangle.</summary>
+  <Fact>
+  Public Sub RectangleListReportsRectangles()
+    Dim D As New Drawing
+    Dim Rec As ObjectId = AddPoly(D, {New Point2d(0, 0), New Point2d(4, 0), New Point2d(4, 2), New Point2d(0, 2)})
+    Dim Fiv As ObjectId = AddPoly(D, {New Point2d(0, 0), New Point2d(4, 0), New Point2d(4, 2), New Point2d(2, 3), New Point2d(0, 2)})
+    Dim Out As String = Drawing.Feed(Rec.Handle.ToString & " " & Fiv.Handle.ToString & vbLf & "No" & vbLf, Sub() InqCmdUtils.RectangleList())
+    Assert.Matches("2\.00,1\.00,0\.00\s+8\.000\s+12\.000", Out)
+    Assert.Contains("has more or less than 4 points", Out)
+  End Sub
+
+  ''' <summary>InqDwgSta: the drawing report (HTML in the temp folder) counts the tables and each layout's objects.</summary>
+  <Fact>
+  Public Sub DrawingReportCountsObjects()
+    Dim D As New Drawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "tempfile.htm")
+    If File.Exists(FilNam) Then File.Delete(FilNam)
+    ' A saved drawing has its preview picture.
+    D.Doc.Database.ThumbnailBitmap = New System.Drawing.Bitmap(180, 120)
+    Try
+      Drawing.Feed("", Sub() InqCmdUtils.DrawingReport())
+    Catch Ex As System.ComponentModel.Win32Exception
+      ' Opening the report in a browser (Process.Start) has no program here.
+    End Try
+    Dim Htm As String = File.ReadAllText(FilNam)
+    Assert.Contains("Layers", Htm)
+    Assert.Contains("Circle", Htm)
+  End Sub
+
+  Private Shared Function AddPoly(D As Drawing, Pts As Point2d()) As ObjectId
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Pl As New Polyline
+      For I As Integer = 0 To Pts.Length - 1
+        Pl.AddVertexAt(I, Pts(I), 0, 0, 0)
+      Next
+      Pl.Closed = True
+      Dim Id As ObjectId = Ms.AppendEntity(Pl)
+      Tr.AddNewlyCreatedDBObject(Pl, True)
+      Tr.Commit()
+      Return Id
+    End Using
+  End Function
+
   Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
