@@ -16,7 +16,7 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
     ' Added when a drawing opens (as A11 does): the linear units (2 decimal, 4 architectural...),
-    ' their precision, and the last point.
+    ' their precision, the last point, and the screen's display switches.
     Private ReadOnly _A16Vars As Boolean = Application.A16AddVars()
   End Class
 
@@ -25,6 +25,12 @@ Namespace Bricscad.ApplicationServices
       If Not _vars.ContainsKey("LUNITS") Then _vars("LUNITS") = CShort(2)
       If Not _vars.ContainsKey("LUPREC") Then _vars("LUPREC") = CShort(4)
       If Not _vars.ContainsKey("LASTPOINT") Then _vars("LASTPOINT") = Teigha.Geometry.Point3d.Origin
+      For Each Nam As String In {"DYNMODE", "NAVVCUBEDISPLAY"}
+        If Not _vars.ContainsKey(Nam) Then _vars(Nam) = CShort(3)
+      Next
+      For Each Nam As String In {"UCSICON", "MENUBAR", "NAVBARDISPLAY", "VPCONTROL"}
+        If Not _vars.ContainsKey(Nam) Then _vars(Nam) = CShort(1)
+      Next
       Return True
     End Function
     Public Shared Event SystemVariableChanged As SystemVariableChangedEventHandler

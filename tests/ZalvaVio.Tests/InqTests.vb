@@ -237,6 +237,71 @@ Public Class InqTests
     End Using
   End Function
 
+  ''' <summary>GenDwgNot: the notes typed are kept as the drawing's comments and shown again on the next opening.</summary>
+  <Fact>
+  Public Sub DwgNotesKeepsComments()
+    Dim D As New Drawing
+    Using F As New GenDwgNotes
+      Fire(F, "MainForm_Load")
+      Fld(Of TextBox)(F, "NotTxt").Text = "check levels"
+      Drawing.Feed("", Sub() Fire(F, "Accept_Click"))
+    End Using
+    Using F As New GenDwgNotes
+      Fire(F, "MainForm_Load")
+      Assert.Equal("check levels", Fld(Of TextBox)(F, "NotTxt").Text)
+    End Using
+  End Sub
+
+  ''' <summary>DisOrdLay: the layer moved to the head of the list is drawn on top.</summary>
+  <Fact>
+  Public Sub OrderByLayerPutsFirstOnTop()
+    Dim D As New Drawing
+    LayerAdd(D.Doc.Database, "Top")
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(D.LineId, OpenMode.ForWrite), Entity).Layer = "Top"
+      Tr.Commit()
+    End Using
+    Using F As New DisOrderByLayer
+      Fire(F, "MainForm_Load")
+      Dim Lst As ListBox = Fld(Of ListBox)(F, "LayLst")
+      Lst.SelectedItem = "Top"
+      Fire(F, "MovUp_Click")
+      Assert.Equal("Top", CStr(Lst.Items(0)))
+      Drawing.Feed("", Sub() Fire(F, "Accept_Click"))
+    End Using
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ord As DrawOrderTable = Tr.GetObject(Ms.DrawOrderTableId, OpenMode.ForRead)
+      Dim Ids As ObjectIdCollection = Ord.GetFullDrawOrder(0)
+      Assert.Equal(D.LineId, Ids(Ids.Count - 1))
+    End Using
+  End Sub
+
+  ''' <summary>DisFmtScr: Check All then OK switches every screen element on.</summary>
+  <Fact>
+  Public Sub FormatScreenSetsVariables()
+    Dim D As New Drawing
+    Bricscad.ApplicationServices.Application.SetSystemVariable("UCSICON", 0)
+    Using F As New DisFormatScreen
+      Fire(F, "MainForm_Load")
+      Fire(F, "ChkAll_Click")
+      Drawing.Feed("", Sub() Fire(F, "Accept_Click"))
+    End Using
+    Assert.Equal(1, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("UCSICON")))
+    Assert.Equal(3, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("DYNMODE")))
+  End Sub
+
+  ''' <summary>InqDotNet: the loaded assemblies are listed with their versions, the plug-in among them.</summary>
+  <Fact>
+  Public Sub DotNetListsAssemblies()
+    Dim D As New Drawing
+    Using F As New InqDotNet
+      Fire(F, "MainForm_Load")
+      Dim Grd As DataGridView = Fld(Of DataGridView)(F, "DisGrd")
+      Assert.Contains(Grd.Rows.Cast(Of DataGridViewRow), Function(R) CStr(R.Cells(0).Value) = "ZalvaVio.dll")
+    End Using
+  End Sub
+
   Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
