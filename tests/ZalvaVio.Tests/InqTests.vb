@@ -302,6 +302,70 @@ Public Class InqTests
     End Using
   End Sub
 
+  ''' <summary>Runs what the palette buttons queued on the command line (as the host does after the current command) and returns the echo.</summary>
+  Private Shared Function Queued(Act As Action) As String
+    Return Drawing.Feed("", Sub()
+                              Act()
+                              CadHost.Host.Execute("_.REDRAW")
+                            End Sub)
+  End Function
+
+  ''' <summary>DisFltNum and DisFltKey: a key sends its character to the command line.</summary>
+  <Fact>
+  Public Sub KeyPadsSendCharacters()
+    Dim D As New Drawing
+    Using P As New DisFltNumPad
+      Assert.Contains("Command: 5", Queued(Sub() Fire(P, "N5_Click")))
+    End Using
+    Using P As New DisFltKeyboard
+      Fire(P, "MainForm_Load")
+      Dim Btn As Button = Fld(Of FlowLayoutPanel)(P, "KeyPnl").Controls.Cast(Of Button).First(Function(B) B.Text = "Q")
+      Assert.Contains("Command: Q", Queued(Sub() Btn.PerformClick()))
+    End Using
+  End Sub
+
+  ''' <summary>DisFltRel: a direction button sends @distance&lt;angle; without a distance it says so.</summary>
+  <Fact>
+  Public Sub RelativeSendsPolarPoint()
+    Dim D As New Drawing
+    Using P As New DisFltRelative
+      Fire(P, "MainForm_Load")
+      Dim Btn As Button = Fld(Of FlowLayoutPanel)(P, "DirPnl").Controls.Cast(Of Button).First(Function(B) CInt(B.Tag) = 90)
+      Assert.Contains("DS> Enter a Distance first", Queued(Sub() Btn.PerformClick()))
+      Fld(Of TextBox)(P, "DisTxt").Text = "2.5"
+      Assert.Contains("Command: @2.5<90", Queued(Sub() Btn.PerformClick()))
+    End Using
+  End Sub
+
+  ''' <summary>DisFltDwg: a drawing's button makes it the active drawing.</summary>
+  <Fact>
+  Public Sub DwgStripActivatesDrawing()
+    Dim D1 As New Drawing
+    Dim D2 As New Drawing
+    Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument = D2.Doc
+    Using P As New DisFltDwgStrip
+      Fire(P, "MainForm_Load")
+      Dim Btn As Button = Fld(Of FlowLayoutPanel)(P, "DwgPnl").Controls.Cast(Of Button).First(Function(B) B.Tag Is D1.Doc)
+      Btn.PerformClick()
+      Assert.Same(D1.Doc, Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument)
+    End Using
+  End Sub
+
+  ''' <summary>DisFltOsn: Clear All then Endpoint sets OSMODE 1; OSMODE set elsewhere ticks its boxes.</summary>
+  <Fact>
+  Public Sub OsnapsFollowOsmode()
+    Dim D As New Drawing
+    Using P As New DisFltOsnaps
+      Fire(P, "MainForm_Load")
+      Fire(P, "ClrAll_Click")
+      Fld(Of CheckBox)(P, "Endpoint").Checked = True
+      Assert.Equal(1, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("OSMODE")) And 16383)
+      Bricscad.ApplicationServices.Application.SetSystemVariable("OSMODE", 2)
+      Assert.True(Fld(Of CheckBox)(P, "Midpoint").Checked)
+      Assert.False(Fld(Of CheckBox)(P, "Endpoint").Checked)
+    End Using
+  End Sub
+
   Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)

@@ -1,0 +1,30 @@
+' DisFltKeyboard: the palette of DisFltKey. Written for the plug-in (no part holds it) from its
+' caller, its name and DisFltNumPad beside it: an on-screen keyboard whose keys each send their
+' character to the command line, as the number pad's do.
+
+Public Class DisFltKeyboard
+
+    Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If DarkTheme(ActEdt) Then SetDark(Me, AppSupport.AppUseBlu)
+        KeyPnl.Controls.Clear()
+        For Each KeyChr As Char In "1234567890QWERTYUIOPASDFGHJKLZXCVBNM-.,"
+            AddKey(KeyChr.ToString, KeyChr.ToString)
+        Next
+        AddKey("Space", " ")
+        ' Chr(8) is the backspace control character, as on the number pad.
+        AddKey("Back", Chr(8))
+        AddKey("Enter", vbCr)
+    End Sub
+
+    Private Sub AddKey(ByVal KeyTxt As String, ByVal KeyStr As String)
+        Dim KeyBtn As New Button With {.Text = KeyTxt, .Tag = KeyStr, .Margin = New Padding(1),
+            .Size = New Size(If(KeyTxt.Length > 1, 56, 28), 24)}
+        AddHandler KeyBtn.Click, AddressOf Key_Click
+        KeyPnl.Controls.Add(KeyBtn)
+    End Sub
+
+    Private Sub Key_Click(sender As Object, e As EventArgs)
+        SupExtEditor.SendCommand(SupExtEditor.ActEdt(), CStr(CType(sender, Button).Tag), True, False, True)
+    End Sub
+
+End Class
