@@ -366,6 +366,42 @@ Public Class InqTests
     End Using
   End Sub
 
+  ''' <summary>DisZomCmd: Objects zooms to the picked objects' extents with a 5% margin.</summary>
+  <Fact>
+  Public Sub ZoomCommandZoomsToObjects()
+    Dim D As New Drawing
+    Dim Out As String = Queued(Sub() Drawing.Feed("Objects" & vbLf & D.CircleId.Handle.ToString & vbLf, Sub() DisCmdUtils.ZoomCommand()))
+    Assert.Contains("Command: _.ZOOM _Window 7.8,7.8 12.2,12.2", Out)
+  End Sub
+
+  ''' <summary>QTR: the quarter point of the picked line is entered on the command line.</summary>
+  <Fact>
+  Public Sub QuarterSnapEntersQuarterPoint()
+    Dim D As New Drawing
+    Dim Lin As ObjectId
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Lin = Ms.AppendEntity(New Line(New Point3d(0, 20, 0), New Point3d(8, 20, 0)))
+      Tr.Commit()
+    End Using
+    Dim Out As String = Queued(Sub() Drawing.Feed(Lin.Handle.ToString & " 1,20" & vbLf, Sub() InqCmdUtils.QuarterSnap()))
+    Assert.Matches("Command: 2,20,0", Out)
+  End Sub
+
+  ''' <summary>DO2: the point at a station and offset from the picked object is entered on the command line.</summary>
+  <Fact>
+  Public Sub PntStaOffsetEntersPoint()
+    Dim D As New Drawing
+    Dim Lin As ObjectId
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Lin = Ms.AppendEntity(New Line(New Point3d(0, 20, 0), New Point3d(8, 20, 0)))
+      Tr.Commit()
+    End Using
+    Dim Out As String = Queued(Sub() Drawing.Feed(Lin.Handle.ToString & vbLf & "3" & vbLf & "2" & vbLf, Sub() InqCmdUtils.PntStaOffset()))
+    Assert.Matches("Command: 3(\.0+\d*)?,(18|22)(\.0+\d*|\.9+\d*|,)", Out)
+  End Sub
+
   Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
