@@ -51,12 +51,18 @@ Public Module DwgVariables
 
 
     ''' <summary>
-    ''' Every variable as "lowest version,highest version,read-only (Y/N),kind,name"; kind "D"
+    ''' Every drawing variable that the host has, as "lowest version,highest version,read-only (Y/N),kind,name"; kind "D"
     ''' marks one that is dropped from lists (none here).
     ''' </summary>
     Public Function AllVarDetails() As List(Of String)
         Dim RetLst As New List(Of String)
         For Each KVP As KeyValuePair(Of String, VariableProperties) In GetDbsVarNames()
+            ' Only the variables that the host answers for are listed.
+            Try
+                Bricscad.ApplicationServices.Application.GetSystemVariable(KVP.Key)
+            Catch ex As Teigha.Runtime.Exception
+                Continue For
+            End Try
             RetLst.Add("0,99," & If(KVP.Value.RedOnl, "Y", "N") & "," & KVP.Value.VarTyp.Substring(0, 1) & "," & KVP.Key)
         Next
         Return RetLst

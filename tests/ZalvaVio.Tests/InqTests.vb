@@ -402,6 +402,27 @@ Public Class InqTests
     Assert.Matches("Command: 3(\.0+\d*)?,(18|22)(\.0+\d*|\.9+\d*|,)", Out)
   End Sub
 
+  ''' <summary>GenVarEdt: the picked variable's value is shown, and Change sets the typed one.</summary>
+  <Fact>
+  Public Sub VariableEditChangesValue()
+    Dim D As New Drawing
+    Dim Old As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC")
+    Try
+      Using F As New VariableEdit
+        Queued(Sub() Fire(F, "MainForm_Load"))
+        Dim Lst As ListBox = Fld(Of ListBox)(F, "VarLst")
+        Lst.SelectedItem = "LUPREC"
+        Assert.Equal(CStr(Old), Fld(Of TextBox)(F, "VarVal").Text)
+        Fld(Of TextBox)(F, "VarVal").Text = "6"
+        Fire(F, "VarChg_Click")
+        Assert.Equal(6, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC")))
+        Queued(Sub() Fire(F, "Accept_Click"))
+      End Using
+    Finally
+      Bricscad.ApplicationServices.Application.SetSystemVariable("LUPREC", Old)
+    End Try
+  End Sub
+
   Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
