@@ -423,6 +423,33 @@ Public Class InqTests
     End Try
   End Sub
 
+  ''' <summary>ImpGraFil and ImpShpFil read the picked file with LoadFileData (after the file dialog): a CGM polyline (32-bit points) becomes a polyline in the block; an unknown extension is refused.</summary>
+  <Fact>
+  Public Sub LoadFileDataReadsCgmPolyline()
+    Dim D As New Drawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16.cgm")
+    Dim Byts As New List(Of Byte)
+    Dim Wrd As Action(Of Integer) = Sub(W) Byts.AddRange({CByte((W >> 8) And 255), CByte(W And 255)})
+    Dim Int As Action(Of Integer) = Sub(V) Byts.AddRange(BitConverter.GetBytes(V).Reverse)
+    Wrd((4 << 12) Or (1 << 5) Or 16) : Int(0) : Int(0) : Int(100) : Int(-50)
+    Wrd(2 << 5)
+    File.WriteAllBytes(FilNam, Byts.ToArray)
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As New BlockTableRecord With {.Name = "A16CGM"}
+      CType(Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk)
+      Tr.AddNewlyCreatedDBObject(Blk, True)
+      Assert.True(LoadFileData(Blk, FilNam))
+      Dim Pl As Polyline = Blk.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
+      Assert.Equal(New Point2d(100, -50), Pl.GetPoint2dAt(1))
+      Assert.False(LoadFileData(Blk, Path.ChangeExtension(FilNam, ".xyz")))
+    End Using
+  End Sub
+
+  ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
+  Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
+    Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
+  End Function
+
   Private Shared Sub AddApp(D As Drawing, Name As String, Used As Boolean)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
