@@ -445,6 +445,40 @@ Public Class InqTests
     End Using
   End Sub
 
+  ''' <summary>DisFltPik: on "Layer On/Off" the layers are listed ticked when on, and clearing a tick turns the layer off.</summary>
+  <Fact>
+  Public Sub PickListTurnsLayerOff()
+    Dim D As New Drawing
+    LayerAdd(D.Doc.Database, "Walls")
+    Using P As New DisFltPickList
+      Fire(P, "MainForm_Load")
+      Fld(Of ComboBox)(P, "OptPop").Text = "Layer On/Off"
+      Dim Chk As CheckedListBox = Fld(Of CheckedListBox)(P, "ChkBox")
+      Dim Idx As Integer = Chk.Items.IndexOf("Walls")
+      Assert.True(Chk.GetItemChecked(Idx))
+      Chk.SetItemChecked(Idx, False)
+    End Using
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(D.Doc.Database.LayerTableId, OpenMode.ForRead)
+      Assert.True(CType(Tr.GetObject(Lt("Walls"), OpenMode.ForRead), LayerTableRecord).IsOff)
+    End Using
+  End Sub
+
+  ''' <summary>DisFltSta: the layer-state list opens with its empty entry chosen, and is made again when another drawing becomes current.</summary>
+  <Fact>
+  Public Sub LayerStateListsOnLoad()
+    Dim D1 As New Drawing
+    Using P As New DisFltLayerState
+      Fire(P, "MainForm_Load")
+      Dim Cmb As ComboBox = Fld(Of ComboBox)(P, "StaLst")
+      Assert.Equal(0, Cmb.SelectedIndex)
+      Cmb.Items.Add("stale")
+      Dim D2 As New Drawing
+      Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument = D2.Doc
+      Assert.Equal(1, Cmb.Items.Count)
+    End Using
+  End Sub
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
