@@ -479,6 +479,31 @@ Public Class InqTests
     End Using
   End Sub
 
+  ''' <summary>InqDetLst: the picked object's properties are listed with their values.</summary>
+  <Fact>
+  Public Sub DetailListShowsProperties()
+    Dim D As New Drawing
+    Using F As New InqDetailList
+      Drawing.Feed(D.CircleId.Handle.ToString & vbLf, Sub() Fire(F, "SelObj_Click"))
+      Dim Itm As List(Of String) = Fld(Of ListBox)(F, "DetLst").Items.Cast(Of String).ToList
+      Assert.Contains("Type: Circle", Itm)
+      Assert.Contains("Radius: 2", Itm)
+    End Using
+  End Sub
+
+  ''' <summary>InqGrdLst: the selected objects in a grid, written to the command line by List; List with none says so.</summary>
+  <Fact>
+  Public Sub GridListListsSelection()
+    Dim D As New Drawing
+    Using F As New InqGridList
+      Assert.Contains("DS> No Objects Listed", Drawing.Feed("", Sub() Fire(F, "PrtCmd_Click")))
+      Drawing.Feed(D.HandleList & vbLf, Sub() Fire(F, "SelObj_Click"))
+      Dim Out As String = Drawing.Feed("", Sub() Fire(F, "PrtCmd_Click"))
+      Assert.Matches(D.CircleId.Handle.ToString & "\s+Circle\s+0", Out)
+      Assert.Matches(D.TextId.Handle.ToString & "\s+DBText\s+0", Out)
+    End Using
+  End Sub
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
