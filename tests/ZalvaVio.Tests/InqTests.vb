@@ -504,6 +504,27 @@ Public Class InqTests
     End Using
   End Sub
 
+  ''' <summary>DisVueLyo: the picked view is shown in the picked layout, made current; with no view picked it says so.</summary>
+  <Fact>
+  Public Sub VueSetLayoutShowsView()
+    Dim D As New Drawing
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Vt As ViewTable = Tr.GetObject(D.Doc.Database.ViewTableId, OpenMode.ForWrite)
+      Dim Vr As New ViewTableRecord With {.Name = "Plan", .CenterPoint = New Point2d(5, 6), .Height = 4, .Width = 8}
+      Vt.Add(Vr) : Tr.AddNewlyCreatedDBObject(Vr, True)
+      Tr.Commit()
+    End Using
+    Using F As New DisVueSetLayout
+      Fire(F, "MainForm_Load")
+      Assert.Contains("DS> Pick a View and a Layout", Drawing.Feed("", Sub() Fire(F, "Accept_Click")))
+      Fld(Of ListBox)(F, "VueLst").SelectedItem = "Plan"
+      Fld(Of ListBox)(F, "LyoLst").SelectedItem = "Model"
+      Drawing.Feed("", Sub() Fire(F, "Accept_Click"))
+    End Using
+    Assert.Equal(New Point2d(5, 6), D.Doc.Editor.GetCurrentView.CenterPoint)
+    Assert.Equal("Model", CStr(Bricscad.ApplicationServices.Application.GetSystemVariable("CTAB")))
+  End Sub
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
