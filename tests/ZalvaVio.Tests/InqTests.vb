@@ -525,6 +525,23 @@ Public Class InqTests
     Assert.Equal("Model", CStr(Bricscad.ApplicationServices.Application.GetSystemVariable("CTAB")))
   End Sub
 
+  ''' <summary>InqPstLst: each layout with its plot style table, listed on the command line.</summary>
+  <Fact>
+  Public Sub PstListShowsStyleSheets()
+    Dim D As New Drawing
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      For Each Ent As DBDictionaryEntry In CType(Tr.GetObject(D.Doc.Database.LayoutDictionaryId, OpenMode.ForRead), DBDictionary)
+        Dim Lo As Layout = Tr.GetObject(Ent.Value, OpenMode.ForWrite)
+        If Lo.LayoutName = "Model" Then Lo.CurrentStyleSheet = "mono.ctb"
+      Next
+      Tr.Commit()
+    End Using
+    Using F As New InqPstList
+      Fire(F, "MainForm_Load")
+      Assert.Matches("Model\s+mono\.ctb", Drawing.Feed("", Sub() Fire(F, "PrtCmd_Click")))
+    End Using
+  End Sub
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
