@@ -542,6 +542,37 @@ Public Class InqTests
     End Using
   End Sub
 
+  ''' <summary>InqPstCmp: the lines in which two plot style tables differ are listed; without two files it says so.</summary>
+  <Fact>
+  Public Sub PstCompListsDifferences()
+    Dim D As New Drawing
+    Dim One As String = PlotTable("a16one.ctb", "description=""one""" & vbLf & "scale_factor=1.0")
+    Dim Two As String = PlotTable("a16two.ctb", "description=""one""" & vbLf & "scale_factor=2.0")
+    Using F As New InqPstComp
+      Assert.Contains("DS> Select Two Plot Style Tables", Drawing.Feed("", Sub() Fire(F, "Compare_Click")))
+      Fld(Of TextBox)(F, "FilNm1").Text = One
+      Fld(Of TextBox)(F, "FilNm2").Text = Two
+      Fire(F, "Compare_Click")
+      Assert.Equal({"2: scale_factor=1.0  |  scale_factor=2.0"}, Fld(Of ListBox)(F, "DifLst").Items.Cast(Of String).ToArray)
+    End Using
+  End Sub
+
+  ''' <summary>A plot style table file: its two text lines, twelve bytes, and the text packed by zlib.</summary>
+  Private Shared Function PlotTable(Name As String, Txt As String) As String
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, Name)
+    Using Fs As New FileStream(FilNam, FileMode.Create)
+      Dim Hdr As Byte() = System.Text.Encoding.ASCII.GetBytes("PIAFILEVERSION_2.0,CTBVER1,compress" & vbCrLf & "pmzlibcodec" & vbLf)
+      Fs.Write(Hdr, 0, Hdr.Length)
+      Fs.Write(New Byte(11) {}, 0, 12)
+      Fs.Write({&H78, &H9C}, 0, 2)
+      Using Def As New IO.Compression.DeflateStream(Fs, IO.Compression.CompressionMode.Compress)
+        Dim Dat As Byte() = System.Text.Encoding.ASCII.GetBytes(Txt)
+        Def.Write(Dat, 0, Dat.Length)
+      End Using
+    End Using
+    Return FilNam
+  End Function
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
