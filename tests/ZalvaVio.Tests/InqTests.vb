@@ -573,6 +573,16 @@ Public Class InqTests
     Return FilNam
   End Function
 
+  ''' <summary>InqDisCal: distances picked are added to the running value, and after Subtract taken from it, until eXit.</summary>
+  <Fact>
+  Public Sub DistCalculatorKeepsRunningValue()
+    Dim D As New Drawing
+    Dim Ans As String = String.Join(vbLf, {"Points", "0,0", "3,4", "", "Subtract", "Points", "0,0", "1,0", "", "eXit"}) & vbLf
+    Dim Out As String = Drawing.Feed(Ans, Sub() InqCmdUtils.DistCalculator())
+    Assert.Contains("DS> Running Distance Value: 5.0000", Out)
+    Assert.Contains("DS> Running Distance Value: 4.0000", Out)
+  End Sub
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
