@@ -583,6 +583,30 @@ Public Class InqTests
     Assert.Contains("DS> Running Distance Value: 4.0000", Out)
   End Sub
 
+  ''' <summary>InqPntClo: the picked inserts by their ID attribute with their distance to the line.</summary>
+  <Fact>
+  Public Sub ClosestToListsInsertDistances()
+    Dim D As New Drawing
+    Dim Lin As ObjectId, Ins As New List(Of String)
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Def As New BlockTableRecord With {.Name = "PT"}
+      Dim DefId As ObjectId = Bt.Add(Def) : Tr.AddNewlyCreatedDBObject(Def, True)
+      Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Lin = Ms.AppendEntity(New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
+      For Each Pt As Point3d In {New Point3d(2, 23, 0), New Point3d(5, 16, 0)}
+        Dim Br As New BlockReference(Pt, DefId)
+        Ins.Add(Ms.AppendEntity(Br).Handle.ToString) : Tr.AddNewlyCreatedDBObject(Br, True)
+        Dim Ar As New AttributeReference With {.Tag = "ID", .TextString = "P" & Ins.Count, .Position = Pt}
+        Br.AttributeCollection.AppendAttribute(Ar) : Tr.AddNewlyCreatedDBObject(Ar, True)
+      Next
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(Lin.Handle.ToString & vbLf & String.Join(" ", Ins) & vbLf, Sub() InqCmdUtils.ClosestTo())
+    Assert.Matches("P1\s+3\.0+\s+2\.0+\s+23\.0+", Out)
+    Assert.Matches("P2\s+4\.0+\s+5\.0+\s+16\.0+", Out)
+  End Sub
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
