@@ -607,6 +607,30 @@ Public Class InqTests
     Assert.Matches("P2\s+4\.0+\s+5\.0+\s+16\.0+", Out)
   End Sub
 
+  ''' <summary>ImpShpFil reads the picked shapefile with LoadFileData: each point record becomes a point on a layer named after the file.</summary>
+  <Fact>
+  Public Sub LoadFileDataReadsShapePoints()
+    Dim D As New Drawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16pts.shp")
+    Using Bw As New BinaryWriter(File.Create(FilNam))
+      Dim Big As Action(Of Integer) = Sub(V) Bw.Write(BitConverter.GetBytes(V).Reverse.ToArray)
+      Big(9994)
+      For I As Integer = 1 To 5 : Bw.Write(0) : Next
+      Big((100 + 2 * 28) \ 2) : Bw.Write(1000) : Bw.Write(1)
+      For I As Integer = 1 To 8 : Bw.Write(0.0) : Next
+      For Each Pt As Double() In {New Double() {1, 2}, New Double() {3, 4}}
+        Big(1) : Big(10) : Bw.Write(1) : Bw.Write(Pt(0)) : Bw.Write(Pt(1))
+      Next
+    End Using
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Assert.True(LoadFileData(Ms, FilNam))
+      Dim Pts As List(Of DBPoint) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of DBPoint).ToList
+      Assert.Equal({New Point3d(1, 2, 0), New Point3d(3, 4, 0)}, Pts.Select(Function(P) P.Position).ToArray)
+      Assert.All(Pts, Sub(P) Assert.Equal("a16pts", P.Layer))
+    End Using
+  End Sub
+
   ''' <summary>ImpCmdUtils.LoadFileData (the module is Friend).</summary>
   Private Shared Function LoadFileData(Blk As BlockTableRecord, FilNam As String) As Boolean
     Return CBool(GetType(InqCmdUtils).Assembly.GetType("ZalvaVio.ImpCmdUtils").GetMethod("LoadFileData").Invoke(Nothing, {Blk, FilNam}))
