@@ -189,4 +189,82 @@ Public Class BlkTests
     End Using
     Assert.Equal({"Parts"}, XRecordKeysX("DSTP_DATABLOCK").ToArray)
   End Sub
+
+  ''' <summary>The handle of the reference's attribute of the tag.</summary>
+  Private Shared Function AttHandle(Dwg As BlkDrawing, RefId As ObjectId, Tag As String) As String
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      For Each Id As ObjectId In CType(Tr.GetObject(RefId, OpenMode.ForRead), BlockReference).AttributeCollection
+        If CType(Tr.GetObject(Id, OpenMode.ForRead), AttributeReference).Tag = Tag Then Return Id.Handle.ToString
+      Next
+    End Using
+    Return ""
+  End Function
+
+  ''' <summary>BlkAttSet: the tag's attribute of each picked insert (the line is filtered out) gets the value, the tag matched in any case.</summary>
+  <Fact>
+  Public Sub AttrSetSetsTheTagInEachInsert()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf & "desc" & vbLf & "new value" & vbLf, AddressOf AttCmdUtils.AttrSetCmd)
+    Assert.Equal("new value", Dwg.Atts(Dwg.Ref1)("DESC"))
+    Assert.Equal("new value", Dwg.Atts(Dwg.Ref2)("DESC"))
+    Assert.Equal("A2", Dwg.Atts(Dwg.Ref2)("KEY"))
+  End Sub
+
+  ''' <summary>BlkAttElv: a number puts the attributes at that elevation; Block puts them at the insert's.</summary>
+  <Fact>
+  Public Sub AttrElevateSetsTheAttributesElevation()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed(Dwg.Refs & vbLf & "7.5" & vbLf, AddressOf AttCmdUtils.AttrElevate)
+    Assert.Equal(7.5, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
+    Drawing.Feed(Dwg.Ref2.Handle.ToString & vbLf & "Block" & vbLf, AddressOf AttCmdUtils.AttrElevate)
+    Assert.Equal(0.0, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
+  End Sub
+
+  ''' <summary>BlkAttQui: each picked attribute takes the value typed; a picked line gets the message; Enter ends.</summary>
+  <Fact>
+  Public Sub AttrQuickEditsPickedAttributes()
+    Dim Dwg As New BlkDrawing
+    Dim Out As String = Drawing.Feed(AttHandle(Dwg, Dwg.Ref1, "KEY") & vbLf & "B 1" & vbLf & Dwg.LineId.Handle.ToString & vbLf & vbLf, AddressOf AttCmdUtils.AttrQuick)
+    Assert.Equal("B 1", Dwg.Atts(Dwg.Ref1)("KEY"))
+    Assert.Contains("DS> Selected Object Not AttributeReference", Out)
+  End Sub
+
+  ''' <summary>BlkAttMov: in single mode the picked attribute moves alone by the drag; the keyword switches the mode.</summary>
+  <Fact>
+  Public Sub AttrMoveMovesOneAttribute()
+    Dim Dwg As New BlkDrawing
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
+    Drawing.Feed(AttHandle(Dwg, Dwg.Ref2, "KEY") & " 20,2" & vbLf & "25,7" & vbLf, AddressOf AttCmdUtils.AttrMove)
+    Dim KeyId As ObjectId = Dwg.Doc.Database.GetObjectId(False, New Handle(Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "KEY"), 16)), 0)
+    Assert.Equal(New Point3d(25, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
+    Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
+    Assert.Equal(3, Dwg.All(Of Entity)().Where(Function(e) Not TypeOf e Is BlockReference).Count)
+    Assert.Contains("DS> Move Mode Set to Multiple, Restart Command", Drawing.Feed("Multiple" & vbLf, AddressOf AttCmdUtils.AttrMove))
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
+  End Sub
+
+  ''' <summary>BlkAttAcq: each insert of a one-tag block takes the nearest text within the radius; an insert with none keeps its value.</summary>
+  <Fact>
+  Public Sub AttrAcquireTakesTheNearestText()
+    Dim Dwg As New Drawing
+    Dim R1, R2 As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Blk As New BlockTableRecord With {.Name = "ONE"}
+      Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
+      Blk.AppendEntity(New AttributeDefinition(Point3d.Origin, "?", "NO", "No", ObjectId.Null))
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      R1 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(20.5, 0, 0), 1, 0, Nothing).ObjectId
+      R2 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(50, 0, 0), 1, 0, Nothing).ObjectId
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed("1" & vbLf & R1.Handle.ToString & " " & R2.Handle.ToString & vbLf, AddressOf AttCmdUtils.AttrAcquire)
+    ' DELOBJ 1: the text taken is deleted.
+    Assert.Contains("DS> NOTICE: Acquired Annotation Will Be Deleted !!!", Out)
+    Assert.True(Dwg.TextId.IsErased)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal("ABC", SupExtBlockRef.GetAttributes(Tr.GetObject(R1, OpenMode.ForRead))("NO"))
+      Assert.Equal("?", SupExtBlockRef.GetAttributes(Tr.GetObject(R2, OpenMode.ForRead))("NO"))
+    End Using
+  End Sub
 End Class
