@@ -267,4 +267,52 @@ Public Class BlkTests
       Assert.Equal("?", SupExtBlockRef.GetAttributes(Tr.GetObject(R2, OpenMode.ForRead))("NO"))
     End Using
   End Sub
+
+  ''' <summary>BlkMulDet: the named block's inserts and definition leave each listed drawing, which is kept as .bak first; a drawing that can't be read is named.</summary>
+  <Fact>
+  Public Sub DetachRemovesTheBlockFromTheDrawings()
+    Dim Dwg As New BlkDrawing
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6det" & Guid.NewGuid.ToString("N"))
+    IO.Directory.CreateDirectory(Dir)
+    Dim DwgFil As String = Path.Combine(Dir, "one.dwg")
+    Dwg.Doc.Database.SaveAs(DwgFil, DwgVersion.Current)
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkDetach
+                                             Frm.Show()
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("one.dwg", Dir)
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("none.dwg", Dir)
+                                             Ctl(Of TextBox)(Frm, "BlkNam").Text = "tag"
+                                             Frm.Accept.PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("DS> [3] Blocks/Inserts Removed: [" & DwgFil & "]", Out)
+    Assert.Contains("DS> Error Processing: [" & Path.Combine(Dir, "none.dwg") & "]", Out)
+    Assert.True(File.Exists(Path.Combine(Dir, "one.bak")))
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(DwgFil, FileShare.Read, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Assert.False(CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForRead), BlockTable).Has("TAG"))
+        Dim Ms As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+        Assert.Equal(3, Ms.Cast(Of ObjectId).Count)
+      End Using
+    End Using
+  End Sub
+
+  ''' <summary>BlkInsPts: the dialog lists the drawings of the Data folder beside the plug-in; OK sets DiaRes to the one chosen, OK with none chosen leaves it empty.</summary>
+  <Fact>
+  Public Sub PointsDialogChoosesADataDrawing()
+    Dim DatDir As String = Path.Combine(Path.GetDirectoryName(GetType(BlkPoints).Assembly.Location), "Data")
+    IO.Directory.CreateDirectory(DatDir)
+    File.WriteAllText(Path.Combine(DatDir, "PT1.dwg"), "")
+    File.WriteAllText(Path.Combine(DatDir, "PT2.dwg"), "")
+    Using Frm As New BlkPoints
+      Frm.Show()
+      Dim Lst As ListBox = Ctl(Of ListBox)(Frm, "BlkLst")
+      Assert.Equal({"PT1", "PT2"}, Lst.Items.Cast(Of String).ToArray)
+      Lst.SelectedIndex = 1
+      Frm.Accept.PerformClick()
+      Assert.Equal(DialogResult.OK, Frm.DialogResult)
+    End Using
+    Assert.Equal("PT2", AppSupport.DiaRes)
+  End Sub
 End Class
