@@ -889,4 +889,17 @@ Public Module GenOther
     End Using
     Return String.Join(",", RetLst)
   End Function
+  ''' <summary>Makes the objects of the handles the editor's current (pick-first) selection.</summary>
+  Public Sub ObjSelectX(ByVal HndLst As List(Of Long))
+    ActEdt.SetImpliedSelection(HndLst.Select(Function(H) HndOid(H)).Where(Function(I) Not I.IsNull).ToArray)
+  End Sub
+  ''' <summary>Writes the named block of the active drawing to a drawing file of its own (its entities in model space); False when there is no such block.</summary>
+  Public Function BlockWriteX(ByVal BlkNam As String, ByVal FilNam As String) As Boolean
+    Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+    If BlkRec Is Nothing Then Return False
+    Using NewDbs As Database = ActDbs.Wblock(BlkRec.ObjectId)
+      NewDbs.SaveAs(FilNam, DwgVersion.Current)
+    End Using
+    Return True
+  End Function
 End Module

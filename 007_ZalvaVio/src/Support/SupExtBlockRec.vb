@@ -299,4 +299,47 @@ Public Module SupExtBlockRec
     If Not KepBnd Then BndPln.Erase()
     Return NewHat
   End Function
+  ''' <summary>
+  ''' A picture of the block, Width by Height pixels: its lines, polylines, circles and arcs drawn
+  ''' black on white about their centre, the block's size times BufFac (1.1 leaves a tenth spare)
+  ''' filling the picture; a blank picture when the block holds none of them.
+  ''' </summary>
+  Public Function ImageCapture(ByVal BlkRec As BlockTableRecord, ByVal ImgWid As Integer, ByVal ImgHgt As Integer, ByVal BufFac As Double) As Bitmap
+    Dim PthLst As New List(Of List(Of Point3d))
+    Using CurTrn As Transaction = BlkRec.Database.TransactionManager.StartTransaction
+      For Each EntOid As ObjectId In BlkRec
+        Dim CurEnt As DBObject = CurTrn.GetObject(EntOid, OpenMode.ForRead)
+        Select Case True
+          Case TypeOf CurEnt Is Line
+            PthLst.Add(New List(Of Point3d) From {CType(CurEnt, Line).StartPoint, CType(CurEnt, Line).EndPoint})
+          Case TypeOf CurEnt Is Polyline
+            Dim CurPln As Polyline = CurEnt
+            Dim PlnPts As List(Of Point3d) = Enumerable.Range(0, CurPln.NumberOfVertices).Select(Function(Idx) CurPln.GetPoint3dAt(Idx)).ToList
+            If CurPln.Closed AndAlso PlnPts.Count > 0 Then PlnPts.Add(PlnPts(0))
+            PthLst.Add(PlnPts)
+          Case TypeOf CurEnt Is Circle
+            Dim CurCir As Circle = CurEnt
+            PthLst.Add(Enumerable.Range(0, 37).Select(Function(Idx) CurCir.Center + New Vector3d(Math.Cos(Idx * Math.PI / 18), Math.Sin(Idx * Math.PI / 18), 0) * CurCir.Radius).ToList)
+          Case TypeOf CurEnt Is Arc
+            Dim CurArc As Arc = CurEnt
+            PthLst.Add(Enumerable.Range(0, 19).Select(Function(Idx) CurArc.Center + New Vector3d(Math.Cos(CurArc.StartAngle + CurArc.TotalAngle * Idx / 18), Math.Sin(CurArc.StartAngle + CurArc.TotalAngle * Idx / 18), 0) * CurArc.Radius).ToList)
+        End Select
+      Next
+    End Using
+    Dim RetBmp As New Bitmap(Math.Max(ImgWid, 1), Math.Max(ImgHgt, 1))
+    Using BmpGrf As Graphics = Graphics.FromImage(RetBmp)
+      BmpGrf.Clear(System.Drawing.Color.White)
+      Dim AllPts As List(Of Point3d) = PthLst.SelectMany(Function(Pth) Pth).ToList
+      If AllPts.Count > 0 Then
+        Dim MinX As Double = AllPts.Min(Function(Pnt) Pnt.X), MaxX As Double = AllPts.Max(Function(Pnt) Pnt.X)
+        Dim MinY As Double = AllPts.Min(Function(Pnt) Pnt.Y), MaxY As Double = AllPts.Max(Function(Pnt) Pnt.Y)
+        Dim ScaVal As Double = Math.Min(ImgWid / Math.Max((MaxX - MinX) * BufFac, 0.000001), ImgHgt / Math.Max((MaxY - MinY) * BufFac, 0.000001))
+        Dim CenX As Double = (MinX + MaxX) / 2, CenY As Double = (MinY + MaxY) / 2
+        For Each Pth As List(Of Point3d) In PthLst.Where(Function(P) P.Count > 1)
+          BmpGrf.DrawLines(Pens.Black, Pth.Select(Function(Pnt) New PointF(CSng(ImgWid / 2 + (Pnt.X - CenX) * ScaVal), CSng(ImgHgt / 2 - (Pnt.Y - CenY) * ScaVal))).ToArray)
+        Next
+      End If
+    End Using
+    Return RetBmp
+  End Function
 End Module
