@@ -315,4 +315,63 @@ Public Class BlkTests
     End Using
     Assert.Equal("PT2", AppSupport.DiaRes)
   End Sub
+
+  ''' <summary>BlkRedPro: each row's drawing becomes its block's definition; with Sync the inserts get its attributes, keeping the texts of tags they had; a missing drawing is named.</summary>
+  <Fact>
+  Public Sub RedefineTakesTheDrawingAsTheBlock()
+    Dim Dwg As New BlkDrawing
+    Dim Src As New Drawing
+    Using Tr As Transaction = Src.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Src.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Ms.AppendEntity(New AttributeDefinition(New Point3d(0, 3, 0), "K", "KEY", "Key", ObjectId.Null))
+      Tr.Commit()
+    End Using
+    Dim SrcFil As String = Path.Combine(Path.GetTempPath, "a6red" & Guid.NewGuid.ToString("N") & ".dwg")
+    Src.Doc.Database.SaveAs(SrcFil, DwgVersion.Current)
+    Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument = Dwg.Doc
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkRedefine
+                                             Frm.Show()
+                                             Ctl(Of ToolStripButton)(Frm, "RedAtt").Checked = True
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", SrcFil)
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", SrcFil & ".none")
+                                             Ctl(Of Button)(Frm, "Accept").PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("DS> File [" & SrcFil & ".none] Doesn't Exist !!!", Out)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Dim Kinds = Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name).OrderBy(Function(n) n).ToList
+      Assert.Equal({"AttributeDefinition", "Circle", "DBText", "Line"}, Kinds.ToArray)
+      Dim Atts = SupExtBlockRef.GetAttributes(Tr.GetObject(Dwg.Ref2, OpenMode.ForRead))
+      Assert.Equal("A2", Atts("KEY"))
+      Assert.False(Atts.ContainsKey("DESC"))
+    End Using
+  End Sub
+
+  ''' <summary>BlkMulWrt: every block ticked is written to a drawing of its name in the folder.</summary>
+  <Fact>
+  Public Sub MultiWriteWritesEachBlockToAFile()
+    Dim Dwg As New BlkDrawing
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6mw" & Guid.NewGuid.ToString("N"))
+    IO.Directory.CreateDirectory(Dir)
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkMultiWrite
+                                             Frm.Show()
+                                             Ctl(Of TextBox)(Frm, "FolNam").Text = Dir
+                                             Assert.Equal({"TAG"}, Ctl(Of CheckedListBox)(Frm, "BlkLst").CheckedItems.Cast(Of String).ToArray)
+                                             Frm.Accept.PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("Seconds", Out)
+    Dim Fil As String = Path.Combine(Dir, "TAG.dwg")
+    Assert.True(File.Exists(Fil))
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+        Assert.Equal(3, Ms.Cast(Of ObjectId).Count)
+      End Using
+    End Using
+  End Sub
 End Class
