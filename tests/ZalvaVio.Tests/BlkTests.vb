@@ -374,4 +374,74 @@ Public Class BlkTests
       End Using
     End Using
   End Sub
+
+  ''' <summary>Runs the action while a timer answers the first modal list dialog that opens: the items named are chosen and OK pressed.</summary>
+  Private Shared Sub Choosing(Items As String(), Act As Action)
+    Dim Tmr As New Timer With {.Interval = 50}
+    AddHandler Tmr.Tick, Sub()
+                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
+                           If Dlg Is Nothing Then Return
+                           Tmr.Stop()
+                           Dim Lst As ListBox = Dlg.Controls.OfType(Of ListBox).First
+                           For Each Itm In Items
+                             Lst.SetSelected(Lst.Items.IndexOf(Itm), True)
+                           Next
+                           Dlg.DialogResult = DialogResult.OK
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Stop() : Tmr.Dispose()
+    End Try
+  End Sub
+
+  ''' <summary>BlkInsSng: the block chosen is inserted at each point until Enter; a drawing without blocks says so.</summary>
+  <Fact>
+  Public Sub InsertSingleInsertsAtEachPoint()
+    Dim Dwg As New BlkDrawing
+    Choosing({"TAG"}, Sub() Drawing.Feed("5,5" & vbLf & "6,6" & vbLf & vbLf, AddressOf BlkCmdUtils.InsertSingle))
+    Dim Pts = Dwg.All(Of BlockReference)().Select(Function(b) b.Position).ToList
+    Assert.Equal(4, Pts.Count)
+    Assert.Contains(New Point3d(6, 6, 0), Pts)
+    Dim Bare As New Drawing
+    Assert.Contains("DS> No Blocks Defined !!!", Drawing.Feed("", AddressOf BlkCmdUtils.InsertSingle))
+  End Sub
+
+  ''' <summary>BlkInsMul: each block chosen is inserted once at its point.</summary>
+  <Fact>
+  Public Sub InsertMultiInsertsEachChosenBlock()
+    Dim Dwg As New BlkDrawing
+    Choosing({"TAG"}, Sub() Drawing.Feed("7,7" & vbLf, AddressOf BlkCmdUtils.InsertMulti))
+    Assert.Contains(New Point3d(7, 7, 0), Dwg.All(Of BlockReference)().Select(Function(b) b.Position).ToList)
+  End Sub
+
+  ''' <summary>BlkLayAtt: each insert goes on the layer named by its text of the tag chosen, made when missing.</summary>
+  <Fact>
+  Public Sub LayerByAttrPutsInsertsOnTheirTextsLayer()
+    Dim Dwg As New BlkDrawing
+    Choosing({"KEY"}, Sub() Drawing.Feed(Dwg.Refs & vbLf, AddressOf BlkCmdUtils.LayerByAttr))
+    Assert.Equal("A1", Dwg.Open(Of BlockReference)(Dwg.Ref1).Layer)
+    Assert.Equal("A2", Dwg.Open(Of BlockReference)(Dwg.Ref2).Layer)
+  End Sub
+
+  ''' <summary>BlkRepIns: the picked insert becomes an insert of the block chosen, in its place and under its handle, keeping its attribute texts.</summary>
+  <Fact>
+  Public Sub ReplacementSwapsTheBlock()
+    Dim Dwg As New BlkDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Blk As New BlockTableRecord With {.Name = "NEW"}
+      Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
+      Blk.AppendEntity(New Line(Point3d.Origin, New Point3d(1, 1, 0)))
+      Blk.AppendEntity(New AttributeDefinition(Point3d.Origin, "", "KEY", "Key", ObjectId.Null))
+      Tr.Commit()
+    End Using
+    Choosing({"NEW"}, Sub() Drawing.Feed(Dwg.Ref2.Handle.ToString & vbLf, AddressOf BlkCmdUtils.Replacement))
+    Dim Br As BlockReference = Dwg.Open(Of BlockReference)(Dwg.Ref2)
+    Assert.Equal("NEW", Br.Name)
+    Assert.Equal(New Point3d(20, 0, 0), Br.Position)
+    Assert.Equal("A2", Dwg.Atts(Dwg.Ref2)("KEY"))
+    Assert.Equal(2, Dwg.All(Of BlockReference)().Count)
+  End Sub
 End Class
