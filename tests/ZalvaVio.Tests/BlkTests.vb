@@ -444,4 +444,28 @@ Public Class BlkTests
     Assert.Equal("A2", Dwg.Atts(Dwg.Ref2)("KEY"))
     Assert.Equal(2, Dwg.All(Of BlockReference)().Count)
   End Sub
+
+  ''' <summary>BlkDatExp: the fields moved to the output list are written for each selected insert, here as CSV with a header.</summary>
+  <Fact>
+  Public Sub DataExportWritesTheChosenFields()
+    Dim Dwg As New BlkDrawing
+    Dim CsvFil As String = Path.Combine(Path.GetTempPath, "a6exp" & Guid.NewGuid.ToString("N") & ".csv")
+    AppSupport.AppOidLst = New List(Of ObjectId) From {Dwg.Ref1, Dwg.Ref2}
+    Using Frm As New BlkDataExport
+      Frm.Show()
+      Ctl(Of CheckBox)(Frm, "OutHed").Checked = True
+      Ctl(Of CheckBox)(Frm, "UseQuo").Checked = False
+      Dim Opt As ListBox = Ctl(Of ListBox)(Frm, "OptLst")
+      Opt.SetSelected(Opt.Items.IndexOf("KEY"), True)
+      Opt.SetSelected(Opt.Items.IndexOf(".INSPTX"), True)
+      Ctl(Of Button)(Frm, "AddLst").PerformClick()
+      Ctl(Of TextBox)(Frm, "FilNam").Text = CsvFil
+      Frm.Accept.PerformClick()
+    End Using
+    Dim Lines As String() = File.ReadAllLines(CsvFil)
+    Assert.Equal(3, Lines.Length)
+    Assert.Contains("KEY", Lines(0))
+    Assert.Contains("A2", Lines(2))
+    Assert.Contains("20", Lines(2))
+  End Sub
 End Class
