@@ -468,4 +468,33 @@ Public Class BlkTests
     Assert.Contains("A2", Lines(2))
     Assert.Contains("20", Lines(2))
   End Sub
+
+  ''' <summary>BlkSumRep: the picked inserts are counted by block (the line is filtered out), one row each.</summary>
+  <Fact>
+  Public Sub SummaryReportCountsInsertsByBlock()
+    Dim Dwg As New BlkDrawing
+    Using Frm As New BlkSumReport
+      Frm.Show()
+      Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "SelObj").PerformClick())
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+      Assert.Equal(1, Grd.RowCount)
+      Assert.Equal(2, CInt(Grd.Item("BlkCnt", 0).Value))
+      Assert.Equal("TAG", Grd.Item("BlkNam", 0).Value)
+    End Using
+  End Sub
+
+  ''' <summary>BlkSelAtt: the inserts whose attribute meets a row (block, tag, test, value) become the current selection.</summary>
+  <Fact>
+  Public Sub SelectByAttributeSelectsMatchingInserts()
+    Dim Dwg As New BlkDrawing
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkSelectAtt
+                                             Frm.Show()
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", "KEY", "=", "A2")
+                                             Frm.MakSel.PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("(1) Objects Selected", Out)
+    Assert.Equal({Dwg.Ref2}, Dwg.Doc.Editor.SelectImplied.Value.GetObjectIds)
+  End Sub
 End Class
