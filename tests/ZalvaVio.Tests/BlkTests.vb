@@ -497,4 +497,26 @@ Public Class BlkTests
     Assert.Contains("(1) Objects Selected", Out)
     Assert.Equal({Dwg.Ref2}, Dwg.Doc.Editor.SelectImplied.Value.GetObjectIds)
   End Sub
+
+  ''' <summary>BlkInsPlc: each row of the data file places the block at its X, Y, its columns named like tags filling the attributes.</summary>
+  <Fact>
+  Public Sub PlaceInsertsOneBlockPerRow()
+    Dim Dwg As New BlkDrawing
+    Dim CsvFil As String = Path.Combine(Path.GetTempPath, "a6plc" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".csv")
+    File.WriteAllLines(CsvFil, {"X,Y,KEY", "100,5,P1", "110,5,P2"})
+    Drawing.Feed("", Sub()
+                       Using Frm As New BlkPlace
+                         Frm.Show()
+                         Frm.FilNam.Text = CsvFil
+                         Frm.TblRet.PerformClick()
+                         Frm.BlkNam.Text = "TAG"
+                         Frm.BlkHor.Text = "[X]" : Frm.BlkVer.Text = "[Y]" : Frm.BlkElv.Text = "0"
+                         Frm.BlkScl.Text = "1" : Frm.BlkRot.Text = "0"
+                         Frm.Accept.PerformClick()
+                       End Using
+                     End Sub)
+    Dim NewRef As BlockReference = Dwg.All(Of BlockReference)().Single(Function(b) b.Position = New Point3d(110, 5, 0))
+    Assert.Equal("P2", Dwg.Atts(NewRef.ObjectId)("KEY"))
+    Assert.Equal(4, Dwg.All(Of BlockReference)().Count)
+  End Sub
 End Class
