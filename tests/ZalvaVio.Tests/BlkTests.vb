@@ -519,4 +519,24 @@ Public Class BlkTests
     Assert.Equal("P2", Dwg.Atts(NewRef.ObjectId)("KEY"))
     Assert.Equal(4, Dwg.All(Of BlockReference)().Count)
   End Sub
+
+  ''' <summary>BlkAttPop: each picked insert takes the row whose key column holds its key text: every column named like one of its tags fills it.</summary>
+  <Fact>
+  Public Sub PopulateFillsAttributesFromTheKeysRow()
+    Dim Dwg As New BlkDrawing
+    Dim CsvFil As String = Path.Combine(Path.GetTempPath, "a6pop" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".csv")
+    File.WriteAllLines(CsvFil, {"KEY,DESC", "A2,second", "A1,first"})
+    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub()
+                                                                       Using Frm As New AttPopulate
+                                                                         Frm.Show()
+                                                                         Frm.SelObj.PerformClick()
+                                                                         Frm.AttLst.Text = "KEY"
+                                                                         Frm.FilNam.Text = CsvFil
+                                                                         Frm.TblRet.PerformClick()
+                                                                         Frm.Accept.PerformClick()
+                                                                       End Using
+                                                                     End Sub)
+    Assert.Equal("first", Dwg.Atts(Dwg.Ref1)("DESC"))
+    Assert.Equal("second", Dwg.Atts(Dwg.Ref2)("DESC"))
+  End Sub
 End Class
