@@ -539,4 +539,26 @@ Public Class BlkTests
     Assert.Equal("first", Dwg.Atts(Dwg.Ref1)("DESC"))
     Assert.Equal("second", Dwg.Atts(Dwg.Ref2)("DESC"))
   End Sub
+
+  ''' <summary>BlkRedQui: each block chosen is redefined from the drawing of its name found in the search path.</summary>
+  <Fact>
+  Public Sub QuickRedefineTakesTheDrawingFromTheSearchPath()
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6srch" & Guid.NewGuid.ToString("N"))
+    IO.Directory.CreateDirectory(Dir)
+    Dim Src As New Drawing
+    Src.Doc.Database.SaveAs(Path.Combine(Dir, "TAG.dwg"), DwgVersion.Current)
+    Dim Dwg As New BlkDrawing
+    Bricscad.ApplicationServices.Application.SetSystemVariable("SRCHPATH", Dir)
+    Try
+      Dim Out As String = ""
+      Choosing({"TAG"}, Sub() Out = Drawing.Feed("", AddressOf BlkCmdUtils.Redefine))
+      Assert.Contains("DS> Total of (1) Blocks Redefined", Out)
+    Finally
+      Bricscad.ApplicationServices.Application.SetSystemVariable("SRCHPATH", "")
+    End Try
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Assert.Contains("Line", Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name))
+    End Using
+  End Sub
 End Class
