@@ -561,4 +561,25 @@ Public Class BlkTests
       Assert.Contains("Line", Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name))
     End Using
   End Sub
+
+  ''' <summary>BlkLegGen: a table of the chosen blocks (name, count) is placed at the point given.</summary>
+  <Fact>
+  Public Sub LegendTablesTheChosenBlocks()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed("0,50" & vbLf, Sub()
+                                  Using Frm As New BlkLegend
+                                    Frm.Show()
+                                    Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(0, True)
+                                    Ctl(Of CheckBox)(Frm, "FldNam").Checked = True
+                                    Ctl(Of CheckBox)(Frm, "FldCnt").Checked = True
+                                    Ctl(Of CheckBox)(Frm, "FldSym").Checked = False
+                                    Ctl(Of CheckBox)(Frm, "FldDes").Checked = False
+                                    Frm.Accept.PerformClick()
+                                  End Using
+                                End Sub)
+    Dim Tbl As Table = Dwg.All(Of Table)().Single
+    Dim Cells = Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
+    Assert.Contains("TAG", Cells)
+    Assert.Contains("2", Cells)
+  End Sub
 End Class
