@@ -582,4 +582,27 @@ Public Class BlkTests
     Assert.Contains("TAG", Cells)
     Assert.Contains("2", Cells)
   End Sub
+
+  ''' <summary>BlkAttGrd: the picked inserts are rows of their attribute texts; a row edited (marked red) is written back on OK; an empty pick says so.</summary>
+  <Fact>
+  Public Sub GridEditWritesEditedRows()
+    Dim Dwg As New BlkDrawing
+    Dim Out As String = Drawing.Feed(vbLf & Dwg.Refs & vbLf, Sub()
+                                                               Using Frm As New AttGridEdit
+                                                                 Frm.Show()
+                                                                 Dim Pik As ToolStripButton = Ctl(Of ToolStripButton)(Frm, "SelPik")
+                                                                 Pik.PerformClick()
+                                                                 Pik.PerformClick()
+                                                                 Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+                                                                 Assert.Equal(2, Grd.RowCount)
+                                                                 Dim Row As DataGridViewRow = Grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.Tag, ObjectId) = Dwg.Ref2)
+                                                                 Row.Cells("_DESC").Value = "edited"
+                                                                 Row.Cells("_DESC").Style.ForeColor = System.Drawing.Color.Red
+                                                                 Ctl(Of ToolStripButton)(Frm, "Accept").PerformClick()
+                                                               End Using
+                                                             End Sub)
+    Assert.Contains("DS> No Blocks w/Attributes Selected!", Out)
+    Assert.Equal("edited", Dwg.Atts(Dwg.Ref2)("DESC"))
+    Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
+  End Sub
 End Class
