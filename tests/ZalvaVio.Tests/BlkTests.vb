@@ -605,4 +605,27 @@ Public Class BlkTests
     Assert.Equal("edited", Dwg.Atts(Dwg.Ref2)("DESC"))
     Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
   End Sub
+
+  ''' <summary>BlkAttMul: the single-line tag chosen becomes multiline in the definition (at the width given); the inserts' attributes are remade keeping their texts.</summary>
+  <Fact>
+  Public Sub MultilineTurnsTheChosenTagMultiline()
+    Dim Dwg As New BlkDrawing
+    Using Frm As New AttMultiline
+      Frm.Show()
+      Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(Ctl(Of ListBox)(Frm, "BlkLst").Items.IndexOf("TAG"), True)
+      Dim Sng As ListBox = Ctl(Of ListBox)(Frm, "SngLst")
+      Sng.SetSelected(Sng.Items.IndexOf("TAG|DESC"), True)
+      Ctl(Of TextBox)(Frm, "WidVal").Text = "5"
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Dim Defs = Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of AttributeDefinition).ToList
+      Dim Desc As AttributeDefinition = Defs.Single(Function(d) d.Tag = "DESC")
+      Assert.True(Desc.IsMTextAttributeDefinition)
+      Assert.Equal(5.0, Desc.MTextAttributeDefinition.Width)
+      Assert.False(Defs.Single(Function(d) d.Tag = "KEY").IsMTextAttributeDefinition)
+    End Using
+    Assert.Equal("d2", Dwg.Atts(Dwg.Ref2)("DESC"))
+  End Sub
 End Class
