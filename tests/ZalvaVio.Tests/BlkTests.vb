@@ -628,4 +628,27 @@ Public Class BlkTests
     End Using
     Assert.Equal("d2", Dwg.Atts(Dwg.Ref2)("DESC"))
   End Sub
+
+  ''' <summary>BlkAttOrd: Reverse puts the tags in the other order; OK redefines the block in that order and renames each insert's attributes to follow it, each keeping its text.</summary>
+  <Fact>
+  Public Sub OrderReversesTheAttributes()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed("", Sub()
+                       Using Frm As New AttOrder
+                         Frm.Show()
+                         Ctl(Of ComboBox)(Frm, "BlkLst").Text = "TAG"
+                         Ctl(Of ToolStripButton)(Frm, "TbrRev").PerformClick()
+                         Ctl(Of CheckBox)(Frm, "RedBlk").Checked = True
+                         Ctl(Of RadioButton)(Frm, "AttAll").Checked = True
+                         Frm.Accept.PerformClick()
+                       End Using
+                     End Sub)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Assert.Equal({"DESC", "KEY"}, Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of AttributeDefinition).Select(Function(d) d.Tag).ToArray)
+      Dim First As AttributeReference = Tr.GetObject(CType(Tr.GetObject(Dwg.Ref1, OpenMode.ForRead), BlockReference).AttributeCollection.Cast(Of ObjectId).First, OpenMode.ForRead)
+      Assert.Equal("DESC", First.Tag)
+      Assert.Equal("d1", First.TextString)
+    End Using
+  End Sub
 End Class
