@@ -651,4 +651,23 @@ Public Class BlkTests
       Assert.Equal("d1", First.TextString)
     End Using
   End Sub
+
+  ''' <summary>BlkInsInc: the block is inserted at each point until cancel, the tag chosen numbered from the start by the step.</summary>
+  <Fact>
+  Public Sub InsertIncrementNumbersEachInsert()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed("1,1" & vbLf & "2,2" & vbLf & "*cancel*" & vbLf, Sub()
+                                                                   Using Frm As New BlkInsertIncr
+                                                                     Frm.Show()
+                                                                     Ctl(Of ListBox)(Frm, "AttLst").SelectedItem = "KEY"
+                                                                     Ctl(Of TextBox)(Frm, "BegVal").Text = "10"
+                                                                     Ctl(Of TextBox)(Frm, "IncVal").Text = "5"
+                                                                     Ctl(Of TextBox)(Frm, "InsRot").Text = "0"
+                                                                     Frm.Accept.PerformClick()
+                                                                   End Using
+                                                                 End Sub)
+    Dim Brs = Dwg.All(Of BlockReference)()
+    Assert.Equal(4, Brs.Count)
+    Assert.Equal("15", Dwg.Atts(Brs.Single(Function(b) b.Position = New Point3d(2, 2, 0)).ObjectId)("KEY"))
+  End Sub
 End Class
