@@ -670,4 +670,17 @@ Public Class BlkTests
     Assert.Equal(4, Brs.Count)
     Assert.Equal("15", Dwg.Atts(Brs.Single(Function(b) b.Position = New Point3d(2, 2, 0)).ObjectId)("KEY"))
   End Sub
+
+  ''' <summary>BlkInqRev: the dialog lists the blocks and shows a picture of the one chosen (its circle drawn black).</summary>
+  <Fact>
+  Public Sub ReviewShowsThePictureOfTheBlock()
+    Dim Dwg As New BlkDrawing
+    Using Frm As New BlkReview
+      Frm.Show()
+      Assert.Equal("TAG", Ctl(Of ListBox)(Frm, "BlkLst").Text)
+      Dim Bmp As System.Drawing.Bitmap = Ctl(Of PictureBox)(Frm, "PicBox").Image
+      Dim Dark As Boolean = Enumerable.Range(0, Bmp.Width).Any(Function(x) Enumerable.Range(0, Bmp.Height).Any(Function(y) Bmp.GetPixel(x, y).R < 128))
+      Assert.True(Dark)
+    End Using
+  End Sub
 End Class
