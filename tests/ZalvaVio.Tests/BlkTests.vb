@@ -683,4 +683,28 @@ Public Class BlkTests
       Assert.True(Dark)
     End Using
   End Sub
+
+  ''' <summary>BlkDefMgr: the blocks are listed; "none explodable" is kept by OK, undone by Cancel.</summary>
+  <Fact>
+  Public Sub DefinitionManagerChangesCommitOnOk()
+    Dim Dwg As New BlkDrawing
+    Dim Explodable = Function() As Boolean
+                       Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+                         Return CType(Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead), BlockTableRecord).Explodable
+                       End Using
+                     End Function
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Assert.Equal(1, Ctl(Of DataGridView)(Frm, "PrcGrd").RowCount)
+      Ctl(Of ToolStripMenuItem)(Frm, "TbrEx0").PerformClick()
+      Ctl(Of Button)(Frm, "Cancel").PerformClick()
+    End Using
+    Assert.True(Explodable())
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Ctl(Of ToolStripMenuItem)(Frm, "TbrEx0").PerformClick()
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Assert.False(Explodable())
+  End Sub
 End Class
