@@ -6,7 +6,7 @@ Imports ZalvaVio
 ''' <summary>Block and attribute jobs (issue 6), each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class BlkTests
   ''' <summary>A dialog's control (or tool-strip button) by its name; the designer keeps most of them Friend.</summary>
-  Private Shared Function Ctl(Of T)(Frm As Form, Name As String) As T
+  Private Shared Function Ctl(Of T)(Frm As Control, Name As String) As T
     Return CType(Frm.GetType.GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Frm), T)
   End Function
 
@@ -706,5 +706,24 @@ Public Class BlkTests
       Ctl(Of Button)(Frm, "Accept").PerformClick()
     End Using
     Assert.False(Explodable())
+  End Sub
+
+  ''' <summary>BlkAttEva: the panel sums up the numeric attributes of the current selection by block and tag, again each time the selection changes.</summary>
+  <Fact>
+  Public Sub EvaluationSumsNumericAttributesOfTheSelection()
+    Dim Dwg As New BlkDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      SupExtBlockRef.SetAttributes(Tr.GetObject(Dwg.Ref1, OpenMode.ForWrite), New Dictionary(Of String, String) From {{"DESC", "2.5"}})
+      SupExtBlockRef.SetAttributes(Tr.GetObject(Dwg.Ref2, OpenMode.ForWrite), New Dictionary(Of String, String) From {{"DESC", "4.5"}})
+      Tr.Commit()
+    End Using
+    ' The command shows the panel in a palette; here a plain window holds it.
+    Using Frm As New Form, Pnl As New AttEvaluation
+      Frm.Controls.Add(Pnl)
+      Frm.Show()
+      Drawing.Feed("", Sub() Dwg.Doc.Editor.SetImpliedSelection({Dwg.Ref1, Dwg.Ref2, Dwg.LineId}))
+      Dim Row As DataGridViewRow = Ctl(Of DataGridView)(Pnl, "PrcGrd").Rows.Cast(Of DataGridViewRow).Single
+      Assert.Equal({"TAG", "DESC", "2", "7.00"}, Row.Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) CStr(c.Value)).ToArray)
+    End Using
   End Sub
 End Class
