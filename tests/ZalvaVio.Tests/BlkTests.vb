@@ -726,4 +726,18 @@ Public Class BlkTests
       Assert.Equal({"TAG", "DESC", "2", "7.00"}, Row.Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) CStr(c.Value)).ToArray)
     End Using
   End Sub
+
+  ''' <summary>
+  ''' BlkDynSta, BlkVisStd: only a dynamic insert is changed; the stand-in has no dynamic blocks, so
+  ''' the picked inserts (the line filtered out, or refused when picked) keep their block.
+  ''' </summary>
+  <Fact>
+  Public Sub StaticInsertsStayAsTheyAre()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynToStatic)
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Dwg.Ref1.Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynVisToStd)
+    Assert.Contains("Select only INSERT objects !!!", Out)
+    Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref1).Name)
+    Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref2).Name)
+  End Sub
 End Class
