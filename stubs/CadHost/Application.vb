@@ -386,6 +386,7 @@ Namespace Teigha.DatabaseServices
       End Get
     End Property
     Private Shared _working As Database
+    ''' <summary>The active drawing's database, unless another has been made the working one.</summary>
     ''' <summary>The active document's drawing, unless another was made the working one.</summary>
     Public Shared Property WorkingDatabase As Database
       Get

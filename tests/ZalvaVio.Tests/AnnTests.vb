@@ -86,4 +86,369 @@ Public Class AnnTests
     Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "3" & vbLf, AddressOf AnnCmdUtils.NumericConv)
     Assert.Equal("1'-6"" FT", Dwg.TextOf(Dwg.TextId))
   End Sub
+
+  ''' <summary>Runs the action while a timer hands the first dialog that opens to OnDlg (which closes it).</summary>
+  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
+    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
+    AddHandler Tmr.Tick, Sub()
+                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(F) F.Visible)
+                           If Dlg Is Nothing Then Return
+                           Tmr.Stop()
+                           OnDlg(Dlg)
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Stop() : Tmr.Dispose()
+    End Try
+  End Sub
+
+  ''' <summary>The dialog's control of the name (the forms keep their controls Friend).</summary>
+  Private Shared Function Ctl(Dlg As System.Windows.Forms.Control, Nam As String) As System.Windows.Forms.Control
+    Return Dlg.Controls.Find(Nam, True).First
+  End Function
+
+  Private Shared Sub SetText(Dwg As AnnDrawing, Id As ObjectId, Txt As String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      SupExtEntity.SetText(Tr.GetObject(Id, OpenMode.ForWrite), Txt)
+      Tr.Commit()
+    End Using
+  End Sub
+
+  ''' <summary>AnnNumDec: numbers with a decimal point get the places asked for, whole numbers stay; feet marks are kept.</summary>
+  <Fact>
+  Public Sub NumericDecFormatsDecimals()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "12.5"" 7 3.14159")
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "2" & vbLf & "Yes" & vbLf, AddressOf AnnCmdUtils.NumericDec)
+    Assert.Equal("12.50"" 7 3.14", Dwg.TextOf(Dwg.TextId))
+  End Sub
+
+  ''' <summary>AnnNumFac: each number is changed by the operator and value, with the decimals asked for.</summary>
+  <Fact>
+  Public Sub NumericFactorAppliesOperator()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "EL 12'")
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "*" & vbLf & "2" & vbLf & "1" & vbLf, AddressOf AnnCmdUtils.NumericFactor)
+    Assert.Equal("EL 24.0'", Dwg.TextOf(Dwg.TextId))
+  End Sub
+
+  ''' <summary>AnnNumEva: count, sum, mean, least and greatest of the numbers are shown in a message box.</summary>
+  <Fact>
+  Public Sub NumericEvalShowsSums()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "2 x 6")
+    SetText(Dwg, Dwg.MtextId, "4")
+    Dim Title As String = ""
+    WithDialog(Sub() Drawing.Feed(Dwg.Texts & vbLf, AddressOf AnnCmdUtils.NumericEval),
+               Sub(Dlg)
+                 Title = Dlg.Text
+                 Dim Msg As Reflection.FieldInfo = Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 If Msg IsNot Nothing Then Title &= "|" & CStr(Msg.GetValue(Dlg))
+                 Dlg.Close()
+               End Sub)
+    Assert.StartsWith("Numeric Evaluation", Title)
+    Assert.Contains("Sum: 12", Title)
+    Assert.Contains("Avg: 4", Title)
+  End Sub
+
+  ''' <summary>AnnChgTxt: the picked text is edited in the text dialog; OK writes it back with new lines as \P.</summary>
+  <Fact>
+  Public Sub ValueEditWritesDialogText()
+    Dim Dwg As New AnnDrawing
+    WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ValueEdit),
+               Sub(Dlg)
+                 Ctl(Dlg, "TxtBox").Text &= vbCrLf & "line 2"
+                 CType(Ctl(Dlg, "Accept"), System.Windows.Forms.Button).PerformClick()
+               End Sub)
+    Assert.Equal("two Words\Pline 2", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnCntOcc: each word is listed with how often it occurs.</summary>
+  <Fact>
+  Public Sub CountOccurancesListsWords()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "two two")
+    Dim Out As String = Drawing.Feed(Dwg.Texts & vbLf, AddressOf AnnCmdUtils.CountOccurances)
+    Assert.Matches("TWO\s+3", Out)
+    Assert.Matches("WORDS\s+1", Out)
+  End Sub
+
+  ''' <summary>AnnRotIns: texts turn about their own insertion points by the angle.</summary>
+  <Fact>
+  Public Sub RotateAtInsTurnsTexts()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.Texts & vbLf & "90" & vbLf, AddressOf AnnCmdUtils.RotateAtIns)
+    Assert.Equal(Math.PI / 2, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 6)
+    Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of DBText)(Dwg.TextId).Position)
+    Assert.Equal(Math.PI / 2, Dwg.Open(Of MText)(Dwg.MtextId).Rotation, 6)
+  End Sub
+
+  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text.</summary>
+  <Fact>
+  Public Sub SetMinSizeFitsBox()
+    Dim Dwg As New AnnDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.MtextId, OpenMode.ForWrite), MText).Width = 50
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & vbLf, AddressOf AnnCmdUtils.SetMinSize)
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.Equal(Mt.ActualWidth, Mt.Width, 6)
+    Assert.Equal(Mt.ActualHeight, Mt.Height, 6)
+  End Sub
+
+  ''' <summary>AnnStyDis: an inline font code becomes a text style of that font (made once) and leaves the text.</summary>
+  <Fact>
+  Public Sub StyleDisEmbedMakesStyle()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.MtextId, "\fArial|b1|i0|c0|p34;Note")
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.StyleDisEmbed)
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.Equal("Note", Mt.Contents)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal("ArialBold", CType(Tr.GetObject(Mt.TextStyleId, OpenMode.ForRead), TextStyleTableRecord).Name)
+    End Using
+  End Sub
+
+  ''' <summary>A second multiline text in the test drawing, linked (DSTP_EXTMTXT xdata) to the file.</summary>
+  Private Shared Function LinkedMtext(Dwg As AnnDrawing, FilNam As String) As ObjectId
+    Dim Id As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Id = Ms.AppendEntity(New MText With {.Location = New Point3d(0, 20, 0), .TextHeight = 1, .Contents = "old"})
+      Tr.Commit()
+    End Using
+    GenOther.ObjXdataAddX(Id.Handle.Value, "DSTP_EXTMTXT", New Short() {1001, 1000}, New Object() {"DSTP_EXTMTXT", FilNam})
+    Return Id
+  End Function
+
+  ''' <summary>MtxExtUpd: a linked text is read again from its file; a link to a missing file is reported; unlinked texts are not taken.</summary>
+  <Fact>
+  Public Sub ExtUpdSelReadsLinkedFile()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.GetTempFileName
+    File.WriteAllText(FilNam, "from file")
+    Try
+      Dim Lnk As ObjectId = LinkedMtext(Dwg, FilNam)
+      Dim Bad As ObjectId = LinkedMtext(Dwg, FilNam & ".none")
+      Dim Out As String = Drawing.Feed(Dwg.MtextId.Handle.ToString & " " & Lnk.Handle.ToString & " " & Bad.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtUpdSel)
+      Assert.Equal("from file", Dwg.TextOf(Lnk))
+      Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
+      Assert.Contains("DS> Error [" & Bad.Handle.Value & "] Failed To Update.", Out)
+      Assert.DoesNotContain("[" & Lnk.Handle.Value & "]", Out)
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
+
+  ''' <summary>MtxExtRep: the linked path is edited (the text is not reloaded).</summary>
+  <Fact>
+  Public Sub ExtReplaceEditsLinkPath()
+    Dim Dwg As New AnnDrawing
+    Dim Lnk As ObjectId = LinkedMtext(Dwg, "/data/Old/a.txt")
+    Drawing.Feed(Lnk.Handle.ToString & vbLf & "Old" & vbLf & "New" & vbLf, AddressOf MtxCmdUtils.ExtReplace)
+    Dim Flg() As Short = Nothing, Val() As Object = Nothing
+    Assert.True(GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
+    Assert.Equal("/data/New/a.txt", CStr(Val(1)))
+    Assert.Equal("old", Dwg.TextOf(Lnk))
+  End Sub
+
+  ''' <summary>MtxExtRem: the link goes, the text stays.</summary>
+  <Fact>
+  Public Sub ExtRemoveDropsLink()
+    Dim Dwg As New AnnDrawing
+    Dim Lnk As ObjectId = LinkedMtext(Dwg, "/data/a.txt")
+    Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtRemove)
+    Dim Flg() As Short = Nothing, Val() As Object = Nothing
+    Assert.False(GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
+    Assert.Equal("old", Dwg.TextOf(Lnk))
+  End Sub
+
+  ''' <summary>MtxModCmd: Scale scales each multiline text about its insertion point; a factor of 1 has nothing to do.</summary>
+  <Fact>
+  Public Sub ModifyScalesMtext()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & "Scale" & vbLf & "2" & vbLf, AddressOf MtxCmdUtils.Modify)
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.Equal(2.0, Mt.TextHeight, 6)
+    Assert.Equal(New Point3d(0, 10, 0), Mt.Location)
+    Dim Out As String = Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & "Scale" & vbLf & "1" & vbLf, AddressOf MtxCmdUtils.Modify)
+    Assert.Contains("DS> Nothing To Do !!!", Out)
+  End Sub
+
+  ''' <summary>MtxJoiLin: picked texts join the base multiline text and are erased; the base itself is refused.</summary>
+  <Fact>
+  Public Sub JoinLinesAppendsTexts()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String = Drawing.Feed("1-Return" & vbLf & Dwg.MtextId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf MtxCmdUtils.JoinLines)
+    Assert.Contains("DS> Cannnot Use Base Mtext Object !!!", Out)
+    Assert.Equal("two Words\PABC", Dwg.TextOf(Dwg.MtextId))
+    Assert.True(Dwg.TextId.IsErased)
+  End Sub
+
+  ''' <summary>MtxMulFmt: the command says it is not supported here.</summary>
+  <Fact>
+  Public Sub MultiFormatRefuses()
+    Dim Msg As String = ""
+    WithDialog(AddressOf MtxCmdUtils.MultiFormat,
+               Sub(Dlg)
+                 Dim Fld As Reflection.FieldInfo = Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                 Msg = CStr(Fld.GetValue(Dlg))
+                 Dlg.Close()
+               End Sub)
+    Assert.Equal("Function UnSupported on Current CAD Engine/Version", Msg)
+  End Sub
+
+
+  ''' <summary>Answers a file dialog (Mono's own form): the file name typed in, then Open or Save.</summary>
+  Private Shared Sub AnswerFile(Dlg As System.Windows.Forms.Form, FilNam As String)
+    Dim All As New List(Of System.Windows.Forms.Control)
+    Dim Walk As Action(Of System.Windows.Forms.Control) = Nothing
+    Walk = Sub(C)
+             All.Add(C)
+             For Each Ch As System.Windows.Forms.Control In C.Controls
+               Walk(Ch)
+             Next
+           End Sub
+    Walk(Dlg)
+    All.OfType(Of System.Windows.Forms.ComboBox).First(Function(C) C.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown AndAlso C.GetType Is GetType(System.Windows.Forms.ComboBox)).Text = FilNam
+    All.OfType(Of System.Windows.Forms.Button).First(Function(B) B.Text = "Save" OrElse B.Text = "Open").PerformClick()
+  End Sub
+
+  ''' <summary>MtxExtLnk: the text is written to the file chosen and linked to it.</summary>
+  <Fact>
+  Public Sub ExtLinkWritesAndLinksFile()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5link.txt")
+    File.Delete(FilNam)
+    Try
+      WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      Assert.Equal("two Words", File.ReadAllText(FilNam))
+      Dim Flg() As Short = Nothing, Val() As Object = Nothing
+      Assert.True(GenOther.ObjXdataGetX(Dwg.MtextId.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
+      Assert.Equal(FilNam, CStr(Val(1)))
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
+
+  ''' <summary>MtxExtPlc: a new multiline text of the file's text is placed at the point, as wide as the two points are apart, and linked.</summary>
+  <Fact>
+  Public Sub ExtPlacePlacesLinkedText()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5place.txt")
+    File.WriteAllText(FilNam, "placed")
+    Try
+      WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+        Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents = "placed")
+        Assert.Equal(5.0, Mt.Width, 6)
+        Assert.Equal(Math.Atan2(4, 3), Mt.Rotation, 6)
+        Assert.Equal(FilNam, CStr(Mt.GetXDataForApplication("DSTP_EXTMTXT").AsArray(1).Value))
+      End Using
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
+
+  ''' <summary>MtxExtChg: the link is pointed at the file chosen and the text read from it.</summary>
+  <Fact>
+  Public Sub ExtChangeRepointsLink()
+    Dim Dwg As New AnnDrawing
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5change.txt")
+    File.WriteAllText(FilNam, "changed")
+    Try
+      Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetTempPath, "a5gone.txt"))
+      WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      Assert.Equal("changed", Dwg.TextOf(Lnk))
+      Dim Flg() As Short = Nothing, Val() As Object = Nothing
+      GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val)
+      Assert.Equal(FilNam, CStr(Val(1)))
+    Finally
+      File.Delete(FilNam)
+    End Try
+  End Sub
+
+  ''' <summary>AnnAliSeg: Move/Midpoint, then the picked segment: texts turn to the segment and move to its middle.</summary>
+  <Fact>
+  Public Sub AlignSegmentAlignsToSegment()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.Texts & vbLf & "Move" & vbLf & "Midpoint" & vbLf & Dwg.LineId.Handle.ToString & " 8,0,4" & vbLf, AddressOf AnnCmdUtils.AlignSegment)
+    Dim Tx As DBText = Dwg.Open(Of DBText)(Dwg.TextId)
+    Assert.Equal(New Point3d(5, 0, 2.5), Tx.Position)
+    Assert.Equal(0.0, Tx.Rotation, 6)
+    Assert.Equal(New Point3d(5, 0, 2.5), Dwg.Open(Of MText)(Dwg.MtextId).Location)
+  End Sub
+
+  ''' <summary>AnnFndLin: a line is drawn from the base point to each annotation whose text matches.</summary>
+  <Fact>
+  Public Sub FindWithLineDrawsLinesToMatches()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed(Dwg.Texts & vbLf & "^tw" & vbLf & "1,1" & vbLf, AddressOf AnnCmdUtils.FindWithLine)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Lns As List(Of Line) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Line).ToList
+      Assert.Equal(2, Lns.Count)
+      Assert.Equal(New Point3d(1, 1, 0), Lns(1).StartPoint)
+      Assert.Equal(New Point3d(0, 10, 0), Lns(1).EndPoint)
+    End Using
+  End Sub
+
+  ''' <summary>AnnHndCpy: each text goes to the clipboard under its handle.</summary>
+  <Fact>
+  Public Sub HandleCopyPutsTextsOnClipboard()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
+    Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
+    ' One entry a line, ended by the system's line end (StringBuilder.AppendLine: LF alone under Mono).
+    Dim Nl As String = Environment.NewLine
+    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & Nl & "ABC" & Nl & "*" & Dwg.MtextId.Handle.Value & "*" & Nl & "two Words" & Nl,
+                 System.Windows.Forms.Clipboard.GetText)
+  End Sub
+
+  ''' <summary>AnnHndPst: the clipboard's texts go back to the objects of their handles; an unknown handle is counted as an error.</summary>
+  <Fact>
+  Public Sub HandlePasteWritesTextsBack()
+    Dim Dwg As New AnnDrawing
+    System.Windows.Forms.Clipboard.SetText("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "NEW" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "a" & vbCrLf & "b" & vbCrLf & "*99999*" & vbCrLf & "x" & vbCrLf)
+    Dim Out As String = Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
+    Assert.Equal("NEW", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("a\Pb", Dwg.TextOf(Dwg.MtextId))
+    Assert.Contains("DS> (1) Errors Occurred During Paste !!!", Out)
+  End Sub
+
+  ''' <summary>AnnCpyClp: the picked texts go to the clipboard in pick order.</summary>
+  <Fact>
+  Public Sub ValueClipCopiesInPickOrder()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String = Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf AnnCmdUtils.ValueClip)
+    Assert.Contains("ready to paste", Out)
+    Assert.Equal("two Words" & vbCrLf & "ABC" & vbCrLf, System.Windows.Forms.Clipboard.GetText)
+  End Sub
+
+  ''' <summary>AnnIncCpy: each copy of a number text placed carries the number raised by the increment again.</summary>
+  <Fact>
+  Public Sub IncrementCopyPlacesIncreasedCopies()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.MtextId, "10")
+    Drawing.Feed("Increment" & vbLf & "5" & vbLf, AddressOf AnnCmdUtils.IncrementCopy)
+    Drawing.Feed(Dwg.MtextId.Handle.ToString & " 0,10" & vbLf & "0,20" & vbLf & "0,30" & vbLf & vbLf, AddressOf AnnCmdUtils.IncrementCopy)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mts As List(Of MText) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).ToList
+      Assert.Equal({"10", "15", "20"}, Mts.Select(Function(M) M.Contents).ToArray)
+      Assert.Equal(New Point3d(0, 30, 0), Mts(2).Location)
+    End Using
+  End Sub
+
+  ''' <summary>AnnRedAlo: the command speaks through System.Speech (Windows only): under Mono it stops before its first prompt.</summary>
+  <Fact>
+  Public Sub ReadAloudNeedsWindowsSpeech()
+    Dim Dwg As New AnnDrawing
+    Dim Ex As FileNotFoundException = Assert.Throws(Of FileNotFoundException)(Sub() Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ReadAloud))
+    Assert.Contains("System.Speech", Ex.Message)
+  End Sub
 End Class

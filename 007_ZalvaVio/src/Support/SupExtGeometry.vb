@@ -9,6 +9,11 @@ Partial Module SupGenCircularArc
 End Module
 
 Partial Module SupGenObjectId
+  ''' <summary>Adds the text unless the list holds it (bare CheckAdd calls on texts land here, beside the ids' CheckAdd).</summary>
+  Public Sub CheckAdd(ByVal StrLst As List(Of String), ByVal AddStr As String)
+    DotNetSupp.GenStrings.CheckAdd(StrLst, AddStr)
+  End Sub
+
   ''' <summary>The points as the host's collection (bare ToCollection calls on points land here, beside the ids' ToCollection).</summary>
   Public Function ToCollection(ByVal PntLst As List(Of Point3d)) As Point3dCollection
     Return SupExt.SupExtPntCollection.ToCollection(PntLst)
@@ -54,5 +59,17 @@ Public Module SupExtValid
 
   Public Function IsValid(ByVal ChkExt As Extents3d) As Boolean
     Return SupExt.SupExtExtents3d.IsValid(ChkExt)
+  End Function
+End Module
+
+Partial Module SupGenCircularArc
+  ''' <summary>An entity's outline points (bare Points calls on entities land here, beside the arcs' Points).</summary>
+  Public Function Points(ByVal CurEnt As Entity, ByVal ArcRes As Double) As List(Of Point3d)
+    Return SupExtEntity.Points(CurEnt, ArcRes)
+  End Function
+
+  ''' <summary>Text as a single (bare ToSingle calls land here, so that DotNetSupp's GenStrings and GenDouble ToSingle are not ambiguous).</summary>
+  Public Function ToSingle(ByVal ChkStr As String) As Single
+    Return DotNetSupp.GenStrings.ToSingle(ChkStr)
   End Function
 End Module
