@@ -147,7 +147,6 @@ Namespace Teigha.DatabaseServices
   Partial Public Class BlockTableRecord
     ''' <summary>The units the block's contents are drawn in.</summary>
     Public Property Units As UnitsValue = UnitsValue.Undefined
-    Public Property Explodable As Boolean = True
     Public Property BlockScaling As BlockScaling = BlockScaling.Any
     ''' <summary>The block's preview image; the stand-in makes none, so it is Nothing until one is set.</summary>
     Public Property PreviewIcon As System.Drawing.Bitmap
@@ -160,8 +159,6 @@ Namespace Teigha.DatabaseServices
         Return CType(RawObject(LayerTableId), LayerTable)("0")
       End Get
     End Property
-    ''' <summary>The drawing's thumbnail image, kept with it.</summary>
-    Public Property ThumbnailBitmap As System.Drawing.Bitmap
   End Class
 
 End Namespace

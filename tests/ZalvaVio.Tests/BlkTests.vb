@@ -215,9 +215,9 @@ Public Class BlkTests
   Public Sub AttrElevateSetsTheAttributesElevation()
     Dim Dwg As New BlkDrawing
     Drawing.Feed(Dwg.Refs & vbLf & "7.5" & vbLf, AddressOf AttCmdUtils.AttrElevate)
-    Assert.Equal(7.5, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
+    Assert.Equal(7.5, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(System.Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
     Drawing.Feed(Dwg.Ref2.Handle.ToString & vbLf & "Block" & vbLf, AddressOf AttCmdUtils.AttrElevate)
-    Assert.Equal(0.0, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
+    Assert.Equal(0.0, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(System.Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
   End Sub
 
   ''' <summary>BlkAttQui: each picked attribute takes the value typed; a picked line gets the message; Enter ends.</summary>
@@ -235,7 +235,7 @@ Public Class BlkTests
     Dim Dwg As New BlkDrawing
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
     Drawing.Feed(AttHandle(Dwg, Dwg.Ref2, "KEY") & " 20,2" & vbLf & "25,7" & vbLf, AddressOf AttCmdUtils.AttrMove)
-    Dim KeyId As ObjectId = Dwg.Doc.Database.GetObjectId(False, New Handle(Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "KEY"), 16)), 0)
+    Dim KeyId As ObjectId = Dwg.Doc.Database.GetObjectId(False, New Handle(System.Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "KEY"), 16)), 0)
     Assert.Equal(New Point3d(25, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
     Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
     Assert.Equal(3, Dwg.All(Of Entity)().Where(Function(e) Not TypeOf e Is BlockReference).Count)
