@@ -277,6 +277,7 @@ Namespace Bricscad.ApplicationServices
     Private Shared ReadOnly _acad As New AcadApplicationObject
     ''' <summary>Session-wide system variables; those kept in the drawing are read from the active database.</summary>
     Private Shared ReadOnly _vars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+      {"CTABLESTYLE", "Standard"},
       {"LOGINNAME", Environment.UserName}, {"VIEWTWIST", 0.0}, {"LAYOUTREGENCTL", CShort(2)}, {"CMDECHO", CShort(1)},
       {"FILEDIA", CShort(1)}, {"OSMODE", CShort(4133)}, {"ORTHOMODE", CShort(0)}, {"PICKFIRST", CShort(1)}, {"DELOBJ", CShort(1)},
       {"PRODUCT", "CadHost"}, {"PLATFORM", "Stand-in " & Environment.OSVersion.ToString}, {"ACADVER", "23.0"},

@@ -106,7 +106,7 @@ Namespace Teigha.DatabaseServices
     End Sub
 
     Private Function Esc(s As String) As String
-      Return s.Replace("\", "\\").Replace(vbLf, "\n").Replace(vbCr, "\r").Replace(vbTab, "\t")
+      Return If(s, "").Replace("\", "\\").Replace(vbLf, "\n").Replace(vbCr, "\r").Replace(vbTab, "\t")
     End Function
     Private Function Unesc(s As String) As String
       Dim b As New Text.StringBuilder

@@ -372,10 +372,11 @@ Namespace Bricscad.EditorInput
             If br Is Nothing OrElse Not WildMatch(CStr(tv.Value), br.Name) Then Return False
           Case DxfCode.Color
             If ent.ColorIndex <> CInt(tv.Value) Then Return False
-          Case DxfCode.HasSubentities
-            If If(TypeOf ent Is BlockReference AndAlso CType(ent, BlockReference)._Attributes.Any(Function(a) a.IsValid AndAlso Not a.IsErased), 1, 0) <> CInt(tv.Value) Then Return False
           Case DxfCode.ExtendedDataRegAppName
             If Not CStr(tv.Value).Split(","c).Any(Function(a) ent.GetXDataForApplication(a.Trim) IsNot Nothing) Then Return False
+          Case 66 ' attributes follow: 1 takes block references with attributes, 0 those without
+            Dim ar As BlockReference = TryCast(ent, BlockReference)
+            If ar Is Nothing OrElse (ar.AttributeCollection.Count > 0) <> (CInt(tv.Value) = 1) Then Return False
           Case Else
             Throw New NotSupportedException("The stand-in's selection filter does not hold DXF code " & tv.TypeCode)
         End Select
