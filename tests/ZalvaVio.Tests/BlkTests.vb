@@ -5,6 +5,21 @@ Imports ZalvaVio
 
 ''' <summary>Block and attribute jobs (issue 6), each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class BlkTests
+  Implements IDisposable
+
+  ''' <summary>The scratch folders of the test, removed when it ends (a file dialog lists the folder it last showed).</summary>
+  Private ReadOnly Scratches As New List(Of String)
+  Private Function Scratch() As String
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6" & Guid.NewGuid.ToString("N").Substring(0, 8))
+    IO.Directory.CreateDirectory(Dir)
+    Scratches.Add(Dir)
+    Return Dir
+  End Function
+  Public Sub Dispose() Implements IDisposable.Dispose
+    For Each ScrDir As String In Scratches
+      IO.Directory.Delete(ScrDir, True)
+    Next
+  End Sub
   ''' <summary>A dialog's control (or tool-strip button) by its name; the designer keeps most of them Friend.</summary>
   Private Shared Function Ctl(Of T)(Frm As Control, Name As String) As T
     Return CType(Frm.GetType.GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Frm), T)
@@ -272,8 +287,7 @@ Public Class BlkTests
   <Fact>
   Public Sub DetachRemovesTheBlockFromTheDrawings()
     Dim Dwg As New BlkDrawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6det" & Guid.NewGuid.ToString("N"))
-    IO.Directory.CreateDirectory(Dir)
+    Dim Dir As String = Scratch()
     Dim DwgFil As String = Path.Combine(Dir, "one.dwg")
     Dwg.Doc.Database.SaveAs(DwgFil, DwgVersion.Current)
     Dim Out As String = Drawing.Feed("", Sub()
@@ -314,6 +328,7 @@ Public Class BlkTests
       Assert.Equal(DialogResult.OK, Frm.DialogResult)
     End Using
     Assert.Equal("PT2", AppSupport.DiaRes)
+    File.Delete(Path.Combine(DatDir, "PT1.dwg")) : File.Delete(Path.Combine(DatDir, "PT2.dwg"))
   End Sub
 
   ''' <summary>BlkRedPro: each row's drawing becomes its block's definition; with Sync the inserts get its attributes, keeping the texts of tags they had; a missing drawing is named.</summary>
@@ -326,7 +341,7 @@ Public Class BlkTests
       Ms.AppendEntity(New AttributeDefinition(New Point3d(0, 3, 0), "K", "KEY", "Key", ObjectId.Null))
       Tr.Commit()
     End Using
-    Dim SrcFil As String = Path.Combine(Path.GetTempPath, "a6red" & Guid.NewGuid.ToString("N") & ".dwg")
+    Dim SrcFil As String = Path.Combine(Scratch(), "red.dwg")
     Src.Doc.Database.SaveAs(SrcFil, DwgVersion.Current)
     Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument = Dwg.Doc
     Dim Out As String = Drawing.Feed("", Sub()
@@ -353,8 +368,7 @@ Public Class BlkTests
   <Fact>
   Public Sub MultiWriteWritesEachBlockToAFile()
     Dim Dwg As New BlkDrawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6mw" & Guid.NewGuid.ToString("N"))
-    IO.Directory.CreateDirectory(Dir)
+    Dim Dir As String = Scratch()
     Dim Out As String = Drawing.Feed("", Sub()
                                            Using Frm As New BlkMultiWrite
                                              Frm.Show()
@@ -449,7 +463,7 @@ Public Class BlkTests
   <Fact>
   Public Sub DataExportWritesTheChosenFields()
     Dim Dwg As New BlkDrawing
-    Dim CsvFil As String = Path.Combine(Path.GetTempPath, "a6exp" & Guid.NewGuid.ToString("N") & ".csv")
+    Dim CsvFil As String = Path.Combine(Scratch(), "exp.csv")
     AppSupport.AppOidLst = New List(Of ObjectId) From {Dwg.Ref1, Dwg.Ref2}
     Using Frm As New BlkDataExport
       Frm.Show()
@@ -502,7 +516,7 @@ Public Class BlkTests
   <Fact>
   Public Sub PlaceInsertsOneBlockPerRow()
     Dim Dwg As New BlkDrawing
-    Dim CsvFil As String = Path.Combine(Path.GetTempPath, "a6plc" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".csv")
+    Dim CsvFil As String = Path.Combine(Scratch(), "plc.csv")
     File.WriteAllLines(CsvFil, {"X,Y,KEY", "100,5,P1", "110,5,P2"})
     Drawing.Feed("", Sub()
                        Using Frm As New BlkPlace
@@ -524,7 +538,7 @@ Public Class BlkTests
   <Fact>
   Public Sub PopulateFillsAttributesFromTheKeysRow()
     Dim Dwg As New BlkDrawing
-    Dim CsvFil As String = Path.Combine(Path.GetTempPath, "a6pop" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".csv")
+    Dim CsvFil As String = Path.Combine(Scratch(), "pop.csv")
     File.WriteAllLines(CsvFil, {"KEY,DESC", "A2,second", "A1,first"})
     Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub()
                                                                        Using Frm As New AttPopulate
@@ -543,8 +557,7 @@ Public Class BlkTests
   ''' <summary>BlkRedQui: each block chosen is redefined from the drawing of its name found in the search path.</summary>
   <Fact>
   Public Sub QuickRedefineTakesTheDrawingFromTheSearchPath()
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6srch" & Guid.NewGuid.ToString("N"))
-    IO.Directory.CreateDirectory(Dir)
+    Dim Dir As String = Scratch()
     Dim Src As New Drawing
     Src.Doc.Database.SaveAs(Path.Combine(Dir, "TAG.dwg"), DwgVersion.Current)
     Dim Dwg As New BlkDrawing
@@ -771,7 +784,7 @@ Public Class BlkTests
   <Fact>
   Public Sub DataImportAppliesRowsToTheirInserts()
     Dim Dwg As New BlkDrawing
-    Dim CsvFil As String = Path.Combine(Path.GetTempPath, "a6imp" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".csv")
+    Dim CsvFil As String = Path.Combine(Scratch(), "imp.csv")
     File.WriteAllLines(CsvFil, {".Handle,.INSPTX,.INSPTY,.INSPTZ,DESC", "'" & Dwg.Ref2.Handle.ToString & ",30,40,0,imported"})
     Opening(CsvFil, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
     Assert.Equal("imported", Dwg.Atts(Dwg.Ref2)("DESC"))
