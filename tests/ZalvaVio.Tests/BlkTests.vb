@@ -5,8 +5,23 @@ Imports ZalvaVio
 
 ''' <summary>Block and attribute jobs (issue 6), each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class BlkTests
+  Implements IDisposable
+
+  ''' <summary>The scratch folders of the test, removed when it ends (a file dialog lists the folder it last showed).</summary>
+  Private ReadOnly Scratches As New List(Of String)
+  Private Function Scratch() As String
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6" & Guid.NewGuid.ToString("N").Substring(0, 8))
+    IO.Directory.CreateDirectory(Dir)
+    Scratches.Add(Dir)
+    Return Dir
+  End Function
+  Public Sub Dispose() Implements IDisposable.Dispose
+    For Each ScrDir As String In Scratches
+      IO.Directory.Delete(ScrDir, True)
+    Next
+  End Sub
   ''' <summary>A dialog's control (or tool-strip button) by its name; the designer keeps most of them Friend.</summary>
-  Private Shared Function Ctl(Of T)(Frm As Form, Name As String) As T
+  Private Shared Function Ctl(Of T)(Frm As Control, Name As String) As T
     Return CType(Frm.GetType.GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Frm), T)
   End Function
 
@@ -188,5 +203,592 @@ Public Class BlkTests
       Frm.Cancel.PerformClick()
     End Using
     Assert.Equal({"Parts"}, XRecordKeysX("DSTP_DATABLOCK").ToArray)
+  End Sub
+
+  ''' <summary>The handle of the reference's attribute of the tag.</summary>
+  Private Shared Function AttHandle(Dwg As BlkDrawing, RefId As ObjectId, Tag As String) As String
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      For Each Id As ObjectId In CType(Tr.GetObject(RefId, OpenMode.ForRead), BlockReference).AttributeCollection
+        If CType(Tr.GetObject(Id, OpenMode.ForRead), AttributeReference).Tag = Tag Then Return Id.Handle.ToString
+      Next
+    End Using
+    Return ""
+  End Function
+
+  ''' <summary>BlkAttSet: the tag's attribute of each picked insert (the line is filtered out) gets the value, the tag matched in any case.</summary>
+  <Fact>
+  Public Sub AttrSetSetsTheTagInEachInsert()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf & "desc" & vbLf & "new value" & vbLf, AddressOf AttCmdUtils.AttrSetCmd)
+    Assert.Equal("new value", Dwg.Atts(Dwg.Ref1)("DESC"))
+    Assert.Equal("new value", Dwg.Atts(Dwg.Ref2)("DESC"))
+    Assert.Equal("A2", Dwg.Atts(Dwg.Ref2)("KEY"))
+  End Sub
+
+  ''' <summary>BlkAttElv: a number puts the attributes at that elevation; Block puts them at the insert's.</summary>
+  <Fact>
+  Public Sub AttrElevateSetsTheAttributesElevation()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed(Dwg.Refs & vbLf & "7.5" & vbLf, AddressOf AttCmdUtils.AttrElevate)
+    Assert.Equal(7.5, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(System.Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
+    Drawing.Feed(Dwg.Ref2.Handle.ToString & vbLf & "Block" & vbLf, AddressOf AttCmdUtils.AttrElevate)
+    Assert.Equal(0.0, Dwg.Open(Of AttributeReference)(Dwg.Doc.Database.GetObjectId(False, New Handle(System.Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "DESC"), 16)), 0)).Position.Z)
+  End Sub
+
+  ''' <summary>BlkAttQui: each picked attribute takes the value typed; a picked line gets the message; Enter ends.</summary>
+  <Fact>
+  Public Sub AttrQuickEditsPickedAttributes()
+    Dim Dwg As New BlkDrawing
+    Dim Out As String = Drawing.Feed(AttHandle(Dwg, Dwg.Ref1, "KEY") & vbLf & "B 1" & vbLf & Dwg.LineId.Handle.ToString & vbLf & vbLf, AddressOf AttCmdUtils.AttrQuick)
+    Assert.Equal("B 1", Dwg.Atts(Dwg.Ref1)("KEY"))
+    Assert.Contains("DS> Selected Object Not AttributeReference", Out)
+  End Sub
+
+  ''' <summary>BlkAttMov: in single mode the picked attribute moves alone by the drag; the keyword switches the mode.</summary>
+  <Fact>
+  Public Sub AttrMoveMovesOneAttribute()
+    Dim Dwg As New BlkDrawing
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
+    Drawing.Feed(AttHandle(Dwg, Dwg.Ref2, "KEY") & " 20,2" & vbLf & "25,7" & vbLf, AddressOf AttCmdUtils.AttrMove)
+    Dim KeyId As ObjectId = Dwg.Doc.Database.GetObjectId(False, New Handle(System.Convert.ToInt64(AttHandle(Dwg, Dwg.Ref2, "KEY"), 16)), 0)
+    Assert.Equal(New Point3d(25, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
+    Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
+    Assert.Equal(3, Dwg.All(Of Entity)().Where(Function(e) Not TypeOf e Is BlockReference).Count)
+    Assert.Contains("DS> Move Mode Set to Multiple, Restart Command", Drawing.Feed("Multiple" & vbLf, AddressOf AttCmdUtils.AttrMove))
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
+  End Sub
+
+  ''' <summary>BlkAttAcq: each insert of a one-tag block takes the nearest text within the radius; an insert with none keeps its value.</summary>
+  <Fact>
+  Public Sub AttrAcquireTakesTheNearestText()
+    Dim Dwg As New Drawing
+    Dim R1, R2 As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Blk As New BlockTableRecord With {.Name = "ONE"}
+      Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
+      Blk.AppendEntity(New AttributeDefinition(Point3d.Origin, "?", "NO", "No", ObjectId.Null))
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      R1 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(20.5, 0, 0), 1, 0, Nothing).ObjectId
+      R2 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(50, 0, 0), 1, 0, Nothing).ObjectId
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed("1" & vbLf & R1.Handle.ToString & " " & R2.Handle.ToString & vbLf, AddressOf AttCmdUtils.AttrAcquire)
+    ' DELOBJ 1: the text taken is deleted.
+    Assert.Contains("DS> NOTICE: Acquired Annotation Will Be Deleted !!!", Out)
+    Assert.True(Dwg.TextId.IsErased)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal("ABC", SupExtBlockRef.GetAttributes(Tr.GetObject(R1, OpenMode.ForRead))("NO"))
+      Assert.Equal("?", SupExtBlockRef.GetAttributes(Tr.GetObject(R2, OpenMode.ForRead))("NO"))
+    End Using
+  End Sub
+
+  ''' <summary>BlkMulDet: the named block's inserts and definition leave each listed drawing, which is kept as .bak first; a drawing that can't be read is named.</summary>
+  <Fact>
+  Public Sub DetachRemovesTheBlockFromTheDrawings()
+    Dim Dwg As New BlkDrawing
+    Dim Dir As String = Scratch()
+    Dim DwgFil As String = Path.Combine(Dir, "one.dwg")
+    Dwg.Doc.Database.SaveAs(DwgFil, DwgVersion.Current)
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkDetach
+                                             Frm.Show()
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("one.dwg", Dir)
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("none.dwg", Dir)
+                                             Ctl(Of TextBox)(Frm, "BlkNam").Text = "tag"
+                                             Frm.Accept.PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("DS> [3] Blocks/Inserts Removed: [" & DwgFil & "]", Out)
+    Assert.Contains("DS> Error Processing: [" & Path.Combine(Dir, "none.dwg") & "]", Out)
+    Assert.True(File.Exists(Path.Combine(Dir, "one.bak")))
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(DwgFil, FileShare.Read, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Assert.False(CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForRead), BlockTable).Has("TAG"))
+        Dim Ms As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+        Assert.Equal(3, Ms.Cast(Of ObjectId).Count)
+      End Using
+    End Using
+  End Sub
+
+  ''' <summary>BlkInsPts: the dialog lists the drawings of the Data folder beside the plug-in; OK sets DiaRes to the one chosen, OK with none chosen leaves it empty.</summary>
+  <Fact>
+  Public Sub PointsDialogChoosesADataDrawing()
+    Dim DatDir As String = Path.Combine(Path.GetDirectoryName(GetType(BlkPoints).Assembly.Location), "Data")
+    IO.Directory.CreateDirectory(DatDir)
+    File.WriteAllText(Path.Combine(DatDir, "PT1.dwg"), "")
+    File.WriteAllText(Path.Combine(DatDir, "PT2.dwg"), "")
+    Using Frm As New BlkPoints
+      Frm.Show()
+      Dim Lst As ListBox = Ctl(Of ListBox)(Frm, "BlkLst")
+      Assert.Equal({"PT1", "PT2"}, Lst.Items.Cast(Of String).ToArray)
+      Lst.SelectedIndex = 1
+      Frm.Accept.PerformClick()
+      Assert.Equal(DialogResult.OK, Frm.DialogResult)
+    End Using
+    Assert.Equal("PT2", AppSupport.DiaRes)
+    File.Delete(Path.Combine(DatDir, "PT1.dwg")) : File.Delete(Path.Combine(DatDir, "PT2.dwg"))
+  End Sub
+
+  ''' <summary>BlkRedPro: each row's drawing becomes its block's definition; with Sync the inserts get its attributes, keeping the texts of tags they had; a missing drawing is named.</summary>
+  <Fact>
+  Public Sub RedefineTakesTheDrawingAsTheBlock()
+    Dim Dwg As New BlkDrawing
+    Dim Src As New Drawing
+    Using Tr As Transaction = Src.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Src.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Ms.AppendEntity(New AttributeDefinition(New Point3d(0, 3, 0), "K", "KEY", "Key", ObjectId.Null))
+      Tr.Commit()
+    End Using
+    Dim SrcFil As String = Path.Combine(Scratch(), "red.dwg")
+    Src.Doc.Database.SaveAs(SrcFil, DwgVersion.Current)
+    Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument = Dwg.Doc
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkRedefine
+                                             Frm.Show()
+                                             Ctl(Of ToolStripButton)(Frm, "RedAtt").Checked = True
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", SrcFil)
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", SrcFil & ".none")
+                                             Ctl(Of Button)(Frm, "Accept").PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("DS> File [" & SrcFil & ".none] Doesn't Exist !!!", Out)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Dim Kinds = Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name).OrderBy(Function(n) n).ToList
+      Assert.Equal({"AttributeDefinition", "Circle", "DBText", "Line"}, Kinds.ToArray)
+      Dim Atts = SupExtBlockRef.GetAttributes(Tr.GetObject(Dwg.Ref2, OpenMode.ForRead))
+      Assert.Equal("A2", Atts("KEY"))
+      Assert.False(Atts.ContainsKey("DESC"))
+    End Using
+  End Sub
+
+  ''' <summary>BlkMulWrt: every block ticked is written to a drawing of its name in the folder.</summary>
+  <Fact>
+  Public Sub MultiWriteWritesEachBlockToAFile()
+    Dim Dwg As New BlkDrawing
+    Dim Dir As String = Scratch()
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkMultiWrite
+                                             Frm.Show()
+                                             Ctl(Of TextBox)(Frm, "FolNam").Text = Dir
+                                             Assert.Equal({"TAG"}, Ctl(Of CheckedListBox)(Frm, "BlkLst").CheckedItems.Cast(Of String).ToArray)
+                                             Frm.Accept.PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("Seconds", Out)
+    Dim Fil As String = Path.Combine(Dir, "TAG.dwg")
+    Assert.True(File.Exists(Fil))
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+        Assert.Equal(3, Ms.Cast(Of ObjectId).Count)
+      End Using
+    End Using
+  End Sub
+
+  ''' <summary>Runs the action while a timer answers the first modal list dialog that opens: the items named are chosen and OK pressed.</summary>
+  Private Shared Sub Choosing(Items As String(), Act As Action)
+    Dim Tmr As New Timer With {.Interval = 50}
+    AddHandler Tmr.Tick, Sub()
+                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
+                           If Dlg Is Nothing Then Return
+                           Tmr.Stop()
+                           Dim Lst As ListBox = Dlg.Controls.OfType(Of ListBox).First
+                           For Each Itm In Items
+                             Lst.SetSelected(Lst.Items.IndexOf(Itm), True)
+                           Next
+                           Dlg.DialogResult = DialogResult.OK
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Stop() : Tmr.Dispose()
+    End Try
+  End Sub
+
+  ''' <summary>BlkInsSng: the block chosen is inserted at each point until Enter; a drawing without blocks says so.</summary>
+  <Fact>
+  Public Sub InsertSingleInsertsAtEachPoint()
+    Dim Dwg As New BlkDrawing
+    Choosing({"TAG"}, Sub() Drawing.Feed("5,5" & vbLf & "6,6" & vbLf & vbLf, AddressOf BlkCmdUtils.InsertSingle))
+    Dim Pts = Dwg.All(Of BlockReference)().Select(Function(b) b.Position).ToList
+    Assert.Equal(4, Pts.Count)
+    Assert.Contains(New Point3d(6, 6, 0), Pts)
+    Dim Bare As New Drawing
+    Assert.Contains("DS> No Blocks Defined !!!", Drawing.Feed("", AddressOf BlkCmdUtils.InsertSingle))
+  End Sub
+
+  ''' <summary>BlkInsMul: each block chosen is inserted once at its point.</summary>
+  <Fact>
+  Public Sub InsertMultiInsertsEachChosenBlock()
+    Dim Dwg As New BlkDrawing
+    Choosing({"TAG"}, Sub() Drawing.Feed("7,7" & vbLf, AddressOf BlkCmdUtils.InsertMulti))
+    Assert.Contains(New Point3d(7, 7, 0), Dwg.All(Of BlockReference)().Select(Function(b) b.Position).ToList)
+  End Sub
+
+  ''' <summary>BlkLayAtt: each insert goes on the layer named by its text of the tag chosen, made when missing.</summary>
+  <Fact>
+  Public Sub LayerByAttrPutsInsertsOnTheirTextsLayer()
+    Dim Dwg As New BlkDrawing
+    Choosing({"KEY"}, Sub() Drawing.Feed(Dwg.Refs & vbLf, AddressOf BlkCmdUtils.LayerByAttr))
+    Assert.Equal("A1", Dwg.Open(Of BlockReference)(Dwg.Ref1).Layer)
+    Assert.Equal("A2", Dwg.Open(Of BlockReference)(Dwg.Ref2).Layer)
+  End Sub
+
+  ''' <summary>BlkRepIns: the picked insert becomes an insert of the block chosen, in its place and under its handle, keeping its attribute texts.</summary>
+  <Fact>
+  Public Sub ReplacementSwapsTheBlock()
+    Dim Dwg As New BlkDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Blk As New BlockTableRecord With {.Name = "NEW"}
+      Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
+      Blk.AppendEntity(New Line(Point3d.Origin, New Point3d(1, 1, 0)))
+      Blk.AppendEntity(New AttributeDefinition(Point3d.Origin, "", "KEY", "Key", ObjectId.Null))
+      Tr.Commit()
+    End Using
+    Choosing({"NEW"}, Sub() Drawing.Feed(Dwg.Ref2.Handle.ToString & vbLf, AddressOf BlkCmdUtils.Replacement))
+    Dim Br As BlockReference = Dwg.Open(Of BlockReference)(Dwg.Ref2)
+    Assert.Equal("NEW", Br.Name)
+    Assert.Equal(New Point3d(20, 0, 0), Br.Position)
+    Assert.Equal("A2", Dwg.Atts(Dwg.Ref2)("KEY"))
+    Assert.Equal(2, Dwg.All(Of BlockReference)().Count)
+  End Sub
+
+  ''' <summary>BlkDatExp: the fields moved to the output list are written for each selected insert, here as CSV with a header.</summary>
+  <Fact>
+  Public Sub DataExportWritesTheChosenFields()
+    Dim Dwg As New BlkDrawing
+    Dim CsvFil As String = Path.Combine(Scratch(), "exp.csv")
+    AppSupport.AppOidLst = New List(Of ObjectId) From {Dwg.Ref1, Dwg.Ref2}
+    Using Frm As New BlkDataExport
+      Frm.Show()
+      Ctl(Of CheckBox)(Frm, "OutHed").Checked = True
+      Ctl(Of CheckBox)(Frm, "UseQuo").Checked = False
+      Dim Opt As ListBox = Ctl(Of ListBox)(Frm, "OptLst")
+      Opt.SetSelected(Opt.Items.IndexOf("KEY"), True)
+      Opt.SetSelected(Opt.Items.IndexOf(".INSPTX"), True)
+      Ctl(Of Button)(Frm, "AddLst").PerformClick()
+      Ctl(Of TextBox)(Frm, "FilNam").Text = CsvFil
+      Frm.Accept.PerformClick()
+    End Using
+    Dim Lines As String() = File.ReadAllLines(CsvFil)
+    Assert.Equal(3, Lines.Length)
+    Assert.Contains("KEY", Lines(0))
+    Assert.Contains("A2", Lines(2))
+    Assert.Contains("20", Lines(2))
+  End Sub
+
+  ''' <summary>BlkSumRep: the picked inserts are counted by block (the line is filtered out), one row each.</summary>
+  <Fact>
+  Public Sub SummaryReportCountsInsertsByBlock()
+    Dim Dwg As New BlkDrawing
+    Using Frm As New BlkSumReport
+      Frm.Show()
+      Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "SelObj").PerformClick())
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+      Assert.Equal(1, Grd.RowCount)
+      Assert.Equal(2, CInt(Grd.Item("BlkCnt", 0).Value))
+      Assert.Equal("TAG", Grd.Item("BlkNam", 0).Value)
+    End Using
+  End Sub
+
+  ''' <summary>BlkSelAtt: the inserts whose attribute meets a row (block, tag, test, value) become the current selection.</summary>
+  <Fact>
+  Public Sub SelectByAttributeSelectsMatchingInserts()
+    Dim Dwg As New BlkDrawing
+    Dim Out As String = Drawing.Feed("", Sub()
+                                           Using Frm As New BlkSelectAtt
+                                             Frm.Show()
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", "KEY", "=", "A2")
+                                             Frm.MakSel.PerformClick()
+                                           End Using
+                                         End Sub)
+    Assert.Contains("(1) Objects Selected", Out)
+    Assert.Equal({Dwg.Ref2}, Dwg.Doc.Editor.SelectImplied.Value.GetObjectIds)
+  End Sub
+
+  ''' <summary>BlkInsPlc: each row of the data file places the block at its X, Y, its columns named like tags filling the attributes.</summary>
+  <Fact>
+  Public Sub PlaceInsertsOneBlockPerRow()
+    Dim Dwg As New BlkDrawing
+    Dim CsvFil As String = Path.Combine(Scratch(), "plc.csv")
+    File.WriteAllLines(CsvFil, {"X,Y,KEY", "100,5,P1", "110,5,P2"})
+    Drawing.Feed("", Sub()
+                       Using Frm As New BlkPlace
+                         Frm.Show()
+                         Frm.FilNam.Text = CsvFil
+                         Frm.TblRet.PerformClick()
+                         Frm.BlkNam.Text = "TAG"
+                         Frm.BlkHor.Text = "[X]" : Frm.BlkVer.Text = "[Y]" : Frm.BlkElv.Text = "0"
+                         Frm.BlkScl.Text = "1" : Frm.BlkRot.Text = "0"
+                         Frm.Accept.PerformClick()
+                       End Using
+                     End Sub)
+    Dim NewRef As BlockReference = Dwg.All(Of BlockReference)().Single(Function(b) b.Position = New Point3d(110, 5, 0))
+    Assert.Equal("P2", Dwg.Atts(NewRef.ObjectId)("KEY"))
+    Assert.Equal(4, Dwg.All(Of BlockReference)().Count)
+  End Sub
+
+  ''' <summary>BlkAttPop: each picked insert takes the row whose key column holds its key text: every column named like one of its tags fills it.</summary>
+  <Fact>
+  Public Sub PopulateFillsAttributesFromTheKeysRow()
+    Dim Dwg As New BlkDrawing
+    Dim CsvFil As String = Path.Combine(Scratch(), "pop.csv")
+    File.WriteAllLines(CsvFil, {"KEY,DESC", "A2,second", "A1,first"})
+    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub()
+                                                                       Using Frm As New AttPopulate
+                                                                         Frm.Show()
+                                                                         Frm.SelObj.PerformClick()
+                                                                         Frm.AttLst.Text = "KEY"
+                                                                         Frm.FilNam.Text = CsvFil
+                                                                         Frm.TblRet.PerformClick()
+                                                                         Frm.Accept.PerformClick()
+                                                                       End Using
+                                                                     End Sub)
+    Assert.Equal("first", Dwg.Atts(Dwg.Ref1)("DESC"))
+    Assert.Equal("second", Dwg.Atts(Dwg.Ref2)("DESC"))
+  End Sub
+
+  ''' <summary>BlkRedQui: each block chosen is redefined from the drawing of its name found in the search path.</summary>
+  <Fact>
+  Public Sub QuickRedefineTakesTheDrawingFromTheSearchPath()
+    Dim Dir As String = Scratch()
+    Dim Src As New Drawing
+    Src.Doc.Database.SaveAs(Path.Combine(Dir, "TAG.dwg"), DwgVersion.Current)
+    Dim Dwg As New BlkDrawing
+    Bricscad.ApplicationServices.Application.SetSystemVariable("SRCHPATH", Dir)
+    Try
+      Dim Out As String = ""
+      Choosing({"TAG"}, Sub() Out = Drawing.Feed("", AddressOf BlkCmdUtils.Redefine))
+      Assert.Contains("DS> Total of (1) Blocks Redefined", Out)
+    Finally
+      Bricscad.ApplicationServices.Application.SetSystemVariable("SRCHPATH", "")
+    End Try
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Assert.Contains("Line", Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name))
+    End Using
+  End Sub
+
+  ''' <summary>BlkLegGen: a table of the chosen blocks (name, count) is placed at the point given.</summary>
+  <Fact>
+  Public Sub LegendTablesTheChosenBlocks()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed("0,50" & vbLf, Sub()
+                                  Using Frm As New BlkLegend
+                                    Frm.Show()
+                                    Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(0, True)
+                                    Ctl(Of CheckBox)(Frm, "FldNam").Checked = True
+                                    Ctl(Of CheckBox)(Frm, "FldCnt").Checked = True
+                                    Ctl(Of CheckBox)(Frm, "FldSym").Checked = False
+                                    Ctl(Of CheckBox)(Frm, "FldDes").Checked = False
+                                    Frm.Accept.PerformClick()
+                                  End Using
+                                End Sub)
+    Dim Tbl As Table = Dwg.All(Of Table)().Single
+    Dim Cells = Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
+    Assert.Contains("TAG", Cells)
+    Assert.Contains("2", Cells)
+  End Sub
+
+  ''' <summary>BlkAttGrd: the picked inserts are rows of their attribute texts; a row edited (marked red) is written back on OK; an empty pick says so.</summary>
+  <Fact>
+  Public Sub GridEditWritesEditedRows()
+    Dim Dwg As New BlkDrawing
+    Dim Out As String = Drawing.Feed(vbLf & Dwg.Refs & vbLf, Sub()
+                                                               Using Frm As New AttGridEdit
+                                                                 Frm.Show()
+                                                                 Dim Pik As ToolStripButton = Ctl(Of ToolStripButton)(Frm, "SelPik")
+                                                                 Pik.PerformClick()
+                                                                 Pik.PerformClick()
+                                                                 Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+                                                                 Assert.Equal(2, Grd.RowCount)
+                                                                 Dim Row As DataGridViewRow = Grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.Tag, ObjectId) = Dwg.Ref2)
+                                                                 Row.Cells("_DESC").Value = "edited"
+                                                                 Row.Cells("_DESC").Style.ForeColor = System.Drawing.Color.Red
+                                                                 Ctl(Of ToolStripButton)(Frm, "Accept").PerformClick()
+                                                               End Using
+                                                             End Sub)
+    Assert.Contains("DS> No Blocks w/Attributes Selected!", Out)
+    Assert.Equal("edited", Dwg.Atts(Dwg.Ref2)("DESC"))
+    Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
+  End Sub
+
+  ''' <summary>BlkAttMul: the single-line tag chosen becomes multiline in the definition (at the width given); the inserts' attributes are remade keeping their texts.</summary>
+  <Fact>
+  Public Sub MultilineTurnsTheChosenTagMultiline()
+    Dim Dwg As New BlkDrawing
+    Using Frm As New AttMultiline
+      Frm.Show()
+      Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(Ctl(Of ListBox)(Frm, "BlkLst").Items.IndexOf("TAG"), True)
+      Dim Sng As ListBox = Ctl(Of ListBox)(Frm, "SngLst")
+      Sng.SetSelected(Sng.Items.IndexOf("TAG|DESC"), True)
+      Ctl(Of TextBox)(Frm, "WidVal").Text = "5"
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Dim Defs = Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of AttributeDefinition).ToList
+      Dim Desc As AttributeDefinition = Defs.Single(Function(d) d.Tag = "DESC")
+      Assert.True(Desc.IsMTextAttributeDefinition)
+      Assert.Equal(5.0, Desc.MTextAttributeDefinition.Width)
+      Assert.False(Defs.Single(Function(d) d.Tag = "KEY").IsMTextAttributeDefinition)
+    End Using
+    Assert.Equal("d2", Dwg.Atts(Dwg.Ref2)("DESC"))
+  End Sub
+
+  ''' <summary>BlkAttOrd: Reverse puts the tags in the other order; OK redefines the block in that order and renames each insert's attributes to follow it, each keeping its text.</summary>
+  <Fact>
+  Public Sub OrderReversesTheAttributes()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed("", Sub()
+                       Using Frm As New AttOrder
+                         Frm.Show()
+                         Ctl(Of ComboBox)(Frm, "BlkLst").Text = "TAG"
+                         Ctl(Of ToolStripButton)(Frm, "TbrRev").PerformClick()
+                         Ctl(Of CheckBox)(Frm, "RedBlk").Checked = True
+                         Ctl(Of RadioButton)(Frm, "AttAll").Checked = True
+                         Frm.Accept.PerformClick()
+                       End Using
+                     End Sub)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+      Assert.Equal({"DESC", "KEY"}, Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of AttributeDefinition).Select(Function(d) d.Tag).ToArray)
+      Dim First As AttributeReference = Tr.GetObject(CType(Tr.GetObject(Dwg.Ref1, OpenMode.ForRead), BlockReference).AttributeCollection.Cast(Of ObjectId).First, OpenMode.ForRead)
+      Assert.Equal("DESC", First.Tag)
+      Assert.Equal("d1", First.TextString)
+    End Using
+  End Sub
+
+  ''' <summary>BlkInsInc: the block is inserted at each point until cancel, the tag chosen numbered from the start by the step.</summary>
+  <Fact>
+  Public Sub InsertIncrementNumbersEachInsert()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed("1,1" & vbLf & "2,2" & vbLf & "*cancel*" & vbLf, Sub()
+                                                                   Using Frm As New BlkInsertIncr
+                                                                     Frm.Show()
+                                                                     Ctl(Of ListBox)(Frm, "AttLst").SelectedItem = "KEY"
+                                                                     Ctl(Of TextBox)(Frm, "BegVal").Text = "10"
+                                                                     Ctl(Of TextBox)(Frm, "IncVal").Text = "5"
+                                                                     Ctl(Of TextBox)(Frm, "InsRot").Text = "0"
+                                                                     Frm.Accept.PerformClick()
+                                                                   End Using
+                                                                 End Sub)
+    Dim Brs = Dwg.All(Of BlockReference)()
+    Assert.Equal(4, Brs.Count)
+    Assert.Equal("15", Dwg.Atts(Brs.Single(Function(b) b.Position = New Point3d(2, 2, 0)).ObjectId)("KEY"))
+  End Sub
+
+  ''' <summary>BlkInqRev: the dialog lists the blocks and shows a picture of the one chosen (its circle drawn black).</summary>
+  <Fact>
+  Public Sub ReviewShowsThePictureOfTheBlock()
+    Dim Dwg As New BlkDrawing
+    Using Frm As New BlkReview
+      Frm.Show()
+      Assert.Equal("TAG", Ctl(Of ListBox)(Frm, "BlkLst").Text)
+      Dim Bmp As System.Drawing.Bitmap = Ctl(Of PictureBox)(Frm, "PicBox").Image
+      Dim Dark As Boolean = Enumerable.Range(0, Bmp.Width).Any(Function(x) Enumerable.Range(0, Bmp.Height).Any(Function(y) Bmp.GetPixel(x, y).R < 128))
+      Assert.True(Dark)
+    End Using
+  End Sub
+
+  ''' <summary>BlkDefMgr: the blocks are listed; "none explodable" is kept by OK, undone by Cancel.</summary>
+  <Fact>
+  Public Sub DefinitionManagerChangesCommitOnOk()
+    Dim Dwg As New BlkDrawing
+    Dim Explodable = Function() As Boolean
+                       Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+                         Return CType(Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead), BlockTableRecord).Explodable
+                       End Using
+                     End Function
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Assert.Equal(1, Ctl(Of DataGridView)(Frm, "PrcGrd").RowCount)
+      Ctl(Of ToolStripMenuItem)(Frm, "TbrEx0").PerformClick()
+      Ctl(Of Button)(Frm, "Cancel").PerformClick()
+    End Using
+    Assert.True(Explodable())
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Ctl(Of ToolStripMenuItem)(Frm, "TbrEx0").PerformClick()
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Assert.False(Explodable())
+  End Sub
+
+  ''' <summary>BlkAttEva: the panel sums up the numeric attributes of the current selection by block and tag, again each time the selection changes.</summary>
+  <Fact>
+  Public Sub EvaluationSumsNumericAttributesOfTheSelection()
+    Dim Dwg As New BlkDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      SupExtBlockRef.SetAttributes(Tr.GetObject(Dwg.Ref1, OpenMode.ForWrite), New Dictionary(Of String, String) From {{"DESC", "2.5"}})
+      SupExtBlockRef.SetAttributes(Tr.GetObject(Dwg.Ref2, OpenMode.ForWrite), New Dictionary(Of String, String) From {{"DESC", "4.5"}})
+      Tr.Commit()
+    End Using
+    ' The command shows the panel in a palette; here a plain window holds it.
+    Using Frm As New Form, Pnl As New AttEvaluation
+      Frm.Controls.Add(Pnl)
+      Frm.Show()
+      Drawing.Feed("", Sub() Dwg.Doc.Editor.SetImpliedSelection({Dwg.Ref1, Dwg.Ref2, Dwg.LineId}))
+      Dim Row As DataGridViewRow = Ctl(Of DataGridView)(Pnl, "PrcGrd").Rows.Cast(Of DataGridViewRow).Single
+      Assert.Equal({"TAG", "DESC", "2", "7.00"}, Row.Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) CStr(c.Value)).ToArray)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' BlkDynSta, BlkVisStd: only a dynamic insert is changed; the stand-in has no dynamic blocks, so
+  ''' the picked inserts (the line filtered out, or refused when picked) keep their block.
+  ''' </summary>
+  <Fact>
+  Public Sub StaticInsertsStayAsTheyAre()
+    Dim Dwg As New BlkDrawing
+    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynToStatic)
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Dwg.Ref1.Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynVisToStd)
+    Assert.Contains("Select only INSERT objects !!!", Out)
+    Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref1).Name)
+    Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref2).Name)
+  End Sub
+
+  ''' <summary>Runs the action while a timer answers the first file dialog that opens with the file name and its Open button.</summary>
+  Private Shared Sub Opening(FilNam As String, Act As Action)
+    Dim Tmr As New Timer With {.Interval = 50}
+    AddHandler Tmr.Tick, Sub()
+                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
+                           If Dlg Is Nothing Then Return
+                           Tmr.Stop()
+                           Dim All As New List(Of Control)
+                           Dim Walk As Action(Of Control) = Sub(C)
+                                                              All.Add(C)
+                                                              For Each K As Control In C.Controls
+                                                                Walk(K)
+                                                              Next
+                                                            End Sub
+                           Walk(Dlg)
+                           All.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = FilNam
+                           All.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = "Open").PerformClick()
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Stop() : Tmr.Dispose()
+    End Try
+  End Sub
+
+  ''' <summary>BlkDatImp: each row of the file chosen goes to the insert of its .Handle: its place and the attributes of its columns.</summary>
+  <Fact>
+  Public Sub DataImportAppliesRowsToTheirInserts()
+    Dim Dwg As New BlkDrawing
+    Dim CsvFil As String = Path.Combine(Scratch(), "imp.csv")
+    File.WriteAllLines(CsvFil, {".Handle,.INSPTX,.INSPTY,.INSPTZ,DESC", "'" & Dwg.Ref2.Handle.ToString & ",30,40,0,imported"})
+    Opening(CsvFil, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
+    Assert.Equal("imported", Dwg.Atts(Dwg.Ref2)("DESC"))
+    Assert.Equal(New Point3d(30, 40, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
+    Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
   End Sub
 End Class
