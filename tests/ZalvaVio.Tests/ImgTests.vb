@@ -73,16 +73,18 @@ Public Class ImgTests
   ''' <summary>A drawing (a line, a circle, a text) with an image of the file at each lower left corner given, 30 by 20 units.</summary>
   Private Shared Function ImageDrawing(Fil As String, ParamArray Corners() As Point3d) As KeyValuePair(Of Drawing, List(Of ObjectId))
     Dim Dwg As New Drawing
-    Dim Ids As New List(Of ObjectId)
+    Return New KeyValuePair(Of Drawing, List(Of ObjectId))(Dwg, Corners.Select(Function(p) AddImage(Dwg, Fil, p)).ToList)
+  End Function
+
+  ''' <summary>Adds an image of the file, 30 by 20 units, at the lower left corner given.</summary>
+  Private Shared Function AddImage(Dwg As Drawing, Fil As String, Pnt As Point3d) As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Def As RasterImageDef = SupExtDatabase.ImageLoad(Dwg.Doc.Database, Fil)
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      For Each Pnt As Point3d In Corners
-        Ids.Add(SupExtBlockRec.AddImage(Ms, Def, Pnt, 30, 20).ObjectId)
-      Next
+      Dim Id As ObjectId = SupExtBlockRec.AddImage(Ms, Def, Pnt, 30, 20).ObjectId
       Tr.Commit()
+      Return Id
     End Using
-    Return New KeyValuePair(Of Drawing, List(Of ObjectId))(Dwg, Ids)
   End Function
 
   Private Shared Function HandleText(Ids As IEnumerable(Of ObjectId)) As String
@@ -287,5 +289,17 @@ Public Class ImgTests
     Assert.Contains("Total of (1) world files created.", Out)
     Dim Lines() As Double = File.ReadAllLines(Path.ChangeExtension(Fil, ".pgw")).Select(Function(l) Double.Parse(l, Globalization.CultureInfo.InvariantCulture)).ToArray
     Assert.Equal({10.0, 0.0, 0.0, -10.0, 5.0, 27.0}, Lines)
+  End Sub
+
+  ''' <summary>ImgConMul: two tiles side by side become one image of both pictures; the absorbed tile is erased.</summary>
+  <Fact>
+  Public Sub ConsolidateJoinsTiles()
+    Dim Img = ImageDrawing(ImageFile("RRR", "RRR"), New Point3d(0, 0, 0))
+    Img.Value.Add(AddImage(Img.Key, ImageFile("BBB", "BBB"), New Point3d(30, 0, 0)))
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "0.001" & vbLf, AddressOf ImgCmdUtils.Consolidate)
+    Dim Left As RasterImage = ModelEntities(Of RasterImage)(Img.Key).Single
+    Assert.Equal(6, Left.ImageWidth)
+    Assert.Equal(60.0, Left.Width, 6)
+    Assert.Equal(-16776961, PixelOf(Img.Key, Left.ObjectId, 4, 1))
   End Sub
 End Class
