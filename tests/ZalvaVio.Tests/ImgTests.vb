@@ -302,4 +302,28 @@ Public Class ImgTests
     Assert.Equal(60.0, Left.Width, 6)
     Assert.Equal(-16776961, PixelOf(Img.Key, Left.ObjectId, 4, 1))
   End Sub
+
+  ''' <summary>ImgMulPrc: the chosen filter runs over each selected image's picture, saved to a new file of its definition.</summary>
+  <Fact>
+  Public Sub ProcessorFiltersPictures()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
+    Img.Value.Add(AddImage(Img.Key, ImageFile("RRB", "RRW"), New Point3d(100, 0, 0)))
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "Color" & vbLf & "Negative" & vbLf, AddressOf ImgCmdUtils.Processor)
+    Assert.Equal(-16711681, PixelOf(Img.Key, Img.Value(1), 0, 0))
+    Assert.Equal(-16777216, PixelOf(Img.Key, Img.Value(1), 2, 1))
+  End Sub
+
+  ''' <summary>ImgAppEdt: with no editor registered for the picture's type, the command says so.</summary>
+  <Fact>
+  Public Sub LaunchEditorNeedsRegisteredEditor()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Assert.Contains("No Editor Application Defined For [PNG] Extension", Drawing.Feed(Img.Value(1).Handle.ToString & vbLf, AddressOf ImgCmdUtils.LaunchEditor))
+  End Sub
+
+  ''' <summary>ImgClpCpy: the picked image's picture goes to the clipboard.</summary>
+  <Fact>
+  Public Sub ClipCopyPutsPictureOnClipboard()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
+  End Sub
 End Class
