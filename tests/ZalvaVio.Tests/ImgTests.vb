@@ -326,4 +326,23 @@ Public Class ImgTests
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
     Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
   End Sub
+
+  ''' <summary>ImgAttFil: the chosen picture is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units).</summary>
+  <Fact>
+  Public Sub AttachPlacesPicture()
+    Dim Dwg As New Drawing
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Frm As Object = Dialog("ImgAttach")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Frm.GetType.GetField("ImgFil", Any).SetValue(Frm, Fil)
+    Ctl(Frm, "InsHor").Text = "5" : Ctl(Frm, "InsVer").Text = "7"
+    Ctl(Frm, "RotAng").Text = "90" : Ctl(Frm, "SclFac").Text = "96"
+    Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+    Frm.Dispose()
+    Dim Ref As RasterImage = ModelEntities(Of RasterImage)(Dwg).Single
+    Near(New Point3d(5, 7, 0), Ref.Origin)
+    Assert.Equal(0.0, Ref.U.X, 6)
+    Assert.Equal(1.5, Ref.Width / Ref.Height, 6)
+    Assert.Equal(3.0, Ref.Width, 6)
+  End Sub
 End Class
