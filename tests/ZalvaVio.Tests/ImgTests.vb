@@ -7,6 +7,7 @@ Imports ZalvaVio
 ' controls and bitmaps are reached late-bound (Option Strict Off).
 Public Class ImgTests
   Private Const Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
+  Private Declare Function unlink Lib "libc" (Path As String) As Integer
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
   ''' <summary>A dialog of the plug-in, made (not shown) as its command makes it.</summary>
@@ -344,5 +345,33 @@ Public Class ImgTests
     Assert.Equal(0.0, Ref.U.X, 6)
     Assert.Equal(1.5, Ref.Width / Ref.Height, 6)
     Assert.Equal(3.0, Ref.Width, 6)
+  End Sub
+
+  ''' <summary>
+  ''' ImgSplMul: the picture is cut into row and column tiles saved beside it. The file names are built
+  ''' with "\" and saved by GDI+, which Mono does not map: the tiles land as "/tmp\name (Rnn-Cnn).png".
+  ''' </summary>
+  <Fact>
+  Public Sub SplitCutsPictureIntoTiles()
+    Dim Fil As String = ImageFile("RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "WWWWWWWW", "WWWWWWWW")
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgSplit")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Frm.GetType.GetField("FilNam", Any).SetValue(Frm, Fil)
+    Frm.GetType.GetField("WrkBmp", Any).SetValue(Frm, Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fil))
+    Run(Frm, "AppSpl_Click", Nothing, EventArgs.Empty)
+    Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Frm.Dispose()
+    Dim Root As String = Path.GetDirectoryName(Fil) & "\" & Path.GetFileNameWithoutExtension(Fil)
+    Dim Tiles As List(Of String) = Directory.GetFiles("/").Where(Function(f) f.StartsWith("/" & Root.TrimStart("/"c) & " (R")).ToList
+    Assert.Equal(4, Tiles.Count)
+    Dim Tile As String = Tiles.Single(Function(f) f.EndsWith("(R01-C02).png"))
+    ' Read and removed by their literal names (GDI+ and libc, which MONO_IOMAP leaves alone).
+    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Tile)
+    Assert.Equal(3, CInt(Bmp.Width))
+    Assert.Equal(4, CInt(Bmp.Height))
+    Assert.Equal(-16776961, CInt(Bmp.GetPixel(0, 0).ToArgb))
+    Bmp.Dispose()
+    Tiles.ForEach(Sub(f) unlink(f))
   End Sub
 End Class
