@@ -374,4 +374,23 @@ Public Class ImgTests
     Bmp.Dispose()
     Tiles.ForEach(Sub(f) unlink(f))
   End Sub
+
+  ''' <summary>ImgJoiMul: the grid's pictures are joined into one, each row as tall and each column as wide as its largest picture.</summary>
+  <Fact>
+  Public Sub JoinComposesGrid()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgJoin")
+    Run(Frm, "ColAdd_Click", Nothing, EventArgs.Empty)
+    Run(Frm, "RowAdd_Click", Nothing, EventArgs.Empty)
+    Dim Grd As Object = Ctl(Frm, "PrcGrd")
+    Grd.Item(0, 0).Value = ImageFile("RRR", "RRR")
+    Grd.Item(1, 0).Value = ImageFile("B", "B", "B")
+    Drawing.Feed("", Sub() Run(Frm, "ResGen_Click", Nothing, EventArgs.Empty))
+    Dim Res As Object = Ctl(Frm, "TmpBmp")
+    Assert.Equal(4, CInt(Res.Width))
+    Assert.Equal(3, CInt(Res.Height))
+    Assert.Equal(-16776961, CInt(Res.GetPixel(3, 2).ToArgb))
+    Assert.Equal(-1, CInt(Res.GetPixel(0, 2).ToArgb))
+    Frm.Dispose()
+  End Sub
 End Class
