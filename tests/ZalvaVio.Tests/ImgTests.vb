@@ -393,4 +393,22 @@ Public Class ImgTests
     Assert.Equal(-1, CInt(Res.GetPixel(0, 2).ToArgb))
     Frm.Dispose()
   End Sub
+
+  ''' <summary>ImgBatPrc: each listed picture is processed (here inverted) and written back over its file.</summary>
+  <Fact>
+  Public Sub ProcessorDialogInvertsFiles()
+    Dim Dwg As New Drawing
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Frm As Object = Dialog("ImgProcessor")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Ctl(Frm, "PrcLst").Items.Add(Fil)
+    Ctl(Frm, "ColInv").Checked = True
+    Drawing.Feed("", Sub() Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
+    Frm.Dispose()
+    Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
+      Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
+      Assert.Equal(-16711681, CInt(Bmp.GetPixel(0, 0).ToArgb))
+      Bmp.Dispose()
+    End Using
+  End Sub
 End Class
