@@ -411,4 +411,24 @@ Public Class ImgTests
       Bmp.Dispose()
     End Using
   End Sub
+
+  ''' <summary>ImgLnkBro: the palette lists the drawing's image files, found or missing; a missing one is relinked to another file.</summary>
+  <Fact>
+  Public Sub BrowseListsAndRelinks()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
+    Dim Gone As String = ImageFile("B")
+    Img.Value.Add(AddImage(Img.Key, Gone, New Point3d(100, 0, 0)))
+    File.Delete(Gone)
+    Dim Pal As Object = Dialog("ImgBrowse")
+    Pal.CreateControl()
+    Dim Lst As Object = Ctl(Pal, "LnkLst")
+    Assert.Equal(2, CInt(Lst.Items.Count))
+    Dim Row As Object = Enumerable.Range(0, 2).Select(Function(i) Lst.Items(i)).Single(Function(r) r.SubItems(1).Text = "Missing")
+    Row.Selected = True
+    Dim NewFil As String = ImageFile("BBBB")
+    Run(Pal, "Relink", NewFil)
+    Assert.Equal(0, Enumerable.Range(0, 2).Count(Function(i) Lst.Items(i).SubItems(1).Text = "Missing"))
+    Pal.Dispose()
+    Assert.Equal(4, Img.Key.Open(Of RasterImage)(Img.Value(1)).ImageWidth)
+  End Sub
 End Class
