@@ -431,4 +431,26 @@ Public Class ImgTests
     Pal.Dispose()
     Assert.Equal(4, Img.Key.Open(Of RasterImage)(Img.Value(1)).ImageWidth)
   End Sub
+
+  ''' <summary>
+  ''' ImgExiEdt: Save is off until a picture is chosen; the chosen picture's tags are listed and the
+  ''' picture is written back in its format. (Mono's GDI+ reads and writes no Exif tags.)
+  ''' </summary>
+  <Fact>
+  Public Sub ExifEditorLoadsAndSaves()
+    Dim Dwg As New Drawing
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Frm As Object = Dialog("ImgExifEditor")
+    Assert.False(CBool(Ctl(Frm, "Accept").Enabled))
+    Run(Frm, "TagsLoad", Fil)
+    Assert.True(CBool(Ctl(Frm, "Accept").Enabled))
+    Assert.Equal(Fil, CStr(Ctl(Frm, "FilTxt").Text))
+    Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+    Frm.Dispose()
+    Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
+      Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
+      Assert.Equal(-16776961, CInt(Bmp.GetPixel(2, 0).ToArgb))
+      Bmp.Dispose()
+    End Using
+  End Sub
 End Class
