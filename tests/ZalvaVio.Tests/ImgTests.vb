@@ -453,4 +453,23 @@ Public Class ImgTests
       Bmp.Dispose()
     End Using
   End Sub
+
+  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images are replaced by references scaled to their size.</summary>
+  <Fact>
+  Public Sub BindMultipleReplacesImagesByBlocks()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Frm As Object = Dialog("ImgBindMul")
+    Frm.CreateControl()
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Ctl(Frm, "ColTol").Text = "0"
+    Ctl(Frm, "OptMth").SelectedIndex = 0
+    Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Frm.Dispose()
+    Assert.Empty(ModelEntities(Of RasterImage)(Img.Key))
+    Dim Refs As List(Of BlockReference) = ModelEntities(Of BlockReference)(Img.Key)
+    Assert.Equal(2, Refs.Count)
+    Near(New Point3d(100, 0, 0), Refs.Single(Function(r) r.Position.X > 50).Position)
+    Assert.Equal(10.0, Refs(0).ScaleFactors.X, 6)
+    Assert.Equal(2, BlockRefs(Img.Key, Refs(0).Name).Count)
+  End Sub
 End Class
