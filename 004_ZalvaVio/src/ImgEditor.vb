@@ -28,7 +28,7 @@ Public Class ImgEditor
     ''' Undo stack of full bitmap copies, with the newest at the end; every edit pushes the image as
     ''' it was before the change.
     ''' </summary>
-    Private BakCol As List(Of Bitmap)
+    Private BakCol As New List(Of Bitmap)
     Private LinAct As Boolean
     Private RecAct As Boolean
     Private BegScr As Point

@@ -472,4 +472,32 @@ Public Class ImgTests
     Assert.Equal(10.0, Refs(0).ScaleFactors.X, 6)
     Assert.Equal(2, BlockRefs(Img.Key, Refs(0).Name).Count)
   End Sub
+
+  ''' <summary>
+  ''' ImgPikEdt: the picked image's picture opens in the editor and is inverted; in line mode a press
+  ''' on the picture (PicBox.MouseDown, joined here) starts a line that the release draws, one undo step.
+  ''' </summary>
+  <Fact>
+  Public Sub EditorOpensPickedPictureAndDraws()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Frm As Object = Dialog("ImgEditor")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Feed(Img.Value(1).Handle.ToString & vbLf, Sub() Run(Frm, "ImgPik_Click", Nothing, EventArgs.Empty))
+    Dim Pic As Object = Ctl(Frm, "PicBox")
+    Assert.Equal(3, CInt(Pic.Image.Width))
+    Run(Frm, "MnuInv_Click", Nothing, EventArgs.Empty)
+    Assert.Equal(-16711681, CInt(Pic.Image.GetPixel(0, 0).ToArgb))
+    Ctl(Frm, "DisMod").Checked = True
+    Run(Frm, "DisMod_Click", Nothing, EventArgs.Empty)
+    Run(Frm, "ModLin_Click", Nothing, EventArgs.Empty)
+    Dim Bak As Object = Ctl(Frm, "BakCol")
+    Dim Steps As Integer = Bak.Count
+    Dim Press As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 1, 0)
+    Run(Frm, "PicBox_MouseUp", Pic, Press)
+    Assert.Equal(Steps, CInt(Bak.Count))
+    Run(Frm, "PicBox_MouseDown", Pic, Press)
+    Run(Frm, "PicBox_MouseUp", Pic, Press)
+    Assert.Equal(Steps + 1, CInt(Bak.Count))
+    Frm.Dispose()
+  End Sub
 End Class
