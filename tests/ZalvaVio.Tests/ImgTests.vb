@@ -500,4 +500,31 @@ Public Class ImgTests
     Assert.Equal(Steps + 1, CInt(Bak.Count))
     Frm.Dispose()
   End Sub
+
+  ''' <summary>Answers the next modal dialog of the type named, once it is up, by the action given (run on its message loop).</summary>
+  Private Shared Sub OnDialog(TypNam As String, Act As Action(Of Object))
+    Dim Hnd As EventHandler = Nothing
+    Hnd = Sub(s, e)
+            Dim Frm As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(f) f.GetType.Name = TypNam AndAlso f.Visible)
+            If Frm Is Nothing Then Exit Sub
+            RemoveHandler System.Windows.Forms.Application.Idle, Hnd
+            Act(Frm)
+          End Sub
+    AddHandler System.Windows.Forms.Application.Idle, Hnd
+  End Sub
+
+  ''' <summary>ImgPurDef: the chosen definitions go, with every image that shows them.</summary>
+  <Fact>
+  Public Sub PurgeByDefsRemovesChosenDefinitions()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Keep As ObjectId = AddImage(Img.Key, ImageFile("B"), New Point3d(200, 0, 0))
+    Dim DefNam As String = Img.Key.Open(Of RasterImage)(Img.Value(0)).Name
+    OnDialog("GenSelectCls", Sub(f)
+                               Ctl(f, "LstBox").SelectedItems.Add(DefNam)
+                               f.DialogResult = System.Windows.Forms.DialogResult.OK
+                             End Sub)
+    Dim Out As String = Drawing.Feed("", AddressOf ImgCmdUtils.PurgeByDefs)
+    Assert.Contains("Total of (2) Referenced, (0) Orphaned Images Removed", Out)
+    Assert.Equal({Keep}, ModelEntities(Of RasterImage)(Img.Key).Select(Function(r) r.ObjectId).ToArray)
+  End Sub
 End Class
