@@ -505,7 +505,7 @@ Public Class ImgTests
   Private Shared Sub OnDialog(TypNam As String, Act As Action(Of Object))
     Dim Hnd As EventHandler = Nothing
     Hnd = Sub(s, e)
-            Dim Frm As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(f) f.GetType.Name = TypNam AndAlso f.Visible)
+            Dim Frm As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(f) f.GetType.Name = TypNam AndAlso f.Visible AndAlso f.IsHandleCreated)
             If Frm Is Nothing Then Exit Sub
             RemoveHandler System.Windows.Forms.Application.Idle, Hnd
             Act(Frm)
