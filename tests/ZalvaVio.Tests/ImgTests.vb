@@ -527,4 +527,51 @@ Public Class ImgTests
     Assert.Contains("Total of (2) Referenced, (0) Orphaned Images Removed", Out)
     Assert.Equal({Keep}, ModelEntities(Of RasterImage)(Img.Key).Select(Function(r) r.ObjectId).ToArray)
   End Sub
+
+  ''' <summary>Runs the action; the message box it shows is read and closed. Returns the box's text ("" when none came).</summary>
+  Private Shared Function MsgOf(Act As Action) As String
+    Dim Txt As String = ""
+    OnDialog("MessageBoxForm", Sub(f)
+                                 Txt = CStr(f.GetType.GetField("msgbox_text", Any).GetValue(f))
+                                 f.Close()
+                               End Sub)
+    Drawing.Feed("", Act)
+    Return Txt
+  End Function
+
+  ''' <summary>The image commands that pick one image say so when the drawing has none; the dialogs say so when there is nothing to do.</summary>
+  <Fact>
+  Public Sub NothingToWorkOnIsSaid()
+    Dim Dwg As New Drawing
+    Assert.Equal("Current Drawing Contains No Images", MsgOf(AddressOf ImgCmdUtils.ClearAreas))
+    Assert.Equal("Current Drawing Contains No Images", MsgOf(AddressOf ImgCmdUtils.WindowsView))
+    Dim Spl As Object = Dialog("ImgSplit")
+    Assert.Equal("Nothing to do!", MsgOf(Sub() Run(Spl, "Accept_Click", Nothing, EventArgs.Empty)))
+    Spl.Dispose()
+    Dim Prc As Object = Dialog("ImgProcessor")
+    Assert.Equal("Nothing To Do!", MsgOf(Sub() Run(Prc, "StartStop_Click", Nothing, EventArgs.Empty)))
+    Prc.Dispose()
+  End Sub
+
+  ''' <summary>ImgVueWin: an image whose file is gone is reported.</summary>
+  <Fact>
+  Public Sub WindowsViewNeedsFile()
+    Dim Gone As String = ImageFile("B")
+    Dim Img = ImageDrawing(Gone, New Point3d(0, 0, 0))
+    File.Delete(Gone)
+    Assert.Equal("Cannot Find Image", MsgOf(AddressOf ImgCmdUtils.WindowsView))
+  End Sub
+
+  ''' <summary>ImgBndBlk: a block name already in the drawing is refused and nothing is built.</summary>
+  <Fact>
+  Public Sub BindSingleRefusesTakenName()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgBindSng")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Ctl(Frm, "ColTol").SelectedIndex = 0
+    Run(Frm, "ViewLoad", ImageFile("RRB", "RRW"))
+    Ctl(Frm, "BlkFld").Text = "*Model_Space"
+    Assert.Equal("Block Name Already Exists!", MsgOf(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Frm.Dispose()
+  End Sub
 End Class
