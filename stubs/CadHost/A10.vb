@@ -125,6 +125,20 @@ End Namespace
 
 Namespace Teigha.Geometry
 
+  Partial Public Structure Point3d
+    ''' <summary>The coordinate by index: 0 X, 1 Y, 2 Z.</summary>
+    Default Public ReadOnly Property Item(index As Integer) As Double
+      Get
+        Select Case index
+          Case 0 : Return X
+          Case 1 : Return Y
+          Case 2 : Return Z
+        End Select
+        Throw New IndexOutOfRangeException()
+      End Get
+    End Property
+  End Structure
+
   Partial Public Structure Matrix3d
     ''' <summary>The transform that undoes this one.</summary>
     Public Function Inverse() As Matrix3d

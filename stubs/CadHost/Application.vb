@@ -318,6 +318,13 @@ Namespace Bricscad.ApplicationServices
           If doc IsNot Nothing AndAlso doc.IsNamedDrawing Then Return IO.Path.GetDirectoryName(doc.Name) & IO.Path.DirectorySeparatorChar
         Case "DWGTITLED"
           If doc IsNot Nothing Then Return CShort(If(doc.IsNamedDrawing, 1, 0))
+        Case "EXTMIN"
+          If db IsNot Nothing Then db.UpdateExt(True) : Return db.Extmin
+        Case "EXTMAX"
+          If db IsNot Nothing Then db.UpdateExt(True) : Return db.Extmax
+        Case "CVPORT"
+          ' The stand-in shows one view: model space's tiled viewport is number 2, paper space is 1.
+          If db IsNot Nothing Then Return CShort(If(db.TileMode, 2, 1))
       End Select
       If Not _vars.ContainsKey(name) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
       Return _vars(name)

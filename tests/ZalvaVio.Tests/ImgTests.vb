@@ -574,4 +574,20 @@ Public Class ImgTests
     Assert.Equal("Block Name Already Exists!", MsgOf(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
     Frm.Dispose()
   End Sub
+
+  ''' <summary>
+  ''' ImgCapIns: the dialog opens on the drawing's extents; the capture copies screen pixels of the
+  ''' drawing window and stops at user32's ClientToScreen, which Mono lacks.
+  ''' </summary>
+  <Fact>
+  Public Sub CaptureStopsAtWindowsCall()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgCaptureIns")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Assert.Equal("0", CStr(Ctl(Frm, "TarLLX").Text))
+    Assert.Equal("12", CStr(Ctl(Frm, "TarURY").Text))
+    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Assert.IsType(Of EntryPointNotFoundException)(Err.InnerException)
+    Frm.Dispose()
+  End Sub
 End Class
