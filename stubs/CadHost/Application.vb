@@ -277,6 +277,7 @@ Namespace Bricscad.ApplicationServices
     Private Shared ReadOnly _acad As New AcadApplicationObject
     ''' <summary>Session-wide system variables; those kept in the drawing are read from the active database.</summary>
     Private Shared ReadOnly _vars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+      {"CTABLESTYLE", "Standard"},
       {"LOGINNAME", Environment.UserName}, {"VIEWTWIST", 0.0}, {"LAYOUTREGENCTL", CShort(2)}, {"CMDECHO", CShort(1)},
       {"FILEDIA", CShort(1)}, {"OSMODE", CShort(4133)}, {"ORTHOMODE", CShort(0)}, {"PICKFIRST", CShort(1)},
       {"PRODUCT", "CadHost"}, {"PLATFORM", "Stand-in " & Environment.OSVersion.ToString}, {"ACADVER", "23.0"},
@@ -402,6 +403,17 @@ Namespace Teigha.DatabaseServices
       Get
         Return "Software\CadHost\CadHost\V23x" & (IntPtr.Size * 8) & "\en_US"
       End Get
+    End Property
+    Private Shared _working As Database
+    ''' <summary>The active drawing's database, unless another has been made the working one.</summary>
+    ''' <summary>The active document's drawing, unless another was made the working one.</summary>
+    Public Shared Property WorkingDatabase As Database
+      Get
+        Return If(_working, Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database)
+      End Get
+      Set(value As Database)
+        _working = If(value Is Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database, Nothing, value)
+      End Set
     End Property
   End Class
 End Namespace

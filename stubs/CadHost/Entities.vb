@@ -64,7 +64,9 @@ Namespace Teigha.DatabaseServices
     BottomLeft = 7
     BottomCenter = 8
     BottomRight = 9
-    BaseLeft = 10
+    BaseLeft = 30
+    BaseCenter = 31
+    BaseRight = 32
   End Enum
 
   Public Enum MlineJustification
