@@ -40,10 +40,6 @@ End Namespace
 Namespace Teigha.DatabaseServices
 
   Partial Public Structure DBDictionaryEntry
-    ''' <summary>The entry as a plain dictionary entry (key, boxed object id), as a For Each over the dictionary reads it.</summary>
-    Public Shared Widening Operator CType(entry As DBDictionaryEntry) As DictionaryEntry
-      Return New DictionaryEntry(entry.Key, entry.Value)
-    End Operator
   End Structure
 
   Partial Public Class Solid
@@ -119,33 +115,6 @@ Namespace Bricscad.EditorInput
       Dim x As Double = (pt.X - (vue.CenterPoint.X - vue.Width / 2)) / vue.Width * sz.Width
       Dim y As Double = ((vue.CenterPoint.Y + vue.Height / 2) - pt.Y) / vue.Height * sz.Height
       Return New System.Drawing.Point(CInt(Math.Round(x)), CInt(Math.Round(y)))
-    End Function
-  End Class
-  ''' <summary>Text typed while a selection is running.</summary>
-  Public Class SelectionTextInputEventArgs
-    Inherits EventArgs
-    Public Sub New(input As String)
-      Me.Input = input
-    End Sub
-    Public ReadOnly Property Input As String
-  End Class
-  Public Delegate Sub SelectionTextInputEventHandler(sender As Object, e As SelectionTextInputEventArgs)
-  Partial Public Class PromptSelectionOptions
-    ''' <summary>A keyword typed at the selection prompt: the handler gets it in capitals.</summary>
-    Public Event KeywordInput As SelectionTextInputEventHandler
-    ''' <summary>Raises KeywordInput when the answer names one of the keywords; True when it did.</summary>
-    Friend Function TakeKeyword(answer As String) As Boolean
-      If Keywords.Count = 0 OrElse answer.Trim = "" Then Return False
-      Dim kw As Keyword = Keywords.Match(answer.Trim)
-      If kw Is Nothing Then Return False
-      RaiseEvent KeywordInput(Me, New SelectionTextInputEventArgs(kw.GlobalName.ToUpperInvariant))
-      Return True
-    End Function
-  End Class
-  Partial Public Class KeywordCollection
-    ''' <summary>The keywords as the prompt shows them, "[A/B]".</summary>
-    Public Function GetDisplayString(showNoDefault As Boolean) As String
-      Return Display()
     End Function
   End Class
 End Namespace
@@ -281,12 +250,6 @@ Namespace Teigha.DatabaseServices
       r.Add(r(0))
       Return r
     End Function
-    Public Property DisplayOptions As ImageDisplayOptions = ImageDisplayOptions.Show
-    Public Property ShowImage As Boolean = True
-    ''' <summary>Ties the image to its definition.</summary>
-    Public Sub AssociateRasterDef(imageDef As RasterImageDef)
-      ImageDefId = imageDef.ObjectId
-    End Sub
   End Class
 
   Partial Public MustInherit Class Entity
@@ -300,34 +263,4 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
-  Partial Public Structure DBDictionaryEntry
-  End Structure
-  Partial Public Class Solid
-    Public Sub New()
-    End Sub
-    ''' <summary>A filled shape of four corners; the third and fourth are drawn in zigzag order.</summary>
-    Public Sub New(pointer1 As Point3d, pointer2 As Point3d, pointer3 As Point3d, pointer4 As Point3d)
-      _Points = New List(Of Point3d) From {pointer1, pointer2, pointer3, pointer4}
-    End Sub
-  End Class
-  <Flags>
-  Public Enum ImageDisplayOptions
-    Show = 1
-    ShowUnAligned = 2
-    Clip = 4
-    Transparent = 8
-  End Enum
-  Partial Public Class RasterImageDef
-    Friend _MMPerPixel As Vector2d
-    ''' <summary>Millimetres per pixel from the image file's resolution (dots per inch), read by Load.</summary>
-    Public ReadOnly Property ResolutionMMPerPixel As Vector2d
-      Get
-        If Not _Loaded Then Return New Vector2d(0, 0)
-        Dim fil As String = If(ActiveFileName <> "", ActiveFileName, SourceFileName)
-        Using fs As New IO.FileStream(fil, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite), img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
-          Return New Vector2d(25.4 / img.HorizontalResolution, 25.4 / img.VerticalResolution)
-        End Using
-      End Get
-    End Property
-  End Class
 End Namespace

@@ -393,17 +393,6 @@ Namespace Teigha.DatabaseServices
         Return _current
       End Get
     End Property
-    Public Shared ReadOnly Property WorkingDatabase As Database
-      Get
-        Return Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database
-      End Get
-    End Property
-    ''' <summary>The stand-in host's own key below HKEY_CURRENT_USER.</summary>
-    Public ReadOnly Property UserRegistryProductRootKey As String
-      Get
-        Return "Software\CadHost\CadHost\V23x" & (IntPtr.Size * 8) & "\en_US"
-      End Get
-    End Property
     Private Shared _working As Database
     ''' <summary>The active drawing's database, unless another has been made the working one.</summary>
     ''' <summary>The active document's drawing, unless another was made the working one.</summary>
@@ -414,6 +403,12 @@ Namespace Teigha.DatabaseServices
       Set(value As Database)
         _working = If(value Is Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database, Nothing, value)
       End Set
+    End Property
+    ''' <summary>The stand-in host's own key below HKEY_CURRENT_USER.</summary>
+    Public ReadOnly Property UserRegistryProductRootKey As String
+      Get
+        Return "Software\CadHost\CadHost\V23x" & (IntPtr.Size * 8) & "\en_US"
+      End Get
     End Property
   End Class
 End Namespace
