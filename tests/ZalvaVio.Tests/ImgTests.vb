@@ -590,4 +590,16 @@ Public Class ImgTests
     Assert.IsType(Of EntryPointNotFoundException)(Err.InnerException)
     Frm.Dispose()
   End Sub
+
+  ''' <summary>ImgVecSng: OK wants a picture file; with one, it runs the outside vectorizer, which is not here.</summary>
+  <Fact>
+  Public Sub VectorizeNeedsFileAndVectorizer()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgVecSng")
+    Assert.Equal("Select an image file first!", MsgOf(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Ctl(Frm, "FilTxt").Text = ImageFile("RRB", "RRW")
+    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Assert.IsType(Of ComponentModel.Win32Exception)(Err.InnerException)
+    Frm.Dispose()
+  End Sub
 End Class
