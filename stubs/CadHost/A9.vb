@@ -346,6 +346,14 @@ Namespace Teigha.DatabaseServices
     Public Property PlotType As PlotType = PlotType.Layout
     Public Property PlotViewportBorders As Boolean
     Public Property StdScale As Double = 1
+    ''' <summary>Takes the plot settings of another page setup or layout (the settings only, not a layout's name, tab or space).</summary>
+    Public Sub CopyFrom(other As DBObject)
+      Dim src As PlotSettings = TryCast(other, PlotSettings)
+      If src Is Nothing Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+      For Each p As Reflection.PropertyInfo In GetType(PlotSettings).GetProperties(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.DeclaredOnly)
+        If p.CanRead AndAlso p.CanWrite Then p.SetValue(Me, p.GetValue(src))
+      Next
+    End Sub
     Friend Overrides ReadOnly Property DxfName As String
       Get
         Return "PLOTSETTINGS"

@@ -278,6 +278,7 @@ Namespace Bricscad.ApplicationServices
     ''' <summary>Session-wide system variables; those kept in the drawing are read from the active database.</summary>
     Private Shared ReadOnly _vars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
       {"CTABLESTYLE", "Standard"},
+      {"MYDOCUMENTSPREFIX", Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & IO.Path.DirectorySeparatorChar},
       {"LOGINNAME", Environment.UserName}, {"VIEWTWIST", 0.0}, {"LAYOUTREGENCTL", CShort(2)}, {"CMDECHO", CShort(1)},
       {"FILEDIA", CShort(1)}, {"OSMODE", CShort(4133)}, {"ORTHOMODE", CShort(0)}, {"PICKFIRST", CShort(1)},
       {"PRODUCT", "CadHost"}, {"PLATFORM", "Stand-in " & Environment.OSVersion.ToString}, {"ACADVER", "23.0"},
@@ -348,6 +349,7 @@ Namespace Bricscad.ApplicationServices
       If Not _vars.ContainsKey(name) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
       Dim old As Object = _vars(name)
       _vars(name) = If(old Is Nothing, value, Convert.ChangeType(value, old.GetType, Globalization.CultureInfo.InvariantCulture))
+      A16VarChanged(name)
     End Sub
     Public Shared Function ShowModalDialog(form As Form) As DialogResult
       Return form.ShowDialog()

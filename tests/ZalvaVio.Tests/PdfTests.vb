@@ -6,16 +6,16 @@ Imports Teigha.Geometry
 Imports ZalvaVio
 
 ''' <summary>
-''' PDF and plotting jobs: the PDF manager (ImpPdfFil, GenPdfMan), the PDF image import (ImgPdfImp)
-''' and the plot dialogs (GenPltFil, GenPltMrg), run behind the licence gate as the commands run them.
+''' PDF and plotting jobs: the PDF manager (ImpPdfFil, GenPdfMan), the PDF image import (ImgPdfImp),
+''' images to PDF (ImgPdfExp, ImgPdfToo) and the plot dialogs (GenPltFil, GenPltMrg), run behind the
+''' licence gate as the commands run them.
 ''' Test PDFs are written here in plain PDF (Helvetica text, stroked and filled paths, RGB images).
 ''' </summary>
 Public Class PdfTests
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "a11pdf")
+  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a11pdf")).FullName
 
   ''' <summary>A PDF of US-letter pages (612 x 792) with the content streams given; Images are square RGB images /Im1, /Im2 ... of the sizes given, on every page.</summary>
   Private Shared Function MakePdf(Name As String, Pages As String(), Optional Images As Integer() = Nothing) As String
-    Directory.CreateDirectory(WrkDir)
     Images = If(Images, New Integer() {})
     Dim Objs As New List(Of String) From {"<< /Type /Catalog /Pages 2 0 R >>", "", "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica >>"}
     Dim XObj As New StringBuilder
@@ -56,11 +56,16 @@ Public Class PdfTests
   ''' Runs the action and answers the windows it opens: a message box is closed (as by Esc); a file
   ''' dialog takes the next reply as its file name(s) and is accepted (cancelled when none is left);
   ''' an input box takes the next reply (Nothing keeps its default) and is accepted. Returns the
-  ''' message texts, file dialog titles and input prompts in the order they came.
+  ''' message texts, file dialog titles and input prompts in the order they came (also kept in Seen
+  ''' when given, for an action that throws).
   ''' </summary>
-  Private Shared Function Answer(Replies As String(), Act As Action) As List(Of String)
-    Dim Seen As New List(Of String), Done As New HashSet(Of Form), Nxt As Integer = 0
+  Private Shared Function Answer(Replies As String(), Act As Action, Optional Seen As List(Of String) = Nothing) As List(Of String)
+    If Seen Is Nothing Then Seen = New List(Of String)
+    Dim Done As New HashSet(Of Form), Nxt As Integer = 0
     Dim Inst As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    ' A file dialog that names no folder opens in Mono's last one (kept per user): the test folder,
+    ' not a crowded one that other runs left there.
+    GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", WrkDir})
     Using Tmr As New Timer With {.Interval = 50}
       AddHandler Tmr.Tick,
         Sub()
@@ -96,8 +101,8 @@ Public Class PdfTests
   End Function
 
   ''' <summary>Calls the form's event handler of the name, as its control's event does.</summary>
-  Private Shared Sub Handler(Frm As Object, Name As String, Optional Args As EventArgs = Nothing)
-    Frm.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Frm, {Nothing, If(Args, EventArgs.Empty)})
+  Private Shared Sub Handler(Frm As Object, Name As String)
+    Frm.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Frm, {Nothing, EventArgs.Empty})
   End Sub
 
   Private Shared Function ModelObjects(Dwg As Drawing) As List(Of Entity)
@@ -227,5 +232,209 @@ Public Class PdfTests
       Assert.True(Frm.Visible)
     End Using
     Assert.Empty(ModelObjects(Dwg).OfType(Of RasterImage))
+  End Sub
+
+  ''' <summary>Adds blocks to the drawing, each with the attribute tags given, and one reference to each; returns the references' handles.</summary>
+  Private Shared Function AddInserts(Dwg As Drawing, Blocks As Dictionary(Of String, String())) As List(Of String)
+    Dim Hnds As New List(Of String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each Blk In Blocks
+        Dim BlkRec As New BlockTableRecord With {.Name = Blk.Key}
+        Bt.Add(BlkRec) : Tr.AddNewlyCreatedDBObject(BlkRec, True)
+        BlkRec.AppendEntity(New Circle(Point3d.Origin, Vector3d.ZAxis, 1))
+        For Each Tag As String In Blk.Value
+          BlkRec.AppendEntity(New AttributeDefinition(Point3d.Origin, "?", Tag, Tag, ObjectId.Null))
+        Next
+        Hnds.Add(SupExtBlockRec.AddInsert(Ms, BlkRec, New Point3d(Hnds.Count * 10, 50, 0), 1, 0, Nothing).Handle.ToString)
+      Next
+      Tr.Commit()
+    End Using
+    Return Hnds
+  End Function
+
+  ''' <summary>
+  ''' GenPltFil's dialog (PlotFileMgr): plot files join the list with the port, copies and pause set;
+  ''' the list is saved to a file and read back; OK skips a plot file that is not there and closes.
+  ''' (Sending a file to a port runs "cmd /c copy" and lists ports with winspool.drv: Windows only.)
+  ''' </summary>
+  <Fact>
+  Public Sub PlotFileListIsSavedAndReadBack()
+    Dim Dwg As New Drawing
+    Dim PltOne As String = Path.Combine(WrkDir, "one.plt"), PltTwo As String = Path.Combine(WrkDir, "two.plt"), LstFil As String = Path.Combine(WrkDir, "plots.pfd")
+    File.WriteAllText(PltOne, "plot") : File.WriteAllText(PltTwo, "plot")
+    File.Delete(LstFil)
+    Using Frm As New PlotFileMgr
+      Frm.PrtLst.Text = "LPT1:" : Frm.NumCpy.Text = "2" : Frm.PauSec.Text = "0"
+      Dim PrcGrd As DataGridView = Frm.Controls.Find("PrcGrd", True).Single
+      Assert.Equal({"Select Files"}, Answer({"""" & PltOne & """ """ & PltTwo & """"}, Sub() Handler(Frm, "AddPlt_Click")))
+      Assert.Equal({"Designate Output File"}, Answer({LstFil}, Sub() Handler(Frm, "SavLst_Click")))
+      Handler(Frm, "NewLst_Click")
+      Assert.Equal(0, PrcGrd.Rows.Cast(Of DataGridViewRow).Count(Function(Row) Not Row.IsNewRow))
+      Assert.Equal({"Select Data Source"}, Answer({LstFil}, Sub() Handler(Frm, "OpnLst_Click")))
+      Assert.Equal({PltOne, "LPT1:", "2", "0"}, PrcGrd.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(Cel) CStr(Cel.Value)))
+      Assert.Equal(PltTwo, PrcGrd(0, 1).Value)
+      File.Delete(PltOne) : File.Delete(PltTwo)
+      Assert.Contains("Sending Plot Files", Drawing.Feed("", Sub() Handler(Frm, "Accept_Click")))
+      Assert.True(Frm.IsDisposed)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' GenPltMrg's dialog (PlotMailMerge): the blocks of the current space whose references carry
+  ''' attributes are listed; a pick of a reference chooses its block (other objects are refused);
+  ''' a data source's first table fills the grid and the file-name field list; a drawing without such
+  ''' references says so and keeps OK off.
+  ''' </summary>
+  <Fact>
+  Public Sub MailMergeListsAttributedBlocksAndData()
+    Dim Dwg As New Drawing
+    Dim Hnds As List(Of String) = AddInserts(Dwg, New Dictionary(Of String, String()) From {{"NORTH", {}}, {"TITLE", {"WELL", "DATE"}}, {"STAMP", {"BY"}}})
+    Dim CsvFil As String = Path.Combine(WrkDir, "wells.csv")
+    File.WriteAllText(CsvFil, "WellName,Depth" & vbCrLf & "W-1,120" & vbCrLf & "W-2,80" & vbCrLf)
+    Using Frm As New PlotMailMerge
+      Frm.Show() : Application.DoEvents()
+      Dim BlkLst As ComboBox = Frm.Controls.Find("BlkLst", True).Single
+      Assert.Equal({"STAMP", "TITLE"}, BlkLst.Items.Cast(Of String))
+      Assert.Equal("STAMP", BlkLst.Text)
+      Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Hnds(1) & vbLf, Sub() Handler(Frm, "InsSel_Click"))
+      Assert.Contains("Select only INSERT objects !!!", Out)
+      Assert.Equal("TITLE", BlkLst.Text)
+      Drawing.Feed("", Sub() Answer({CsvFil}, Sub() Handler(Frm, "TbrOpn_Click")))
+      Dim PltFld As ComboBox = Frm.Controls.Find("PltFld", True).Single
+      Assert.Equal({"Depth", "WellName"}, PltFld.Items.Cast(Of String))
+      Assert.Equal(2, CType(Frm.Controls.Find("PrcGrd", True).Single, DataGridView).Rows.Cast(Of DataGridViewRow).Count(Function(Row) Not Row.IsNewRow))
+    End Using
+    Dim Empty As New Drawing
+    Using Frm As New PlotMailMerge
+      Assert.Equal({"No inserts with attributes found"}, Answer({}, Sub() Frm.Show()))
+      Assert.False(Frm.Accept.Enabled)
+    End Using
+  End Sub
+
+  ''' <summary>What the import reads by default: paths, fills, texts and images, each of more than TotPix pixels, as PNG beside the PDF.</summary>
+  Private Shared Function Specs(Optional CnvRnd As Boolean = False, Optional BakSol As Boolean = False, Optional TotPix As Integer = 0) As PdfReader.PdfProcSpecs
+    Return New PdfReader.PdfProcSpecs With {.ImpPth = True, .ImpFil = True, .ImpTxt = True, .ImpImg = True, .ImgExt = "PNG", .SubFol = "",
+                                            .CnvRnd = CnvRnd, .BakSol = BakSol, .TotPix = TotPix}
+  End Function
+
+  Private Shared Sub Near(X As Double, Y As Double, Pnt As GenTypeDef.PointXYZ)
+    Assert.True(Math.Abs(Pnt.X - X) < 0.01 AndAlso Math.Abs(Pnt.Y - Y) < 0.01, "expected " & X & "," & Y & " got " & Pnt.X & "," & Pnt.Y)
+  End Sub
+
+  ''' <summary>
+  ''' With CnvRnd a closed round path is read as a circle (centre, mean radius) and an open one as an
+  ''' arc through its first, middle and last point; a square stays a polyline.
+  ''' </summary>
+  <Fact>
+  Public Sub RoundPathsBecomeCirclesAndArcs()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("round", {"350 400 m 350 427.614 327.614 450 300 450 c 272.386 450 250 427.614 250 400 c 250 372.386 272.386 350 300 350 c 327.614 350 350 372.386 350 400 c S " &
+                                             "400 100 m 400 127.614 422.386 150 450 150 c 477.614 150 500 127.614 500 100 c S 50 50 m 80 50 l 80 80 l 50 80 l h S"})
+    Dim Objs As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(CnvRnd:=True)))
+    ' Page Y runs up from the foot of the 792 high page, drawing Y up from its top.
+    Dim Cir As GenTypeDef.DsCircleX = Objs.OfType(Of GenTypeDef.DsCircleX).Single
+    Near(300, -392, Cir.CenPnt)
+    Assert.Equal(50, Cir.Radius, 1)
+    Dim Arc As GenTypeDef.DsArcX = Objs.OfType(Of GenTypeDef.DsArcX).Single
+    Near(450, -692, Arc.CenPnt)
+    Near(400, -692, Arc.BegPnt)
+    Near(500, -692, Arc.EndPnt)
+    Assert.Equal(50, Arc.Radius, 1)
+    Assert.True(Arc.ClkWis)
+    Assert.Equal(4, Objs.OfType(Of GenTypeDef.DsPolylineX).Single.VtxPts.Length)
+  End Sub
+
+  ''' <summary>A filled path is read as a solid hatch in its colour; a fill in the drawing's background colour only with BakSol.</summary>
+  <Fact>
+  Public Sub FillsInBackgroundColourNeedBakSol()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("fills", {"1 0 0 rg 100 100 50 50 re f 0 g 300 100 50 50 re f"})
+    Dim Objs As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs()))
+    Dim Hat As GenTypeDef.DsHatchX = Objs.OfType(Of GenTypeDef.DsHatchX).Single
+    Assert.Equal("SOLID", Hat.HpName)
+    Assert.Equal(RGB(255, 0, 0), Hat.Color)
+    Assert.Equal(5, Hat.PtsOut(0).Count)
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(BakSol:=True)))
+    Assert.Equal({RGB(255, 0, 0), 0}, Objs.OfType(Of GenTypeDef.DsHatchX).Select(Function(H) H.Color))
+  End Sub
+
+  ''' <summary>Images of more than TotPix pixels are written beside the PDF, named by page and image, and read at the box the page shows them in.</summary>
+  <Fact>
+  Public Sub ImagesOverMinimumAreWrittenBesideFile()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("tiles", {"q 100 0 0 100 72 600 cm /Im1 Do Q q 50 0 0 50 300 600 cm /Im2 Do Q"}, {20, 10})
+    Dim ImgFil As String = Path.Combine(WrkDir, "tiles (001-IM1).png")
+    File.Delete(ImgFil)
+    Dim Objs As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(TotPix:=300)))
+    Dim Img As GenTypeDef.DsImageX = Objs.OfType(Of GenTypeDef.DsImageX).Single
+    Assert.Equal(ImgFil, Img.ImgFil.Replace("\", "/"))
+    Assert.True(File.Exists(ImgFil))
+    Near(72, -192, Img.InsPnt)
+    Assert.Equal(100, Img.Width, 3)
+    Assert.Equal(100, Img.Height, 3)
+  End Sub
+
+  ''' <summary>A PNG file of one pixel, beside the test PDFs.</summary>
+  Private Shared Function MakePng(Name As String) As String
+    Dim PngFil As String = Path.Combine(WrkDir, Name & ".png")
+    File.WriteAllBytes(PngFil, System.Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mP8z8DwHwAFBQIAX8jx0gAAAABJRU5ErkJggg=="))
+    Return PngFil
+  End Function
+
+  ''' <summary>
+  ''' ImgPdfExp: each selected image becomes a page of the PDF named; an object that is no image is not
+  ''' taken, and with nothing taken the command stops before asking for a file.
+  ''' </summary>
+  <Fact>
+  Public Sub ImageExportMakesPagePerImage()
+    Dim Dwg As New Drawing
+    Dim OutPdf As String = Path.Combine(WrkDir, "tiles-out.pdf")
+    File.Delete(OutPdf)
+    Dim Hnds As New List(Of String)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each Nam As String In {"tileA", "tileB"}
+        Dim ImgDef As RasterImageDef = SupExtDatabase.ImageLoad(Dwg.Doc.Database, MakePng(Nam))
+        Hnds.Add(SupExtBlockRec.AddImage(Ms, ImgDef, New Point3d(Hnds.Count * 10, 0, 0), 10).Handle.ToString)
+      Next
+      Tr.Commit()
+    End Using
+    Dim Seen As List(Of String) = Nothing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() Seen = Answer({OutPdf}, AddressOf ImgCmdUtils.PdfExport))
+    Assert.Empty(Seen)
+    Drawing.Feed(String.Join(" ", Hnds) & vbLf, Sub() Seen = Answer({OutPdf}, AddressOf ImgCmdUtils.PdfExport))
+    Assert.Equal({"Specify Document File"}, Seen)
+    Using PdfDoc As New O2S.Components.PDF4NET.PDFDocument(OutPdf)
+      Assert.Equal(2, PdfDoc.Pages.Count)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' ImgPdfToo, option 1: the image files chosen become the pages of the PDF named (opening it with
+  ''' the program for PDF files then fails here: there is none); an option other than 1 or 2 does nothing.
+  ''' </summary>
+  <Fact>
+  Public Sub PdfToolsBuildsFileFromImages()
+    Dim Dwg As New Drawing
+    Dim OutPdf As String = Path.Combine(WrkDir, "images-out.pdf")
+    File.Delete(OutPdf)
+    Dim ImgOne As String = MakePng("imgOne"), ImgTwo As String = MakePng("imgTwo")
+    Dim Seen As List(Of String) = Nothing
+    Drawing.Feed("3" & vbLf, Sub() Seen = Answer({}, AddressOf ImgCmdUtils.PdfTools))
+    Assert.Empty(Seen)
+    Dim Err As Exception = Nothing
+    Seen = New List(Of String)
+    Dim Out As String = Drawing.Feed("1" & vbLf, Sub() Err = Record.Exception(Sub() Answer({"""" & ImgOne & """ """ & ImgTwo & """", OutPdf}, AddressOf ImgCmdUtils.PdfTools, Seen)))
+    Assert.Equal({"Select Image Files", "Specify Document File"}, Seen)
+    Assert.Contains("DS> Building PDF File ... ", Out)
+    Using PdfDoc As New O2S.Components.PDF4NET.PDFDocument(OutPdf)
+      Assert.Equal(2, PdfDoc.Pages.Count)
+    End Using
+    Assert.IsType(Of System.ComponentModel.Win32Exception)(Err)
   End Sub
 End Class
