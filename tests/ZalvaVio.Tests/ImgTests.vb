@@ -7,6 +7,7 @@ Imports ZalvaVio
 ' controls and bitmaps are reached late-bound (Option Strict Off).
 Public Class ImgTests
   Private Const Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
+  Private Declare Function unlink Lib "libc" (Path As String) As Integer
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
   ''' <summary>A dialog of the plug-in, made (not shown) as its command makes it.</summary>
@@ -73,16 +74,18 @@ Public Class ImgTests
   ''' <summary>A drawing (a line, a circle, a text) with an image of the file at each lower left corner given, 30 by 20 units.</summary>
   Private Shared Function ImageDrawing(Fil As String, ParamArray Corners() As Point3d) As KeyValuePair(Of Drawing, List(Of ObjectId))
     Dim Dwg As New Drawing
-    Dim Ids As New List(Of ObjectId)
+    Return New KeyValuePair(Of Drawing, List(Of ObjectId))(Dwg, Corners.Select(Function(p) AddImage(Dwg, Fil, p)).ToList)
+  End Function
+
+  ''' <summary>Adds an image of the file, 30 by 20 units, at the lower left corner given.</summary>
+  Private Shared Function AddImage(Dwg As Drawing, Fil As String, Pnt As Point3d) As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Def As RasterImageDef = SupExtDatabase.ImageLoad(Dwg.Doc.Database, Fil)
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      For Each Pnt As Point3d In Corners
-        Ids.Add(SupExtBlockRec.AddImage(Ms, Def, Pnt, 30, 20).ObjectId)
-      Next
+      Dim Id As ObjectId = SupExtBlockRec.AddImage(Ms, Def, Pnt, 30, 20).ObjectId
       Tr.Commit()
+      Return Id
     End Using
-    Return New KeyValuePair(Of Drawing, List(Of ObjectId))(Dwg, Ids)
   End Function
 
   Private Shared Function HandleText(Ids As IEnumerable(Of ObjectId)) As String
@@ -287,5 +290,316 @@ Public Class ImgTests
     Assert.Contains("Total of (1) world files created.", Out)
     Dim Lines() As Double = File.ReadAllLines(Path.ChangeExtension(Fil, ".pgw")).Select(Function(l) Double.Parse(l, Globalization.CultureInfo.InvariantCulture)).ToArray
     Assert.Equal({10.0, 0.0, 0.0, -10.0, 5.0, 27.0}, Lines)
+  End Sub
+
+  ''' <summary>ImgConMul: two tiles side by side become one image of both pictures; the absorbed tile is erased.</summary>
+  <Fact>
+  Public Sub ConsolidateJoinsTiles()
+    Dim Img = ImageDrawing(ImageFile("RRR", "RRR"), New Point3d(0, 0, 0))
+    Img.Value.Add(AddImage(Img.Key, ImageFile("BBB", "BBB"), New Point3d(30, 0, 0)))
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "0.001" & vbLf, AddressOf ImgCmdUtils.Consolidate)
+    Dim Left As RasterImage = ModelEntities(Of RasterImage)(Img.Key).Single
+    Assert.Equal(6, Left.ImageWidth)
+    Assert.Equal(60.0, Left.Width, 6)
+    Assert.Equal(-16776961, PixelOf(Img.Key, Left.ObjectId, 4, 1))
+  End Sub
+
+  ''' <summary>ImgMulPrc: the chosen filter runs over each selected image's picture, saved to a new file of its definition.</summary>
+  <Fact>
+  Public Sub ProcessorFiltersPictures()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
+    Img.Value.Add(AddImage(Img.Key, ImageFile("RRB", "RRW"), New Point3d(100, 0, 0)))
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "Color" & vbLf & "Negative" & vbLf, AddressOf ImgCmdUtils.Processor)
+    Assert.Equal(-16711681, PixelOf(Img.Key, Img.Value(1), 0, 0))
+    Assert.Equal(-16777216, PixelOf(Img.Key, Img.Value(1), 2, 1))
+  End Sub
+
+  ''' <summary>ImgAppEdt: with no editor registered for the picture's type, the command says so.</summary>
+  <Fact>
+  Public Sub LaunchEditorNeedsRegisteredEditor()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Assert.Contains("No Editor Application Defined For [PNG] Extension", Drawing.Feed(Img.Value(1).Handle.ToString & vbLf, AddressOf ImgCmdUtils.LaunchEditor))
+  End Sub
+
+  ''' <summary>ImgClpCpy: the picked image's picture goes to the clipboard.</summary>
+  <Fact>
+  Public Sub ClipCopyPutsPictureOnClipboard()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
+  End Sub
+
+  ''' <summary>ImgAttFil: the chosen picture is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units).</summary>
+  <Fact>
+  Public Sub AttachPlacesPicture()
+    Dim Dwg As New Drawing
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Frm As Object = Dialog("ImgAttach")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Frm.GetType.GetField("ImgFil", Any).SetValue(Frm, Fil)
+    Ctl(Frm, "InsHor").Text = "5" : Ctl(Frm, "InsVer").Text = "7"
+    Ctl(Frm, "RotAng").Text = "90" : Ctl(Frm, "SclFac").Text = "96"
+    Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+    Frm.Dispose()
+    Dim Ref As RasterImage = ModelEntities(Of RasterImage)(Dwg).Single
+    Near(New Point3d(5, 7, 0), Ref.Origin)
+    Assert.Equal(0.0, Ref.U.X, 6)
+    Assert.Equal(1.5, Ref.Width / Ref.Height, 6)
+    Assert.Equal(3.0, Ref.Width, 6)
+  End Sub
+
+  ''' <summary>
+  ''' ImgSplMul: the picture is cut into row and column tiles saved beside it. The file names are built
+  ''' with "\" and saved by GDI+, which Mono does not map: the tiles land as "/tmp\name (Rnn-Cnn).png".
+  ''' </summary>
+  <Fact>
+  Public Sub SplitCutsPictureIntoTiles()
+    Dim Fil As String = ImageFile("RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "WWWWWWWW", "WWWWWWWW")
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgSplit")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Frm.GetType.GetField("FilNam", Any).SetValue(Frm, Fil)
+    Frm.GetType.GetField("WrkBmp", Any).SetValue(Frm, Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fil))
+    Run(Frm, "AppSpl_Click", Nothing, EventArgs.Empty)
+    Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Frm.Dispose()
+    Dim Root As String = Path.GetDirectoryName(Fil) & "\" & Path.GetFileNameWithoutExtension(Fil)
+    Dim Tiles As List(Of String) = Directory.GetFiles("/").Where(Function(f) f.StartsWith("/" & Root.TrimStart("/"c) & " (R")).ToList
+    Assert.Equal(4, Tiles.Count)
+    Dim Tile As String = Tiles.Single(Function(f) f.EndsWith("(R01-C02).png"))
+    ' Read and removed by their literal names (GDI+ and libc, which MONO_IOMAP leaves alone).
+    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Tile)
+    Assert.Equal(3, CInt(Bmp.Width))
+    Assert.Equal(4, CInt(Bmp.Height))
+    Assert.Equal(-16776961, CInt(Bmp.GetPixel(0, 0).ToArgb))
+    Bmp.Dispose()
+    Tiles.ForEach(Sub(f) unlink(f))
+  End Sub
+
+  ''' <summary>ImgJoiMul: the grid's pictures are joined into one, each row as tall and each column as wide as its largest picture.</summary>
+  <Fact>
+  Public Sub JoinComposesGrid()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgJoin")
+    Run(Frm, "ColAdd_Click", Nothing, EventArgs.Empty)
+    Run(Frm, "RowAdd_Click", Nothing, EventArgs.Empty)
+    Dim Grd As Object = Ctl(Frm, "PrcGrd")
+    Grd.Item(0, 0).Value = ImageFile("RRR", "RRR")
+    Grd.Item(1, 0).Value = ImageFile("B", "B", "B")
+    Drawing.Feed("", Sub() Run(Frm, "ResGen_Click", Nothing, EventArgs.Empty))
+    Dim Res As Object = Ctl(Frm, "TmpBmp")
+    Assert.Equal(4, CInt(Res.Width))
+    Assert.Equal(3, CInt(Res.Height))
+    Assert.Equal(-16776961, CInt(Res.GetPixel(3, 2).ToArgb))
+    Assert.Equal(-1, CInt(Res.GetPixel(0, 2).ToArgb))
+    Frm.Dispose()
+  End Sub
+
+  ''' <summary>ImgBatPrc: each listed picture is processed (here inverted) and written back over its file.</summary>
+  <Fact>
+  Public Sub ProcessorDialogInvertsFiles()
+    Dim Dwg As New Drawing
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Frm As Object = Dialog("ImgProcessor")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Ctl(Frm, "PrcLst").Items.Add(Fil)
+    Ctl(Frm, "ColInv").Checked = True
+    Drawing.Feed("", Sub() Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
+    Frm.Dispose()
+    Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
+      Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
+      Assert.Equal(-16711681, CInt(Bmp.GetPixel(0, 0).ToArgb))
+      Bmp.Dispose()
+    End Using
+  End Sub
+
+  ''' <summary>ImgLnkBro: the palette lists the drawing's image files, found or missing; a missing one is relinked to another file.</summary>
+  <Fact>
+  Public Sub BrowseListsAndRelinks()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
+    Dim Gone As String = ImageFile("B")
+    Img.Value.Add(AddImage(Img.Key, Gone, New Point3d(100, 0, 0)))
+    File.Delete(Gone)
+    Dim Pal As Object = Dialog("ImgBrowse")
+    Pal.CreateControl()
+    Dim Lst As Object = Ctl(Pal, "LnkLst")
+    Assert.Equal(2, CInt(Lst.Items.Count))
+    Dim Row As Object = Enumerable.Range(0, 2).Select(Function(i) Lst.Items(i)).Single(Function(r) r.SubItems(1).Text = "Missing")
+    Row.Selected = True
+    Dim NewFil As String = ImageFile("BBBB")
+    Run(Pal, "Relink", NewFil)
+    Assert.Equal(0, Enumerable.Range(0, 2).Count(Function(i) Lst.Items(i).SubItems(1).Text = "Missing"))
+    Pal.Dispose()
+    Assert.Equal(4, Img.Key.Open(Of RasterImage)(Img.Value(1)).ImageWidth)
+  End Sub
+
+  ''' <summary>
+  ''' ImgExiEdt: Save is off until a picture is chosen; the chosen picture's tags are listed and the
+  ''' picture is written back in its format. (Mono's GDI+ reads and writes no Exif tags.)
+  ''' </summary>
+  <Fact>
+  Public Sub ExifEditorLoadsAndSaves()
+    Dim Dwg As New Drawing
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Frm As Object = Dialog("ImgExifEditor")
+    Assert.False(CBool(Ctl(Frm, "Accept").Enabled))
+    Run(Frm, "TagsLoad", Fil)
+    Assert.True(CBool(Ctl(Frm, "Accept").Enabled))
+    Assert.Equal(Fil, CStr(Ctl(Frm, "FilTxt").Text))
+    Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+    Frm.Dispose()
+    Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
+      Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
+      Assert.Equal(-16776961, CInt(Bmp.GetPixel(2, 0).ToArgb))
+      Bmp.Dispose()
+    End Using
+  End Sub
+
+  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images are replaced by references scaled to their size.</summary>
+  <Fact>
+  Public Sub BindMultipleReplacesImagesByBlocks()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Frm As Object = Dialog("ImgBindMul")
+    Frm.CreateControl()
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Ctl(Frm, "ColTol").Text = "0"
+    Ctl(Frm, "OptMth").SelectedIndex = 0
+    Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Frm.Dispose()
+    Assert.Empty(ModelEntities(Of RasterImage)(Img.Key))
+    Dim Refs As List(Of BlockReference) = ModelEntities(Of BlockReference)(Img.Key)
+    Assert.Equal(2, Refs.Count)
+    Near(New Point3d(100, 0, 0), Refs.Single(Function(r) r.Position.X > 50).Position)
+    Assert.Equal(10.0, Refs(0).ScaleFactors.X, 6)
+    Assert.Equal(2, BlockRefs(Img.Key, Refs(0).Name).Count)
+  End Sub
+
+  ''' <summary>
+  ''' ImgPikEdt: the picked image's picture opens in the editor and is inverted; in line mode a press
+  ''' on the picture (PicBox.MouseDown, joined here) starts a line that the release draws, one undo step.
+  ''' </summary>
+  <Fact>
+  Public Sub EditorOpensPickedPictureAndDraws()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Frm As Object = Dialog("ImgEditor")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Feed(Img.Value(1).Handle.ToString & vbLf, Sub() Run(Frm, "ImgPik_Click", Nothing, EventArgs.Empty))
+    Dim Pic As Object = Ctl(Frm, "PicBox")
+    Assert.Equal(3, CInt(Pic.Image.Width))
+    Run(Frm, "MnuInv_Click", Nothing, EventArgs.Empty)
+    Assert.Equal(-16711681, CInt(Pic.Image.GetPixel(0, 0).ToArgb))
+    Ctl(Frm, "DisMod").Checked = True
+    Run(Frm, "DisMod_Click", Nothing, EventArgs.Empty)
+    Run(Frm, "ModLin_Click", Nothing, EventArgs.Empty)
+    Dim Bak As Object = Ctl(Frm, "BakCol")
+    Dim Steps As Integer = Bak.Count
+    Dim Press As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 1, 0)
+    Run(Frm, "PicBox_MouseUp", Pic, Press)
+    Assert.Equal(Steps, CInt(Bak.Count))
+    Run(Frm, "PicBox_MouseDown", Pic, Press)
+    Run(Frm, "PicBox_MouseUp", Pic, Press)
+    Assert.Equal(Steps + 1, CInt(Bak.Count))
+    Frm.Dispose()
+  End Sub
+
+  ''' <summary>Answers the next modal dialog of the type named, once it is up, by the action given (run on its message loop).</summary>
+  Private Shared Sub OnDialog(TypNam As String, Act As Action(Of Object))
+    Dim Hnd As EventHandler = Nothing
+    Hnd = Sub(s, e)
+            Dim Frm As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(f) f.GetType.Name = TypNam AndAlso f.Visible AndAlso f.IsHandleCreated)
+            If Frm Is Nothing Then Exit Sub
+            RemoveHandler System.Windows.Forms.Application.Idle, Hnd
+            Act(Frm)
+          End Sub
+    AddHandler System.Windows.Forms.Application.Idle, Hnd
+  End Sub
+
+  ''' <summary>ImgPurDef: the chosen definitions go, with every image that shows them.</summary>
+  <Fact>
+  Public Sub PurgeByDefsRemovesChosenDefinitions()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Dim Keep As ObjectId = AddImage(Img.Key, ImageFile("B"), New Point3d(200, 0, 0))
+    Dim DefNam As String = Img.Key.Open(Of RasterImage)(Img.Value(0)).Name
+    OnDialog("GenSelectCls", Sub(f)
+                               Ctl(f, "LstBox").SelectedItems.Add(DefNam)
+                               f.DialogResult = System.Windows.Forms.DialogResult.OK
+                             End Sub)
+    Dim Out As String = Drawing.Feed("", AddressOf ImgCmdUtils.PurgeByDefs)
+    Assert.Contains("Total of (2) Referenced, (0) Orphaned Images Removed", Out)
+    Assert.Equal({Keep}, ModelEntities(Of RasterImage)(Img.Key).Select(Function(r) r.ObjectId).ToArray)
+  End Sub
+
+  ''' <summary>Runs the action; the message box it shows is read and closed. Returns the box's text ("" when none came).</summary>
+  Private Shared Function MsgOf(Act As Action) As String
+    Dim Txt As String = ""
+    OnDialog("MessageBoxForm", Sub(f)
+                                 Txt = CStr(f.GetType.GetField("msgbox_text", Any).GetValue(f))
+                                 f.Close()
+                               End Sub)
+    Drawing.Feed("", Act)
+    Return Txt
+  End Function
+
+  ''' <summary>The image commands that pick one image say so when the drawing has none; the dialogs say so when there is nothing to do.</summary>
+  <Fact>
+  Public Sub NothingToWorkOnIsSaid()
+    Dim Dwg As New Drawing
+    Assert.Equal("Current Drawing Contains No Images", MsgOf(AddressOf ImgCmdUtils.ClearAreas))
+    Assert.Equal("Current Drawing Contains No Images", MsgOf(AddressOf ImgCmdUtils.WindowsView))
+    Dim Spl As Object = Dialog("ImgSplit")
+    Assert.Equal("Nothing to do!", MsgOf(Sub() Run(Spl, "Accept_Click", Nothing, EventArgs.Empty)))
+    Spl.Dispose()
+    Dim Prc As Object = Dialog("ImgProcessor")
+    Assert.Equal("Nothing To Do!", MsgOf(Sub() Run(Prc, "StartStop_Click", Nothing, EventArgs.Empty)))
+    Prc.Dispose()
+  End Sub
+
+  ''' <summary>ImgVueWin: an image whose file is gone is reported.</summary>
+  <Fact>
+  Public Sub WindowsViewNeedsFile()
+    Dim Gone As String = ImageFile("B")
+    Dim Img = ImageDrawing(Gone, New Point3d(0, 0, 0))
+    File.Delete(Gone)
+    Assert.Equal("Cannot Find Image", MsgOf(AddressOf ImgCmdUtils.WindowsView))
+  End Sub
+
+  ''' <summary>ImgBndBlk: a block name already in the drawing is refused and nothing is built.</summary>
+  <Fact>
+  Public Sub BindSingleRefusesTakenName()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgBindSng")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Ctl(Frm, "ColTol").SelectedIndex = 0
+    Run(Frm, "ViewLoad", ImageFile("RRB", "RRW"))
+    Ctl(Frm, "BlkFld").Text = "*Model_Space"
+    Assert.Equal("Block Name Already Exists!", MsgOf(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Frm.Dispose()
+  End Sub
+
+  ''' <summary>
+  ''' ImgCapIns: the dialog opens on the drawing's extents; the capture copies screen pixels of the
+  ''' drawing window and stops at user32's ClientToScreen, which Mono lacks.
+  ''' </summary>
+  <Fact>
+  Public Sub CaptureStopsAtWindowsCall()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgCaptureIns")
+    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Assert.Equal("0", CStr(Ctl(Frm, "TarLLX").Text))
+    Assert.Equal("12", CStr(Ctl(Frm, "TarURY").Text))
+    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Assert.IsType(Of EntryPointNotFoundException)(Err.InnerException)
+    Frm.Dispose()
+  End Sub
+
+  ''' <summary>ImgVecSng: OK wants a picture file; with one, it runs the outside vectorizer, which is not here.</summary>
+  <Fact>
+  Public Sub VectorizeNeedsFileAndVectorizer()
+    Dim Dwg As New Drawing
+    Dim Frm As Object = Dialog("ImgVecSng")
+    Assert.Equal("Select an image file first!", MsgOf(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Ctl(Frm, "FilTxt").Text = ImageFile("RRB", "RRW")
+    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Assert.IsType(Of ComponentModel.Win32Exception)(Err.InnerException)
+    Frm.Dispose()
   End Sub
 End Class
