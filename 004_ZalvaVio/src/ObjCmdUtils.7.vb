@@ -13,12 +13,12 @@ Imports Autodesk.AutoCAD.Runtime
 Imports Autodesk.AutoCAD.Colors
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.EditorInput
-Imports Autodesk.AutoCAD.DatabaseServices
+Imports Teigha.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 
-Imports Ap = Autodesk.AutoCAD.ApplicationServices
-Imports Db = Autodesk.AutoCAD.DatabaseServices
-Imports Ed = Autodesk.AutoCAD.EditorInput
+Imports Ap = Bricscad.ApplicationServices
+Imports Db = Teigha.DatabaseServices
+Imports Ed = Bricscad.EditorInput
 Imports Gm = Autodesk.AutoCAD.Geometry
 Imports Rt = Autodesk.AutoCAD.Runtime
 
@@ -407,7 +407,7 @@ Partial Public Module ObjCmdUtils
 
             Try
                 Dim oid As Db.ObjectId = db.GetObjectId(False, New Db.Handle(objId), 0)
-                Dim ent As Db.Entity = tra.GetObject(oid, Db.OpenMode.ForWrite)
+                Dim ent As Db.Entity = tra.GetObject(oid, OpenMode.ForWrite)
                 If ent.Hyperlinks.Count > 0 Then
                     For Each Hpl As Db.HyperLink In ent.Hyperlinks
                         fulNam = Hpl.Name

@@ -1,7 +1,7 @@
 Imports DotNetSupp
-Imports Autodesk.AutoCAD.ApplicationServices.Application
+Imports Bricscad.ApplicationServices.Application
 Imports Autodesk.AutoCAD.EditorInput
-Imports Autodesk.AutoCAD.DatabaseServices
+Imports Teigha.DatabaseServices
 Imports Autodesk.AutoCAD.Geometry
 Imports ACW = Autodesk.AutoCAD.Windows
 
@@ -134,7 +134,7 @@ Partial Public Module ObjCmdUtils
     ' The second button, No, is the default, so Enter cancels.
     If MessageBox.Show(MsgStr, "ZalvaVio Strip Dependencies", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Return
 
-    Dim DWGd As Database = Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
+    Dim DWGd As Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
 
     Using TR As Transaction = DWGd.TransactionManager.StartTransaction()
 

@@ -1,5 +1,5 @@
 Imports Autodesk.AutoCAD.ApplicationServices
-Imports Autodesk.AutoCAD.DatabaseServices
+Imports Teigha.DatabaseServices
 Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.Runtime
@@ -83,6 +83,7 @@ Public Module ObjCmdUtils
 
     End Sub
 
+#If False Then ' ScaleXYZ below repeats 007/ObjCmdUtils.6.vb, which is built
     '=====================================================================
     ' Scale model by arbitrary factors in X- and Y-direction and Z-elevation
     '=====================================================================
@@ -343,4 +344,5 @@ Public Module ObjCmdUtils
 
     End Sub
 
+#End If
 End Module

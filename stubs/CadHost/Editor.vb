@@ -19,6 +19,7 @@ Namespace Bricscad.EditorInput
     Modeless = 5027
     Keyword = -5005
     Other = -5010
+    RejectedInput = -5008
   End Enum
 
   Partial Public Class Keyword

@@ -54,4 +54,14 @@ Public Class Segment
   Public Function Reversed() As Segment
     Return New Segment(EndPnt, BegPnt, -BulFac)
   End Function
+
+  ''' <summary>True when a straight span's ends share their Y to Prec decimals.</summary>
+  Public Function IsHorz(ByVal Prec As Integer) As Boolean
+    Return BulFac = 0 AndAlso Math.Round(EndPnt.Y - BegPnt.Y, Prec) = 0
+  End Function
+
+  ''' <summary>True when a straight span's ends share their X to Prec decimals.</summary>
+  Public Function IsVert(ByVal Prec As Integer) As Boolean
+    Return BulFac = 0 AndAlso Math.Round(EndPnt.X - BegPnt.X, Prec) = 0
+  End Function
 End Class

@@ -35,4 +35,29 @@ Public Module SupExtUnits
     If FrmCod <= UnitMin OrElse ToCod <= UnitMin OrElse FrmCod > UnitMax OrElse ToCod > UnitMax Then Return 1.0
     Return UnitMeters(FrmCod) / UnitMeters(ToCod)
   End Function
+
+  ''' <summary>The unit codes by name.</summary>
+  Public Enum UnitEnum
+    Unitless = 0
+    Inches = 1
+    Feet = 2
+    Miles = 3
+    Millimeters = 4
+    Centimeters = 5
+    Meters = 6
+    Kilometers = 7
+    Microinches = 8
+    Mils = 9
+    Yards = 10
+    Angstroms = 11
+    Nanometers = 12
+    Microns = 13
+    Decimeters = 14
+    Dekameters = 15
+    Hectometers = 16
+    Gigameters = 17
+    AstronomicalUnits = 18
+    LightYears = 19
+    Parsecs = 20
+  End Enum
 End Module
