@@ -20,6 +20,30 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Database
+    ''' <summary>The handle that the next new object gets.</summary>
+    Public ReadOnly Property Handseed As Handle
+      Get
+        Return New Handle(NextHandle)
+      End Get
+    End Property
+    ''' <summary>The colour that new objects take (ByLayer in a new drawing).</summary>
+    Public Property Cecolor As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
+    ''' <summary>The scale of the line type that new objects take.</summary>
+    Public Property Celtscale As Double = 1.0
+    ''' <summary>The line weight that new objects take.</summary>
+    Public Property Celweight As LineWeight = LineWeight.ByLayer
+    Private _Celtype As ObjectId
+    ''' <summary>The line type that new objects take (ByLayer in a new drawing); it must be a line type of this drawing.</summary>
+    Public Property Celtype As ObjectId
+      Get
+        If _Celtype.IsNull Then Return CType(RawObject(LinetypeTableId), LinetypeTable)("ByLayer")
+        Return _Celtype
+      End Get
+      Set(value As ObjectId)
+        If value.Database IsNot Me OrElse Not TypeOf RawObject(value) Is LinetypeTableRecord Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
+        _Celtype = value
+      End Set
+    End Property
     ''' <summary>Detaches an external reference: its inserts in every block and its block record are erased.</summary>
     Public Sub DetachXref(xrefId As ObjectId)
       Dim rec As BlockTableRecord = TryCast(RawObject(xrefId), BlockTableRecord)

@@ -344,4 +344,26 @@ Public Module SupExtDatabase
     End Using
     Return RetDic
   End Function
+
+  ''' <summary>The id of the newest object of the drawing (the one with the highest handle).</summary>
+  Public Function LastObjectId(ByVal CurDbs As Database) As ObjectId
+    Dim ObjId As ObjectId = ObjectId.Null
+    For Hnd As Long = CurDbs.Handseed.Value - 1 To 1 Step -1
+      If CurDbs.TryGetObjectId(New Handle(Hnd), ObjId) Then Return ObjId
+    Next
+    Return ObjectId.Null
+  End Function
+
+  ''' <summary>The ids of the objects made after LstOid, only of the type ObjTyp when one is given.</summary>
+  Public Function NewObjectIds(ByVal CurDbs As Database, ByVal LstOid As ObjectId, ByVal ObjTyp As Type) As List(Of ObjectId)
+    Dim IdList As New List(Of ObjectId)
+    Dim ObjId As ObjectId
+    Dim HndBeg As Long = If(LstOid.IsNull, 1, LstOid.Handle.Value + 1)
+    For Hnd As Long = HndBeg To CurDbs.Handseed.Value - 1
+      If CurDbs.TryGetObjectId(New Handle(Hnd), ObjId) AndAlso Not ObjId.IsErased Then
+        If ObjTyp Is Nothing OrElse ObjId.ObjectClass.Name = RXClass.GetClass(ObjTyp).Name Then IdList.Add(ObjId)
+      End If
+    Next
+    Return IdList
+  End Function
 End Module

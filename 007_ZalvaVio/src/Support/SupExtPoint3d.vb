@@ -389,6 +389,16 @@ Namespace SupExt
     Public Function ToList(ByVal PntCol As Point2dCollection) As List(Of Point2d)
       Return PntCol.Cast(Of Point2d).ToList
     End Function
+
+    ''' <summary>The first point of the list.</summary>
+    Public Function First(ByVal PntLst As List(Of Point3d)) As Point3d
+      Return PntLst(0)
+    End Function
+
+    ''' <summary>The last point of the list.</summary>
+    Public Function Last(ByVal PntLst As List(Of Point3d)) As Point3d
+      Return PntLst(PntLst.Count - 1)
+    End Function
   End Module
 
   ''' <summary>Vector helpers of the plug-in (SupGenVector3d points here).</summary>
@@ -396,6 +406,13 @@ Namespace SupExt
     ''' <summary>True when the vector points down (an extrusion normal of -Z: the object is mirrored in plan).</summary>
     Public Function IsInverted(ByVal CurVec As Vector3d) As Boolean
       Return CurVec.Z < 0.0
+    End Function
+
+    ''' <summary>True when the vector points along +Z (the extrusion normal of an object drawn in plan).</summary>
+    Public Function IsNormal(ByVal CurVec As Vector3d) As Boolean
+      If CurVec.Length = 0 Then Return False
+      Dim UnitVec As Vector3d = CurVec.GetNormal
+      Return Math.Abs(UnitVec.X) < 0.0000000001 AndAlso Math.Abs(UnitVec.Y) < 0.0000000001 AndAlso UnitVec.Z > 0
     End Function
   End Module
 End Namespace
