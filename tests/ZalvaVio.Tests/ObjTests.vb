@@ -35,3 +35,75 @@ Public Class ObjTests
     Assert.Equal(256, Dwg.Open(Of Entity)(Dwg.LineId).ColorIndex)
   End Sub
 End Class
+
+Public Class ObjSelectTests
+  Private Shared Function Picked(Dwg As Drawing) As ObjectId()
+    Dim Res = Dwg.Doc.Editor.SelectImplied
+    Return If(Res.Value Is Nothing, New ObjectId() {}, Res.Value.GetObjectIds)
+  End Function
+
+  ''' <summary>ObjSelAre: only closed curves with an area in range are picked; open ones never.</summary>
+  <Fact>
+  Public Sub SelectByAreaPicksClosedCurvesInRange()
+    Dim Dwg As New Drawing
+    Dim Out As String = Drawing.Feed(Dwg.HandleList & vbLf & "10" & vbLf & "13" & vbLf, AddressOf ObjCmdUtils.SelectByArea)
+    Assert.Contains("Total of (1) Objects Selected", Out)
+    Assert.Equal({Dwg.CircleId}, Picked(Dwg))
+  End Sub
+
+  ''' <summary>ObjSelElv: the whole Z range must lie inside the bounds.</summary>
+  <Fact>
+  Public Sub SelectByElevNeedsWholeRangeInside()
+    Dim Dwg As New Drawing
+    Drawing.Feed(Dwg.HandleList & vbLf & "0" & vbLf & "1" & vbLf, AddressOf ObjCmdUtils.SelectByElev)
+    Assert.DoesNotContain(Dwg.LineId, Picked(Dwg))
+    Assert.Contains(Dwg.CircleId, Picked(Dwg))
+  End Sub
+
+  ''' <summary>ObjSelNon: an object whose normal is not +Z is picked; none such gives the message.</summary>
+  <Fact>
+  Public Sub SelectNonPicksTiltedObjects()
+    Dim Dwg As New Drawing
+    Assert.Contains("No Qualifying Objects Found", Drawing.Feed("", AddressOf ObjCmdUtils.SelectNon))
+    Dim TiltId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      TiltId = Ms.AppendEntity(New Circle(New Point3d(0, 0, 0), Vector3d.XAxis, 1))
+      Tr.Commit()
+    End Using
+    Assert.Contains("Total of (1) Objects Selected", Drawing.Feed("", AddressOf ObjCmdUtils.SelectNon))
+    Assert.Equal({TiltId}, Picked(Dwg))
+  End Sub
+
+  ''' <summary>ObjSetCur: the current layer goes onto the objects; those on a locked layer are counted instead.</summary>
+  <Fact>
+  Public Sub SetCurrentSkipsLockedLayers()
+    Dim Dwg As New Drawing
+    Dim Db As Database = Dwg.Doc.Database
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite)
+      Dim Cur As New LayerTableRecord With {.Name = "CUR"}
+      Db.Clayer = Lt.Add(Cur)
+      Dim Lck As New LayerTableRecord With {.Name = "LCK", .IsLocked = True}
+      Lt.Add(Lck)
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), Entity).Layer = "LCK"
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.SetCurrent)
+    Assert.Contains("Total of (1) Locked Objects Ignored", Out)
+    Assert.Equal("CUR", Dwg.Open(Of Entity)(Dwg.LineId).Layer)
+    Assert.Equal("LCK", Dwg.Open(Of Entity)(Dwg.TextId).Layer)
+  End Sub
+
+  ''' <summary>ObjXdaStr: every application's extended data leaves the selected objects.</summary>
+  <Fact>
+  Public Sub XDataStripRemovesAllApps()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, "ACAD"), New TypedValue(DxfCode.ExtendedDataAsciiString, "x"))
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.XDataStrip)
+    Assert.Null(Dwg.Open(Of Entity)(Dwg.LineId).XData)
+  End Sub
+End Class
