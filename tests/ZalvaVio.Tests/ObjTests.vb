@@ -107,3 +107,66 @@ Public Class ObjSelectTests
     Assert.Null(Dwg.Open(Of Entity)(Dwg.LineId).XData)
   End Sub
 End Class
+
+Public Class ObjTransformTests
+  Private Shared Sub Near(Expected As Point3d, Actual As Point3d)
+    Assert.True(Expected.DistanceTo(Actual) < 0.000001, "expected " & Expected.ToString & " got " & Actual.ToString)
+  End Sub
+
+  ''' <summary>ObjSclUni: feet to inches scales by 12 about the base point; equal units stop with the message.</summary>
+  <Fact>
+  Public Sub ScaleUnitsScalesByUnitFactor()
+    Dim Dwg As New Drawing
+    Assert.Contains("Resulting Scale Factor is 1.0, Aborting", Drawing.Feed("4" & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.ScaleUnits))
+    Drawing.Feed("2" & vbLf & "1" & vbLf & Dwg.HandleList & vbLf & "0,0,0" & vbLf, AddressOf ObjCmdUtils.ScaleUnits)
+    Near(New Point3d(120, 0, 60), Dwg.Open(Of Line)(Dwg.LineId).EndPoint)
+    Assert.Equal(24.0, Dwg.Open(Of Circle)(Dwg.CircleId).Radius, 6)
+  End Sub
+
+  ''' <summary>ObjRotCtr: each object turns about the centre of its own extents; a zero angle does nothing.</summary>
+  <Fact>
+  Public Sub RotateMiddleTurnsAboutOwnCentre()
+    Dim Dwg As New Drawing
+    Assert.Contains("Zero Rotation Angle", Drawing.Feed(Dwg.HandleList & vbLf & "0" & vbLf, AddressOf ObjCmdUtils.RotateMiddle))
+    Drawing.Feed(Dwg.HandleList & vbLf & "90" & vbLf, AddressOf ObjCmdUtils.RotateMiddle)
+    Dim Ln As Line = Dwg.Open(Of Line)(Dwg.LineId)
+    Near(New Point3d(5, -5, 0), Ln.StartPoint)
+    Near(New Point3d(5, 5, 5), Ln.EndPoint)
+    Near(New Point3d(10, 10, 0), Dwg.Open(Of Circle)(Dwg.CircleId).Center)
+  End Sub
+
+  ''' <summary>ObjSclCtr: each object scales about the centre of its own extents; a factor of one does nothing.</summary>
+  <Fact>
+  Public Sub ScaleMiddleScalesAboutOwnCentre()
+    Dim Dwg As New Drawing
+    Assert.Contains("Scale Factor One", Drawing.Feed(Dwg.HandleList & vbLf & "1" & vbLf, AddressOf ObjCmdUtils.ScaleMiddle))
+    Drawing.Feed(Dwg.HandleList & vbLf & "2" & vbLf, AddressOf ObjCmdUtils.ScaleMiddle)
+    Dim Ci As Circle = Dwg.Open(Of Circle)(Dwg.CircleId)
+    Near(New Point3d(10, 10, 0), Ci.Center)
+    Assert.Equal(4.0, Ci.Radius, 6)
+    Near(New Point3d(-5, 0, -2.5), Dwg.Open(Of Line)(Dwg.LineId).StartPoint)
+  End Sub
+
+  ''' <summary>ObjOfsTwo: a line gets an offset on each side (a 3D polyline), on the current layer; the circle is filtered out.</summary>
+  <Fact>
+  Public Sub OffsetsDualOffsetsBothSides()
+    Dim Dwg As New Drawing
+    Dim Db As Database = Dwg.Doc.Database
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Db.LayerTableId, OpenMode.ForWrite)
+      Db.Clayer = Lt.Add(New LayerTableRecord With {.Name = "OFS"})
+      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Line).EndPoint = New Point3d(10, 0, 0)
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.HandleList & vbLf & "1" & vbLf & "Current" & vbLf, AddressOf ObjCmdUtils.OffsetsDual)
+    Dim Ys As New List(Of Double)
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      For Each Id As ObjectId In CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord)
+        Dim Ent As Entity = Tr.GetObject(Id, OpenMode.ForRead)
+        If Ent.Layer = "OFS" Then Ys.Add(Math.Round(Ent.GeometricExtents.MinPoint.Y, 6))
+      Next
+    End Using
+    Ys.Sort()
+    Assert.Equal({-1.0, 1.0}, Ys)
+  End Sub
+End Class
