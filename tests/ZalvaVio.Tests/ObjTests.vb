@@ -170,3 +170,25 @@ Public Class ObjTransformTests
     Assert.Equal({-1.0, 1.0}, Ys)
   End Sub
 End Class
+
+Public Class ObjMoreTests
+  ''' <summary>ObjRotObj: Horizontal levels the text; objects outside the filter (line, circle) are not taken.</summary>
+  <Fact>
+  Public Sub RotateOptionsLevelsText()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).Rotation = 1.0
+      Tr.Commit()
+    End Using
+    Drawing.Feed("Horizontal" & vbLf & Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.RotateOptions)
+    Assert.Equal(0.0, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 9)
+  End Sub
+
+  ''' <summary>ObjOidCmd: Obtain prints the handle of the object picked.</summary>
+  <Fact>
+  Public Sub HandleCmdsObtainPrintsHandle()
+    Dim Dwg As New Drawing
+    Dim Out As String = Drawing.Feed("Obtain" & vbLf & Dwg.CircleId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HandleCmds)
+    Assert.Contains("DS> Handle: " & Dwg.CircleId.Handle.ToString & ", ObjectId: ", Out)
+  End Sub
+End Class
