@@ -191,4 +191,28 @@ Public Class ObjMoreTests
     Dim Out As String = Drawing.Feed("Obtain" & vbLf & Dwg.CircleId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HandleCmds)
     Assert.Contains("DS> Handle: " & Dwg.CircleId.Handle.ToString & ", ObjectId: ", Out)
   End Sub
+
+  ''' <summary>ObjGluLin Grid: overlapping lines on one horizontal become one line from the lowest to the highest X.</summary>
+  <Fact>
+  Public Sub GlueLinesGridJoinsCollinearLines()
+    Dim Dwg As New Drawing
+    Dim Db As Database = Dwg.Doc.Database
+    Dim SecId As ObjectId
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+      SecId = Ms.AppendEntity(New Line(New Point3d(8, 0, 0), New Point3d(15, 0, 0)))
+      Tr.Commit()
+    End Using
+    Drawing.Feed("Grid" & vbLf & Dwg.HandleList & " " & SecId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.GlueLines)
+    Dim Lns As New List(Of Line)
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      For Each Id As ObjectId In CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord)
+        Dim Ln As Line = TryCast(Tr.GetObject(Id, OpenMode.ForRead), Line)
+        If Ln IsNot Nothing Then Lns.Add(Ln)
+      Next
+    End Using
+    Assert.Single(Lns)
+    Assert.Equal(0.0, Lns(0).StartPoint.X, 6)
+    Assert.Equal(15.0, Lns(0).EndPoint.X, 6)
+  End Sub
 End Class
