@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
@@ -214,5 +215,61 @@ Public Class ObjMoreTests
     Assert.Single(Lns)
     Assert.Equal(0.0, Lns(0).StartPoint.X, 6)
     Assert.Equal(15.0, Lns(0).EndPoint.X, 6)
+  End Sub
+End Class
+
+Public Class ObjDialogTests
+  Private Shared Function Ctl(Frm As Object, Name As String) As Object
+    Dim Flg As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance
+    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, Flg)
+    Return If(Prp IsNot Nothing, Prp.GetValue(Frm), Frm.GetType.GetField(Name, Flg).GetValue(Frm))
+  End Function
+  ''' <summary>Calls a button's Click handler as the button does.</summary>
+  Private Shared Sub Click(Frm As Object, Handler As String)
+    Frm.GetType.GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Frm, {Frm, EventArgs.Empty})
+  End Sub
+
+  ''' <summary>ObjUndDel: the scan lists the erased objects; Restore brings back the checked ones onto the layer given.</summary>
+  <Fact>
+  Public Sub UnEraseRestoresCheckedObjects()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Tr.GetObject(Dwg.LineId, OpenMode.ForWrite).Erase()
+      Tr.GetObject(Dwg.CircleId, OpenMode.ForWrite).Erase()
+      Tr.Commit()
+    End Using
+    Using Frm As New ObjUnErase
+      Click(Frm, "ObjScn_Click")
+      Dim Grd As System.Windows.Forms.DataGridView = Ctl(Frm, "ResGrd")
+      Assert.Equal(2, Grd.RowCount)
+      For Each Row As System.Windows.Forms.DataGridViewRow In Grd.Rows
+        Row.Cells(0).Value = (CLng(Row.Cells(1).Value) = Dwg.LineId.Handle.Value)
+      Next
+      Ctl(Frm, "ResLay").Text = "BACK"
+      Click(Frm, "ObjUne_Click")
+      Assert.Equal(1, Grd.RowCount)
+    End Using
+    Dim Ln As Entity = Dwg.Open(Of Entity)(Dwg.LineId)
+    Assert.False(Ln.IsErased)
+    Assert.Equal("BACK", Ln.Layer)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.True(Tr.GetObject(Dwg.CircleId, OpenMode.ForRead, True).IsErased)
+    End Using
+  End Sub
+
+  ''' <summary>ObjNudMov: the objects picked move by the step of the arrow pressed.</summary>
+  <Fact>
+  Public Sub NudgeMovesSelectionByStep()
+    Dim Dwg As New Drawing
+    Using Frm As New ObjNudge
+      Frm.Show()
+      Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf, Sub() Click(Frm, "SelObj_Click"))
+      Ctl(Frm, "RelDis").Text = "2"
+      Click(Frm, "BUR_Click")
+      Frm.Close()
+    End Using
+    Assert.True(New Point3d(2, 2, 0).DistanceTo(Dwg.Open(Of Line)(Dwg.LineId).StartPoint) < 0.000001)
+    Assert.True(New Point3d(12, 12, 0).DistanceTo(Dwg.Open(Of Circle)(Dwg.CircleId).Center) < 0.000001)
+    Assert.True(New Point3d(20, 0, 0).DistanceTo(Dwg.Open(Of DBText)(Dwg.TextId).Position) < 0.000001)
   End Sub
 End Class
