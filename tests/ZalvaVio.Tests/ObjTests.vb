@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Data
 Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
@@ -271,5 +272,32 @@ Public Class ObjDialogTests
     Assert.True(New Point3d(2, 2, 0).DistanceTo(Dwg.Open(Of Line)(Dwg.LineId).StartPoint) < 0.000001)
     Assert.True(New Point3d(12, 12, 0).DistanceTo(Dwg.Open(Of Circle)(Dwg.CircleId).Center) < 0.000001)
     Assert.True(New Point3d(20, 0, 0).DistanceTo(Dwg.Open(Of DBText)(Dwg.TextId).Position) < 0.000001)
+  End Sub
+
+  ''' <summary>ObjDatMgr: New + Export link the objects picked into one table per type; the set goes to a spreadsheet and back.</summary>
+  <Fact>
+  Public Sub DataEditExportsSavesAndLoads()
+    Dim Dwg As New Drawing
+    Dim XlsFil As String = IO.Path.Combine(IO.Path.GetTempPath, "ObjDatMgr" & Guid.NewGuid.ToString("N") & ".xlsx")
+    Using Frm As New ObjDataEdit, Pal As New System.Windows.Forms.Form
+      ' Mono's AppActivate looks for an open form of the caption: the palette's window stands in for the host's.
+      Pal.Text = SupExtEditor.Caption(Dwg.Doc.Editor)
+      Pal.Controls.Add(Frm)
+      Pal.Show()
+      Click(Frm, "DatNew_Click")
+      Drawing.Feed(Dwg.HandleList & vbLf, Sub() Click(Frm, "DatExp_Click"))
+      Dim DatSet As DataSet = Ctl(Frm, "ActDatSet")
+      Assert.Equal(3, DatSet.Tables.Count)
+      Dim TxtRow As DataRow = DatSet.Tables("DBText").Rows(0)
+      Assert.Equal(Dwg.TextId.Handle.ToString, TxtRow("HANDLE"))
+      Assert.Equal("ABC", TxtRow("TEXT"))
+      Frm.GetType.GetMethod("CheckSaveData", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Frm, {XlsFil})
+      Frm.GetType.GetMethod("CheckLoadData", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Frm, {XlsFil})
+      DatSet = Ctl(Frm, "ActDatSet")
+      Assert.Equal("ABC", DatSet.Tables("DBText").Rows(0)("TEXT"))
+      Assert.Equal(3, Ctl(Frm, "ShtSel").Items.Count)
+      Pal.Close()
+    End Using
+    IO.File.Delete(XlsFil)
   End Sub
 End Class
