@@ -300,4 +300,48 @@ Public Class ObjDialogTests
     End Using
     IO.File.Delete(XlsFil)
   End Sub
+
+  ''' <summary>Answers the next modal form of the class named with the result given (a timer that ticks in the form's own loop).</summary>
+  Private Shared Sub Answering(FormName As String, Result As System.Windows.Forms.DialogResult, Act As Action)
+    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+    AddHandler Tmr.Tick, Sub(s, e)
+                           For Each Frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                             If Frm.GetType.Name = FormName AndAlso Frm.Visible Then
+                               Tmr.Stop()
+                               Frm.DialogResult = Result
+                               Exit For
+                             End If
+                           Next
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Dispose()
+    End Try
+  End Sub
+
+  ''' <summary>ObjPurExt: after Yes, the external reference (and its insert) and the image definitions are gone; No leaves them.</summary>
+  <Fact>
+  Public Sub PurgeExternalsDetachesXrefsAndImages()
+    Dim Dwg As New Drawing
+    Dim Db As Database = Dwg.Doc.Database
+    Dim XrfFil As String = IO.Path.GetTempFileName
+    Dim XrfId, InsId, ImgDicId As ObjectId
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      XrfId = Db.AttachXref(XrfFil, "XPLAN")
+      Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+      InsId = Ms.AppendEntity(New BlockReference(Point3d.Origin, XrfId))
+      Dim Nod As DBDictionary = Tr.GetObject(Db.NamedObjectsDictionaryId, OpenMode.ForWrite)
+      ImgDicId = Nod.SetAt("ACAD_IMAGE_DICT", New DBDictionary)
+      Tr.Commit()
+    End Using
+    Answering("MessageBoxForm", System.Windows.Forms.DialogResult.No, AddressOf ObjCmdUtils.PurgeExternals)
+    Assert.False(XrfId.IsErased)
+    Answering("MessageBoxForm", System.Windows.Forms.DialogResult.Yes, AddressOf ObjCmdUtils.PurgeExternals)
+    Assert.True(XrfId.IsErased)
+    Assert.True(InsId.IsErased)
+    Assert.True(ImgDicId.IsErased)
+    IO.File.Delete(XrfFil)
+  End Sub
 End Class
