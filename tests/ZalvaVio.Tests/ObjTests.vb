@@ -217,6 +217,16 @@ Public Class ObjMoreTests
     Assert.Equal(0.0, Lns(0).StartPoint.X, 6)
     Assert.Equal(15.0, Lns(0).EndPoint.X, 6)
   End Sub
+
+  ''' <summary>ObjSnpOpt Ends: only the line's end nearer the pick moves onto it.</summary>
+  <Fact>
+  Public Sub SnapOptionsEndsMovesNearerEnd()
+    Dim Dwg As New Drawing
+    Drawing.Feed("Ends" & vbLf & Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf & "-1,1,0" & vbLf, AddressOf ObjCmdUtils.SnapOptions)
+    Dim Ln As Line = Dwg.Open(Of Line)(Dwg.LineId)
+    Assert.True(New Point3d(-1, 1, 0).DistanceTo(Ln.StartPoint) < 0.000001, Ln.StartPoint.ToString)
+    Assert.True(New Point3d(10, 0, 5).DistanceTo(Ln.EndPoint) < 0.000001, Ln.EndPoint.ToString)
+  End Sub
 End Class
 
 Public Class ObjDialogTests
