@@ -227,6 +227,19 @@ Public Class ObjMoreTests
     Assert.True(New Point3d(-1, 1, 0).DistanceTo(Ln.StartPoint) < 0.000001, Ln.StartPoint.ToString)
     Assert.True(New Point3d(10, 0, 5).DistanceTo(Ln.EndPoint) < 0.000001, Ln.EndPoint.ToString)
   End Sub
+
+  ''' <summary>ObjHypOpn: each link of the object picked is named on the command line and started.</summary>
+  <Fact>
+  Public Sub HyperLaunchStartsEachLink()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.CircleId, OpenMode.ForWrite), Entity).Hyperlinks.Add(New HyperLink With {.Name = "/bin/true"})
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch)
+    Assert.Contains("DS> [/bin/true]", Out)
+    Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
+  End Sub
 End Class
 
 Public Class ObjDialogTests
