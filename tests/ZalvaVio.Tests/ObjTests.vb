@@ -367,4 +367,29 @@ Public Class ObjDialogTests
     Assert.True(ImgDicId.IsErased)
     IO.File.Delete(XrfFil)
   End Sub
+
+  ''' <summary>ObjHypEdt: the picked object's links fill the grid and the edited rows replace them; Save before a pick does nothing.</summary>
+  <Fact>
+  Public Sub HyperEditReplacesLinks()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.CircleId, OpenMode.ForWrite), Entity).Hyperlinks.Add(New HyperLink With {.Name = "old.pdf", .Description = "Old"})
+      Tr.Commit()
+    End Using
+    Using Frm As New ObjHyperEdit
+      Frm.Show()
+      Assert.DoesNotContain("Saved", Drawing.Feed("", Sub() Click(Frm, "HypSav_Click")))
+      Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf, Sub() Click(Frm, "ObjSel_Click"))
+      Dim Grd As System.Windows.Forms.DataGridView = Ctl(Frm, "HypGrd")
+      Assert.Equal("old.pdf", Grd.Rows(0).Cells(0).Value)
+      Grd.Rows(0).Cells(0).Value = "new.pdf"
+      Grd.Rows.Add(New Object() {"plan.dwg", "Plan", ""})
+      Assert.Contains("Hyperlinks Saved (2)", Drawing.Feed("", Sub() Click(Frm, "HypSav_Click")))
+      Frm.Close()
+    End Using
+    Dim Lnk As HyperLinkCollection = Dwg.Open(Of Entity)(Dwg.CircleId).Hyperlinks
+    Assert.Equal("new.pdf", Lnk(0).Name)
+    Assert.Equal("Old", Lnk(0).Description)
+    Assert.Equal("plan.dwg", Lnk(1).Name)
+  End Sub
 End Class
