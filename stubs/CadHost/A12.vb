@@ -57,3 +57,52 @@ Namespace Teigha.DatabaseServices
   End Class
 
 End Namespace
+
+Namespace Teigha.DatabaseServices
+  Partial Public Class Group
+    ''' <summary>True for a group that can't be used (erased).</summary>
+    Public ReadOnly Property IsNotAccessible As Boolean
+      Get
+        Return IsErased
+      End Get
+    End Property
+    ''' <summary>Takes the objects out of the group.</summary>
+    Public Sub Remove(ids As ObjectIdCollection)
+      Database?.TransactionManager.TopTransaction?.OpenForWrite(Me)
+      For Each id As ObjectId In ids
+        _Ids.Remove(id)
+      Next
+    End Sub
+  End Class
+
+  Partial Public NotInheritable Class SymbolUtilityServices
+    ''' <summary>Throws eInvalidInput for a name that a symbol table refuses (empty, too long, or holding &lt;&gt;/\":;?*|,=` or, unless allowed, a vertical bar).</summary>
+    Public Shared Sub ValidateSymbolName(name As String, allowVerticalBar As Boolean)
+      Dim bad As String = "<>/\"":;?*,=`" & If(allowVerticalBar, "", "|")
+      If String.IsNullOrEmpty(name) OrElse name.Length > 255 OrElse name.IndexOfAny(bad.ToCharArray) >= 0 Then
+        Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput, name)
+      End If
+    End Sub
+  End Class
+End Namespace
+
+Namespace Bricscad.EditorInput
+  Partial Public Class Editor
+    ''' <summary>The newest entity of the current space that is not erased.</summary>
+    Public Function SelectLast() As PromptSelectionResult
+      Dim db As Teigha.DatabaseServices.Database = _doc.Database
+      Dim btr As Teigha.DatabaseServices.BlockTableRecord = db.RawObject(db.CurrentSpaceId)
+      Dim ids As List(Of Teigha.DatabaseServices.ObjectId) = btr.Cast(Of Teigha.DatabaseServices.ObjectId).ToList
+      If ids.Count = 0 Then Return New PromptSelectionResult(PromptStatus.Error, Nothing)
+      Return New PromptSelectionResult(PromptStatus.OK, New SelectionSet(New List(Of Teigha.DatabaseServices.ObjectId) From {ids.Last}))
+    End Function
+  End Class
+End Namespace
+
+Namespace Bricscad.ApplicationServices
+  Partial Public NotInheritable Class Application
+    ''' <summary>Brings the screen up to date; the stand-in draws nothing, so there is nothing to do.</summary>
+    Public Shared Sub UpdateScreen()
+    End Sub
+  End Class
+End Namespace

@@ -416,6 +416,13 @@ Namespace Teigha.DatabaseServices
     End Property
     Public Function SetAt(key As String, value As DBObject) As ObjectId
       If Database Is Nothing Then Throw New Teigha.Runtime.Exception(ErrorStatus.NullObjectId)
+      ' A group set at "*" is anonymous and gets the next free "*An" name.
+      If key = "*" AndAlso TypeOf value Is Group Then
+        Dim n As Integer = 1
+        While IndexOf("*A" & n) >= 0 : n += 1 : End While
+        key = "*A" & n
+        CType(value, Group)._Anonymous = True
+      End If
       Dim id As ObjectId = If(value.Slot Is Nothing, Database.AddObject(value, Slot.Handle), value.ObjectId)
       value._OwnerHandle = Slot.Handle
       Dim i As Integer = IndexOf(key)

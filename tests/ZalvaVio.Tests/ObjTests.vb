@@ -392,4 +392,44 @@ Public Class ObjDialogTests
     Assert.Equal("Old", Lnk(0).Description)
     Assert.Equal("plan.dwg", Lnk(1).Name)
   End Sub
+
+  Private Shared Function Groups(Dwg As Drawing) As Dictionary(Of String, Integer)
+    Dim Res As New Dictionary(Of String, Integer)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      For Each Ent As DBDictionaryEntry In CType(Tr.GetObject(Dwg.Doc.Database.GroupDictionaryId, OpenMode.ForRead), DBDictionary)
+        Res(Ent.Key) = CType(Tr.GetObject(Ent.Value, OpenMode.ForRead), Group).GetAllEntityIds.Length
+      Next
+    End Using
+    Return Res
+  End Function
+
+  ''' <summary>ObjGrpCmd: the objects selected become one unnamed group; an empty selection makes none.</summary>
+  <Fact>
+  Public Sub GroupCmdGroupsSelection()
+    Dim Dwg As New Drawing
+    Drawing.Feed(vbLf, AddressOf ObjGroupCmd.ObjGrpCmd)
+    Assert.Empty(Groups(Dwg))
+    Assert.Contains("of (2) Objects", Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf, AddressOf ObjGroupCmd.ObjGrpCmd))
+    Assert.Equal(2, Groups(Dwg).Values.Single)
+  End Sub
+
+  ''' <summary>ObjGrpMgr: after Mark, New groups the objects drawn since; OK keeps it.</summary>
+  <Fact>
+  Public Sub GroupManagerNewGroupsObjectsAfterMark()
+    Dim Dwg As New Drawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjGroupCmd.ObjGrpCmd)
+    Dim Frm As New ObjGroupDia
+    Frm.Show()
+    Assert.Equal(1, CType(Ctl(Frm, "GrpGrd"), System.Windows.Forms.DataGridView).RowCount)
+    Drawing.Feed("", Sub() Click(Frm, "GrpMrk_Click"))
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Ms.AppendEntity(New Line(New Point3d(0, 5, 0), New Point3d(5, 5, 0)))
+      Ms.AppendEntity(New Circle(New Point3d(0, 5, 0), Vector3d.ZAxis, 1))
+      Tr.Commit()
+    End Using
+    Assert.Contains("Selecting (2) Objects", Drawing.Feed("", Sub() Click(Frm, "GrpNew_Click")))
+    Click(Frm, "Accept_Click")
+    Assert.Equal({1, 2}, Groups(Dwg).Values.OrderBy(Function(N) N))
+  End Sub
 End Class
