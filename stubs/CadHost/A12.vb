@@ -106,3 +106,35 @@ Namespace Bricscad.ApplicationServices
     End Sub
   End Class
 End Namespace
+
+Namespace Teigha.DatabaseServices
+  Partial Public Class DBPoint
+    ''' <summary>The point's extrusion direction.</summary>
+    Public Property Normal As Teigha.Geometry.Vector3d = Teigha.Geometry.Vector3d.ZAxis
+  End Class
+
+  Partial Public Class Solid
+    ''' <summary>The solid's extrusion direction.</summary>
+    Public Property Normal As Teigha.Geometry.Vector3d = Teigha.Geometry.Vector3d.ZAxis
+  End Class
+
+  Partial Public Class Polyline3d
+    ''' <summary>Vertices given to the constructor; they become vertex objects once the polyline is in a drawing.</summary>
+    Private _NewPoints As List(Of Teigha.Geometry.Point3d)
+    Public Sub New()
+    End Sub
+    Public Sub New(type As Poly3dType, vertices As Teigha.Geometry.Point3dCollection, closed As Boolean)
+      PolyType = type
+      _Closed = closed
+      _NewPoints = vertices.Cast(Of Teigha.Geometry.Point3d).ToList
+    End Sub
+    Friend Overrides Sub OnAdded()
+      MyBase.OnAdded()
+      If _NewPoints Is Nothing Then Return
+      For Each p As Teigha.Geometry.Point3d In _NewPoints
+        AppendVertexObject(New PolylineVertex3d(p))
+      Next
+      _NewPoints = Nothing
+    End Sub
+  End Class
+End Namespace

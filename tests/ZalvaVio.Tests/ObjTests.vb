@@ -240,6 +240,25 @@ Public Class ObjMoreTests
     Assert.Contains("DS> [/bin/true]", Out)
     Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
   End Sub
+
+  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place; a tilted one becomes a 3D polyline under its own id.</summary>
+  <Fact>
+  Public Sub FixExtrusionFlipsAndConverts()
+    Dim Dwg As New Drawing
+    Dim TiltId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.CircleId, OpenMode.ForWrite), Circle).Normal = -Vector3d.ZAxis
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      TiltId = Ms.AppendEntity(New Circle(New Point3d(0, 0, 0), Vector3d.XAxis, 1))
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(Dwg.HandleList & " " & TiltId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.FixExtrusion)
+    Assert.Contains("Total of (2) Objects Processed, (1) Objects Converted to 3dPolylines.", Out)
+    Dim Ci As Circle = Dwg.Open(Of Circle)(Dwg.CircleId)
+    Assert.Equal(Vector3d.ZAxis, Ci.Normal)
+    Assert.True(New Point3d(10, 10, 0).DistanceTo(Ci.Center) < 0.000001)
+    Assert.IsType(Of Polyline3d)(Dwg.Open(Of Entity)(TiltId))
+  End Sub
 End Class
 
 Public Class ObjDialogTests
