@@ -5,7 +5,7 @@ Imports SE = DotNetSupp45.SupExtEditor
 #Else
 Imports ND = DotNetSupp
 Imports GS = DotNetSupp.GenSystem
-Imports SE = DotNetSupp.SupExtEditor
+Imports SE = ZalvaVio.SupExtEditor
 #End If
 Imports System.Collections.Generic
 Imports System.IO
