@@ -1,0 +1,90 @@
+Imports Teigha.DatabaseServices
+Imports ZalvaVio
+
+''' <summary>Layer, layout, line type and xref jobs (issue 15), each run as AppCommands runs it, behind the licence gate.</summary>
+Public Class LayTests
+  ''' <summary>The test drawing with the line and circle on layer "Walls", the text on "0".</summary>
+  Private Class LayDrawing
+    Inherits Drawing
+    Public WallsId As ObjectId
+    Public Sub New()
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        Dim Lt As LayerTable = Tr.GetObject(Doc.Database.LayerTableId, OpenMode.ForWrite)
+        WallsId = Lt.Add(New LayerTableRecord With {.Name = "Walls"})
+        For Each Id As ObjectId In {LineId, CircleId}
+          CType(Tr.GetObject(Id, OpenMode.ForWrite), Entity).Layer = "Walls"
+        Next
+        Tr.Commit()
+      End Using
+    End Sub
+    Public Function Layer(Name As String) As LayerTableRecord
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        Dim Lt As LayerTable = Tr.GetObject(Doc.Database.LayerTableId, OpenMode.ForRead)
+        Return Tr.GetObject(Lt(Name), OpenMode.ForRead)
+      End Using
+    End Function
+  End Class
+
+  <Fact>
+  Public Sub LayLitObj_SelectsObjectsOnPickedLayers()
+    Dim Dwg As New LayDrawing
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf LayCmdUtils.SelectObjects)
+    Assert.Contains("2 Object(s) Selected on Walls", Out)
+    Assert.Contains("Nothing Selected", Drawing.Feed(vbLf, AddressOf LayCmdUtils.SelectObjects))
+  End Sub
+
+  <Fact>
+  Public Sub LayTblEra_ErasesObjectsOnPickedLayers()
+    Dim Dwg As New LayDrawing
+    Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf, AddressOf LayCmdUtils.EraseObjects)
+    Assert.True(Dwg.LineId.IsErased)
+    Assert.True(Dwg.CircleId.IsErased)
+    Assert.False(Dwg.TextId.IsErased)
+  End Sub
+
+  <Fact>
+  Public Sub LayTblLokFrzOff_AndRestore()
+    Dim Dwg As New LayDrawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() LayCmdUtils.TableProcess(1))
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() LayCmdUtils.TableProcess(2))
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() LayCmdUtils.TableProcess(3))
+    Dim Walls As LayerTableRecord = Dwg.Layer("Walls")
+    Assert.True(Walls.IsLocked And Walls.IsFrozen And Walls.IsOff)
+    Assert.Contains("1 Layer(s) Unlocked", Drawing.Feed("", Sub() LayCmdUtils.TableRestore(1)))
+    Drawing.Feed("", Sub() LayCmdUtils.TableRestore(2))
+    Drawing.Feed("", Sub() LayCmdUtils.TableRestore(3))
+    Walls = Dwg.Layer("Walls")
+    Assert.False(Walls.IsLocked Or Walls.IsFrozen Or Walls.IsOff)
+  End Sub
+
+  <Fact>
+  Public Sub LayTblFrz_CurrentLayerStaysThawed()
+    Dim Dwg As New LayDrawing
+    Dim Out As String = Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() LayCmdUtils.TableProcess(2))
+    Assert.Contains("Cannot Freeze Current Layer 0", Out)
+    Assert.False(Dwg.Layer("0").IsFrozen)
+  End Sub
+
+  <Fact>
+  Public Sub LayTblEra_LockedLayerObjectsStay()
+    Dim Dwg As New LayDrawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() LayCmdUtils.TableProcess(1))
+    Assert.Contains("0 Object(s) Erased", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf LayCmdUtils.EraseObjects))
+    Assert.False(Dwg.LineId.IsErased)
+  End Sub
+
+  <Fact>
+  Public Sub LayTblJoi_MovesObjectsToPickedLayer()
+    Dim Dwg As New LayDrawing
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & Dwg.LineId.Handle.ToString & vbLf, AddressOf LayCmdUtils.MoveObjects)
+    Assert.Equal("Walls", Dwg.Open(Of Entity)(Dwg.TextId).Layer)
+    Assert.Contains("Nothing Selected", Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf LayCmdUtils.MoveObjects))
+  End Sub
+
+  <Fact>
+  Public Sub LayTblSet_MakesPickedLayerCurrent()
+    Dim Dwg As New LayDrawing
+    Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf, AddressOf LayCmdUtils.SetCurrent)
+    Assert.Equal(Dwg.WallsId, Dwg.Doc.Database.Clayer)
+  End Sub
+End Class
