@@ -26,6 +26,8 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Viewport
     ''' <summary>Layers frozen in this viewport only (by id).</summary>
     Friend _FrozenLayers As New List(Of ObjectId)
+    ''' <summary>Display lock: the view inside can't be panned or zoomed.</summary>
+    Public Property Locked As Boolean
     Public Sub FreezeLayersInViewport(layerIds As IEnumerator)
       While layerIds.MoveNext
         Dim id As ObjectId = CType(layerIds.Current, ObjectId)

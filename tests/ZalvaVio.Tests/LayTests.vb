@@ -87,4 +87,29 @@ Public Class LayTests
     Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf, AddressOf LayCmdUtils.SetCurrent)
     Assert.Equal(Dwg.WallsId, Dwg.Doc.Database.Clayer)
   End Sub
+  <Fact>
+  Public Sub LyoDelAll_DeletesPaperLayouts()
+    Dim Dwg As New LayDrawing
+    LayoutManager.Current.CreateLayout("Sheet2")
+    Assert.Contains("2 Layout(s) Deleted", Drawing.Feed("Yes" & vbLf, AddressOf LyoCmdUtils.DeleteAll))
+    Assert.Equal({"Model"}, SupExtEditor.LayoutList(SupExtEditor.ActEdt).ToArray)
+    Assert.Contains("No Layouts to Delete", Drawing.Feed("", AddressOf LyoCmdUtils.DeleteAll))
+  End Sub
+
+  <Fact>
+  Public Sub LyoVptTog_TogglesViewportLock()
+    Dim Dwg As New LayDrawing
+    Dim VpIds As New List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      VpIds.Add(Ms.AppendEntity(New Viewport))
+      VpIds.Add(Ms.AppendEntity(New Viewport With {.Locked = True}))
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(String.Join(" ", VpIds.Select(Function(i) i.Handle.ToString)) & " " & Dwg.LineId.Handle.ToString & vbLf, AddressOf LyoViewPortCmds.ToggleLock)
+    Assert.Contains("1 Locked, 1 Unlocked", Out)
+    Assert.True(Dwg.Open(Of Viewport)(VpIds(0)).Locked)
+    Assert.False(Dwg.Open(Of Viewport)(VpIds(1)).Locked)
+    Assert.Contains("No Viewports Selected", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf LyoViewPortCmds.ToggleLock))
+  End Sub
 End Class
