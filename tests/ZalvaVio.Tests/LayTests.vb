@@ -1,3 +1,5 @@
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Teigha.DatabaseServices
 Imports ZalvaVio
 
@@ -24,6 +26,25 @@ Public Class LayTests
       End Using
     End Function
   End Class
+
+  ''' <summary>A form's control (a WithEvents property).</summary>
+  Private Shared Function Ctl(Of T)(Frm As Object, Name As String) As T
+    Return CType(Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
+  End Function
+  ''' <summary>Calls a form's event handler as the event does.</summary>
+  Private Shared Sub Fire(Frm As Object, Handler As String, Optional Sender As Object = Nothing)
+    Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {If(Sender, Frm), EventArgs.Empty})
+  End Sub
+  ''' <summary>Adds a viewport to a layout's paper space.</summary>
+  Private Shared Function AddViewport(Dwg As Drawing, LyoNam As String) As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lyo As Layout = Tr.GetObject(LayoutManager.Current.GetLayoutId(LyoNam), OpenMode.ForRead)
+      Dim Ps As BlockTableRecord = Tr.GetObject(Lyo.BlockTableRecordId, OpenMode.ForWrite)
+      Dim Id As ObjectId = Ps.AppendEntity(New Viewport)
+      Tr.Commit()
+      Return Id
+    End Using
+  End Function
 
   <Fact>
   Public Sub LayLitObj_SelectsObjectsOnPickedLayers()
@@ -111,5 +132,23 @@ Public Class LayTests
     Assert.True(Dwg.Open(Of Viewport)(VpIds(0)).Locked)
     Assert.False(Dwg.Open(Of Viewport)(VpIds(1)).Locked)
     Assert.Contains("No Viewports Selected", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf LyoViewPortCmds.ToggleLock))
+  End Sub
+
+  <Fact>
+  Public Sub LyoVptVis_FreezesAndThawsLayersInLayoutViewports()
+    Dim Dwg As New LayDrawing
+    Dim VpId As ObjectId = AddViewport(Dwg, "Layout1")
+    Using Frm As New LyoViewPortLayVis
+      Fire(Frm, "MainForm_Load")
+      Dim LyoLst As ListBox = Ctl(Of ListBox)(Frm, "LyoLst"), LayLst As ListBox = Ctl(Of ListBox)(Frm, "LayLst")
+      Assert.DoesNotContain("Model", LyoLst.Items.Cast(Of String))
+      LyoLst.SelectedItem = "Layout1"
+      LayLst.SelectedItem = "Walls"
+      Dim Out As String = Drawing.Feed("", Sub() Fire(Frm, "DoProc_Click", Ctl(Of Button)(Frm, "LayFrz")))
+      Assert.Contains("Total of (1) Layers changed in (1) Layouts", Out)
+      Assert.True(Dwg.Open(Of Viewport)(VpId).IsLayerFrozenInViewport(Dwg.WallsId))
+      Drawing.Feed("", Sub() Fire(Frm, "DoProc_Click", Ctl(Of Button)(Frm, "LayThw")))
+      Assert.False(Dwg.Open(Of Viewport)(VpId).IsLayerFrozenInViewport(Dwg.WallsId))
+    End Using
   End Sub
 End Class
