@@ -235,19 +235,11 @@ Namespace Teigha.DatabaseServices
     <NotState> Private _CustomPrintScale As New CustomScale(1, 1)
     <NotState> Private _PlotPaperMargins As Extents2d
     <NotState> Private _PlotWindowArea As Extents2d
-    Public Property CanonicalMediaName As String = ""
     Public Property CurrentStyleSheet As String = ""
     Public Property DrawViewportsFirst As Boolean = True
     Public Property PlotAsRaster As Boolean
-    Public Property PlotCentered As Boolean
-    Public Property PlotConfigurationName As String = "None"
-    Public Property PlotHidden As Boolean
-    Public Property PlotOrigin As Point2d
     Public Property PlotPaperSize As Point2d
-    Public Property PlotPaperUnits As PlotPaperUnit = PlotPaperUnit.Inches
     Public Property PlotPlotStyles As Boolean = True
-    Public Property PlotRotation As PlotRotation = PlotRotation.Degrees000
-    Public Property PlotSettingsName As String = ""
     Public Property PlotWireframe As Boolean
     Public Property PrintLineweights As Boolean = True
     Public Property ScaleLineweights As Boolean

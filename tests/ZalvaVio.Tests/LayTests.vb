@@ -151,4 +151,40 @@ Public Class LayTests
       Assert.False(Dwg.Open(Of Viewport)(VpId).IsLayerFrozenInViewport(Dwg.WallsId))
     End Using
   End Sub
+
+  <Fact>
+  Public Sub XrfDetMul_DetachesXrefsFromListedDrawings()
+    Dim Dwg As New Drawing
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15tests")
+    Directory.CreateDirectory(Dir)
+    Dim XrfFil As String = Path.Combine(Dir, "base.dwg"), HstFil As String = Path.Combine(Dir, "host.dwg")
+    Using Db As New Database(True, True)
+      Db.SaveAs(XrfFil, DwgVersion.Current)
+    End Using
+    Using Db As New Database(True, True)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim XrfId As ObjectId = Db.AttachXref(XrfFil, "base")
+        Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForWrite)
+        Ms.AppendEntity(New BlockReference(Teigha.Geometry.Point3d.Origin, XrfId))
+        Ms.AppendEntity(New Line(Teigha.Geometry.Point3d.Origin, New Teigha.Geometry.Point3d(1, 1, 0)))
+        Tr.Commit()
+      End Using
+      Db.SaveAs(HstFil, DwgVersion.Current)
+    End Using
+    Using Frm As New XrefDetach
+      Ctl(Of RadioButton)(Frm, "DetAll").Checked = True
+      Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("host.dwg", Dir)
+      Drawing.Feed("", Sub() Fire(Frm, "Accept_Click"))
+    End Using
+    Assert.True(File.Exists(Path.Combine(Dir, "host.bak")))
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(HstFil, FileShare.ReadWrite, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Bt As BlockTable = Tr.GetObject(Db.BlockTableId, OpenMode.ForRead)
+        Assert.DoesNotContain(Bt.Cast(Of ObjectId), Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), BlockTableRecord).IsFromExternalReference)
+        Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForRead)
+        Assert.Equal({"Line"}, Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name).ToArray)
+      End Using
+    End Using
+  End Sub
 End Class
