@@ -191,7 +191,7 @@ Public Class LayReport
         ' Every value from the layer data passes through here before going into the page.
         ' Convert.ToString turns Nothing and DBNull into an empty string, so empty fields give
         ' blank cells.
-        Return System.Net.WebUtility.HtmlEncode(Convert.ToString(Val))
+        Return System.Net.WebUtility.HtmlEncode(System.Convert.ToString(Val))
     End Function
 
     ''' <summary>

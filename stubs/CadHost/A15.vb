@@ -57,4 +57,52 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
+  Partial Public Class LayerTableRecord
+    ''' <summary>The layer's transparency as an alpha (0..255), -1 when none is set.</summary>
+    Friend _TransparencyAlpha As Integer = -1
+    Public Property Transparency As Teigha.Colors.Transparency
+      Get
+        Return If(_TransparencyAlpha < 0, New Teigha.Colors.Transparency(Teigha.Colors.TransparencyMethod.ByLayer), New Teigha.Colors.Transparency(CByte(_TransparencyAlpha)))
+      End Get
+      Set(value As Teigha.Colors.Transparency)
+        _TransparencyAlpha = If(value.IsByAlpha, CInt(value.Alpha), -1)
+      End Set
+    End Property
+    ''' <summary>Frozen in viewports made from now on.</summary>
+    Public Property ViewportVisibilityDefault As Boolean
+  End Class
+
+End Namespace
+
+Namespace Teigha.Colors
+
+  Public Enum TransparencyMethod
+    ByLayer = 0
+    ByBlock = 1
+    ByAlpha = 2
+    ErrorValue = 3
+  End Enum
+
+  ''' <summary>An entity's or layer's transparency: by layer, by block or an alpha (255 = opaque).</summary>
+  Partial Public Structure Transparency
+    Private _Method As TransparencyMethod
+    Private _Alpha As Byte
+    Public Sub New(alpha As Byte)
+      _Method = TransparencyMethod.ByAlpha : _Alpha = alpha
+    End Sub
+    Public Sub New(method As TransparencyMethod)
+      _Method = method : _Alpha = 255
+    End Sub
+    Public ReadOnly Property Alpha As Byte
+      Get
+        Return _Alpha
+      End Get
+    End Property
+    Public ReadOnly Property IsByAlpha As Boolean
+      Get
+        Return _Method = TransparencyMethod.ByAlpha
+      End Get
+    End Property
+  End Structure
+
 End Namespace

@@ -35,6 +35,9 @@ Public Class LayTests
   Private Shared Sub Fire(Frm As Object, Handler As String, Optional Sender As Object = Nothing)
     Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {If(Sender, Frm), EventArgs.Empty})
   End Sub
+  Private Shared Sub SetFld(Frm As Object, Name As String, Value As Object)
+    Frm.GetType.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Frm, Value)
+  End Sub
   ''' <summary>Adds a viewport to a layout's paper space.</summary>
   Private Shared Function AddViewport(Dwg As Drawing, LyoNam As String) As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
@@ -185,6 +188,26 @@ Public Class LayTests
         Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForRead)
         Assert.Equal({"Line"}, Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name).ToArray)
       End Using
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub LayTblRep_ReportsLayersVisibleOnlyWhenAsked()
+    Dim Dwg As New LayDrawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() LayCmdUtils.TableProcess(3))
+    Dim TmpHtm As String = Path.GetTempPath + "tempfile.htm"
+    Using Frm As New LayReport
+      ' Mono's WebBrowser never ends a navigation (IsBusy stays True), so the report's browser is
+      ' taken out: the report is written to its file before it is shown, then the call stops.
+      Frm.GetType.GetProperty("WebWin", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Frm, Nothing)
+      Assert.Throws(Of TargetInvocationException)(Sub() Fire(Frm, "MainForm_Load"))
+      Dim Htm As String = File.ReadAllText(TmpHtm)
+      Assert.Contains("Walls", Htm)
+      Assert.Contains("Layer Report", Htm)
+      SetFld(Frm, "IsInit", False)
+      Ctl(Of ToolStripButton)(Frm, "IncVis").Checked = True
+      Assert.Throws(Of TargetInvocationException)(Sub() Fire(Frm, "TooBar_Event"))
+      Assert.DoesNotContain("Walls", File.ReadAllText(TmpHtm))
     End Using
   End Sub
 End Class
