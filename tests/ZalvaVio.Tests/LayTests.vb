@@ -210,4 +210,35 @@ Public Class LayTests
       Assert.DoesNotContain("Walls", File.ReadAllText(TmpHtm))
     End Using
   End Sub
+
+  <Fact>
+  Public Sub XrfExtMul_CopiesCheckedXrefLayersToModelAndDetaches()
+    Dim Dwg As New LayDrawing
+    Dim XrfId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite)
+      Lt.Add(New LayerTableRecord With {.Name = "base|Walls"})
+      Lt.Add(New LayerTableRecord With {.Name = "base|Doors"})
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Xrf As New BlockTableRecord With {.Name = "base", .IsFromExternalReference = True}
+      XrfId = Bt.Add(Xrf)
+      Xrf.AppendEntity(New Line(Teigha.Geometry.Point3d.Origin, New Teigha.Geometry.Point3d(5, 5, 0)) With {.Layer = "base|Walls"})
+      Xrf.AppendEntity(New Circle(Teigha.Geometry.Point3d.Origin, Teigha.Geometry.Vector3d.ZAxis, 1) With {.Layer = "base|Doors"})
+      Tr.Commit()
+    End Using
+    Using Frm As New XrefExtract
+      Fire(Frm, "MainForm_Load")
+      Dim LayLst As CheckedListBox = Ctl(Of CheckedListBox)(Frm, "LayLst")
+      LayLst.SetItemChecked(LayLst.Items.IndexOf("base|Doors"), False)
+      Ctl(Of CheckBox)(Frm, "DetXrf").Checked = True
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Layers As List(Of String) = Ms.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity).Layer).ToList
+      Assert.Contains("base|Walls", Layers)
+      Assert.DoesNotContain("base|Doors", Layers)
+    End Using
+    Assert.True(XrfId.IsErased)
+  End Sub
 End Class
