@@ -241,4 +241,20 @@ Public Class LayTests
     End Using
     Assert.True(XrfId.IsErased)
   End Sub
+
+  <Fact>
+  Public Sub LayStaQui_SavesNamedLayerState()
+    Dim Dwg As New LayDrawing
+    Using Frm As New LayStateQsave
+      Fire(Frm, "MainForm_Load")
+      Dim StaNam As TextBox = Ctl(Of TextBox)(Frm, "StaNam")
+      StaNam.Text = " "
+      Assert.Contains("Layer State Name Required", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      StaNam.Text = "Q1"
+      Drawing.Feed("", Sub() Fire(Frm, "Accept_Click"))
+    End Using
+    Using Mgr As LayerStateManager = Dwg.Doc.Database.LayerStateManager
+      Assert.True(Mgr.HasLayerState("Q1"))
+    End Using
+  End Sub
 End Class
