@@ -257,4 +257,54 @@ Public Class LayTests
       Assert.True(Mgr.HasLayerState("Q1"))
     End Using
   End Sub
+
+  ''' <summary>Adds xref records "base" (inserted, layers base|Walls and base|Roof) and "old" (not inserted) with the paths given.</summary>
+  Private Shared Function AddXrefs(Dwg As LayDrawing, BasPth As String, OldPth As String) As ObjectId()
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite)
+      Lt.Add(New LayerTableRecord With {.Name = "base|Walls"})
+      Lt.Add(New LayerTableRecord With {.Name = "base|Roof"})
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim BasId As ObjectId = Bt.Add(New BlockTableRecord With {.Name = "base", .IsFromExternalReference = True, .PathName = BasPth})
+      Dim OldId As ObjectId = Bt.Add(New BlockTableRecord With {.Name = "old", .IsFromExternalReference = True, .PathName = OldPth})
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim RefId As ObjectId = Ms.AppendEntity(New BlockReference(Teigha.Geometry.Point3d.Origin, BasId))
+      Tr.Commit()
+      Return {BasId, OldId, RefId}
+    End Using
+  End Function
+
+  <Fact>
+  Public Sub XrfPurUnu_DetachesXrefsNotInserted()
+    Dim Dwg As New LayDrawing
+    Dim Ids As ObjectId() = AddXrefs(Dwg, "base.dwg", "old.dwg")
+    Assert.Contains("1 Unused Xref(s) Purged", Drawing.Feed("", AddressOf XrefCmdUtils.PurgeUnused))
+    Assert.False(Ids(0).IsErased)
+    Assert.True(Ids(1).IsErased)
+  End Sub
+
+  <Fact>
+  Public Sub XrfLayCmp_ListsLayersOnlyOnOneSide()
+    Dim Dwg As New LayDrawing
+    Dim Ids As ObjectId() = AddXrefs(Dwg, "base.dwg", "old.dwg")
+    Dim Out As String = Drawing.Feed(Ids(2).Handle.ToString & vbLf, AddressOf XrefCmdUtils.LayerCompare)
+    Assert.Contains("Layers only in Xref [base]: Roof", Out)
+    Assert.Contains("Layers only in Drawing: 0", Out)
+    Assert.Contains("not an Xref", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf XrefCmdUtils.LayerCompare))
+  End Sub
+
+  <Fact>
+  Public Sub XrfPthTyp_MakesXrefPathsRelative()
+    Dim Dwg As New LayDrawing
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15tests")
+    Directory.CreateDirectory(Dir)
+    Dim Ids As ObjectId() = AddXrefs(Dwg, Path.Combine(Dir, "xr", "base.dwg"), "old.dwg")
+    Assert.Contains("Saved First", Drawing.Feed("Relative" & vbLf, AddressOf XrefCmdUtils.ChangePathType))
+    Dwg.Doc.Database.SaveAs(Path.Combine(Dir, "paths.dwg"), DwgVersion.Current)
+    Dim Out As String = Drawing.Feed("Relative" & vbLf, AddressOf XrefCmdUtils.ChangePathType)
+    Assert.Contains("1 Xref Path(s) Changed", Out)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(".\xr\base.dwg", CType(Tr.GetObject(Ids(0), OpenMode.ForRead), BlockTableRecord).PathName)
+    End Using
+  End Sub
 End Class
