@@ -106,3 +106,19 @@ Namespace Teigha.Colors
   End Structure
 
 End Namespace
+
+Namespace Bricscad.ApplicationServices
+
+  Partial Public Class Document
+    ' Added when a drawing opens (as A11.vb does): the line type scale variable.
+    Private ReadOnly _A15Vars As Boolean = Application.A15AddVars()
+  End Class
+
+  Partial Public NotInheritable Class Application
+    Friend Shared Function A15AddVars() As Boolean
+      If Not _vars.ContainsKey("LTSCALE") Then _vars("LTSCALE") = 1.0
+      Return True
+    End Function
+  End Class
+
+End Namespace

@@ -307,4 +307,19 @@ Public Class LayTests
       Assert.Equal(".\xr\base.dwg", CType(Tr.GetObject(Ids(0), OpenMode.ForRead), BlockTableRecord).PathName)
     End Using
   End Sub
+
+  <Fact>
+  Public Sub GenLtpScl_StepsLinetypeScaleKeepingItPositive()
+    Dim Dwg As New LayDrawing
+    Bricscad.ApplicationServices.Application.SetSystemVariable("LTSCALE", 2.0)
+    Using Frm As New LtypeScale
+      Fire(Frm, "MainForm_Load")
+      Ctl(Of TextBox)(Frm, "TxtInc").Text = "1.5"
+      Fire(Frm, "ValInc_Click")
+      Assert.Equal(3.5, CDbl(Bricscad.ApplicationServices.Application.GetSystemVariable("LTSCALE")))
+      Fire(Frm, "ValDec_Click") : Fire(Frm, "ValDec_Click") : Fire(Frm, "ValDec_Click")
+      Assert.Equal("-1.00", Ctl(Of TextBox)(Frm, "TxtScl").Text)
+      Assert.Equal(0.5, CDbl(Bricscad.ApplicationServices.Application.GetSystemVariable("LTSCALE")))
+    End Using
+  End Sub
 End Class
