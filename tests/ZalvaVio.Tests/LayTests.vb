@@ -322,4 +322,34 @@ Public Class LayTests
       Assert.Equal(0.5, CDbl(Bricscad.ApplicationServices.Application.GetSystemVariable("LTSCALE")))
     End Using
   End Sub
+
+  <Fact>
+  Public Sub LyoBatPrc_DeletesPickedBlockOnCheckedLayouts()
+    Dim Dwg As New LayDrawing
+    LayoutManager.Current.CreateLayout("Sheet2")
+    Dim RefIds As New List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim Blk As New BlockTableRecord With {.Name = "Tag"}
+      Dim BlkId As ObjectId = Bt.Add(Blk)
+      Blk.AppendEntity(New Line(Teigha.Geometry.Point3d.Origin, New Teigha.Geometry.Point3d(1, 0, 0)))
+      For Each LyoNam As String In {"Layout1", "Sheet2"}
+        Dim Lyo As Layout = Tr.GetObject(LayoutManager.Current.GetLayoutId(LyoNam), OpenMode.ForRead)
+        Dim Ps As BlockTableRecord = Tr.GetObject(Lyo.BlockTableRecordId, OpenMode.ForWrite)
+        RefIds.Add(Ps.AppendEntity(New BlockReference(Teigha.Geometry.Point3d.Origin, BlkId)))
+      Next
+      Tr.Commit()
+    End Using
+    Using Frm As New LyoBatchProc
+      Fire(Frm, "MainForm_Load")
+      Dim LyoLst As CheckedListBox = Ctl(Of CheckedListBox)(Frm, "LyoLst")
+      LyoLst.SetItemChecked(LyoLst.Items.IndexOf("Sheet2"), False)
+      Ctl(Of ListBox)(Frm, "BlkLst").SelectedItem = "Tag"
+      Dim TabCon As TabControl = Ctl(Of TabControl)(Frm, "TabCon")
+      TabCon.SelectedTab = TabCon.TabPages("BlkDel")
+      Fire(Frm, "Process_Click")
+    End Using
+    Assert.True(RefIds(0).IsErased)
+    Assert.False(RefIds(1).IsErased)
+  End Sub
 End Class
