@@ -5,6 +5,17 @@ Imports Teigha.Geometry
 
 Namespace Teigha.DatabaseServices
 
+  Partial Public NotInheritable Class SymbolUtilityServices
+    ''' <summary>Throws eInvalidInput for a name the host won't take for a table record: empty, too long, or holding &lt;&gt;/\":;?*,=` (or | unless allowed).</summary>
+    Public Shared Sub ValidateSymbolName(name As String, allowVerticalBar As Boolean)
+      Dim bad As String = "<>/\"":;?*,=`" & If(allowVerticalBar, "", "|")
+      If String.IsNullOrEmpty(name) OrElse name.Length > 255 OrElse name.IndexOfAny(bad.ToCharArray) >= 0 OrElse name.Trim <> name Then
+        Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput, name)
+      End If
+    End Sub
+  End Class
+
+
   Partial Public Class LayoutRenamedEventArgs
     Inherits LayoutEventArgs
     Public ReadOnly Property OldName As String
@@ -118,6 +129,49 @@ Namespace Bricscad.ApplicationServices
     Friend Shared Function A15AddVars() As Boolean
       If Not _vars.ContainsKey("LTSCALE") Then _vars("LTSCALE") = 1.0
       Return True
+    End Function
+  End Class
+
+End Namespace
+
+Namespace Bricscad.EditorInput
+
+  Partial Public Class PromptEntityOptions
+    ''' <summary>A prompt whose message ends in its keywords in brackets ("Select Object or: [Nested]: ").</summary>
+    Public Sub New(messageAndKeywords As String, globalKeywords As String)
+      MyBase.New(messageAndKeywords)
+      SetMessageAndKeywords(messageAndKeywords, globalKeywords)
+    End Sub
+  End Class
+
+  Partial Public Class PromptNestedEntityOptions
+    Public Sub New(messageAndKeywords As String, globalKeywords As String)
+      MyBase.New(messageAndKeywords, globalKeywords)
+    End Sub
+  End Class
+
+End Namespace
+
+Namespace Bricscad.Windows
+
+  ''' <summary>The host's colour dialog, shown as the system's colour dialog; the colour picked comes back as a true colour.</summary>
+  Partial Public Class ColorDialog
+    <Flags> Public Enum ColorTabs
+      AciPalette = 1
+      TrueColorPalette = 2
+      ColorBookPalette = 4
+    End Enum
+    Private _Tabs As ColorTabs = ColorTabs.AciPalette Or ColorTabs.TrueColorPalette Or ColorTabs.ColorBookPalette
+    Public Property Color As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
+    Public Sub SetDialogTabs(tabs As ColorTabs)
+      _Tabs = tabs
+    End Sub
+    Public Function ShowDialog() As System.Windows.Forms.DialogResult
+      Using dlg As New System.Windows.Forms.ColorDialog With {.Color = Color.ColorValue, .FullOpen = _Tabs.HasFlag(ColorTabs.TrueColorPalette)}
+        Dim res As System.Windows.Forms.DialogResult = dlg.ShowDialog
+        If res = System.Windows.Forms.DialogResult.OK Then Color = Teigha.Colors.Color.FromRgb(dlg.Color.R, dlg.Color.G, dlg.Color.B)
+        Return res
+      End Using
     End Function
   End Class
 

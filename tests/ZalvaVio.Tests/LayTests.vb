@@ -352,4 +352,25 @@ Public Class LayTests
     Assert.True(RefIds(0).IsErased)
     Assert.False(RefIds(1).IsErased)
   End Sub
+
+  <Fact>
+  Public Sub LayTblPrp_EditsLayerOfPickedObject()
+    Dim Dwg As New LayDrawing
+    Using Frm As New LayProperties
+      Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() Fire(Frm, "MainForm_Load"))
+      Assert.Equal("Walls", Ctl(Of TextBox)(Frm, "LayNam").Text)
+      Ctl(Of TextBox)(Frm, "LayNam").Text = "Out<er"
+      Dim Chk As New System.ComponentModel.CancelEventArgs
+      Assert.Contains("Invalid Layer Name [OUT<ER]", Drawing.Feed("", Sub() Frm.GetType.GetMethod("LayNam_Validating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {Frm, Chk})))
+      Assert.True(Chk.Cancel)
+      Ctl(Of TextBox)(Frm, "LayNam").Text = "Outer"
+      Ctl(Of TextBox)(Frm, "LayDes").Text = "Outer walls"
+      Ctl(Of CheckBox)(Frm, "LayLok").Checked = True
+      Drawing.Feed("", Sub() Fire(Frm, "Accept_Click"))
+    End Using
+    Dim Lay As LayerTableRecord = Dwg.Layer("Outer")
+    Assert.Equal("Outer walls", Lay.Description)
+    Assert.True(Lay.IsLocked)
+    Assert.Equal("Outer", Dwg.Open(Of Entity)(Dwg.CircleId).Layer)
+  End Sub
 End Class

@@ -32,4 +32,15 @@ Public Module SupExtColor
   Public Function System2Color(ByVal SysClr As System.Drawing.Color) As Teigha.Colors.Color
     Return Teigha.Colors.Color.FromRgb(SysClr.R, SysClr.G, SysClr.B)
   End Function
+  ''' <summary>The host colour of a colour text (see String2Index): ByLayer, ByBlock, an index colour or a true colour.</summary>
+  Public Function String2Color(ByVal ClrStr As String) As Teigha.Colors.Color
+    Dim ClrIdx As Integer = String2Index(ClrStr)
+    If ClrIdx <= 256 AndAlso Not If(ClrStr, "").Contains(",") Then Return Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByAci, CShort(ClrIdx))
+    Return Teigha.Colors.Color.FromRgb(CByte(ClrIdx \ 65536), CByte((ClrIdx \ 256) Mod 256), CByte(ClrIdx Mod 256))
+  End Function
+
+  ''' <summary>The system colour of a colour text (an index colour as the host's palette shows it).</summary>
+  Public Function String2System(ByVal ClrStr As String) As System.Drawing.Color
+    Return String2Color(ClrStr).ColorValue
+  End Function
 End Module

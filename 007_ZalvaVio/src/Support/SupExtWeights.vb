@@ -32,4 +32,13 @@ Public Module SupExtWeights
     Return (LwtVal / 100).ToString("0.00", Globalization.CultureInfo.InvariantCulture) & If(LwtSfx, "mm", "")
   End Function
 
+  ''' <summary>The texts of "Default" and the host's standard weights (see WeightToString for LwtUni), thinnest first.</summary>
+  Public Function WeightList(ByVal LwtUni As Integer) As List(Of String)
+    Dim LwtLst As New List(Of String) From {"Default"}
+    For Each LwtVal As Integer In {0, 5, 9, 13, 15, 18, 20, 25, 30, 35, 40, 50, 53, 60, 70, 80, 90, 100, 106, 120, 140, 158, 200, 211}
+      LwtLst.Add(WeightToString(LwtVal, LwtUni, False))
+    Next
+    Return LwtLst
+  End Function
+
 End Module
