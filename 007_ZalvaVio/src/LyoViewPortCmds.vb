@@ -1,8 +1,9 @@
 Imports Bricscad.ApplicationServices
 Imports Bricscad.EditorInput
 Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
 
-' Viewport commands: LyoVptTog.
+' Viewport commands: LyoVptTog, LyoVptTyp.
 Public Module LyoViewPortCmds
 
   ' LyoVptTog: toggles the display lock of the viewports selected.
@@ -24,6 +25,37 @@ Public Module LyoViewPortCmds
       Tx.Commit()
     End Using
     SupExtEditor.EchoString(SupExtEditor.ActEdt, vbLf & "DS> " & LokCnt & " Locked, " & (SelRes.Value.Count - LokCnt) & " Unlocked", True)
+  End Sub
+
+  ' LyoVptTyp: makes a viewport polygonal: it is clipped by a closed polyline picked, which takes
+  ' the viewport's place and size from the polyline's extents.
+  Public Sub Polygonal()
+    Dim VptOpt As New PromptEntityOptions(vbLf & "DS> Select Viewport:")
+    VptOpt.SetRejectMessage(vbLf & "DS> Must be a Viewport !!!")
+    VptOpt.AddAllowedClass(GetType(Viewport), True)
+    Dim VptRes As PromptEntityResult = SupExtEditor.ActEdt.GetEntity(VptOpt)
+    If VptRes.Status <> PromptStatus.OK Then Exit Sub
+    Dim PlyOpt As New PromptEntityOptions(vbLf & "DS> Select Closed Polyline:")
+    PlyOpt.SetRejectMessage(vbLf & "DS> Must be a Polyline !!!")
+    PlyOpt.AddAllowedClass(GetType(Polyline), True)
+    Dim PlyRes As PromptEntityResult = SupExtEditor.ActEdt.GetEntity(PlyOpt)
+    If PlyRes.Status <> PromptStatus.OK Then Exit Sub
+    Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+      Dim ClpPly As Polyline = Tx.GetObject(PlyRes.ObjectId, OpenMode.ForRead)
+      If Not ClpPly.Closed Then
+        SupExtEditor.EchoString(SupExtEditor.ActEdt, vbLf & "DS> Polyline is not Closed !!!", True)
+        Exit Sub
+      End If
+      Dim CurVpt As Viewport = Tx.GetObject(VptRes.ObjectId, OpenMode.ForWrite)
+      Dim ClpExt As Extents3d = ClpPly.GeometricExtents
+      CurVpt.CenterPoint = New Point3d((ClpExt.MinPoint.X + ClpExt.MaxPoint.X) / 2, (ClpExt.MinPoint.Y + ClpExt.MaxPoint.Y) / 2, 0)
+      CurVpt.Width = ClpExt.MaxPoint.X - ClpExt.MinPoint.X
+      CurVpt.Height = ClpExt.MaxPoint.Y - ClpExt.MinPoint.Y
+      CurVpt.NonRectClipEntityId = ClpPly.ObjectId
+      CurVpt.NonRectClipOn = True
+      Tx.Commit()
+    End Using
+    SupExtEditor.EchoString(SupExtEditor.ActEdt, vbLf & "DS> Viewport Clipped by Polyline", True)
   End Sub
 
 End Module

@@ -34,11 +34,31 @@ Namespace Teigha.DatabaseServices
     Public Event LayoutsReordered As EventHandler
   End Class
 
+  Partial Public Class Polyline
+    ''' <summary>The host's DXF name of a lightweight polyline (a selection filter's "LWPOLYLINE").</summary>
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "LWPOLYLINE"
+      End Get
+    End Property
+  End Class
+
   Partial Public Class Viewport
     ''' <summary>Layers frozen in this viewport only (by id).</summary>
     Friend _FrozenLayers As New List(Of ObjectId)
     ''' <summary>Display lock: the view inside can't be panned or zoomed.</summary>
     Public Property Locked As Boolean
+    ''' <summary>Its place and size on the sheet.</summary>
+    Public Property CenterPoint As Point3d
+    Public Property Width As Double
+    Public Property Height As Double
+    ''' <summary>What it shows: the model point at its centre and the model height seen.</summary>
+    Public Property ViewCenter As Point2d
+    Public Property ViewHeight As Double = 1
+    Public Property [On] As Boolean
+    ''' <summary>The closed curve it is clipped by, when NonRectClipOn.</summary>
+    Public Property NonRectClipEntityId As ObjectId
+    Public Property NonRectClipOn As Boolean
     Public Sub FreezeLayersInViewport(layerIds As IEnumerator)
       While layerIds.MoveNext
         Dim id As ObjectId = CType(layerIds.Current, ObjectId)

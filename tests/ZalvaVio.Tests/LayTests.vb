@@ -373,4 +373,83 @@ Public Class LayTests
     Assert.True(Lay.IsLocked)
     Assert.Equal("Outer", Dwg.Open(Of Entity)(Dwg.CircleId).Layer)
   End Sub
+
+  ''' <summary>Adds a polyline through the points given (x,y pairs) to the current space.</summary>
+  Private Shared Function AddPolyline(Dwg As Drawing, Closed As Boolean, ParamArray Xy() As Double) As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Ply As New Polyline
+      For i As Integer = 0 To Xy.Length - 1 Step 2
+        Ply.AddVertexAt(i \ 2, New Teigha.Geometry.Point2d(Xy(i), Xy(i + 1)), 0, 0, 0)
+      Next
+      Ply.Closed = Closed
+      Dim Id As ObjectId = Ms.AppendEntity(Ply)
+      Tr.Commit()
+      Return Id
+    End Using
+  End Function
+  ''' <summary>Adds the model view "North" (centre 5,5, 20 by 10).</summary>
+  Private Shared Sub AddView(Dwg As Drawing)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Vt As ViewTable = Tr.GetObject(Dwg.Doc.Database.ViewTableId, OpenMode.ForWrite)
+      Vt.Add(New ViewTableRecord With {.Name = "North", .CenterPoint = New Teigha.Geometry.Point2d(5, 5), .Width = 20, .Height = 10})
+      Tr.Commit()
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub DisVueSel_ShowsNamedView()
+    Dim Dwg As New LayDrawing
+    AddView(Dwg)
+    Assert.Contains("View [South] not Found", Drawing.Feed("South" & vbLf, AddressOf LyoCmdUtils.ViewSelect))
+    Drawing.Feed("north" & vbLf, AddressOf LyoCmdUtils.ViewSelect)
+    Dim Vue As ViewTableRecord = Dwg.Doc.Editor.GetCurrentView
+    Assert.Equal(New Teigha.Geometry.Point2d(5, 5), Vue.CenterPoint)
+    Assert.Equal(10.0, Vue.Height)
+  End Sub
+
+  <Fact>
+  Public Sub LyoRecCnv_TurnsClosedRectanglesIntoViewports()
+    Dim Dwg As New LayDrawing
+    Dim RecId As ObjectId = AddPolyline(Dwg, True, 0, 0, 8, 0, 8, 4, 0, 4)
+    Dim OpnId As ObjectId = AddPolyline(Dwg, False, 0, 0, 8, 0, 8, 4, 0, 4)
+    Dim Out As String = Drawing.Feed(RecId.Handle.ToString & " " & OpnId.Handle.ToString & vbLf, AddressOf LyoCmdUtils.RectConvert)
+    Assert.Contains("1 Rectangle(s) Converted", Out)
+    Assert.True(RecId.IsErased)
+    Assert.False(OpnId.IsErased)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Vpt As Viewport = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of Viewport).Single
+      Assert.Equal(New Teigha.Geometry.Point3d(4, 2, 0), Vpt.CenterPoint)
+      Assert.Equal(8.0, Vpt.Width)
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub LyoVueCnv_MakesLayoutPerModelView()
+    Dim Dwg As New LayDrawing
+    AddView(Dwg)
+    Assert.Contains("1 View(s) Converted", Drawing.Feed("", AddressOf LyoCmdUtils.ViewConvert))
+    Assert.Contains("Layout [North] Exists", Drawing.Feed("", AddressOf LyoCmdUtils.ViewConvert))
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lyo As Layout = Tr.GetObject(LayoutManager.Current.GetLayoutId("North"), OpenMode.ForRead)
+      Dim Ps As BlockTableRecord = Tr.GetObject(Lyo.BlockTableRecordId, OpenMode.ForRead)
+      Dim Vpt As Viewport = Ps.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of Viewport).Single
+      Assert.Equal(New Teigha.Geometry.Point2d(5, 5), Vpt.ViewCenter)
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub LyoVptTyp_ClipsViewportByClosedPolyline()
+    Dim Dwg As New LayDrawing
+    Dim VpId As ObjectId = AddViewport(Dwg, "Layout1")
+    Dim OpnId As ObjectId = AddPolyline(Dwg, False, 0, 0, 6, 0, 3, 5)
+    Dim PlyId As ObjectId = AddPolyline(Dwg, True, 0, 0, 6, 0, 3, 5)
+    Assert.Contains("not Closed", Drawing.Feed(VpId.Handle.ToString & vbLf & OpnId.Handle.ToString & vbLf, AddressOf LyoViewPortCmds.Polygonal))
+    Drawing.Feed(VpId.Handle.ToString & vbLf & PlyId.Handle.ToString & vbLf, AddressOf LyoViewPortCmds.Polygonal)
+    Dim Vpt As Viewport = Dwg.Open(Of Viewport)(VpId)
+    Assert.True(Vpt.NonRectClipOn)
+    Assert.Equal(PlyId, Vpt.NonRectClipEntityId)
+    Assert.Equal(5.0, Vpt.Height)
+  End Sub
 End Class
