@@ -452,4 +452,46 @@ Public Class LayTests
     Assert.Equal(PlyId, Vpt.NonRectClipEntityId)
     Assert.Equal(5.0, Vpt.Height)
   End Sub
+
+  <Fact>
+  Public Sub XrfOpnDwg_QueuesTickedXrefsFound()
+    Dim Dwg As New LayDrawing
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15tests")
+    Directory.CreateDirectory(Dir)
+    File.WriteAllText(Path.Combine(Dir, "base.dwg"), "")
+    Dwg.Doc.Database.SaveAs(Path.Combine(Dir, "open.dwg"), DwgVersion.Current)
+    AddXrefs(Dwg, ".\base.dwg", Path.Combine(Dir, "gone.dwg"))
+    AppSupport.OpnCol.Clear()
+    Using Frm As New XrefOpen
+      Fire(Frm, "MainForm_Load")
+      Assert.Contains("No Xrefs Selected", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+      Dim XrfLst As CheckedListBox = Ctl(Of CheckedListBox)(Frm, "XrfLst")
+      XrfLst.SetItemChecked(0, True) : XrfLst.SetItemChecked(1, True)
+      Assert.Contains("Xref File not Found", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+    End Using
+    Assert.Equal({Path.Combine(Dir, "base.dwg")}, AppSupport.OpnCol.ToArray)
+  End Sub
+
+  <Fact>
+  Public Sub XrfRevRef_FindsDrawingsAttachingThisOne()
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15rev")
+    If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
+    Directory.CreateDirectory(Dir)
+    Dim Dwg As New LayDrawing
+    Dwg.Doc.Database.SaveAs(Path.Combine(Dir, "plan.dwg"), DwgVersion.Current)
+    For Each Nam As String In {"uses.dwg", "other.dwg"}
+      Using Db As New Database(True, True)
+        If Nam = "uses.dwg" Then Db.AttachXref(Path.Combine(Dir, "plan.dwg"), "plan")
+        Db.SaveAs(Path.Combine(Dir, Nam), DwgVersion.Current)
+      End Using
+    Next
+    Using Frm As New XrefLookup
+      Fire(Frm, "MainForm_Load")
+      Ctl(Of TextBox)(Frm, "FolNam").Text = Path.Combine(Dir, "none")
+      Assert.Contains("Folder not Found", Drawing.Feed("", Sub() Fire(Frm, "Search_Click")))
+      Ctl(Of TextBox)(Frm, "FolNam").Text = Dir
+      Assert.Contains("(1) Drawings Reference plan.dwg", Drawing.Feed("", Sub() Fire(Frm, "Search_Click")))
+      Assert.Equal({Path.Combine(Dir, "uses.dwg")}, Ctl(Of ListBox)(Frm, "ResLst").Items.Cast(Of String).ToArray)
+    End Using
+  End Sub
 End Class
