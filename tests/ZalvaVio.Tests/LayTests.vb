@@ -494,4 +494,18 @@ Public Class LayTests
       Assert.Equal({Path.Combine(Dir, "uses.dwg")}, Ctl(Of ListBox)(Frm, "ResLst").Items.Cast(Of String).ToArray)
     End Using
   End Sub
+
+  <Fact>
+  Public Sub LyoQuiSel_MakesPickedLayoutCurrent()
+    Dim Dwg As New LayDrawing
+    LayoutManager.Current.CreateLayout("Sheet2")
+    Using Frm As New LyoSelect
+      Fire(Frm, "MainForm_Load")
+      Dim LyoLst As ListBox = Ctl(Of ListBox)(Frm, "LyoLst")
+      Assert.Equal({"Model", "Layout1", "Sheet2"}, LyoLst.Items.Cast(Of String).ToArray)
+      LyoLst.SelectedItem = "Sheet2"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal("Sheet2", LayoutManager.Current.CurrentLayout)
+  End Sub
 End Class
