@@ -76,6 +76,8 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Database
+    ''' <summary>The line type new entities take (CELTYPE).</summary>
+    Public Property Celtype As ObjectId
     ''' <summary>Removes an external reference: its block record and every insert of it are erased.</summary>
     Public Sub DetachXref(xrefId As ObjectId)
       Dim rec As BlockTableRecord = TryCast(RawObject(xrefId), BlockTableRecord)

@@ -508,4 +508,29 @@ Public Class LayTests
     End Using
     Assert.Equal("Sheet2", LayoutManager.Current.CurrentLayout)
   End Sub
+
+  <Fact>
+  Public Sub GenLtpMgr_PurgesTickedUnusedLinetypes()
+    Dim Dwg As New LayDrawing
+    Dim HidId, DasId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lt As LinetypeTable = Tr.GetObject(Dwg.Doc.Database.LinetypeTableId, OpenMode.ForWrite)
+      DasId = Lt.Add(New LinetypeTableRecord With {.Name = "Dashed", .AsciiDescription = "__ __"})
+      HidId = Lt.Add(New LinetypeTableRecord With {.Name = "Hidden", .AsciiDescription = "_ _ _"})
+      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Entity).Linetype = "Dashed"
+      Tr.Commit()
+    End Using
+    Using Frm As New LtypeManager
+      Fire(Frm, "MainForm_Load")
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "LtpGrd")
+      For Each Row As DataGridViewRow In Grd.Rows
+        If {"Dashed", "Hidden"}.Contains(CStr(Row.Cells("LtpNam").Value)) Then Row.Cells("LtpChk").Value = True
+      Next
+      Dim Out As String = Drawing.Feed("", Sub() Fire(Frm, "LtpPur_Click"))
+      Assert.Contains("Linetype [Dashed] in Use", Out)
+      Assert.Contains("1 Linetype(s) Purged", Out)
+    End Using
+    Assert.True(HidId.IsErased)
+    Assert.False(DasId.IsErased)
+  End Sub
 End Class
