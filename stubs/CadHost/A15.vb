@@ -34,6 +34,52 @@ Namespace Teigha.DatabaseServices
     Public Event LayoutsReordered As EventHandler
   End Class
 
+  Partial Public Class Database
+    ''' <summary>Adds an overlaid external reference (one not carried into drawings that attach this one).</summary>
+    Public Function OverlayXref(fileName As String, blockName As String) As ObjectId
+      Dim id As ObjectId = AttachXref(fileName, blockName)
+      CType(RawObject(id), BlockTableRecord).IsFromOverlayReference = True
+      Return id
+    End Function
+    ''' <summary>
+    ''' Loads each external reference not yet loaded: the model space entities of its file (a relative
+    ''' path taken from this drawing's folder) become the xref block's, and its layers come in as
+    ''' "xref|layer". A file that is missing leaves its xref empty.
+    ''' </summary>
+    Public Sub ResolveXrefs(useThreadEngine As Boolean, doNewOnly As Boolean)
+      Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
+      For Each recId As ObjectId In bt.Cast(Of ObjectId).ToList
+        Dim rec As BlockTableRecord = CType(RawObject(recId), BlockTableRecord)
+        If Not (rec.IsFromExternalReference OrElse rec.IsFromOverlayReference) OrElse rec.Cast(Of ObjectId).Any Then Continue For
+        Dim fil As String = rec.PathName
+        If Not IO.Path.IsPathRooted(fil) AndAlso Filename <> "" Then fil = IO.Path.Combine(IO.Path.GetDirectoryName(Filename), fil.Replace("\"c, IO.Path.DirectorySeparatorChar))
+        If Not IO.File.Exists(fil) Then Continue For
+        Using src As New Database(False, True)
+          src.ReadDwgFile(fil, IO.FileShare.Read, True, "")
+          Using tr As Transaction = TransactionManager.StartTransaction
+            Dim lt As LayerTable = CType(RawObject(LayerTableId), LayerTable)
+            For Each layId As ObjectId In CType(src.RawObject(src.LayerTableId), LayerTable)
+              Dim nam As String = rec.Name & "|" & CType(src.RawObject(layId), LayerTableRecord).Name
+              If Not lt.Has(nam) Then
+                Dim l As New LayerTableRecord With {.Name = nam}
+                tr.OpenForWrite(lt) : lt.Add(l) : tr.AddNewlyCreatedDBObject(l, True)
+              End If
+            Next
+            Dim srcMs As BlockTableRecord = CType(src.RawObject(CType(src.RawObject(src.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)), BlockTableRecord)
+            tr.OpenForWrite(rec)
+            For Each e0 As ObjectId In srcMs
+              Dim e As Entity = CType(Copy(e0.Slot.Obj), Entity)
+              Adopt(e, tr)
+              e.Layer = rec.Name & "|" & e.Layer
+              rec.AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
+            Next
+            tr.Commit()
+          End Using
+        End Using
+      Next
+    End Sub
+  End Class
+
   Partial Public Class Polyline
     ''' <summary>The host's DXF name of a lightweight polyline (a selection filter's "LWPOLYLINE").</summary>
     Friend Overrides ReadOnly Property DxfName As String

@@ -533,4 +533,39 @@ Public Class LayTests
     Assert.True(HidId.IsErased)
     Assert.False(DasId.IsErased)
   End Sub
+
+  <Fact>
+  Public Sub XrfAttMul_AttachesXrefToListedDrawings()
+    Dim Dwg As New LayDrawing
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15att")
+    Directory.CreateDirectory(Dir)
+    Dim XrfFil As String = Path.Combine(Dir, "site.dwg"), TgtFil As String = Path.Combine(Dir, "sheet.dwg")
+    Using Db As New Database(True, True)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForWrite)
+        Ms.AppendEntity(New Line(Teigha.Geometry.Point3d.Origin, New Teigha.Geometry.Point3d(3, 0, 0)))
+        Tr.Commit()
+      End Using
+      Db.SaveAs(XrfFil, DwgVersion.Current)
+      Db.SaveAs(TgtFil, DwgVersion.Current)
+    End Using
+    Using Frm As New XrefAttach
+      Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("sheet.dwg", Dir)
+      Ctl(Of DataGridView)(Frm, "AttGrd").Rows.Add("site", "Attach", "Model,Sheet9", "XREF", "1,2,0", "1,1,1", "0", "Absolute", XrfFil)
+      Assert.Contains("Layout [Sheet9] not found in [sheet]", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
+    End Using
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(TgtFil, FileShare.ReadWrite, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Bt As BlockTable = Tr.GetObject(Db.BlockTableId, OpenMode.ForRead)
+        Dim Xrf As BlockTableRecord = Tr.GetObject(Bt("site"), OpenMode.ForRead)
+        Assert.True(Xrf.IsFromExternalReference)
+        Assert.Single(Xrf.Cast(Of ObjectId))
+        Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForRead)
+        Dim Ref As BlockReference = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).Single
+        Assert.Equal(New Teigha.Geometry.Point3d(1, 2, 0), Ref.Position)
+        Assert.Equal("XREF", Ref.Layer)
+      End Using
+    End Using
+  End Sub
 End Class
