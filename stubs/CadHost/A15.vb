@@ -50,9 +50,8 @@ Namespace Teigha.DatabaseServices
       Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
       For Each recId As ObjectId In bt.Cast(Of ObjectId).ToList
         Dim rec As BlockTableRecord = CType(RawObject(recId), BlockTableRecord)
-        If Not (rec.IsFromExternalReference OrElse rec.IsFromOverlayReference) OrElse rec.Cast(Of ObjectId).Any Then Continue For
-        Dim fil As String = rec.PathName
-        If Not IO.Path.IsPathRooted(fil) AndAlso Filename <> "" Then fil = IO.Path.Combine(IO.Path.GetDirectoryName(Filename), fil.Replace("\"c, IO.Path.DirectorySeparatorChar))
+        If Not (rec.IsFromExternalReference OrElse rec.IsFromOverlayReference) OrElse rec._XrefUnloaded OrElse rec.Cast(Of ObjectId).Any Then Continue For
+        Dim fil As String = XrefFile(rec)
         If Not IO.File.Exists(fil) Then Continue For
         Using src As New Database(False, True)
           src.ReadDwgFile(fil, IO.FileShare.Read, True, "")
@@ -76,6 +75,127 @@ Namespace Teigha.DatabaseServices
             tr.Commit()
           End Using
         End Using
+      Next
+    End Sub
+  End Class
+
+  Public Enum XrefStatus
+    NotAnXref = 0
+    Resolved = 1
+    Unloaded = 2
+    Unreferenced = 3
+    FileNotFound = 4
+    Unresolved = 5
+  End Enum
+
+  Partial Public Class BlockTableRecord
+    ''' <summary>Set by UnloadXrefs, cleared by ReloadXrefs.</summary>
+    Friend _XrefUnloaded As Boolean
+    ''' <summary>An xref's state: loaded (it has entities), unloaded, its file missing, or not loaded yet.</summary>
+    Public ReadOnly Property XrefStatus As XrefStatus
+      Get
+        If Not (IsFromExternalReference OrElse IsFromOverlayReference) Then Return XrefStatus.NotAnXref
+        If _XrefUnloaded Then Return XrefStatus.Unloaded
+        If Me.Cast(Of ObjectId).Any Then Return XrefStatus.Resolved
+        If Database IsNot Nothing AndAlso Not IO.File.Exists(Database.XrefFile(Me)) Then Return XrefStatus.FileNotFound
+        Return XrefStatus.Unresolved
+      End Get
+    End Property
+  End Class
+
+  ''' <summary>One drawing of an xref graph: a top-level xref of the host drawing.</summary>
+  Partial Public Class XrefGraphNode
+    Public ReadOnly Property Name As String
+    Public ReadOnly Property BlockTableRecordId As ObjectId
+    Public ReadOnly Property XrefStatus As XrefStatus
+    Public ReadOnly Property IsNested As Boolean
+    ''' <summary>The xref's drawing, read on its own, for a resolved xref (else Nothing).</summary>
+    Public ReadOnly Property Database As Database
+    Friend Sub New(rec As BlockTableRecord, db As Database)
+      Name = rec.Name : BlockTableRecordId = rec.ObjectId : XrefStatus = rec.XrefStatus : Database = db
+    End Sub
+  End Class
+
+  ''' <summary>The xrefs of a drawing, as nodes.</summary>
+  Partial Public Class XrefGraph
+    Friend ReadOnly Nodes As New List(Of XrefGraphNode)
+    Public ReadOnly Property NumNodes As Integer
+      Get
+        Return Nodes.Count
+      End Get
+    End Property
+    Public Function GetXrefNode(index As Integer) As XrefGraphNode
+      Return Nodes(index)
+    End Function
+  End Class
+
+  Partial Public Class Database
+    <NotState> Friend _Tdupdate As DateTime = DateTime.Now
+    ''' <summary>When the drawing was last changed and saved (TDUPDATE).</summary>
+    Public ReadOnly Property Tdupdate As DateTime
+      Get
+        Return _Tdupdate
+      End Get
+    End Property
+    ''' <summary>The full file name of an xref (a relative path taken from this drawing's folder).</summary>
+    Friend Function XrefFile(rec As BlockTableRecord) As String
+      Dim fil As String = rec.PathName
+      If Not IO.Path.IsPathRooted(fil) AndAlso Filename <> "" Then fil = IO.Path.Combine(IO.Path.GetDirectoryName(Filename), fil.Replace("\"c, IO.Path.DirectorySeparatorChar))
+      Return fil
+    End Function
+    ''' <summary>The drawing's xrefs; a resolved one carries its drawing read from its file.</summary>
+    Public Function GetHostDwgXrefGraph(includeGhosts As Boolean) As XrefGraph
+      Dim g As New XrefGraph
+      For Each recId As ObjectId In CType(RawObject(BlockTableId), BlockTable)
+        Dim rec As BlockTableRecord = CType(RawObject(recId), BlockTableRecord)
+        If rec.XrefStatus = XrefStatus.NotAnXref Then Continue For
+        Dim db As Database = Nothing
+        If rec.XrefStatus = XrefStatus.Resolved Then
+          db = New Database(False, True)
+          db.ReadDwgFile(XrefFile(rec), IO.FileShare.Read, True, "")
+        End If
+        g.Nodes.Add(New XrefGraphNode(rec, db))
+      Next
+      Return g
+    End Function
+    ''' <summary>Empties the xrefs' blocks and marks them unloaded.</summary>
+    Public Sub UnloadXrefs(ids As ObjectIdCollection)
+      For Each id As ObjectId In ids
+        Dim rec As BlockTableRecord = CType(RawObject(id), BlockTableRecord)
+        For Each e As ObjectId In rec.Cast(Of ObjectId).ToList
+          RawObject(e)._Erased = True
+        Next
+        rec._XrefUnloaded = True
+      Next
+    End Sub
+    ''' <summary>Reads the xrefs' drawings again.</summary>
+    Public Sub ReloadXrefs(ids As ObjectIdCollection)
+      UnloadXrefs(ids)
+      For Each id As ObjectId In ids
+        CType(RawObject(id), BlockTableRecord)._XrefUnloaded = False
+      Next
+      ResolveXrefs(False, False)
+    End Sub
+    ''' <summary>Makes the xrefs ordinary blocks of this drawing; their layers "x|L" become "L" (insert) or "x$0$L" (bind).</summary>
+    Public Sub BindXrefs(ids As ObjectIdCollection, insertBind As Boolean)
+      For Each id As ObjectId In ids
+        Dim rec As BlockTableRecord = CType(RawObject(id), BlockTableRecord)
+        Dim pfx As String = rec.Name & "|"
+        Dim lt As LayerTable = CType(RawObject(LayerTableId), LayerTable)
+        For Each layId As ObjectId In lt.Cast(Of ObjectId).ToList
+          Dim lay As LayerTableRecord = CType(RawObject(layId), LayerTableRecord)
+          If Not lay.Name.StartsWith(pfx, StringComparison.OrdinalIgnoreCase) Then Continue For
+          Dim nam As String = If(insertBind, "", rec.Name & "$0$") & lay.Name.Substring(pfx.Length)
+          If lt.Has(nam) Then
+            For Each e As ObjectId In rec
+              If String.Equals(CType(RawObject(e), Entity).Layer, lay.Name, StringComparison.OrdinalIgnoreCase) Then CType(RawObject(e), Entity).Layer = nam
+            Next
+            lay._Erased = True
+          Else
+            lay.Name = nam
+          End If
+        Next
+        rec.IsFromExternalReference = False : rec.IsFromOverlayReference = False : rec.PathName = ""
       Next
     End Sub
   End Class

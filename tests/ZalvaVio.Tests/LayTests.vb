@@ -568,4 +568,45 @@ Public Class LayTests
       End Using
     End Using
   End Sub
+
+  <Fact>
+  Public Sub XrfDwgMan_UnloadsAndReloadsTickedXrefs()
+    Dim Dwg As New LayDrawing
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15man")
+    Directory.CreateDirectory(Dir)
+    Dim XrfFil As String = Path.Combine(Dir, "site.dwg")
+    Using Db As New Database(True, True)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForWrite)
+        Ms.AppendEntity(New Line(Teigha.Geometry.Point3d.Origin, New Teigha.Geometry.Point3d(3, 0, 0)))
+        Tr.Commit()
+      End Using
+      Db.SaveAs(XrfFil, DwgVersion.Current)
+    End Using
+    Dim XrfId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      XrfId = Dwg.Doc.Database.AttachXref(XrfFil, "site")
+      Tr.Commit()
+    End Using
+    Dwg.Doc.Database.ResolveXrefs(False, False)
+    Dim Status As Func(Of XrefStatus) = Function()
+                                           Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+                                             Return CType(Tr.GetObject(XrfId, OpenMode.ForRead), BlockTableRecord).XrefStatus
+                                           End Using
+                                         End Function
+    Assert.Equal(XrefStatus.Resolved, Status())
+    Using Frm As New XrefManager
+      Fire(Frm, "MainForm_Load")
+      Dim Tick As Action = Sub()
+                             Dim Tre As TreeView = Ctl(Of TreeView)(Frm, "XrfTre")
+                             Tre.Nodes.Find(Dwg.Doc.Database.FingerprintGuid & "|site", True).Single.Checked = True
+                           End Sub
+      Tick()
+      Fire(Frm, "XrfUnl_Click")
+      Assert.Equal(XrefStatus.Unloaded, Status())
+      Tick()
+      Fire(Frm, "XrfRel_Click")
+      Assert.Equal(XrefStatus.Resolved, Status())
+    End Using
+  End Sub
 End Class
