@@ -200,6 +200,45 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
+  Partial Public Class Table
+    ''' <summary>Each column's name (for finding a column by what it holds); "" when none is given.</summary>
+    Friend _ColumnNames As New List(Of String)
+  End Class
+
+  Partial Public Class Column
+    Public Property Name As String
+      Get
+        Return If(_i < _t._ColumnNames.Count, _t._ColumnNames(_i), "")
+      End Get
+      Set(value As String)
+        While _t._ColumnNames.Count <= _i
+          _t._ColumnNames.Add("")
+        End While
+        _t._ColumnNames(_i) = If(value, "")
+      End Set
+    End Property
+  End Class
+
+  Partial Public Class Cell
+    ''' <summary>The cell's value, kept as its text.</summary>
+    Public Property Value As Object
+      Get
+        Return TextString
+      End Get
+      Set(value As Object)
+        TextString = If(value Is Nothing, "", Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
+      End Set
+    End Property
+    Public Property Alignment As CellAlignment
+      Get
+        Return _table.Alignment(TopRow, LeftColumn)
+      End Get
+      Set(value As CellAlignment)
+        _table.SetAlignment(TopRow, LeftColumn, value)
+      End Set
+    End Property
+  End Class
+
   Partial Public Class Polyline
     ''' <summary>The host's DXF name of a lightweight polyline (a selection filter's "LWPOLYLINE").</summary>
     Friend Overrides ReadOnly Property DxfName As String

@@ -609,4 +609,28 @@ Public Class LayTests
       Assert.Equal(XrefStatus.Resolved, Status())
     End Using
   End Sub
+
+  <Fact>
+  Public Sub GenLinLeg_DrawsLegendTableOfPickedLinetypes()
+    Dim Dwg As New LayDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lt As LinetypeTable = Tr.GetObject(Dwg.Doc.Database.LinetypeTableId, OpenMode.ForWrite)
+      Lt.Add(New LinetypeTableRecord With {.Name = "Dashed", .AsciiDescription = "__ __"})
+      Tr.Commit()
+    End Using
+    Using Frm As New LtypeLegend
+      Drawing.Feed("", Sub() Fire(Frm, "MainForm_Load"))
+      Ctl(Of ListBox)(Frm, "LtpLst").SelectedItem = "Dashed"
+      Drawing.Feed("10,10" & vbLf, Sub() Fire(Frm, "Accept_Click"))
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Tbl As Table = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of Table).Single
+      Assert.Equal("Linetype Table", Tbl.Cells(0, 0).TextString)
+      Dim NamCol As Integer = Enumerable.Range(0, Tbl.Columns.Count).Single(Function(c) Tbl.Columns(c).Name = "Name")
+      Dim Names As List(Of String) = Enumerable.Range(2, Tbl.Rows.Count - 2).Select(Function(r) Tbl.Cells(r, NamCol).TextString).ToList
+      Assert.Contains("Dashed", Names)
+      Assert.False(Tbl.BlockTableRecordId(2 + Names.IndexOf("Dashed"), 0).IsNull)
+    End Using
+  End Sub
 End Class

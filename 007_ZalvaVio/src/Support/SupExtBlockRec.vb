@@ -299,4 +299,11 @@ Public Module SupExtBlockRec
     If Not KepBnd Then BndPln.Erase()
     Return NewHat
   End Function
+  ''' <summary>Erases every entity of a block (in the transaction given, or the drawing's top one).</summary>
+  Public Sub EmptyContents(ByVal BlkRec As BlockTableRecord, ByVal CurTrn As Transaction)
+    For Each EntId As ObjectId In BlkRec.Cast(Of ObjectId).ToList
+      Dim CurEnt As Entity = EntId.GetObject(OpenMode.ForWrite)
+      CurEnt.Erase()
+    Next
+  End Sub
 End Module

@@ -344,4 +344,36 @@ Public Module SupExtDatabase
     End Using
     Return RetDic
   End Function
+
+  ''' <summary>The drawing's line types by name (xref-dependent ones only with IncXrf).</summary>
+  Public Function LtypeDictionary(ByVal CurDbs As Database, ByVal IncXrf As Boolean) As Dictionary(Of String, ObjectId)
+    Dim LtpDic As New Dictionary(Of String, ObjectId)(StringComparer.OrdinalIgnoreCase)
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      Dim LtpTbl As LinetypeTable = CurTrn.GetObject(CurDbs.LinetypeTableId, OpenMode.ForRead)
+      For Each LtpId As ObjectId In LtpTbl
+        Dim LtpRec As LinetypeTableRecord = CurTrn.GetObject(LtpId, OpenMode.ForRead)
+        If LtpRec.IsDependent AndAlso Not IncXrf Then Continue For
+        LtpDic(LtpRec.Name) = LtpId
+      Next
+      CurTrn.Commit()
+    End Using
+    Return LtpDic
+  End Function
+
+  ''' <summary>The names of the drawing's line types, in table order.</summary>
+  Public Function LtypeList(ByVal CurDbs As Database, ByVal IncXrf As Boolean) As List(Of String)
+    Return LtypeDictionary(CurDbs, IncXrf).Keys.ToList
+  End Function
+
+  ''' <summary>Each line type's description by name.</summary>
+  Public Function LtypeCommentDict(ByVal CurDbs As Database, ByVal IncXrf As Boolean) As Dictionary(Of String, String)
+    Dim LtpDsc As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    Using CurTrn As Transaction = CurDbs.TransactionManager.StartTransaction
+      For Each LtpItm As KeyValuePair(Of String, ObjectId) In LtypeDictionary(CurDbs, IncXrf)
+        LtpDsc(LtpItm.Key) = CType(CurTrn.GetObject(LtpItm.Value, OpenMode.ForRead), LinetypeTableRecord).AsciiDescription
+      Next
+      CurTrn.Commit()
+    End Using
+    Return LtpDsc
+  End Function
 End Module
