@@ -387,6 +387,9 @@ Namespace Bricscad.Windows
       AciPalette = 1
       TrueColorPalette = 2
       ColorBookPalette = 4
+      ACITab = 1
+      TrueColorTab = 2
+      ColorBookTab = 4
     End Enum
     Private _Tabs As ColorTabs = ColorTabs.AciPalette Or ColorTabs.TrueColorPalette Or ColorTabs.ColorBookPalette
     Public Property Color As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
@@ -397,6 +400,29 @@ Namespace Bricscad.Windows
       Using dlg As New System.Windows.Forms.ColorDialog With {.Color = Color.ColorValue, .FullOpen = _Tabs.HasFlag(ColorTabs.TrueColorPalette)}
         Dim res As System.Windows.Forms.DialogResult = dlg.ShowDialog
         If res = System.Windows.Forms.DialogResult.OK Then Color = Teigha.Colors.Color.FromRgb(dlg.Color.R, dlg.Color.G, dlg.Color.B)
+        Return res
+      End Using
+    End Function
+  End Class
+
+  ''' <summary>The host's line type dialog, shown as a list of the working drawing's line types; the one picked comes back as Linetype.</summary>
+  Partial Public Class LinetypeDialog
+    Public Property IncludeByBlockByLayer As Boolean = True
+    Public Property Linetype As Teigha.DatabaseServices.ObjectId
+    Public Function ShowDialog() As System.Windows.Forms.DialogResult
+      Dim db As Teigha.DatabaseServices.Database = Teigha.DatabaseServices.HostApplicationServices.WorkingDatabase
+      Using frm As New System.Windows.Forms.Form With {.Text = "Select Linetype", .Width = 300, .Height = 300}
+        Dim lst As New System.Windows.Forms.ListBox With {.Dock = System.Windows.Forms.DockStyle.Fill}
+        Dim ids As New List(Of Teigha.DatabaseServices.ObjectId)
+        For Each id As Teigha.DatabaseServices.ObjectId In CType(db.RawObject(db.LinetypeTableId), Teigha.DatabaseServices.LinetypeTable)
+          Dim nam As String = CType(db.RawObject(id), Teigha.DatabaseServices.LinetypeTableRecord).Name
+          If Not IncludeByBlockByLayer AndAlso (String.Equals(nam, "ByBlock", StringComparison.OrdinalIgnoreCase) OrElse String.Equals(nam, "ByLayer", StringComparison.OrdinalIgnoreCase)) Then Continue For
+          ids.Add(id) : lst.Items.Add(nam)
+        Next
+        Dim ok As New System.Windows.Forms.Button With {.Text = "OK", .Dock = System.Windows.Forms.DockStyle.Bottom, .DialogResult = System.Windows.Forms.DialogResult.OK}
+        frm.Controls.Add(lst) : frm.Controls.Add(ok) : frm.AcceptButton = ok
+        Dim res As System.Windows.Forms.DialogResult = frm.ShowDialog
+        If res = System.Windows.Forms.DialogResult.OK AndAlso lst.SelectedIndex >= 0 Then Linetype = ids(lst.SelectedIndex) Else res = System.Windows.Forms.DialogResult.Cancel
         Return res
       End Using
     End Function

@@ -633,4 +633,23 @@ Public Class LayTests
       Assert.False(Tbl.BlockTableRecordId(2 + Names.IndexOf("Dashed"), 0).IsNull)
     End Using
   End Sub
+
+  <Fact>
+  Public Sub LayTblLib_CreatesSelectedLibraryLayers()
+    Dim Dwg As New LayDrawing
+    Using Frm As New LayLibrarian
+      Fire(Frm, "MainForm_Load")
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+      Grd.Rows.Clear()
+      Dim RowIdx As Integer = Grd.Rows.Add("Roof", True, False, True, "1", "Continuous", "0.25", "50", True, "roof lines", "G")
+      Grd.ClearSelection()
+      Grd.Rows(RowIdx).Selected = True
+      Fire(Frm, "CreSel_Click")
+    End Using
+    Dim Roof As LayerTableRecord = Dwg.Layer("Roof")
+    Assert.True(Roof.IsLocked)
+    Assert.Equal(CShort(1), Roof.Color.ColorIndex)
+    Assert.Equal("roof lines", Roof.Description)
+    Assert.Equal(CByte(127), Roof.Transparency.Alpha)
+  End Sub
 End Class

@@ -1004,4 +1004,36 @@ Public Module GenOther
     If Not BlkExt.IsValid Then Return New List(Of PointXYZ)
     Return New List(Of PointXYZ) From {BlkExt.MinPnt, BlkExt.MaxPnt}
   End Function
+
+  ''' <summary>
+  ''' The layer's settings into LayInf: Color is the index (0-256) or, for a true colour, its OLE
+  ''' value; Lineweight the weight (hundredths of a millimetre, or -1/-2/-3); Transparency the percent.
+  ''' False when the drawing has no layer of the name.
+  ''' </summary>
+  Public Function LayerGetX(ByVal LayNam As String, ByRef LayInf As GenTypeDef.DsLayerX) As Boolean
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim LayTbl As LayerTable = CurTrn.GetObject(ActDbs.LayerTableId, OpenMode.ForRead)
+      If Not LayTbl.Has(LayNam) Then Return False
+      Dim LayRec As LayerTableRecord = CurTrn.GetObject(LayTbl(LayNam), OpenMode.ForRead)
+      LayInf.Name = LayRec.Name
+      If LayRec.Color.ColorMethod = ColorMethod.ByColor Then
+        LayInf.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.FromArgb(LayRec.Color.Red, LayRec.Color.Green, LayRec.Color.Blue))
+      Else
+        LayInf.Color = LayRec.Color.ColorIndex
+      End If
+      LayInf.ColorName = LayRec.Color.ColorName
+      LayInf.Description = LayRec.Description
+      LayInf.IsFrozen = LayRec.IsFrozen
+      LayInf.IsLocked = LayRec.IsLocked
+      LayInf.IsOff = LayRec.IsOff
+      LayInf.IsPlottable = LayRec.IsPlottable
+      LayInf.IsUsed = LayRec.IsUsed
+      LayInf.Linetype = If(LayRec.LinetypeObjectId.IsNull, "Continuous", CType(CurTrn.GetObject(LayRec.LinetypeObjectId, OpenMode.ForRead), LinetypeTableRecord).Name)
+      LayInf.Lineweight = CInt(LayRec.LineWeight)
+      LayInf.PlotStyle = LayRec.PlotStyleName
+      LayInf.Transparency = If(LayRec.Transparency.IsByAlpha, CShort(100 - Math.Round(LayRec.Transparency.Alpha / 255 * 100)), 0S)
+      CurTrn.Commit()
+    End Using
+    Return True
+  End Function
 End Module
