@@ -239,6 +239,36 @@ Namespace Teigha.DatabaseServices
     End Property
   End Class
 
+  Partial Public Class Layout
+    ''' <summary>Whether the layout's tab is among those selected (several can be).</summary>
+    Public Property TabSelected As Boolean
+    ''' <summary>The layout's preview picture; Nothing when none was saved.</summary>
+    <NotState> Friend _Thumbnail As System.Drawing.Bitmap
+    Public Property Thumbnail As System.Drawing.Bitmap
+      Get
+        Return _Thumbnail
+      End Get
+      Set(value As System.Drawing.Bitmap)
+        _Thumbnail = value
+      End Set
+    End Property
+    ''' <summary>Takes the page setup (every plot setting) of another layout or page setup; its name, tab and paper space stay.</summary>
+    Public Sub CopyFrom(source As PlotSettings)
+      For Each f As Reflection.FieldInfo In StateFields(GetType(PlotSettings))
+        f.SetValue(Me, f.GetValue(source))
+      Next
+    End Sub
+  End Class
+
+  Partial Public Class Field
+    ''' <summary>The field's text after the last Evaluate.</summary>
+    Friend _Value As String = ""
+    ''' <summary>Works out the field's text: each %&lt;\AcVar name&gt;% becomes the value of that system variable.</summary>
+    Public Sub Evaluate()
+      _Value = Text.RegularExpressions.Regex.Replace(_Code, "%<\\AcVar\s+([^>\s]+)[^>]*>%", Function(m) Convert.ToString(Bricscad.ApplicationServices.Application.GetSystemVariable(m.Groups(1).Value), Globalization.CultureInfo.InvariantCulture))
+    End Sub
+  End Class
+
   Partial Public Class Polyline
     ''' <summary>The host's DXF name of a lightweight polyline (a selection filter's "LWPOLYLINE").</summary>
     Friend Overrides ReadOnly Property DxfName As String

@@ -1036,4 +1036,13 @@ Public Module GenOther
     End Using
     Return True
   End Function
+
+  ''' <summary>Whether the drawing's layer of the name is locked (False when there is none).</summary>
+  Public Function LayerLockedX(ByVal LayNam As String) As Boolean
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim LayTbl As LayerTable = CurTrn.GetObject(ActDbs.LayerTableId, OpenMode.ForRead)
+      If Not LayTbl.Has(LayNam) Then Return False
+      Return CType(CurTrn.GetObject(LayTbl(LayNam), OpenMode.ForRead), LayerTableRecord).IsLocked
+    End Using
+  End Function
 End Module
