@@ -32,28 +32,6 @@ Namespace Teigha.DatabaseServices
     Public Property Celtscale As Double = 1.0
     ''' <summary>The line weight that new objects take.</summary>
     Public Property Celweight As LineWeight = LineWeight.ByLayer
-    Private _Celtype As ObjectId
-    ''' <summary>The line type that new objects take (ByLayer in a new drawing); it must be a line type of this drawing.</summary>
-    Public Property Celtype As ObjectId
-      Get
-        If _Celtype.IsNull Then Return CType(RawObject(LinetypeTableId), LinetypeTable)("ByLayer")
-        Return _Celtype
-      End Get
-      Set(value As ObjectId)
-        If value.Database IsNot Me OrElse Not TypeOf RawObject(value) Is LinetypeTableRecord Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
-        _Celtype = value
-      End Set
-    End Property
-    ''' <summary>Detaches an external reference: its inserts in every block and its block record are erased.</summary>
-    Public Sub DetachXref(xrefId As ObjectId)
-      Dim rec As BlockTableRecord = TryCast(RawObject(xrefId), BlockTableRecord)
-      If rec Is Nothing OrElse Not rec.IsFromExternalReference Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput, "Not an external reference")
-      For Each s As DbSlot In Slots.Values.ToList
-        Dim br As BlockReference = TryCast(s.Obj, BlockReference)
-        If br IsNot Nothing AndAlso Not br.IsErased AndAlso br.BlockTableRecord = xrefId Then br.Erase()
-      Next
-      rec.Erase()
-    End Sub
   End Class
 
 End Namespace
@@ -76,13 +54,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public NotInheritable Class SymbolUtilityServices
-    ''' <summary>Throws eInvalidInput for a name that a symbol table refuses (empty, too long, or holding &lt;&gt;/\":;?*|,=` or, unless allowed, a vertical bar).</summary>
-    Public Shared Sub ValidateSymbolName(name As String, allowVerticalBar As Boolean)
-      Dim bad As String = "<>/\"":;?*,=`" & If(allowVerticalBar, "", "|")
-      If String.IsNullOrEmpty(name) OrElse name.Length > 255 OrElse name.IndexOfAny(bad.ToCharArray) >= 0 Then
-        Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput, name)
-      End If
-    End Sub
   End Class
 End Namespace
 

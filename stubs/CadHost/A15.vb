@@ -242,16 +242,6 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Layout
     ''' <summary>Whether the layout's tab is among those selected (several can be).</summary>
     Public Property TabSelected As Boolean
-    ''' <summary>The layout's preview picture; Nothing when none was saved.</summary>
-    <NotState> Friend _Thumbnail As System.Drawing.Bitmap
-    Public Property Thumbnail As System.Drawing.Bitmap
-      Get
-        Return _Thumbnail
-      End Get
-      Set(value As System.Drawing.Bitmap)
-        _Thumbnail = value
-      End Set
-    End Property
     ''' <summary>Takes the page setup (every plot setting) of another layout or page setup; its name, tab and paper space stay.</summary>
     Public Sub CopyFrom(source As PlotSettings)
       For Each f As Reflection.FieldInfo In StateFields(GetType(PlotSettings))
@@ -270,12 +260,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Polyline
-    ''' <summary>The host's DXF name of a lightweight polyline (a selection filter's "LWPOLYLINE").</summary>
-    Friend Overrides ReadOnly Property DxfName As String
-      Get
-        Return "LWPOLYLINE"
-      End Get
-    End Property
   End Class
 
   Partial Public Class Viewport
