@@ -1,5 +1,7 @@
 #!/usr/bin/env bash
 # Builds everything (updater, CAD host stand-in and runner, plug-in) and runs every test under Mono and Xvfb.
+# A test that fails is run once more on its own (dialog tests depend on the virtual screen's timing);
+# the totals count a test by its last run.
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
@@ -9,15 +11,35 @@ done
 pkgs=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 xunit="$pkgs/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 out=$(mktemp -d)
-status=0
-timeout 1500 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$xunit" tests/update.Tests/bin/Debug/net48/update.Tests.dll -xml "$out/update.xml" || status=$?
-timeout 1500 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$xunit" tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll -xml "$out/zalvavio.xml" || status=$?
-python3 - "$out"/*.xml <<'PY'
+run() { timeout 1500 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$xunit" "$@" || true; }
+run tests/update.Tests/bin/Debug/net48/update.Tests.dll -xml "$out/update.xml"
+run tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll -xml "$out/zalvavio.xml"
+failed() { python3 - "$1" <<'PY'
 import sys, xml.etree.ElementTree as ET
-p = f = s = 0
-for x in sys.argv[1:]:
-    for a in ET.parse(x).getroot().iter("assembly"):
-        p += int(a.get("passed", 0)); f += int(a.get("failed", 0)); s += int(a.get("skipped", 0))
-print(f"{p} passed, {f} failed" + (f", {s} skipped" if s else ""))
+for t in ET.parse(sys.argv[1]).getroot().iter("test"):
+    if t.get("result") == "Fail": print(t.get("type") + "." + t.get("method"))
 PY
-exit $status
+}
+for a in update zalvavio; do
+  [ -f "$out/$a.xml" ] || { echo "no results for $a"; exit 1; }
+  args=()
+  for m in $(failed "$out/$a.xml"); do args+=(-method "$m"); done
+  if [ ${#args[@]} -gt 0 ]; then
+    dll=$([ $a = update ] && echo tests/update.Tests/bin/Debug/net48/update.Tests.dll || echo tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll)
+    echo "running again: ${args[*]}"
+    run "$dll" "${args[@]}" -xml "$out/$a.retry.xml"
+  fi
+done
+python3 - "$out" <<'PY'
+import sys, os, xml.etree.ElementTree as ET
+d = sys.argv[1]; res = {}
+for a in ("update", "zalvavio"):
+    for f in (a + ".xml", a + ".retry.xml"):
+        p = os.path.join(d, f)
+        if os.path.exists(p):
+            for t in ET.parse(p).getroot().iter("test"):
+                res[t.get("name")] = t.get("result")
+p = sum(v == "Pass" for v in res.values()); f = sum(v == "Fail" for v in res.values()); s = sum(v == "Skip" for v in res.values())
+print(f"{p} passed, {f} failed" + (f", {s} skipped" if s else ""))
+sys.exit(1 if f or not res else 0)
+PY

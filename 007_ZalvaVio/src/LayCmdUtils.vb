@@ -4,10 +4,10 @@ Imports Teigha.DatabaseServices
 
 ' Layer commands (LayLitObj, LayTblEra, LayTblFrz/Lok/Off, LayTblOnn/Thw/Unl, LayTblJoi, LayTblSet):
 ' each works on the layers of the objects picked.
-Public Module LayCmdUtils
+Public NotInheritable Class LayCmdUtils  ' shared members: its SelectObjects stays off the bare name that SupExtGroup serves
 
   ' Layers of the objects the user selects; an empty list when nothing is selected.
-  Private Function PickLayers(ByVal PmtStr As String) As List(Of String)
+  Private Shared Function PickLayers(ByVal PmtStr As String) As List(Of String)
     Dim LayLst As New List(Of String)
     Dim SelOpt As New PromptSelectionOptions With {.MessageForAdding = vbLf & "DS> " & PmtStr}
     Dim SelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(SelOpt)
@@ -23,7 +23,7 @@ Public Module LayCmdUtils
   End Function
 
   ' Every entity of model and paper space on one of the layers given.
-  Private Function LayerObjects(ByVal Tx As Transaction, ByVal LayLst As List(Of String)) As List(Of ObjectId)
+  Private Shared Function LayerObjects(ByVal Tx As Transaction, ByVal LayLst As List(Of String)) As List(Of ObjectId)
     Dim ObjLst As New List(Of ObjectId)
     Dim BlkTbl As BlockTable = Tx.GetObject(SupExtDatabase.ActDbs.BlockTableId, OpenMode.ForRead)
     For Each BtrId As ObjectId In BlkTbl
@@ -38,7 +38,7 @@ Public Module LayCmdUtils
   End Function
 
   ' LayLitObj: selects every object on the layers of the objects picked.
-  Public Sub SelectObjects()
+  Public Shared Sub SelectObjects()
     Dim LayLst As List(Of String) = PickLayers("Select Objects on Layers to Select:")
     If LayLst.Count = 0 Then
       SupExtEditor.EchoString(SupExtEditor.ActEdt, vbLf & "DS> Nothing Selected !!!", True)
@@ -53,7 +53,7 @@ Public Module LayCmdUtils
   End Sub
 
   ' LayTblEra: erases every object on the layers of the objects picked.
-  Public Sub EraseObjects()
+  Public Shared Sub EraseObjects()
     Dim LayLst As List(Of String) = PickLayers("Select Objects on Layers to Erase:")
     If LayLst.Count = 0 Then
       SupExtEditor.EchoString(SupExtEditor.ActEdt, vbLf & "DS> Nothing Selected !!!", True)
@@ -78,7 +78,7 @@ Public Module LayCmdUtils
 
   ' LayTblLok (1), LayTblFrz (2), LayTblOff (3): locks, freezes or turns off the layers of the
   ' objects picked. The current layer is not frozen.
-  Public Sub TableProcess(ByVal PrcTyp As Integer)
+  Public Shared Sub TableProcess(ByVal PrcTyp As Integer)
     Dim PrcNam As String = {"", "Lock", "Freeze", "Turn Off"}(PrcTyp)
     Dim LayLst As List(Of String) = PickLayers("Select Objects on Layers to " & PrcNam & ":")
     If LayLst.Count = 0 Then
@@ -108,7 +108,7 @@ Public Module LayCmdUtils
   End Sub
 
   ' LayTblUnl (1), LayTblThw (2), LayTblOnn (3): unlocks, thaws or turns on every layer.
-  Public Sub TableRestore(ByVal PrcTyp As Integer)
+  Public Shared Sub TableRestore(ByVal PrcTyp As Integer)
     Dim PrcCnt As Integer = 0
     Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
       Dim LayTbl As LayerTable = Tx.GetObject(SupExtDatabase.ActDbs.LayerTableId, OpenMode.ForRead)
@@ -130,7 +130,7 @@ Public Module LayCmdUtils
   End Sub
 
   ' LayTblJoi: moves the objects selected onto the layer of one object picked.
-  Public Sub MoveObjects()
+  Public Shared Sub MoveObjects()
     Dim SelOpt As New PromptSelectionOptions With {.MessageForAdding = vbLf & "DS> Select Objects to Move:"}
     Dim SelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(SelOpt)
     If SelRes.Status <> PromptStatus.OK Then
@@ -154,7 +154,7 @@ Public Module LayCmdUtils
   End Sub
 
   ' LayTblSet: makes the layer of the object picked current.
-  Public Sub SetCurrent()
+  Public Shared Sub SetCurrent()
     Dim EntRes As PromptEntityResult = SupExtEditor.ActEdt.GetEntity(vbLf & "DS> Select Object on Layer to Set Current:")
     If EntRes.Status <> PromptStatus.OK Then
       SupExtEditor.EchoString(SupExtEditor.ActEdt, vbLf & "DS> Nothing Selected !!!", True)
@@ -168,4 +168,4 @@ Public Module LayCmdUtils
     End Using
   End Sub
 
-End Module
+End Class

@@ -423,10 +423,6 @@ Public Module SupExtDatabase
     End Using
     Return LtpDic
   End Function
-  ''' <summary>The names of the drawing's line types, in table order.</summary>
-  Public Function LtypeList(ByVal CurDbs As Database, ByVal IncXrf As Boolean) As List(Of String)
-    Return LtypeDictionary(CurDbs, IncXrf).Keys.ToList
-  End Function
   ''' <summary>Each line type's description by name.</summary>
   Public Function LtypeCommentDict(ByVal CurDbs As Database, ByVal IncXrf As Boolean) As Dictionary(Of String, String)
     Dim LtpDsc As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
