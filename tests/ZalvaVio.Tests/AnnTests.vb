@@ -91,7 +91,7 @@ Public Class AnnTests
   Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
     Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
     AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(F) F.Visible)
+                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
                            If Dlg Is Nothing Then Return
                            Tmr.Stop()
                            OnDlg(Dlg)
@@ -450,5 +450,80 @@ Public Class AnnTests
     Dim Dwg As New AnnDrawing
     Dim Ex As FileNotFoundException = Assert.Throws(Of FileNotFoundException)(Sub() Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ReadAloud))
     Assert.Contains("System.Speech", Ex.Message)
+  End Sub
+
+  ''' <summary>Clicks the dialog's button (the dialog shown, as the command shows it) with the command line answered by the lines given.</summary>
+  Private Shared Function Click(Frm As System.Windows.Forms.Form, Btn As String, Optional Answers As String = "") As String
+    If Not Frm.Visible Then Frm.Show()
+    Return Drawing.Feed(Answers, Sub() CType(Ctl(Frm, Btn), System.Windows.Forms.Button).PerformClick())
+  End Function
+
+  ''' <summary>AnnFndRep: the pattern is replaced in the picked texts, case ignored; Accept with nothing picked says so.</summary>
+  <Fact>
+  Public Sub FindReplaceReplacesPattern()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New AnnFindReplace
+      Dim Msg As String = ""
+      Frm.Show()
+      WithDialog(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick(),
+                 Sub(Dlg)
+                   Msg = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
+                   Dlg.Close()
+                 End Sub)
+      Assert.Equal("No Objects Selected !", Msg)
+      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+      CType(Ctl(Frm, "IgnCas"), System.Windows.Forms.CheckBox).Checked = True
+      Ctl(Frm, "SngPat").Text = "W(OR)?"
+      Ctl(Frm, "SngRep").Text = "x"
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal("ABC", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("txo xds", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnIncFil: the picked annotations get prefix, number and suffix, the number rising by the increment after each pick.</summary>
+  <Fact>
+  Public Sub IncrFillNumbersPicks()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New AnnIncrFill
+      Frm.Show()
+      Ctl(Frm, "PreTxt").Text = "N-" : Ctl(Frm, "SufTxt").Text = "" : Ctl(Frm, "BegTxt").Text = "7"
+      Ctl(Frm, "IncTxt").Text = "2" : Ctl(Frm, "RepTxt").Text = "1" : Ctl(Frm, "DecTxt").Text = "0"
+      Click(Frm, "Accept", Dwg.TextId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & "*cancel*" & vbLf)
+    End Using
+    Assert.Equal("N-7", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("N-9", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnNumWords: texts that are numbers are written out in words, in the case chosen; other texts stay.</summary>
+  <Fact>
+  Public Sub NumWordsWritesNumbersOut()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "12")
+    Using Frm As New AnnNumWords
+      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+      CType(Ctl(Frm, "CasUpp"), System.Windows.Forms.RadioButton).Checked = True
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal("TWELVE", Dwg.TextOf(Dwg.TextId).TrimEnd)
+    Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnStrCod: the chosen format codes are stripped from the picked multiline texts.</summary>
+  <Fact>
+  Public Sub StripCodesRemovesChosenCodes()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.MtextId, "{\C1;red} \H2x;big")
+    Using Frm As New AnnStripCodes
+      Click(Frm, "ObjSel", Dwg.MtextId.Handle.ToString & vbLf)
+      For Each Nam As String In {"TabCod", "HgtCod", "FntCod", "UndCod", "OvrCod", "OblCod", "TrkCod", "WidCod", "ParCod", "NonBrk", "LinFed", "AliVal", "StaCod"}
+        CType(Ctl(Frm, Nam), System.Windows.Forms.CheckBox).Checked = False
+      Next
+      CType(Ctl(Frm, "ColCod"), System.Windows.Forms.CheckBox).Checked = True
+      Click(Frm, "Accept")
+    End Using
+    Dim Txt As String = Dwg.TextOf(Dwg.MtextId)
+    Assert.DoesNotContain("\C1;", Txt)
+    Assert.Contains("\H2x;big", Txt)
   End Sub
 End Class
