@@ -526,4 +526,40 @@ Public Class AnnTests
     Assert.DoesNotContain("\C1;", Txt)
     Assert.Contains("\H2x;big", Txt)
   End Sub
+
+  ''' <summary>A dialog's member by name (its Friend controls and tool strip items).</summary>
+  Private Shared Function Member(Frm As Object, Nam As String) As Object
+    Return Frm.GetType.GetProperty(Nam, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(Frm)
+  End Function
+
+  ''' <summary>The text of the message box that the action opens (closed at once).</summary>
+  Private Shared Function MessageOf(Act As Action) As String
+    Dim Msg As String = ""
+    WithDialog(Act, Sub(Dlg)
+                      Msg = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
+                      Dlg.Close()
+                    End Sub)
+    Return Msg
+  End Function
+
+  ''' <summary>AnnGenNot: Place Mtext puts the note's text at the first point, as wide as the two points are apart; an empty note says so.</summary>
+  <Fact>
+  Public Sub GenNotesPlacesNote()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New AnnGenNotes
+      Frm.Show()
+      Dim Prc As System.Windows.Forms.ToolStripButton = Member(Frm, "CmdPrc")
+      Assert.Equal("No Text Content", MessageOf(Sub() Prc.PerformClick()))
+      CType(Member(Frm, "UseSty"), System.Windows.Forms.ToolStripButton).Checked = False
+      CType(Member(Frm, "CmdLst"), System.Windows.Forms.ToolStripComboBox).Text = "Place Mtext"
+      CType(Member(Frm, "RtfBox"), System.Windows.Forms.RichTextBox).Text = "General note"
+      Drawing.Feed("30,0" & vbLf & "30,8" & vbLf, Sub() Prc.PerformClick())
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Text = "General note")
+      Assert.Equal(New Point3d(30, 0, 0), Mt.Location)
+      Assert.Equal(8.0, Mt.Width, 6)
+    End Using
+  End Sub
 End Class
