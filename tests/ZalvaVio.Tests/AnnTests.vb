@@ -562,4 +562,43 @@ Public Class AnnTests
       Assert.Equal(8.0, Mt.Width, 6)
     End Using
   End Sub
+
+  ''' <summary>AnnEdtMul: the picked annotations' texts are listed; OK writes back the rows changed.</summary>
+  <Fact>
+  Public Sub EditMultiWritesChangedRows()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String
+    Using Frm As New AnnEditMulti
+      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+      Dim Grd As System.Windows.Forms.DataGridView = Ctl(Frm, "TxtGrd")
+      Assert.Equal({"ABC", "two Words"}, Grd.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Select(Function(R) CStr(R.Cells("ObjTxt").Value)).ToArray)
+      Grd.Rows(1).Cells("ObjTxt").Value = "three"
+      Out = Click(Frm, "Accept")
+    End Using
+    Assert.Contains("DS> (1) Annotation Objects Changed", Out)
+    Assert.Equal("ABC", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("three", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnEncTxt: texts are encrypted with the password and decrypted with it again; a wrong password leaves them and says so.</summary>
+  <Fact>
+  Public Sub EncryptRoundTrips()
+    Dim Dwg As New AnnDrawing
+    Dim Run As Func(Of String, Boolean, String) = Function(Pas, Enc)
+                                                    Using Frm As New AnnEncrypt
+                                                      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+                                                      Ctl(Frm, "PasTxt").Text = Pas
+                                                      CType(Ctl(Frm, If(Enc, "ModEnc", "ModDec")), System.Windows.Forms.RadioButton).Checked = True
+                                                      Return Click(Frm, "Accept")
+                                                    End Using
+                                                  End Function
+    Run("secret", True)
+    Dim Cip As String = Dwg.TextOf(Dwg.TextId)
+    Assert.NotEqual("ABC", Cip)
+    Assert.Contains("DS> (2) Objects Could Not Be Decrypted !!!", Run("wrong", False))
+    Assert.Equal(Cip, Dwg.TextOf(Dwg.TextId))
+    Run("secret", False)
+    Assert.Equal("ABC", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
+  End Sub
 End Class
