@@ -47,6 +47,35 @@ Namespace Teigha.DatabaseServices
     Public Property DimBlockId As ObjectId
   End Class
 
+  ''' <summary>A masking frame: it hides what lies beneath its boundary (kept closed, in its plane).</summary>
+  Partial Public Class Wipeout
+    Inherits Entity
+    Friend _Boundary As New List(Of Point3d)
+    Public Sub New()
+    End Sub
+    ''' <summary>The frame's boundary from its points (a last point equal to the first closes it and is dropped).</summary>
+    Public Sub SetFrom(points As Point2dCollection, normal As Vector3d)
+      _Boundary = points.Select(Function(p) New Point3d(p.X, p.Y, 0)).ToList
+      If _Boundary.Count > 1 AndAlso _Boundary(0).IsEqualTo(_Boundary(_Boundary.Count - 1)) Then _Boundary.RemoveAt(_Boundary.Count - 1)
+    End Sub
+    Public Function GetVertices() As Point2dCollection
+      Return New Point2dCollection(_Boundary.Select(Function(p) New Point2d(p.X, p.Y)).ToArray)
+    End Function
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "WIPEOUT"
+      End Get
+    End Property
+    Public Overrides ReadOnly Property GeometricExtents As Extents3d
+      Get
+        Return BoxOf(_Boundary.ToArray)
+      End Get
+    End Property
+    Public Overrides Sub TransformBy(transform As Matrix3d)
+      _Boundary = _Boundary.Select(Function(p) p.TransformBy(transform)).ToList
+    End Sub
+  End Class
+
   Partial Public Class Hatch
     Public Function GetPlane() As Plane
       Return New Plane(New Point3d(0, 0, Elevation), Normal)

@@ -601,4 +601,27 @@ Public Class AnnTests
     Assert.Equal("ABC", Dwg.TextOf(Dwg.TextId))
     Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
   End Sub
+
+  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed.</summary>
+  <Fact>
+  Public Sub SurroundFramesText()
+    Dim Dwg As New AnnDrawing
+    Dim TxtExt As Extents3d = Dwg.Open(Of DBText)(Dwg.TextId).GeometricExtents
+    Using Frm As New AnnSurround
+      Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() Frm.Show())
+      CType(Ctl(Frm, "BasRec"), System.Windows.Forms.RadioButton).Checked = True
+      CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
+      CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
+      CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
+      Click(Frm, "Accept")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Pl As Polyline = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
+      Assert.True(Pl.Closed)
+      Assert.Equal(4, Pl.NumberOfVertices)
+      Assert.True(Pl.GeometricExtents.MinPoint.DistanceTo(TxtExt.MinPoint - New Vector3d(0.5, 0.5, 0)) < 0.000001)
+      Assert.True(Pl.GeometricExtents.MaxPoint.DistanceTo(New Point3d(TxtExt.MaxPoint.X + 0.5, TxtExt.MaxPoint.Y + 0.5, 0)) < 0.000001)
+    End Using
+  End Sub
 End Class
