@@ -76,6 +76,88 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
+  Partial Public Class TextStyleTableRecord
+    ''' <summary>True for a style of shapes (a shape file), not of text.</summary>
+    Public Property IsShapeFile As Boolean
+  End Class
+
+  Partial Public Class DimStyleTableRecord
+    ''' <summary>The text style of the dimension style's texts.</summary>
+    Public Property Dimtxsty As ObjectId
+  End Class
+
+  Public Enum RowType
+    UnknownRow = 0
+    DataRow = 1
+    TitleRow = 2
+    HeaderRow = 4
+  End Enum
+
+  Partial Public Class TableStyle
+    ''' <summary>The text styles of the row types: unknown, data, title and header rows, in that order.</summary>
+    Friend _RowStyles As New List(Of ObjectId) From {ObjectId.Null, ObjectId.Null, ObjectId.Null, ObjectId.Null}
+    Private Shared Function RowSlot(rowType As RowType) As Integer
+      Return Array.IndexOf(New RowType() {RowType.UnknownRow, RowType.DataRow, RowType.TitleRow, RowType.HeaderRow}, rowType)
+    End Function
+    Public Function TextStyle(rowType As RowType) As ObjectId
+      Return _RowStyles(RowSlot(rowType))
+    End Function
+    Public Sub SetTextStyle(stringVal As ObjectId, rowTypes As Integer)
+      For Each Rt As RowType In {RowType.UnknownRow, RowType.DataRow, RowType.TitleRow, RowType.HeaderRow}
+        If Rt = CType(rowTypes, RowType) OrElse (CInt(Rt) <> 0 AndAlso (rowTypes And CInt(Rt)) <> 0) Then _RowStyles(RowSlot(Rt)) = stringVal
+      Next
+    End Sub
+  End Class
+
+  Partial Public Class Table
+    ''' <summary>The cells' own text styles, row by row (Null: the cell follows the table style).</summary>
+    Friend _CellStyles As New List(Of ObjectId)
+  End Class
+
+  Partial Public Class Cell
+    ''' <summary>The cell's own text style; no value where it follows the table style.</summary>
+    Public Property TextStyleId As ObjectId?
+      Get
+        If _index < _table._CellStyles.Count AndAlso Not _table._CellStyles(_index).IsNull Then Return _table._CellStyles(_index)
+        Return Nothing
+      End Get
+      Set(value As ObjectId?)
+        While _table._CellStyles.Count <= _index
+          _table._CellStyles.Add(ObjectId.Null)
+        End While
+        _table._CellStyles(_index) = If(value.HasValue, value.Value, ObjectId.Null)
+      End Set
+    End Property
+  End Class
+
+  ''' <summary>A geometric tolerance (feature control frame): its text, place and text style.</summary>
+  Partial Public Class FeatureControlFrame
+    Inherits Entity
+    Public Property Text As String = ""
+    Public Property Location As Point3d
+    Public Property Dimtxsty As ObjectId
+    Public Sub New()
+    End Sub
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "TOLERANCE"
+      End Get
+    End Property
+    Public Overrides ReadOnly Property GeometricExtents As Extents3d
+      Get
+        Return BoxOf(Location)
+      End Get
+    End Property
+    Public Overrides Sub TransformBy(transform As Matrix3d)
+      Location = Location.TransformBy(transform)
+    End Sub
+  End Class
+
+  Partial Public Class Database
+    ''' <summary>Keeps the drawing's preview picture as it is when the drawing is saved.</summary>
+    Public Property RetainOriginalThumbnailBitmap As Boolean
+  End Class
+
   Partial Public Class Hatch
     Public Function GetPlane() As Plane
       Return New Plane(New Point3d(0, 0, Elevation), Normal)
@@ -203,6 +285,25 @@ Namespace Bricscad.Runtime
       Next
       Return Sum
     End Function
+  End Class
+
+End Namespace
+
+Namespace Bricscad.ApplicationServices
+
+  Partial Public NotInheritable Class Application
+    ''' <summary>Adds DIMTXSTY (the text style of new dimensions, by name) to the host's variables, once.</summary>
+    Friend Shared Function A5AddVars() As Boolean
+      If _vars Is Nothing Then Return False
+      If Not _vars.ContainsKey("DIMTXSTY") Then _vars("DIMTXSTY") = "Standard"
+      Return True
+    End Function
+  End Class
+
+  Partial Public Class Document
+    ' The variables are added when the first document is made: by then the host's variables stand
+    ' (a field of Application itself here would start before them, this file coming first).
+    Private Shared ReadOnly _A5Vars As Boolean = Application.A5AddVars()
   End Class
 
 End Namespace

@@ -624,4 +624,45 @@ Public Class AnnTests
       Assert.True(Pl.GeometricExtents.MaxPoint.DistanceTo(New Point3d(TxtExt.MaxPoint.X + 0.5, TxtExt.MaxPoint.Y + 0.5, 0)) < 0.000001)
     End Using
   End Sub
+
+  ''' <summary>AnnStyMrg: texts of the source style move to the target style and the source is purged; a target among the sources is refused.</summary>
+  <Fact>
+  Public Sub StyleMergeMovesTextsToTarget()
+    Dim Dwg As New AnnDrawing
+    Dim OldId, StdId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim StyTbl As TextStyleTable = Tr.GetObject(Dwg.Doc.Database.TextStyleTableId, OpenMode.ForWrite)
+      OldId = StyTbl.Add(New TextStyleTableRecord With {.Name = "Old", .FileName = "arial.ttf"})
+      Tr.AddNewlyCreatedDBObject(Tr.GetObject(OldId, OpenMode.ForRead), True)
+      StdId = StyTbl("Standard")
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).TextStyleId = OldId
+      ' A drawing's table styles (the host makes ACAD_TABLESTYLE with each drawing; the stand-in's new drawing has none).
+      Dim Nod As DBDictionary = Tr.GetObject(Dwg.Doc.Database.NamedObjectsDictionaryId, OpenMode.ForWrite)
+      Dim TsDic As New DBDictionary
+      Nod.SetAt("ACAD_TABLESTYLE", TsDic)
+      Tr.AddNewlyCreatedDBObject(TsDic, True)
+      Dim Ts As New TableStyle
+      TsDic.SetAt("Standard", Ts)
+      Tr.AddNewlyCreatedDBObject(Ts, True)
+      Ts.SetTextStyle(OldId, RowType.DataRow)
+      Tr.Commit()
+    End Using
+    Using Frm As New AnnStyleMerge
+      Frm.Show()
+      Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
+      Src.SelectedItems.Add("Old")
+      Ctl(Frm, "TarLst").Text = "Old"
+      Assert.Equal("Target Style Included in Source List", MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
+      Ctl(Frm, "TarLst").Text = "Standard"
+      CType(Ctl(Frm, "PrcSng"), System.Windows.Forms.RadioButton).Checked = True
+      CType(Ctl(Frm, "PurSty"), System.Windows.Forms.CheckBox).Checked = True
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal(StdId, Dwg.Open(Of DBText)(Dwg.TextId).TextStyleId)
+    Assert.True(OldId.IsErased)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim TsDic As DBDictionary = Tr.GetObject(Dwg.Doc.Database.TableStyleDictionaryId, OpenMode.ForRead)
+      Assert.Equal(StdId, CType(Tr.GetObject(TsDic.GetAt("Standard"), OpenMode.ForRead), TableStyle).TextStyle(RowType.DataRow))
+    End Using
+  End Sub
 End Class
