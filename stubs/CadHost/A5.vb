@@ -158,6 +158,305 @@ Namespace Teigha.DatabaseServices
     Public Property RetainOriginalThumbnailBitmap As Boolean
   End Class
 
+  ''' <summary>
+  ''' A field: its code (%&lt;\AcObjProp Object(%&lt;\_ObjId N&gt;%).Property&gt;%, %&lt;\AcExpr expression \f "%lu2"&gt;%,
+  ''' %&lt;\_ObjId N&gt;%, with text round them) and the value Evaluate works out from the drawing. An
+  ''' annotation keeps its field in its extension dictionary, ACAD_FIELD, under TEXT.
+  ''' </summary>
+  Partial Public Class Field
+    Inherits DBObject
+    Friend _Code As String = ""
+    Friend _Text As String
+    Public Sub New()
+    End Sub
+    Public Sub New(value As String)
+      _Code = If(value, "")
+    End Sub
+    Public Function GetFieldCode() As String
+      Return _Code
+    End Function
+    Public Sub SetFieldCode(value As String)
+      _Code = If(value, "") : _Text = Nothing
+    End Sub
+    ''' <summary>The evaluated text; Nothing until evaluated, or when the code names an object that is not there.</summary>
+    Public ReadOnly Property Value As Object
+      Get
+        Return _Text
+      End Get
+    End Property
+    Public Function GetStringValue() As String
+      Return If(_Text, "")
+    End Function
+    Public Sub Evaluate()
+      Try
+        _Text = Expand(_Code)
+      Catch ex As System.Exception
+        _Text = Nothing
+      End Try
+      ' The annotation whose text this field is (field, ACAD_FIELD, extension dictionary, entity) shows the new value.
+      Dim Ent As Entity = TryCast(Owner(Owner(Owner(Me))), Entity)
+      If Ent IsNot Nothing AndAlso _Text IsNot Nothing Then
+        Database.TransactionManager.TopTransaction?.OpenForWrite(Ent)
+        Ent.FieldText = _Text
+      End If
+    End Sub
+    Private Shared Function Owner(obj As DBObject) As DBObject
+      Dim Id As ObjectId
+      If obj Is Nothing OrElse obj.Slot Is Nothing OrElse Not obj.Database.TryGetObjectId(obj._OwnerHandle, Id) Then Return Nothing
+      Return obj.Database.RawObject(Id)
+    End Function
+    ''' <summary>The fields inside this one's code (each %&lt;...&gt;% at the outer level), evaluated.</summary>
+    Public Function GetChildren() As Field()
+      Dim Lst As New List(Of Field)
+      Dim Body As String = _Code
+      If Body.StartsWith("%<") AndAlso Body.EndsWith(">%") AndAlso MatchEnd(Body, 0) = Body.Length - 2 Then Body = Body.Substring(2, Body.Length - 4)
+      Dim i As Integer = Body.IndexOf("%<")
+      While i >= 0
+        Dim j As Integer = MatchEnd(Body, i)
+        If j < 0 Then Exit While
+        Dim Child As New Field(Body.Substring(i, j + 2 - i))
+        Child.Evaluate()
+        ' A field in a drawing owns its children there, as objects of their own.
+        If Slot IsNot Nothing Then Database.AddObject(Child, Slot.Handle)
+        Lst.Add(Child)
+        i = Body.IndexOf("%<", j + 2)
+      End While
+      Return Lst.ToArray
+    End Function
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "FIELD"
+      End Get
+    End Property
+
+    ''' <summary>The index of the "&gt;%" that closes the "%&lt;" at start (nested fields counted); -1 if none.</summary>
+    Private Shared Function MatchEnd(s As String, start As Integer) As Integer
+      Dim Depth As Integer = 0, i As Integer = start
+      While i < s.Length - 1
+        If s(i) = "%"c AndAlso s(i + 1) = "<"c Then
+          Depth += 1 : i += 2
+        ElseIf s(i) = ">"c AndAlso s(i + 1) = "%"c Then
+          Depth -= 1
+          If Depth = 0 Then Return i
+          i += 2
+        Else
+          i += 1
+        End If
+      End While
+      Return -1
+    End Function
+
+    ''' <summary>The text with each field in it replaced by its value.</summary>
+    Friend Shared Function Expand(s As String) As String
+      Dim Sb As New System.Text.StringBuilder
+      Dim i As Integer = 0
+      While i < s.Length
+        Dim k As Integer = s.IndexOf("%<", i)
+        If k < 0 Then Sb.Append(s.Substring(i)) : Exit While
+        Dim j As Integer = MatchEnd(s, k)
+        If j < 0 Then Sb.Append(s.Substring(i)) : Exit While
+        Sb.Append(s.Substring(i, k - i))
+        Sb.Append(EvalOne(s.Substring(k + 2, j - k - 2)))
+        i = j + 2
+      End While
+      Return Sb.ToString
+    End Function
+
+    ''' <summary>One field's body (without %&lt; and &gt;%): \_ObjId, \AcObjProp or \AcExpr, with an optional \f format.</summary>
+    Private Shared Function EvalOne(body As String) As String
+      Dim Fmt As String = ""
+      Dim f As Integer = body.LastIndexOf("\f """)
+      If f >= 0 AndAlso body.IndexOf(">%", f) < 0 Then
+        Fmt = body.Substring(f + 4).TrimEnd.TrimEnd(""""c)
+        body = body.Substring(0, f).TrimEnd
+      End If
+      If body.StartsWith("\_ObjId ") Then Return body.Substring(8).Trim
+      If body.StartsWith("\AcObjProp ") Then
+        Dim Rest As String = body.Substring(11).Trim
+        If Not Rest.StartsWith("Object(") Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+        Dim CloseAt As Integer = Rest.LastIndexOf(").")
+        Dim IdTxt As String = Expand(Rest.Substring(7, CloseAt - 7)).Trim
+        Dim PrpNam As String = Rest.Substring(CloseAt + 2).Trim
+        Dim Id As New ObjectId(New IntPtr(Long.Parse(IdTxt, CultureInfo.InvariantCulture)))
+        If Id.IsNull OrElse Id.IsErased Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+        Dim Obj As Object = Id.Slot.Obj
+        ' Properties go by the host's automation names: a multiline text's TextString is its contents.
+        Dim Prp As Reflection.PropertyInfo = Obj.GetType.GetProperty(PrpNam)
+        Dim Val As Object
+        If Prp IsNot Nothing Then
+          Val = Prp.GetValue(Obj)
+        ElseIf PrpNam = "TextString" AndAlso TypeOf Obj Is Entity Then
+          Val = CType(Obj, Entity).FieldText
+        Else
+          Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+        End If
+        Return Formatted(Val, Fmt)
+      End If
+      If body.StartsWith("\AcExpr ") Then
+        Dim Expr As String = Expand(body.Substring(8)).Trim
+        Dim Val As Object = New System.Data.DataTable().Compute(Expr, "")
+        Return Formatted(Val, Fmt)
+      End If
+      Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+    End Function
+
+    ''' <summary>A value in the field's format: %luN gives a decimal number of N places; no format, the value as it is.</summary>
+    Private Shared Function Formatted(val As Object, fmt As String) As String
+      Dim M As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(fmt, "%lu\d%pr(\d)|%lu(\d)")
+      If IsNumeric(val) AndAlso fmt <> "" Then
+        Dim Prc As Integer = 6
+        If M.Success AndAlso M.Groups(1).Success Then Prc = CInt(M.Groups(1).Value)
+        Return CDbl(val).ToString("0." & New String("#"c, Prc), CultureInfo.InvariantCulture)
+      End If
+      If TypeOf val Is Double Then Return CDbl(val).ToString(CultureInfo.InvariantCulture)
+      Return Convert.ToString(val, CultureInfo.InvariantCulture)
+    End Function
+  End Class
+
+  Partial Public Class Entity
+    ''' <summary>The entity's text as the host shows it (texts, multiline texts, dimensions); Nothing for others.</summary>
+    Friend Property FieldText As String
+      Get
+        If TypeOf Me Is MText Then Return CType(Me, MText).Contents
+        If TypeOf Me Is DBText Then Return CType(Me, DBText).TextString
+        If TypeOf Me Is Dimension Then Return CType(Me, Dimension).DimensionText
+        Return Nothing
+      End Get
+      Set(value As String)
+        If TypeOf Me Is MText Then CType(Me, MText).Contents = value
+        If TypeOf Me Is DBText Then CType(Me, DBText).TextString = value
+        If TypeOf Me Is Dimension Then CType(Me, Dimension).DimensionText = value
+      End Set
+    End Property
+    ''' <summary>
+    ''' True when the entity's text is a field: one set by SetField, or field codes in its text (the
+    ''' host makes those into the entity's field, as it does when the text is written).
+    ''' </summary>
+    Public ReadOnly Property HasFields As Boolean
+      Get
+        If FieldId() <> ObjectId.Null Then Return True
+        Dim Txt As String = FieldText
+        If Slot Is Nothing OrElse Txt Is Nothing OrElse Not Txt.Contains("%<\") Then Return False
+        Dim NewFld As New Field(Txt)
+        SetField(NewFld)
+        Return True
+      End Get
+    End Property
+    Private Function FieldId() As ObjectId
+      If ExtensionDictionary.IsNull Then Return ObjectId.Null
+      Dim Ext As DBDictionary = CType(Database.RawObject(ExtensionDictionary), DBDictionary)
+      If Not Ext.Contains("ACAD_FIELD") Then Return ObjectId.Null
+      Dim Fds As DBDictionary = CType(Database.RawObject(Ext.GetAt("ACAD_FIELD")), DBDictionary)
+      Return If(Fds.Contains("TEXT"), Fds.GetAt("TEXT"), ObjectId.Null)
+    End Function
+    ''' <summary>Makes the field the entity's text: kept in its extension dictionary (ACAD_FIELD, TEXT), its value shown.</summary>
+    Public Function SetField(field As Field) As ObjectId
+      If Slot Is Nothing Then Throw New Teigha.Runtime.Exception(ErrorStatus.NullObjectId)
+      CreateExtensionDictionary()
+      Dim Ext As DBDictionary = CType(Database.RawObject(ExtensionDictionary), DBDictionary)
+      Dim Fds As DBDictionary
+      If Ext.Contains("ACAD_FIELD") Then
+        Fds = CType(Database.RawObject(Ext.GetAt("ACAD_FIELD")), DBDictionary)
+      Else
+        Fds = New DBDictionary
+        Ext.SetAt("ACAD_FIELD", Fds)
+      End If
+      Dim Id As ObjectId = Fds.SetAt("TEXT", field)
+      If field.Value Is Nothing Then field.Evaluate()
+      If field.Value IsNot Nothing Then FieldText = field.GetStringValue
+      Return Id
+    End Function
+  End Class
+
+  Public Enum CellAlignment
+    TopLeft = 1
+    TopCenter = 2
+    TopRight = 3
+    MiddleLeft = 4
+    MiddleCenter = 5
+    MiddleRight = 6
+    BottomLeft = 7
+    BottomCenter = 8
+    BottomRight = 9
+  End Enum
+
+  ''' <summary>Where a point falls in a table: its row and column (-1 outside the cells).</summary>
+  Public Structure TableHitTestInfo
+    Public ReadOnly Property Row As Integer
+    Public ReadOnly Property Column As Integer
+    Friend Sub New(row As Integer, column As Integer)
+      Me.Row = row : Me.Column = column
+    End Sub
+  End Structure
+
+  Partial Public Class Table
+    ''' <summary>The text height of the cells (the table style's data rows).</summary>
+    Public Property TextHeightDefault As Double = 0.18
+    ''' <summary>The row and column of the cell under the point (seen along the Z axis).</summary>
+    Public Function HitTest(wpt As Point3d, wviewVec As Vector3d) As TableHitTestInfo
+      Dim Loc As Point3d = wpt.TransformBy(Matrix3d.Rotation(-Rotation, Vector3d.ZAxis, Position))
+      Return New TableHitTestInfo(Slice(_RowHeights, Position.Y - Loc.Y), Slice(_ColumnWidths, Loc.X - Position.X))
+    End Function
+    Private Shared Function Slice(sizes As List(Of Double), offset As Double) As Integer
+      Dim Sum As Double = 0
+      For i As Integer = 0 To sizes.Count - 1
+        Sum += sizes(i)
+        If offset >= Sum - sizes(i) AndAlso offset < Sum Then Return i
+      Next
+      Return -1
+    End Function
+    ''' <summary>The top-left corner of the cell, in the drawing.</summary>
+    Friend Function CellCorner(row As Integer, column As Integer) As Point3d
+      Dim Loc As New Point3d(Position.X + _ColumnWidths.Take(column).Sum, Position.Y - _RowHeights.Take(row).Sum, Position.Z)
+      Return Loc.TransformBy(Matrix3d.Rotation(Rotation, Vector3d.ZAxis, Position))
+    End Function
+    ''' <summary>Draws the table again into its block (*T and its handle): a multiline text for each cell with text, at its corner.</summary>
+    Public Sub RecomputeTableBlock(forceUpdate As Boolean)
+      Dim Blt As BlockTable = CType(Database.RawObject(Database.BlockTableId), BlockTable)
+      Dim BlkRec As BlockTableRecord
+      If BlockTableRecord.IsNull OrElse BlockTableRecord.IsErased Then
+        BlkRec = New BlockTableRecord With {.Name = "*T" & Handle.ToString}
+        BlockTableRecord = Blt.Add(BlkRec)
+      Else
+        BlkRec = CType(Database.RawObject(BlockTableRecord), BlockTableRecord)
+        For Each Old As ObjectId In BlkRec.ToList
+          Database.RawObject(Old)._Erased = True
+        Next
+      End If
+      FitTexts()
+      Dim Nc As Integer = _ColumnWidths.Count
+      For r As Integer = 0 To _RowHeights.Count - 1
+        For c As Integer = 0 To Nc - 1
+          Dim Txt As String = _CellTexts(r * Nc + c)
+          If Txt = "" Then Continue For
+          Dim Mt As New MText With {.Contents = Txt, .Location = CellCorner(r, c), .TextHeight = TextHeightDefault, .Rotation = Rotation,
+                                    .Width = _ColumnWidths(c), .Attachment = AttachmentPoint.TopLeft}
+          BlkRec.AppendEntity(Mt)
+        Next
+      Next
+    End Sub
+  End Class
+
+  Partial Public Class Cell
+    ''' <summary>The cell's text alignment (the stand-in's tables align every cell top left).</summary>
+    Public ReadOnly Property Alignment As CellAlignment?
+      Get
+        Return CellAlignment.TopLeft
+      End Get
+    End Property
+    ''' <summary>The point the cell's text is placed by: its top-left corner.</summary>
+    Public ReadOnly Property AttachmentPoint As Point3d
+      Get
+        Return _table.CellCorner(_index \ Math.Max(_table._ColumnWidths.Count, 1), _index Mod Math.Max(_table._ColumnWidths.Count, 1))
+      End Get
+    End Property
+    Public ReadOnly Property TextHeight As Double?
+      Get
+        Return _table.TextHeightDefault
+      End Get
+    End Property
+  End Class
+
   Partial Public Class Hatch
     Public Function GetPlane() As Plane
       Return New Plane(New Point3d(0, 0, Elevation), Normal)

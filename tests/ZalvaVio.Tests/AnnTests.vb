@@ -665,4 +665,43 @@ Public Class AnnTests
       Assert.Equal(StdId, CType(Tr.GetObject(TsDic.GetAt("Standard"), OpenMode.ForRead), TableStyle).TextStyle(RowType.DataRow))
     End Using
   End Sub
+
+  ''' <summary>AnnFldCom: Total places a multiline text whose field adds up the picked texts; AnnFldUpd then updates it when they change.</summary>
+  <Fact>
+  Public Sub CombineTotalsAndUpdateAllRefreshes()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "2")
+    SetText(Dwg, Dwg.MtextId, "3.5")
+    Drawing.Feed("Total" & vbLf & Dwg.Texts & vbLf & "0,30" & vbLf & "10,30" & vbLf, AddressOf FldCmdUtils.Combine)
+    Dim SumId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Location = New Point3d(0, 30, 0))
+      Assert.Equal("5.5", Mt.Contents)
+      Assert.True(Mt.HasFields)
+      SumId = Mt.ObjectId
+    End Using
+    SetText(Dwg, Dwg.TextId, "4")
+    Dim Out As String = Drawing.Feed("", AddressOf FldCmdUtils.UpdateAll)
+    Assert.Contains("DS> Updated (1) Objects.", Out)
+    Assert.Equal("7.5", Dwg.TextOf(SumId))
+  End Sub
+
+  ''' <summary>AnnFldFnd: the objects a field reads are shown round the picked annotation; one without fields says so.</summary>
+  <Fact>
+  Public Sub FindLinkShowsLinkedObjects()
+    Dim Dwg As New AnnDrawing
+    Dim Id As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Mt As New MText With {.Location = New Point3d(0, 30, 0), .TextHeight = 1}
+      Id = Ms.AppendEntity(Mt)
+      Tr.AddNewlyCreatedDBObject(Mt, True)
+      Mt.SetField(New Field("%<\AcObjProp Object(%<\_ObjId " & SupGenObjectId.AsString(Dwg.TextId) & ">%).TextString>%"))
+      Tr.Commit()
+    End Using
+    Assert.Equal("ABC", Dwg.TextOf(Id))
+    Assert.Contains("DS> Displaying (1) Field Linked Objects.", Drawing.Feed(Id.Handle.ToString & vbLf, AddressOf FldCmdUtils.FindLink))
+    Assert.Contains("DS> Selected Object Has No Fields !!!", Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf FldCmdUtils.FindLink))
+  End Sub
 End Class
