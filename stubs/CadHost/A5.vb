@@ -115,10 +115,12 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Cell
-    ''' <summary>The cell's own text style; no value where it follows the table style.</summary>
+    ''' <summary>The cell's text style: its own, else the drawing's current one (no value for a table in no drawing).</summary>
     Public Property TextStyleId As ObjectId?
       Get
         If _index < _table._CellStyles.Count AndAlso Not _table._CellStyles(_index).IsNull Then Return _table._CellStyles(_index)
+        ' A cell without its own style shows the drawing's current text style.
+        If _table.Database IsNot Nothing Then Return _table.Database.Textstyle
         Return Nothing
       End Get
       Set(value As ObjectId?)
@@ -410,28 +412,41 @@ Namespace Teigha.DatabaseServices
       Dim Loc As New Point3d(Position.X + _ColumnWidths.Take(column).Sum, Position.Y - _RowHeights.Take(row).Sum, Position.Z)
       Return Loc.TransformBy(Matrix3d.Rotation(Rotation, Vector3d.ZAxis, Position))
     End Function
-    ''' <summary>Draws the table again into its block (*T and its handle): a multiline text for each cell with text, at its corner.</summary>
+    ''' <summary>
+    ''' Draws the table again into its block (*T and its handle): a multiline text for each cell, row
+    ''' by row, at the cell's corner. The block's texts are kept and rewritten when the table's size
+    ''' is unchanged, as the host keeps them, so ids of texts in the block stay good.
+    ''' </summary>
     Public Sub RecomputeTableBlock(forceUpdate As Boolean)
-      Dim Blt As BlockTable = CType(Database.RawObject(Database.BlockTableId), BlockTable)
+      FitTexts()
+      Dim Nc As Integer = _ColumnWidths.Count, Nr As Integer = _RowHeights.Count
       Dim BlkRec As BlockTableRecord
       If BlockTableRecord.IsNull OrElse BlockTableRecord.IsErased Then
+        Dim Blt As BlockTable = CType(Database.RawObject(Database.BlockTableId), BlockTable)
         BlkRec = New BlockTableRecord With {.Name = "*T" & Handle.ToString}
         BlockTableRecord = Blt.Add(BlkRec)
       Else
         BlkRec = CType(Database.RawObject(BlockTableRecord), BlockTableRecord)
-        For Each Old As ObjectId In BlkRec.ToList
+      End If
+      Dim Olds As List(Of ObjectId) = BlkRec.ToList
+      If Olds.Count <> Nr * Nc Then
+        For Each Old As ObjectId In Olds
           Database.RawObject(Old)._Erased = True
         Next
+        Olds.Clear()
       End If
-      FitTexts()
-      Dim Nc As Integer = _ColumnWidths.Count
-      For r As Integer = 0 To _RowHeights.Count - 1
+      For r As Integer = 0 To Nr - 1
         For c As Integer = 0 To Nc - 1
-          Dim Txt As String = _CellTexts(r * Nc + c)
-          If Txt = "" Then Continue For
-          Dim Mt As New MText With {.Contents = Txt, .Location = CellCorner(r, c), .TextHeight = TextHeightDefault, .Rotation = Rotation,
-                                    .Width = _ColumnWidths(c), .Attachment = AttachmentPoint.TopLeft}
-          BlkRec.AppendEntity(Mt)
+          Dim Mt As MText
+          If Olds.Count > 0 Then
+            Mt = CType(Database.RawObject(Olds(r * Nc + c)), MText)
+            Database.TransactionManager.TopTransaction?.OpenForWrite(Mt)
+          Else
+            Mt = New MText
+            BlkRec.AppendEntity(Mt)
+          End If
+          Mt.Contents = _CellTexts(r * Nc + c) : Mt.Location = CellCorner(r, c) : Mt.TextHeight = TextHeightDefault
+          Mt.Rotation = Rotation : Mt.Width = _ColumnWidths(c) : Mt.Attachment = AttachmentPoint.TopLeft
         Next
       Next
     End Sub

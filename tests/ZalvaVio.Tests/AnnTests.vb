@@ -704,4 +704,31 @@ Public Class AnnTests
     Assert.Contains("DS> Displaying (1) Field Linked Objects.", Drawing.Feed(Id.Handle.ToString & vbLf, AddressOf FldCmdUtils.FindLink))
     Assert.Contains("DS> Selected Object Has No Fields !!!", Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf FldCmdUtils.FindLink))
   End Sub
+
+  ''' <summary>AnnFldMtx: each cell in the window gets a multiline text over it, linked by a field to the cell's text in the table's block.</summary>
+  <Fact>
+  Public Sub TableMtextLinksCells()
+    Dim Dwg As New AnnDrawing
+    Dim TblId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Tbl As New Table With {.Position = New Point3d(0, 50, 0)}
+      Tbl.SetSize(2, 2) : Tbl.SetColumnWidth(5) : Tbl.SetRowHeight(2)
+      TblId = Ms.AppendEntity(Tbl)
+      Tr.AddNewlyCreatedDBObject(Tbl, True)
+      Tbl.Cells(0, 0).TextString = "A1" : Tbl.Cells(0, 1).TextString = "B1" : Tbl.Cells(1, 0).TextString = "A2" : Tbl.Cells(1, 1).TextString = "B2"
+      Tbl.RecomputeTableBlock(True)
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(TblId.Handle.ToString & vbLf & "1,49" & vbLf & "9,47" & vbLf, AddressOf FldCmdUtils.TableMtext)
+    Assert.Contains("DS> (4) Linked Fields, (0) Simple Mtext Created", Out)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mts As List(Of MText) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Where(Function(M) M.Location.Y > 40).ToList
+      Assert.Equal(4, Mts.Count)
+      Assert.True(Mts.All(Function(M) M.HasFields))
+      Assert.Equal(New Point3d(5, 48, 0), Mts(3).Location)
+      Assert.Equal("A1", Mts(0).Contents)
+    End Using
+  End Sub
 End Class
