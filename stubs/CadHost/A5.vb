@@ -472,6 +472,48 @@ Namespace Teigha.DatabaseServices
     End Property
   End Class
 
+  Partial Public Class MText
+    ''' <summary>Whether a mask is drawn behind the text.</summary>
+    Public Property BackgroundFill As Boolean
+    ''' <summary>The mask's colour (when UseBackgroundColor is off).</summary>
+    Public Property BackgroundFillColor As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByAci, 1)
+    ''' <summary>How far the mask reaches round the text, as a factor of the text height (1 to 5).</summary>
+    Public Property BackgroundScaleFactor As Double = 1.5
+    ''' <summary>Whether the mask takes the drawing's background colour.</summary>
+    Public Property UseBackgroundColor As Boolean
+  End Class
+
+  Partial Public Class Dimension
+    ''' <summary>The fill behind the dimension's text: 0 none, 1 the background colour, 2 the colour Dimtfillclr.</summary>
+    Public Property Dimtfill As Integer
+    Public Property Dimtfillclr As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByBlock, 0)
+  End Class
+
+  Partial Public Class AttributeReference
+    Friend _IsMText As Boolean
+    Friend _Mask As New MText
+    ''' <summary>True for an attribute of several lines (kept as a multiline text).</summary>
+    Public ReadOnly Property IsMTextAttribute As Boolean
+      Get
+        Return _IsMText
+      End Get
+    End Property
+    ''' <summary>The attribute as a multiline text (a copy in no drawing); set it to change the text and its mask.</summary>
+    Public Property MTextAttribute As MText
+      Get
+        Return New MText With {.Contents = TextString, .Location = Position, .TextHeight = Height, .Rotation = Rotation, .TextStyleId = TextStyleId,
+                               .BackgroundFill = _Mask.BackgroundFill, .BackgroundFillColor = _Mask.BackgroundFillColor,
+                               .BackgroundScaleFactor = _Mask.BackgroundScaleFactor, .UseBackgroundColor = _Mask.UseBackgroundColor}
+      End Get
+      Set(value As MText)
+        TextString = value.Contents
+        _Mask = New MText With {.BackgroundFill = value.BackgroundFill, .BackgroundFillColor = value.BackgroundFillColor,
+                                .BackgroundScaleFactor = value.BackgroundScaleFactor, .UseBackgroundColor = value.UseBackgroundColor}
+        _IsMText = True
+      End Set
+    End Property
+  End Class
+
   Partial Public Class Hatch
     Public Function GetPlane() As Plane
       Return New Plane(New Point3d(0, 0, Elevation), Normal)
@@ -618,6 +660,32 @@ Namespace Bricscad.ApplicationServices
     ' The variables are added when the first document is made: by then the host's variables stand
     ' (a field of Application itself here would start before them, this file coming first).
     Private Shared ReadOnly _A5Vars As Boolean = Application.A5AddVars()
+  End Class
+
+End Namespace
+
+Namespace Bricscad.Windows
+
+  ''' <summary>The host's colour picker, shown as the plain colour dialog: the colour chosen comes back as a true colour.</summary>
+  Public Class ColorDialog
+    <Flags>
+    Public Enum ColorTabs
+      IndexTab = 1
+      TrueColorTab = 2
+      ColorBookTab = 4
+    End Enum
+    Private _Tabs As ColorTabs = ColorTabs.IndexTab Or ColorTabs.TrueColorTab Or ColorTabs.ColorBookTab
+    Public Property Color As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
+    Public Sub SetDialogTabs(value As ColorTabs)
+      _Tabs = value
+    End Sub
+    Public Function ShowDialog() As System.Windows.Forms.DialogResult
+      Using Dlg As New System.Windows.Forms.ColorDialog With {.FullOpen = (_Tabs And ColorTabs.TrueColorTab) <> 0, .Color = Color.ColorValue}
+        Dim Res As System.Windows.Forms.DialogResult = Dlg.ShowDialog
+        If Res = System.Windows.Forms.DialogResult.OK Then Color = Teigha.Colors.Color.FromColor(Dlg.Color)
+        Return Res
+      End Using
+    End Function
   End Class
 
 End Namespace

@@ -731,4 +731,34 @@ Public Class AnnTests
       Assert.Equal("A1", Mts(0).Contents)
     End Using
   End Sub
+
+  ''' <summary>AnnBakMsk: the picked multiline text gets a mask of the colour and size set; the dimension's text a colour fill.</summary>
+  <Fact>
+  Public Sub BackMaskMasksTexts()
+    Dim Dwg As New AnnDrawing
+    Dim DimId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Dm As New AlignedDimension(New Point3d(0, -5, 0), New Point3d(10, -5, 0), New Point3d(5, -7, 0), "", ObjectId.Null)
+      DimId = Ms.AppendEntity(Dm)
+      Tr.AddNewlyCreatedDBObject(Dm, True)
+      Tr.Commit()
+    End Using
+    Using Frm As New AnnBackMask
+      Frm.Show()
+      Click(Frm, "ObjSel", Dwg.MtextId.Handle.ToString & " " & DimId.Handle.ToString & vbLf)
+      CType(Ctl(Frm, "BakMsk"), System.Windows.Forms.CheckBox).Checked = True
+      CType(Ctl(Frm, "UseBak"), System.Windows.Forms.CheckBox).Checked = False
+      Ctl(Frm, "OfsFac").Text = "1.25"
+      Ctl(Frm, "BakCol").Text = "3"
+      Click(Frm, "Accept")
+    End Using
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.True(Mt.BackgroundFill)
+    Assert.Equal(1.25, Mt.BackgroundScaleFactor)
+    Assert.Equal(3S, Mt.BackgroundFillColor.ColorIndex)
+    Dim Dm2 As Dimension = Dwg.Open(Of Dimension)(DimId)
+    Assert.Equal(2, Dm2.Dimtfill)
+    Assert.Equal(3S, Dm2.Dimtfillclr.ColorIndex)
+  End Sub
 End Class

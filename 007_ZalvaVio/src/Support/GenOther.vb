@@ -758,8 +758,16 @@ Public Module GenOther
     Return CurCol.ColorIndex
   End Function
 
-  ''' <summary>The colour of the number (see Color2Value).</summary>
+  ''' <summary>
+  ''' The colour of the number (see Color2Value). The dialogs keep an index colour negated (AnnBackMask:
+  ''' "1" is kept as -1) and a true colour as its RGB value (String2Index of "R,G,B"): -1 to -256 are
+  ''' index colours and a number above 256 an RGB value, beside Color2Value's own numbers.
+  ''' </summary>
   Public Function Value2Color(ByVal ColVal As Long) As Color
+    If ColVal < 0 AndAlso ColVal >= -256 Then ColVal = -ColVal
+    If ColVal > 256 Then
+      Return Color.FromRgb(CByte((ColVal \ 65536) And 255), CByte((ColVal \ 256) And 255), CByte(ColVal And 255))
+    End If
     If ColVal < 0 Then
       Dim RgbVal As Long = -ColVal - 1
       Return Color.FromRgb(CByte((RgbVal \ 65536) And 255), CByte((RgbVal \ 256) And 255), CByte(RgbVal And 255))
@@ -797,4 +805,19 @@ Public Module GenOther
     End Using
     Return -1
   End Function
+
+  ''' <summary>Evaluates again the field of the object's text (the object shows the new value); objects without one are left.</summary>
+  Public Sub ObjFieldUpdateX(ByVal ObjHnd As Long)
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Exit Sub
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurEnt As Entity = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForWrite), Entity)
+      If CurEnt IsNot Nothing AndAlso CurEnt.HasFields Then
+        Dim ExtDic As DBDictionary = CurTrn.GetObject(CurEnt.ExtensionDictionary, OpenMode.ForRead)
+        Dim FldDic As DBDictionary = CurTrn.GetObject(ExtDic.GetAt("ACAD_FIELD"), OpenMode.ForRead)
+        CType(CurTrn.GetObject(FldDic.GetAt("TEXT"), OpenMode.ForWrite), Field).Evaluate()
+      End If
+      CurTrn.Commit()
+    End Using
+  End Sub
 End Module
