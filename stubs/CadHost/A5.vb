@@ -189,8 +189,11 @@ Namespace Teigha.DatabaseServices
     Public Function GetStringValue() As String
       Return If(_Text, "")
     End Function
+    ''' <summary>The drawing a field being evaluated reads its variables and properties from.</summary>
+    <ThreadStatic> Private Shared _EvalDb As Database
     Public Sub Evaluate()
       Try
+        _EvalDb = If(Database, HostApplicationServices.WorkingDatabase)
         _Text = Expand(_Code)
       Catch ex As System.Exception
         _Text = Nothing
@@ -294,6 +297,21 @@ Namespace Teigha.DatabaseServices
         End If
         Return Formatted(Val, Fmt)
       End If
+      If body.StartsWith("\AcVar ") Then
+        ' A drawing property (CustomDP.Name: a custom one) or a system variable.
+        Dim VarNam As String = body.Substring(7).Trim
+        Dim Val As Object = Nothing
+        If VarNam.StartsWith("CustomDP.") Then
+          Dim Key As String = VarNam.Substring(9)
+          For Each E As DictionaryEntry In _EvalDb.SummaryInfo._Custom
+            If String.Equals(CStr(E.Key), Key, StringComparison.OrdinalIgnoreCase) Then Val = E.Value
+          Next
+          If Val Is Nothing Then Throw New Teigha.Runtime.Exception(ErrorStatus.KeyNotFound)
+        Else
+          Val = Bricscad.ApplicationServices.Application.GetSystemVariable(VarNam)
+        End If
+        Return Formatted(Val, Fmt)
+      End If
       If body.StartsWith("\AcExpr ") Then
         Dim Expr As String = Expand(body.Substring(8)).Trim
         Dim Val As Object = New System.Data.DataTable().Compute(Expr, "")
@@ -304,6 +322,17 @@ Namespace Teigha.DatabaseServices
 
     ''' <summary>A value in the field's format: %luN gives a decimal number of N places; no format, the value as it is.</summary>
     Private Shared Function Formatted(val As Object, fmt As String) As String
+      ' %tc1 to %tc4: the text in upper, lower, sentence or title case.
+      If fmt.StartsWith("%tc") Then
+        Dim Txt As String = Convert.ToString(val, CultureInfo.InvariantCulture)
+        Select Case fmt
+          Case "%tc1" : Return Txt.ToUpperInvariant
+          Case "%tc2" : Return Txt.ToLowerInvariant
+          Case "%tc3" : Return If(Txt = "", "", Txt.Substring(0, 1).ToUpperInvariant & Txt.Substring(1).ToLowerInvariant)
+          Case "%tc4" : Return CultureInfo.InvariantCulture.TextInfo.ToTitleCase(Txt.ToLowerInvariant)
+        End Select
+        Return Txt
+      End If
       Dim M As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(fmt, "%lu\d%pr(\d)|%lu(\d)")
       If IsNumeric(val) AndAlso fmt <> "" Then
         Dim Prc As Integer = 6

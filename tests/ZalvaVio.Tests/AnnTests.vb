@@ -761,4 +761,46 @@ Public Class AnnTests
     Assert.Equal(2, Dm2.Dimtfill)
     Assert.Equal(3S, Dm2.Dimtfillclr.ColorIndex)
   End Sub
+
+  ''' <summary>AnnFldAdd: each picked object gets a label at its middle whose field shows the template's property of that object; a blank template says so.</summary>
+  <Fact>
+  Public Sub LabelObjLabelsObjects()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New FldLabelObj
+      Frm.Show()
+      Click(Frm, "ObjSel", Dwg.CircleId.Handle.ToString & vbLf)
+      Ctl(Frm, "TplTxt").Text = ""
+      Assert.Equal("Template Text is Blank !", MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
+      Ctl(Frm, "TplTxt").Text = "R=%<\AcObjProp Object(%<\_ObjId OBJECTID>%).Radius \f ""%lu2%pr1"">%"
+      Click(Frm, "Accept")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents.StartsWith("R="))
+      Assert.Equal("R=2", Mt.Contents)
+      Assert.Equal(New Point3d(10, 10, 0), Mt.Location)
+    End Using
+  End Sub
+
+  ''' <summary>AnnFldCus: the picked text becomes a field of the drawing's custom property chosen, in the case chosen, with prefix and suffix.</summary>
+  <Fact>
+  Public Sub QuickCustomPlacesPropertyField()
+    Dim Dwg As New AnnDrawing
+    Dim Bld As New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo)
+    Bld.CustomPropertyTable.Add("Client", "Acme works")
+    Dwg.Doc.Database.SummaryInfo = Bld.ToDatabaseSummaryInfo
+    Using Host As New System.Windows.Forms.Form, Pal As New FldQuickCustom
+      Host.Controls.Add(Pal)
+      Host.Show()
+      CType(Member(Pal, "GrdRef"), Object).PerformClick()
+      Dim Grd As System.Windows.Forms.DataGridView = Member(Pal, "WrkGrd")
+      Grd.CurrentCell = Grd.Rows(0).Cells(0)
+      CType(Member(Pal, "FldFmt"), Object).SelectedIndex = 1
+      Ctl(Pal, "PreStr").Text = "For: "
+      Ctl(Pal, "SufStr").Text = ""
+      Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, Sub() CType(Member(Pal, "Accept"), Object).PerformClick())
+    End Using
+    Assert.Equal("For: ACME WORKS", Dwg.TextOf(Dwg.MtextId))
+    Assert.True(Dwg.Open(Of MText)(Dwg.MtextId).HasFields)
+  End Sub
 End Class

@@ -809,4 +809,17 @@ Public Module SupExtEditor
     IntOpt.UpperLimit = ItmLst.Count
     Return CurEdt.GetInteger(IntOpt)
   End Function
+
+  ''' <summary>
+  ''' Brings the window of the title to the front (VB's AppActivate, which under Mono finds no
+  ''' window): a form of this program with that title, or the host itself, whose caption is the
+  ''' active drawing's (Caption); no such window throws as VB's does.
+  ''' </summary>
+  Public Sub AppActivate(ByVal Title As String)
+    For Each OpnFrm As Form In System.Windows.Forms.Application.OpenForms
+      If OpnFrm.Text = Title Then OpnFrm.Activate() : Exit Sub
+    Next
+    If Application.DocumentManager.MdiActiveDocument IsNot Nothing AndAlso Title = Caption(ActEdt) Then Exit Sub
+    Throw New ArgumentException("Process '" & Title & "' was not found.")
+  End Sub
 End Module
