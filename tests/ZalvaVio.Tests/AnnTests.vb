@@ -803,4 +803,28 @@ Public Class AnnTests
     Assert.Equal("For: ACME WORKS", Dwg.TextOf(Dwg.MtextId))
     Assert.True(Dwg.Open(Of MText)(Dwg.MtextId).HasFields)
   End Sub
+
+  ''' <summary>AnnFldEdt: the picked annotation's field code is edited and set again, evaluated; a text without a field says so.</summary>
+  <Fact>
+  Public Sub FldEditorEditsFieldCode()
+    Dim Dwg As New AnnDrawing
+    Dim Code As String = "%<\AcObjProp Object(%<\_ObjId " & SupGenObjectId.AsString(Dwg.CircleId) & ">%).Radius>%"
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Mt As MText = Tr.GetObject(Dwg.MtextId, OpenMode.ForWrite)
+      Dim Fd As New Field(Code)
+      Mt.SetField(Fd)
+      Tr.AddNewlyCreatedDBObject(Fd, True)
+      Tr.Commit()
+    End Using
+    Using Frm As New FldEditor
+      Frm.Show()
+      Assert.Contains("DS> Selected Object Has No Fields !!!", Click(Frm, "ObjSel", Dwg.TextId.Handle.ToString & vbLf))
+      Click(Frm, "ObjSel", Dwg.MtextId.Handle.ToString & vbLf)
+      Assert.Equal(Code, Ctl(Frm, "FldTxt").Text)
+      Assert.Equal("2", Ctl(Frm, "ValTxt").Text)
+      Ctl(Frm, "FldTxt").Text = Code.Replace(".Radius", ".Diameter")
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal("4", Dwg.TextOf(Dwg.MtextId))
+  End Sub
 End Class
