@@ -543,6 +543,62 @@ Namespace Teigha.DatabaseServices
     End Property
   End Class
 
+  Partial Public Class MLeader
+    Friend _LeaderCount As Integer
+    Friend _BlkContent As ObjectId
+    Friend _BlkAttDefs As New List(Of ObjectId)
+    Friend _BlkAttTags As New List(Of String)
+    Friend _BlkAttTexts As New List(Of String)
+    Friend _BlkAttPoints As New List(Of Point3d)
+    ''' <summary>A new leader (a cluster of leader lines); returns its index.</summary>
+    Public Function AddLeader() As Integer
+      _LeaderCount += 1
+      Return _LeaderCount - 1
+    End Function
+    ''' <summary>A new leader line, with no vertices yet, in the leader; returns its index.</summary>
+    Public Function AddLeaderLine(leaderIndex As Integer) As Integer
+      If leaderIndex < 0 OrElse leaderIndex >= _LeaderCount Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidIndex)
+      _LineSizes.Add(0)
+      Return _LineSizes.Count - 1
+    End Function
+    ''' <summary>Adds a vertex at the start (the arrow's end) of the leader line.</summary>
+    Public Sub AddFirstVertex(leaderLineIndex As Integer, point As Point3d)
+      _Pts.Insert(_LineSizes.Take(leaderLineIndex).Sum, point) : _LineSizes(leaderLineIndex) += 1
+    End Sub
+    ''' <summary>The block shown as the leader's content.</summary>
+    Public Property BlockContentId As ObjectId
+      Get
+        Return _BlkContent
+      End Get
+      Set(value As ObjectId)
+        _BlkContent = value
+      End Set
+    End Property
+    ''' <summary>Where the content block sits: at the end of the first leader line (the origin with no lines).</summary>
+    Public ReadOnly Property BlockPosition As Point3d
+      Get
+        If _LineSizes.Count = 0 OrElse _LineSizes(0) = 0 Then Return Point3d.Origin
+        Return GetLastVertex(0)
+      End Get
+    End Property
+    ''' <summary>Sets the text of the content block's attribute of the definition.</summary>
+    Public Sub SetBlockAttribute(attDefId As ObjectId, attRef As AttributeReference)
+      Dim i As Integer = _BlkAttDefs.IndexOf(attDefId)
+      If i < 0 Then
+        _BlkAttDefs.Add(attDefId) : _BlkAttTags.Add(attRef.Tag) : _BlkAttTexts.Add(attRef.TextString) : _BlkAttPoints.Add(attRef.Position)
+      Else
+        _BlkAttTags(i) = attRef.Tag : _BlkAttTexts(i) = attRef.TextString : _BlkAttPoints(i) = attRef.Position
+      End If
+    End Sub
+    ''' <summary>The content block's attribute of the definition (a copy in no drawing); the definition's default where none was set.</summary>
+    Public Function GetBlockAttribute(attDefId As ObjectId) As AttributeReference
+      Dim i As Integer = _BlkAttDefs.IndexOf(attDefId)
+      If i >= 0 Then Return New AttributeReference With {.Tag = _BlkAttTags(i), .TextString = _BlkAttTexts(i), .Position = _BlkAttPoints(i)}
+      Dim Def As AttributeDefinition = CType(Database.RawObject(attDefId), AttributeDefinition)
+      Return New AttributeReference With {.Tag = Def.Tag, .TextString = Def.TextString, .Position = Def.Position}
+    End Function
+  End Class
+
   Partial Public Class Hatch
     Public Function GetPlane() As Plane
       Return New Plane(New Point3d(0, 0, Elevation), Normal)
@@ -677,10 +733,11 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public NotInheritable Class Application
-    ''' <summary>Adds DIMTXSTY (the text style of new dimensions, by name) to the host's variables, once.</summary>
+    ''' <summary>Adds DIMTXSTY (the text style of new dimensions, by name) and DIMSCALE (their overall scale) to the host's variables, once.</summary>
     Friend Shared Function A5AddVars() As Boolean
       If _vars Is Nothing Then Return False
       If Not _vars.ContainsKey("DIMTXSTY") Then _vars("DIMTXSTY") = "Standard"
+      If Not _vars.ContainsKey("DIMSCALE") Then _vars("DIMSCALE") = 1.0
       Return True
     End Function
   End Class

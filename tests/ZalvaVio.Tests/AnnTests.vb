@@ -827,4 +827,28 @@ Public Class AnnTests
     End Using
     Assert.Equal("4", Dwg.TextOf(Dwg.MtextId))
   End Sub
+
+  ''' <summary>AnnKeyNot: a keynote is placed as a multileader with the note's text between the two points; Block with no keynote block picked says so.</summary>
+  <Fact>
+  Public Sub KeyNotesPlacesLeaderNote()
+    Dim Dwg As New AnnDrawing
+    Using Host As New System.Windows.Forms.Form, Pal As New AnnKeyNotes
+      Host.Controls.Add(Pal)
+      Host.Show()
+      Dim Prc As Object = Member(Pal, "CmdPrc")
+      Member(Pal, "PlcTxt").Text = "KN-1 SEE DETAIL"
+      Member(Pal, "CmdOpt").Text = "Block"
+      Member(Pal, "BlkLst").Text = ""
+      Assert.Equal("No Block Definition Selected", MessageOf(Sub() Prc.PerformClick()))
+      Member(Pal, "CmdOpt").Text = "LeaderText"
+      Drawing.Feed("30,5" & vbLf & "35,8" & vbLf, Sub() Prc.PerformClick())
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ml As MLeader = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MLeader).Single
+      Assert.Equal("KN-1 SEE DETAIL", Ml.MText.Contents)
+      Assert.Equal(New Point3d(30, 5, 0), Ml.GetFirstVertex(0))
+      Assert.Equal(New Point3d(35, 8, 0), Ml.GetLastVertex(0))
+    End Using
+  End Sub
 End Class
