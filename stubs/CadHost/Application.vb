@@ -277,6 +277,7 @@ Namespace Bricscad.ApplicationServices
     Private Shared ReadOnly _acad As New AcadApplicationObject
     ''' <summary>Session-wide system variables; those kept in the drawing are read from the active database.</summary>
     Private Shared ReadOnly _vars As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase) From {
+      {"CTABLESTYLE", "Standard"},
       {"LOGINNAME", Environment.UserName}, {"VIEWTWIST", 0.0}, {"LAYOUTREGENCTL", CShort(2)}, {"CMDECHO", CShort(1)},
       {"FILEDIA", CShort(1)}, {"OSMODE", CShort(4133)}, {"ORTHOMODE", CShort(0)}, {"PICKFIRST", CShort(1)},
       {"PRODUCT", "CadHost"}, {"PLATFORM", "Stand-in " & Environment.OSVersion.ToString}, {"ACADVER", "23.0"},
@@ -385,10 +386,16 @@ Namespace Teigha.DatabaseServices
         Return _current
       End Get
     End Property
-    Public Shared ReadOnly Property WorkingDatabase As Database
+    Private Shared _working As Database
+    ''' <summary>The active drawing's database, unless another has been made the working one.</summary>
+    ''' <summary>The active document's drawing, unless another was made the working one.</summary>
+    Public Shared Property WorkingDatabase As Database
       Get
-        Return Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database
+        Return If(_working, Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database)
       End Get
+      Set(value As Database)
+        _working = If(value Is Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument?.Database, Nothing, value)
+      End Set
     End Property
     ''' <summary>The stand-in host's own key below HKEY_CURRENT_USER.</summary>
     Public ReadOnly Property UserRegistryProductRootKey As String
