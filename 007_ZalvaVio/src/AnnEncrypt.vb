@@ -69,12 +69,12 @@ Public Class AnnEncrypt
             AesAlg.GenerateIV()
             Dim PlnByt() As Byte = System.Text.Encoding.UTF8.GetBytes(PlnTxt)
             Dim CipByt() As Byte = AesAlg.CreateEncryptor.TransformFinalBlock(PlnByt, 0, PlnByt.Length)
-            Return Convert.ToBase64String(SalByt.Concat(AesAlg.IV).Concat(CipByt).ToArray)
+            Return System.Convert.ToBase64String(SalByt.Concat(AesAlg.IV).Concat(CipByt).ToArray)
         End Using
     End Function
 
     Private Shared Function DecryptText(ByVal EncTxt As String, ByVal PasStr As String) As String
-        Dim AllByt() As Byte = Convert.FromBase64String(EncTxt)
+        Dim AllByt() As Byte = System.Convert.FromBase64String(EncTxt)
         Using KeyGen As New Rfc2898DeriveBytes(PasStr, AllByt.Take(SalLen).ToArray, 10000), AesAlg As Aes = Aes.Create
             AesAlg.Key = KeyGen.GetBytes(KeyLen)
             AesAlg.IV = AllByt.Skip(SalLen).Take(VecLen).ToArray

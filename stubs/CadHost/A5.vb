@@ -76,22 +76,10 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
-  Partial Public Class TextStyleTableRecord
-    ''' <summary>True for a style of shapes (a shape file), not of text.</summary>
-    Public Property IsShapeFile As Boolean
-  End Class
-
   Partial Public Class DimStyleTableRecord
     ''' <summary>The text style of the dimension style's texts.</summary>
     Public Property Dimtxsty As ObjectId
   End Class
-
-  Public Enum RowType
-    UnknownRow = 0
-    DataRow = 1
-    TitleRow = 2
-    HeaderRow = 4
-  End Enum
 
   Partial Public Class TableStyle
     ''' <summary>The text styles of the row types: unknown, data, title and header rows, in that order.</summary>
@@ -109,42 +97,24 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
-  Partial Public Class Table
-    ''' <summary>The cells' own text styles, row by row (Null: the cell follows the table style).</summary>
-    Friend _CellStyles As New List(Of ObjectId)
-  End Class
-
   Partial Public Class Cell
     ''' <summary>The cell's text style: its own, else the drawing's current one (no value for a table in no drawing).</summary>
     Public Property TextStyleId As ObjectId?
       Get
-        If _index < _table._CellStyles.Count AndAlso Not _table._CellStyles(_index).IsNull Then Return _table._CellStyles(_index)
-        ' A cell without its own style shows the drawing's current text style.
-        If _table.Database IsNot Nothing Then Return _table.Database.Textstyle
-        Return Nothing
+        If _table.Database Is Nothing AndAlso _table._CellStyles(_index).IsNull Then Return Nothing
+        Return _table.TextStyle(_index \ _table._CellColumns, _index Mod _table._CellColumns)
       End Get
       Set(value As ObjectId?)
-        While _table._CellStyles.Count <= _index
-          _table._CellStyles.Add(ObjectId.Null)
-        End While
-        _table._CellStyles(_index) = If(value.HasValue, value.Value, ObjectId.Null)
+        _table.SetTextStyle(_index \ _table._CellColumns, _index Mod _table._CellColumns, If(value.HasValue, value.Value, ObjectId.Null))
       End Set
     End Property
   End Class
 
   ''' <summary>A geometric tolerance (feature control frame): its text, place and text style.</summary>
   Partial Public Class FeatureControlFrame
-    Inherits Entity
-    Public Property Text As String = ""
-    Public Property Location As Point3d
     Public Property Dimtxsty As ObjectId
     Public Sub New()
     End Sub
-    Friend Overrides ReadOnly Property DxfName As String
-      Get
-        Return "TOLERANCE"
-      End Get
-    End Property
     Public Overrides ReadOnly Property GeometricExtents As Extents3d
       Get
         Return BoxOf(Location)
@@ -155,10 +125,6 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
-  Partial Public Class Database
-    ''' <summary>Keeps the drawing's preview picture as it is when the drawing is saved.</summary>
-    Public Property RetainOriginalThumbnailBitmap As Boolean
-  End Class
 
   ''' <summary>
   ''' A field: its code (%&lt;\AcObjProp Object(%&lt;\_ObjId N&gt;%).Property&gt;%, %&lt;\AcExpr expression \f "%lu2"&gt;%,
@@ -166,20 +132,10 @@ Namespace Teigha.DatabaseServices
   ''' annotation keeps its field in its extension dictionary, ACAD_FIELD, under TEXT.
   ''' </summary>
   Partial Public Class Field
-    Inherits DBObject
-    Friend _Code As String = ""
     Friend _Text As String
-    Public Sub New()
-    End Sub
-    Public Sub New(value As String)
-      _Code = If(value, "")
-    End Sub
     Public Function GetFieldCode() As String
       Return _Code
     End Function
-    Public Sub SetFieldCode(value As String)
-      _Code = If(value, "") : _Text = Nothing
-    End Sub
     ''' <summary>The evaluated text; Nothing until evaluated, or when the code names an object that is not there.</summary>
     Public ReadOnly Property Value As Object
       Get
@@ -228,11 +184,6 @@ Namespace Teigha.DatabaseServices
       End While
       Return Lst.ToArray
     End Function
-    Friend Overrides ReadOnly Property DxfName As String
-      Get
-        Return "FIELD"
-      End Get
-    End Property
 
     ''' <summary>The index of the "&gt;%" that closes the "%&lt;" at start (nested fields counted); -1 if none.</summary>
     Private Shared Function MatchEnd(s As String, start As Integer) As Integer
@@ -399,43 +350,7 @@ Namespace Teigha.DatabaseServices
     End Function
   End Class
 
-  Public Enum CellAlignment
-    TopLeft = 1
-    TopCenter = 2
-    TopRight = 3
-    MiddleLeft = 4
-    MiddleCenter = 5
-    MiddleRight = 6
-    BottomLeft = 7
-    BottomCenter = 8
-    BottomRight = 9
-  End Enum
-
-  ''' <summary>Where a point falls in a table: its row and column (-1 outside the cells).</summary>
-  Public Structure TableHitTestInfo
-    Public ReadOnly Property Row As Integer
-    Public ReadOnly Property Column As Integer
-    Friend Sub New(row As Integer, column As Integer)
-      Me.Row = row : Me.Column = column
-    End Sub
-  End Structure
-
   Partial Public Class Table
-    ''' <summary>The text height of the cells (the table style's data rows).</summary>
-    Public Property TextHeightDefault As Double = 0.18
-    ''' <summary>The row and column of the cell under the point (seen along the Z axis).</summary>
-    Public Function HitTest(wpt As Point3d, wviewVec As Vector3d) As TableHitTestInfo
-      Dim Loc As Point3d = wpt.TransformBy(Matrix3d.Rotation(-Rotation, Vector3d.ZAxis, Position))
-      Return New TableHitTestInfo(Slice(_RowHeights, Position.Y - Loc.Y), Slice(_ColumnWidths, Loc.X - Position.X))
-    End Function
-    Private Shared Function Slice(sizes As List(Of Double), offset As Double) As Integer
-      Dim Sum As Double = 0
-      For i As Integer = 0 To sizes.Count - 1
-        Sum += sizes(i)
-        If offset >= Sum - sizes(i) AndAlso offset < Sum Then Return i
-      Next
-      Return -1
-    End Function
     ''' <summary>The top-left corner of the cell, in the drawing.</summary>
     Friend Function CellCorner(row As Integer, column As Integer) As Point3d
       Dim Loc As New Point3d(Position.X + _ColumnWidths.Take(column).Sum, Position.Y - _RowHeights.Take(row).Sum, Position.Z)
@@ -446,7 +361,7 @@ Namespace Teigha.DatabaseServices
     ''' by row, at the cell's corner. The block's texts are kept and rewritten when the table's size
     ''' is unchanged, as the host keeps them, so ids of texts in the block stay good.
     ''' </summary>
-    Public Sub RecomputeTableBlock(forceUpdate As Boolean)
+    Friend Sub DrawTableBlock()
       FitTexts()
       Dim Nc As Integer = _ColumnWidths.Count, Nr As Integer = _RowHeights.Count
       Dim BlkRec As BlockTableRecord
@@ -474,7 +389,7 @@ Namespace Teigha.DatabaseServices
             Mt = New MText
             BlkRec.AppendEntity(Mt)
           End If
-          Mt.Contents = _CellTexts(r * Nc + c) : Mt.Location = CellCorner(r, c) : Mt.TextHeight = TextHeightDefault
+          Mt.Contents = _CellTexts(r * Nc + c) : Mt.Location = CellCorner(r, c) : Mt.TextHeight = TextHeight(r, c)
           Mt.Rotation = Rotation : Mt.Width = _ColumnWidths(c) : Mt.Attachment = AttachmentPoint.TopLeft
         Next
       Next
@@ -482,21 +397,16 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Cell
-    ''' <summary>The cell's text alignment (the stand-in's tables align every cell top left).</summary>
+    ''' <summary>The cell's text alignment.</summary>
     Public ReadOnly Property Alignment As CellAlignment?
       Get
-        Return CellAlignment.TopLeft
+        Return _table.Alignment(_index \ _table._CellColumns, _index Mod _table._CellColumns)
       End Get
     End Property
     ''' <summary>The point the cell's text is placed by: its top-left corner.</summary>
     Public ReadOnly Property AttachmentPoint As Point3d
       Get
-        Return _table.CellCorner(_index \ Math.Max(_table._ColumnWidths.Count, 1), _index Mod Math.Max(_table._ColumnWidths.Count, 1))
-      End Get
-    End Property
-    Public ReadOnly Property TextHeight As Double?
-      Get
-        Return _table.TextHeightDefault
+        Return _table.CellCorner(_index \ _table._CellColumns, _index Mod _table._CellColumns)
       End Get
     End Property
   End Class
@@ -518,62 +428,7 @@ Namespace Teigha.DatabaseServices
     Public Property Dimtfillclr As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByBlock, 0)
   End Class
 
-  Partial Public Class AttributeReference
-    Friend _IsMText As Boolean
-    Friend _Mask As New MText
-    ''' <summary>True for an attribute of several lines (kept as a multiline text).</summary>
-    Public ReadOnly Property IsMTextAttribute As Boolean
-      Get
-        Return _IsMText
-      End Get
-    End Property
-    ''' <summary>The attribute as a multiline text (a copy in no drawing); set it to change the text and its mask.</summary>
-    Public Property MTextAttribute As MText
-      Get
-        Return New MText With {.Contents = TextString, .Location = Position, .TextHeight = Height, .Rotation = Rotation, .TextStyleId = TextStyleId,
-                               .BackgroundFill = _Mask.BackgroundFill, .BackgroundFillColor = _Mask.BackgroundFillColor,
-                               .BackgroundScaleFactor = _Mask.BackgroundScaleFactor, .UseBackgroundColor = _Mask.UseBackgroundColor}
-      End Get
-      Set(value As MText)
-        TextString = value.Contents
-        _Mask = New MText With {.BackgroundFill = value.BackgroundFill, .BackgroundFillColor = value.BackgroundFillColor,
-                                .BackgroundScaleFactor = value.BackgroundScaleFactor, .UseBackgroundColor = value.UseBackgroundColor}
-        _IsMText = True
-      End Set
-    End Property
-  End Class
-
   Partial Public Class MLeader
-    Friend _LeaderCount As Integer
-    Friend _BlkContent As ObjectId
-    Friend _BlkAttDefs As New List(Of ObjectId)
-    Friend _BlkAttTags As New List(Of String)
-    Friend _BlkAttTexts As New List(Of String)
-    Friend _BlkAttPoints As New List(Of Point3d)
-    ''' <summary>A new leader (a cluster of leader lines); returns its index.</summary>
-    Public Function AddLeader() As Integer
-      _LeaderCount += 1
-      Return _LeaderCount - 1
-    End Function
-    ''' <summary>A new leader line, with no vertices yet, in the leader; returns its index.</summary>
-    Public Function AddLeaderLine(leaderIndex As Integer) As Integer
-      If leaderIndex < 0 OrElse leaderIndex >= _LeaderCount Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidIndex)
-      _LineSizes.Add(0)
-      Return _LineSizes.Count - 1
-    End Function
-    ''' <summary>Adds a vertex at the start (the arrow's end) of the leader line.</summary>
-    Public Sub AddFirstVertex(leaderLineIndex As Integer, point As Point3d)
-      _Pts.Insert(_LineSizes.Take(leaderLineIndex).Sum, point) : _LineSizes(leaderLineIndex) += 1
-    End Sub
-    ''' <summary>The block shown as the leader's content.</summary>
-    Public Property BlockContentId As ObjectId
-      Get
-        Return _BlkContent
-      End Get
-      Set(value As ObjectId)
-        _BlkContent = value
-      End Set
-    End Property
     ''' <summary>Where the content block sits: at the end of the first leader line (the origin with no lines).</summary>
     Public ReadOnly Property BlockPosition As Point3d
       Get
@@ -581,64 +436,6 @@ Namespace Teigha.DatabaseServices
         Return GetLastVertex(0)
       End Get
     End Property
-    ''' <summary>Sets the text of the content block's attribute of the definition.</summary>
-    Public Sub SetBlockAttribute(attDefId As ObjectId, attRef As AttributeReference)
-      Dim i As Integer = _BlkAttDefs.IndexOf(attDefId)
-      If i < 0 Then
-        _BlkAttDefs.Add(attDefId) : _BlkAttTags.Add(attRef.Tag) : _BlkAttTexts.Add(attRef.TextString) : _BlkAttPoints.Add(attRef.Position)
-      Else
-        _BlkAttTags(i) = attRef.Tag : _BlkAttTexts(i) = attRef.TextString : _BlkAttPoints(i) = attRef.Position
-      End If
-    End Sub
-    ''' <summary>The content block's attribute of the definition (a copy in no drawing); the definition's default where none was set.</summary>
-    Public Function GetBlockAttribute(attDefId As ObjectId) As AttributeReference
-      Dim i As Integer = _BlkAttDefs.IndexOf(attDefId)
-      If i >= 0 Then Return New AttributeReference With {.Tag = _BlkAttTags(i), .TextString = _BlkAttTexts(i), .Position = _BlkAttPoints(i)}
-      Dim Def As AttributeDefinition = CType(Database.RawObject(attDefId), AttributeDefinition)
-      Return New AttributeReference With {.Tag = Def.Tag, .TextString = Def.TextString, .Position = Def.Position}
-    End Function
-  End Class
-
-  Partial Public Class Hatch
-    Public Function GetPlane() As Plane
-      Return New Plane(New Point3d(0, 0, Elevation), Normal)
-    End Function
-    Public Function LoopTypeAt(loopIndex As Integer) As HatchLoopTypes
-      Return CType(_LoopTypes(loopIndex), HatchLoopTypes)
-    End Function
-    ''' <summary>The loop's boundary as bulge vertices: a polyline's own vertices, other curves by their ring of points.</summary>
-    Public Function GetLoopAt(loopIndex As Integer) As HatchLoop
-      Dim Lop As New HatchLoop
-      Dim First As Integer = _LoopSizes.Take(loopIndex).Sum
-      For i As Integer = First To First + _LoopSizes(loopIndex) - 1
-        Dim Crv As Curve = CType(_Boundary(i).Slot.Obj, Curve)
-        If TypeOf Crv Is Polyline Then
-          Dim Pl As Polyline = CType(Crv, Polyline)
-          For v As Integer = 0 To Pl.NumberOfVertices - 1
-            Lop.Polyline.Add(New BulgeVertex(Pl.GetPoint2dAt(v), Pl.GetBulgeAt(v)))
-          Next
-        Else
-          For Each p As Point3d In Region.Ring(Crv)
-            Lop.Polyline.Add(New BulgeVertex(New Point2d(p.X, p.Y), 0))
-          Next
-        End If
-      Next
-      Return Lop
-    End Function
-  End Class
-
-  Partial Public Class MLeader
-    ''' <summary>The indexes of the leaders (here one leader per leader line).</summary>
-    Public Function GetLeaderIndexes() As ArrayList
-      Return New ArrayList(Enumerable.Range(0, _LineSizes.Count).ToArray)
-    End Function
-    Public Function GetVertex(leaderLineIndex As Integer, index As Integer) As Point3d
-      If index < 0 OrElse index >= _LineSizes(leaderLineIndex) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidIndex)
-      Return _Pts(_LineSizes.Take(leaderLineIndex).Sum + index)
-    End Function
-    Public Sub SetFirstVertex(leaderLineIndex As Integer, point As Point3d)
-      _Pts(_LineSizes.Take(leaderLineIndex).Sum) = point
-    End Sub
   End Class
 
 End Namespace

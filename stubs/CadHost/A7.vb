@@ -73,8 +73,8 @@ Namespace Teigha.DatabaseServices
         Return If(_Right < 0, _table.Columns.Count - 1, _Right)
       End Get
     End Property
-    ''' <summary>The text height of the range's top left cell.</summary>
-    Public Overridable ReadOnly Property TextHeight As Double
+    ''' <summary>The text height of the range's top left cell (the host gives it as a nullable number).</summary>
+    Public Overridable ReadOnly Property TextHeight As Double?
       Get
         Return _table.TextHeight(TopRow, LeftColumn)
       End Get
@@ -103,7 +103,7 @@ Namespace Teigha.DatabaseServices
         Return LeftColumn
       End Get
     End Property
-    Public Overrides ReadOnly Property TextHeight As Double
+    Public Overrides ReadOnly Property TextHeight As Double?
       Get
         Return _table.TextHeight(TopRow, LeftColumn)
       End Get
@@ -371,9 +371,10 @@ Namespace Teigha.DatabaseServices
       End Set
     End Property
 
-    ''' <summary>The stand-in draws no table block: the rows, columns and cells kept are the table, so there is nothing to rebuild.</summary>
+    ''' <summary>Fits the cells' properties to the rows and columns and draws the table's block again (A5.vb: DrawTableBlock).</summary>
     Public Sub RecomputeTableBlock(forceUpdate As Boolean)
       FitProps()
+      DrawTableBlock()
     End Sub
     ''' <summary>Makes each row tall enough for its cells' text and the style's vertical margins.</summary>
     Public Sub GenerateLayout()

@@ -186,16 +186,6 @@ Namespace Teigha.DatabaseServices
     End Property
   End Class
 
-  Partial Public MustInherit Class Entity
-    ''' <summary>True when the entity's extension dictionary holds an "ACAD_FIELD" dictionary.</summary>
-    Public ReadOnly Property HasFields As Boolean
-      Get
-        If ExtensionDictionary.IsNull OrElse Not ExtensionDictionary.IsValid Then Return False
-        Return CType(Database.RawObject(ExtensionDictionary), DBDictionary).Contains("ACAD_FIELD")
-      End Get
-    End Property
-  End Class
-
   ''' <summary>A geometric tolerance frame with its text.</summary>
   Partial Public Class FeatureControlFrame
     Inherits Entity
