@@ -409,10 +409,12 @@ Public Class AnnTests
                  System.Windows.Forms.Clipboard.GetText)
   End Sub
 
-  ''' <summary>AnnHndPst: the clipboard's texts go back to the objects of their handles; an unknown handle is counted as an error.</summary>
+  ''' <summary>AnnHndPst: the clipboard's texts go back to the objects of their handles; an unknown handle is counted as an error; an empty clipboard says so.</summary>
   <Fact>
   Public Sub HandlePasteWritesTextsBack()
     Dim Dwg As New AnnDrawing
+    System.Windows.Forms.Clipboard.Clear()
+    Assert.Equal("Clipboard Does Not Contain Text", MessageOf(Sub() Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)))
     System.Windows.Forms.Clipboard.SetText("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "NEW" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "a" & vbCrLf & "b" & vbCrLf & "*99999*" & vbCrLf & "x" & vbCrLf)
     Dim Out As String = Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
     Assert.Equal("NEW", Dwg.TextOf(Dwg.TextId))
