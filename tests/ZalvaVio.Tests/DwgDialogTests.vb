@@ -357,4 +357,177 @@ Public Class DwgDialogTests
     Assert.NotEqual("XX", Sum.LastSavedBy)
     Assert.Equal("B", Sum.CustomPropertyTable("Rev"))
   End Sub
+
+  ''' <summary>
+  ''' Answers the next modal file dialog (Mono's own window) with the files given, as typing them
+  ''' and pressing Open does: a timer of the same thread fills its file name box and clicks Open.
+  ''' </summary>
+  Private Shared Function AnswerFileDialog(ParamArray Files() As String) As Timer
+    Dim Tmr As New Timer With {.Interval = 100}
+    AddHandler Tmr.Tick, Sub()
+                           For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
+                             If Not Frm.Visible OrElse Not Frm.IsHandleCreated Then Continue For
+                             If Frm.Tag IsNot "seen" Then Frm.Tag = "seen" : Continue For
+                             Dim All As List(Of Control) = AllControls(Frm)
+                             Dim Box As ComboBox = All.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                             Dim Btn As Button = All.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                             If Box Is Nothing OrElse Btn Is Nothing Then Continue For
+                             Tmr.Stop()
+                             Box.Text = String.Join(" ", Files.Select(Function(f) """" & f & """"))
+                             Btn.PerformClick()
+                             Exit For
+                           Next
+                         End Sub
+    Tmr.Start()
+    Return Tmr
+  End Function
+  Private Shared Function AllControls(Ctl As Control) As List(Of Control)
+    Dim Res As New List(Of Control)
+    For Each Sub1 As Control In Ctl.Controls
+      Res.Add(Sub1)
+      Res.AddRange(AllControls(Sub1))
+    Next
+    Return Res
+  End Function
+
+  ''' <summary>DwgEdtMul: the picked drawings' entities fill the grids; an edited text is saved back into its drawing.</summary>
+  <Fact>
+  Public Sub EdtMulSavesEditedText()
+    Dim Dir As String = Folder("editor")
+    Dim One As String = Path.Combine(Dir, "e1.dwg"), Two As String = Path.Combine(Dir, "e2.dwg")
+    File.Move(SaveDrawing("e1.dwg", Sub(Db, Tr) AddText(Db, Tr, "FIRST")), One)
+    File.Move(SaveDrawing("e2.dwg", Sub(Db, Tr) AddText(Db, Tr, "SECOND")), Two)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgEditor
+      Fire(Frm, "MainForm_Load")
+      Using AnswerFileDialog(One, Two)
+        Fire(Frm, "FilOpn_Click")
+      End Using
+      Dim Txt As DataGridView = Fld(Of DataGridView)(Frm, "TxtGrd")
+      Assert.Equal(2, Txt.RowCount)
+      Assert.Equal(2, Fld(Of DataGridView)(Frm, "LinGrd").RowCount)
+      Dim Row As DataGridViewRow = Txt.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.Value) = "SECOND"))
+      Dim Cel As DataGridViewCell = Row.Cells.Cast(Of DataGridViewCell).First(Function(c) CStr(c.Value) = "SECOND")
+      Cel.Value = "CHANGED"
+      Fire(Frm, "CellEndEdit", {Txt, New DataGridViewCellEventArgs(Cel.ColumnIndex, Row.Index)})
+      Fire(Frm, "FilSav_Click")
+    End Using
+    Using Db As Database = ReadSide(Two), Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
+      Assert.Equal("CHANGED", Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of DBText).Single.TextString)
+    End Using
+  End Sub
+
+  ''' <summary>DwgRenLyo: a scan lists the title block and its tags; each paper layout is renamed to the chosen tag's value.</summary>
+  <Fact>
+  Public Sub RenLyoRenamesLayoutFromTitleBlock()
+    Dim Dwg As String = SaveDrawing("sheets.dwg", Sub(Db, Tr)
+                                                   Dim Bt As BlockTable = Tr.GetObject(Db.BlockTableId, OpenMode.ForWrite)
+                                                   Dim Blk As New BlockTableRecord With {.Name = "TITLE"}
+                                                   Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
+                                                   Blk.AppendEntity(New AttributeDefinition(New Point3d(0, 0, 0), "X", "SHEET", "Sheet", ObjectId.Null))
+                                                   Blk.AppendEntity(New AttributeDefinition(New Point3d(0, -2, 0), "Y", "DATE", "Date", ObjectId.Null))
+                                                   Dim Ps As BlockTableRecord = Tr.GetObject(Bt(BlockTableRecord.PaperSpace), OpenMode.ForWrite)
+                                                   SupExtBlockRec.AddInsert(Ps, Blk, Point3d.Origin, 1, 0, New Dictionary(Of String, String) From {{"SHEET", "A-101"}, {"DATE", "today"}})
+                                                   Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+                                                   Ms.AppendEntity(New Line(Point3d.Origin, New Point3d(1, 1, 0)))
+                                                 End Sub)
+    Dim Act As New Drawing
+    Using Frm As New DwgRenLayouts
+      Fire(Frm, "MainForm_Load")
+      Fld(Of DataGridView)(Fld(Of CtlDwgProc)(Frm, "DwgLst"), "PrcLst").Rows.Add(Dwg)
+      Fire(Frm, "ScnDwg_Click")
+      Dim Att As ComboBox = Fld(Of ComboBox)(Frm, "AttLst")
+      Assert.Equal("TITLE", Fld(Of ComboBox)(Frm, "BlkLst").Text)
+      Assert.Equal({"DATE", "SHEET"}, Att.Items.Cast(Of String).OrderBy(Function(x) x).ToArray)
+      Att.SelectedItem = "SHEET"
+      Fld(Of CheckBox)(Frm, "DwgBak").Checked = False
+      Fld(Of CheckBox)(Frm, "CreLog").Checked = False
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Db As Database = ReadSide(Dwg), Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Lyd As DBDictionary = Tr.GetObject(Db.LayoutDictionaryId, OpenMode.ForRead)
+      Assert.Equal({"A-101", "Model"}, Lyd.Cast(Of DBDictionaryEntry).Select(Function(e) CType(Tr.GetObject(e.Value, OpenMode.ForRead), Layout).LayoutName).OrderBy(Function(x) x).ToArray)
+    End Using
+  End Sub
+
+  ''' <summary>DwgRenFil: each listed drawing is renamed from its properties by the template.</summary>
+  <Fact>
+  Public Sub RenFilRenamesDrawingsFromProperties()
+    Dim Dir As String = Folder("rename")
+    For Each Pair As String() In {New String() {"d1.dwg", "Plan"}, New String() {"d2.dwg", "Section"}}
+      Using Db As New Database(True, True)
+        Db.SummaryInfo = New DatabaseSummaryInfoBuilder With {.Title = Pair(1), .RevisionNumber = "B"}.ToDatabaseSummaryInfo
+        Db.SaveAs(Path.Combine(Dir, Pair(0)), DwgVersion.Current)
+      End Using
+    Next
+    Dim Act As New Drawing
+    Using Frm As New DwgRenFiles
+      Fire(Frm, "MainForm_Load")
+      Dim Grd As DataGridView = Fld(Of DataGridView)(Fld(Of CtlDwgProc)(Frm, "DwgLst"), "PrcLst")
+      Grd.Rows.Add(Path.Combine(Dir, "d1.dwg"))
+      Grd.Rows.Add(Path.Combine(Dir, "d2.dwg"))
+      Fld(Of RadioButton)(Frm, "OptPrp").Checked = True
+      Fld(Of RadioButton)(Frm, "TarRen").Checked = True
+      Fld(Of TextBox)(Frm, "PrpTxt").Text = "[Title]-[Revision]"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Assert.Equal({"Plan-B.dwg", "Section-B.dwg"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(x) x).ToArray)
+  End Sub
+
+  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit) come from the listed drawing into model space.</summary>
+  <Fact>
+  Public Sub QueImpBringsOnlyCheckedTypes()
+    Dim Src As String = SaveDrawing("query.dwg", Sub(Db, Tr)
+                                                  Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+                                                  Ms.AppendEntity(New Line(New Point3d(0, 0, 5), New Point3d(9, 9, 5)))
+                                                  Ms.AppendEntity(New Line(New Point3d(0, 0, -5), New Point3d(9, 9, -5)))
+                                                  Ms.AppendEntity(New Circle(New Point3d(3, 3, 5), Vector3d.ZAxis, 1))
+                                                End Sub)
+    Dim Dwg As New Drawing
+    Using Frm As New DwgQuery
+      Fire(Frm, "MainForm_Load")
+      Fld(Of DataGridView)(Frm, "PrcGrd").Rows.Add(Src)
+      Fld(Of CheckBox)(Frm, "ObjRes").Checked = True
+      Dim Lst As CheckedListBox = Fld(Of CheckedListBox)(Frm, "ObjLst")
+      For I As Integer = 0 To Lst.Items.Count - 1
+        Lst.SetItemChecked(I, CStr(Lst.Items(I)) = "Line")
+      Next
+      Fld(Of TextBox)(Frm, "ElvMin").Text = "0"
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ents = Ms.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity)).ToList
+      Assert.Equal(2, Ents.OfType(Of Line).Count)
+      Assert.Equal(5.0, Ents.OfType(Of Line).Last.StartPoint.Z)
+      Assert.Equal(1, Ents.OfType(Of Circle).Count)
+    End Using
+  End Sub
+
+  ''' <summary>DwgPusObj: a checked layer of the active drawing is copied into each listed drawing, the others not.</summary>
+  <Fact>
+  Public Sub PusObjCopiesCheckedLayer()
+    Dim Trg As String = SaveDrawing("target.dwg", Sub(Db, Tr) AddText(Db, Tr, "TARGET"))
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      AddLayer(Dwg.Doc.Database, Tr, "Walls")
+      AddLayer(Dwg.Doc.Database, Tr, "Doors")
+      Tr.Commit()
+    End Using
+    Using Frm As New DwgPushObjs
+      Fire(Frm, "MainForm_Load")
+      Dim Tre As TreeView = Fld(Of TreeView)(Frm, "ObjTre")
+      Dim Lay As TreeNode = Tre.Nodes("LayTop")
+      Lay.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "Walls").Checked = True
+      Fld(Of DataGridView)(Fld(Of CtlDwgProc)(Frm, "DwgLst"), "PrcLst").Rows.Add(Trg)
+      Fld(Of CheckBox)(Frm, "DwgBak").Checked = False
+      Fire(Frm, "StartStop_Click")
+    End Using
+    Using Db As Database = ReadSide(Trg), Tr As Transaction = Db.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Db.LayerTableId, OpenMode.ForRead)
+      Assert.True(Lt.Has("Walls"))
+      Assert.False(Lt.Has("Doors"))
+    End Using
+  End Sub
 End Class
