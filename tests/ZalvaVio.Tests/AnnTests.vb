@@ -87,11 +87,11 @@ Public Class AnnTests
     Assert.Equal("1'-6"" FT", Dwg.TextOf(Dwg.TextId))
   End Sub
 
-  ''' <summary>Runs the action while a timer hands the first dialog that opens to OnDlg (which closes it).</summary>
-  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
+  ''' <summary>Runs the action while a timer hands the dialog that opens (of the kind given, by its type's name) to OnDlg (which closes it).</summary>
+  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form), Optional Kind As String = "")
     Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
     AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
+                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal AndAlso (Kind = "" OrElse F.GetType.Name = Kind))
                            If Dlg Is Nothing Then Return
                            Tmr.Stop()
                            OnDlg(Dlg)
@@ -304,6 +304,12 @@ Public Class AnnTests
 
   ''' <summary>Answers a file dialog (Mono's own form): the file name typed in, then Open or Save.</summary>
   Private Shared Sub AnswerFile(Dlg As System.Windows.Forms.Form, FilNam As String)
+    ' The dialog fills its lists after it shows: let it settle before typing the name.
+    Dim Until As Date = Now.AddMilliseconds(300)
+    While Now < Until
+      System.Windows.Forms.Application.DoEvents()
+      Threading.Thread.Sleep(20)
+    End While
     Dim All As New List(Of System.Windows.Forms.Control)
     Dim Walk As Action(Of System.Windows.Forms.Control) = Nothing
     Walk = Sub(C)
@@ -324,7 +330,7 @@ Public Class AnnTests
     Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5link.txt")
     File.Delete(FilNam)
     Try
-      WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("two Words", File.ReadAllText(FilNam))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing
       Assert.True(GenOther.ObjXdataGetX(Dwg.MtextId.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
@@ -341,7 +347,7 @@ Public Class AnnTests
     Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5place.txt")
     File.WriteAllText(FilNam, "placed")
     Try
-      WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
         Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
         Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents = "placed")
@@ -362,7 +368,7 @@ Public Class AnnTests
     File.WriteAllText(FilNam, "changed")
     Try
       Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetTempPath, "a5gone.txt"))
-      WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("changed", Dwg.TextOf(Lnk))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing
       GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val)

@@ -781,45 +781,6 @@ Public Module GenOther
   Public Function Value2System(ByVal ColVal As Long) As System.Drawing.Color
     Return Value2Color(ColVal).ColorValue
   End Function
-
-  ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
-  Public Function LayerCheckAddX(ByVal LayNam As String) As String
-    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
-      LayerCheckOidX(ActDbs, CurTrn, LayNam)
-      CurTrn.Commit()
-    End Using
-    Return LayNam
-  End Function
-
-  ''' <summary>The handle of the multiline text in the dimension's block; -1 when there is none (or the object is no dimension).</summary>
-  Public Function DimGetMtextX(ByVal ObjHnd As Long) As Long
-    Dim CurOid As ObjectId = HndOid(ObjHnd)
-    If CurOid.IsNull Then Return -1
-    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
-      Dim CurDim As Dimension = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Dimension)
-      If CurDim Is Nothing OrElse CurDim.DimBlockId.IsNull Then Return -1
-      Dim DimBlk As BlockTableRecord = CurTrn.GetObject(CurDim.DimBlockId, OpenMode.ForRead)
-      For Each EntOid As ObjectId In DimBlk
-        If TypeOf CurTrn.GetObject(EntOid, OpenMode.ForRead) Is MText Then Return EntOid.Handle.Value
-      Next
-    End Using
-    Return -1
-  End Function
-
-  ''' <summary>Evaluates again the field of the object's text (the object shows the new value); objects without one are left.</summary>
-  Public Sub ObjFieldUpdateX(ByVal ObjHnd As Long)
-    Dim CurOid As ObjectId = HndOid(ObjHnd)
-    If CurOid.IsNull Then Exit Sub
-    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
-      Dim CurEnt As Entity = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForWrite), Entity)
-      If CurEnt IsNot Nothing AndAlso CurEnt.HasFields Then
-        Dim ExtDic As DBDictionary = CurTrn.GetObject(CurEnt.ExtensionDictionary, OpenMode.ForRead)
-        Dim FldDic As DBDictionary = CurTrn.GetObject(ExtDic.GetAt("ACAD_FIELD"), OpenMode.ForRead)
-        CType(CurTrn.GetObject(FldDic.GetAt("TEXT"), OpenMode.ForWrite), Field).Evaluate()
-      End If
-      CurTrn.Commit()
-    End Using
-  End Sub
   ''' <summary>The named dictionary under the drawing's named objects; Nothing when it is not there and Make is False.</summary>
   Private Function XRecordDict(ByVal CurTrn As Transaction, ByVal DicNam As String, ByVal Make As Boolean) As DBDictionary
     Dim NodDic As DBDictionary = CurTrn.GetObject(ActDbs.NamedObjectsDictionaryId, OpenMode.ForRead)
@@ -831,6 +792,7 @@ Public Module GenOther
     CurTrn.AddNewlyCreatedDBObject(NewDic, True)
     Return NewDic
   End Function
+
   ''' <summary>Removes the named dictionary of records (see XRecordSetX) from the active drawing, with all its records.</summary>
   Public Sub XRecordPurgeX(ByVal DicNam As String)
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
@@ -842,6 +804,7 @@ Public Module GenOther
       CurTrn.Commit()
     End Using
   End Sub
+
   ''' <summary>Writes the record of the key (group codes and values) into the named dictionary of the active drawing, made when missing; it replaces a record of that key.</summary>
   Public Sub XRecordSetX(ByVal DicNam As String, ByVal RecKey As String, ByVal TypCod() As Short, ByVal ValStr() As String)
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
@@ -858,6 +821,7 @@ Public Module GenOther
       CurTrn.Commit()
     End Using
   End Sub
+
   ''' <summary>The keys of the records in the named dictionary of the active drawing; empty when it is not there.</summary>
   Public Function XRecordKeysX(ByVal DicNam As String) As List(Of String)
     Dim RetLst As New List(Of String)
@@ -871,6 +835,7 @@ Public Module GenOther
     End Using
     Return RetLst
   End Function
+
   ''' <summary>Reads the record of the key from the named dictionary of the active drawing: its group codes and values; False when there is none.</summary>
   Public Function XRecordGetX(ByVal DicNam As String, ByVal RecKey As String, ByRef TypCod() As Short, ByRef ValStr() As Object) As Boolean
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
@@ -884,6 +849,7 @@ Public Module GenOther
     End Using
     Return True
   End Function
+
   ''' <summary>The corners of the multiline text's box: lower left, upper left, upper right, lower right.</summary>
   Public Function MtextRectangleX(ByVal CurMtx As MText) As List(Of PointXYZ)
     Dim BoxExt As Extents3d = CurMtx.GeometricExtents
@@ -891,6 +857,7 @@ Public Module GenOther
     Return New List(Of PointXYZ) From {New PointXYZ(MinPnt.X, MinPnt.Y, MinPnt.Z), New PointXYZ(MinPnt.X, MaxPnt.Y, MinPnt.Z),
       New PointXYZ(MaxPnt.X, MaxPnt.Y, MinPnt.Z), New PointXYZ(MaxPnt.X, MinPnt.Y, MinPnt.Z)}
   End Function
+
   ''' <summary>Fills the multiline text from the single-line text: its words, place (bottom left at the text's position), height, turn, style, layer and colour.</summary>
   Public Sub MtextFromTextX(ByVal CurTxt As DBText, ByVal NewMtx As MText)
     NewMtx.Contents = CurTxt.TextString
@@ -903,6 +870,7 @@ Public Module GenOther
     NewMtx.Layer = CurTxt.Layer
     NewMtx.Color = CurTxt.Color
   End Sub
+
   ''' <summary>
   ''' Groups texts and multiline texts that stand near each other: two join when the gap between
   ''' their boxes is at most DstFac times the taller text's height. Each group is in reading order
@@ -939,6 +907,30 @@ Public Module GenOther
       RetLst.Add(CurGrp)
     Next
     Return RetLst.Select(Function(Grp) Grp.OrderByDescending(Function(I) ExtLst(I).MaxPoint.Y).ThenBy(Function(I) ExtLst(I).MinPoint.X).Select(Function(I) OidLst(I)).ToList).ToList
+  End Function
+
+  ''' <summary>Makes sure the drawing has the layer (made with the defaults when missing); returns its name.</summary>
+  Public Function LayerCheckAddX(ByVal LayNam As String) As String
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      LayerCheckOidX(ActDbs, CurTrn, LayNam)
+      CurTrn.Commit()
+    End Using
+    Return LayNam
+  End Function
+
+  ''' <summary>The handle of the multiline text in the dimension's block; -1 when there is none (or the object is no dimension).</summary>
+  Public Function DimGetMtextX(ByVal ObjHnd As Long) As Long
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Return -1
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurDim As Dimension = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Dimension)
+      If CurDim Is Nothing OrElse CurDim.DimBlockId.IsNull Then Return -1
+      Dim DimBlk As BlockTableRecord = CurTrn.GetObject(CurDim.DimBlockId, OpenMode.ForRead)
+      For Each EntOid As ObjectId In DimBlk
+        If TypeOf CurTrn.GetObject(EntOid, OpenMode.ForRead) Is MText Then Return EntOid.Handle.Value
+      Next
+    End Using
+    Return -1
   End Function
   ''' <summary>
   ''' The selection filter (group 2) of the named block's references: its name and those of its
@@ -1020,4 +1012,19 @@ Public Module GenOther
     If Not BlkExt.IsValid Then Return New List(Of PointXYZ)
     Return New List(Of PointXYZ) From {BlkExt.MinPnt, BlkExt.MaxPnt}
   End Function
+
+  ''' <summary>Evaluates again the field of the object's text (the object shows the new value); objects without one are left.</summary>
+  Public Sub ObjFieldUpdateX(ByVal ObjHnd As Long)
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull Then Exit Sub
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurEnt As Entity = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForWrite), Entity)
+      If CurEnt IsNot Nothing AndAlso CurEnt.HasFields Then
+        Dim ExtDic As DBDictionary = CurTrn.GetObject(CurEnt.ExtensionDictionary, OpenMode.ForRead)
+        Dim FldDic As DBDictionary = CurTrn.GetObject(ExtDic.GetAt("ACAD_FIELD"), OpenMode.ForRead)
+        CType(CurTrn.GetObject(FldDic.GetAt("TEXT"), OpenMode.ForWrite), Field).Evaluate()
+      End If
+      CurTrn.Commit()
+    End Using
+  End Sub
 End Module

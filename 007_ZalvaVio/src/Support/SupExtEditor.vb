@@ -791,37 +791,6 @@ Public Module SupExtEditor
     Return CStr(Application.GetSystemVariable("DWGPREFIX"))
   End Function
 
-  ''' <summary>The default text height (TEXTSIZE).</summary>
-  Public Function TextSize(ByVal CurEdt As Editor) As Double
-    Return CDbl(Application.GetSystemVariable("TEXTSIZE"))
-  End Function
-
-  ''' <summary>
-  ''' Lists the items numbered from 1 on the command line and asks for one: the result's Value is the
-  ''' item's number (1-based, in list order).
-  ''' </summary>
-  Public Function ListSelect(ByVal CurEdt As Editor, ByVal ItmLst As List(Of String), ByVal PmtStr As String) As PromptIntegerResult
-    For ItmIdx As Integer = 0 To ItmLst.Count - 1
-      CurEdt.WriteMessage(vbLf & (ItmIdx + 1).ToString & ". " & ItmLst(ItmIdx))
-    Next
-    Dim IntOpt As New PromptIntegerOptions(vbLf & PmtStr)
-    IntOpt.LowerLimit = 1
-    IntOpt.UpperLimit = ItmLst.Count
-    Return CurEdt.GetInteger(IntOpt)
-  End Function
-
-  ''' <summary>
-  ''' Brings the window of the title to the front (VB's AppActivate, which under Mono finds no
-  ''' window): a form of this program with that title, or the host itself, whose caption is the
-  ''' active drawing's (Caption); no such window throws as VB's does.
-  ''' </summary>
-  Public Sub AppActivate(ByVal Title As String)
-    For Each OpnFrm As Form In System.Windows.Forms.Application.OpenForms
-      If OpnFrm.Text = Title Then OpnFrm.Activate() : Exit Sub
-    Next
-    If Application.DocumentManager.MdiActiveDocument IsNot Nothing AndAlso Title = Caption(ActEdt) Then Exit Sub
-    Throw New ArgumentException("Process '" & Title & "' was not found.")
-  End Sub
   ''' <summary>Opens a drawing; with DocAct False the drawing that was active stays active. False when it fails to open.</summary>
   <Extension()>
   Public Function DwgOpen(ByVal CurEdt As Editor, ByVal DwgFil As String, ByVal DocAct As Boolean) As Boolean
@@ -835,6 +804,7 @@ Public Module SupExtEditor
     If Not DocAct AndAlso CurDoc IsNot Nothing Then Application.DocumentManager.MdiActiveDocument = CurDoc
     Return True
   End Function
+
   ''' <summary>Makes the open drawing of that full name the active one.</summary>
   <Extension()>
   Public Sub Activate(ByVal CurEdt As Editor, ByVal DwgFil As String)
@@ -842,6 +812,7 @@ Public Module SupExtEditor
       If String.Equals(CurDoc.Name, DwgFil, StringComparison.OrdinalIgnoreCase) Then Application.DocumentManager.MdiActiveDocument = CurDoc
     Next
   End Sub
+
   ''' <summary>Attaches a drawing as an external reference at the origin of the current space, named after the file. False when it fails.</summary>
   <Extension()>
   Public Function Attach(ByVal CurEdt As Editor, ByVal DwgFil As String) As Boolean
@@ -862,8 +833,40 @@ Public Module SupExtEditor
       Return False
     End Try
   End Function
+
+  ''' <summary>The default text height (TEXTSIZE).</summary>
+  Public Function TextSize(ByVal CurEdt As Editor) As Double
+    Return CDbl(Application.GetSystemVariable("TEXTSIZE"))
+  End Function
+
+  ''' <summary>
+  ''' Lists the items numbered from 1 on the command line and asks for one: the result's Value is the
+  ''' item's number (1-based, in list order).
+  ''' </summary>
+  Public Function ListSelect(ByVal CurEdt As Editor, ByVal ItmLst As List(Of String), ByVal PmtStr As String) As PromptIntegerResult
+    For ItmIdx As Integer = 0 To ItmLst.Count - 1
+      CurEdt.WriteMessage(vbLf & (ItmIdx + 1).ToString & ". " & ItmLst(ItmIdx))
+    Next
+    Dim IntOpt As New PromptIntegerOptions(vbLf & PmtStr)
+    IntOpt.LowerLimit = 1
+    IntOpt.UpperLimit = ItmLst.Count
+    Return CurEdt.GetInteger(IntOpt)
+  End Function
   ''' <summary>The release whose format the dialogs save drawings in: the newest that the host writes.</summary>
   Public Function SaveFormat(ByVal CurEdt As Editor) As String
     Return SaveFormats(CurEdt).Last
   End Function
+
+  ''' <summary>
+  ''' Brings the window of the title to the front (VB's AppActivate, which under Mono finds no
+  ''' window): a form of this program with that title, or the host itself, whose caption is the
+  ''' active drawing's (Caption); no such window throws as VB's does.
+  ''' </summary>
+  Public Sub AppActivate(ByVal Title As String)
+    For Each OpnFrm As Form In System.Windows.Forms.Application.OpenForms
+      If OpnFrm.Text = Title Then OpnFrm.Activate() : Exit Sub
+    Next
+    If Application.DocumentManager.MdiActiveDocument IsNot Nothing AndAlso Title = Caption(ActEdt) Then Exit Sub
+    Throw New ArgumentException("Process '" & Title & "' was not found.")
+  End Sub
 End Module
