@@ -87,11 +87,11 @@ Public Class AnnTests
     Assert.Equal("1'-6"" FT", Dwg.TextOf(Dwg.TextId))
   End Sub
 
-  ''' <summary>Runs the action while a timer hands the first dialog that opens to OnDlg (which closes it).</summary>
-  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
+  ''' <summary>Runs the action while a timer hands the dialog that opens (of the kind given, by its type's name) to OnDlg (which closes it).</summary>
+  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form), Optional Kind As String = "")
     Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
     AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(F) F.Visible)
+                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal AndAlso (Kind = "" OrElse F.GetType.Name = Kind))
                            If Dlg Is Nothing Then Return
                            Tmr.Stop()
                            OnDlg(Dlg)
@@ -304,6 +304,12 @@ Public Class AnnTests
 
   ''' <summary>Answers a file dialog (Mono's own form): the file name typed in, then Open or Save.</summary>
   Private Shared Sub AnswerFile(Dlg As System.Windows.Forms.Form, FilNam As String)
+    ' The dialog fills its lists after it shows: let it settle before typing the name.
+    Dim Until As Date = Now.AddMilliseconds(300)
+    While Now < Until
+      System.Windows.Forms.Application.DoEvents()
+      Threading.Thread.Sleep(20)
+    End While
     Dim All As New List(Of System.Windows.Forms.Control)
     Dim Walk As Action(Of System.Windows.Forms.Control) = Nothing
     Walk = Sub(C)
@@ -324,7 +330,7 @@ Public Class AnnTests
     Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5link.txt")
     File.Delete(FilNam)
     Try
-      WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("two Words", File.ReadAllText(FilNam))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing
       Assert.True(GenOther.ObjXdataGetX(Dwg.MtextId.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
@@ -341,7 +347,7 @@ Public Class AnnTests
     Dim FilNam As String = Path.Combine(Path.GetTempPath, "a5place.txt")
     File.WriteAllText(FilNam, "placed")
     Try
-      WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
         Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
         Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents = "placed")
@@ -362,7 +368,7 @@ Public Class AnnTests
     File.WriteAllText(FilNam, "changed")
     Try
       Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetTempPath, "a5gone.txt"))
-      WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam))
+      WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("changed", Dwg.TextOf(Lnk))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing
       GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val)
@@ -409,10 +415,12 @@ Public Class AnnTests
                  System.Windows.Forms.Clipboard.GetText)
   End Sub
 
-  ''' <summary>AnnHndPst: the clipboard's texts go back to the objects of their handles; an unknown handle is counted as an error.</summary>
+  ''' <summary>AnnHndPst: the clipboard's texts go back to the objects of their handles; an unknown handle is counted as an error; an empty clipboard says so.</summary>
   <Fact>
   Public Sub HandlePasteWritesTextsBack()
     Dim Dwg As New AnnDrawing
+    System.Windows.Forms.Clipboard.Clear()
+    Assert.Equal("Clipboard Does Not Contain Text", MessageOf(Sub() Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)))
     System.Windows.Forms.Clipboard.SetText("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "NEW" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "a" & vbCrLf & "b" & vbCrLf & "*99999*" & vbCrLf & "x" & vbCrLf)
     Dim Out As String = Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
     Assert.Equal("NEW", Dwg.TextOf(Dwg.TextId))
@@ -450,5 +458,405 @@ Public Class AnnTests
     Dim Dwg As New AnnDrawing
     Dim Ex As FileNotFoundException = Assert.Throws(Of FileNotFoundException)(Sub() Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ReadAloud))
     Assert.Contains("System.Speech", Ex.Message)
+  End Sub
+
+  ''' <summary>Clicks the dialog's button (the dialog shown, as the command shows it) with the command line answered by the lines given.</summary>
+  Private Shared Function Click(Frm As System.Windows.Forms.Form, Btn As String, Optional Answers As String = "") As String
+    If Not Frm.Visible Then Frm.Show()
+    Return Drawing.Feed(Answers, Sub() CType(Ctl(Frm, Btn), System.Windows.Forms.Button).PerformClick())
+  End Function
+
+  ''' <summary>AnnFndRep: the pattern is replaced in the picked texts, case ignored; Accept with nothing picked says so.</summary>
+  <Fact>
+  Public Sub FindReplaceReplacesPattern()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New AnnFindReplace
+      Dim Msg As String = ""
+      Frm.Show()
+      WithDialog(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick(),
+                 Sub(Dlg)
+                   Msg = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
+                   Dlg.Close()
+                 End Sub)
+      Assert.Equal("No Objects Selected !", Msg)
+      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+      CType(Ctl(Frm, "IgnCas"), System.Windows.Forms.CheckBox).Checked = True
+      Ctl(Frm, "SngPat").Text = "W(OR)?"
+      Ctl(Frm, "SngRep").Text = "x"
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal("ABC", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("txo xds", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnIncFil: the picked annotations get prefix, number and suffix, the number rising by the increment after each pick.</summary>
+  <Fact>
+  Public Sub IncrFillNumbersPicks()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New AnnIncrFill
+      Frm.Show()
+      Ctl(Frm, "PreTxt").Text = "N-" : Ctl(Frm, "SufTxt").Text = "" : Ctl(Frm, "BegTxt").Text = "7"
+      Ctl(Frm, "IncTxt").Text = "2" : Ctl(Frm, "RepTxt").Text = "1" : Ctl(Frm, "DecTxt").Text = "0"
+      Click(Frm, "Accept", Dwg.TextId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & "*cancel*" & vbLf)
+    End Using
+    Assert.Equal("N-7", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("N-9", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnNumWords: texts that are numbers are written out in words, in the case chosen; other texts stay.</summary>
+  <Fact>
+  Public Sub NumWordsWritesNumbersOut()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "12")
+    Using Frm As New AnnNumWords
+      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+      CType(Ctl(Frm, "CasUpp"), System.Windows.Forms.RadioButton).Checked = True
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal("TWELVE", Dwg.TextOf(Dwg.TextId).TrimEnd)
+    Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnStrCod: the chosen format codes are stripped from the picked multiline texts.</summary>
+  <Fact>
+  Public Sub StripCodesRemovesChosenCodes()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.MtextId, "{\C1;red} \H2x;big")
+    Using Frm As New AnnStripCodes
+      Click(Frm, "ObjSel", Dwg.MtextId.Handle.ToString & vbLf)
+      For Each Nam As String In {"TabCod", "HgtCod", "FntCod", "UndCod", "OvrCod", "OblCod", "TrkCod", "WidCod", "ParCod", "NonBrk", "LinFed", "AliVal", "StaCod"}
+        CType(Ctl(Frm, Nam), System.Windows.Forms.CheckBox).Checked = False
+      Next
+      CType(Ctl(Frm, "ColCod"), System.Windows.Forms.CheckBox).Checked = True
+      Click(Frm, "Accept")
+    End Using
+    Dim Txt As String = Dwg.TextOf(Dwg.MtextId)
+    Assert.DoesNotContain("\C1;", Txt)
+    Assert.Contains("\H2x;big", Txt)
+  End Sub
+
+  ''' <summary>A dialog's member by name (its Friend controls and tool strip items).</summary>
+  Private Shared Function Member(Frm As Object, Nam As String) As Object
+    Return Frm.GetType.GetProperty(Nam, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(Frm)
+  End Function
+
+  ''' <summary>The text of the message box that the action opens (closed at once).</summary>
+  Private Shared Function MessageOf(Act As Action) As String
+    Dim Msg As String = ""
+    WithDialog(Act, Sub(Dlg)
+                      Msg = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
+                      Dlg.Close()
+                    End Sub)
+    Return Msg
+  End Function
+
+  ''' <summary>AnnGenNot: Place Mtext puts the note's text at the first point, as wide as the two points are apart; an empty note says so.</summary>
+  <Fact>
+  Public Sub GenNotesPlacesNote()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New AnnGenNotes
+      Frm.Show()
+      Dim Prc As System.Windows.Forms.ToolStripButton = Member(Frm, "CmdPrc")
+      Assert.Equal("No Text Content", MessageOf(Sub() Prc.PerformClick()))
+      CType(Member(Frm, "UseSty"), System.Windows.Forms.ToolStripButton).Checked = False
+      CType(Member(Frm, "CmdLst"), System.Windows.Forms.ToolStripComboBox).Text = "Place Mtext"
+      CType(Member(Frm, "RtfBox"), System.Windows.Forms.RichTextBox).Text = "General note"
+      Drawing.Feed("30,0" & vbLf & "30,8" & vbLf, Sub() Prc.PerformClick())
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Text = "General note")
+      Assert.Equal(New Point3d(30, 0, 0), Mt.Location)
+      Assert.Equal(8.0, Mt.Width, 6)
+    End Using
+  End Sub
+
+  ''' <summary>AnnEdtMul: the picked annotations' texts are listed; OK writes back the rows changed.</summary>
+  <Fact>
+  Public Sub EditMultiWritesChangedRows()
+    Dim Dwg As New AnnDrawing
+    Dim Out As String
+    Using Frm As New AnnEditMulti
+      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+      Dim Grd As System.Windows.Forms.DataGridView = Ctl(Frm, "TxtGrd")
+      Assert.Equal({"ABC", "two Words"}, Grd.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Select(Function(R) CStr(R.Cells("ObjTxt").Value)).ToArray)
+      Grd.Rows(1).Cells("ObjTxt").Value = "three"
+      Out = Click(Frm, "Accept")
+    End Using
+    Assert.Contains("DS> (1) Annotation Objects Changed", Out)
+    Assert.Equal("ABC", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("three", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnEncTxt: texts are encrypted with the password and decrypted with it again; a wrong password leaves them and says so.</summary>
+  <Fact>
+  Public Sub EncryptRoundTrips()
+    Dim Dwg As New AnnDrawing
+    Dim Run As Func(Of String, Boolean, String) = Function(Pas, Enc)
+                                                    Using Frm As New AnnEncrypt
+                                                      Click(Frm, "ObjSel", Dwg.Texts & vbLf)
+                                                      Ctl(Frm, "PasTxt").Text = Pas
+                                                      CType(Ctl(Frm, If(Enc, "ModEnc", "ModDec")), System.Windows.Forms.RadioButton).Checked = True
+                                                      Return Click(Frm, "Accept")
+                                                    End Using
+                                                  End Function
+    Run("secret", True)
+    Dim Cip As String = Dwg.TextOf(Dwg.TextId)
+    Assert.NotEqual("ABC", Cip)
+    Assert.Contains("DS> (2) Objects Could Not Be Decrypted !!!", Run("wrong", False))
+    Assert.Equal(Cip, Dwg.TextOf(Dwg.TextId))
+    Run("secret", False)
+    Assert.Equal("ABC", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed.</summary>
+  <Fact>
+  Public Sub SurroundFramesText()
+    Dim Dwg As New AnnDrawing
+    Dim TxtExt As Extents3d = Dwg.Open(Of DBText)(Dwg.TextId).GeometricExtents
+    Using Frm As New AnnSurround
+      Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() Frm.Show())
+      CType(Ctl(Frm, "BasRec"), System.Windows.Forms.RadioButton).Checked = True
+      CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
+      CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
+      CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
+      Click(Frm, "Accept")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Pl As Polyline = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
+      Assert.True(Pl.Closed)
+      Assert.Equal(4, Pl.NumberOfVertices)
+      Assert.True(Pl.GeometricExtents.MinPoint.DistanceTo(TxtExt.MinPoint - New Vector3d(0.5, 0.5, 0)) < 0.000001)
+      Assert.True(Pl.GeometricExtents.MaxPoint.DistanceTo(New Point3d(TxtExt.MaxPoint.X + 0.5, TxtExt.MaxPoint.Y + 0.5, 0)) < 0.000001)
+    End Using
+  End Sub
+
+  ''' <summary>AnnStyMrg: texts of the source style move to the target style and the source is purged; a target among the sources is refused.</summary>
+  <Fact>
+  Public Sub StyleMergeMovesTextsToTarget()
+    Dim Dwg As New AnnDrawing
+    Dim OldId, StdId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim StyTbl As TextStyleTable = Tr.GetObject(Dwg.Doc.Database.TextStyleTableId, OpenMode.ForWrite)
+      OldId = StyTbl.Add(New TextStyleTableRecord With {.Name = "Old", .FileName = "arial.ttf"})
+      Tr.AddNewlyCreatedDBObject(Tr.GetObject(OldId, OpenMode.ForRead), True)
+      StdId = StyTbl("Standard")
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).TextStyleId = OldId
+      ' A drawing's table styles (the host makes ACAD_TABLESTYLE with each drawing; the stand-in's new drawing has none).
+      Dim Nod As DBDictionary = Tr.GetObject(Dwg.Doc.Database.NamedObjectsDictionaryId, OpenMode.ForWrite)
+      Dim TsDic As New DBDictionary
+      Nod.SetAt("ACAD_TABLESTYLE", TsDic)
+      Tr.AddNewlyCreatedDBObject(TsDic, True)
+      Dim Ts As New TableStyle
+      TsDic.SetAt("Standard", Ts)
+      Tr.AddNewlyCreatedDBObject(Ts, True)
+      Ts.SetTextStyle(OldId, RowType.DataRow)
+      Tr.Commit()
+    End Using
+    Using Frm As New AnnStyleMerge
+      Frm.Show()
+      Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
+      Src.SelectedItems.Add("Old")
+      Ctl(Frm, "TarLst").Text = "Old"
+      Assert.Equal("Target Style Included in Source List", MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
+      Ctl(Frm, "TarLst").Text = "Standard"
+      CType(Ctl(Frm, "PrcSng"), System.Windows.Forms.RadioButton).Checked = True
+      CType(Ctl(Frm, "PurSty"), System.Windows.Forms.CheckBox).Checked = True
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal(StdId, Dwg.Open(Of DBText)(Dwg.TextId).TextStyleId)
+    Assert.True(OldId.IsErased)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim TsDic As DBDictionary = Tr.GetObject(Dwg.Doc.Database.TableStyleDictionaryId, OpenMode.ForRead)
+      Assert.Equal(StdId, CType(Tr.GetObject(TsDic.GetAt("Standard"), OpenMode.ForRead), TableStyle).TextStyle(RowType.DataRow))
+    End Using
+  End Sub
+
+  ''' <summary>AnnFldCom: Total places a multiline text whose field adds up the picked texts; AnnFldUpd then updates it when they change.</summary>
+  <Fact>
+  Public Sub CombineTotalsAndUpdateAllRefreshes()
+    Dim Dwg As New AnnDrawing
+    SetText(Dwg, Dwg.TextId, "2")
+    SetText(Dwg, Dwg.MtextId, "3.5")
+    Drawing.Feed("Total" & vbLf & Dwg.Texts & vbLf & "0,30" & vbLf & "10,30" & vbLf, AddressOf FldCmdUtils.Combine)
+    Dim SumId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Location = New Point3d(0, 30, 0))
+      Assert.Equal("5.5", Mt.Contents)
+      Assert.True(Mt.HasFields)
+      SumId = Mt.ObjectId
+    End Using
+    SetText(Dwg, Dwg.TextId, "4")
+    Dim Out As String = Drawing.Feed("", AddressOf FldCmdUtils.UpdateAll)
+    Assert.Contains("DS> Updated (1) Objects.", Out)
+    Assert.Equal("7.5", Dwg.TextOf(SumId))
+  End Sub
+
+  ''' <summary>AnnFldFnd: the objects a field reads are shown round the picked annotation; one without fields says so.</summary>
+  <Fact>
+  Public Sub FindLinkShowsLinkedObjects()
+    Dim Dwg As New AnnDrawing
+    Dim Id As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Mt As New MText With {.Location = New Point3d(0, 30, 0), .TextHeight = 1}
+      Id = Ms.AppendEntity(Mt)
+      Tr.AddNewlyCreatedDBObject(Mt, True)
+      Mt.SetField(New Field("%<\AcObjProp Object(%<\_ObjId " & SupGenObjectId.AsString(Dwg.TextId) & ">%).TextString>%"))
+      Tr.Commit()
+    End Using
+    Assert.Equal("ABC", Dwg.TextOf(Id))
+    Assert.Contains("DS> Displaying (1) Field Linked Objects.", Drawing.Feed(Id.Handle.ToString & vbLf, AddressOf FldCmdUtils.FindLink))
+    Assert.Contains("DS> Selected Object Has No Fields !!!", Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf FldCmdUtils.FindLink))
+  End Sub
+
+  ''' <summary>AnnFldMtx: each cell in the window gets a multiline text over it, linked by a field to the cell's text in the table's block.</summary>
+  <Fact>
+  Public Sub TableMtextLinksCells()
+    Dim Dwg As New AnnDrawing
+    Dim TblId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Tbl As New Table With {.Position = New Point3d(0, 50, 0)}
+      Tbl.SetSize(2, 2) : Tbl.SetColumnWidth(5) : Tbl.SetRowHeight(2)
+      TblId = Ms.AppendEntity(Tbl)
+      Tr.AddNewlyCreatedDBObject(Tbl, True)
+      Tbl.Cells(0, 0).TextString = "A1" : Tbl.Cells(0, 1).TextString = "B1" : Tbl.Cells(1, 0).TextString = "A2" : Tbl.Cells(1, 1).TextString = "B2"
+      Tbl.RecomputeTableBlock(True)
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(TblId.Handle.ToString & vbLf & "1,49" & vbLf & "9,47" & vbLf, AddressOf FldCmdUtils.TableMtext)
+    Assert.Contains("DS> (4) Linked Fields, (0) Simple Mtext Created", Out)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mts As List(Of MText) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Where(Function(M) M.Location.Y > 40).ToList
+      Assert.Equal(4, Mts.Count)
+      Assert.True(Mts.All(Function(M) M.HasFields))
+      Assert.Equal(New Point3d(5, 48, 0), Mts(3).Location)
+      Assert.Equal("A1", Mts(0).Contents)
+    End Using
+  End Sub
+
+  ''' <summary>AnnBakMsk: the picked multiline text gets a mask of the colour and size set; the dimension's text a colour fill.</summary>
+  <Fact>
+  Public Sub BackMaskMasksTexts()
+    Dim Dwg As New AnnDrawing
+    Dim DimId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Dm As New AlignedDimension(New Point3d(0, -5, 0), New Point3d(10, -5, 0), New Point3d(5, -7, 0), "", ObjectId.Null)
+      DimId = Ms.AppendEntity(Dm)
+      Tr.AddNewlyCreatedDBObject(Dm, True)
+      Tr.Commit()
+    End Using
+    Using Frm As New AnnBackMask
+      Frm.Show()
+      Click(Frm, "ObjSel", Dwg.MtextId.Handle.ToString & " " & DimId.Handle.ToString & vbLf)
+      CType(Ctl(Frm, "BakMsk"), System.Windows.Forms.CheckBox).Checked = True
+      CType(Ctl(Frm, "UseBak"), System.Windows.Forms.CheckBox).Checked = False
+      Ctl(Frm, "OfsFac").Text = "1.25"
+      Ctl(Frm, "BakCol").Text = "3"
+      Click(Frm, "Accept")
+    End Using
+    Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
+    Assert.True(Mt.BackgroundFill)
+    Assert.Equal(1.25, Mt.BackgroundScaleFactor)
+    Assert.Equal(3S, Mt.BackgroundFillColor.ColorIndex)
+    Dim Dm2 As Dimension = Dwg.Open(Of Dimension)(DimId)
+    Assert.Equal(2, Dm2.Dimtfill)
+    Assert.Equal(3S, Dm2.Dimtfillclr.ColorIndex)
+  End Sub
+
+  ''' <summary>AnnFldAdd: each picked object gets a label at its middle whose field shows the template's property of that object; a blank template says so.</summary>
+  <Fact>
+  Public Sub LabelObjLabelsObjects()
+    Dim Dwg As New AnnDrawing
+    Using Frm As New FldLabelObj
+      Frm.Show()
+      Click(Frm, "ObjSel", Dwg.CircleId.Handle.ToString & vbLf)
+      Ctl(Frm, "TplTxt").Text = ""
+      Assert.Equal("Template Text is Blank !", MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
+      Ctl(Frm, "TplTxt").Text = "R=%<\AcObjProp Object(%<\_ObjId OBJECTID>%).Radius \f ""%lu2%pr1"">%"
+      Click(Frm, "Accept")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents.StartsWith("R="))
+      Assert.Equal("R=2", Mt.Contents)
+      Assert.Equal(New Point3d(10, 10, 0), Mt.Location)
+    End Using
+  End Sub
+
+  ''' <summary>AnnFldCus: the picked text becomes a field of the drawing's custom property chosen, in the case chosen, with prefix and suffix.</summary>
+  <Fact>
+  Public Sub QuickCustomPlacesPropertyField()
+    Dim Dwg As New AnnDrawing
+    Dim Bld As New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo)
+    Bld.CustomPropertyTable.Add("Client", "Acme works")
+    Dwg.Doc.Database.SummaryInfo = Bld.ToDatabaseSummaryInfo
+    Using Host As New System.Windows.Forms.Form, Pal As New FldQuickCustom
+      Host.Controls.Add(Pal)
+      Host.Show()
+      CType(Member(Pal, "GrdRef"), Object).PerformClick()
+      Dim Grd As System.Windows.Forms.DataGridView = Member(Pal, "WrkGrd")
+      Grd.CurrentCell = Grd.Rows(0).Cells(0)
+      CType(Member(Pal, "FldFmt"), Object).SelectedIndex = 1
+      Ctl(Pal, "PreStr").Text = "For: "
+      Ctl(Pal, "SufStr").Text = ""
+      Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, Sub() CType(Member(Pal, "Accept"), Object).PerformClick())
+    End Using
+    Assert.Equal("For: ACME WORKS", Dwg.TextOf(Dwg.MtextId))
+    Assert.True(Dwg.Open(Of MText)(Dwg.MtextId).HasFields)
+  End Sub
+
+  ''' <summary>AnnFldEdt: the picked annotation's field code is edited and set again, evaluated; a text without a field says so.</summary>
+  <Fact>
+  Public Sub FldEditorEditsFieldCode()
+    Dim Dwg As New AnnDrawing
+    Dim Code As String = "%<\AcObjProp Object(%<\_ObjId " & SupGenObjectId.AsString(Dwg.CircleId) & ">%).Radius>%"
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Mt As MText = Tr.GetObject(Dwg.MtextId, OpenMode.ForWrite)
+      Dim Fd As New Field(Code)
+      Mt.SetField(Fd)
+      Tr.AddNewlyCreatedDBObject(Fd, True)
+      Tr.Commit()
+    End Using
+    Using Frm As New FldEditor
+      Frm.Show()
+      Assert.Contains("DS> Selected Object Has No Fields !!!", Click(Frm, "ObjSel", Dwg.TextId.Handle.ToString & vbLf))
+      Click(Frm, "ObjSel", Dwg.MtextId.Handle.ToString & vbLf)
+      Assert.Equal(Code, Ctl(Frm, "FldTxt").Text)
+      Assert.Equal("2", Ctl(Frm, "ValTxt").Text)
+      Ctl(Frm, "FldTxt").Text = Code.Replace(".Radius", ".Diameter")
+      Click(Frm, "Accept")
+    End Using
+    Assert.Equal("4", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
+  ''' <summary>AnnKeyNot: a keynote is placed as a multileader with the note's text between the two points; Block with no keynote block picked says so.</summary>
+  <Fact>
+  Public Sub KeyNotesPlacesLeaderNote()
+    Dim Dwg As New AnnDrawing
+    Using Host As New System.Windows.Forms.Form, Pal As New AnnKeyNotes
+      Host.Controls.Add(Pal)
+      Host.Show()
+      Dim Prc As Object = Member(Pal, "CmdPrc")
+      Member(Pal, "PlcTxt").Text = "KN-1 SEE DETAIL"
+      Member(Pal, "CmdOpt").Text = "Block"
+      Member(Pal, "BlkLst").Text = ""
+      Assert.Equal("No Block Definition Selected", MessageOf(Sub() Prc.PerformClick()))
+      Member(Pal, "CmdOpt").Text = "LeaderText"
+      Drawing.Feed("30,5" & vbLf & "35,8" & vbLf, Sub() Prc.PerformClick())
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ml As MLeader = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MLeader).Single
+      Assert.Equal("KN-1 SEE DETAIL", Ml.MText.Contents)
+      Assert.Equal(New Point3d(30, 5, 0), Ml.GetFirstVertex(0))
+      Assert.Equal(New Point3d(35, 8, 0), Ml.GetLastVertex(0))
+    End Using
   End Sub
 End Class
