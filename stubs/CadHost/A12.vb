@@ -32,6 +32,18 @@ Namespace Teigha.DatabaseServices
     Public Property Celtscale As Double = 1.0
     ''' <summary>The line weight that new objects take.</summary>
     Public Property Celweight As LineWeight = LineWeight.ByLayer
+    Private _Celtype As ObjectId
+    ''' <summary>The line type that new objects take (ByLayer in a new drawing); it must be a line type of this drawing.</summary>
+    Public Property Celtype As ObjectId
+      Get
+        If _Celtype.IsNull Then Return CType(RawObject(LinetypeTableId), LinetypeTable)("ByLayer")
+        Return _Celtype
+      End Get
+      Set(value As ObjectId)
+        If value.Database IsNot Me OrElse Not TypeOf RawObject(value) Is LinetypeTableRecord Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
+        _Celtype = value
+      End Set
+    End Property
   End Class
 
 End Namespace

@@ -232,31 +232,6 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Wipeout
     Inherits Entity
     Friend _Boundary As New List(Of Point3d)
-    Friend Overrides ReadOnly Property DxfName As String
-      Get
-        Return "WIPEOUT"
-      End Get
-    End Property
-    Public Sub SetFrom(points As Point2dCollection, normal As Vector3d)
-      _Boundary.Clear()
-      For Each p As Point2d In points
-        _Boundary.Add(New Point3d(p.X, p.Y, 0))
-      Next
-      If _Boundary.Count > 0 AndAlso _Boundary(0).DistanceTo(_Boundary(_Boundary.Count - 1)) > 0 Then _Boundary.Add(_Boundary(0))
-    End Sub
-    Public Function GetVertices() As Point2dCollection
-      Dim c As New Point2dCollection
-      For Each p As Point3d In _Boundary
-        c.Add(New Point2d(p.X, p.Y))
-      Next
-      Return c
-    End Function
-    Public Overrides ReadOnly Property GeometricExtents As Extents3d
-      Get
-        If _Boundary.Count = 0 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidExtents)
-        Return BoxOf(_Boundary.ToArray)
-      End Get
-    End Property
   End Class
 
   Public Enum LeaderType

@@ -229,12 +229,12 @@ Namespace Teigha.DatabaseServices
         TextString = If(value Is Nothing, "", Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
       End Set
     End Property
-    Public Property Alignment As CellAlignment
+    Public Property Alignment As CellAlignment?
       Get
         Return _table.Alignment(TopRow, LeftColumn)
       End Get
-      Set(value As CellAlignment)
-        _table.SetAlignment(TopRow, LeftColumn, value)
+      Set(value As CellAlignment?)
+        _table.SetAlignment(TopRow, LeftColumn, value.Value)
       End Set
     End Property
   End Class
@@ -253,10 +253,6 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Field
     ''' <summary>The field's text after the last Evaluate.</summary>
     Friend _Value As String = ""
-    ''' <summary>Works out the field's text: each %&lt;\AcVar name&gt;% becomes the value of that system variable.</summary>
-    Public Sub Evaluate()
-      _Value = Text.RegularExpressions.Regex.Replace(_Code, "%<\\AcVar\s+([^>\s]+)[^>]*>%", Function(m) Convert.ToString(Bricscad.ApplicationServices.Application.GetSystemVariable(m.Groups(1).Value), Globalization.CultureInfo.InvariantCulture))
-    End Sub
   End Class
 
   Partial Public Class Polyline
@@ -295,8 +291,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Database
-    ''' <summary>The line type new entities take (CELTYPE).</summary>
-    Public Property Celtype As ObjectId
     ''' <summary>Removes an external reference: its block record and every insert of it are erased.</summary>
     Public Sub DetachXref(xrefId As ObjectId)
       Dim rec As BlockTableRecord = TryCast(RawObject(xrefId), BlockTableRecord)
@@ -397,26 +391,7 @@ Namespace Bricscad.Windows
 
   ''' <summary>The host's colour dialog, shown as the system's colour dialog; the colour picked comes back as a true colour.</summary>
   Partial Public Class ColorDialog
-    <Flags> Public Enum ColorTabs
-      AciPalette = 1
-      TrueColorPalette = 2
-      ColorBookPalette = 4
-      ACITab = 1
-      TrueColorTab = 2
-      ColorBookTab = 4
-    End Enum
     Private _Tabs As ColorTabs = ColorTabs.AciPalette Or ColorTabs.TrueColorPalette Or ColorTabs.ColorBookPalette
-    Public Property Color As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
-    Public Sub SetDialogTabs(tabs As ColorTabs)
-      _Tabs = tabs
-    End Sub
-    Public Function ShowDialog() As System.Windows.Forms.DialogResult
-      Using dlg As New System.Windows.Forms.ColorDialog With {.Color = Color.ColorValue, .FullOpen = _Tabs.HasFlag(ColorTabs.TrueColorPalette)}
-        Dim res As System.Windows.Forms.DialogResult = dlg.ShowDialog
-        If res = System.Windows.Forms.DialogResult.OK Then Color = Teigha.Colors.Color.FromRgb(dlg.Color.R, dlg.Color.G, dlg.Color.B)
-        Return res
-      End Using
-    End Function
   End Class
 
   ''' <summary>The host's line type dialog, shown as a list of the working drawing's line types; the one picked comes back as Linetype.</summary>

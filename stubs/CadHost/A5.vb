@@ -50,7 +50,6 @@ Namespace Teigha.DatabaseServices
   ''' <summary>A masking frame: it hides what lies beneath its boundary (kept closed, in its plane).</summary>
   Partial Public Class Wipeout
     Inherits Entity
-    Friend _Boundary As New List(Of Point3d)
     Public Sub New()
     End Sub
     ''' <summary>The frame's boundary from its points (a last point equal to the first closes it and is dropped).</summary>
@@ -76,10 +75,6 @@ Namespace Teigha.DatabaseServices
     End Sub
   End Class
 
-  Partial Public Class DimStyleTableRecord
-    ''' <summary>The text style of the dimension style's texts.</summary>
-    Public Property Dimtxsty As ObjectId
-  End Class
 
   Partial Public Class TableStyle
     ''' <summary>The text styles of the row types: unknown, data, title and header rows, in that order.</summary>
@@ -397,12 +392,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Cell
-    ''' <summary>The cell's text alignment.</summary>
-    Public ReadOnly Property Alignment As CellAlignment?
-      Get
-        Return _table.Alignment(_index \ _table._CellColumns, _index Mod _table._CellColumns)
-      End Get
-    End Property
     ''' <summary>The point the cell's text is placed by: its top-left corner.</summary>
     Public ReadOnly Property AttachmentPoint As Point3d
       Get
@@ -556,8 +545,11 @@ Namespace Bricscad.Windows
       IndexTab = 1
       TrueColorTab = 2
       ColorBookTab = 4
+      AciPalette = 1
+      TrueColorPalette = 2
+      ColorBookPalette = 4
+      ACITab = 1
     End Enum
-    Private _Tabs As ColorTabs = ColorTabs.IndexTab Or ColorTabs.TrueColorTab Or ColorTabs.ColorBookTab
     Public Property Color As Teigha.Colors.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
     Public Sub SetDialogTabs(value As ColorTabs)
       _Tabs = value
