@@ -454,6 +454,22 @@ Public Module GenOther
     If CurOid.IsNull Then Return False
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim CurPln As Polyline = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Polyline)
+      Dim CurPl3 As Polyline3d = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Polyline3d)
+      If CurPl3 IsNot Nothing Then
+        ' A 3D polyline: its vertices, with no bulges or widths.
+        Dim VtxPts As List(Of Point3d) = CurPl3.Cast(Of ObjectId).Select(Function(V) CType(CurTrn.GetObject(V, OpenMode.ForRead), PolylineVertex3d).Position).ToList
+        PlnDat.Handle = ObjHnd
+        PlnDat.Type = CByte(PlineType.Poly3d)
+        ReDim PlnDat.VtxPts(VtxPts.Count - 1), PlnDat.HorBul(VtxPts.Count - 1), PlnDat.VerBul(VtxPts.Count - 1), PlnDat.WidBeg(VtxPts.Count - 1), PlnDat.WidEnd(VtxPts.Count - 1)
+        For VtxIdx As Integer = 0 To VtxPts.Count - 1
+          PlnDat.VtxPts(VtxIdx) = P3D2XYZ(VtxPts(VtxIdx))
+        Next
+        PlnDat.Closed = CurPl3.Closed
+        PlnDat.Layer = CurPl3.Layer
+        PlnDat.Color = Color2Value(CurPl3.Color)
+        PlnDat.Linetype = CurPl3.Linetype
+        Return True
+      End If
       If CurPln Is Nothing Then Return False
       Dim VtxCnt As Integer = CurPln.NumberOfVertices
       PlnDat.Handle = ObjHnd

@@ -1,0 +1,65 @@
+Imports System.Windows.Forms
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports ZalvaVio
+
+''' <summary>Path, polyline, surface, solid and mesh jobs (issue 14), each run as AppCommands runs it, behind the licence gate.</summary>
+Public Class PathTests
+  ''' <summary>A dialog's control by its name; the designer keeps them Friend.</summary>
+  Private Shared Function Ctl(Of T)(Frm As Form, Name As String) As T
+    Return CType(Frm.GetType.GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).GetValue(Frm), T)
+  End Function
+
+  ''' <summary>The test drawing (a line, a circle and a text) with a 3D polyline (0,0,0)-(50,0,2)-(50,30,2) and a 10 x 10 square polyline.</summary>
+  Private Class PathDrawing
+    Inherits Drawing
+    Public Pl3Id, SqrId As ObjectId
+    Public Sub New()
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+        Dim Pl3 As New Polyline3d
+        Pl3Id = Ms.AppendEntity(Pl3)
+        For Each P As Point3d In {New Point3d(0, 0, 0), New Point3d(50, 0, 2), New Point3d(50, 30, 2)}
+          Pl3.AppendVertex(New PolylineVertex3d(P))
+        Next
+        Dim Sqr As New Polyline
+        For Each P As Point2d In {New Point2d(0, 0), New Point2d(10, 0), New Point2d(10, 10), New Point2d(0, 10)}
+          Sqr.AddVertexAt(Sqr.NumberOfVertices, P, 0, 0, 0)
+        Next
+        Sqr.Closed = True
+        SqrId = Ms.AppendEntity(Sqr)
+        Tr.Commit()
+      End Using
+    End Sub
+  End Class
+
+  ''' <summary>PlnGrdRep: a wrong pick is refused; the 3D polyline picked gives vertex and segment rows (50 units at 4.0 %).</summary>
+  <Fact>
+  Public Sub GradeReportListsTheSegments()
+    Dim Dwg As New PathDrawing
+    Using Frm As New PolyGradeRep
+      Frm.Show()
+      Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Dwg.Pl3Id.Handle.ToString & vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "SelPol").PerformClick())
+      Assert.Contains("Select only 3DPOLYLINE objects !!!", Out)
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "ResGrd")
+      Assert.Equal(5, Grd.Rows.Count)
+      Assert.Equal("4.0%", Grd(2, 1).Value)
+      Assert.Equal("50.040", Grd(7, 1).Value)
+      Assert.Equal("80.00", Grd(0, 4).Value)
+    End Using
+  End Sub
+
+  ''' <summary>PlnMetBnd: the square gives four sides of 10.00 with the closing side last.</summary>
+  <Fact>
+  Public Sub MetesAndBoundsListsTheSides()
+    Dim Dwg As New PathDrawing
+    Using Frm As New PolyMetsBnds
+      Frm.Show()
+      Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.SqrId.Handle.ToString & vbLf, Sub() Ctl(Of Button)(Frm, "SelPol").PerformClick())
+      Assert.Contains("Select only POLYLINE,LWPOLYLINE objects !!!", Out)
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "ResGrd")
+      Assert.Equal(4, Grd.Rows.Count)
+      Assert.All(Grd.Rows.Cast(Of DataGridViewRow), Sub(R) Assert.Equal("10.00", R.Cells(1).Value))
+    End Using
+  End Sub
+End Class
