@@ -62,4 +62,28 @@ Public Class PathTests
       Assert.All(Grd.Rows.Cast(Of DataGridViewRow), Sub(R) Assert.Equal("10.00", R.Cells(1).Value))
     End Using
   End Sub
+
+  ''' <summary>PlnSetDir: an empty selection leaves OK off; the counter-clockwise square is made clockwise and the uphill 3D polyline downhill, the line selected with them is filtered out.</summary>
+  <Fact>
+  Public Sub DirectionReversesThePolylines()
+    Dim Dwg As New PathDrawing
+    Using Frm As New PolyDirection
+      Frm.Show()
+      Drawing.Feed(vbLf, Sub() Frm.ObjSel.PerformClick())
+      Assert.False(Frm.Accept.Enabled)
+      Ctl(Of RadioButton)(Frm, "ClsClk").Checked = True : Ctl(Of RadioButton)(Frm, "OpnDnh").Checked = True
+      Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & " " & Dwg.Pl3Id.Handle.ToString & vbLf, Sub() Frm.ObjSel.PerformClick())
+      Assert.Equal("(2) Objects Selected", Frm.ObjRes.Text)
+      Frm.Accept.PerformClick()
+    End Using
+    Dim Sqr As Polyline = Dwg.Open(Of Polyline)(Dwg.SqrId)
+    Assert.Equal(New Point2d(0, 10), Sqr.GetPoint2dAt(0))
+    Assert.Equal(New Point2d(10, 10), Sqr.GetPoint2dAt(1))
+    Assert.True(Sqr.Closed)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Pl3 As Polyline3d = Tr.GetObject(Dwg.Pl3Id, OpenMode.ForRead)
+      Dim Pts = Pl3.Cast(Of ObjectId).Select(Function(V) CType(Tr.GetObject(V, OpenMode.ForRead), PolylineVertex3d).Position).ToList
+      Assert.Equal({New Point3d(50, 30, 2), New Point3d(50, 0, 2), New Point3d(0, 0, 0)}, Pts)
+    End Using
+  End Sub
 End Class

@@ -1020,4 +1020,53 @@ Public Module GenOther
     If Not BlkExt.IsValid Then Return New List(Of PointXYZ)
     Return New List(Of PointXYZ) From {BlkExt.MinPnt, BlkExt.MaxPnt}
   End Function
+
+  ''' <summary>Writes the record's vertices (with bulges and widths for a lightweight polyline) and closure back into the handle's polyline or 3D polyline; False when there is none.</summary>
+  Public Function PolyUpdateX(ByVal ObjHnd As Long, ByVal PlnDat As DsPolylineX) As Boolean
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull OrElse PlnDat.VtxPts Is Nothing Then Return False
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurEnt As Entity = CurTrn.GetObject(CurOid, OpenMode.ForWrite)
+      If TypeOf CurEnt Is Polyline Then
+        Dim CurPln As Polyline = CurEnt
+        Dim NewPln As Polyline = GenDrawObjs.PolylineOf(PlnDat)
+        Do While CurPln.NumberOfVertices > 0
+          CurPln.RemoveVertexAt(CurPln.NumberOfVertices - 1)
+        Loop
+        For VtxIdx As Integer = 0 To NewPln.NumberOfVertices - 1
+          CurPln.AddVertexAt(VtxIdx, NewPln.GetPoint2dAt(VtxIdx), NewPln.GetBulgeAt(VtxIdx), NewPln.GetStartWidthAt(VtxIdx), NewPln.GetEndWidthAt(VtxIdx))
+        Next
+        CurPln.Elevation = NewPln.Elevation
+        CurPln.Closed = PlnDat.Closed
+      ElseIf TypeOf CurEnt Is Polyline3d Then
+        Dim CurPl3 As Polyline3d = CurEnt
+        Dim VtxIds As List(Of ObjectId) = CurPl3.Cast(Of ObjectId).ToList
+        For VtxIdx As Integer = 0 To Math.Max(VtxIds.Count, PlnDat.VtxPts.Length) - 1
+          Dim VtxPos As Point3d = If(VtxIdx < PlnDat.VtxPts.Length, O2N(PlnDat.VtxPts(VtxIdx)), Point3d.Origin)
+          If VtxIdx >= VtxIds.Count Then
+            Dim NewVtx As New PolylineVertex3d(VtxPos)
+            CurPl3.AppendVertex(NewVtx)
+            CurTrn.AddNewlyCreatedDBObject(NewVtx, True)
+          ElseIf VtxIdx >= PlnDat.VtxPts.Length Then
+            CurTrn.GetObject(VtxIds(VtxIdx), OpenMode.ForWrite).Erase()
+          Else
+            CType(CurTrn.GetObject(VtxIds(VtxIdx), OpenMode.ForWrite), PolylineVertex3d).Position = VtxPos
+          End If
+        Next
+        CurPl3.Closed = PlnDat.Closed
+      Else
+        Return False
+      End If
+      CurTrn.Commit()
+    End Using
+    Return True
+  End Function
+
+  ''' <summary>A temporary cross marker in the colour index given, 10 pixels across, at the point.</summary>
+  Public Sub GrMarker(ByVal MrkPnt As Point3d, ByVal ClrIdx As Integer)
+    Dim CurEdt As Editor = SupExtEditor.ActEdt
+    Dim RadDis As Double = 5 * CurEdt.GetCurrentView.Height / Math.Max(Bricscad.ApplicationServices.Application.MainWindow.GetSize.Height, 1)
+    CurEdt.DrawVector(MrkPnt + New Vector3d(-RadDis, -RadDis, 0), MrkPnt + New Vector3d(RadDis, RadDis, 0), ClrIdx, False)
+    CurEdt.DrawVector(MrkPnt + New Vector3d(-RadDis, RadDis, 0), MrkPnt + New Vector3d(RadDis, -RadDis, 0), ClrIdx, False)
+  End Sub
 End Module

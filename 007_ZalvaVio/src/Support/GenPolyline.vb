@@ -1,0 +1,40 @@
+Imports ZalvaVio.GenTypeDef
+
+''' <summary>
+''' The plug-in's work on the plain polyline record (GenTypeDef.DsPolylineX) before it is written
+''' back with PolyUpdateX or PolyAddX: its direction and its number of vertices.
+''' </summary>
+Public Module GenPolyline
+  ''' <summary>
+  ''' Reverses the vertex order. Each segment keeps its shape: its bulge changes sign and its start
+  ''' and end widths swap; for a closed polyline the closing segment stays last. False when the
+  ''' record has fewer than two vertices.
+  ''' </summary>
+  Public Function PolylineReverseX(ByRef PlnDat As DsPolylineX) As Boolean
+    If PlnDat.VtxPts Is Nothing OrElse PlnDat.VtxPts.Length < 2 Then Return False
+    Dim VtxCnt As Integer = PlnDat.VtxPts.Length
+    Dim OldPts() As PointXYZ = PlnDat.VtxPts.Clone
+    Dim OldHor() As Double = PlnDat.HorBul, OldVer() As Double = PlnDat.VerBul
+    Dim OldBeg() As Double = PlnDat.WidBeg, OldEnd() As Double = PlnDat.WidEnd
+    ReDim PlnDat.VtxPts(VtxCnt - 1), PlnDat.HorBul(VtxCnt - 1), PlnDat.VerBul(VtxCnt - 1), PlnDat.WidBeg(VtxCnt - 1), PlnDat.WidEnd(VtxCnt - 1)
+    For VtxIdx As Integer = 0 To VtxCnt - 1
+      ' New segment VtxIdx runs over the old segment SegIdx backwards (the closing one maps to itself).
+      Dim SegIdx As Integer = (2 * VtxCnt - 2 - VtxIdx) Mod VtxCnt
+      PlnDat.VtxPts(VtxIdx) = OldPts(VtxCnt - 1 - VtxIdx)
+      If OldHor IsNot Nothing AndAlso SegIdx < OldHor.Length Then PlnDat.HorBul(VtxIdx) = -OldHor(SegIdx)
+      If OldVer IsNot Nothing AndAlso SegIdx < OldVer.Length Then PlnDat.VerBul(VtxIdx) = -OldVer(SegIdx)
+      If OldEnd IsNot Nothing AndAlso SegIdx < OldEnd.Length Then PlnDat.WidBeg(VtxIdx) = OldEnd(SegIdx)
+      If OldBeg IsNot Nothing AndAlso SegIdx < OldBeg.Length Then PlnDat.WidEnd(VtxIdx) = OldBeg(SegIdx)
+    Next
+    Return True
+  End Function
+
+  ''' <summary>Gives the record VtxCnt vertices (with their bulges and widths); KeepOld keeps the values already there, else all start at zero.</summary>
+  Public Sub PolylineResizeX(ByRef PlnDat As DsPolylineX, ByVal VtxCnt As Integer, ByVal KeepOld As Boolean)
+    If KeepOld Then
+      ReDim Preserve PlnDat.VtxPts(VtxCnt - 1), PlnDat.HorBul(VtxCnt - 1), PlnDat.VerBul(VtxCnt - 1), PlnDat.WidBeg(VtxCnt - 1), PlnDat.WidEnd(VtxCnt - 1)
+    Else
+      ReDim PlnDat.VtxPts(VtxCnt - 1), PlnDat.HorBul(VtxCnt - 1), PlnDat.VerBul(VtxCnt - 1), PlnDat.WidBeg(VtxCnt - 1), PlnDat.WidEnd(VtxCnt - 1)
+    End If
+  End Sub
+End Module
