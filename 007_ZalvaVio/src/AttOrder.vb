@@ -223,7 +223,7 @@ Public Class AttOrder
     Private Sub TbrRev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TbrRev.Click
         TbrRev.Enabled = False
         DoEvents()
-        Reverse(AttGrd)
+        GenDataGrid.Reverse(AttGrd)
         TbrRev.Enabled = True
         DoEvents()
         AttGrd.Focus()

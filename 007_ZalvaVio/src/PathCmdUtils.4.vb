@@ -44,7 +44,7 @@ Partial Public Module PathCmdUtils
                 For i As Integer = 1 To PtColn.Count - 1
                     SupExtEditor.DrawDot(SupExtEditor.ActEdt(), PtColn(i), 8)
                 Next
-                Dim strFigProp() As String = DotNetSupp.GenStrings.SplitLast(Figure.GetType.ToString, "")
+                Dim strFigProp As String = DotNetSupp.GenStrings.SplitLast(Figure.GetType.ToString, "")
 
                 TrBc.Commit()
 
@@ -96,7 +96,7 @@ Partial Public Module PathCmdUtils
 
                                 ' Extent is the largest vertex distance, shown as the usable range
                                 ' for the next entry.
-                                DotNetSupp.SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Acceptable Values 0.0 to " & Extent.ToString("F2") & " ...", True)
+                                SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Acceptable Values 0.0 to " & Extent.ToString("F2") & " ...", True)
 
                                 Dim PromptDistanceOptions1 As PromptDistanceOptions
                                 Dim PromptDoubleResult1 As PromptDoubleResult
@@ -117,7 +117,7 @@ Partial Public Module PathCmdUtils
                                     ' vertex throws.
                                     InsPtSort.Add(PromptDoubleResult1.Value, Vertex)
 
-                                    DotNetSupp.SupExtEditor.DrawDot(SupExtEditor.ActEdt(), Vertex.Point, 8)
+                                    SupExtEditor.DrawDot(SupExtEditor.ActEdt(), Vertex.Point, 8)
 
                                     ' The vertex list is rebuilt in ascending distance order and
                                     ' written back. This replaces the figure's original vertex
@@ -178,7 +178,7 @@ Partial Public Module PathCmdUtils
                                         ' list order, not in distance order.
                                         Dim Index As Integer = Vertex3dList.IndexOf(PtColn, PromptPointResult2.Value)
                                         PtColn.Insert(Index + 1, New Vertex3d(PromptPointResult1.Value))
-                                        DotNetSupp.SupExtEditor.DrawDot(SupExtEditor.ActEdt(), PromptPointResult1.Value, 8)
+                                        SupExtEditor.DrawDot(SupExtEditor.ActEdt(), PromptPointResult1.Value, 8)
                                         GenFigures.SetData(Figure, PtColn)
 
                                         TrBc.Commit()
@@ -241,7 +241,7 @@ Partial Public Module PathCmdUtils
                                         Dim DDist As Double = CurFlat.GetDistAtPoint(PtClosest) + PromptDoubleResult1.Value
                                         Dim NewPt As Point3d = CurFlat.GetPointAtDist(DDist)
 
-                                        DotNetSupp.SupExtEditor.DrawDot(SupExtEditor.ActEdt(), NewPt, 8)
+                                        SupExtEditor.DrawDot(SupExtEditor.ActEdt(), NewPt, 8)
 
                                         ' An offset that lands on an existing vertex's distance
                                         ' repeats a key, and Add throws.
@@ -275,7 +275,7 @@ Partial Public Module PathCmdUtils
             End If
 
             ' Temporary markers from every option are cleared when the command ends.
-            DotNetSupp.SupExtEditor.DrawClear(SupExtEditor.ActEdt())
+            SupExtEditor.DrawClear(SupExtEditor.ActEdt())
 
         End If
 
@@ -388,9 +388,9 @@ Partial Public Module PathCmdUtils
                                 ' Markers are drawn before removal because the indexes refer to
                                 ' the list as it was read. They stay on screen after the command
                                 ' ends.
-                                DotNetSupp.SupExtEditor.DrawDot(SupExtEditor.ActEdt(), PtColn.Item(Index).Point, 4)
+                                SupExtEditor.DrawDot(SupExtEditor.ActEdt(), PtColn.Item(Index).Point, 4)
                             Next
-                            DotNetSupp.SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Use TPCLEAR to remove temporary markers !!!", True)
+                            SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Use TPCLEAR to remove temporary markers !!!", True)
 
                             ' -----------------------------------------------------------------------------------------
                             ' Attention: Remove from Highest !!!

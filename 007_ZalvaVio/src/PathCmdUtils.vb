@@ -257,7 +257,7 @@ Partial Public Module PathCmdUtils
         Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
             For Each Sid As ObjectId In PrSelRes.Value.GetObjectIds
                 ' True selects the Building closing mode, false the Standard one.
-                PathCmdUtils.FigClose(Sid, (PrRes.StringResult = "Building"))
+                GenFigures.FigClose(Sid, (PrRes.StringResult = "Building"))
             Next
             Tx.Commit()
         End Using

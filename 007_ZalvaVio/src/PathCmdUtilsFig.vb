@@ -76,7 +76,7 @@ Partial Public Module PathCmdUtils
         Dim Ent As Entity = Trs.GetObject(Oid, OpenMode.ForRead)
         Dim Crv As Curve = Ent
 
-        Dim Lis As List(Of Point3d) = Points(Ent, 0.0)
+        Dim Lis As List(Of Point3d) = SupExtEntity.Points(Ent, 0.0)
         ' Repeats the second point after the last, so a run of short segments ending at the close
         ' can still be followed by a longer one.
         If IsClosed(Crv) Then Lis.Add(Lis(1))

@@ -1069,4 +1069,28 @@ Public Module GenOther
     CurEdt.DrawVector(MrkPnt + New Vector3d(-RadDis, -RadDis, 0), MrkPnt + New Vector3d(RadDis, RadDis, 0), ClrIdx, False)
     CurEdt.DrawVector(MrkPnt + New Vector3d(-RadDis, RadDis, 0), MrkPnt + New Vector3d(RadDis, -RadDis, 0), ClrIdx, False)
   End Sub
+
+  ''' <summary>Gives the open entity the extended data of the arrays (the application's name, 1001, first), registering the application; it replaces that application's data.</summary>
+  Public Sub XdataSet(ByVal CurEnt As Entity, ByVal XdpFlg() As Short, ByVal XdpVal() As String)
+    RegAppAdd(CurEnt.Database, XdpVal(0))
+    Dim ResBuf As New ResultBuffer
+    For XdpIdx As Integer = 0 To XdpFlg.Length - 1
+      ' A handle and a 32-bit number keep their kinds; the rest goes as text.
+      Select Case XdpFlg(XdpIdx)
+        Case DxfCode.ExtendedDataInteger32 : ResBuf.Add(New TypedValue(XdpFlg(XdpIdx), CInt(XdpVal(XdpIdx))))
+        Case Else : ResBuf.Add(New TypedValue(XdpFlg(XdpIdx), XdpVal(XdpIdx)))
+      End Select
+    Next
+    CurEnt.XData = ResBuf
+  End Sub
+
+  ''' <summary>The open entity's extended data of the application as arrays of group codes and values; False when it has none.</summary>
+  Public Function XdataGet(ByVal CurEnt As Entity, ByVal AppNam As String, ByRef XdpFlg() As Short, ByRef XdpVal() As Object) As Boolean
+    Dim ResBuf As ResultBuffer = CurEnt.GetXDataForApplication(AppNam)
+    If ResBuf Is Nothing Then Return False
+    Dim TypVal() As TypedValue = ResBuf.AsArray
+    XdpFlg = TypVal.Select(Function(T) T.TypeCode).ToArray
+    XdpVal = TypVal.Select(Function(T) T.Value).ToArray
+    Return True
+  End Function
 End Module

@@ -381,16 +381,20 @@ Public Module SupExtEditor
     SendCommand(CurEdt, "_.ZOOM _All" & vbCr, False, True, False)
   End Sub
 
-  ''' <summary>Runs a command line in the host: a text as it is, the items of an array joined with spaces.</summary>
-  Public Sub RunCommand(ByVal CmdArg As Object)
+  ''' <summary>Runs a command line in the host: a text as it is, the items of an array (or a result buffer's values) joined with spaces; OK once the host has it.</summary>
+  Public Function RunCommand(ByVal CmdArg As Object) As PromptStatus
     Dim CmdStr As String
     If TypeOf CmdArg Is String Then
       CmdStr = CStr(CmdArg)
+    ElseIf TypeOf CmdArg Is ResultBuffer Then
+      ' An object is named by its handle, as a selection answer is.
+      CmdStr = String.Join(" ", CType(CmdArg, ResultBuffer).AsArray.Select(Function(T) If(TypeOf T.Value Is ObjectId, CType(T.Value, ObjectId).Handle.ToString, System.Convert.ToString(T.Value, Globalization.CultureInfo.InvariantCulture))))
     Else
       CmdStr = String.Join(" ", CType(CmdArg, IEnumerable).Cast(Of Object).Select(Function(O) System.Convert.ToString(O, Globalization.CultureInfo.InvariantCulture)))
     End If
     SendCommand(ActEdt, CmdStr.TrimEnd(ChrW(13)) & vbCr, False, True, False)
-  End Sub
+    Return PromptStatus.OK
+  End Function
 
   ''' <summary>True when the drawing holds raster images.</summary>
   <Extension()>

@@ -107,7 +107,7 @@ Public NotInheritable Class SupExtEntity
   ''' <summary>
   ''' The entity's points in order: a line's ends; a polyline's vertices (a closed one's first not
   ''' repeated); an arc's ends, a circle's quadrants; a spline's fit (else control) points; a face's or
-  ''' solid's corners; a point's place. Arcs (and arc spans) are cut as ArcRes says: 0 their ends only,
+  ''' solid's corners; a point's place; a 3D polyline's or multiline's vertices. Arcs (and arc spans) are cut as ArcRes says: 0 their ends only,
   ''' below 0 16 pieces, else pieces no longer than ArcRes. Empty for other entities.
   ''' </summary>
   Public Shared Function Points(ByVal CurEnt As Entity, ByVal ArcRes As Double) As List(Of Point3d)
@@ -164,6 +164,14 @@ Public NotInheritable Class SupExtEntity
         Next
       Case TypeOf CurEnt Is DBPoint
         RetLst.Add(CType(CurEnt, DBPoint).Position)
+      Case TypeOf CurEnt Is Polyline3d
+        For Each VtxOid As ObjectId In CType(CurEnt, Polyline3d)
+          RetLst.Add(CType(VtxOid.GetObject(OpenMode.ForRead), PolylineVertex3d).Position)
+        Next
+      Case TypeOf CurEnt Is Mline
+        For PntIdx As Integer = 0 To CType(CurEnt, Mline).NumberOfVertices - 1
+          RetLst.Add(CType(CurEnt, Mline).VertexAt(PntIdx))
+        Next
     End Select
     Return RetLst
   End Function

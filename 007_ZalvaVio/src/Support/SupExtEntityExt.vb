@@ -30,4 +30,10 @@ Public Module SupExtEntityExt
   Public Function HasText(ByVal CurEnt As Entity) As Boolean
     Return TypeOf CurEnt Is DBText OrElse TypeOf CurEnt Is MText OrElse TypeOf CurEnt Is Dimension OrElse TypeOf CurEnt Is MLeader
   End Function
+
+  ''' <summary>True for an entity that closes on itself (see SupExtEntity.IsClosed).</summary>
+  <Extension()>
+  Public Function IsClosed(ByVal CurEnt As Entity) As Boolean
+    Return SupExtEntity.IsClosed(CurEnt)
+  End Function
 End Module

@@ -84,4 +84,11 @@ Public Module SupExtMath
     IntPnt = RayBeg + RayDir.MultiplyBy(Prm)
     Return True
   End Function
+
+  ''' <summary>The grade from BegPnt to EndPnt as rise over run in plan (0.02 for 2 %); 0 when they stand one above the other.</summary>
+  Public Function SlopeTo(ByVal BegPnt As Point3d, ByVal EndPnt As Point3d) As Double
+    Dim RunDis As Double = Distance(BegPnt, EndPnt, False)
+    If RunDis = 0 Then Return 0
+    Return (EndPnt.Z - BegPnt.Z) / RunDis
+  End Function
 End Module

@@ -1,0 +1,215 @@
+' Stand-in for the CAD host (Teigha.*, Bricscad.*): the members that the plug-in's path, polyline,
+' surface, solid and mesh work (PathCmdUtils, SurCmdUtils, MesCmdUtils, SolCmdUtils) calls. A jig
+' takes its point from the command line like any other prompt; a mesh and the surface made from
+' it keep their vertices and triangles.
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+
+Namespace Teigha.DatabaseServices
+
+  Partial Public Class DBObjectCollection
+    Implements IDisposable
+    ''' <summary>Lets the collection go (the objects in it stay as they are).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+      Clear()
+    End Sub
+  End Class
+
+  Partial Public Class Mline
+    ''' <summary>The multiline style record.</summary>
+    Public Property Style As ObjectId
+  End Class
+
+  Partial Public Class Database
+    ''' <summary>The current multiline style (CMLSTYLE); Null while the drawing has none.</summary>
+    Public Property CmlstyleID As ObjectId
+  End Class
+
+  Partial Public Class Polyline3d
+    Friend _NewPoints As List(Of Point3d)
+    Public Sub New()
+    End Sub
+    ''' <summary>A 3D polyline through the points given; its vertices are made when it joins a drawing.</summary>
+    Public Sub New(polyType As Poly3dType, vertices As Point3dCollection, closed As Boolean)
+      Me.PolyType = polyType
+      _NewPoints = vertices.ToList
+      _Closed = closed
+    End Sub
+    Friend Overrides Sub OnAdded()
+      MyBase.OnAdded()
+      If _NewPoints Is Nothing Then Return
+      For Each p As Point3d In _NewPoints
+        AppendVertex(New PolylineVertex3d(p))
+      Next
+      _NewPoints = Nothing
+    End Sub
+  End Class
+
+  Partial Public Class Spline
+    ''' <summary>A spline through the fit points given, of the order given (degree + 1).</summary>
+    Public Sub New(fitPoints As Point3dCollection, order As Integer, fitTolerance As Double)
+      _FitPoints = fitPoints.ToList
+      Degree = order - 1
+    End Sub
+  End Class
+
+  ''' <summary>The host's list of whole numbers (a mesh's face list: a count, then that many vertex indices).</summary>
+  Public Class Int32Collection
+    Inherits System.Collections.ObjectModel.Collection(Of Integer)
+    Public Sub New()
+    End Sub
+    Public Sub New(capacity As Integer)
+    End Sub
+  End Class
+
+  ''' <summary>A subdivision mesh: vertices and faces (each a count, then its vertex indices).</summary>
+  Partial Public Class SubDMesh
+    Inherits Entity
+    Friend _Vertices As New List(Of Point3d)
+    Friend _Faces As New List(Of Integer)
+    Public Property SmoothLevel As Integer
+    Public Sub SetSubDMesh(vertexArray As Point3dCollection, indexArray As Int32Collection, smoothLevel As Integer)
+      _Vertices = vertexArray.ToList : _Faces = indexArray.ToList : Me.SmoothLevel = smoothLevel
+    End Sub
+    Public ReadOnly Property Vertices As Point3dCollection
+      Get
+        Return New Point3dCollection(_Vertices.ToArray)
+      End Get
+    End Property
+    Public ReadOnly Property FaceArray As Int32Collection
+      Get
+        Dim r As New Int32Collection
+        For Each i As Integer In _Faces : r.Add(i) : Next
+        Return r
+      End Get
+    End Property
+    ''' <summary>A surface of the mesh's faces (the stand-in keeps them as they are).</summary>
+    Public Function ConvertToSurface(convertAsSmooth As Boolean, optimize As Boolean) As Surface
+      If _Vertices.Count < 3 OrElse _Faces.Count = 0 Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
+      Return New Surface With {._Vertices = New List(Of Point3d)(_Vertices), ._Faces = New List(Of Integer)(_Faces)}
+    End Function
+    Public Overrides ReadOnly Property GeometricExtents As Extents3d
+      Get
+        Return BoxOf(_Vertices.ToArray)
+      End Get
+    End Property
+    Public Overrides Sub TransformBy(transform As Matrix3d)
+      _Vertices = _Vertices.Select(Function(p) p.TransformBy(transform)).ToList
+    End Sub
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "MESH"
+      End Get
+    End Property
+  End Class
+
+  ''' <summary>A surface; the stand-in's are faceted: vertices and faces as a mesh keeps them.</summary>
+  Partial Public Class Surface
+    Inherits Entity
+    Friend _Vertices As New List(Of Point3d)
+    Friend _Faces As New List(Of Integer)
+    Public Property UIsoLineDensity As Integer
+    Public Property VIsoLineDensity As Integer
+    ''' <summary>The faces, each as its corner points (the stand-in's own access for the plug-in's surface work).</summary>
+    Public Function GetFaces() As List(Of Point3d())
+      Dim r As New List(Of Point3d())
+      Dim i As Integer = 0
+      While i < _Faces.Count
+        Dim n As Integer = _Faces(i)
+        Dim f As Integer = i
+        r.Add(Enumerable.Range(f + 1, n).Select(Function(k) _Vertices(_Faces(k))).ToArray)
+        i += n + 1
+      End While
+      Return r
+    End Function
+    Public Overrides ReadOnly Property GeometricExtents As Extents3d
+      Get
+        Return BoxOf(_Vertices.ToArray)
+      End Get
+    End Property
+    Public Overrides Sub TransformBy(transform As Matrix3d)
+      _Vertices = _Vertices.Select(Function(p) p.TransformBy(transform)).ToList
+    End Sub
+    Friend Overrides ReadOnly Property DxfName As String
+      Get
+        Return "SURFACE"
+      End Get
+    End Property
+  End Class
+
+End Namespace
+
+Namespace Bricscad.EditorInput
+
+  Public Enum SamplerStatus
+    OK = 0
+    NoChange = -6
+    Cancel = -4
+  End Enum
+
+  <Flags>
+  Public Enum UserInputControls
+    GovernedByUCSDetect = 1
+    AcceptOtherInputString = 2
+    NoNegativeResponseAccepted = 4
+    NullResponseAccepted = 8
+    GovernedByOrthoMode = 16
+    AnyBlankTerminatesInput = 128
+  End Enum
+
+  ''' <summary>What a jig asks for a point with.</summary>
+  Public Class JigPromptPointOptions
+    Public Property Message As String
+    Public Property BasePoint As Point3d
+    Public Property UseBasePoint As Boolean
+    Public Property UserInputControls As UserInputControls
+    Public Sub New(message As String)
+      Me.Message = message
+    End Sub
+  End Class
+
+  ''' <summary>A jig's input: each point comes from the command line as a point prompt.</summary>
+  Public Class JigPrompts
+    Private ReadOnly _Editor As Editor
+    Friend Sub New(ed As Editor)
+      _Editor = ed
+    End Sub
+    Public Function AcquirePoint(options As JigPromptPointOptions) As PromptPointResult
+      Dim opt As New PromptPointOptions(options.Message) With {.BasePoint = options.BasePoint, .UseBasePoint = options.UseBasePoint,
+        .AllowNone = (options.UserInputControls And (UserInputControls.NullResponseAccepted Or UserInputControls.AnyBlankTerminatesInput)) <> 0}
+      Return _Editor.GetPoint(opt)
+    End Function
+  End Class
+
+  ''' <summary>A drag of one entity: the sampler reads the input, Update reshapes the entity.</summary>
+  Public MustInherit Class EntityJig
+    Protected Sub New(entity As Teigha.DatabaseServices.Entity)
+      _Entity = entity
+    End Sub
+    Private ReadOnly _Entity As Teigha.DatabaseServices.Entity
+    Protected ReadOnly Property Entity As Teigha.DatabaseServices.Entity
+      Get
+        Return _Entity
+      End Get
+    End Property
+    Protected MustOverride Function Sampler(prompts As JigPrompts) As SamplerStatus
+    Protected MustOverride Function Update() As Boolean
+    Friend Function RunSampler(prompts As JigPrompts) As SamplerStatus
+      Return Sampler(prompts)
+    End Function
+    Friend Function RunUpdate() As Boolean
+      Return Update()
+    End Function
+  End Class
+
+  Partial Public Class Editor
+    ''' <summary>Runs the jig: the point typed ends the drag (a cancel cancels it) and the entity takes its shape from it.</summary>
+    Public Function Drag(jig As EntityJig) As PromptResult
+      Dim st As SamplerStatus = jig.RunSampler(New JigPrompts(Me))
+      If st = SamplerStatus.Cancel Then Return New PromptResult(PromptStatus.Cancel, "")
+      jig.RunUpdate()
+      Return New PromptResult(PromptStatus.OK, "")
+    End Function
+  End Class
+
+End Namespace
