@@ -86,4 +86,34 @@ Public Class PathTests
       Assert.Equal({New Point3d(50, 30, 2), New Point3d(50, 0, 2), New Point3d(0, 0, 0)}, Pts)
     End Using
   End Sub
+
+  ''' <summary>The ids' points (SupExtEntity.Points, arcs by their ends) read in a transaction of their own.</summary>
+  Private Shared Function PointsOf(Dwg As Drawing, Id As ObjectId) As List(Of Point3d)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Return SupExtEntity.Points(Tr.GetObject(Id, OpenMode.ForRead), 0)
+    End Using
+  End Function
+
+  ''' <summary>PthSetClk: the counter-clockwise square turns clockwise keeping its start, the 3D polyline (counter-clockwise) is reversed, the line (west to east, no area) stays.</summary>
+  <Fact>
+  Public Sub SetClockwiseReversesWhatRunsTheOtherWay()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & " " & Dwg.Pl3Id.Handle.ToString & vbLf & "clockWise" & vbLf, AddressOf PathCmdUtils.SetClkWise)
+    Assert.Contains("DS> Processed (1) Closed Figures, (1) Open Figures.", Out)
+    Assert.Equal({New Point3d(0, 0, 0), New Point3d(0, 10, 0), New Point3d(10, 10, 0), New Point3d(10, 0, 0)}, PointsOf(Dwg, Dwg.SqrId))
+    ' A 3D polyline is read at its vertices' parameters moved 1e-8 inside its ends (SupGenFigures.GetData).
+    Assert.True(PointsOf(Dwg, Dwg.Pl3Id)(0).DistanceTo(New Point3d(50, 30, 2)) < 0.000001)
+    Assert.Equal(New Point3d(0, 0, 0), PointsOf(Dwg, Dwg.LineId)(0))
+  End Sub
+
+  ''' <summary>PthInqSta: the table of the figures picked on the command line (the square's area, the lengths).</summary>
+  <Fact>
+  Public Sub StatsListsAreasAndLengths()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Stats)
+    Assert.Matches("Object Count: +2", Out)
+    Assert.Matches("Area2D Total: +100.000", Out)
+    Assert.Matches("Length2D Total: +50.000", Out)
+    Assert.Matches("Length3D Maximum: +40.000", Out)
+  End Sub
 End Class
