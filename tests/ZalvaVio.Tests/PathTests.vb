@@ -116,4 +116,21 @@ Public Class PathTests
     Assert.Matches("Length2D Total: +50.000", Out)
     Assert.Matches("Length3D Maximum: +40.000", Out)
   End Sub
+
+  ''' <summary>PthClsOpt: the open 3D polyline picked is closed (the line picked with it is filtered out).</summary>
+  <Fact>
+  Public Sub CloseClosesTheOpenFigure()
+    Dim Dwg As New PathDrawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.Pl3Id.Handle.ToString & vbLf & "Standard" & vbLf, AddressOf PathCmdUtils.Close)
+    Assert.True(Dwg.Open(Of Polyline3d)(Dwg.Pl3Id).Closed)
+    Assert.False(SupExtEntity.IsClosed(Dwg.Open(Of Line)(Dwg.LineId)))
+  End Sub
+
+  ''' <summary>PthSegRev: the square runs the other way from the same start (PathCmdUtils' FigReverse keeps a figure's first vertex).</summary>
+  <Fact>
+  Public Sub ReverseTurnsTheFigures()
+    Dim Dwg As New PathDrawing
+    Drawing.Feed(Dwg.CircleId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Reverse)
+    Assert.Equal({New Point3d(0, 0, 0), New Point3d(0, 10, 0), New Point3d(10, 10, 0), New Point3d(10, 0, 0)}, PointsOf(Dwg, Dwg.SqrId))
+  End Sub
 End Class
