@@ -133,4 +133,23 @@ Public Class PathTests
     Drawing.Feed(Dwg.CircleId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Reverse)
     Assert.Equal({New Point3d(0, 0, 0), New Point3d(0, 10, 0), New Point3d(10, 10, 0), New Point3d(10, 0, 0)}, PointsOf(Dwg, Dwg.SqrId))
   End Sub
+
+  ''' <summary>PthChgOrg: an open figure is refused with its message; the square starts at the corner picked.</summary>
+  <Fact>
+  Public Sub OriginMovesTheStart()
+    Dim Dwg As New PathDrawing
+    Assert.Contains("DS> Selected Figure is Not Closed !!!", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Origin))
+    Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "10,10" & vbLf, AddressOf PathCmdUtils.Origin)
+    Assert.Equal({New Point3d(10, 10, 0), New Point3d(0, 10, 0), New Point3d(0, 0, 0), New Point3d(10, 0, 0)}, PointsOf(Dwg, Dwg.SqrId))
+  End Sub
+
+  ''' <summary>PthDatOut: each figure's handle, then its vertices as northing, easting, elevation.</summary>
+  <Fact>
+  Public Sub OutputListsTheVertices()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Output)
+    Assert.Contains(Dwg.SqrId.Handle.ToString, Out)
+    Assert.Matches("\n +0 +10 +5\s*\n", Out)
+    Assert.Matches("\n +10 +10 +0\s*\n", Out)
+  End Sub
 End Class
