@@ -152,4 +152,22 @@ Public Class PathTests
     Assert.Matches("\n +0 +10 +5\s*\n", Out)
     Assert.Matches("\n +10 +10 +0\s*\n", Out)
   End Sub
+
+  ''' <summary>PthGeoAud: the square has no duplicate vertices; a polyline with one repeated is marked.</summary>
+  <Fact>
+  Public Sub AuditFindsDuplicateVertices()
+    Dim Dwg As New PathDrawing
+    Assert.Contains("DS> No errors detected in selected geometry.", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "Duplicates" & vbLf, AddressOf PathCmdUtils.Audit))
+    Dim DupId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Dup As New Polyline
+      For Each P As Point2d In {New Point2d(0, 0), New Point2d(5, 0), New Point2d(5, 0), New Point2d(5, 5)}
+        Dup.AddVertexAt(Dup.NumberOfVertices, P, 0, 0, 0)
+      Next
+      DupId = Ms.AppendEntity(Dup)
+      Tr.Commit()
+    End Using
+    Assert.Contains("DS> Use the REGENALL command to remove markers.", Drawing.Feed(Dwg.SqrId.Handle.ToString & " " & DupId.Handle.ToString & vbLf & "Duplicates" & vbLf, AddressOf PathCmdUtils.Audit))
+  End Sub
 End Class
