@@ -324,7 +324,7 @@ Partial Public Module ObjCmdUtils
                     BrkLst.Add(ActEdt.Snap("_MID", PrmEntRes.PickedPoint))
             End Select
             ' test for successful curve break
-            If Break(PrmEntRes.ObjectId.GetObject(OpenMode.ForWrite), _
+            If SupExtEntity.Break(PrmEntRes.ObjectId.GetObject(OpenMode.ForWrite), _
                      BrkLst, _
                      False).Count = 0 Then _
                 EchoString(ActEdt, "DS> Error Breaking Selected Object !!!", True)
@@ -404,7 +404,7 @@ Partial Public Module ObjCmdUtils
                     BrkLst.Add(AcCurve.GetPointAtDist(brk))
                 Next
                 ' flag successful break
-                If Break(AcEntity, BrkLst, False).Count > 0 Then
+                If SupExtEntity.Break(AcEntity, BrkLst, False).Count > 0 Then
                     ' erase the original object from the database
                     AcEntity.Erase()
                 Else
@@ -471,7 +471,7 @@ Partial Public Module ObjCmdUtils
                     BrkLst.Add(AcCurve.GetPointAtDist(brk))
                 Next
                 ' flag successful break
-                If Break(AcEntity, BrkLst, False).Count > 0 Then
+                If SupExtEntity.Break(AcEntity, BrkLst, False).Count > 0 Then
                     ' erase the original object from the database
                     AcEntity.Erase()
                 Else

@@ -157,12 +157,6 @@ Namespace SupExt
     Public Function Segment(ByVal CurCrv As Curve, ByVal PckPnt As Point3d) As Double
       Return CurCrv.GetParameterAtPoint(CurCrv.GetClosestPointTo(PckPnt, False))
     End Function
-
-    ''' <summary>The entity's points in order, arcs cut as ArcRes says (see SupExtEntity.Points).</summary>
-    <Extension()>
-    Public Function Points(ByVal CurEnt As Entity, ByVal ArcRes As Double) As List(Of Point3d)
-      Return SupExtEntity.Points(CurEnt, ArcRes)
-    End Function
   End Module
 
   ''' <summary>Line helpers of the plug-in (SupGenLine points here).</summary>

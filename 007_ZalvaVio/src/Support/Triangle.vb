@@ -136,4 +136,67 @@ Public Module Triangulation
     Dim FilVol As Double
     Dim ValRes As Boolean
   End Structure
+
+  ''' <summary>
+  ''' The Delaunay triangles of the points in plan (each point keeps its elevation), every one
+  ''' clockwise; PrgDup first drops points that repeat one already given in plan. Empty for fewer
+  ''' than three points or points all in one line.
+  ''' </summary>
+  Public Function Triangulate(ByVal PntLst As List(Of Point3d), ByVal PrgDup As Boolean) As List(Of Triangle)
+    Dim Pts As New List(Of Point3d)(PntLst)
+    If PrgDup Then Pts = Pts.GroupBy(Function(P) New Point2d(P.X, P.Y)).Select(Function(G) G.First).ToList
+    Dim TriLst As New List(Of Triangle)
+    Dim PntCnt As Integer = Pts.Count
+    If PntCnt < 3 Then Return TriLst
+    ' A triangle far round all the points starts the mesh; its corners go last and their triangles are dropped at the end.
+    Dim MinX As Double = Pts.Min(Function(P) P.X), MaxX As Double = Pts.Max(Function(P) P.X)
+    Dim MinY As Double = Pts.Min(Function(P) P.Y), MaxY As Double = Pts.Max(Function(P) P.Y)
+    Dim Siz As Double = Math.Max(Math.Max(MaxX - MinX, MaxY - MinY), 1)
+    Dim MidX As Double = (MinX + MaxX) / 2, MidY As Double = (MinY + MaxY) / 2
+    Dim AllPts As New List(Of Point3d)(Pts)
+    AllPts.Add(New Point3d(MidX - 20 * Siz, MidY - Siz * 10, 0))
+    AllPts.Add(New Point3d(MidX, MidY + 20 * Siz, 0))
+    AllPts.Add(New Point3d(MidX + 20 * Siz, MidY - Siz * 10, 0))
+    Dim Tris As New List(Of Integer()) From {New Integer() {PntCnt, PntCnt + 1, PntCnt + 2}}
+    For PntIdx As Integer = 0 To PntCnt - 1
+      Dim NewPnt As Point3d = AllPts(PntIdx)
+      ' The triangles whose circumcircle holds the point make a hole; its outline joins the point.
+      Dim BadTri As List(Of Integer()) = Tris.Where(Function(T) InCircle(AllPts(T(0)), AllPts(T(1)), AllPts(T(2)), NewPnt)).ToList
+      Dim EdgLst As New List(Of Integer())
+      For Each Tri As Integer() In BadTri
+        For EdgIdx As Integer = 0 To 2
+          EdgLst.Add(New Integer() {Tri(EdgIdx), Tri((EdgIdx + 1) Mod 3)})
+        Next
+      Next
+      Dim OutEdg = EdgLst.Where(Function(E) EdgLst.Where(Function(F) (F(0) = E(0) AndAlso F(1) = E(1)) OrElse (F(0) = E(1) AndAlso F(1) = E(0))).Count() = 1).ToList
+      Tris.RemoveAll(Function(T) BadTri.Contains(T))
+      For Each Edg As Integer() In OutEdg
+        Tris.Add(New Integer() {Edg(0), Edg(1), PntIdx})
+      Next
+    Next
+    For Each Tri As Integer() In Tris
+      If Tri.Any(Function(I) I >= PntCnt) Then Continue For
+      Dim PntA As Point3d = Pts(Tri(0)), PntB As Point3d = Pts(Tri(1)), PntC As Point3d = Pts(Tri(2))
+      Dim Crs As Double = (PntB.X - PntA.X) * (PntC.Y - PntA.Y) - (PntB.Y - PntA.Y) * (PntC.X - PntA.X)
+      If Math.Abs(Crs) < 0.000000001 Then Continue For
+      ' A positive cross product is counter-clockwise: B and C swap.
+      If Crs > 0 Then
+        TriLst.Add(New Triangle(PntA, PntC, PntB, TriLst.Count))
+      Else
+        TriLst.Add(New Triangle(PntA, PntB, PntC, TriLst.Count))
+      End If
+    Next
+    Return TriLst
+  End Function
+
+  ''' <summary>True when ChkPnt lies inside the circle through A, B and C (in plan).</summary>
+  Private Function InCircle(ByVal PntA As Point3d, ByVal PntB As Point3d, ByVal PntC As Point3d, ByVal ChkPnt As Point3d) As Boolean
+    Dim Ax As Double = PntA.X - ChkPnt.X, Ay As Double = PntA.Y - ChkPnt.Y
+    Dim Bx As Double = PntB.X - ChkPnt.X, By As Double = PntB.Y - ChkPnt.Y
+    Dim Cx As Double = PntC.X - ChkPnt.X, Cy As Double = PntC.Y - ChkPnt.Y
+    Dim Det As Double = (Ax * Ax + Ay * Ay) * (Bx * Cy - Cx * By) - (Bx * Bx + By * By) * (Ax * Cy - Cx * Ay) + (Cx * Cx + Cy * Cy) * (Ax * By - Bx * Ay)
+    Dim Ori As Double = (PntB.X - PntA.X) * (PntC.Y - PntA.Y) - (PntB.Y - PntA.Y) * (PntC.X - PntA.X)
+    ' The determinant's sign follows the triangle's turn.
+    Return If(Ori > 0, Det > 0, Det < 0)
+  End Function
 End Module
