@@ -170,4 +170,64 @@ Public Class PathTests
     End Using
     Assert.Contains("DS> Use the REGENALL command to remove markers.", Drawing.Feed(Dwg.SqrId.Handle.ToString & " " & DupId.Handle.ToString & vbLf & "Duplicates" & vbLf, AddressOf PathCmdUtils.Audit))
   End Sub
+
+  ''' <summary>A member of the plug-in's module SurCmdUtils (a Friend module, as its file declares it) as AppCommands calls it.</summary>
+  Private Shared Function Sur(Name As String) As Action
+    Return Sub() GetType(PathCmdUtils).Assembly.GetType("ZalvaVio.SurCmdUtils").GetMethod(Name).Invoke(Nothing, Nothing)
+  End Function
+
+  ''' <summary>Five points (a 10 x 10 square at elevations 0-3 and its middle at 1) and a 3D line through them, added to the drawing; SurMakNew run on the points: the id of the surface it leaves.</summary>
+  Private Shared Function MakeSurface(Dwg As PathDrawing, ByRef CrsId As ObjectId, ByRef Out As String) As ObjectId
+    Dim PntIds As New List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each P As Point3d In {New Point3d(0, 0, 0), New Point3d(10, 0, 1), New Point3d(10, 10, 2), New Point3d(0, 10, 3), New Point3d(5, 5, 1)}
+        PntIds.Add(Ms.AppendEntity(New DBPoint(P)))
+      Next
+      CrsId = Ms.AppendEntity(New Line(New Point3d(2, 3, -10), New Point3d(2, 3, 10)))
+      Tr.Commit()
+    End Using
+    Out = Drawing.Feed(String.Join(" ", PntIds.Select(Function(I) I.Handle.ToString)) & vbLf, Sur("Create"))
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Return Ms.Cast(Of ObjectId).FirstOrDefault(Function(I) TypeOf Tr.GetObject(I, OpenMode.ForRead) Is Surface)
+    End Using
+  End Function
+
+  ''' <summary>SurMakNew: five points make a surface of their four triangles (the mesh it is made from goes).</summary>
+  <Fact>
+  Public Sub CreateMakesASurface()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Nothing
+    Dim SurId As ObjectId = MakeSurface(Dwg, Nothing, Out)
+    Assert.False(SurId.IsNull)
+    Assert.Equal(4, Surfaces.Triangles(Dwg.Open(Of Surface)(SurId)).Count)
+    Assert.Contains("Committing ... ", Out)
+  End Sub
+
+  ''' <summary>SurInqRep: the surface's triangle statistics on the command line.</summary>
+  <Fact>
+  Public Sub ReportListsTheTriangles()
+    Dim Dwg As New PathDrawing
+    Dim SurId As ObjectId = MakeSurface(Dwg, Nothing, Nothing)
+    Dim Out As String = Drawing.Feed(SurId.Handle.ToString & vbLf, Sur("Report"))
+    Assert.Matches("Number of Triangles: +4", Out)
+    Assert.Matches("Planar \(Flat\) Area: +100.0000", Out)
+  End Sub
+
+  ''' <summary>SurBrkObj: a line is not a surface; the 3D line through the surface is broken where it meets it.</summary>
+  <Fact>
+  Public Sub BreakCutsAtTheSurface()
+    Dim Dwg As New PathDrawing
+    Dim CrsId As ObjectId
+    Dim SurId As ObjectId = MakeSurface(Dwg, CrsId, Nothing)
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & SurId.Handle.ToString & vbLf & CrsId.Handle.ToString & vbLf, Sur("Break"))
+    Assert.Contains("DS> Selection Error !", Out)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ends = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Line).Where(Function(L) L.StartPoint.X = 2).Select(Function(L) Math.Round(L.EndPoint.Z, 6)).OrderBy(Function(Z) Z).ToList
+      Assert.Equal(2, Ends.Count)
+      Assert.Equal(10, Ends(1))
+    End Using
+  End Sub
 End Class
