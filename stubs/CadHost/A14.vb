@@ -112,15 +112,7 @@ Namespace Teigha.DatabaseServices
     Public Property VIsoLineDensity As Integer
     ''' <summary>The faces, each as its corner points (the stand-in's own access for the plug-in's surface work).</summary>
     Public Function GetFaces() As List(Of Point3d())
-      Dim r As New List(Of Point3d())
-      Dim i As Integer = 0
-      While i < _Faces.Count
-        Dim n As Integer = _Faces(i)
-        Dim f As Integer = i
-        r.Add(Enumerable.Range(f + 1, n).Select(Function(k) _Vertices(_Faces(k))).ToArray)
-        i += n + 1
-      End While
-      Return r
+      Return FacesOf(_Vertices, _Faces)
     End Function
     Public Overrides ReadOnly Property GeometricExtents As Extents3d
       Get
@@ -135,6 +127,95 @@ Namespace Teigha.DatabaseServices
         Return "SURFACE"
       End Get
     End Property
+  End Class
+
+  Partial Public Class Ellipse
+    Public Sub New()
+    End Sub
+    ''' <summary>An ellipse about the centre in the plane of the normal; the minor axis is the major one times the ratio.</summary>
+    Public Sub New(center As Point3d, unitNormal As Vector3d, majorAxis As Vector3d, radiusRatio As Double, startAngle As Double, endAngle As Double)
+      Me.Center = center : Normal = unitNormal.GetNormal : Me.MajorAxis = majorAxis : Me.RadiusRatio = radiusRatio
+      Me.StartAngle = startAngle : Me.EndAngle = endAngle
+    End Sub
+  End Class
+
+  ''' <summary>A solid; the stand-in's are faceted: vertices and faces (each a count, then its vertex indices) as a mesh keeps them.</summary>
+  Partial Public Class Solid3d
+    Friend _Vertices As New List(Of Point3d)
+    Friend _Faces As New List(Of Integer)
+    ''' <summary>The faces, each as its corner points (the stand-in's own access for the plug-in's solid work).</summary>
+    Public Function GetFaces() As List(Of Point3d())
+      Return Surface.FacesOf(_Vertices, _Faces)
+    End Function
+    ''' <summary>
+    ''' Sweeps the region's outline along the path: the outline is carried to each of the path's
+    ''' vertices (at its whole parameters) without turning, rings next to each other are joined
+    ''' by sides, and both ends are capped. The taper is not done (only 0).
+    ''' </summary>
+    Public Sub ExtrudeAlongPath(region As Region, path As Curve, taperAngle As Double)
+      If region Is Nothing OrElse region._Pts.Count < 3 Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
+      If taperAngle <> 0 Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotImplementedYet)
+      Dim ring As List(Of Point3d) = region._Pts.Take(region._LoopSizes(0)).ToList
+      Dim stations As New List(Of Point3d)
+      For p As Integer = 0 To CInt(Math.Floor(path.EndParam))
+        stations.Add(path.GetPointAtParameter(p))
+      Next
+      If stations.Count < 2 Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
+      Dim n As Integer = ring.Count
+      _Vertices = New List(Of Point3d) : _Faces = New List(Of Integer)
+      For Each s As Point3d In stations
+        Dim shift As Vector3d = stations(0).GetVectorTo(s)
+        _Vertices.AddRange(ring.Select(Function(q) q + shift))
+      Next
+      For k As Integer = 0 To stations.Count - 2
+        For i As Integer = 0 To n - 1
+          _Faces.AddRange({4, k * n + i, k * n + (i + 1) Mod n, (k + 1) * n + (i + 1) Mod n, (k + 1) * n + i})
+        Next
+      Next
+      _Faces.Add(n) : _Faces.AddRange(Enumerable.Range(0, n).Reverse)
+      _Faces.Add(n) : _Faces.AddRange(Enumerable.Range((stations.Count - 1) * n, n))
+    End Sub
+    Public Overrides ReadOnly Property GeometricExtents As Extents3d
+      Get
+        Return BoxOf(_Vertices.ToArray)
+      End Get
+    End Property
+    Public Overrides Sub TransformBy(transform As Matrix3d)
+      _Vertices = _Vertices.Select(Function(p) p.TransformBy(transform)).ToList
+    End Sub
+  End Class
+
+  Partial Public Class SubDMesh
+    ''' <summary>A solid of the mesh's faces; a mesh that does not close (an edge not shared by exactly two faces) gives none.</summary>
+    Public Function ConvertToSolid(convertAsSmooth As Boolean, optimize As Boolean) As Solid3d
+      Dim edges As New Dictionary(Of String, Integer)
+      Dim i As Integer = 0
+      While i < _Faces.Count
+        Dim n As Integer = _Faces(i)
+        For k As Integer = 0 To n - 1
+          Dim a As Integer = _Faces(i + 1 + k), b As Integer = _Faces(i + 1 + (k + 1) Mod n)
+          Dim key As String = Math.Min(a, b) & "-" & Math.Max(a, b)
+          edges(key) = If(edges.ContainsKey(key), edges(key), 0) + 1
+        Next
+        i += n + 1
+      End While
+      If edges.Count = 0 OrElse edges.Values.Any(Function(c) c <> 2) Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
+      Return New Solid3d With {._Vertices = New List(Of Point3d)(_Vertices), ._Faces = New List(Of Integer)(_Faces)}
+    End Function
+  End Class
+
+  Partial Public Class Surface
+    Friend Shared Function FacesOf(vertices As List(Of Point3d), faces As List(Of Integer)) As List(Of Point3d())
+      Dim r As New List(Of Point3d())
+      Dim i As Integer = 0
+      While i < faces.Count
+        Dim n As Integer = faces(i)
+        Dim f As Integer = i
+        r.Add(Enumerable.Range(f + 1, n).Select(Function(k) vertices(faces(k))).ToArray)
+        i += n + 1
+      End While
+      Return r
+    End Function
   End Class
 
 End Namespace
