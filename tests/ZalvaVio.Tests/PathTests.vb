@@ -230,4 +230,45 @@ Public Class PathTests
       Assert.Equal(10, Ends(1))
     End Using
   End Sub
+
+  ''' <summary>A member of the plug-in's module SolCmdUtils (a Friend module, as its file declares it).</summary>
+  Private Shared Function Sol(Name As String) As Action
+    Return Sub() GetType(PathCmdUtils).Assembly.GetType("ZalvaVio.SolCmdUtils").GetMethod(Name).Invoke(Nothing, Nothing)
+  End Function
+
+  ''' <summary>The ids of the model space's objects of the type.</summary>
+  Private Shared Function IdsOf(Of T As Entity)(Dwg As Drawing) As List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Return Ms.Cast(Of ObjectId).Where(Function(I) TypeOf Tr.GetObject(I, OpenMode.ForRead) Is T).ToList
+    End Using
+  End Function
+
+  ''' <summary>SolConHul then SolExpFac: the hull of a tetrahedron's corners and a point inside is a solid of four faces; exploded, it gives four 3D faces.</summary>
+  <Fact>
+  Public Sub ConvexHullMakesASolidThatExplodesToFaces()
+    Dim Dwg As New PathDrawing
+    Dim PntIds As New List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each P As Point3d In {New Point3d(0, 0, 0), New Point3d(10, 0, 0), New Point3d(0, 10, 0), New Point3d(0, 0, 10), New Point3d(1, 1, 1)}
+        PntIds.Add(Ms.AppendEntity(New DBPoint(P)))
+      Next
+      Tr.Commit()
+    End Using
+    Drawing.Feed(String.Join(" ", PntIds.Select(Function(I) I.Handle.ToString)) & vbLf, Sol("ConvexHull"))
+    Dim SolId As ObjectId = IdsOf(Of Solid3d)(Dwg).Single
+    Assert.Equal(4, SupExt.SupExtSolid3d.ToTriangles(Dwg.Open(Of Solid3d)(SolId)).Count)
+    Drawing.Feed(SolId.Handle.ToString & vbLf, Sol("ExplodeToFaces"))
+    Assert.Equal(4, IdsOf(Of Face)(Dwg).Count)
+  End Sub
+
+  ''' <summary>SolExtPth: a square profile 2 x 2 swept along the 3D polyline makes a solid reaching its far end.</summary>
+  <Fact>
+  Public Sub ExtrudePathSweepsTheProfile()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Rectangle" & vbLf & "1" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Dim Ext As Extents3d = Dwg.Open(Of Solid3d)(IdsOf(Of Solid3d)(Dwg).Single).GeometricExtents
+    Assert.True(Ext.MaxPoint.Y >= 30, Out)
+  End Sub
 End Class

@@ -20,8 +20,8 @@ Partial Module SupGenObjectId
   End Function
 
   ''' <summary>Removes repeated points, in place (bare PurgeDups calls on points land here, beside the ids' PurgeDups).</summary>
-  Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use3D As Boolean)
-    SupExt.SupExtPoint3d.PurgeDups(PntLst, Use3D)
+  Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use2D As Boolean)
+    SupExt.SupExtPoint3d.PurgeDups(PntLst, Use2D)
   End Sub
 
   ''' <summary>Parses a whole number from text (bare ToInteger calls on text land here, beside the ids' ToInteger).</summary>

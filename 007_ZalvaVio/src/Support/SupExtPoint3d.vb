@@ -264,12 +264,12 @@ Namespace SupExt
       Return New Point3d(BasPnt.X + Dis * Math.Cos(AngRad), BasPnt.Y + Dis * Math.Sin(AngRad), BasPnt.Z)
     End Function
 
-    ''' <summary>Removes repeated points from the list, in place, compared in space (Use3D) or in plan.</summary>
-    Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use3D As Boolean)
+    ''' <summary>Removes repeated points from the list, in place, compared in plan (Use2D: a surface's points, SurCmdUtils) or in space (a solid's corners, SolCmdUtils).</summary>
+    Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use2D As Boolean)
       Dim Ind As Integer = 0
       While Ind < PntLst.Count
         Dim CurPnt As Point3d = PntLst(Ind)
-        If PntLst.Take(Ind).Any(Function(Pnt) FuzzEquals(Pnt, CurPnt, Use3D)) Then PntLst.RemoveAt(Ind) Else Ind += 1
+        If PntLst.Take(Ind).Any(Function(Pnt) FuzzEquals(Pnt, CurPnt, Not Use2D)) Then PntLst.RemoveAt(Ind) Else Ind += 1
       End While
     End Sub
 
