@@ -271,4 +271,13 @@ Public Class PathTests
     Dim Ext As Extents3d = Dwg.Open(Of Solid3d)(IdsOf(Of Solid3d)(Dwg).Single).GeometricExtents
     Assert.True(Ext.MaxPoint.Y >= 30, Out)
   End Sub
+
+  ''' <summary>PthElvOpt: Raise lifts the line's and the 3D polyline's vertices by the value.</summary>
+  <Fact>
+  Public Sub ElevationsRaiseTheVertices()
+    Dim Dwg As New PathDrawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.Pl3Id.Handle.ToString & vbLf & "Raise" & vbLf & "2.5" & vbLf, AddressOf PathCmdUtils.Elevations)
+    Assert.Equal({2.5, 7.5}, PointsOf(Dwg, Dwg.LineId).Select(Function(P) P.Z))
+    Assert.Equal({2.5, 4.5, 4.5}, PointsOf(Dwg, Dwg.Pl3Id).Select(Function(P) Math.Round(P.Z, 6)))
+  End Sub
 End Class
