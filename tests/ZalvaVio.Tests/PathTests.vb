@@ -280,4 +280,26 @@ Public Class PathTests
     Assert.Equal({2.5, 7.5}, PointsOf(Dwg, Dwg.LineId).Select(Function(P) P.Z))
     Assert.Equal({2.5, 4.5, 4.5}, PointsOf(Dwg, Dwg.Pl3Id).Select(Function(P) Math.Round(P.Z, 6)))
   End Sub
+
+  ''' <summary>PthDifCmp: the sloped line (0 to 5 high) against a flat line 2 to its side at 1 high.</summary>
+  <Fact>
+  Public Sub DifferenceComparesTwoFigures()
+    Dim Dwg As New PathDrawing
+    Dim SecId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      SecId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New Line(New Point3d(0, 2, 1), New Point3d(10, 2, 1)))
+      Tr.Commit()
+    End Using
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & SecId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Difference)
+    Assert.Contains("DS> Deviation 2.000 Minimum, 2.000 Maximum", Out)
+    Assert.Contains("4.000 Maximum", Out)
+  End Sub
+
+  ''' <summary>PthSegStr: the square's vertices between the two picked are dropped.</summary>
+  <Fact>
+  Public Sub StraightenDropsTheVerticesBetween()
+    Dim Dwg As New PathDrawing
+    Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "10,0" & vbLf & "0,10" & vbLf, AddressOf PathCmdUtils.Straighten)
+    Assert.Equal({New Point3d(0, 0, 0), New Point3d(10, 0, 0), New Point3d(0, 10, 0)}, PointsOf(Dwg, Dwg.SqrId))
+  End Sub
 End Class
