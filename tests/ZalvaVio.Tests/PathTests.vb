@@ -302,4 +302,14 @@ Public Class PathTests
     Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "10,0" & vbLf & "0,10" & vbLf, AddressOf PathCmdUtils.Straighten)
     Assert.Equal({New Point3d(0, 0, 0), New Point3d(10, 0, 0), New Point3d(0, 10, 0)}, PointsOf(Dwg, Dwg.SqrId))
   End Sub
+
+  ''' <summary>PthSclOpt: a circle is refused; the square scaled about its corner to area 400 is found by trials and doubles.</summary>
+  <Fact>
+  Public Sub ScaleFindsTheFactorForTheArea()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "Area" & vbLf & "400" & vbLf, AddressOf PathCmdUtils.Scale)
+    Assert.Contains("DS> Selection Error !", Out)
+    Assert.Contains("DS> Final Area ", Out)
+    Assert.True(PointsOf(Dwg, Dwg.SqrId)(2).DistanceTo(New Point3d(20, 20, 0)) < 0.01)
+  End Sub
 End Class
