@@ -312,4 +312,13 @@ Public Class PathTests
     Assert.Contains("DS> Final Area ", Out)
     Assert.True(PointsOf(Dwg, Dwg.SqrId)(2).DistanceTo(New Point3d(20, 20, 0)) < 0.01)
   End Sub
+
+  ''' <summary>PthSelCmd: by length 20 to 45 only the square (40) qualifies of it and the line (10 in plan); a range nothing meets says so.</summary>
+  <Fact>
+  Public Sub SelectByKeepsWhatFitsTheRange()
+    Dim Dwg As New PathDrawing
+    Dim Pick As String = Dwg.LineId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf & "Length" & vbLf
+    Assert.Contains("DS> Total of (1) Figures Selected", Drawing.Feed(Pick & "20" & vbLf & "45" & vbLf, AddressOf PathCmdUtils.SelectBy))
+    Assert.Contains("DS> No Qualifying Figures Found !!!", Drawing.Feed(Pick & "50" & vbLf & "60" & vbLf, AddressOf PathCmdUtils.SelectBy))
+  End Sub
 End Class
