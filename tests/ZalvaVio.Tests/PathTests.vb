@@ -321,4 +321,13 @@ Public Class PathTests
     Assert.Contains("DS> Total of (1) Figures Selected", Drawing.Feed(Pick & "20" & vbLf & "45" & vbLf, AddressOf PathCmdUtils.SelectBy))
     Assert.Contains("DS> No Qualifying Figures Found !!!", Drawing.Feed(Pick & "50" & vbLf & "60" & vbLf, AddressOf PathCmdUtils.SelectBy))
   End Sub
+
+  ''' <summary>PthGrdElv: a circle is refused; Elevations from 0 to 8 along the 3D polyline (50 then 30 long) put its middle vertex at 5.</summary>
+  <Fact>
+  Public Sub GradeSetsElevationsByDistance()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.Pl3Id.Handle.ToString & vbLf & "Elevations" & vbLf & vbLf & vbLf & "0" & vbLf & "8" & vbLf, AddressOf PathCmdUtils.Grade)
+    Assert.Contains("DS> Selection Error !", Out)
+    Assert.Equal({0.0, 5.0, 8.0}, PointsOf(Dwg, Dwg.Pl3Id).Select(Function(P) Math.Round(P.Z, 4)))
+  End Sub
 End Class
