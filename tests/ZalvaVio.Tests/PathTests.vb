@@ -330,4 +330,17 @@ Public Class PathTests
     Assert.Contains("DS> Selection Error !", Out)
     Assert.Equal({0.0, 5.0, 8.0}, PointsOf(Dwg, Dwg.Pl3Id).Select(Function(P) Math.Round(P.Z, 4)))
   End Sub
+
+  ''' <summary>PthDrwOfs: Both draws an offset of the line on each side, 3 away in plan and 1 up.</summary>
+  <Fact>
+  Public Sub OffsetsDrawBothSides()
+    Dim Dwg As New PathDrawing
+    Dim Before As Integer = IdsOf(Of Entity)(Dwg).Count
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & "3" & vbLf & "1" & vbLf & "Both" & vbLf, AddressOf PathCmdUtils.Offsets)
+    Dim NewIds As List(Of ObjectId) = IdsOf(Of Entity)(Dwg).Skip(Before).ToList
+    Assert.Equal(2, NewIds.Count)
+    Dim Firsts = NewIds.Select(Function(I) PointsOf(Dwg, I)(0)).OrderBy(Function(P) P.Y).ToList
+    Assert.Equal(New Point3d(0, -3, 1), Firsts(0))
+    Assert.Equal(New Point3d(0, 3, 1), Firsts(1))
+  End Sub
 End Class
