@@ -343,4 +343,14 @@ Public Class PathTests
     Assert.Equal(New Point3d(0, -3, 1), Firsts(0))
     Assert.Equal(New Point3d(0, 3, 1), Firsts(1))
   End Sub
+
+  ''' <summary>PthMrkOpt: with the symbol set to Point (Type), Vertices marks the square's corners with drawing points.</summary>
+  <Fact>
+  Public Sub MarkPutsPointsOnTheVertices()
+    Dim Dwg As New PathDrawing
+    Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "Type" & vbLf & "Point" & vbLf, AddressOf PathCmdUtils.Mark)
+    Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "Vertices" & vbLf, AddressOf PathCmdUtils.Mark)
+    Dim Pts = IdsOf(Of DBPoint)(Dwg).Select(Function(I) Dwg.Open(Of DBPoint)(I).Position).ToList
+    Assert.Equal(PointsOf(Dwg, Dwg.SqrId), Pts)
+  End Sub
 End Class
