@@ -353,4 +353,17 @@ Public Class PathTests
     Dim Pts = IdsOf(Of DBPoint)(Dwg).Select(Function(I) Dwg.Open(Of DBPoint)(I).Position).ToList
     Assert.Equal(PointsOf(Dwg, Dwg.SqrId), Pts)
   End Sub
+
+  ''' <summary>PthCnvTyp: the line and the square become 3D polylines through their vertices; the originals go (DELOBJ).</summary>
+  <Fact>
+  Public Sub ConvertMakes3dPolylines()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf & "3dPoly" & vbLf, AddressOf PathCmdUtils.Convert)
+    Assert.Contains("DS> Selected Types: Line,Polyline", Out)
+    Assert.True(Dwg.LineId.IsErased AndAlso Dwg.SqrId.IsErased)
+    Dim NewIds = IdsOf(Of Polyline3d)(Dwg).Where(Function(I) I <> Dwg.Pl3Id).ToList
+    Assert.Equal(2, NewIds.Count)
+    Assert.Equal(New Point3d(10, 0, 5), PointsOf(Dwg, NewIds(0))(1))
+    Assert.True(Dwg.Open(Of Polyline3d)(NewIds(1)).Closed)
+  End Sub
 End Class
