@@ -366,4 +366,28 @@ Public Class PathTests
     Assert.Equal(New Point3d(10, 0, 5), PointsOf(Dwg, NewIds(0))(1))
     Assert.True(Dwg.Open(Of Polyline3d)(NewIds(1)).Closed)
   End Sub
+
+  ''' <summary>PthRemArc then PthResArc: a polyline's half circle (bulge 1, 20 across) becomes straight pieces, and the pieces are made one arc again.</summary>
+  <Fact>
+  Public Sub RemoveArcsThenRestoreThem()
+    Dim Dwg As New PathDrawing
+    Dim ArcId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Pln As New Polyline
+      Pln.AddVertexAt(0, New Point2d(0, 0), 1, 0, 0)
+      Pln.AddVertexAt(1, New Point2d(20, 0), 0, 0, 0)
+      Pln.AddVertexAt(2, New Point2d(40, 0), 0, 0, 0)
+      ArcId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Pln)
+      Tr.Commit()
+    End Using
+    Drawing.Feed(ArcId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf & "0.25" & vbLf, AddressOf PathCmdUtils.RemoveArcs)
+    Dim Pln1 As Polyline = Dwg.Open(Of Polyline)(ArcId)
+    Assert.True(Pln1.NumberOfVertices > 5)
+    Assert.All(Enumerable.Range(0, Pln1.NumberOfVertices), Sub(I) Assert.Equal(0.0, Pln1.GetBulgeAt(I)))
+    Assert.Equal(4, Dwg.Open(Of Polyline)(Dwg.SqrId).NumberOfVertices)
+    Assert.Contains("DS> Restored (1) Arcs on (1) Figures.", Drawing.Feed(ArcId.Handle.ToString & vbLf & "5" & vbLf, AddressOf PathCmdUtils.RestoreArcs))
+    Dim Pln2 As Polyline = Dwg.Open(Of Polyline)(ArcId)
+    Assert.Equal(3, Pln2.NumberOfVertices)
+    Assert.Equal(1.0, Math.Abs(Pln2.GetBulgeAt(0)), 2)
+  End Sub
 End Class
