@@ -390,4 +390,38 @@ Public Class PathTests
     Assert.Equal(3, Pln2.NumberOfVertices)
     Assert.Equal(1.0, Math.Abs(Pln2.GetBulgeAt(0)), 2)
   End Sub
+
+  ''' <summary>The id of a new lightweight polyline through the points.</summary>
+  Private Shared Function AddPolyline(Dwg As Drawing, ParamArray Pts() As Point2d) As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Pln As New Polyline
+      For Each P As Point2d In Pts
+        Pln.AddVertexAt(Pln.NumberOfVertices, P, 0, 0, 0)
+      Next
+      AddPolyline = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Pln)
+      Tr.Commit()
+    End Using
+  End Function
+
+  ''' <summary>PthVtxLin: a vertex on the straight between its neighbours goes; the corner stays.</summary>
+  <Fact>
+  Public Sub LinearDropsStraightThroughVertices()
+    Dim Dwg As New PathDrawing
+    Dim PlnId As ObjectId = AddPolyline(Dwg, New Point2d(0, 0), New Point2d(10, 0), New Point2d(20, 0), New Point2d(20, 10))
+    Drawing.Feed(PlnId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf & "0.05" & vbLf, AddressOf PathCmdUtils.Linear)
+    Assert.Equal({New Point3d(0, 0, 0), New Point3d(20, 0, 0), New Point3d(20, 10, 0)}, PointsOf(Dwg, PlnId))
+    Assert.Equal(4, PointsOf(Dwg, Dwg.SqrId).Count)
+  End Sub
+
+  ''' <summary>PthVtxWed: of a run of vertices 1 apart along a straight line, those closer than the minimum distance go.</summary>
+  <Fact>
+  Public Sub WeedThinsTheVertices()
+    Dim Dwg As New PathDrawing
+    Dim PlnId As ObjectId = AddPolyline(Dwg, Enumerable.Range(0, 21).Select(Function(I) New Point2d(I, 0)).ToArray)
+    Dim Out As String = Drawing.Feed(PlnId.Handle.ToString & vbLf & "2" & vbLf & "5" & vbLf & "10" & vbLf, AddressOf PathCmdUtils.Weed)
+    Assert.Contains("DS> Weeded 21 vertices to ", Out)
+    Dim Pts As List(Of Point3d) = PointsOf(Dwg, PlnId)
+    Assert.True(Pts.Count < 21 AndAlso Pts.Count >= 3, Out)
+    Assert.Equal(New Point3d(20, 0, 0), Pts.Last)
+  End Sub
 End Class
