@@ -424,4 +424,32 @@ Public Class PathTests
     Assert.True(Pts.Count < 21 AndAlso Pts.Count >= 3, Out)
     Assert.Equal(New Point3d(20, 0, 0), Pts.Last)
   End Sub
+
+  ''' <summary>PthBrkOpt: Elevation 2.5 breaks the line (0 to 5 high) where it passes that height.</summary>
+  <Fact>
+  Public Sub BreakAtAnElevation()
+    Dim Dwg As New PathDrawing
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & "Elevation" & vbLf & "2.5" & vbLf, AddressOf PathCmdUtils.Break)
+    Assert.True(Dwg.LineId.IsErased)
+    Dim Ends = IdsOf(Of Line)(Dwg).Select(Function(I) Dwg.Open(Of Line)(I)).Select(Function(L) L.EndPoint).OrderBy(Function(P) P.Z).ToList
+    Assert.Equal({New Point3d(5, 0, 2.5), New Point3d(10, 0, 5)}, Ends)
+  End Sub
+
+  ''' <summary>PthVtxDen: the half circle's arc is cut into vertices no farther apart than the distance.</summary>
+  <Fact>
+  Public Sub DensifyAddsVerticesAlongTheArc()
+    Dim Dwg As New PathDrawing
+    Dim ArcId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Pln As New Polyline
+      Pln.AddVertexAt(0, New Point2d(0, 0), 1, 0, 0)
+      Pln.AddVertexAt(1, New Point2d(20, 0), 0, 0, 0)
+      ArcId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Pln)
+      Tr.Commit()
+    End Using
+    Assert.Contains("DS> Warning: Removes arc segments", Drawing.Feed(ArcId.Handle.ToString & vbLf & "5" & vbLf, AddressOf PathCmdUtils.Densify))
+    Dim Pts As List(Of Point3d) = PointsOf(Dwg, ArcId)
+    Assert.True(Pts.Count >= 7)
+    Assert.All(Enumerable.Range(0, Pts.Count - 1), Sub(I) Assert.True(Pts(I).DistanceTo(Pts(I + 1)) <= 5.0001))
+  End Sub
 End Class
