@@ -452,4 +452,12 @@ Public Class PathTests
     Assert.True(Pts.Count >= 7)
     Assert.All(Enumerable.Range(0, Pts.Count - 1), Sub(I) Assert.True(Pts(I).DistanceTo(Pts(I + 1)) <= 5.0001))
   End Sub
+
+  ''' <summary>PFV: from corner (0,0) to corner (10,10) of the square the three corners on the way are fed to the command; a point off the figure is refused.</summary>
+  <Fact>
+  Public Sub FollowFeedsThePointsBetween()
+    Dim Dwg As New PathDrawing
+    Assert.Contains("DS> Could not find figure entry/exit points !!!", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "5,5" & vbLf, AddressOf PathCmdUtils.Follow))
+    Assert.Matches("DS> Following \(.*\) Object \(3\) Total Points\.", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "10,10" & vbLf, AddressOf PathCmdUtils.Follow))
+  End Sub
 End Class
