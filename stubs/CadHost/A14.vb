@@ -258,8 +258,11 @@ Namespace Bricscad.EditorInput
     Public Function AcquirePoint(options As JigPromptPointOptions) As PromptPointResult
       Dim opt As New PromptPointOptions(options.Message) With {.BasePoint = options.BasePoint, .UseBasePoint = options.UseBasePoint,
         .AllowNone = (options.UserInputControls And (UserInputControls.NullResponseAccepted Or UserInputControls.AnyBlankTerminatesInput)) <> 0}
-      Return _Editor.GetPoint(opt)
+      Dim res As PromptPointResult = _Editor.GetPoint(opt)
+      LastStatus = res.Status
+      Return res
     End Function
+    Friend LastStatus As PromptStatus = PromptStatus.OK
   End Class
 
   ''' <summary>A drag of one entity: the sampler reads the input, Update reshapes the entity.</summary>
@@ -284,10 +287,12 @@ Namespace Bricscad.EditorInput
   End Class
 
   Partial Public Class Editor
-    ''' <summary>Runs the jig: the point typed ends the drag (a cancel cancels it) and the entity takes its shape from it.</summary>
+    ''' <summary>Runs the jig: the point typed ends the drag and the entity takes its shape from it; a cancel cancels it, an empty answer ends it (None).</summary>
     Public Function Drag(jig As EntityJig) As PromptResult
-      Dim st As SamplerStatus = jig.RunSampler(New JigPrompts(Me))
-      If st = SamplerStatus.Cancel Then Return New PromptResult(PromptStatus.Cancel, "")
+      Dim prm As New JigPrompts(Me)
+      Dim st As SamplerStatus = jig.RunSampler(prm)
+      If st = SamplerStatus.Cancel OrElse prm.LastStatus = PromptStatus.Cancel Then Return New PromptResult(PromptStatus.Cancel, "")
+      If prm.LastStatus <> PromptStatus.OK Then Return New PromptResult(prm.LastStatus, "")
       jig.RunUpdate()
       Return New PromptResult(PromptStatus.OK, "")
     End Function

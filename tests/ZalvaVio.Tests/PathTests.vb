@@ -460,4 +460,25 @@ Public Class PathTests
     Assert.Contains("DS> Could not find figure entry/exit points !!!", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "5,5" & vbLf, AddressOf PathCmdUtils.Follow))
     Assert.Matches("DS> Following \(.*\) Object \(3\) Total Points\.", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "10,10" & vbLf, AddressOf PathCmdUtils.Follow))
   End Sub
+
+  ''' <summary>PthPrjSur: a pick that is no surface is refused; from a line 10 high beside the surface a 100 % grade down is drawn to where it meets the surface, until Enter.</summary>
+  <Fact>
+  Public Sub ProjectDrawsGradesToTheSurface()
+    Dim Dwg As New PathDrawing
+    Dim SurId As ObjectId = MakeSurface(Dwg, Nothing, Nothing)
+    Dim BasId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      BasId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New Line(New Point3d(-5, 0, 10), New Point3d(-5, 10, 10)))
+      Tr.Commit()
+    End Using
+    Dim Before As Integer = IdsOf(Of Polyline3d)(Dwg).Count
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & SurId.Handle.ToString & vbLf & BasId.Handle.ToString & vbLf & "100" & vbLf & "5,5" & vbLf & vbLf, AddressOf PathCmdUtils.Project)
+    Assert.Contains("DS> Selection Error !", Out)
+    Dim NewIds As List(Of ObjectId) = IdsOf(Of Polyline3d)(Dwg).Skip(Before).ToList
+    Assert.Single(NewIds)
+    Dim Pts As List(Of Point3d) = PointsOf(Dwg, NewIds(0))
+    Assert.True(Pts(0).DistanceTo(New Point3d(-5, 5, 10)) < 0.000001)
+    ' The end lies on the 100 % grade down from the start.
+    Assert.Equal(10 - (Pts(1).X + 5), Pts(1).Z, 4)
+  End Sub
 End Class
