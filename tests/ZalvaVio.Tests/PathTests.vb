@@ -481,4 +481,16 @@ Public Class PathTests
     ' The end lies on the 100 % grade down from the start.
     Assert.Equal(10 - (Pts(1).X + 5), Pts(1).Z, 4)
   End Sub
+
+  ''' <summary>PthSegAdj: a circle is refused; picked near the end of its first span, the 3D polyline's second vertex is moved on that span's slope to twice its 3D length.</summary>
+  <Fact>
+  Public Sub SegmentStretchesThePickedEnd()
+    Dim Dwg As New PathDrawing
+    Dim Twice As String = (2 * Math.Sqrt(2504)).ToString(Globalization.CultureInfo.InvariantCulture)
+    Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.Pl3Id.Handle.ToString & " 45,0,1.8" & vbLf & "Distance" & vbLf & Twice & vbLf, AddressOf PathCmdUtils.Segment)
+    Assert.Contains("DS> Selection Error !", Out)
+    Assert.Contains("DS> Current Segment (3D): 50.040", Out)
+    Dim Pts As List(Of Point3d) = PointsOf(Dwg, Dwg.Pl3Id)
+    Assert.True(Pts(1).DistanceTo(New Point3d(100, 0, 4)) < 0.0001, Pts(1).ToString)
+  End Sub
 End Class
