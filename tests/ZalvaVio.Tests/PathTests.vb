@@ -493,4 +493,13 @@ Public Class PathTests
     Dim Pts As List(Of Point3d) = PointsOf(Dwg, Dwg.Pl3Id)
     Assert.True(Pts(1).DistanceTo(New Point3d(100, 0, 4)) < 0.0001, Pts(1).ToString)
   End Sub
+
+  ''' <summary>PthVtxIns: a circle is refused; Picked puts the point after the vertex named, until Enter.</summary>
+  <Fact>
+  Public Sub InsertPutsThePickedPointAfterTheVertex()
+    Dim Dwg As New PathDrawing
+    Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.SqrId.Handle.ToString & vbLf & "Picked" & vbLf & "5,-2" & vbLf & "0,0" & vbLf & vbLf, AddressOf PathCmdUtils.Insert)
+    Assert.Contains("DS> Selection Error !", Out)
+    Assert.Equal({New Point3d(0, 0, 0), New Point3d(5, -2, 0), New Point3d(10, 0, 0), New Point3d(10, 10, 0), New Point3d(0, 10, 0)}, PointsOf(Dwg, Dwg.SqrId))
+  End Sub
 End Class
