@@ -454,6 +454,22 @@ Public Module GenOther
     If CurOid.IsNull Then Return False
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim CurPln As Polyline = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Polyline)
+      Dim CurPl3 As Polyline3d = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Polyline3d)
+      If CurPl3 IsNot Nothing Then
+        ' A 3D polyline: its vertices, with no bulges or widths.
+        Dim VtxPts As List(Of Point3d) = CurPl3.Cast(Of ObjectId).Select(Function(V) CType(CurTrn.GetObject(V, OpenMode.ForRead), PolylineVertex3d).Position).ToList
+        PlnDat.Handle = ObjHnd
+        PlnDat.Type = CByte(PlineType.Poly3d)
+        ReDim PlnDat.VtxPts(VtxPts.Count - 1), PlnDat.HorBul(VtxPts.Count - 1), PlnDat.VerBul(VtxPts.Count - 1), PlnDat.WidBeg(VtxPts.Count - 1), PlnDat.WidEnd(VtxPts.Count - 1)
+        For VtxIdx As Integer = 0 To VtxPts.Count - 1
+          PlnDat.VtxPts(VtxIdx) = P3D2XYZ(VtxPts(VtxIdx))
+        Next
+        PlnDat.Closed = CurPl3.Closed
+        PlnDat.Layer = CurPl3.Layer
+        PlnDat.Color = Color2Value(CurPl3.Color)
+        PlnDat.Linetype = CurPl3.Linetype
+        Return True
+      End If
       If CurPln Is Nothing Then Return False
       Dim VtxCnt As Integer = CurPln.NumberOfVertices
       PlnDat.Handle = ObjHnd
@@ -1075,4 +1091,73 @@ Public Module GenOther
       CurTrn.Commit()
     End Using
   End Sub
+  ''' <summary>Writes the record's vertices (with bulges and widths for a lightweight polyline) and closure back into the handle's polyline or 3D polyline; False when there is none.</summary>
+  Public Function PolyUpdateX(ByVal ObjHnd As Long, ByVal PlnDat As DsPolylineX) As Boolean
+    Dim CurOid As ObjectId = HndOid(ObjHnd)
+    If CurOid.IsNull OrElse PlnDat.VtxPts Is Nothing Then Return False
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim CurEnt As Entity = CurTrn.GetObject(CurOid, OpenMode.ForWrite)
+      If TypeOf CurEnt Is Polyline Then
+        Dim CurPln As Polyline = CurEnt
+        Dim NewPln As Polyline = GenDrawObjs.PolylineOf(PlnDat)
+        Do While CurPln.NumberOfVertices > 0
+          CurPln.RemoveVertexAt(CurPln.NumberOfVertices - 1)
+        Loop
+        For VtxIdx As Integer = 0 To NewPln.NumberOfVertices - 1
+          CurPln.AddVertexAt(VtxIdx, NewPln.GetPoint2dAt(VtxIdx), NewPln.GetBulgeAt(VtxIdx), NewPln.GetStartWidthAt(VtxIdx), NewPln.GetEndWidthAt(VtxIdx))
+        Next
+        CurPln.Elevation = NewPln.Elevation
+        CurPln.Closed = PlnDat.Closed
+      ElseIf TypeOf CurEnt Is Polyline3d Then
+        Dim CurPl3 As Polyline3d = CurEnt
+        Dim VtxIds As List(Of ObjectId) = CurPl3.Cast(Of ObjectId).ToList
+        For VtxIdx As Integer = 0 To Math.Max(VtxIds.Count, PlnDat.VtxPts.Length) - 1
+          Dim VtxPos As Point3d = If(VtxIdx < PlnDat.VtxPts.Length, O2N(PlnDat.VtxPts(VtxIdx)), Point3d.Origin)
+          If VtxIdx >= VtxIds.Count Then
+            Dim NewVtx As New PolylineVertex3d(VtxPos)
+            CurPl3.AppendVertex(NewVtx)
+            CurTrn.AddNewlyCreatedDBObject(NewVtx, True)
+          ElseIf VtxIdx >= PlnDat.VtxPts.Length Then
+            CurTrn.GetObject(VtxIds(VtxIdx), OpenMode.ForWrite).Erase()
+          Else
+            CType(CurTrn.GetObject(VtxIds(VtxIdx), OpenMode.ForWrite), PolylineVertex3d).Position = VtxPos
+          End If
+        Next
+        CurPl3.Closed = PlnDat.Closed
+      Else
+        Return False
+      End If
+      CurTrn.Commit()
+    End Using
+    Return True
+  End Function
+  ''' <summary>A temporary cross marker in the colour index given, 10 pixels across, at the point.</summary>
+  Public Sub GrMarker(ByVal MrkPnt As Point3d, ByVal ClrIdx As Integer)
+    Dim CurEdt As Editor = SupExtEditor.ActEdt
+    Dim RadDis As Double = 5 * CurEdt.GetCurrentView.Height / Math.Max(Bricscad.ApplicationServices.Application.MainWindow.GetSize.Height, 1)
+    CurEdt.DrawVector(MrkPnt + New Vector3d(-RadDis, -RadDis, 0), MrkPnt + New Vector3d(RadDis, RadDis, 0), ClrIdx, False)
+    CurEdt.DrawVector(MrkPnt + New Vector3d(-RadDis, RadDis, 0), MrkPnt + New Vector3d(RadDis, -RadDis, 0), ClrIdx, False)
+  End Sub
+  ''' <summary>Gives the open entity the extended data of the arrays (the application's name, 1001, first), registering the application; it replaces that application's data.</summary>
+  Public Sub XdataSet(ByVal CurEnt As Entity, ByVal XdpFlg() As Short, ByVal XdpVal() As String)
+    RegAppAdd(CurEnt.Database, XdpVal(0))
+    Dim ResBuf As New ResultBuffer
+    For XdpIdx As Integer = 0 To XdpFlg.Length - 1
+      ' A handle and a 32-bit number keep their kinds; the rest goes as text.
+      Select Case XdpFlg(XdpIdx)
+        Case DxfCode.ExtendedDataInteger32 : ResBuf.Add(New TypedValue(XdpFlg(XdpIdx), CInt(XdpVal(XdpIdx))))
+        Case Else : ResBuf.Add(New TypedValue(XdpFlg(XdpIdx), XdpVal(XdpIdx)))
+      End Select
+    Next
+    CurEnt.XData = ResBuf
+  End Sub
+  ''' <summary>The open entity's extended data of the application as arrays of group codes and values; False when it has none.</summary>
+  Public Function XdataGet(ByVal CurEnt As Entity, ByVal AppNam As String, ByRef XdpFlg() As Short, ByRef XdpVal() As Object) As Boolean
+    Dim ResBuf As ResultBuffer = CurEnt.GetXDataForApplication(AppNam)
+    If ResBuf Is Nothing Then Return False
+    Dim TypVal() As TypedValue = ResBuf.AsArray
+    XdpFlg = TypVal.Select(Function(T) T.TypeCode).ToArray
+    XdpVal = TypVal.Select(Function(T) T.Value).ToArray
+    Return True
+  End Function
 End Module

@@ -905,4 +905,18 @@ Public Module SupExtEditor
     If Application.DocumentManager.MdiActiveDocument IsNot Nothing AndAlso Title = Caption(ActEdt) Then Exit Sub
     Throw New ArgumentException("Process '" & Title & "' was not found.")
   End Sub
+  ''' <summary>Runs a command line in the host: a text as it is, the items of an array (or a result buffer's values) joined with spaces; OK once the host has it.</summary>
+  Public Function RunCommand(ByVal CmdArg As Object) As PromptStatus
+    Dim CmdStr As String
+    If TypeOf CmdArg Is String Then
+      CmdStr = CStr(CmdArg)
+    ElseIf TypeOf CmdArg Is ResultBuffer Then
+      ' An object is named by its handle, as a selection answer is.
+      CmdStr = String.Join(" ", CType(CmdArg, ResultBuffer).AsArray.Select(Function(T) If(TypeOf T.Value Is ObjectId, CType(T.Value, ObjectId).Handle.ToString, System.Convert.ToString(T.Value, Globalization.CultureInfo.InvariantCulture))))
+    Else
+      CmdStr = String.Join(" ", CType(CmdArg, IEnumerable).Cast(Of Object).Select(Function(O) System.Convert.ToString(O, Globalization.CultureInfo.InvariantCulture)))
+    End If
+    SendCommand(ActEdt, CmdStr.TrimEnd(ChrW(13)) & vbCr, False, True, False)
+    Return PromptStatus.OK
+  End Function
 End Module

@@ -353,6 +353,14 @@ Namespace SupExt
     <Extension()> Public Function PntPolar(ByVal BasPnt As Point3d, ByVal Azi As Double, ByVal Dis As Double, ByVal Elv As Double) As Point3d
       Return SupExtMath.PntPolar(BasPnt, Azi, Dis, Elv)
     End Function
+    ''' <summary>Removes repeated points from the list, in place, compared in plan (Use2D: a surface's points, SurCmdUtils) or in space (a solid's corners, SolCmdUtils).</summary>
+    Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use2D As Boolean)
+      Dim Ind As Integer = 0
+      While Ind < PntLst.Count
+        Dim CurPnt As Point3d = PntLst(Ind)
+        If PntLst.Take(Ind).Any(Function(Pnt) FuzzEquals(Pnt, CurPnt, Not Use2D)) Then PntLst.RemoveAt(Ind) Else Ind += 1
+      End While
+    End Sub
   End Module
 
   ''' <summary>2D point helpers of the plug-in (SupGenPoint2d points here).</summary>
