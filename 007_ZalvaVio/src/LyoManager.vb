@@ -476,7 +476,7 @@ Public Class LyoManager
   End Sub
 
   Private Sub OrdRev_Click(sender As Object, e As EventArgs) Handles OrdRev.Click
-    Reverse(PrcGrd)
+    GenDataGrid.Reverse(PrcGrd)
     LyoGrdOrder()
   End Sub
 

@@ -104,20 +104,5 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Polyline3d
     ''' <summary>Vertices given to the constructor; they become vertex objects once the polyline is in a drawing.</summary>
     Private _NewPoints As List(Of Teigha.Geometry.Point3d)
-    Public Sub New()
-    End Sub
-    Public Sub New(type As Poly3dType, vertices As Teigha.Geometry.Point3dCollection, closed As Boolean)
-      PolyType = type
-      _Closed = closed
-      _NewPoints = vertices.Cast(Of Teigha.Geometry.Point3d).ToList
-    End Sub
-    Friend Overrides Sub OnAdded()
-      MyBase.OnAdded()
-      If _NewPoints Is Nothing Then Return
-      For Each p As Teigha.Geometry.Point3d In _NewPoints
-        AppendVertexObject(New PolylineVertex3d(p))
-      Next
-      _NewPoints = Nothing
-    End Sub
   End Class
 End Namespace

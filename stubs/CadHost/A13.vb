@@ -24,6 +24,10 @@ Namespace Bricscad.EditorInput
     NullResponseAccepted = 1
     NoZeroResponseAccepted = 2
     NoNegativeResponseAccepted = 4
+    GovernedByUCSDetect = 8
+    AcceptOtherInputString = 16
+    GovernedByOrthoMode = 32
+    AnyBlankTerminatesInput = 64
   End Enum
 
   Public MustInherit Class JigPromptOptions
@@ -56,8 +60,18 @@ Namespace Bricscad.EditorInput
       o.AllowNone = (options.UserInputControls And UserInputControls.NullResponseAccepted) <> 0
       o.AllowZero = (options.UserInputControls And UserInputControls.NoZeroResponseAccepted) = 0
       o.AllowNegative = (options.UserInputControls And UserInputControls.NoNegativeResponseAccepted) = 0
-      Return _ed.GetDistance(o)
+      Dim r As PromptDoubleResult = _ed.GetDistance(o)
+      LastStatus = r.Status
+      Return r
     End Function
+    Public Function AcquirePoint(options As JigPromptPointOptions) As PromptPointResult
+      Dim opt As New PromptPointOptions(options.Message) With {.BasePoint = options.BasePoint, .UseBasePoint = options.UseBasePoint,
+        .AllowNone = (options.UserInputControls And (UserInputControls.NullResponseAccepted Or UserInputControls.AnyBlankTerminatesInput)) <> 0}
+      Dim res As PromptPointResult = _ed.GetPoint(opt)
+      LastStatus = res.Status
+      Return res
+    End Function
+    Friend LastStatus As PromptStatus = PromptStatus.OK
   End Class
 
   Public MustInherit Class Jig
@@ -77,10 +91,11 @@ Namespace Bricscad.EditorInput
     ''' click of a drag; the jig then updates its entity (unless the sample was cancelled).
     ''' </summary>
     Public Function Drag(jig As Jig) As PromptResult
-      Select Case jig.Sample(New JigPrompts(Me))
-        Case SamplerStatus.Cancel : Return New PromptResult(PromptStatus.Cancel, "")
-        Case SamplerStatus.OK : jig.Apply()
-      End Select
+      Dim prm As New JigPrompts(Me)
+      Dim st As SamplerStatus = jig.Sample(prm)
+      If st = SamplerStatus.Cancel OrElse prm.LastStatus = PromptStatus.Cancel Then Return New PromptResult(PromptStatus.Cancel, "")
+      If prm.LastStatus <> PromptStatus.OK Then Return New PromptResult(prm.LastStatus, "")
+      If st = SamplerStatus.OK Then jig.Apply()
       Return New PromptResult(PromptStatus.OK, "")
     End Function
   End Class
@@ -216,16 +231,6 @@ Namespace Teigha.DatabaseServices
       If outer Is Nothing OrElse outer.Count < 3 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
       _Base = New List(Of Point3d)(outer) : _Height = height
     End Sub
-    Public Overrides ReadOnly Property GeometricExtents As Extents3d
-      Get
-        If _Base.Count = 0 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidExtents)
-        Dim pts As New List(Of Point3d)(_Base)
-        For Each p As Point3d In _Base
-          pts.Add(p + New Vector3d(0, 0, _Height))
-        Next
-        Return BoxOf(pts.ToArray)
-      End Get
-    End Property
   End Class
 
   ''' <summary>A masking area: a closed boundary that hides what lies under it.</summary>

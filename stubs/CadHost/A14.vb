@@ -26,7 +26,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Polyline3d
-    Friend _NewPoints As List(Of Point3d)
     Public Sub New()
     End Sub
     ''' <summary>A 3D polyline through the points given; its vertices are made when it joins a drawing.</summary>
@@ -222,21 +221,7 @@ End Namespace
 
 Namespace Bricscad.EditorInput
 
-  Public Enum SamplerStatus
-    OK = 0
-    NoChange = -6
-    Cancel = -4
-  End Enum
 
-  <Flags>
-  Public Enum UserInputControls
-    GovernedByUCSDetect = 1
-    AcceptOtherInputString = 2
-    NoNegativeResponseAccepted = 4
-    NullResponseAccepted = 8
-    GovernedByOrthoMode = 16
-    AnyBlankTerminatesInput = 128
-  End Enum
 
   ''' <summary>What a jig asks for a point with.</summary>
   Public Class JigPromptPointOptions
@@ -247,55 +232,6 @@ Namespace Bricscad.EditorInput
     Public Sub New(message As String)
       Me.Message = message
     End Sub
-  End Class
-
-  ''' <summary>A jig's input: each point comes from the command line as a point prompt.</summary>
-  Public Class JigPrompts
-    Private ReadOnly _Editor As Editor
-    Friend Sub New(ed As Editor)
-      _Editor = ed
-    End Sub
-    Public Function AcquirePoint(options As JigPromptPointOptions) As PromptPointResult
-      Dim opt As New PromptPointOptions(options.Message) With {.BasePoint = options.BasePoint, .UseBasePoint = options.UseBasePoint,
-        .AllowNone = (options.UserInputControls And (UserInputControls.NullResponseAccepted Or UserInputControls.AnyBlankTerminatesInput)) <> 0}
-      Dim res As PromptPointResult = _Editor.GetPoint(opt)
-      LastStatus = res.Status
-      Return res
-    End Function
-    Friend LastStatus As PromptStatus = PromptStatus.OK
-  End Class
-
-  ''' <summary>A drag of one entity: the sampler reads the input, Update reshapes the entity.</summary>
-  Public MustInherit Class EntityJig
-    Protected Sub New(entity As Teigha.DatabaseServices.Entity)
-      _Entity = entity
-    End Sub
-    Private ReadOnly _Entity As Teigha.DatabaseServices.Entity
-    Protected ReadOnly Property Entity As Teigha.DatabaseServices.Entity
-      Get
-        Return _Entity
-      End Get
-    End Property
-    Protected MustOverride Function Sampler(prompts As JigPrompts) As SamplerStatus
-    Protected MustOverride Function Update() As Boolean
-    Friend Function RunSampler(prompts As JigPrompts) As SamplerStatus
-      Return Sampler(prompts)
-    End Function
-    Friend Function RunUpdate() As Boolean
-      Return Update()
-    End Function
-  End Class
-
-  Partial Public Class Editor
-    ''' <summary>Runs the jig: the point typed ends the drag and the entity takes its shape from it; a cancel cancels it, an empty answer ends it (None).</summary>
-    Public Function Drag(jig As EntityJig) As PromptResult
-      Dim prm As New JigPrompts(Me)
-      Dim st As SamplerStatus = jig.RunSampler(prm)
-      If st = SamplerStatus.Cancel OrElse prm.LastStatus = PromptStatus.Cancel Then Return New PromptResult(PromptStatus.Cancel, "")
-      If prm.LastStatus <> PromptStatus.OK Then Return New PromptResult(prm.LastStatus, "")
-      jig.RunUpdate()
-      Return New PromptResult(PromptStatus.OK, "")
-    End Function
   End Class
 
 End Namespace

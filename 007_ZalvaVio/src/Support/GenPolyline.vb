@@ -45,12 +45,4 @@ Public Module GenPolyline
     Next
     Return True
   End Function
-  ''' <summary>Gives the record VtxCnt vertices (with their bulges and widths); KeepOld keeps the values already there, else all start at zero.</summary>
-  Public Sub PolylineResizeX(ByRef PlnDat As DsPolylineX, ByVal VtxCnt As Integer, ByVal KeepOld As Boolean)
-    If KeepOld Then
-      ReDim Preserve PlnDat.VtxPts(VtxCnt - 1), PlnDat.HorBul(VtxCnt - 1), PlnDat.VerBul(VtxCnt - 1), PlnDat.WidBeg(VtxCnt - 1), PlnDat.WidEnd(VtxCnt - 1)
-    Else
-      ReDim PlnDat.VtxPts(VtxCnt - 1), PlnDat.HorBul(VtxCnt - 1), PlnDat.VerBul(VtxCnt - 1), PlnDat.WidBeg(VtxCnt - 1), PlnDat.WidEnd(VtxCnt - 1)
-    End If
-  End Sub
 End Module

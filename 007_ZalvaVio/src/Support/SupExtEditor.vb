@@ -381,16 +381,6 @@ Public Module SupExtEditor
     SendCommand(CurEdt, "_.ZOOM _All" & vbCr, False, True, False)
   End Sub
 
-  ''' <summary>Runs a command line in the host: a text as it is, the items of an array joined with spaces.</summary>
-  Public Sub RunCommand(ByVal CmdArg As Object)
-    Dim CmdStr As String
-    If TypeOf CmdArg Is String Then
-      CmdStr = CStr(CmdArg)
-    Else
-      CmdStr = String.Join(" ", CType(CmdArg, IEnumerable).Cast(Of Object).Select(Function(O) System.Convert.ToString(O, Globalization.CultureInfo.InvariantCulture)))
-    End If
-    SendCommand(ActEdt, CmdStr.TrimEnd(ChrW(13)) & vbCr, False, True, False)
-  End Sub
 
   ''' <summary>True when the drawing holds raster images.</summary>
   <Extension()>

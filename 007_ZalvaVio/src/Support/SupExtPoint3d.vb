@@ -264,14 +264,6 @@ Namespace SupExt
       Return New Point3d(BasPnt.X + Dis * Math.Cos(AngRad), BasPnt.Y + Dis * Math.Sin(AngRad), BasPnt.Z)
     End Function
 
-    ''' <summary>Removes repeated points from the list, in place, compared in space (Use3D) or in plan.</summary>
-    Public Sub PurgeDups(ByVal PntLst As List(Of Point3d), ByVal Use3D As Boolean)
-      Dim Ind As Integer = 0
-      While Ind < PntLst.Count
-        Dim CurPnt As Point3d = PntLst(Ind)
-        If PntLst.Take(Ind).Any(Function(Pnt) FuzzEquals(Pnt, CurPnt, Use3D)) Then PntLst.RemoveAt(Ind) Else Ind += 1
-      End While
-    End Sub
 
     ''' <summary>The point with its coordinates rounded to Dec decimals.</summary>
     <Extension()> Public Function Rounded(ByVal CurPnt As Point3d, ByVal Dec As Integer) As Point3d
