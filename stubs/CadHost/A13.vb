@@ -230,6 +230,16 @@ Namespace Teigha.DatabaseServices
       Dim outer As List(Of Point3d) = region.Loops.FirstOrDefault
       If outer Is Nothing OrElse outer.Count < 3 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
       _Base = New List(Of Point3d)(outer) : _Height = height
+      ' the faceted form that the other solid members read: base, top, and a side face per edge
+      Dim n As Integer = outer.Count
+      _Vertices = New List(Of Point3d)(outer)
+      _Vertices.AddRange(outer.Select(Function(p) p + New Vector3d(0, 0, height)))
+      _Faces = New List(Of Integer)
+      For i As Integer = 0 To n - 1
+        _Faces.AddRange({4, i, (i + 1) Mod n, n + (i + 1) Mod n, n + i})
+      Next
+      _Faces.Add(n) : _Faces.AddRange(Enumerable.Range(0, n).Reverse)
+      _Faces.Add(n) : _Faces.AddRange(Enumerable.Range(n, n))
     End Sub
   End Class
 
