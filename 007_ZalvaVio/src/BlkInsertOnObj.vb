@@ -47,9 +47,9 @@ Public Class BlkInsertOnObj
                             PntLst.Add(Obj.TipPoint)
                         Case "AcDbMLeader"
                             ' Only the first point is used here.
-                            PntLst.Add(Points(Ent)(0))
+                            PntLst.Add(SupExtEntity.Points(Ent, 0)(0))
                         Case Else
-                            PntLst = Points(Ent)
+                            PntLst = SupExtEntity.Points(Ent, 0)
                     End Select
                     For Each IntPnt As Point3d In PntLst
                         ' If InsPnt Is checked then insert a point object
