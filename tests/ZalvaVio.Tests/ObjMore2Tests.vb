@@ -1,0 +1,85 @@
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports ZalvaVio
+
+Public Class ObjMore2Tests
+  Private Shared Function Ents(Of T As Entity)(Dwg As Drawing) As List(Of T)
+    Dim Lst As New List(Of T)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      For Each Id As ObjectId In Ms
+        Dim Ent As DBObject = Tr.GetObject(Id, OpenMode.ForRead)
+        If Not Ent.IsErased AndAlso TypeOf Ent Is T Then Lst.Add(CType(Ent, T))
+      Next
+    End Using
+    Return Lst
+  End Function
+
+  Private Shared Function Add(Dwg As Drawing, Ent As Entity) As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Add = Ms.AppendEntity(Ent)
+      Tr.Commit()
+    End Using
+  End Function
+
+  ''' <summary>ObjAliStk: Left moves every left edge onto the combined left; both axes None is refused.</summary>
+  <Fact>
+  Public Sub AlignStackAlignsLeftEdges()
+    Dim Dwg As New Drawing
+    Assert.Contains("Horz/Vert Both Set to None", Drawing.Feed("Horz" & vbLf & "None" & vbLf & "Vert" & vbLf & "None" & vbLf & "Align" & vbLf, AddressOf ObjCmdUtils.AlignStack))
+    Drawing.Feed("Horz" & vbLf & "Left" & vbLf & "Align" & vbLf & Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.AlignStack)
+    Assert.Equal(2.0, Dwg.Open(Of Circle)(Dwg.CircleId).Center.X, 6)
+    Assert.Equal(0.0, Dwg.Open(Of Line)(Dwg.LineId).StartPoint.X, 6)
+  End Sub
+
+  ''' <summary>ObjBrkDiv: a line divided in 4 becomes 4 lines; a text is not linear.</summary>
+  <Fact>
+  Public Sub BreakDivideSplitsIntoEqualParts()
+    Dim Dwg As New Drawing
+    Assert.Contains("Select Object Was Not Linear", Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "3" & vbLf, AddressOf ObjCmdUtils.BreakDivide))
+    Dim LinId As ObjectId = Add(Dwg, New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
+    Drawing.Feed(LinId.Handle.ToString & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.BreakDivide)
+    Dim Lines = Ents(Of Line)(Dwg).Where(Function(L) L.StartPoint.Y = 20).ToList
+    Assert.Equal(4, Lines.Count)
+    Assert.All(Lines, Sub(L) Assert.Equal(2.5, Math.Abs(L.EndPoint.X - L.StartPoint.X), 6))
+  End Sub
+
+  ''' <summary>ObjBrkMea: a line of 10 measured by 4 becomes pieces of 4, 4 and 2.</summary>
+  <Fact>
+  Public Sub BreakMeasureSplitsByLength()
+    Dim Dwg As New Drawing
+    Dim LinId As ObjectId = Add(Dwg, New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
+    Drawing.Feed(LinId.Handle.ToString & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.BreakMeasure)
+    Dim Lens = Ents(Of Line)(Dwg).Where(Function(L) L.StartPoint.Y = 20).Select(Function(L) Math.Round(Math.Abs(L.EndPoint.X - L.StartPoint.X), 6)).OrderBy(Function(V) V).ToList
+    Assert.Equal({2.0, 4.0, 4.0}, Lens)
+  End Sub
+
+  ''' <summary>ObjBrkPnt: a picked point splits the line in two.</summary>
+  <Fact>
+  Public Sub BreakAtPointSplitsAtPick()
+    Dim Dwg As New Drawing
+    Drawing.Feed("Pick" & vbLf & Dwg.LineId.Handle.ToString & " 3,0,1.5" & vbLf, AddressOf ObjCmdUtils.BreakAtPoint)
+    Dim Lens = Ents(Of Line)(Dwg).Select(Function(L) Math.Round(Math.Abs(L.EndPoint.X - L.StartPoint.X), 6)).OrderBy(Function(V) V).ToList
+    Assert.Equal({3.0, 7.0}, Lens)
+  End Sub
+
+  ''' <summary>ObjClnCir: each selected circle gets a wipeout of its shape; other objects are filtered out.</summary>
+  <Fact>
+  Public Sub CircleCleanAddsWipeoutPerCircle()
+    Dim Dwg As New Drawing
+    Drawing.Feed(Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.CircleClean)
+    Assert.Single(Ents(Of Wipeout)(Dwg))
+  End Sub
+
+  ''' <summary>ObjCirRes: an end lying on a circle goes back to its centre; no circle gives the message.</summary>
+  <Fact>
+  Public Sub CircleRestoreMovesEndsToCentre()
+    Dim Dwg As New Drawing
+    Dim LinId As ObjectId = Add(Dwg, New Line(New Point3d(12, 10, 0), New Point3d(20, 20, 0)))
+    Assert.Contains("No Circle Objects Selected", Drawing.Feed(LinId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.CircleRestore))
+    Drawing.Feed(LinId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.CircleRestore)
+    Assert.Equal(New Point3d(10, 10, 0), Dwg.Open(Of Line)(LinId).StartPoint)
+    Assert.Equal(New Point3d(20, 20, 0), Dwg.Open(Of Line)(LinId).EndPoint)
+  End Sub
+End Class
