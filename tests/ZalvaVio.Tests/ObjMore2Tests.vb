@@ -82,4 +82,34 @@ Public Class ObjMore2Tests
     Assert.Equal(New Point3d(10, 10, 0), Dwg.Open(Of Line)(LinId).StartPoint)
     Assert.Equal(New Point3d(20, 20, 0), Dwg.Open(Of Line)(LinId).EndPoint)
   End Sub
+
+  ''' <summary>ObjCnvTyp: a line becomes a construction line through its ends; the circle and text are filtered out.</summary>
+  <Fact>
+  Public Sub ConvertTypeLineToXline()
+    Dim Dwg As New Drawing
+    Drawing.Feed("Line" & vbLf & "Xline" & vbLf & Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Assert.Empty(Ents(Of Line)(Dwg))
+    Dim Xln As Xline = Assert.Single(Ents(Of Xline)(Dwg))
+    Assert.Equal(Point3d.Origin, Xln.BasePoint)
+    Assert.Equal(New Point3d(10, 0, 5), Xln.BasePoint + Xln.UnitDir * Math.Sqrt(125))
+    Assert.Single(Ents(Of Circle)(Dwg))
+  End Sub
+
+  ''' <summary>ObjCnvTyp: a polyline becomes a multiline through its vertices, its width as the scale.</summary>
+  <Fact>
+  Public Sub ConvertTypePolylineToMline()
+    Dim Dwg As New Drawing
+    Dim Pln As New Polyline
+    Pln.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0)
+    Pln.AddVertexAt(1, New Point2d(5, 0), 0, 0, 0)
+    Pln.AddVertexAt(2, New Point2d(5, 5), 0, 0, 0)
+    Pln.ConstantWidth = 2
+    Add(Dwg, Pln)
+    Drawing.Feed("Polyline" & vbLf & "Mline" & vbLf & Dwg.HandleList & " " & Pln.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Assert.Empty(Ents(Of Polyline)(Dwg))
+    Dim Mln As Mline = Assert.Single(Ents(Of Mline)(Dwg))
+    Assert.Equal(3, Mln.NumberOfVertices)
+    Assert.Equal(New Point3d(5, 5, 0), Mln.VertexAt(2))
+    Assert.Equal(2.0, Mln.Scale)
+  End Sub
 End Class

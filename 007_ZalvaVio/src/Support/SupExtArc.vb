@@ -30,7 +30,7 @@ Namespace SupExt
   ''' <summary>3D face helpers of the plug-in (SupGenFace points here).</summary>
   Public Module SupExtFace
     ''' <summary>The face's corners in order, a repeated corner (a three-sided face) given once.</summary>
-    Public Function UniquePoints(ByVal CurFac As Face) As List(Of Point3d)
+    <Extension()> Public Function UniquePoints(ByVal CurFac As Face) As List(Of Point3d)
       Dim PntLst As New List(Of Point3d)
       For Ind As Short = 0 To 3
         SupExtPoint3d.CheckAdd(PntLst, CurFac.GetVertexAt(Ind))

@@ -349,4 +349,22 @@ Public Module SupExtBlockRec
       CurEnt.Erase()
     Next
   End Sub
+  ''' <summary>Adds a multiline through the points given (the drawing's current style).</summary>
+  <Extension()>
+  Public Function AddMline(ByVal BlkRec As BlockTableRecord, ByVal PntLst As List(Of Point3d)) As Mline
+    Dim NewMln As New Mline
+    NewMln.Style = BlkRec.Database.CmlstyleID
+    For Each CurPnt As Point3d In PntLst
+      NewMln.AppendSegment(CurPnt)
+    Next
+    AddEntity(BlkRec, NewMln)
+    Return NewMln
+  End Function
+  ''' <summary>Adds a cubic spline fitted through the points given.</summary>
+  <Extension()>
+  Public Function AddSpline(ByVal BlkRec As BlockTableRecord, ByVal PntLst As List(Of Point3d)) As Spline
+    Dim NewSpl As New Spline(New Point3dCollection(PntLst.ToArray), 4, 0.0)
+    AddEntity(BlkRec, NewSpl)
+    Return NewSpl
+  End Function
 End Module
