@@ -83,10 +83,11 @@ Public Class ObjMore2Tests
     Assert.Equal(New Point3d(20, 20, 0), Dwg.Open(Of Line)(LinId).EndPoint)
   End Sub
 
-  ''' <summary>ObjCnvTyp: a line becomes a construction line through its ends; the circle and text are filtered out.</summary>
+  ''' <summary>ObjCnvTyp: a line becomes a construction line through its ends; the circle and text are filtered out; a line is no arc.</summary>
   <Fact>
   Public Sub ConvertTypeLineToXline()
     Dim Dwg As New Drawing
+    Assert.Contains("Select only supported objects", Drawing.Feed("Arc" & vbLf & "3dpoly" & vbLf & Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType))
     Drawing.Feed("Line" & vbLf & "Xline" & vbLf & Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.ConvertType)
     Assert.Empty(Ents(Of Line)(Dwg))
     Dim Xln As Xline = Assert.Single(Ents(Of Xline)(Dwg))
