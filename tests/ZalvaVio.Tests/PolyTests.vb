@@ -1,0 +1,69 @@
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports ZalvaVio
+
+''' <summary>Polyline jobs whose module (PolyCmdUtils) no part held, each run as AppCommands runs it.</summary>
+Public Class PolyTests
+  ''' <summary>The test drawing with an open square whose last vertex lies on the first, and a polyline (0,0)-(10,0)-(10,10).</summary>
+  Private Class PolyDrawing
+    Inherits Drawing
+    Public RingId, OpnId As ObjectId
+    Public Sub New()
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+        RingId = Ms.AppendEntity(Pline({New Point2d(0, 0), New Point2d(10, 0), New Point2d(10, 10), New Point2d(0, 10), New Point2d(0, 0)}))
+        OpnId = Ms.AppendEntity(Pline({New Point2d(0, 0), New Point2d(10, 0), New Point2d(10, 10)}))
+        Tr.Commit()
+      End Using
+    End Sub
+    Private Shared Function Pline(Pts As Point2d()) As Polyline
+      Dim Pl As New Polyline
+      For Each P As Point2d In Pts
+        Pl.AddVertexAt(Pl.NumberOfVertices, P, 0, 0, 0)
+      Next
+      Return Pl
+    End Function
+  End Class
+
+  ''' <summary>PlnClsChk: the square ending on its start is closed with four vertices; the other stays open.</summary>
+  <Fact>
+  Public Sub FixCloseClosesTheRing()
+    Dim Dwg As New PolyDrawing
+    Dim Out As String = Drawing.Feed(Dwg.RingId.Handle.ToString & " " & Dwg.OpnId.Handle.ToString & vbLf, AddressOf PolyCmdUtils.FixClose)
+    Assert.Contains("DS> Polylines closed: 1", Out)
+    Assert.True(Dwg.Open(Of Polyline)(Dwg.RingId).Closed)
+    Assert.Equal(4, Dwg.Open(Of Polyline)(Dwg.RingId).NumberOfVertices)
+    Assert.False(Dwg.Open(Of Polyline)(Dwg.OpnId).Closed)
+  End Sub
+
+  ''' <summary>PlnVtxDel: a wrong pick is refused; the vertex nearest the point is removed.</summary>
+  <Fact>
+  Public Sub VertexDeleteRemovesTheNearest()
+    Dim Dwg As New PolyDrawing
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Dwg.RingId.Handle.ToString & vbLf & "9,1" & vbLf, AddressOf PolyCmdUtils.VertexDelete)
+    Assert.Contains("Select only POLYLINE,LWPOLYLINE objects !!!", Out)
+    Dim Pl As Polyline = Dwg.Open(Of Polyline)(Dwg.RingId)
+    Assert.Equal(4, Pl.NumberOfVertices)
+    Assert.Equal(New Point2d(10, 10), Pl.GetPoint2dAt(1))
+  End Sub
+
+  ''' <summary>PlnVtxIns: the point goes into the segment nearest to it.</summary>
+  <Fact>
+  Public Sub VertexInsertSplitsTheNearestSegment()
+    Dim Dwg As New PolyDrawing
+    Drawing.Feed(Dwg.OpnId.Handle.ToString & vbLf & "11,5" & vbLf, AddressOf PolyCmdUtils.VertexInsert)
+    Dim Pl As Polyline = Dwg.Open(Of Polyline)(Dwg.OpnId)
+    Assert.Equal(4, Pl.NumberOfVertices)
+    Assert.Equal(New Point2d(11, 5), Pl.GetPoint2dAt(2))
+  End Sub
+
+  ''' <summary>PlnVtxDel refuses a polyline of two vertices.</summary>
+  <Fact>
+  Public Sub VertexDeleteKeepsTwoVertices()
+    Dim Dwg As New PolyDrawing
+    Drawing.Feed(Dwg.OpnId.Handle.ToString & vbLf & "10,10" & vbLf, AddressOf PolyCmdUtils.VertexDelete)
+    Dim Out As String = Drawing.Feed(Dwg.OpnId.Handle.ToString & vbLf & "10,10" & vbLf, AddressOf PolyCmdUtils.VertexDelete)
+    Assert.Contains("DS> Polyline has only two vertices", Out)
+    Assert.Equal(2, Dwg.Open(Of Polyline)(Dwg.OpnId).NumberOfVertices)
+  End Sub
+End Class
