@@ -68,6 +68,32 @@ Public Module PolyCmdUtils
         GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
     End Sub
 
+    ''' <summary>PlnVtxEdt: the vertex nearest the point picked is shown in PolyVtxEditDia; OK moves it to the coordinates typed.</summary>
+    Public Sub VertexEdit()
+        Dim PlnDat As New GenTypeDef.DsPolylineX
+        If Not PickPoly(PlnDat) Then Exit Sub
+        Dim PikPnt As New GenTypeDef.PointXYZ
+        If Not AcdApp.PmtGetPoint("DS> Vertex to edit: ", PikPnt, PikPnt, False) Then Exit Sub
+        Dim NeaIdx As Integer = 0
+        For I As Integer = 1 To UBound(PlnDat.VtxPts)
+            If GenMath.DistanceX(PikPnt, PlnDat.VtxPts(I)) < GenMath.DistanceX(PikPnt, PlnDat.VtxPts(NeaIdx)) Then NeaIdx = I
+        Next
+        Using Dlg As New PolyVtxEditDia
+            Dlg.VtxNor.Text = Format(PlnDat.VtxPts(NeaIdx).Y, "0.000")
+            Dlg.VtxEas.Text = Format(PlnDat.VtxPts(NeaIdx).X, "0.000")
+            Dlg.VtxElv.Text = Format(PlnDat.VtxPts(NeaIdx).Z, "0.000")
+            If Bricscad.ApplicationServices.Application.ShowModalDialog(Dlg) <> Windows.Forms.DialogResult.OK Then Exit Sub
+            If Not (IsNumeric(Dlg.VtxNor.Text) AndAlso IsNumeric(Dlg.VtxEas.Text) AndAlso IsNumeric(Dlg.VtxElv.Text)) Then
+                SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Coordinates must be numbers", True)
+                Exit Sub
+            End If
+            PlnDat.VtxPts(NeaIdx).Y = CDbl(Dlg.VtxNor.Text)
+            PlnDat.VtxPts(NeaIdx).X = CDbl(Dlg.VtxEas.Text)
+            PlnDat.VtxPts(NeaIdx).Z = CDbl(Dlg.VtxElv.Text)
+        End Using
+        GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
+    End Sub
+
     ''' <summary>One polyline picked and read; false when the pick is cancelled or wrong.</summary>
     Private Function PickPoly(ByRef PlnDat As GenTypeDef.DsPolylineX) As Boolean
         Dim Ent As Long = 0 : Dim XYZ As New GenTypeDef.PointXYZ
