@@ -118,3 +118,36 @@ Public Class PolyVtxEdtTests
     Assert.Equal(New Point2d(12, 3), Dwg.Open(Of Polyline)(PlId).GetPoint2dAt(1))
   End Sub
 End Class
+
+''' <summary>PlnEdtElv's dialog, its buttons clicked.</summary>
+Public Class PolyEditElevTests
+  ''' <summary>OK before a pick gives its message; the 3D polyline picked gets the elevation typed for its second vertex.</summary>
+  <Fact>
+  Public Sub EditElevationsWritesTheGrid()
+    Dim Dwg As New Drawing
+    Dim PlId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Pl3 As New Polyline3d
+      PlId = Ms.AppendEntity(Pl3)
+      For Each P As Point3d In {New Point3d(0, 0, 1), New Point3d(5, 0, 2), New Point3d(5, 5, 3)}
+        Pl3.AppendVertex(New PolylineVertex3d(P))
+      Next
+      Tr.Commit()
+    End Using
+    Using Frm As New PolyEditElev
+      Frm.Show()
+      Dim Btn = Function(Nam As String) CType(Frm.Controls.Find(Nam, True).First, System.Windows.Forms.Button)
+      Assert.Contains("DS> No polyline selected", Drawing.Feed("", Sub() Btn("Accept").PerformClick()))
+      Drawing.Feed(PlId.Handle.ToString & vbLf, Sub() Btn("SelPol").PerformClick())
+      Dim Grd = CType(Frm.Controls.Find("ResGrd", True).First, System.Windows.Forms.DataGridView)
+      Assert.Equal(3, Grd.Rows.Count)
+      Grd(1, 1).Value = "7.5"
+      Btn("Accept").PerformClick()
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Zs = CType(Tr.GetObject(PlId, OpenMode.ForRead), Polyline3d).Cast(Of ObjectId).Select(Function(V) CType(Tr.GetObject(V, OpenMode.ForRead), PolylineVertex3d).Position.Z).ToList
+      Assert.Equal({1.0, 7.5, 3.0}, Zs)
+    End Using
+  End Sub
+End Class
