@@ -151,3 +151,28 @@ Public Class PolyEditElevTests
     End Using
   End Sub
 End Class
+
+''' <summary>SurFacCon on 3D faces.</summary>
+Public Class FaceContourTests
+  ''' <summary>Two faces rising 0 to 3 along X give lines at 1 and 2 on each (the line and circle are filtered out); no answer gives nothing.</summary>
+  <Fact>
+  Public Sub FaceContoursCrossTheFaces()
+    Dim Dwg As New Drawing
+    Dim Ids As New List(Of ObjectId)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      For Each Crn As Point3d() In {({New Point3d(0, 0, 0), New Point3d(3, 0, 3), New Point3d(3, 3, 3), New Point3d(0, 3, 0)}), ({New Point3d(0, 3, 0), New Point3d(3, 3, 3), New Point3d(3, 6, 3), New Point3d(3, 6, 3)})}
+        Dim Fac As New Face
+        For I As Short = 0 To 3
+          Fac.SetVertexAt(I, Crn(I))
+        Next
+        Ids.Add(Ms.AppendEntity(Fac))
+      Next
+      Tr.Commit()
+    End Using
+    Dim Sel As String = String.Join(" ", Ids.Concat({Dwg.LineId, Dwg.CircleId}).Select(Function(I) I.Handle.ToString))
+    Dim Out As String = Drawing.Feed(Sel & vbLf & "1" & vbLf, AddressOf FacCmdUtils.FaceCmds)
+    ' The square gives two triangles with a line at 1 and at 2 each, the triangle one at each.
+    Assert.Contains("DS> Contour lines drawn: 6", Out)
+  End Sub
+End Class
