@@ -94,6 +94,97 @@ Public Module PolyCmdUtils
         GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
     End Sub
 
+    ''' <summary>PlnOfs3dp: a copy of the polyline picked, offset in plan by the distance to the side picked, each vertex keeping its elevation.</summary>
+    Public Sub Offset3d()
+        Dim PlnDat As New GenTypeDef.DsPolylineX
+        If Not PickPoly(PlnDat) Then Exit Sub
+        Dim OfsDis As Double = DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", "PlnOfs3dp", "OfsDis", 1.0)
+        If Not AcdApp.PmtGetReal("DS> Offset distance: ", OfsDis, OfsDis) Then Exit Sub
+        If OfsDis <= 0 Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Offset distance must be positive", True)
+            Exit Sub
+        End If
+        DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "PlnOfs3dp", "OfsDis", OfsDis)
+        Dim SidPnt As New GenTypeDef.PointXYZ
+        If Not AcdApp.PmtGetPoint("DS> Side to offset: ", SidPnt, SidPnt, False) Then Exit Sub
+
+        Dim Pts As GenTypeDef.PointXYZ() = PlnDat.VtxPts
+        Dim LstIdx As Integer = UBound(Pts)
+        Dim SegCnt As Integer = If(PlnDat.Closed, LstIdx + 1, LstIdx)
+        ' Left normals in plan of each segment; the side picked (nearest segment) gives the sign.
+        Dim Nrm As New List(Of Vector3d)
+        Dim NeaIdx As Integer = 0 : Dim NeaDis As Double = Double.MaxValue
+        For I As Integer = 0 To SegCnt - 1
+            Dim P1 As GenTypeDef.PointXYZ = Pts(I), P2 As GenTypeDef.PointXYZ = Pts((I + 1) Mod (LstIdx + 1))
+            Nrm.Add(New Vector3d(-(P2.Y - P1.Y), P2.X - P1.X, 0).GetNormal)
+            If SegDist(P1, P2, SidPnt) < NeaDis Then NeaDis = SegDist(P1, P2, SidPnt) : NeaIdx = I
+        Next
+        Dim SidVec As New Vector3d(SidPnt.X - Pts(NeaIdx).X, SidPnt.Y - Pts(NeaIdx).Y, 0)
+        If SidVec.DotProduct(Nrm(NeaIdx)) < 0 Then OfsDis = -OfsDis
+
+        Dim NewPts As New List(Of Point3d)
+        For I As Integer = 0 To LstIdx
+            ' A vertex between two segments moves along their bisector, far enough to keep both sides at the distance.
+            Dim NrmIn As Vector3d = If(I > 0, Nrm(I - 1), If(PlnDat.Closed, Nrm(SegCnt - 1), Nrm(0)))
+            Dim NrmOut As Vector3d = If(I < SegCnt, Nrm(I), NrmIn)
+            Dim Bis As Vector3d = (NrmIn + NrmOut).GetNormal
+            Dim Fac As Double = OfsDis / Bis.DotProduct(NrmOut)
+            NewPts.Add(New Point3d(Pts(I).X + Bis.X * Fac, Pts(I).Y + Bis.Y * Fac, Pts(I).Z))
+        Next
+        Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, NewPts)
+            NewPl3.Closed = PlnDat.Closed
+            NewPl3.Layer = PlnDat.Layer
+            Tx.Commit()
+        End Using
+    End Sub
+
+    ''' <summary>PlnCnvNod: each polyline selected is replaced by a 3D polyline whose vertices take the elevation of the node (point) selected at their place; a vertex without one keeps its own.</summary>
+    Public Sub ConvTo3dByNodes()
+        SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
+        SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines and Nodes ...")
+        Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "POINT,POLYLINE,LWPOLYLINE"))
+        Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
+        If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
+        Dim Nodes As New List(Of Point3d)
+        Dim PlnIds As New List(Of ObjectId)
+        Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            For Each Sid As ObjectId In PrSelRes.Value.GetObjectIds
+                Dim Ent As Entity = Tx.GetObject(Sid, OpenMode.ForRead)
+                If TypeOf Ent Is DBPoint Then Nodes.Add(CType(Ent, DBPoint).Position) Else PlnIds.Add(Sid)
+            Next
+            Tx.Commit()
+        End Using
+        If Nodes.Count = 0 OrElse PlnIds.Count = 0 Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Select polylines and the nodes on them", True)
+            Exit Sub
+        End If
+        Dim CnvCnt As Integer = 0
+        For Each Sid As ObjectId In PlnIds
+            Dim PlnDat As New GenTypeDef.DsPolylineX
+            If Not GenOther.PolyGetX(Sid.Handle.Value, PlnDat) Then Continue For
+            Dim NewPts As New List(Of Point3d)
+            For Each Vtx As GenTypeDef.PointXYZ In PlnDat.VtxPts
+                Dim VtxZ As Double = Vtx.Z
+                For Each Nod As Point3d In Nodes
+                    If Math.Abs(Nod.X - Vtx.X) < 0.001 AndAlso Math.Abs(Nod.Y - Vtx.Y) < 0.001 Then VtxZ = Nod.Z : Exit For
+                Next
+                NewPts.Add(New Point3d(Vtx.X, Vtx.Y, VtxZ))
+            Next
+            Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+                Dim OldEnt As Entity = Tx.GetObject(Sid, OpenMode.ForWrite)
+                Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, NewPts)
+                NewPl3.Closed = PlnDat.Closed
+                NewPl3.SetPropertiesFrom(OldEnt)
+                OldEnt.Erase()
+                Tx.Commit()
+            End Using
+            CnvCnt += 1
+        Next
+        SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polylines converted: " & CnvCnt, True)
+    End Sub
+
     ''' <summary>One polyline picked and read; false when the pick is cancelled or wrong.</summary>
     Private Function PickPoly(ByRef PlnDat As GenTypeDef.DsPolylineX) As Boolean
         Dim Ent As Long = 0 : Dim XYZ As New GenTypeDef.PointXYZ

@@ -176,3 +176,54 @@ Public Class FaceContourTests
     Assert.Contains("DS> Contour lines drawn: 6", Out)
   End Sub
 End Class
+
+''' <summary>Polyline jobs that make 3D polylines.</summary>
+Public Class Poly3dTests
+  ''' <summary>The drawing with the polyline (0,0)-(10,0)-(10,10) and nodes at its last two vertices, elevations 5 and 7.</summary>
+  Private Class NodeDrawing
+    Inherits Drawing
+    Public PlId, NodIds(1) As ObjectId
+    Public Sub New()
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+        Dim Pl As New Polyline
+        For Each P As Point2d In {New Point2d(0, 0), New Point2d(10, 0), New Point2d(10, 10)}
+          Pl.AddVertexAt(Pl.NumberOfVertices, P, 0, 0, 0)
+        Next
+        PlId = Ms.AppendEntity(Pl)
+        NodIds(0) = Ms.AppendEntity(New DBPoint(New Point3d(10, 0, 5)))
+        NodIds(1) = Ms.AppendEntity(New DBPoint(New Point3d(10, 10, 7)))
+        Tr.Commit()
+      End Using
+    End Sub
+    ''' <summary>The vertices of the 3D polylines in the drawing.</summary>
+    Public Function Poly3dPoints() As List(Of List(Of Point3d))
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+        Return Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline3d).Select(Function(P) P.Cast(Of ObjectId).Select(Function(V) CType(Tr.GetObject(V, OpenMode.ForRead), PolylineVertex3d).Position).ToList).ToList
+      End Using
+    End Function
+  End Class
+
+  ''' <summary>PlnOfs3dp: a zero distance is refused; 2 to the right of the first side gives (0,-2)-(12,-2)-(12,10).</summary>
+  <Fact>
+  Public Sub Offset3dMitresTheCorner()
+    Dim Dwg As New NodeDrawing
+    Assert.Contains("DS> Offset distance must be positive", Drawing.Feed(Dwg.PlId.Handle.ToString & vbLf & "0" & vbLf, AddressOf PolyCmdUtils.Offset3d))
+    Drawing.Feed(Dwg.PlId.Handle.ToString & vbLf & "2" & vbLf & "5,-3" & vbLf, AddressOf PolyCmdUtils.Offset3d)
+    Dim Pts As List(Of Point3d) = Dwg.Poly3dPoints.Single
+    Assert.Equal({New Point3d(0, -2, 0), New Point3d(12, -2, 0), New Point3d(12, 10, 0)}, Pts.Select(Function(P) New Point3d(Math.Round(P.X, 6), Math.Round(P.Y, 6), P.Z)))
+  End Sub
+
+  ''' <summary>PlnCnvNod: nodes alone give the message; with the polyline it becomes a 3D one at 0, 5 and 7.</summary>
+  <Fact>
+  Public Sub ConvertByNodesTakesTheirElevations()
+    Dim Dwg As New NodeDrawing
+    Dim Nods As String = Dwg.NodIds(0).Handle.ToString & " " & Dwg.NodIds(1).Handle.ToString
+    Assert.Contains("DS> Select polylines and the nodes on them", Drawing.Feed(Nods & vbLf, AddressOf PolyCmdUtils.ConvTo3dByNodes))
+    Dim Out As String = Drawing.Feed(Dwg.PlId.Handle.ToString & " " & Dwg.LineId.Handle.ToString & " " & Nods & vbLf, AddressOf PolyCmdUtils.ConvTo3dByNodes)
+    Assert.Contains("DS> Polylines converted: 1", Out)
+    Assert.Equal({0.0, 5.0, 7.0}, Dwg.Poly3dPoints.Single.Select(Function(P) P.Z))
+    Assert.True(Dwg.PlId.IsErased)
+  End Sub
+End Class
