@@ -185,6 +185,93 @@ Public Module PolyCmdUtils
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polylines converted: " & CnvCnt, True)
     End Sub
 
+    ''' <summary>PlnDrwCon: drawing goes on from the end of the polyline nearer the pick, a vertex for each point given until Enter.</summary>
+    Public Sub DrawContinue()
+        Dim Ent As Long = 0 : Dim PikPnt As New GenTypeDef.PointXYZ
+        Dim PlnDat As New GenTypeDef.DsPolylineX
+        If Not AcdApp.PmtGetObject("DS> Select Polyline near the end to continue: ", Ent, PikPnt, "POLYLINE,LWPOLYLINE") Then Exit Sub
+        If Not GenOther.PolyGetX(Ent, PlnDat) Then Exit Sub
+        If PlnDat.Closed Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polyline is closed", True)
+            Exit Sub
+        End If
+        ' Picked nearer the start, the polyline is turned so that its start becomes the end drawn on.
+        Dim AtStart As Boolean = GenMath.DistanceX(PikPnt, PlnDat.VtxPts(0)) < GenMath.DistanceX(PikPnt, PlnDat.VtxPts(UBound(PlnDat.VtxPts)))
+        If AtStart Then GenPolyline.PolylineReverseX(PlnDat)
+        Dim AddCnt As Integer = 0
+        Dim NewPnt As New GenTypeDef.PointXYZ
+        Do While AcdApp.PmtGetPoint("DS> Next point: ", PlnDat.VtxPts(UBound(PlnDat.VtxPts)), NewPnt, True)
+            VtxAdd(PlnDat, UBound(PlnDat.VtxPts) + 1, NewPnt)
+            AddCnt += 1
+        Loop
+        If AddCnt = 0 Then Exit Sub
+        If AtStart Then GenPolyline.PolylineReverseX(PlnDat)
+        GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
+    End Sub
+
+    ''' <summary>PlnFilMul: every corner between two straight sides of the 2D polylines selected is rounded with the radius given; a corner whose sides are too short for it is left.</summary>
+    Public Sub Fillet()
+        SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
+        SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines ...")
+        Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "LWPOLYLINE"))
+        Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
+        If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
+        Dim FilRad As Double = DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", "PlnFilMul", "FilRad", 1.0)
+        If Not AcdApp.PmtGetReal("DS> Fillet radius: ", FilRad, FilRad) Then Exit Sub
+        If FilRad <= 0 Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Fillet radius must be positive", True)
+            Exit Sub
+        End If
+        DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "PlnFilMul", "FilRad", FilRad)
+
+        Dim FilCnt As Integer = 0
+        For Each Sid As ObjectId In PrSelRes.Value.GetObjectIds
+            Dim PlnDat As New GenTypeDef.DsPolylineX
+            If Not GenOther.PolyGetX(Sid.Handle.Value, PlnDat) Then Continue For
+            Dim Pts As GenTypeDef.PointXYZ() = PlnDat.VtxPts
+            Dim VtxCnt As Integer = Pts.Length
+            Dim NewDat As GenTypeDef.DsPolylineX = PlnDat
+            NewDat.VtxPts = {} : NewDat.HorBul = {} : NewDat.VerBul = {} : NewDat.WidBeg = {} : NewDat.WidEnd = {}
+            ' Bulges are gathered apart, as VtxAdd clears the one before each vertex added.
+            Dim NewBul As New List(Of Double)
+            For I As Integer = 0 To VtxCnt - 1
+                Dim HasNbr As Boolean = PlnDat.Closed OrElse (I > 0 AndAlso I < VtxCnt - 1)
+                Dim PrvIdx As Integer = (I - 1 + VtxCnt) Mod VtxCnt, NxtIdx As Integer = (I + 1) Mod VtxCnt
+                Dim Done As Boolean = False
+                If HasNbr AndAlso PlnDat.HorBul(PrvIdx) = 0 AndAlso PlnDat.HorBul(I) = 0 Then
+                    Dim VecPrv As New Vector3d(Pts(PrvIdx).X - Pts(I).X, Pts(PrvIdx).Y - Pts(I).Y, 0), VecNxt As New Vector3d(Pts(NxtIdx).X - Pts(I).X, Pts(NxtIdx).Y - Pts(I).Y, 0)
+                    Dim LenPrv As Double = Math.Sqrt(VecPrv.X ^ 2 + VecPrv.Y ^ 2), LenNxt As Double = Math.Sqrt(VecNxt.X ^ 2 + VecNxt.Y ^ 2)
+                    If LenPrv > 0 AndAlso LenNxt > 0 Then
+                        Dim CosAng As Double = (VecPrv.X * VecNxt.X + VecPrv.Y * VecNxt.Y) / (LenPrv * LenNxt)
+                        Dim Ang As Double = Math.Acos(Math.Max(-1, Math.Min(1, CosAng)))
+                        ' A straight-through vertex (angle 180) has no corner to round.
+                        If Ang > 0.000001 AndAlso Ang < Math.PI - 0.000001 Then
+                            Dim TanDis As Double = FilRad / Math.Tan(Ang / 2)
+                            ' Each side gives at most half its length, so neighbouring fillets never overlap.
+                            If TanDis <= LenPrv / 2 AndAlso TanDis <= LenNxt / 2 Then
+                                Dim Turn As Double = -(VecPrv.X * VecNxt.Y - VecPrv.Y * VecNxt.X)
+                                Dim Bul As Double = Math.Tan((Math.PI - Ang) / 4) * Math.Sign(Turn)
+                                VtxAdd(NewDat, NewDat.VtxPts.Length, New GenTypeDef.PointXYZ With {.X = Pts(I).X + VecPrv.X / LenPrv * TanDis, .Y = Pts(I).Y + VecPrv.Y / LenPrv * TanDis, .Z = Pts(I).Z})
+                                NewBul.Add(Bul)
+                                VtxAdd(NewDat, NewDat.VtxPts.Length, New GenTypeDef.PointXYZ With {.X = Pts(I).X + VecNxt.X / LenNxt * TanDis, .Y = Pts(I).Y + VecNxt.Y / LenNxt * TanDis, .Z = Pts(I).Z})
+                                NewBul.Add(0)
+                                FilCnt += 1 : Done = True
+                            End If
+                        End If
+                    End If
+                End If
+                If Not Done Then
+                    VtxAdd(NewDat, NewDat.VtxPts.Length, Pts(I))
+                    NewBul.Add(PlnDat.HorBul(I))
+                End If
+            Next
+            NewDat.HorBul = NewBul.ToArray
+            GenOther.PolyUpdateX(PlnDat.Handle, NewDat)
+        Next
+        SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Corners filleted: " & FilCnt, True)
+    End Sub
+
     ''' <summary>One polyline picked and read; false when the pick is cancelled or wrong.</summary>
     Private Function PickPoly(ByRef PlnDat As GenTypeDef.DsPolylineX) As Boolean
         Dim Ent As Long = 0 : Dim XYZ As New GenTypeDef.PointXYZ

@@ -227,3 +227,48 @@ Public Class Poly3dTests
     Assert.True(Dwg.PlId.IsErased)
   End Sub
 End Class
+
+''' <summary>Polyline jobs that draw on and round 2D polylines.</summary>
+Public Class PolyDrawTests
+  Private Shared Function Square(Dwg As Drawing, Closed As Boolean) As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Pl As New Polyline
+      For Each P As Point2d In {New Point2d(0, 0), New Point2d(10, 0), New Point2d(10, 10), New Point2d(0, 10)}
+        Pl.AddVertexAt(Pl.NumberOfVertices, P, 0, 0, 0)
+      Next
+      Pl.Closed = Closed
+      Square = Ms.AppendEntity(Pl)
+      Tr.Commit()
+    End Using
+  End Function
+
+  ''' <summary>PlnDrwCon: picked near its start, the open polyline gets the two points given before it; a closed one is refused.</summary>
+  <Fact>
+  Public Sub DrawContinueAddsAtTheNearEnd()
+    Dim Dwg As New Drawing
+    Dim OpnId As ObjectId = Square(Dwg, False), ClsId As ObjectId = Square(Dwg, True)
+    Assert.Contains("DS> Polyline is closed", Drawing.Feed(ClsId.Handle.ToString & vbLf, AddressOf PolyCmdUtils.DrawContinue))
+    Drawing.Feed(OpnId.Handle.ToString & " 1,0" & vbLf & "-5,0" & vbLf & "-5,5" & vbLf & vbLf, AddressOf PolyCmdUtils.DrawContinue)
+    Dim Pl As Polyline = Dwg.Open(Of Polyline)(OpnId)
+    Assert.Equal(6, Pl.NumberOfVertices)
+    Assert.Equal(New Point2d(-5, 5), Pl.GetPoint2dAt(0))
+    Assert.Equal(New Point2d(0, 0), Pl.GetPoint2dAt(2))
+  End Sub
+
+  ''' <summary>PlnFilMul: the closed square with radius 2 gets four quarter arcs (bulge tan 22.5 deg, turning left); a radius of 6 is too big for sides of 10.</summary>
+  <Fact>
+  Public Sub FilletRoundsEveryCorner()
+    Dim Dwg As New Drawing
+    Dim ClsId As ObjectId = Square(Dwg, True), OpnId As ObjectId = Square(Dwg, False)
+    Assert.Contains("DS> Corners filleted: 0", Drawing.Feed(ClsId.Handle.ToString & vbLf & "6" & vbLf, AddressOf PolyCmdUtils.Fillet))
+    Dim Out As String = Drawing.Feed(ClsId.Handle.ToString & " " & OpnId.Handle.ToString & vbLf & "2" & vbLf, AddressOf PolyCmdUtils.Fillet)
+    Assert.Contains("DS> Corners filleted: 6", Out)
+    Dim Pl As Polyline = Dwg.Open(Of Polyline)(ClsId)
+    Assert.Equal(8, Pl.NumberOfVertices)
+    Assert.Equal(2, Pl.GetPoint2dAt(0).Y, 9)
+    Assert.Equal(2, Pl.GetPoint2dAt(1).X, 9)
+    Assert.Equal(Math.Tan(Math.PI / 8), Pl.GetBulgeAt(0), 9)
+    Assert.Equal(0, Pl.GetBulgeAt(1))
+  End Sub
+End Class
