@@ -272,6 +272,24 @@ Public Module PolyCmdUtils
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Corners filleted: " & FilCnt, True)
     End Sub
 
+    ''' <summary>PlnDrwMid: a 3D polyline through the points midway between each pair of points given (both edges of a feature), until Enter.</summary>
+    Public Sub DrawMidway()
+        Dim MidPts As New List(Of Point3d)
+        Dim Pnt1 As New GenTypeDef.PointXYZ, Pnt2 As New GenTypeDef.PointXYZ
+        Do While AcdApp.PmtGetPoint("DS> First edge point: ", Pnt1, Pnt1, False)
+            If Not AcdApp.PmtGetPoint("DS> Second edge point: ", Pnt1, Pnt2, True) Then Exit Do
+            MidPts.Add(New Point3d((Pnt1.X + Pnt2.X) / 2, (Pnt1.Y + Pnt2.Y) / 2, (Pnt1.Z + Pnt2.Z) / 2))
+        Loop
+        If MidPts.Count < 2 Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Two pairs of points at least are needed", True)
+            Exit Sub
+        End If
+        Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, MidPts)
+            Tx.Commit()
+        End Using
+    End Sub
+
     ''' <summary>One polyline picked and read; false when the pick is cancelled or wrong.</summary>
     Private Function PickPoly(ByRef PlnDat As GenTypeDef.DsPolylineX) As Boolean
         Dim Ent As Long = 0 : Dim XYZ As New GenTypeDef.PointXYZ

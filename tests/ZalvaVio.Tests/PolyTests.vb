@@ -215,6 +215,15 @@ Public Class Poly3dTests
     Assert.Equal({New Point3d(0, -2, 0), New Point3d(12, -2, 0), New Point3d(12, 10, 0)}, Pts.Select(Function(P) New Point3d(Math.Round(P.X, 6), Math.Round(P.Y, 6), P.Z)))
   End Sub
 
+  ''' <summary>PlnDrwMid: one pair is too few; two pairs give a 3D polyline through their midpoints.</summary>
+  <Fact>
+  Public Sub DrawMidwayJoinsTheMidpoints()
+    Dim Dwg As New NodeDrawing
+    Assert.Contains("DS> Two pairs of points at least are needed", Drawing.Feed("0,0,0" & vbLf & "0,4,2" & vbLf & vbLf, AddressOf PolyCmdUtils.DrawMidway))
+    Drawing.Feed("0,0,0" & vbLf & "0,4,2" & vbLf & "10,0,4" & vbLf & "10,4,4" & vbLf & vbLf, AddressOf PolyCmdUtils.DrawMidway)
+    Assert.Equal({New Point3d(0, 2, 1), New Point3d(10, 2, 4)}, Dwg.Poly3dPoints.Single)
+  End Sub
+
   ''' <summary>PlnCnvNod: nodes alone give the message; with the polyline it becomes a 3D one at 0, 5 and 7.</summary>
   <Fact>
   Public Sub ConvertByNodesTakesTheirElevations()
