@@ -290,6 +290,102 @@ Public Module PolyCmdUtils
         End Using
     End Sub
 
+    ''' <summary>
+    ''' PlnCnvInt: each polyline selected is replaced by a 3D polyline with a vertex where it crosses a contour (line or
+    ''' polyline, at its elevation); its own vertices take the elevation interpolated along its length between crossings.
+    ''' </summary>
+    Public Sub ConvTo3dByIsect()
+        SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
+        Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "POLYLINE,LWPOLYLINE"))
+        SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines to convert ...")
+        Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
+        If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
+        Filtlist(0) = New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "LINE,POLYLINE,LWPOLYLINE")
+        SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Contours ...")
+        Dim PrConRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
+        If PrConRes.Status <> PromptStatus.OK Then Exit Sub
+
+        ' Every contour as its straight pieces.
+        Dim ConSeg As New List(Of Point3d())
+        Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            For Each Sid As ObjectId In PrConRes.Value.GetObjectIds
+                Dim Ent As Entity = Tx.GetObject(Sid, OpenMode.ForRead)
+                If TypeOf Ent Is Line Then
+                    ConSeg.Add({CType(Ent, Line).StartPoint, CType(Ent, Line).EndPoint})
+                Else
+                    Dim ConDat As New GenTypeDef.DsPolylineX
+                    If Not GenOther.PolyGetX(Sid.Handle.Value, ConDat) Then Continue For
+                    Dim ConCnt As Integer = ConDat.VtxPts.Length
+                    For I As Integer = 0 To If(ConDat.Closed, ConCnt - 1, ConCnt - 2)
+                        ConSeg.Add({O2N(ConDat.VtxPts(I)), O2N(ConDat.VtxPts((I + 1) Mod ConCnt))})
+                    Next
+                End If
+            Next
+            Tx.Commit()
+        End Using
+
+        Dim CnvCnt As Integer = 0
+        For Each Sid As ObjectId In PrSelRes.Value.GetObjectIds
+            Dim PlnDat As New GenTypeDef.DsPolylineX
+            If Not GenOther.PolyGetX(Sid.Handle.Value, PlnDat) Then Continue For
+            Dim VtxCnt As Integer = PlnDat.VtxPts.Length
+            ' Stations along the polyline: its vertices (no elevation yet, NaN) and the crossings (with one).
+            Dim Sta As New List(Of Tuple(Of Double, Point3d))
+            Dim StaDis As Double = 0
+            For I As Integer = 0 To If(PlnDat.Closed, VtxCnt - 1, VtxCnt - 2)
+                Dim P1 As GenTypeDef.PointXYZ = PlnDat.VtxPts(I), P2 As GenTypeDef.PointXYZ = PlnDat.VtxPts((I + 1) Mod VtxCnt)
+                Dim SegLen As Double = GenMath.DistanceX(P1, P2)
+                Sta.Add(Tuple.Create(StaDis, New Point3d(P1.X, P1.Y, Double.NaN)))
+                For Each Con As Point3d() In ConSeg
+                    Dim Dx As Double = P2.X - P1.X, Dy As Double = P2.Y - P1.Y
+                    Dim Ex As Double = Con(1).X - Con(0).X, Ey As Double = Con(1).Y - Con(0).Y
+                    Dim Den As Double = Dx * Ey - Dy * Ex
+                    If Den = 0 Then Continue For
+                    Dim ParA As Double = ((Con(0).X - P1.X) * Ey - (Con(0).Y - P1.Y) * Ex) / Den
+                    Dim ParB As Double = ((Con(0).X - P1.X) * Dy - (Con(0).Y - P1.Y) * Dx) / Den
+                    ' A crossing at the segment's end is taken once, by the next segment.
+                    If ParA >= 0 AndAlso ParA < 1 AndAlso ParB >= 0 AndAlso ParB <= 1 Then
+                        Sta.Add(Tuple.Create(StaDis + ParA * SegLen, New Point3d(P1.X + ParA * Dx, P1.Y + ParA * Dy, Con(0).Z + ParB * (Con(1).Z - Con(0).Z))))
+                    End If
+                Next
+                StaDis += SegLen
+            Next
+            If Not PlnDat.Closed Then Sta.Add(Tuple.Create(StaDis, New Point3d(PlnDat.VtxPts(VtxCnt - 1).X, PlnDat.VtxPts(VtxCnt - 1).Y, Double.NaN)))
+            Dim Crs As List(Of Tuple(Of Double, Point3d)) = Sta.Where(Function(T) Not Double.IsNaN(T.Item2.Z)).ToList
+            If Crs.Count = 0 Then
+                SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polyline crosses no contour", True)
+                Continue For
+            End If
+            Dim NewPts As New List(Of Point3d)
+            For Each T As Tuple(Of Double, Point3d) In Sta.OrderBy(Function(S) S.Item1)
+                Dim StaZ As Double = T.Item2.Z
+                If Double.IsNaN(StaZ) Then
+                    Dim Bef As Tuple(Of Double, Point3d) = Crs.LastOrDefault(Function(C) C.Item1 <= T.Item1)
+                    Dim Aft As Tuple(Of Double, Point3d) = Crs.FirstOrDefault(Function(C) C.Item1 >= T.Item1)
+                    If Bef Is Nothing Then
+                        StaZ = Aft.Item2.Z
+                    ElseIf Aft Is Nothing OrElse Aft.Item1 = Bef.Item1 Then
+                        StaZ = Bef.Item2.Z
+                    Else
+                        StaZ = Bef.Item2.Z + (T.Item1 - Bef.Item1) / (Aft.Item1 - Bef.Item1) * (Aft.Item2.Z - Bef.Item2.Z)
+                    End If
+                End If
+                NewPts.Add(New Point3d(T.Item2.X, T.Item2.Y, StaZ))
+            Next
+            Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+                Dim OldEnt As Entity = Tx.GetObject(Sid, OpenMode.ForWrite)
+                Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, NewPts)
+                NewPl3.Closed = PlnDat.Closed
+                NewPl3.SetPropertiesFrom(OldEnt)
+                OldEnt.Erase()
+                Tx.Commit()
+            End Using
+            CnvCnt += 1
+        Next
+        SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polylines converted: " & CnvCnt, True)
+    End Sub
+
     ''' <summary>One polyline picked and read; false when the pick is cancelled or wrong.</summary>
     Private Function PickPoly(ByRef PlnDat As GenTypeDef.DsPolylineX) As Boolean
         Dim Ent As Long = 0 : Dim XYZ As New GenTypeDef.PointXYZ

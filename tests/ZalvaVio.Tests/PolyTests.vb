@@ -224,6 +224,23 @@ Public Class Poly3dTests
     Assert.Equal({New Point3d(0, 2, 1), New Point3d(10, 2, 4)}, Dwg.Poly3dPoints.Single)
   End Sub
 
+  ''' <summary>PlnCnvInt: contours at 2 (x=5, a line) and 4 (x=10, crossing the second side's start) give vertices; the ends take the nearest crossing, (10,10) stays at 4.</summary>
+  <Fact>
+  Public Sub ConvertByIntersectionsInterpolates()
+    Dim Dwg As New NodeDrawing
+    Dim ConIds As New List(Of ObjectId), FarId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      ConIds.Add(Ms.AppendEntity(New Line(New Point3d(5, -5, 2), New Point3d(5, 5, 2))))
+      ConIds.Add(Ms.AppendEntity(New Line(New Point3d(8, 2, 4), New Point3d(12, 2, 4))))
+      FarId = Ms.AppendEntity(New Line(New Point3d(20, 20, 1), New Point3d(30, 20, 1)))
+      Tr.Commit()
+    End Using
+    Assert.Contains("DS> Polyline crosses no contour", Drawing.Feed(Dwg.PlId.Handle.ToString & vbLf & Dwg.CircleId.Handle.ToString & " " & FarId.Handle.ToString & vbLf, AddressOf PolyCmdUtils.ConvTo3dByIsect))
+    Drawing.Feed(Dwg.PlId.Handle.ToString & vbLf & String.Join(" ", ConIds.Select(Function(I) I.Handle.ToString)) & vbLf, AddressOf PolyCmdUtils.ConvTo3dByIsect)
+    Assert.Equal({New Point3d(0, 0, 2), New Point3d(5, 0, 2), New Point3d(10, 0, 2 + 2 * 5 / 7.0), New Point3d(10, 2, 4), New Point3d(10, 10, 4)}, Dwg.Poly3dPoints.Single)
+  End Sub
+
   ''' <summary>PlnCnvNod: nodes alone give the message; with the polyline it becomes a 3D one at 0, 5 and 7.</summary>
   <Fact>
   Public Sub ConvertByNodesTakesTheirElevations()
