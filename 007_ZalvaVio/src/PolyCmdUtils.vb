@@ -386,6 +386,40 @@ Public Module PolyCmdUtils
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polylines converted: " & CnvCnt, True)
     End Sub
 
+    ''' <summary>PlnProWid: the 2D polylines selected taper from the start width to the end width, each vertex's width in proportion to its distance along the polyline.</summary>
+    Public Sub Proportional()
+        SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
+        SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines ...")
+        Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "LWPOLYLINE"))
+        Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
+        If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
+        Dim WidBeg As Double = 0, WidEnd As Double = 1
+        If Not AcdApp.PmtGetReal("DS> Start width: ", WidBeg, WidBeg) Then Exit Sub
+        If Not AcdApp.PmtGetReal("DS> End width: ", WidEnd, WidEnd) Then Exit Sub
+        If WidBeg < 0 OrElse WidEnd < 0 Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Widths cannot be negative", True)
+            Exit Sub
+        End If
+        For Each Sid As ObjectId In PrSelRes.Value.GetObjectIds
+            Dim PlnDat As New GenTypeDef.DsPolylineX
+            If Not GenOther.PolyGetX(Sid.Handle.Value, PlnDat) Then Continue For
+            Dim VtxCnt As Integer = PlnDat.VtxPts.Length
+            Dim SegCnt As Integer = If(PlnDat.Closed, VtxCnt, VtxCnt - 1)
+            Dim StaLst As New List(Of Double) From {0}
+            For I As Integer = 0 To SegCnt - 1
+                StaLst.Add(StaLst(I) + GenMath.DistanceX(PlnDat.VtxPts(I), PlnDat.VtxPts((I + 1) Mod VtxCnt)))
+            Next
+            Dim TotLen As Double = StaLst(SegCnt)
+            If TotLen = 0 Then Continue For
+            For I As Integer = 0 To SegCnt - 1
+                PlnDat.WidBeg(I) = WidBeg + (WidEnd - WidBeg) * StaLst(I) / TotLen
+                PlnDat.WidEnd(I) = WidBeg + (WidEnd - WidBeg) * StaLst(I + 1) / TotLen
+            Next
+            GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
+        Next
+    End Sub
+
     ''' <summary>One polyline picked and read; false when the pick is cancelled or wrong.</summary>
     Private Function PickPoly(ByRef PlnDat As GenTypeDef.DsPolylineX) As Boolean
         Dim Ent As Long = 0 : Dim XYZ As New GenTypeDef.PointXYZ

@@ -282,6 +282,19 @@ Public Class PolyDrawTests
     Assert.Equal(New Point2d(0, 0), Pl.GetPoint2dAt(2))
   End Sub
 
+  ''' <summary>PlnProWid: a negative width is refused; the open square (30 long) tapers 0 to 3, a width of 1 at its second vertex.</summary>
+  <Fact>
+  Public Sub ProportionalTapersTheWidth()
+    Dim Dwg As New Drawing
+    Dim OpnId As ObjectId = Square(Dwg, False)
+    Assert.Contains("DS> Widths cannot be negative", Drawing.Feed(OpnId.Handle.ToString & vbLf & "-1" & vbLf & "3" & vbLf, AddressOf PolyCmdUtils.Proportional))
+    Drawing.Feed(OpnId.Handle.ToString & " " & Dwg.LineId.Handle.ToString & vbLf & "0" & vbLf & "3" & vbLf, AddressOf PolyCmdUtils.Proportional)
+    Dim Pl As Polyline = Dwg.Open(Of Polyline)(OpnId)
+    Assert.Equal(0, Pl.GetStartWidthAt(0))
+    Assert.Equal(1, Pl.GetEndWidthAt(0), 9)
+    Assert.Equal(3, Pl.GetEndWidthAt(2), 9)
+  End Sub
+
   ''' <summary>PlnFilMul: the closed square with radius 2 gets four quarter arcs (bulge tan 22.5 deg, turning left); a radius of 6 is too big for sides of 10.</summary>
   <Fact>
   Public Sub FilletRoundsEveryCorner()
