@@ -22,19 +22,18 @@ PY
 }
 for a in update zalvavio; do
   [ -f "$out/$a.xml" ] || { echo "no results for $a"; exit 1; }
-  args=()
-  for m in $(failed "$out/$a.xml"); do args+=(-method "$m"); done
-  if [ ${#args[@]} -gt 0 ]; then
-    dll=$([ $a = update ] && echo tests/update.Tests/bin/Debug/net48/update.Tests.dll || echo tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll)
-    echo "running again: ${args[*]}"
-    run "$dll" "${args[@]}" -xml "$out/$a.retry.xml"
-  fi
+  dll=$([ $a = update ] && echo tests/update.Tests/bin/Debug/net48/update.Tests.dll || echo tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll)
+  n=0
+  for m in $(failed "$out/$a.xml"); do
+    n=$((n+1)); echo "running again: $m"
+    run "$dll" -method "$m" -xml "$out/$a.retry$n.xml"
+  done
 done
 python3 - "$out" <<'PY'
 import sys, os, xml.etree.ElementTree as ET
 d = sys.argv[1]; res = {}
 for a in ("update", "zalvavio"):
-    for f in (a + ".xml", a + ".retry.xml"):
+    for f in [a + ".xml"] + sorted(x for x in os.listdir(d) if x.startswith(a + ".retry")):
         p = os.path.join(d, f)
         if os.path.exists(p):
             for t in ET.parse(p).getroot().iter("test"):

@@ -91,7 +91,7 @@ Public Class AnnTests
   Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form), Optional Kind As String = "")
     Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
     AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal AndAlso (Kind = "" OrElse F.GetType.Name = Kind))
+                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) Not F.IsDisposed AndAlso F.Visible AndAlso F.Modal AndAlso (Kind = "" OrElse F.GetType.Name = Kind))
                            If Dlg Is Nothing Then Return
                            Tmr.Stop()
                            OnDlg(Dlg)
@@ -304,23 +304,29 @@ Public Class AnnTests
 
   ''' <summary>Answers a file dialog (Mono's own form): the file name typed in, then Open or Save.</summary>
   Private Shared Sub AnswerFile(Dlg As System.Windows.Forms.Form, FilNam As String)
-    ' The dialog fills its lists after it shows: let it settle before typing the name.
-    Dim Until As Date = Now.AddMilliseconds(300)
-    While Now < Until
+    ' The dialog fills its controls after it shows: wait (up to 10 s) until its name box and button stand.
+    Dim Until As Date = Now.AddSeconds(10)
+    Do
       System.Windows.Forms.Application.DoEvents()
-      Threading.Thread.Sleep(20)
-    End While
-    Dim All As New List(Of System.Windows.Forms.Control)
-    Dim Walk As Action(Of System.Windows.Forms.Control) = Nothing
-    Walk = Sub(C)
-             All.Add(C)
-             For Each Ch As System.Windows.Forms.Control In C.Controls
-               Walk(Ch)
-             Next
-           End Sub
-    Walk(Dlg)
-    All.OfType(Of System.Windows.Forms.ComboBox).First(Function(C) C.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown AndAlso C.GetType Is GetType(System.Windows.Forms.ComboBox)).Text = FilNam
-    All.OfType(Of System.Windows.Forms.Button).First(Function(B) B.Text = "Save" OrElse B.Text = "Open").PerformClick()
+      Threading.Thread.Sleep(50)
+      Dim All As New List(Of System.Windows.Forms.Control)
+      Dim Walk As Action(Of System.Windows.Forms.Control) = Nothing
+      Walk = Sub(C)
+               All.Add(C)
+               For Each Ch As System.Windows.Forms.Control In C.Controls
+                 Walk(Ch)
+               Next
+             End Sub
+      Walk(Dlg)
+      Dim Box = All.OfType(Of System.Windows.Forms.ComboBox).FirstOrDefault(Function(C) C.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown AndAlso C.GetType Is GetType(System.Windows.Forms.ComboBox))
+      Dim Btn = All.OfType(Of System.Windows.Forms.Button).FirstOrDefault(Function(B) B.Text = "Save" OrElse B.Text = "Open")
+      If Box IsNot Nothing AndAlso Btn IsNot Nothing AndAlso Btn.IsHandleCreated Then
+        Box.Text = FilNam
+        Btn.PerformClick()
+        Return
+      End If
+    Loop While Now < Until
+    Throw New TimeoutException("file dialog not ready")
   End Sub
 
   ''' <summary>MtxExtLnk: the text is written to the file chosen and linked to it.</summary>
