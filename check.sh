@@ -12,8 +12,12 @@ pkgs=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 xunit="$pkgs/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 out=$(mktemp -d)
 run() { timeout 1500 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$xunit" "$@" || true; }
-run tests/update.Tests/bin/Debug/net48/update.Tests.dll -xml "$out/update.xml"
-run tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll -xml "$out/zalvavio.xml"
+# A run that left no results (the virtual screen didn't start) is made once more.
+for a in update zalvavio; do
+  dll=$([ $a = update ] && echo tests/update.Tests/bin/Debug/net48/update.Tests.dll || echo tests/ZalvaVio.Tests/bin/Debug/net48/ZalvaVio.Tests.dll)
+  run "$dll" -xml "$out/$a.xml"
+  [ -f "$out/$a.xml" ] || run "$dll" -xml "$out/$a.xml"
+done
 failed() { python3 - "$1" <<'PY'
 import sys, xml.etree.ElementTree as ET
 for t in ET.parse(sys.argv[1]).getroot().iter("test"):
