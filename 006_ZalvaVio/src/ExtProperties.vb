@@ -235,7 +235,7 @@ Public Module ExtProperties
         Dim PrpDic As New Dictionary(Of String, Object)
         ' Must stay the first entry. GetDataSet makes it column 0 of each table, and
         ' PutDataSet skips that position.
-        PrpDic.Add("Handle|S|RO", OidVal.HandleString)
+        PrpDic.Add("Handle|S|RO", HandleString(OidVal))
         '*****************************************************
         Select Case ObjCls
             Case "AcDbArc"

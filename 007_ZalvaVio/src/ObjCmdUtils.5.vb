@@ -13,7 +13,7 @@ Partial Public Module ObjCmdUtils
         Dim selTV As New List(Of TypedValue)
         ' All accepted types go in one comma-separated Text value. Anything outside this list
         ' never reaches the flattening loop.
-        selTV.Add(New TypedValue(LispDataType.Text, "3DFACE,ARC,CIRCLE,DIMENSION,ELLIPSE,HATCH,IMAGE,INSERT,LEADER,LINE,LWPOLYLINE,MESH,MULTILEADER,MLINE,MTEXT,POINT,POLYLINE,REGION,SOLID,SPLINE,ACAD_TABLE,TEXT,TOLERANCE,TRACE"))
+        selTV.Add(New TypedValue(DxfCode.Start, "3DFACE,ARC,CIRCLE,DIMENSION,ELLIPSE,HATCH,IMAGE,INSERT,LEADER,LINE,LWPOLYLINE,MESH,MULTILEADER,MLINE,MTEXT,POINT,POLYLINE,REGION,SOLID,SPLINE,ACAD_TABLE,TEXT,TOLERANCE,TRACE"))
         Dim selFilter As New SelectionFilter(selTV.ToArray)
         Dim selRes As PromptSelectionResult = ActEdt.GetSelection(selFilter)
         If selRes.Status <> Bricscad.EditorInput.PromptStatus.OK Then Exit Sub
