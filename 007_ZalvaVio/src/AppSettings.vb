@@ -112,11 +112,11 @@ Partial Public Class AppSettings
     Friend WithEvents HtmImg As System.Windows.Forms.NumericUpDown
 
     ''' <summary>
-    ''' A Dim at class level is Private. These Strings are Nothing until they are assigned, and the
-    ''' Booleans start as False.
+    ''' A Dim at class level is Private. These Strings are Nothing until they are assigned; IsInit
+    ''' starts True (the form is loading) and VarChg False.
     ''' </summary>
     Dim AppPth As String
-    Dim IsInit As Boolean
+    Dim IsInit As Boolean = True
     Dim VarFil As String
     Dim VarChg As Boolean
 End Class

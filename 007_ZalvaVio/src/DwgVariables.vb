@@ -68,4 +68,21 @@ Public Module DwgVariables
         Return RetLst
     End Function
 
+    ''' <summary>
+    ''' The system variables that the host answers for, in name order, with their properties (the
+    ''' drawing variables above that the host knows). Returns a new dictionary on each call.
+    ''' </summary>
+    Public Function GetSysVarNames() As Dictionary(Of String, VariableProperties)
+        Dim RetLst As New Dictionary(Of String, VariableProperties)
+        For Each KVP As KeyValuePair(Of String, VariableProperties) In GetDbsVarNames()
+            Try
+                Bricscad.ApplicationServices.Application.GetSystemVariable(KVP.Key)
+            Catch ex As Teigha.Runtime.Exception
+                Continue For
+            End Try
+            RetLst.Add(KVP.Key, KVP.Value)
+        Next
+        Return RetLst
+    End Function
+
 End Module

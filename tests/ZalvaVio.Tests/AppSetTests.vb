@@ -1,0 +1,203 @@
+' Issue 17: the settings dialog (GenSysDef), the about box (AboutZalvaVio) and the quick keys
+' editor (GenQuiKey). Each dialog is made as its command makes it (behind the licence gate), shown
+' (not modal: its Load runs), its controls set and its OK button clicked. The registry keys and
+' the files beside the plug-in that a test touches are put back afterwards.
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Microsoft.Win32
+Imports ZalvaVio
+
+Public Class AppSetTests
+  Private Shared ReadOnly DllDir As String = Path.GetDirectoryName(GetType(AppSettings).Assembly.Location)
+
+  Private Shared Function Ctl(Of T As Control)(Frm As Control, Nam As String) As T
+    Return CType(Frm.Controls.Find(Nam, True).First, T)
+  End Function
+  Private Shared Function Reg(Grp As String, Key As String) As Object
+    Return DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", Grp, Key, Nothing)
+  End Function
+
+  ''' <summary>Runs the action, then puts back the settings' registry groups and the files named as they were.</summary>
+  Private Shared Sub Kept(Files() As String, Act As Action)
+    Dim Keys As New Dictionary(Of String, Dictionary(Of String, Tuple(Of Object, RegistryValueKind)))
+    For Each Grp As String In {"AppGenSet", "Hover"}
+      Dim Vals As New Dictionary(Of String, Tuple(Of Object, RegistryValueKind))
+      Using K As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\AlreMex\ZalvaVio\" & Grp)
+        For Each Nam As String In K.GetValueNames
+          Vals(Nam) = Tuple.Create(K.GetValue(Nam), K.GetValueKind(Nam))
+        Next
+      End Using
+      Keys(Grp) = Vals
+    Next
+    Dim Old As New Dictionary(Of String, Byte())
+    For Each Fil As String In Files
+      If File.Exists(Fil) Then Old(Fil) = File.ReadAllBytes(Fil)
+    Next
+    Try
+      Act()
+    Finally
+      For Each Grp As String In Keys.Keys
+        Using K As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\AlreMex\ZalvaVio\" & Grp)
+          For Each Nam As String In K.GetValueNames
+            If Not Keys(Grp).ContainsKey(Nam) Then K.DeleteValue(Nam)
+          Next
+          For Each Pair In Keys(Grp)
+            K.SetValue(Pair.Key, Pair.Value.Item1, Pair.Value.Item2)
+          Next
+        End Using
+      Next
+      For Each Fil As String In Files
+        If Old.ContainsKey(Fil) Then File.WriteAllBytes(Fil, Old(Fil)) Else File.Delete(Fil)
+      Next
+    End Try
+  End Sub
+
+  ''' <summary>The text of the message box that the action shows (closed as soon as seen).</summary>
+  Private Shared Function MessageOf(Act As Action) As String
+    Dim Msg As String = ""
+    Dim Tmr As New Timer With {.Interval = 50}
+    AddHandler Tmr.Tick, Sub()
+                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal)
+                           If Dlg Is Nothing Then Return
+                           Tmr.Stop()
+                           Msg = CStr(Dlg.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dlg))
+                           Dlg.Close()
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Stop() : Tmr.Dispose()
+    End Try
+    Return Msg
+  End Function
+
+  ''' <summary>GenSysDef: the dialog opens with the saved settings and command layers; OK writes the changed ones back to the keys and file that AppStartup reads.</summary>
+  <Fact>
+  Public Sub GenSysDefOpensAndSavesSettings()
+    Dim Dwg As New Drawing
+    Dim CmdFil As String = Path.Combine(DllDir, "Data", "CmdLayer.dat")
+    Kept({CmdFil}, Sub()
+                     Directory.CreateDirectory(Path.GetDirectoryName(CmdFil))
+                     File.WriteAllLines(CmdFil, {"LINE¦Lines"}, Text.Encoding.Default)
+                     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaLogMod", True)
+                     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "IsoMth", 2)
+                     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaSavCnt", "75")
+                     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaZomExt", False)
+                     Using Frm As New AppSettings
+                       Frm.Show()
+                       Dim CmdGrd As DataGridView = Ctl(Of DataGridView)(Frm, "CmdGrd")
+                       Assert.True(Frm.ReaLogMod.Checked)
+                       Assert.True(Ctl(Of RadioButton)(Frm, "LayOff").Checked)
+                       Assert.Equal("75", Frm.ReaSavCnt.Text)
+                       Assert.Equal("Lines", CStr(CmdGrd(1, 0).Value))
+                       Frm.ReaZomExt.Checked = True
+                       Frm.CmdTog.Checked = True
+                       Ctl(Of RadioButton)(Frm, "LayFrz").Checked = True
+                       CmdGrd.Rows.Add("CIRCLE", "Circles")
+                       Frm.ReaSavCnt.Text = "120"
+                       Frm.Accept.PerformClick()
+                       Assert.True(Frm.IsDisposed)
+                     End Using
+                     Assert.True(CBool(Reg("AppGenSet", "ReaZomExt")))
+                     Assert.True(CBool(Reg("AppGenSet", "ReaLogMod")))
+                     Assert.Equal("1", CStr(Reg("AppGenSet", "ReaCmdLay")))
+                     Assert.Equal(1, CInt(Reg("AppGenSet", "IsoMth")))
+                     Assert.Equal("120", CStr(Reg("AppGenSet", "ReaSavCnt")))
+                     Assert.Equal({"LINE¦Lines", "CIRCLE¦Circles"}, File.ReadAllLines(CmdFil, Text.Encoding.Default))
+                   End Sub)
+  End Sub
+
+  ''' <summary>A save count outside 5..500 is refused with the message and the saved count stays.</summary>
+  <Fact>
+  Public Sub GenSysDefRefusesCommandCountOutOfRange()
+    Dim Dwg As New Drawing
+    Kept({}, Sub()
+               DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaSavCnt", "50")
+               Using Frm As New AppSettings
+                 Frm.Show()
+                 Frm.ReaSavCnt.Text = "501"
+                 Assert.Equal("Invalid Command Count, Entry Ignored!", MessageOf(AddressOf Frm.Accept.PerformClick))
+               End Using
+               Assert.Equal("50", CStr(Reg("AppGenSet", "ReaSavCnt")))
+             End Sub)
+  End Sub
+
+  ''' <summary>The variable list offers only the variables that can be set; a changed grid rewrites zalvavio.vsf.</summary>
+  <Fact>
+  Public Sub GenSysDefListsWritableVariablesAndRewritesFile()
+    Dim Dwg As New Drawing
+    Dim VsfFil As String = Path.Combine(DllDir, "Data", "zalvavio.vsf")
+    Kept({VsfFil}, Sub()
+                     Directory.CreateDirectory(Path.GetDirectoryName(VsfFil))
+                     File.WriteAllLines(VsfFil, {"ORTHOMODE¦1"}, Text.Encoding.Default)
+                     Using Frm As New AppSettings
+                       Frm.Show()
+                       Dim VarGrd As DataGridView = Ctl(Of DataGridView)(Frm, "VarGrd")
+                       Dim Names() As String = CType(VarGrd.Columns("_Variable"), DataGridViewComboBoxColumn).Items.Cast(Of String).ToArray
+                       Assert.Contains("CLAYER", Names)
+                       Assert.DoesNotContain("EXTMIN", Names)
+                       Assert.Equal("ORTHOMODE", CStr(VarGrd(0, 0).Value))
+                       VarGrd(1, 0).Value = "0"
+                       Frm.LodVar.Checked = True
+                       Frm.Accept.PerformClick()
+                     End Using
+                     Assert.Equal("1", CStr(Reg("AppGenSet", "LodVar")))
+                     Assert.Equal({"ORTHOMODE¦0"}, File.ReadAllLines(VsfFil, Text.Encoding.Default))
+                   End Sub)
+  End Sub
+
+  ''' <summary>AboutZalvaVio: the about box shows the plug-in's name and file version; OK closes it.</summary>
+  <Fact>
+  Public Sub AboutShowsVersion()
+    Dim Dwg As New Drawing
+    Dim Ver As String = FileVersionInfo.GetVersionInfo(GetType(AppAbout).Assembly.Location).FileVersion
+    Using Frm As New AppAbout
+      Frm.Show()
+      Assert.Equal("ZalvaVio", Ctl(Of Label)(Frm, "PrdNam").Text)
+      Assert.Equal("Version " & Ver, Ctl(Of Label)(Frm, "FilVer").Text)
+      Ctl(Of Button)(Frm, "OKButton").PerformClick()
+      Assert.True(Frm.IsDisposed)
+    End Using
+  End Sub
+
+  ''' <summary>GenQuiKey: the aliases load from quiksrc.dat; OK keeps them in quikusr.dat and writes quikrun.lsp, where a
+  ''' plug-in command (found by its CommandMethod attribute) is run as a command and any other as a lisp call; then loads it.</summary>
+  <Fact>
+  Public Sub GenQuiKeyListsAndWritesAliases()
+    Dim Dwg As New Drawing
+    Dim Src As String = Path.Combine(DllDir, "quiksrc.dat"), Usr As String = Path.Combine(DllDir, "quikusr.dat"), Lsp As String = Path.Combine(DllDir, "quikrun.lsp")
+    Kept({Src, Usr, Lsp}, Sub()
+                            File.Delete(Usr)
+                            File.WriteAllLines(Src, {"2", "ZS", "ScaleXYZ", "Scale by axes", "ML", "MOVE L", "Move last"})
+                            Dim Out As String = Drawing.Feed("", Sub()
+                                                                  Using Frm As New QuickKeys
+                                                                    Frm.Show()
+                                                                    Assert.Contains("quiksrc.dat", Frm.Text)
+                                                                    Assert.Equal(2, Ctl(Of DataGridView)(Frm, "PrcGrd").RowCount)
+                                                                    Ctl(Of Button)(Frm, "Accept").PerformClick()
+                                                                  End Using
+                                                                  CadHost.Host.Execute("(princ)")
+                                                                End Sub)
+                            Assert.Equal({"2", "ZS", "ScaleXYZ", "Scale by axes", "ML", "MOVE L", "Move last"}, File.ReadAllLines(Usr))
+                            Dim Run As String = File.ReadAllText(Lsp).Replace(vbCr, "")
+                            Assert.Contains("(defun C:ZS ()" & vbLf & "  (command ""ScaleXYZ"")", Run)
+                            Assert.Contains("(defun C:ML ()" & vbLf & "  (c:MOVE L)", Run)
+                            Assert.Contains("Command: (load ""quikrun"")(princ)", Out)
+                          End Sub)
+  End Sub
+
+  ''' <summary>With neither alias file beside the plug-in the editor says so and OK is off.</summary>
+  <Fact>
+  Public Sub GenQuiKeyWithoutSourceFile()
+    Dim Dwg As New Drawing
+    Dim Src As String = Path.Combine(DllDir, "quiksrc.dat"), Usr As String = Path.Combine(DllDir, "quikusr.dat")
+    Kept({Src, Usr}, Sub()
+                       File.Delete(Src) : File.Delete(Usr)
+                       Using Frm As New QuickKeys
+                         Assert.Equal("Quick Keys Source File Not Found! ", MessageOf(AddressOf Frm.Show))
+                         Assert.False(Ctl(Of Button)(Frm, "Accept").Enabled)
+                       End Using
+                     End Sub)
+  End Sub
+End Class
