@@ -123,7 +123,8 @@ Public Class AppSetTests
              End Sub)
   End Sub
 
-  ''' <summary>The variable list offers only the variables that can be set; a changed grid rewrites zalvavio.vsf.</summary>
+  ''' <summary>Opened at a page (as HovSet opens it), the dialog shows that page; the variable list offers only the variables
+  ''' that can be set; a changed grid rewrites zalvavio.vsf.</summary>
   <Fact>
   Public Sub GenSysDefListsWritableVariablesAndRewritesFile()
     Dim Dwg As New Drawing
@@ -131,8 +132,11 @@ Public Class AppSetTests
     Kept({VsfFil}, Sub()
                      Directory.CreateDirectory(Path.GetDirectoryName(VsfFil))
                      File.WriteAllLines(VsfFil, {"ORTHOMODE¦1"}, Text.Encoding.Default)
+                     AppSupport.FrmOpt = "PagVariables"
                      Using Frm As New AppSettings
                        Frm.Show()
+                       Assert.Equal("PagVariables", Ctl(Of TabControl)(Frm, "TabCon").SelectedTab.Name)
+                       Assert.Equal("", AppSupport.FrmOpt)
                        Dim VarGrd As DataGridView = Ctl(Of DataGridView)(Frm, "VarGrd")
                        Dim Names() As String = CType(VarGrd.Columns("_Variable"), DataGridViewComboBoxColumn).Items.Cast(Of String).ToArray
                        Assert.Contains("CLAYER", Names)
