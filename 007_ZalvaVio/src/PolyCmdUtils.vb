@@ -420,6 +420,95 @@ Public Module PolyCmdUtils
         Next
     End Sub
 
+    ''' <summary>PlnPrjVtx: each vertex of the polyline picked takes the elevation of the surface selected straight above or below it; a vertex off the surface keeps its own.</summary>
+    Public Sub Project()
+        Dim PlnDat As New GenTypeDef.DsPolylineX
+        If Not PickPoly(PlnDat) Then Exit Sub
+        Dim SurNam As String = Surfaces.EditorSelect
+        If Not DotNetSupp.GenStrings.IsValid(SurNam) Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> No Surfaces or Invalid Surface Selected !!!", True)
+            Exit Sub
+        End If
+        ' The vertical through each vertex runs from above the surface's extents to below them.
+        Dim MinPnt As New GenTypeDef.PointXYZ, MaxPnt As New GenTypeDef.PointXYZ
+        If Not GenOther.ObjBoundingBoxX(System.Convert.ToInt64(SurNam, 16), MinPnt, MaxPnt) Then Exit Sub
+        Dim OffCnt As Integer = 0
+        For I As Integer = 0 To UBound(PlnDat.VtxPts)
+            Dim Vtx As GenTypeDef.PointXYZ = PlnDat.VtxPts(I)
+            Dim SurPnt As Point3d = Surfaces.Intersection(SurNam, New Point3d(Vtx.X, Vtx.Y, MaxPnt.Z + 1), New Point3d(Vtx.X, Vtx.Y, MinPnt.Z - 1))
+            If Not Double.IsNaN(SurPnt.Z) Then PlnDat.VtxPts(I).Z = SurPnt.Z Else OffCnt += 1
+        Next
+        If OffCnt > 0 Then SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Vertices off the surface: " & OffCnt, True)
+        ElevUpdate(PlnDat)
+    End Sub
+
+    ''' <summary>PlnPrpSla: the polyline picked slopes evenly from the start elevation to the end elevation given, each vertex's elevation in proportion to its distance along the polyline in plan.</summary>
+    Public Sub Slant()
+        Dim PlnDat As New GenTypeDef.DsPolylineX
+        If Not PickPoly(PlnDat) Then Exit Sub
+        Dim LstIdx As Integer = UBound(PlnDat.VtxPts)
+        Dim ElvBeg As Double = PlnDat.VtxPts(0).Z, ElvEnd As Double = PlnDat.VtxPts(LstIdx).Z
+        If Not AcdApp.PmtGetReal("DS> Start elevation: ", ElvBeg, ElvBeg) Then Exit Sub
+        If Not AcdApp.PmtGetReal("DS> End elevation: ", ElvEnd, ElvEnd) Then Exit Sub
+        Dim StaLst As New List(Of Double) From {0}
+        For I As Integer = 1 To LstIdx
+            StaLst.Add(StaLst(I - 1) + GenMath.DistanceX(PlnDat.VtxPts(I - 1), PlnDat.VtxPts(I)))
+        Next
+        If StaLst(LstIdx) = 0 Then
+            SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polyline has no length", True)
+            Exit Sub
+        End If
+        For I As Integer = 0 To LstIdx
+            PlnDat.VtxPts(I).Z = ElvBeg + (ElvEnd - ElvBeg) * StaLst(I) / StaLst(LstIdx)
+        Next
+        ElevUpdate(PlnDat)
+    End Sub
+
+    ''' <summary>PlnSplCom: each spline-fit 3D polyline selected is committed: replaced by a simple 3D polyline through its fit vertices (the curve as shown), its control frame dropped.</summary>
+    Public Sub Commit()
+        SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
+        SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines ...")
+        Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "POLYLINE"))
+        Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
+        If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
+        Dim ComCnt As Integer = 0
+        For Each Sid As ObjectId In PrSelRes.Value.GetObjectIds
+            Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+                Dim OldPl3 As Polyline3d = TryCast(Tx.GetObject(Sid, OpenMode.ForWrite), Polyline3d)
+                If OldPl3 Is Nothing OrElse OldPl3.PolyType = Poly3dType.SimplePoly Then Continue For
+                Dim FitPts As New List(Of Point3d)
+                For Each Vid As ObjectId In OldPl3
+                    Dim Vtx As PolylineVertex3d = Tx.GetObject(Vid, OpenMode.ForRead)
+                    If Vtx.VertexType = Vertex3dType.FitVertex Then FitPts.Add(Vtx.Position)
+                Next
+                Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, FitPts)
+                NewPl3.Closed = OldPl3.Closed
+                NewPl3.SetPropertiesFrom(OldPl3)
+                OldPl3.Erase()
+                Tx.Commit()
+            End Using
+            ComCnt += 1
+        Next
+        SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polylines committed: " & ComCnt, True)
+    End Sub
+
+    ''' <summary>The record's elevations written back: a 3D polyline's in place; a 2D polyline, which holds one elevation only, is replaced by a 3D polyline with its properties (its arcs become chords).</summary>
+    Private Sub ElevUpdate(ByVal PlnDat As GenTypeDef.DsPolylineX)
+        If PlnDat.Type = CByte(GenTypeDef.PlineType.Poly3d) Then
+            GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
+            Exit Sub
+        End If
+        Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            Dim OldEnt As Entity = Tx.GetObject(SupExtDatabase.ActDbs.GetObjectId(False, New Handle(PlnDat.Handle), 0), OpenMode.ForWrite)
+            Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, PlnDat.VtxPts.Select(Function(V) O2N(V)).ToList)
+            NewPl3.Closed = PlnDat.Closed
+            NewPl3.SetPropertiesFrom(OldEnt)
+            OldEnt.Erase()
+            Tx.Commit()
+        End Using
+    End Sub
+
     ''' <summary>One polyline picked and read; false when the pick is cancelled or wrong.</summary>
     Private Function PickPoly(ByRef PlnDat As GenTypeDef.DsPolylineX) As Boolean
         Dim Ent As Long = 0 : Dim XYZ As New GenTypeDef.PointXYZ
