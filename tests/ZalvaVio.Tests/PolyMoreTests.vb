@@ -82,3 +82,33 @@ Public Class PolyMoreTests
     Assert.Equal({New Point3d(0, 0, 0), New Point3d(6, 1, 0), New Point3d(9, 4, 0), New Point3d(10, 10, 0)}, Pl3Points(Dwg).ToArray)
   End Sub
 End Class
+
+''' <summary>ObjMgrDia's dialog (ObjManager), its buttons clicked.</summary>
+Public Class ObjManagerTests
+  ''' <summary>The drawing's objects by type; with no type picked Erase gives its message; the two lines are erased, then the circle selected.</summary>
+  <Fact>
+  Public Sub ManagerErasesAndSelectsByType()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New Line(New Point3d(0, 5, 0), New Point3d(5, 5, 0)))
+      Tr.Commit()
+    End Using
+    Using Frm As New ObjManager
+      Frm.Show()
+      Dim Btn = Function(Nam As String) CType(Frm.Controls.Find(Nam, True).First, System.Windows.Forms.Button)
+      Dim Grd = CType(Frm.Controls.Find("ResGrd", True).First, System.Windows.Forms.DataGridView)
+      Dim Rows = Function() Grd.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Select(Function(R) R.Cells(0).Value & " " & R.Cells(1).Value).ToArray
+      Assert.Equal({"Circle 1", "DBText 1", "Line 2"}, Rows())
+      Grd.ClearSelection()
+      Assert.Contains("DS> No Object Type Selected !!!", Drawing.Feed("", Sub() Btn("ObjErs").PerformClick()))
+      Grd.Rows(2).Selected = True
+      Assert.Contains("DS> Objects Erased: 2", Drawing.Feed("", Sub() Btn("ObjErs").PerformClick()))
+      Assert.Equal({"Circle 1", "DBText 1"}, Rows())
+      Grd.ClearSelection()
+      Grd.Rows(0).Selected = True
+      Drawing.Feed("", Sub() Btn("ObjSel").PerformClick())
+    End Using
+    Assert.True(Dwg.LineId.IsErased)
+    Assert.Equal({Dwg.CircleId}, Dwg.Doc.Editor.SelectImplied().Value.GetObjectIds)
+  End Sub
+End Class
