@@ -295,7 +295,7 @@ TheEnd:
                     ' exported geometry.
                     mTxt.Contents = "\W1.001x;" & mTxt.Contents
                 End If
-                If GenMetafile.ExportWMF(id.ToList, outFile, True) Then
+                If GenMetafile.ExportWMF(SupExtObjectId.ToList(id), outFile, True) Then
                     Dim pos As Point3d = ent.GeometricExtents.UpperLeft
                     Dim newEnts As List(Of ObjectId) = GenMetafile.ImportWMF(ActSpc, outFile)
                     '

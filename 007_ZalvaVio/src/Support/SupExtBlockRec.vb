@@ -367,4 +367,11 @@ Public Module SupExtBlockRec
     AddEntity(BlkRec, NewSpl)
     Return NewSpl
   End Function
+
+  ''' <summary>Draws the object (of this block) beneath all others.</summary>
+  <Extension()>
+  Public Sub MoveToBottom(ByVal BlkRec As BlockTableRecord, ByVal EntOid As ObjectId)
+    Dim DrwOrd As DrawOrderTable = BlkRec.DrawOrderTableId.GetObject(OpenMode.ForWrite)
+    DrwOrd.MoveToBottom(New ObjectIdCollection({EntOid}))
+  End Sub
 End Module

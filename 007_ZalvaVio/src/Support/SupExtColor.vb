@@ -43,4 +43,15 @@ Public Module SupExtColor
   Public Function String2System(ByVal ClrStr As String) As System.Drawing.Color
     Return String2Color(ClrStr).ColorValue
   End Function
+
+  ''' <summary>The index colour (1 to 255) of the host's palette nearest to the system colour (least sum of squared red, green and blue differences).</summary>
+  Public Function ClosestACI(ByVal SysClr As System.Drawing.Color) As Short
+    Dim BstIdx As Short = 7, BstDst As Integer = Integer.MaxValue
+    For Idx As Short = 1 To 255
+      Dim AciClr As System.Drawing.Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByAci, Idx).ColorValue
+      Dim Dst As Integer = (CInt(AciClr.R) - SysClr.R) ^ 2 + (CInt(AciClr.G) - SysClr.G) ^ 2 + (CInt(AciClr.B) - SysClr.B) ^ 2
+      If Dst < BstDst Then BstIdx = Idx : BstDst = Dst
+    Next
+    Return BstIdx
+  End Function
 End Module

@@ -36,4 +36,15 @@ Public Module SupExtEntityExt
   Public Function IsClosed(ByVal CurEnt As Entity) As Boolean
     Return SupExtEntity.IsClosed(CurEnt)
   End Function
+
+  ''' <summary>The entity's public properties, those named in ExlLst left out, in the order its type gives them.</summary>
+  <Extension()>
+  Public Function PropertyList(ByVal CurEnt As Entity, ByVal ExlLst As List(Of String)) As List(Of Reflection.PropertyInfo)
+    Return CurEnt.GetType.GetProperties.Where(Function(Prp) Not ExlLst.Contains(Prp.Name)).ToList
+  End Function
+
+  ''' <summary>True for an outline of points (three corners or more) that ends on its first point again.</summary>
+  Public Function IsClosed(ByVal PntLst As List(Of Teigha.Geometry.Point3d)) As Boolean
+    Return PntLst.Count > 3 AndAlso PntLst(0).IsEqualTo(PntLst(PntLst.Count - 1))
+  End Function
 End Module

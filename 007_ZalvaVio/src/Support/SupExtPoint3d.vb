@@ -353,6 +353,36 @@ Namespace SupExt
         If PntLst.Take(Ind).Any(Function(Pnt) FuzzEquals(Pnt, CurPnt, Not Use2D)) Then PntLst.RemoveAt(Ind) Else Ind += 1
       End While
     End Sub
+
+    ''' <summary>Removes each point that repeats the point before it, in place.</summary>
+    Public Sub PurgeSequential(ByVal PntLst As List(Of Point3d))
+      For Ind As Integer = PntLst.Count - 1 To 1 Step -1
+        If PntLst(Ind).IsEqualTo(PntLst(Ind - 1)) Then PntLst.RemoveAt(Ind)
+      Next
+    End Sub
+
+    ''' <summary>
+    ''' The outline of the points without a closing repeat: a last point within Tol of the first is
+    ''' dropped; RptFst then ends the outline on its first point again.
+    ''' </summary>
+    Public Function Closed(ByVal PntLst As List(Of Point3d), ByVal RptFst As Boolean, ByVal Tol As Double) As List(Of Point3d)
+      Dim RetLst As New List(Of Point3d)(PntLst)
+      If RetLst.Count > 1 AndAlso RetLst(0).DistanceTo(RetLst(RetLst.Count - 1)) <= Tol Then RetLst.RemoveAt(RetLst.Count - 1)
+      If RptFst AndAlso RetLst.Count > 0 Then RetLst.Add(RetLst(0))
+      Return RetLst
+    End Function
+
+    ''' <summary>True for four corners (a closing repeat aside) whose four sides each run along X or along Y: a box square to the axes.</summary>
+    Public Function OrthoBox(ByVal PntLst As List(Of Point3d)) As Boolean
+      Dim Crn As List(Of Point3d) = Closed(PntLst, False, 0.00000001)
+      If Crn.Count <> 4 Then Return False
+      For Ind As Integer = 0 To 3
+        Dim Pnt1 As Point3d = Crn(Ind), Pnt2 As Point3d = Crn((Ind + 1) Mod 4)
+        Dim OnX As Boolean = Math.Abs(Pnt1.Y - Pnt2.Y) <= 0.00000001, OnY As Boolean = Math.Abs(Pnt1.X - Pnt2.X) <= 0.00000001
+        If OnX = OnY Then Return False
+      Next
+      Return True
+    End Function
   End Module
 
   ''' <summary>2D point helpers of the plug-in (SupGenPoint2d points here).</summary>
