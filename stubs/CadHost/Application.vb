@@ -186,8 +186,8 @@ Namespace Bricscad.ApplicationServices
     Private Function Join(db As Database, name As String) As Document
       Dim d As New Document(db, name)
       _docs.Add(d)
-      RaiseEvent DocumentCreated(Me, New DocumentCollectionEventArgs(d))
       MdiActiveDocument = d
+      RaiseEvent DocumentCreated(Me, New DocumentCollectionEventArgs(d))
       Return d
     End Function
     ''' <summary>A new drawing, from a template drawing of the stand-in when one is named and found.</summary>

@@ -83,6 +83,7 @@ Namespace CadHost
       Dim doc As Document = ActiveDocument()
       Dim e As Entry = Nothing
       If Not _commands.TryGetValue(CleanName(name), e) Then
+        If RunHostCommand(doc, name) Then Return True
         doc.Editor.WriteMessage(vbLf & "Unknown command """ & name.Trim.ToUpperInvariant & """.  Press F1 for help." & vbLf)
         Return False
       End If
