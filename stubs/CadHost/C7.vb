@@ -1,8 +1,10 @@
 ' Stand-in's own host machinery (namespace CadHost): the host's own commands that the plug-in sends to
 ' the command line (SendStringToExecute): REGENALL, -PURGE and ZOOM. A command line's words after the
 ' command are the answers to its prompts ("_.-PURGE _All * _No", "_.ZOOM _Extents"); the command
-' events are raised around them as around the plug-in's commands.
+' events are raised around them as around the plug-in's commands. And the cursor: a point given at a
+' prompt is where the cursor stops, so the editor's PointMonitor handlers see the entities there.
 Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
 Imports Bricscad.ApplicationServices
 
 Namespace CadHost
@@ -89,6 +91,38 @@ Namespace Bricscad.EditorInput
     Friend Sub ZoomToExtents()
       _view = Nothing
       SetCurrentView(GetCurrentView())
+    End Sub
+
+    ''' <summary>
+    ''' The cursor stopping at a point: the PointMonitor handlers get the entities of the current space
+    ''' under it (a curve within the pick box, a hundredth of the view's height; another entity within
+    ''' its extents), and the tooltip they give is shown on the command line.
+    ''' </summary>
+    Friend Sub MonitorPoint(p As Point3d)
+      If PointMonitorEvent Is Nothing Then Return
+      Dim ctx As New InputPointContext(p)
+      Dim db As Database = _doc.Database
+      Dim vue As ViewTableRecord = _view
+      Dim box As Double = GetCurrentView().Height / 100
+      _view = vue
+      For Each id As ObjectId In CType(db.RawObject(db.CurrentSpaceId), BlockTableRecord)
+        Dim ent As Entity = TryCast(id.Slot.Obj, Entity)
+        If ent Is Nothing Then Continue For
+        Dim hit As Boolean
+        Try
+          If TypeOf ent Is Curve Then
+            hit = CType(ent, Curve).GetClosestPointTo(p, False).DistanceTo(p) <= box
+          Else
+            Dim e As Extents3d = ent.GeometricExtents
+            hit = p.X >= e.MinPoint.X - box AndAlso p.X <= e.MaxPoint.X + box AndAlso p.Y >= e.MinPoint.Y - box AndAlso p.Y <= e.MaxPoint.Y + box
+          End If
+        Catch ex As Teigha.Runtime.Exception
+          hit = False
+        End Try
+        If hit Then ctx.Picked.Add(New FullSubentityPath({id}, New SubentityId))
+      Next
+      Dim tip As String = RaisePointMonitor(ctx)
+      If tip <> "" Then WriteMessage(vbLf & tip & vbLf)
     End Sub
   End Class
 End Namespace

@@ -469,6 +469,7 @@ Namespace Bricscad.EditorInput
         End If
         Dim p As Point3d
         If TryPoint(s, p) Then
+          MonitorPoint(p)
           Return New PromptPointResult(PromptStatus.OK, "", p)
         End If
         Dim k As Keyword = options.Keywords.Match(s)

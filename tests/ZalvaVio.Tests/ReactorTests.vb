@@ -25,6 +25,10 @@ Public Class ReactorCommands
       Tr.Commit()
     End Using
   End Sub
+  <CommandMethod("C7POINT")>
+  Public Shared Sub PickPoint()
+    SupExtEditor.ActEdt.GetPoint("Point: ")
+  End Sub
   <CommandMethod("C7SAVE")>
   Public Shared Sub SaveDrawing()
     SupExtEditor.Save(SupExtEditor.ActEdt, SupExtEditor.ActDoc.Name)
@@ -91,7 +95,10 @@ Public Class ReactorTests
     For Each Fil In Files
       If Fil.Value Is Nothing Then File.Delete(Fil.Key) Else File.WriteAllBytes(Fil.Key, Fil.Value)
     Next
-    AppSupport.CmdLay = False
+    Using Key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\AlreMex\ZalvaVio\Hover", True)
+      Key?.DeleteValue("HovIni", False)
+    End Using
+    AppSupport.CmdLay = False : AppSupport.HovEna = False
   End Sub
 
   ''' <summary>Command layers: the layer that CmdLayer.dat names for a command is current while it runs, the old one after.</summary>
@@ -249,5 +256,15 @@ Public Class ReactorTests
     Assert.Contains("DS> No Block Data Links in this Drawing !!!", Drawing.Feed("", Sub() Application.DocumentManager.Open(Fil)))
     Assert.Contains("DS> No Block Data Links in this Drawing !!!", Drawing.Feed("", Sub() Host.Execute("C7SAVE")))
     File.Delete(Fil)
+  End Sub
+
+  ''' <summary>Hover: the cursor stopping on the circle shows its type, centre and radius.</summary>
+  <Fact>
+  Public Sub HoverShowsTheObjectUnderTheCursor()
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "Hover", "HovIni", True)
+    Assert.Contains("DS> Inquiry Hover Reactors Initializing", Start())
+    Dim Dwg As New Drawing
+    Dim Out As String = Drawing.Feed("10,12" & vbLf, Sub() Host.Execute("C7POINT"))
+    Assert.Contains("T: Circle" & vbNewLine & "C: 10.000,10.000" & vbNewLine & "R: 2.000", Out)
   End Sub
 End Class
