@@ -22,8 +22,13 @@ Namespace CadHost
       If Not _hostCommands.TryGetValue(CleanName(word), cmd) Then Return False
       Dim gname As String = word.TrimStart("_"c, "."c).ToUpperInvariant
       doc.OnCommandWillStart(gname)
-      cmd(doc, words)
-      doc.OnCommandEnded(gname)
+      Try
+        cmd(doc, words)
+        doc.OnCommandEnded(gname)
+      Catch ex As System.Exception
+        doc.Editor.WriteMessage(vbLf & "; error: " & ex.GetType.Name & ": " & ex.Message & vbLf)
+        doc.OnCommandFailed(gname)
+      End Try
       Return True
     End Function
 
@@ -49,8 +54,8 @@ Namespace CadHost
     End Sub
 
     ''' <summary>
-    ''' -PURGE All, names matching the pattern, no verifying: erases the blocks, layers, line types and
-    ''' text styles that nothing uses (the database's Purge tells which).
+    ''' -PURGE All, names matching the pattern, no verifying: erases the named blocks, layers, line types
+    ''' and text styles that nothing uses (the database's Purge tells which).
     ''' </summary>
     Private Shared Sub Purge(doc As Document, words As Queue(Of String))
       Dim typ As String = Answer(words)
@@ -67,7 +72,8 @@ Namespace CadHost
         For Each tid As ObjectId In {db.BlockTableId, db.LayerTableId, db.LinetypeTableId, db.TextStyleTableId}
           For Each rid As ObjectId In CType(tr.GetObject(tid, OpenMode.ForRead), SymbolTable)
             Dim rec As SymbolTableRecord = tr.GetObject(rid, OpenMode.ForRead)
-            If rec.Name.ToUpperInvariant Like pattern.ToUpperInvariant Then ids.Add(rid)
+            ' Anonymous blocks stay: the stand-in does not know which dimension or table draws with one.
+            If Not rec.Name.StartsWith("*") AndAlso rec.Name.ToUpperInvariant Like pattern.ToUpperInvariant Then ids.Add(rid)
           Next
         Next
         db.Purge(ids)
