@@ -909,4 +909,9 @@ Public Module SupExtEditor
     SendCommand(ActEdt, CmdStr.TrimEnd(ChrW(13)) & vbCr, False, True, False)
     Return PromptStatus.OK
   End Function
+  ''' <summary>Writes a passing status on the command line: the next echo takes its place (LinEnd False).</summary>
+  <Extension()>
+  Public Sub EchoString(ByVal CurEdt As Editor, ByVal EchStr As String)
+    EchoString(CurEdt, EchStr, False)
+  End Sub
 End Module

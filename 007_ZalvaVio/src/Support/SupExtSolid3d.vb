@@ -14,5 +14,13 @@ Namespace SupExt
       Next
       Return TriLst
     End Function
+
+    ''' <summary>
+    ''' True when the host's engine can give a solid's faces as triangles, as ToTriangles takes them: an
+    ''' STL output of the solid (StlOut), or the faceted solid's own faces (GetFaces).
+    ''' </summary>
+    Public Function StlOutCapable() As Boolean
+      Return GetType(Solid3d).GetMethod("StlOut") IsNot Nothing OrElse GetType(Solid3d).GetMethod("GetFaces") IsNot Nothing
+    End Function
   End Module
 End Namespace

@@ -119,6 +119,27 @@ Public Class Triangle
   Public Function Volume(ByVal CmpTri As Triangle) As Double
     Return Area2D * ((CmpTri.PointA.Z + CmpTri.PointB.Z + CmpTri.PointC.Z) - (PointA.Z + PointB.Z + PointC.Z)) / 3
   End Function
+
+  ''' <summary>
+  ''' The contour lines across the triangle at every whole multiple of the interval between its lowest
+  ''' and highest corner: where each level crosses two of its edges. An edge counts from its lower end
+  ''' up to (not at) its upper one, so a level through a corner is drawn once; a flat triangle gives none.
+  ''' </summary>
+  Public Function Contours(ByVal ConInt As Double) As List(Of Segment)
+    Dim SegLst As New List(Of Segment)
+    Dim MinZ As Double = Math.Min(PointA.Z, Math.Min(PointB.Z, PointC.Z)), MaxZ As Double = Math.Max(PointA.Z, Math.Max(PointB.Z, PointC.Z))
+    For LvlIdx As Long = CLng(Math.Ceiling(MinZ / ConInt)) To CLng(Math.Floor(MaxZ / ConInt))
+      Dim LvlZ As Double = LvlIdx * ConInt
+      Dim CrsLst As New List(Of Point3d)
+      For Each Edg As Segment In Segments
+        Dim LowPnt As Point3d = If(Edg.BegPnt.Z <= Edg.EndPnt.Z, Edg.BegPnt, Edg.EndPnt), UppPnt As Point3d = If(Edg.BegPnt.Z <= Edg.EndPnt.Z, Edg.EndPnt, Edg.BegPnt)
+        If LvlZ < LowPnt.Z OrElse LvlZ >= UppPnt.Z Then Continue For
+        CrsLst.Add(LowPnt + LowPnt.GetVectorTo(UppPnt) * ((LvlZ - LowPnt.Z) / (UppPnt.Z - LowPnt.Z)))
+      Next
+      If CrsLst.Count = 2 AndAlso Not CrsLst(0).IsEqualTo(CrsLst(1)) Then SegLst.Add(New Segment(CrsLst(0), CrsLst(1)))
+    Next
+    Return SegLst
+  End Function
 End Class
 
 ''' <summary>Surfaces of triangles (issue 14 holds the rest).</summary>
