@@ -322,7 +322,7 @@ Module MesCmdUtils
         strEnt.AddAllowedClass(GetType(PolygonMesh), True)
         Dim prpEnt As PromptEntityResult = ActEdt.GetEntity(strEnt) : If prpEnt.Status <> PromptStatus.OK Then Exit Sub
         Using trans As Transaction = ActDbs.TransactionManager.StartTransaction
-            Dim smsh As PolygonMesh = TryCast(prpEnt.ObjectId.GetObject(OpenMode.ForRead), PolygonMesh)
+            Dim smsh As Entity = prpEnt.ObjectId.GetObject(OpenMode.ForRead)
             Dim TriList As List(Of Triangle) = Triangles(smsh)
             Dim SmryData As Dictionary(Of String, String) = TriangleList.Statistics(TriList)
             ' The grid is disposed once PromptOutput returns, so the output has to be finished

@@ -46,7 +46,8 @@ Public Class MeshFile
             Else
                 ImportStlAscii(FilNam)
             End If
-        Catch Exc As Exception When TypeOf Exc Is IOException OrElse TypeOf Exc Is FormatException OrElse TypeOf Exc Is IndexOutOfRangeException OrElse TypeOf Exc Is UnauthorizedAccessException
+        Catch Exc As Exception
+            ' A file that is missing, cut short or not of its kind (a number that is none, a face of points it lacks).
             Points.Clear() : Triangles.Clear() : Materials.Clear()
         End Try
     End Sub

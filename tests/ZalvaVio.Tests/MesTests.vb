@@ -113,7 +113,7 @@ Public Class MesTests
     Assert.True(Lns.Where(Function(L) L.StartPoint.Z = 5).All(Function(L) Math.Abs(L.StartPoint.Y - 5) < 0.000001 AndAlso Math.Abs(L.EndPoint.Y - 5) < 0.000001))
   End Sub
 
-  ''' <summary>SurDrwEdg: a polyface mesh of two faces (a square, one vertex raised) drawn Outer gives its boundary: one 3D polyline of four vertices.</summary>
+  ''' <summary>SurDrwEdg: a line is refused; a polyface mesh of two faces (a square, one vertex raised) drawn Outer gives its boundary: one 3D polyline of four vertices.</summary>
   <Fact>
   Public Sub EdgesOuterDrawsTheBoundaryOfAPolyfaceMesh()
     Dim Dwg As New MeshDrawing
@@ -128,7 +128,7 @@ Public Class MesTests
       Pfm.AppendFaceRecord(New FaceRecord(1, 3, 4, 0))
       Tr.Commit()
     End Using
-    Drawing.Feed(PfmId.Handle.ToString & vbLf & "Outer" & vbLf, Mes("Edges"))
+    Assert.Contains("DS> Selection Error !", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & PfmId.Handle.ToString & vbLf & "Outer" & vbLf, Mes("Edges")))
     Dim Pl3 As Polyline3d = Dwg.All(Of Polyline3d).Single
     Assert.Equal(4, Pl3.Cast(Of ObjectId).Count)
   End Sub
@@ -157,23 +157,26 @@ Public Class MesTests
     Assert.Single(Dwg.All(Of Line))
   End Sub
 
-  ''' <summary>SurMesSta: a line is refused; a 10 x 10 polygon mesh of 2 x 2 vertices gives two triangles of 100 in plan.</summary>
+  ''' <summary>SurMesSta: a line is refused; a 10 x 10 polygon mesh of 2 x 2 vertices gives two triangles of 100 in plan; a polyface mesh of one face, one triangle.</summary>
   <Fact>
-  Public Sub StatisticsReportsThePolygonMesh()
+  Public Sub StatisticsReportsPolygonAndPolyfaceMeshes()
     Dim Dwg As New MeshDrawing
-    Dim Pgm As New PolygonMesh With {.MSize = 2, .NSize = 2}
-    Dim PgmId As ObjectId = Dwg.Add(Pgm)
+    Dim Pgm As New PolygonMesh With {.MSize = 2, .NSize = 2}, Pfm As New PolyFaceMesh
+    Dim PgmId As ObjectId = Dwg.Add(Pgm), PfmId As ObjectId = Dwg.Add(Pfm)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Pgm = Tr.GetObject(PgmId, OpenMode.ForWrite)
+      Pgm = Tr.GetObject(PgmId, OpenMode.ForWrite) : Pfm = Tr.GetObject(PfmId, OpenMode.ForWrite)
       For Each P As Point3d In {New Point3d(0, 0, 0), New Point3d(10, 0, 0), New Point3d(0, 10, 0), New Point3d(10, 10, 5)}
         Pgm.AppendVertex(New PolygonMeshVertex(P))
+        Pfm.AppendVertex(New PolyFaceMeshVertex(P))
       Next
+      Pfm.AppendFaceRecord(New FaceRecord(1, 2, 3, 0))
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & PgmId.Handle.ToString & vbLf, Mes("Statistics"))
     Assert.Contains("DS> Selection Error !", Out)
     Assert.Matches("Number of Triangles:\s+2", Out)
     Assert.Matches("Planar \(Flat\) Area:\s+100\.0000", Out)
+    Assert.Matches("Number of Triangles:\s+1", Drawing.Feed(PfmId.Handle.ToString & vbLf, Mes("Statistics")))
   End Sub
 
   ''' <summary>SurMesImp: an ASCII STL of a closed tetrahedron (its corners shared by three facets each) becomes a solid of four faces; the mesh made on the way is erased.</summary>
