@@ -1,13 +1,14 @@
-Imports Autodesk.AutoCAD.ApplicationServices
-Imports Autodesk.AutoCAD.DatabaseServices
+Imports Bricscad.ApplicationServices
+Imports Teigha.DatabaseServices
 Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.Geometry
 Imports System.Drawing
 
 Imports DotNetSupp
 
-Public Module FldCmdUtils
+Partial Public Module FldCmdUtils
 
+#If False Then ' Combine below repeats 007/FldCmdUtils.vb, which is built; StripAll's body is this file's
     Public Sub Combine()
 
         SetCommandHelp(ActEdt, "")
@@ -176,6 +177,7 @@ Public Module FldCmdUtils
         GenRegistry.RegPutValue("ZalvaVio", ThisSub, "MthOpt", MthOpt.StringResult)
 
     End Sub
+#End If
 
     Public Sub StripAll()
 
@@ -264,6 +266,7 @@ Public Module FldCmdUtils
             Transact.Commit()
         End Using
     End Sub
+#If False Then ' TableMtext, UpdateAll and FindLink below repeat 007/FldCmdUtils.vb, which is built
 
     Public Sub TableMtext()
 
@@ -513,4 +516,5 @@ Public Module FldCmdUtils
 
     End Sub
 
+#End If
 End Module

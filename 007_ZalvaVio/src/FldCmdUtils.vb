@@ -3,9 +3,11 @@ Imports DotNetSupp
 Imports Bricscad.EditorInput
 Imports Teigha.DatabaseServices
 
-Public Module FldCmdUtils
+Partial Public Module FldCmdUtils
+#If False Then ' StripAll stands in 005/FldCmdUtils.vb, which holds its body
 	Sub StripAll()
 	End Sub
+#End If
 	Sub TableMtext()
 		' table cells with entries like <(row,col)>
 		'	?	Add Mtext for each cell in table.  Mtext is blank unless equivalent cell in another table references this cell (by containing <(row,col)>, in which case Mtext will have the appropriate link.  User selects entire table and then a range of row/col to adjust.

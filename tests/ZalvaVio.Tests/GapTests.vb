@@ -1,0 +1,37 @@
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports ZalvaVio
+
+''' <summary>Leftover jobs of the area issues, each run as AppCommands runs it, behind the licence gate.</summary>
+Public Class GapTests
+
+  ''' <summary>AnnFldDel: the fields of the picked text, multiline text and table cell become their values as plain text.</summary>
+  <Fact>
+  Public Sub StripAllMakesFieldsPlainText()
+    Dim Dwg As New Drawing
+    Dim MtId, TblId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Mt As New MText With {.Location = New Point3d(0, 30, 0), .TextHeight = 1}
+      MtId = Ms.AppendEntity(Mt)
+      Tr.AddNewlyCreatedDBObject(Mt, True)
+      Mt.SetField(New Field("%<\AcObjProp Object(%<\_ObjId " & SupGenObjectId.AsString(Dwg.CircleId) & ">%).Radius>%"))
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).TextString = "%<\AcExpr 2*3>%"
+      Dim Tbl As New Table With {.Position = New Point3d(0, 50, 0)}
+      Tbl.SetSize(1, 2) : Tbl.SetColumnWidth(5) : Tbl.SetRowHeight(2)
+      TblId = Ms.AppendEntity(Tbl)
+      Tr.AddNewlyCreatedDBObject(Tbl, True)
+      Tbl.Cells(0, 0).TextString = "%<\AcExpr 1+2>%" : Tbl.Cells(0, 1).TextString = "B1"
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.HandleList & " " & MtId.Handle.ToString & " " & TblId.Handle.ToString & vbLf, AddressOf FldCmdUtils.StripAll)
+    Assert.Equal("6", Dwg.Open(Of DBText)(Dwg.TextId).TextString)
+    Assert.False(Dwg.Open(Of DBText)(Dwg.TextId).HasFields)
+    Assert.Equal("2", Dwg.Open(Of MText)(MtId).Contents)
+    Assert.False(Dwg.Open(Of MText)(MtId).HasFields)
+    Dim T As Table = Dwg.Open(Of Table)(TblId)
+    Assert.Equal("3", T.Cells(0, 0).TextString)
+    Assert.Equal(ObjectId.Null, T.Cells(0, 0).FieldId)
+  End Sub
+
+End Class
