@@ -34,4 +34,19 @@ Public Class GapTests
     Assert.Equal(ObjectId.Null, T.Cells(0, 0).FieldId)
   End Sub
 
+  ''' <summary>PthVtxTag: each vertex of the picked line gets an elevation tag; the end's tag picked takes a new elevation, which the line takes; on exit the tags go.</summary>
+  <Fact>
+  Public Sub TagEditSetsTheTaggedElevation()
+    Dim Dwg As New Drawing
+    Dim Seed As Long = Dwg.Doc.Database.Handseed.Value
+    ' The tool's app name takes the next handle, then a tag for each vertex: the line's end is the second.
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf & (Seed + 2).ToString("X") & vbLf & "7" & vbLf & "eXit" & vbLf, AddressOf PathCmdUtils.TagEdit)
+    Dim Ln As Line = Dwg.Open(Of Line)(Dwg.LineId)
+    Assert.Equal(New Point3d(10, 0, 7), Ln.EndPoint)
+    Assert.Equal(New Point3d(0, 0, 0), Ln.StartPoint)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(3, CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
+    End Using
+  End Sub
+
 End Class
