@@ -31,7 +31,7 @@ Public Module TblCmdUtils
                     FillFromTable(DtGrd, OleTab)
                     Select Case ExpOpt
                         Case TblPrcFmt.Clip
-                            Copy(DtGrd)
+                            DtGrd.SelectAll() : Copy(DtGrd) ' the grid is never shown, so no cell is selected until all are
                         Case TblPrcFmt.Excel
                             SendToExcel(DtGrd, True)
                         Case TblPrcFmt.File

@@ -49,4 +49,22 @@ Public Class GapTests
     End Using
   End Sub
 
+  ''' <summary>TblExpClp: the picked table's cells go to the clipboard, tab separated, a line a row; a line picked is refused.</summary>
+  <Fact>
+  Public Sub ExportClipboardCopiesCells()
+    Dim Dwg As New Drawing
+    Dim TblId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Tbl As New Table With {.Position = New Point3d(0, 50, 0)}
+      Tbl.SetSize(2, 2)
+      TblId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Tbl)
+      Tbl.Cells(0, 0).TextString = "A1" : Tbl.Cells(0, 1).TextString = "B1" : Tbl.Cells(1, 0).TextString = "A2" : Tbl.Cells(1, 1).TextString = "B2"
+      Tr.Commit()
+    End Using
+    System.Windows.Forms.Clipboard.Clear()
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & TblId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.Clip))
+    Assert.Contains("DS> Selection Error !", Out)
+    Assert.Equal("A1" & vbTab & "B1" & vbLf & "A2" & vbTab & "B2", System.Windows.Forms.Clipboard.GetText.Replace(vbCr, "").TrimEnd(ChrW(10)))
+  End Sub
+
 End Class
