@@ -220,7 +220,7 @@ Public Module DwgCmdUtils
             For Each DwgNam As String In lstDocs
                 ' Names without a folder path are left out, so every saved line can be reopened by
                 ' path.
-                If DwgNam.Contains("\") Then
+                If DwgNam.Contains(IO.Path.DirectorySeparatorChar) Then
                     ' The "Model" field is written for each line, but the loaders read only the
                     ' path.
                     SW.WriteLine(DwgNam & "¦Model")

@@ -67,4 +67,37 @@ Public Class GapTests
     Assert.Equal("A1" & vbTab & "B1" & vbLf & "A2" & vbTab & "B2", System.Windows.Forms.Clipboard.GetText.Replace(vbCr, "").TrimEnd(ChrW(10)))
   End Sub
 
+  ''' <summary>The folder of this class's drawing files, and an empty drawing file in it.</summary>
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "c8gap")
+  Private Shared Function DwgFile(Name As String) As String
+    Directory.CreateDirectory(WrkDir)
+    Dim Fil As String = Path.Combine(WrkDir, Name & ".dwg")
+    Using Db As New Database(True, True)
+      Db.SaveAs(Fil, DwgVersion.Current)
+    End Using
+    Return Fil
+  End Function
+
+  ''' <summary>DwgColQui: the open drawings, named with their folders, are saved as the quick set in the Data folder beside the plug-in.</summary>
+  <Fact>
+  Public Sub CollectionQuickSaveWritesTheSet()
+    Dim DatDir As String = Path.Combine(Path.GetDirectoryName(GetType(DwgCmdUtils).Assembly.Location), "Data")
+    Directory.CreateDirectory(DatDir)
+    Dim SetFil As String = Path.Combine(DatDir, "QuickSave.dfc")
+    For Each Doc As Bricscad.ApplicationServices.Document In Bricscad.ApplicationServices.Application.DocumentManager.Cast(Of Bricscad.ApplicationServices.Document).ToList
+      Doc.CloseAndDiscard()
+    Next
+    Dim Fils() As String = {DwgFile("q1"), DwgFile("q2")}
+    Dim Docs As List(Of Bricscad.ApplicationServices.Document) = Fils.Select(Function(F) Bricscad.ApplicationServices.Application.DocumentManager.Open(F)).ToList
+    Try
+      Dim Out As String = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionQuickSave)
+      Assert.Contains("DS> Set With (2) Drawings Saved to ", Out)
+      Dim Lns() As String = File.ReadAllLines(SetFil, Text.Encoding.Default)
+      Assert.Equal({"ZalvaVio Drawing Set", "1.0", Fils(0) & "¦Model", Fils(1) & "¦Model"}, Lns)
+    Finally
+      Docs.ForEach(Sub(D) D.CloseAndDiscard())
+      File.Delete(SetFil)
+    End Try
+  End Sub
+
 End Class
