@@ -990,7 +990,7 @@ Public Module DwgCmdUtils
                             Try
                                 ' Files go to the Recycle Bin rather than being erased. The Catch
                                 ' keeps one failed file from stopping the rest.
-                                My.Computer.FileSystem.DeleteFile(FilNam, FileIO.UIOption.OnlyErrorDialogs, _
+                                FileIO.FileSystem.DeleteFile(FilNam, FileIO.UIOption.OnlyErrorDialogs, _
                                 FileIO.RecycleOption.SendToRecycleBin)
                                 EchoString(ActEdt, "DS> Lock File [" & FilNam & "] Deleted.", True)
                             Catch ex As System.Exception

@@ -100,4 +100,37 @@ Public Class GapTests
     End Try
   End Sub
 
+  ''' <summary>DwgPurDwl: the lock files (.dwl, .dwl2) of the folder chosen (the active drawing's) are deleted; other files stay.</summary>
+  <Fact>
+  Public Sub PurgeLocksDeletesLockFiles()
+    Dim Doc As Bricscad.ApplicationServices.Document = Bricscad.ApplicationServices.Application.DocumentManager.Open(DwgFile("p1"))
+    Dim Locks() As String = {Path.Combine(WrkDir, "p1.dwl"), Path.Combine(WrkDir, "p1.dwl2")}
+    For Each Fil As String In Locks
+      File.WriteAllText(Fil, "lock")
+    Next
+    Dim Out As String = ""
+    Try
+      Dim AppT As Type = GetType(System.Windows.Forms.Form).Assembly.GetType("System.Windows.Forms.Application")
+      Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 300}
+      AddHandler Tmr.Tick, Sub(s, e)
+                             For Each Frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                               If Frm.GetType.Name = "DialogForm" AndAlso Frm.Visible Then
+                                 Tmr.Stop()
+                                 Dim Dlg As Object = Frm.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm)
+                                 CType(Dlg.GetType.GetField("okButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg), System.Windows.Forms.Button).PerformClick()
+                                 Exit For
+                               End If
+                             Next
+                           End Sub
+      Tmr.Start()
+      Out = Drawing.Feed("No" & vbLf, AddressOf DwgCmdUtils.PurgeLocks)
+      Tmr.Dispose()
+      Assert.False(File.Exists(Locks(0)) OrElse File.Exists(Locks(1)), Out)
+      Assert.Contains("DS> Lock File [" & Locks(1) & "] Deleted.", Out)
+      Assert.True(File.Exists(Path.Combine(WrkDir, "p1.dwg")))
+    Finally
+      Doc.CloseAndDiscard()
+    End Try
+  End Sub
+
 End Class
