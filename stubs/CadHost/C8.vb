@@ -112,3 +112,19 @@ Namespace Teigha.DatabaseServices
   End Class
 
 End Namespace
+
+Namespace Bricscad.ApplicationServices
+
+  Partial Public Class Document
+    ' Added when a drawing opens (as A16 does): the size of point markers (0: 5 % of the screen).
+    Private ReadOnly _C8Vars As Boolean = Application.C8AddVars()
+  End Class
+
+  Partial Public NotInheritable Class Application
+    Friend Shared Function C8AddVars() As Boolean
+      If Not _vars.ContainsKey("PDSIZE") Then _vars("PDSIZE") = 0.0
+      Return True
+    End Function
+  End Class
+
+End Namespace
