@@ -220,7 +220,7 @@ Public Module DwgCmdUtils
             For Each DwgNam As String In lstDocs
                 ' Names without a folder path are left out, so every saved line can be reopened by
                 ' path.
-                If DwgNam.Contains("\") Then
+                If DwgNam.Contains(IO.Path.DirectorySeparatorChar) Then
                     ' The "Model" field is written for each line, but the loaders read only the
                     ' path.
                     SW.WriteLine(DwgNam & "¦Model")
@@ -990,7 +990,7 @@ Public Module DwgCmdUtils
                             Try
                                 ' Files go to the Recycle Bin rather than being erased. The Catch
                                 ' keeps one failed file from stopping the rest.
-                                My.Computer.FileSystem.DeleteFile(FilNam, FileIO.UIOption.OnlyErrorDialogs, _
+                                FileIO.FileSystem.DeleteFile(FilNam, FileIO.UIOption.OnlyErrorDialogs, _
                                 FileIO.RecycleOption.SendToRecycleBin)
                                 EchoString(ActEdt, "DS> Lock File [" & FilNam & "] Deleted.", True)
                             Catch ex As System.Exception

@@ -1,0 +1,191 @@
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports ZalvaVio
+
+''' <summary>Leftover jobs of the area issues, each run as AppCommands runs it, behind the licence gate.</summary>
+Public Class GapTests
+
+  ''' <summary>AnnFldDel: the fields of the picked text, multiline text and table cell become their values as plain text.</summary>
+  <Fact>
+  Public Sub StripAllMakesFieldsPlainText()
+    Dim Dwg As New Drawing
+    Dim MtId, TblId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Mt As New MText With {.Location = New Point3d(0, 30, 0), .TextHeight = 1}
+      MtId = Ms.AppendEntity(Mt)
+      Tr.AddNewlyCreatedDBObject(Mt, True)
+      Mt.SetField(New Field("%<\AcObjProp Object(%<\_ObjId " & SupGenObjectId.AsString(Dwg.CircleId) & ">%).Radius>%"))
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).TextString = "%<\AcExpr 2*3>%"
+      Dim Tbl As New Table With {.Position = New Point3d(0, 50, 0)}
+      Tbl.SetSize(1, 2) : Tbl.SetColumnWidth(5) : Tbl.SetRowHeight(2)
+      TblId = Ms.AppendEntity(Tbl)
+      Tr.AddNewlyCreatedDBObject(Tbl, True)
+      Tbl.Cells(0, 0).TextString = "%<\AcExpr 1+2>%" : Tbl.Cells(0, 1).TextString = "B1"
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.HandleList & " " & MtId.Handle.ToString & " " & TblId.Handle.ToString & vbLf, AddressOf FldCmdUtils.StripAll)
+    Assert.Equal("6", Dwg.Open(Of DBText)(Dwg.TextId).TextString)
+    Assert.False(Dwg.Open(Of DBText)(Dwg.TextId).HasFields)
+    Assert.Equal("2", Dwg.Open(Of MText)(MtId).Contents)
+    Assert.False(Dwg.Open(Of MText)(MtId).HasFields)
+    Dim T As Table = Dwg.Open(Of Table)(TblId)
+    Assert.Equal("3", T.Cells(0, 0).TextString)
+    Assert.Equal(ObjectId.Null, T.Cells(0, 0).FieldId)
+  End Sub
+
+  ''' <summary>PthVtxTag: each vertex of the picked line gets an elevation tag; the end's tag picked takes a new elevation, which the line takes; on exit the tags go.</summary>
+  <Fact>
+  Public Sub TagEditSetsTheTaggedElevation()
+    Dim Dwg As New Drawing
+    Dim Seed As Long = Dwg.Doc.Database.Handseed.Value
+    ' The tool's app name takes the next handle, then a tag for each vertex: the line's end is the second.
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf & (Seed + 2).ToString("X") & vbLf & "7" & vbLf & "eXit" & vbLf, AddressOf PathCmdUtils.TagEdit)
+    Dim Ln As Line = Dwg.Open(Of Line)(Dwg.LineId)
+    Assert.Equal(New Point3d(10, 0, 7), Ln.EndPoint)
+    Assert.Equal(New Point3d(0, 0, 0), Ln.StartPoint)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(3, CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
+    End Using
+  End Sub
+
+  ''' <summary>TblExpClp: the picked table's cells go to the clipboard, tab separated, a line a row; a line picked is refused.</summary>
+  <Fact>
+  Public Sub ExportClipboardCopiesCells()
+    Dim Dwg As New Drawing
+    Dim TblId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Tbl As New Table With {.Position = New Point3d(0, 50, 0)}
+      Tbl.SetSize(2, 2)
+      TblId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Tbl)
+      Tbl.Cells(0, 0).TextString = "A1" : Tbl.Cells(0, 1).TextString = "B1" : Tbl.Cells(1, 0).TextString = "A2" : Tbl.Cells(1, 1).TextString = "B2"
+      Tr.Commit()
+    End Using
+    System.Windows.Forms.Clipboard.Clear()
+    Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & TblId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.Clip))
+    Assert.Contains("DS> Selection Error !", Out)
+    Assert.Equal("A1" & vbTab & "B1" & vbLf & "A2" & vbTab & "B2", System.Windows.Forms.Clipboard.GetText.Replace(vbCr, "").TrimEnd(ChrW(10)))
+  End Sub
+
+  ''' <summary>The folder of this class's drawing files, and an empty drawing file in it.</summary>
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "c8gap")
+  Private Shared Function DwgFile(Name As String) As String
+    Directory.CreateDirectory(WrkDir)
+    Dim Fil As String = Path.Combine(WrkDir, Name & ".dwg")
+    Using Db As New Database(True, True)
+      Db.SaveAs(Fil, DwgVersion.Current)
+    End Using
+    Return Fil
+  End Function
+
+  ''' <summary>DwgColQui: the open drawings, named with their folders, are saved as the quick set in the Data folder beside the plug-in.</summary>
+  <Fact>
+  Public Sub CollectionQuickSaveWritesTheSet()
+    Dim DatDir As String = Path.Combine(Path.GetDirectoryName(GetType(DwgCmdUtils).Assembly.Location), "Data")
+    Directory.CreateDirectory(DatDir)
+    Dim SetFil As String = Path.Combine(DatDir, "QuickSave.dfc")
+    For Each Doc As Bricscad.ApplicationServices.Document In Bricscad.ApplicationServices.Application.DocumentManager.Cast(Of Bricscad.ApplicationServices.Document).ToList
+      Doc.CloseAndDiscard()
+    Next
+    Dim Fils() As String = {DwgFile("q1"), DwgFile("q2")}
+    Dim Docs As List(Of Bricscad.ApplicationServices.Document) = Fils.Select(Function(F) Bricscad.ApplicationServices.Application.DocumentManager.Open(F)).ToList
+    Try
+      Dim Out As String = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionQuickSave)
+      Assert.Contains("DS> Set With (2) Drawings Saved to ", Out)
+      Dim Lns() As String = File.ReadAllLines(SetFil, Text.Encoding.Default)
+      Assert.Equal({"ZalvaVio Drawing Set", "1.0", Fils(0) & "¦Model", Fils(1) & "¦Model"}, Lns)
+    Finally
+      Docs.ForEach(Sub(D) D.CloseAndDiscard())
+      File.Delete(SetFil)
+    End Try
+  End Sub
+
+  ''' <summary>DwgPurDwl: the lock files (.dwl, .dwl2) of the folder chosen (the active drawing's) are deleted; other files stay.</summary>
+  <Fact>
+  Public Sub PurgeLocksDeletesLockFiles()
+    Dim Doc As Bricscad.ApplicationServices.Document = Bricscad.ApplicationServices.Application.DocumentManager.Open(DwgFile("p1"))
+    Dim Locks() As String = {Path.Combine(WrkDir, "p1.dwl"), Path.Combine(WrkDir, "p1.dwl2")}
+    For Each Fil As String In Locks
+      File.WriteAllText(Fil, "lock")
+    Next
+    Dim Out As String = ""
+    Try
+      Answering(Sub(Dlg) Btn(Dlg, "okButton").PerformClick(), Sub() Out = Drawing.Feed("No" & vbLf, AddressOf DwgCmdUtils.PurgeLocks))
+      Assert.False(File.Exists(Locks(0)) OrElse File.Exists(Locks(1)), Out)
+      Assert.Contains("DS> Lock File [" & Locks(1) & "] Deleted.", Out)
+      Assert.True(File.Exists(Path.Combine(WrkDir, "p1.dwg")))
+    Finally
+      Doc.CloseAndDiscard()
+    End Try
+  End Sub
+
+  ''' <summary>Answers the next of Mono's common dialogs (its form is a DialogForm): Answer gets the dialog once it has read its folder; a timer ticks in the dialog's own loop.</summary>
+  Private Shared Sub Answering(Answer As Action(Of Object), Act As Action)
+    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+    AddHandler Tmr.Tick, Sub(s, e)
+                           For Each Frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                             If Frm.GetType.Name = "DialogForm" AndAlso Frm.Visible Then
+                               Tmr.Stop()
+                               For i As Integer = 1 To 10
+                                 Threading.Thread.Sleep(50) : System.Windows.Forms.Application.DoEvents()
+                               Next
+                               Answer(Frm.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm))
+                               Exit For
+                             End If
+                           Next
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Dispose()
+    End Try
+  End Sub
+  ''' <summary>A button of a dialog (of its class or the file dialog's base class) by its field name.</summary>
+  Private Shared Function Btn(Dlg As Object, Name As String) As System.Windows.Forms.Button
+    Dim Flg As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+    Dim Fld As Reflection.FieldInfo = If(Dlg.GetType.GetField(Name, Flg), Dlg.GetType.BaseType.GetField(Name, Flg))
+    Return CType(Fld.GetValue(Dlg), System.Windows.Forms.Button)
+  End Function
+  ''' <summary>Answers a file dialog with the file named and OK.</summary>
+  Private Shared Function PickFile(FilNam As String) As Action(Of Object)
+    Return Sub(Dlg)
+             Dlg.GetType.BaseType.GetField("fileNameComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg).Text = FilNam
+             Btn(Dlg, "openSaveButton").PerformClick()
+           End Sub
+  End Function
+
+  ''' <summary>GenPtsImp: each line "X,Y,Z" of the file chosen becomes a point; other lines are skipped.</summary>
+  <Fact>
+  Public Sub PointFileImportsPoints()
+    Dim Dwg As New Drawing
+    Directory.CreateDirectory(WrkDir)
+    Dim FilNam As String = Path.Combine(WrkDir, "pts.csv")
+    File.WriteAllLines(FilNam, {"1,2,3", "", "4,5,6", "7,8"})
+    Answering(PickFile(FilNam), Sub() Drawing.Feed("", AddressOf MiscCmdUtils.PointFile))
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Pts As List(Of Point3d) = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId) _
+        .Select(Function(Id) Tr.GetObject(Id, OpenMode.ForRead)).OfType(Of DBPoint).Select(Function(P) P.Position).ToList
+      Assert.Equal({New Point3d(1, 2, 3), New Point3d(4, 5, 6)}, Pts)
+    End Using
+  End Sub
+
+  ''' <summary>ExpGraFil: the picked line and circle, scaled by the factor, are written to the SVG file chosen in the frame of their extents; the drawing keeps its scale.</summary>
+  <Fact>
+  Public Sub SvgExportWritesTheObjects()
+    Dim Dwg As New Drawing
+    Directory.CreateDirectory(WrkDir)
+    Dim FilNam As String = Path.Combine(WrkDir, "out.svg")
+    File.Delete(FilNam)
+    Dim Out As String = ""
+    Answering(PickFile(FilNam), Sub() Out = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf & "2" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Assert.True(File.Exists(FilNam), Out)
+    Dim Svg As String = File.ReadAllText(FilNam)
+    Assert.Contains("<svg xmlns='http://www.w3.org/2000/svg' version='1.1' viewbox=", Svg)
+    ' Scaled by 2 about the lower left corner (0,0): the circle's radius is 4, y counts down from the top (24).
+    Assert.Contains("<circle cx=""20.000"" cy=""4.000"" r=""4.000""", Svg)
+    Assert.Contains("<line x1=""0.000"" y1=""24.000"" x2=""20.000"" y2=""24.000""", Svg)
+    Assert.Equal(2.0, Dwg.Open(Of Circle)(Dwg.CircleId).Radius)
+  End Sub
+
+End Class
