@@ -1119,7 +1119,7 @@ Namespace Teigha.DatabaseServices
     End Function
     Friend MustOverride Function VertexPosition(v As Entity) As Point3d
     Friend Function Positions() As List(Of Point3d)
-      Return Me.Select(Function(i) VertexPosition(CType(i.Slot.Obj, Entity))).ToList
+      Return Me.Where(Function(i) Not TypeOf i.Slot.Obj Is FaceRecord).Select(Function(i) VertexPosition(CType(i.Slot.Obj, Entity))).ToList
     End Function
     Public Overrides Property Closed As Boolean
       Get
