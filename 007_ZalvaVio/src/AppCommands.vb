@@ -1371,7 +1371,7 @@ Public Class AppCommands
             ' An empty collection opens nothing.
             For Each FilNam As String In OpnCol
                 OpnNam = FilNam
-                DwgOpen(ActEdt, OpnNam, False)
+                SupExtEditor.DwgOpen(ActEdt, OpnNam, False)
             Next
             BricscadSupp.SupExtEditor.Activate(ActEdt, OpnNam)
         End If
@@ -1511,7 +1511,7 @@ Public Class AppCommands
             Dim OpnNam As String = ""
             For Each FilNam As String In OpnCol
                 OpnNam = FilNam
-                DwgOpen(ActEdt, OpnNam, False)
+                SupExtEditor.DwgOpen(ActEdt, OpnNam, False)
             Next
             BricscadSupp.SupExtEditor.Activate(ActEdt, OpnNam)
         End If
@@ -2830,7 +2830,7 @@ Public Class AppCommands
             Dim OpnNam As String = ""
             For Each FilNam As String In OpnCol
                 OpnNam = FilNam
-                DwgOpen(ActEdt, OpnNam, False)
+                SupExtEditor.DwgOpen(ActEdt, OpnNam, False)
             Next
             BricscadSupp.SupExtEditor.Activate(ActEdt, OpnNam)
         End If

@@ -44,7 +44,13 @@ Namespace CadHost
         types = ex.Types.Where(Function(t) t IsNot Nothing).ToArray
       End Try
       For Each t As Type In types
-        For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+        Dim ms() As MethodInfo
+        Try
+          ms = t.GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+        Catch ex As TypeLoadException
+          Continue For ' its commands, if any, can't run here either
+        End Try
+        For Each m As MethodInfo In ms
           Dim cms() As Object
           Try
             cms = m.GetCustomAttributes(GetType(CommandMethodAttribute), False)
@@ -62,7 +68,13 @@ Namespace CadHost
         Next
       Next
       For Each t As Type In types
-        If t.IsClass AndAlso Not t.IsAbstract AndAlso GetType(IExtensionApplication).IsAssignableFrom(t) Then
+        Dim isApp As Boolean
+        Try
+          isApp = t.IsClass AndAlso Not t.IsAbstract AndAlso GetType(IExtensionApplication).IsAssignableFrom(t)
+        Catch ex As TypeLoadException
+          Continue For ' a type whose fields name an assembly that isn't here (Mono: WPF) is no extension application
+        End Try
+        If isApp Then
           Dim app As IExtensionApplication = CType(Activator.CreateInstance(t), IExtensionApplication)
           _apps.Add(app)
           app.Initialize()
@@ -217,6 +229,7 @@ Namespace Teigha.Runtime
     Int16 = 5003
     Angle = 5004
     Text = 5005
+    Text_string = 5005
     ObjectId = 5006
     SelectionSet = 5007
     Orientation = 5008
