@@ -1,0 +1,164 @@
+Imports Teigha.DatabaseServices
+Imports Teigha.Runtime
+Imports ZalvaVio
+
+''' <summary>The plug-in's start (issue 17): AppCommands' commands and lisp functions found by name from the runner, as the host finds them.</summary>
+Public Class AppTests
+  Private Const GatMsg As String = "DS> No ZalvaVio licence found"
+
+  ''' <summary>The plug-in's folder (the tests' own: ZalvaVio.dll and CadRunner.exe are copied there).</summary>
+  Private Shared ReadOnly Property PlgDir As String
+    Get
+      Return Path.GetDirectoryName(New Uri(GetType(AppTests).Assembly.CodeBase).LocalPath)
+    End Get
+  End Property
+
+  ''' <summary>Runs CadRunner.exe under mono on the plug-in with the command lines given; returns what it printed.</summary>
+  Private Shared Function RunHost(Input As String) As String
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True) 'the one-time notice is a modal box
+    Dim Psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(PlgDir, "CadRunner.exe") & """ """ & Path.Combine(PlgDir, "ZalvaVio.dll") & """") With {
+      .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = PlgDir}
+    Psi.EnvironmentVariables("MONO_IOMAP") = "all"
+    Using P As Diagnostics.Process = Diagnostics.Process.Start(Psi)
+      P.StandardInput.Write(Input) : P.StandardInput.Close()
+      Dim Out As String = P.StandardOutput.ReadToEnd
+      P.WaitForExit()
+      Assert.Equal(0, P.ExitCode)
+      Return Out
+    End Using
+  End Function
+
+  ''' <summary>
+  ''' TESTTP, TPCLEAR, SupShoHlp and the open lisp functions run from the runner by name; dstp_isvalid and
+  ''' one gated command of each area (palette commands among them) stop at the licence gate.
+  ''' </summary>
+  <Fact>
+  Public Sub RunnerReachesCommandsAndLispFunctions()
+    Dim Gated() As String = {"AnnAliSeg", "DimObjJoi", "MtxModCmd", "BlkAttAcq", "CnvLeaMle", "DrwArcCmp", "DisFltDwg", "DwgBakAll", "ExpGraFil", "HatBufOfs",
+      "ImgAliFlt", "ImpPdfFil", "InqAreTwo", "LyoBatPrc", "LayLitObj", "GenAidDel", "ObjAliStk", "PthBrkOpt", "PlnClsChk", "SolConHul", "SurBrkObj", "TblCnvAtt", "XrfAttMul", "AnnKeyNot"}
+    Dim Out As String = RunHost(String.Join(vbLf, {"TESTTP", "TPCLEAR", "SupShoHlp", "(dstp_loaded)", "(dstp_echoline ""hello there"")", "(dstp_echoline 42)",
+      "(dstp_showhelp ""layers.htm"")", "(dstp_getfonts)", "(dstp_isvalid)"}.Concat(Gated)) & vbLf)
+    Assert.DoesNotContain("Unknown command", Out)
+    Assert.DoesNotContain("; error", Out)
+    Assert.Contains("(dstp_loaded)" & vbLf & vbLf & "(T)", Out)
+    Assert.Contains(vbLf & "hello there" & vbLf & "(T)", Out)
+    Assert.Contains(vbLf & "42" & vbLf & "(T)", Out)
+    Assert.Contains("DS> Help page not found: index.htm", Out)
+    Assert.Contains("DS> Help page not found: layers.htm", Out)
+    Assert.Contains("(""" & System.Drawing.FontFamily.Families(0).Name & """ ", Out)
+    Assert.Contains("command cancelled !!!" & vbLf & "(nil)", Out)
+    Assert.Equal(Gated.Length + 1, Text.RegularExpressions.Regex.Matches(Out, GatMsg).Count)
+  End Sub
+
+  ''' <summary>A 2x2 png of one colour.</summary>
+  Private Shared Function Png(Col As System.Drawing.Color) As Byte()
+    Using Bmp As New System.Drawing.Bitmap(2, 2), Mem As New MemoryStream
+      For X As Integer = 0 To 1
+        For Y As Integer = 0 To 1
+          Bmp.SetPixel(X, Y, Col)
+        Next
+      Next
+      Bmp.Save(Mem, System.Drawing.Imaging.ImageFormat.Png)
+      Return Mem.ToArray
+    End Using
+  End Function
+
+  Private Shared Sub WriteZip(ZipFil As String, EntNam As String, Col As System.Drawing.Color)
+    Dim TmpDir As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
+    Directory.CreateDirectory(TmpDir)
+    File.WriteAllBytes(Path.Combine(TmpDir, EntNam), Png(Col))
+    DotNetSupp.GenCompression.CompressZip(TmpDir, ZipFil)
+    Directory.Delete(TmpDir, True)
+  End Sub
+
+  ''' <summary>TPCUI: Enter skips the icons and reloads the menu; Red recolours the ribbon icons of both archives into the .resz and reloads it again.</summary>
+  <Fact>
+  Public Sub TpcuiRecoloursIconsAndReloadsMenu()
+    Dim CuiFil As String = Path.Combine(PlgDir, "ZalvaVio.cui"), ResFil As String = Path.Combine(PlgDir, "ZalvaVio.resz"), IcoFil As String = Path.Combine(PlgDir, "IconSource.zip")
+    File.WriteAllText(CuiFil, "<menu/>")
+    WriteZip(ResFil, "a.png", System.Drawing.Color.FromArgb(0, 0, 255))
+    WriteZip(IcoFil, "b.png", System.Drawing.Color.FromArgb(0, 128, 0))
+    Try
+      Dim Out As String = RunHost("TPCUI" & vbLf & vbLf & "TPCUI" & vbLf & "Red" & vbLf)
+      Assert.DoesNotContain("Unable to load menu file", Out)
+      Assert.DoesNotContain("; error", Out)
+      Assert.Single(Text.RegularExpressions.Regex.Matches(Out, "Seconds").Cast(Of Object))
+      Dim TmpDir As String = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
+      DotNetSupp.GenCompression.DecompressZip(ResFil, TmpDir)
+      For Each Pair In {Tuple.Create("a.png", System.Drawing.Color.FromArgb(255, 0, 255)), Tuple.Create("b.png", System.Drawing.Color.FromArgb(255, 128, 0))}
+        Using Bmp As New System.Drawing.Bitmap(Path.Combine(TmpDir, Pair.Item1))
+          Assert.Equal(Pair.Item2.ToArgb, Bmp.GetPixel(1, 1).ToArgb)
+        End Using
+      Next
+      Directory.Delete(TmpDir, True)
+    Finally
+      File.Delete(CuiFil) : File.Delete(ResFil) : File.Delete(IcoFil)
+    End Try
+  End Sub
+
+  ''' <summary>Answers the first modal dialog that shows while the action runs.</summary>
+  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
+    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
+    AddHandler Tmr.Tick, Sub()
+                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) Not F.IsDisposed AndAlso F.Visible AndAlso F.Modal)
+                           If Dlg Is Nothing Then Return
+                           Tmr.Stop()
+                           OnDlg(Dlg)
+                         End Sub
+    Tmr.Start()
+    Try
+      Act()
+    Finally
+      Tmr.Stop() : Tmr.Dispose()
+    End Try
+  End Sub
+
+  Private Shared Function Args(ParamArray Vals() As String) As ResultBuffer
+    Return New ResultBuffer(Vals.Select(Function(V) New TypedValue(CInt(LispDataType.Text), V)).ToArray)
+  End Function
+
+  ''' <summary>dstp_textedit returns the text as the dialog leaves it; dstp_getfolder the folder the dialog closes on ("" on cancel).</summary>
+  <Fact>
+  Public Sub DialogLispFunctionsReturnTheAnswer()
+    Dim Res As Object = Nothing
+    WithDialog(Sub() Res = AppCommands.dstp_textedit(Args("old text")),
+               Sub(Dlg)
+                 Dlg.Controls.Find("TxtBox", True).First.Text = "new text"
+                 CType(Dlg.Controls.Find("Accept", True).First, System.Windows.Forms.Button).PerformClick()
+               End Sub)
+    Assert.Equal("new text", Res)
+    Dim TmpDir As String = Path.GetTempPath.TrimEnd(Path.DirectorySeparatorChar)
+    WithDialog(Sub() Res = AppCommands.dstp_getfolder(Args("Pick a folder", TmpDir)),
+               Sub(Dlg) Dlg.AcceptButton.PerformClick())
+    Assert.Equal(TmpDir, Res)
+    WithDialog(Sub() Res = AppCommands.dstp_getfolder(Args("Pick a folder", TmpDir)),
+               Sub(Dlg) Dlg.CancelButton.PerformClick())
+    Assert.Equal("", Res)
+  End Sub
+
+  ''' <summary>dstp_getfilem: the files picked are listed in a temp file (their count, then one path a line), whose name it returns.</summary>
+  <Fact>
+  Public Sub GetFilemListsPickedFiles()
+    Dim PckFil As String = Path.Combine(Path.GetTempPath, "c5pick.dwg")
+    File.WriteAllText(PckFil, "")
+    Dim Res As Object = Nothing
+    WithDialog(Sub() Res = AppCommands.dstp_getfilem(Args("Pick drawings", Path.GetTempPath, "dwg")),
+               Sub(Dlg)
+                 ' Mono's file dialog fills its controls after it shows: wait for its name box and Open button.
+                 Dim Until As Date = Now.AddSeconds(10)
+                 Do
+                   System.Windows.Forms.Application.DoEvents()
+                   Threading.Thread.Sleep(50)
+                   Dim Box = AllControls(Dlg).OfType(Of System.Windows.Forms.ComboBox).FirstOrDefault(Function(C) C.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown AndAlso C.GetType Is GetType(System.Windows.Forms.ComboBox))
+                   Dim Btn = AllControls(Dlg).OfType(Of System.Windows.Forms.Button).FirstOrDefault(Function(B) B.Text = "Open" AndAlso B.IsHandleCreated)
+                   If Box IsNot Nothing AndAlso Btn IsNot Nothing Then Box.Text = PckFil : Btn.PerformClick() : Exit Do
+                 Loop While Now < Until
+               End Sub)
+    Assert.Equal({"1", PckFil}, File.ReadAllLines(CStr(Res)))
+    File.Delete(CStr(Res)) : File.Delete(PckFil)
+  End Sub
+
+  Private Shared Function AllControls(Ctl As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
+    Return Ctl.Controls.Cast(Of System.Windows.Forms.Control).SelectMany(Function(C) {C}.Concat(AllControls(C)))
+  End Function
+End Class
