@@ -44,13 +44,7 @@ Namespace CadHost
         types = ex.Types.Where(Function(t) t IsNot Nothing).ToArray
       End Try
       For Each t As Type In types
-        Dim ms() As MethodInfo
-        Try
-          ms = t.GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-        Catch ex As TypeLoadException
-          Continue For ' its commands, if any, can't run here either
-        End Try
-        For Each m As MethodInfo In ms
+        For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
           Dim cms() As Object
           Try
             cms = m.GetCustomAttributes(GetType(CommandMethodAttribute), False)
