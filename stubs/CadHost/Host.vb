@@ -62,7 +62,13 @@ Namespace CadHost
         Next
       Next
       For Each t As Type In types
-        If t.IsClass AndAlso Not t.IsAbstract AndAlso GetType(IExtensionApplication).IsAssignableFrom(t) Then
+        Dim isApp As Boolean
+        Try
+          isApp = t.IsClass AndAlso Not t.IsAbstract AndAlso GetType(IExtensionApplication).IsAssignableFrom(t)
+        Catch ex As TypeLoadException
+          Continue For ' a type whose fields name an assembly that isn't here (Mono: WPF) is no extension application
+        End Try
+        If isApp Then
           Dim app As IExtensionApplication = CType(Activator.CreateInstance(t), IExtensionApplication)
           _apps.Add(app)
           app.Initialize()
@@ -229,6 +235,7 @@ Namespace Teigha.Runtime
     DottedPair = 5018
     Nil = 5019
     T_atom = 5021
+    Text_string = 5005
   End Enum
 End Namespace
 
