@@ -820,8 +820,8 @@ Public Module DwgCmdUtils
         End While
 
         Dim Tmp As String = sb.ToString
-        ' This drops the final line break that AppendLine added (two characters: CR and LF).
-        Tmp = Tmp.Substring(0, Tmp.Length - 2)
+        ' This drops the final line break that AppendLine added (Environment.NewLine).
+        Tmp = Tmp.Substring(0, Tmp.Length - Environment.NewLine.Length)
         Clipboard.SetText(Tmp)
         EchoString(ActEdt, "DS> Drawing Properties Copied to Clipboard!", True)
 
