@@ -282,7 +282,7 @@ Namespace Bricscad.ApplicationServices
       {"LOGINNAME", Environment.UserName}, {"VIEWTWIST", 0.0}, {"LAYOUTREGENCTL", CShort(2)}, {"CMDECHO", CShort(1)},
       {"FILEDIA", CShort(1)}, {"OSMODE", CShort(4133)}, {"ORTHOMODE", CShort(0)}, {"PICKFIRST", CShort(1)}, {"DELOBJ", CShort(1)}, {"GRIDUNIT", New Teigha.Geometry.Point2d(0.5, 0.5)}, {"PICKSTYLE", CShort(1)},
       {"PRODUCT", "CadHost"}, {"PLATFORM", "Stand-in " & Environment.OSVersion.ToString}, {"ACADVER", "23.0"},
-      {"DWGPREFIX", ""}, {"SRCHPATH", ""}, {"DWGNAME", ""}, {"DWGTITLED", CShort(0)}, {"USERI1", CShort(0)}, {"USERR1", 0.0}, {"USERS1", ""}}
+      {"DWGPREFIX", ""}, {"SRCHPATH", ""}, {"DWGNAME", ""}, {"DWGTITLED", CShort(0)}, {"USERI1", CShort(0)}, {"USERR1", 0.0}, {"USERS1", ""}, {"FILLETRAD", 0.0}}
     Private Sub New()
     End Sub
     Public Shared ReadOnly Property DocumentManager As DocumentCollection

@@ -895,19 +895,21 @@ Public Module SupExtEditor
     If Application.DocumentManager.MdiActiveDocument IsNot Nothing AndAlso Title = Caption(ActEdt) Then Exit Sub
     Throw New ArgumentException("Process '" & Title & "' was not found.")
   End Sub
-  ''' <summary>Runs a command line in the host: a text as it is, the items of an array (or a result buffer's values) joined with spaces; OK once the host has it.</summary>
+  ''' <summary>
+  ''' Runs a command line in the host at once (the host's synchronous command call): a text as it is,
+  ''' or the items of an array (or a result buffer's values) as the command and its answers; OK when
+  ''' the command ends.
+  ''' </summary>
   Public Function RunCommand(ByVal CmdArg As Object) As PromptStatus
-    Dim CmdStr As String
+    Dim CmdLst() As Object
     If TypeOf CmdArg Is String Then
-      CmdStr = CStr(CmdArg)
+      CmdLst = {CStr(CmdArg).TrimEnd(ChrW(13))}
     ElseIf TypeOf CmdArg Is ResultBuffer Then
-      ' An object is named by its handle, as a selection answer is.
-      CmdStr = String.Join(" ", CType(CmdArg, ResultBuffer).AsArray.Select(Function(T) If(TypeOf T.Value Is ObjectId, CType(T.Value, ObjectId).Handle.ToString, System.Convert.ToString(T.Value, Globalization.CultureInfo.InvariantCulture))))
+      CmdLst = CType(CmdArg, ResultBuffer).AsArray.Select(Function(T) T.Value).ToArray
     Else
-      CmdStr = String.Join(" ", CType(CmdArg, IEnumerable).Cast(Of Object).Select(Function(O) System.Convert.ToString(O, Globalization.CultureInfo.InvariantCulture)))
+      CmdLst = CType(CmdArg, IEnumerable).Cast(Of Object).ToArray
     End If
-    SendCommand(ActEdt, CmdStr.TrimEnd(ChrW(13)) & vbCr, False, True, False)
-    Return PromptStatus.OK
+    Return ActEdt.Command(CmdLst)
   End Function
   ''' <summary>Writes a passing status on the command line: the next echo takes its place (LinEnd False).</summary>
   <Extension()>
