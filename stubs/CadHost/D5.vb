@@ -57,7 +57,7 @@ Namespace CadHost
         If first.Equals("P", StringComparison.OrdinalIgnoreCase) Then
           Dim pl As Polyline = TryCast(Picked(tr, db, Answer(words)), Polyline)
           If pl Is Nothing Then Throw New ArgumentException("Object selected is not a 2D polyline.")
-          doc.Editor.WriteMessage(vbLf & FilletPolyline(pl, rad) & " lines were filleted")
+          doc.Editor.WriteMessage(vbLf & FilletPolyline(pl, rad) & " lines were filleted" & vbLf)
         Else
           Dim l1 As Line = TryCast(Picked(tr, db, first), Line), l2 As Line = TryCast(Picked(tr, db, Answer(words)), Line)
           If l1 Is Nothing OrElse l2 Is Nothing Then Throw New ArgumentException("The stand-in fillets two lines or a polyline.")
@@ -72,7 +72,7 @@ Namespace CadHost
       End Using
     End Sub
 
-    ''' <summary>Tangent distance from the corner and turn sign (+1 left) of a fillet of radius r between directions u1, u2 leaving the corner.</summary>
+    ''' <summary>The distance from the corner to the tangent points of a fillet of radius r between the directions u1, u2 leaving it; NaN when they are in line.</summary>
     Private Shared Function Tangent(u1 As Vector3d, u2 As Vector3d, r As Double) As Double
       Dim half As Double = u1.GetAngleTo(u2) / 2
       If half < 0.000000001 OrElse half > Math.PI / 2 - 0.000000001 Then Return Double.NaN
@@ -186,7 +186,7 @@ Namespace CadHost
         Loop
         tr.Commit()
       End Using
-      doc.Editor.WriteMessage(vbLf & "BOUNDARY created " & cnt & " polyline" & If(cnt = 1, "", "s"))
+      doc.Editor.WriteMessage(vbLf & "BOUNDARY created " & cnt & " polyline" & If(cnt = 1, "", "s") & vbLf)
     End Sub
 
     ''' <summary>The plan pieces (chords for arcs) of the space's lines, arcs, circles and polylines.</summary>
