@@ -437,7 +437,7 @@ Public Class DwgCatalog
             For Each FilStr As String In FilLst.SelectedItems
                ' Rebuilds the full path used as the key into ImgDic and PrpDic. It has to match
                ' the form Directory.GetFiles returns for those keys.
-               Dim DwgStr As String = DirTre.Path & "\" & FilStr
+               Dim DwgStr As String = IO.Path.Combine(DirTre.Path, FilStr)
                Dim ImgStr As String = ""
                If ShoBmp.Checked AndAlso ImgDic.ContainsKey(DwgStr) Then
                   ImgStr = ImgDic(DwgStr).Trim

@@ -66,8 +66,8 @@ Public Class ImgFax
         If PagLst.Items.Count > 0 Then
             Dim FaxItr As Short                                                             'Pagelist loop iterator
             Me.Cursor = Cursors.WaitCursor                                                  'Set wait cursor
-            Dim ImgFil As String = IO.Path.GetDirectoryName(FaxFil) & "\" & _
-            IO.Path.GetFileNameWithoutExtension(FaxFil)
+            Dim ImgFil As String = IO.Path.Combine(IO.Path.GetDirectoryName(FaxFil), _
+            IO.Path.GetFileNameWithoutExtension(FaxFil))
             SupExtEditor.ProgressInit(SupExtEditor.ActEdt(), "Processing", PagLst.Items.Count)
             Using FaxBit As New Bitmap(FaxFil)
                 Dim ImgVal As New GenTypeDef.DsImageX

@@ -234,11 +234,11 @@ Namespace Teigha.DatabaseServices
       End If
       IsClipped = True
     End Sub
-    ''' <summary>The clip outline in pixels; unclipped, the picture's frame from its lower left corner.</summary>
+    ''' <summary>The clip outline in pixels; unclipped, the picture's frame from its lower left corner, up its left edge first.</summary>
     Public Function GetClipBoundary() As Point2dCollection
       If _ClipBoundary IsNot Nothing Then Return New Point2dCollection(_ClipBoundary.ToArray)
       Dim sz As Vector2d = PixelSize
-      Return New Point2dCollection({New Point2d(0, sz.Y), New Point2d(sz.X, sz.Y), New Point2d(sz.X, 0), New Point2d(0, 0)})
+      Return New Point2dCollection({New Point2d(0, sz.Y), New Point2d(0, 0), New Point2d(sz.X, 0), New Point2d(sz.X, sz.Y)})
     End Function
     ''' <summary>The clip outline (or frame) in the drawing, closed: the first point repeated at the end.</summary>
     Public Function GetVertices() As Point3dCollection

@@ -1,0 +1,284 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Teigha.DatabaseServices
+Imports Teigha.Geometry
+Imports ZalvaVio
+
+''' <summary>
+''' More image jobs (issue 10), the PDF pages import (issue 11) and the drawing catalog (issue 9),
+''' each run as AppCommands runs it, behind the licence gate. System.Drawing is reached late-bound.
+''' </summary>
+Public Class ImgMoreTests
+  Private Const Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
+  Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "d6img")).FullName
+
+  ''' <summary>A fresh folder of the test folder.</summary>
+  Private Shared Function NewDir(Name As String) As String
+    Dim Dir As String = Path.Combine(WrkDir, Name)
+    If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
+    Return Directory.CreateDirectory(Dir).FullName
+  End Function
+
+  ''' <summary>A bitmap of the pixels given, one string per row: R red, B blue, others white.</summary>
+  Private Shared Function Bitmap(ParamArray Rows() As String) As Object
+    Dim ClrTyp As Type = Type.GetType("System.Drawing.Color" & Drw)
+    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Rows(0).Length, Rows.Length)
+    For y As Integer = 0 To Rows.Length - 1
+      For x As Integer = 0 To Rows(y).Length - 1
+        Bmp.SetPixel(x, y, ClrTyp.GetProperty(If(Rows(y)(x) = "R"c, "Red", If(Rows(y)(x) = "B"c, "Blue", "White"))).GetValue(Nothing))
+      Next
+    Next
+    Return Bmp
+  End Function
+
+  ''' <summary>A PNG file of the pixels given.</summary>
+  Private Shared Function PngFile(Fil As String, ParamArray Rows() As String) As String
+    Dim Bmp As Object = Bitmap(Rows)
+    Bmp.Save(Fil)
+    Bmp.Dispose()
+    Return Fil
+  End Function
+
+  ''' <summary>
+  ''' Runs the action and answers the file dialogs it opens (Mono's own windows), one reply each:
+  ''' the reply is typed as the file name and Open or Save is pressed. The dialogs open in the test
+  ''' folder (Mono keeps the last one in its settings), not in a crowded one. Returns their titles.
+  ''' </summary>
+  Private Shared Function Answer(Replies As String(), Act As Action) As List(Of String)
+    Dim Seen As New List(Of String), Done As New HashSet(Of Form), Nxt As Integer = 0
+    Dim Inst As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", WrkDir})
+    Using Tmr As New Timer With {.Interval = 50}
+      AddHandler Tmr.Tick,
+        Sub()
+          For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Done.Contains(Frm) OrElse Not Frm.Visible Then Continue For
+            Dim OwnFld As FieldInfo = Frm.GetType.GetField("owner", Inst)
+            Dim FilDlg As FileDialog = If(OwnFld Is Nothing, Nothing, TryCast(OwnFld.GetValue(Frm), FileDialog))
+            If FilDlg Is Nothing Then Continue For
+            Done.Add(Frm) : Seen.Add(FilDlg.Title)
+            If Nxt < Replies.Length Then
+              CType(GetType(FileDialog).GetField("fileNameComboBox", Inst).GetValue(FilDlg), ComboBox).Text = Replies(Nxt) : Nxt += 1
+              Frm.BeginInvoke(Sub() GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Inst).Invoke(FilDlg, {Nothing, EventArgs.Empty}))
+            Else
+              Frm.BeginInvoke(Sub() Frm.Close())
+            End If
+          Next
+        End Sub
+      Tmr.Start()
+      Act()
+    End Using
+    Return Seen
+  End Function
+
+  Private Shared Function ModelEntities(Of T As Entity)(Dbs As Database) As List(Of T)
+    Using Tr As Transaction = Dbs.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dbs.CurrentSpaceId, OpenMode.ForRead)
+      Return (From Id As ObjectId In Ms Select Tr.GetObject(Id, OpenMode.ForRead)).OfType(Of T).ToList
+    End Using
+  End Function
+
+  ''' <summary>A picture of 3 by 2 pixels with its world file: 10 units a pixel, the upper left pixel's middle at (5,27), so its lower left corner is at (0,12).</summary>
+  Private Shared Function WorldPicture(Dir As String) As String
+    Dim Fil As String = PngFile(Path.Combine(Dir, "site.png"), "RRB", "RRW")
+    File.WriteAllText(Path.ChangeExtension(Fil, ".pgw"), "10" & vbCrLf & "0" & vbCrLf & "0" & vbCrLf & "-10" & vbCrLf & "5" & vbCrLf & "27" & vbCrLf)
+    Return Fil
+  End Function
+
+  ''' <summary>ImgWldIns: the chosen picture is placed where its world file says; a picture without one is named.</summary>
+  <Fact>
+  Public Sub WorldInsertPlacesPictureByWorldFile()
+    Dim Dwg As New Drawing
+    Dim Fil As String = WorldPicture(NewDir("wldins"))
+    Dim Out As String = ""
+    Assert.Equal({"Select Image Files"}, Answer({Fil}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert)))
+    Assert.Contains("Total of (1) images inserted", Out)
+    Dim Img As RasterImage = ModelEntities(Of RasterImage)(Dwg.Doc.Database).Single
+    Assert.True(Img.Orientation.Origin.DistanceTo(New Point3d(0, 12, 0)) < 0.000001, Img.Orientation.Origin.ToString)
+    Assert.Equal(New Vector3d(30, 0, 0), Img.Orientation.Xaxis)
+    Dim Bare As String = PngFile(Path.Combine(Path.GetDirectoryName(Fil), "bare.png"), "R")
+    Answer({Bare}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert))
+    Assert.Contains("DS> [bare] World File Not Found !!!", Out)
+  End Sub
+
+  ''' <summary>ImgWldKey: a drawing is made beside the picture, holding the picture placed by its world file.</summary>
+  <Fact>
+  Public Sub WorldMakeDwgsWritesDrawingBesidePicture()
+    Dim Dwg As New Drawing
+    Dim Fil As String = WorldPicture(NewDir("wldkey"))
+    Dim Out As String = ""
+    Answer({Fil}, Sub() Out = Drawing.Feed("", AddressOf ImgCmdUtils.WorldMakeDwgs))
+    Assert.Contains("Total of (1) drawings created from world files.", Out)
+    Using Dbs As New Database(False, True)
+      Dbs.ReadDwgFile(Path.ChangeExtension(Fil, ".dwg"), FileShare.Read, True, "")
+      Dim Img As RasterImage = ModelEntities(Of RasterImage)(Dbs).Single
+      Assert.True(Img.Orientation.Origin.DistanceTo(New Point3d(0, 12, 0)) < 0.000001, Img.Orientation.Origin.ToString)
+      Assert.Equal(New Vector3d(0, 20, 0), Img.Orientation.Yaxis)
+    End Using
+  End Sub
+
+  ''' <summary>
+  ''' ImgClpPst and ImgClpUpd: with no picture on the clipboard, each says so. (A picture that the
+  ''' test puts there doesn't come back under Mono: its X11 clipboard hands on text only, so
+  ''' Clipboard.GetImage gives Nothing while ContainsImage is True.)
+  ''' </summary>
+  <Fact>
+  Public Sub ClipPasteAndUpdateNeedPictureOnClipboard()
+    Dim Dwg As New Drawing
+    Clipboard.Clear()
+    Assert.Contains("DS> Clipboard Does Not Appear to Contain an Image !!!", Drawing.Feed("", AddressOf ImgCmdUtils.ClipPaste))
+    Assert.Contains("DS> Clipboard Does Not Appear to Contain an Image !!!", Drawing.Feed("", AddressOf ImgCmdUtils.ClipUpdate))
+  End Sub
+
+  ''' <summary>A dialog of the plug-in, made (not shown) as its command makes it.</summary>
+  Private Shared Function Dialog(Name As String) As Form
+    Return Activator.CreateInstance(GetType(AppSupport).Assembly.GetType("ZalvaVio." & Name))
+  End Function
+
+  ''' <summary>A dialog's control or private field, by name.</summary>
+  Private Shared Function Ctl(Frm As Object, Name As String) As Object
+    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, Any)
+    If Prp IsNot Nothing Then Return Prp.GetValue(Frm)
+    Return Frm.GetType.GetField(Name, Any).GetValue(Frm)
+  End Function
+
+  ''' <summary>Runs a dialog's private method.</summary>
+  Private Shared Sub Run(Frm As Object, Name As String, ParamArray Args() As Object)
+    Frm.GetType.GetMethod(Name, Any).Invoke(Frm, Args)
+  End Sub
+
+  ''' <summary>A TIFF file of grey pages of the sizes given (width, height, width, height ...): GDI+ here writes no second page, so its bytes are laid out here.</summary>
+  Private Shared Sub TiffFile(Fil As String, ParamArray Sizes() As Integer)
+    Dim Out As New List(Of Byte)({73, 73, 42, 0, 8, 0, 0, 0})
+    Dim Put = Sub(Val As Integer, Len As Integer) Out.AddRange(BitConverter.GetBytes(Val).Take(Len))
+    For Pag As Integer = 0 To Sizes.Length \ 2 - 1
+      Dim Wid As Integer = Sizes(2 * Pag), Hgt As Integer = Sizes(2 * Pag + 1)
+      Dim IfdEnd As Integer = Out.Count + 2 + 9 * 12 + 4
+      Put(9, 2)
+      For Each Tag As Integer() In {({256, Wid}), ({257, Hgt}), ({258, 8}), ({259, 1}), ({262, 1}), ({273, IfdEnd}), ({277, 1}), ({278, Hgt}), ({279, Wid * Hgt})}
+        Put(Tag(0), 2) : Put(If({258, 259, 262, 277}.Contains(Tag(0)), 3, 4), 2) : Put(1, 4) : Put(Tag(1), 4)
+      Next
+      Put(If(Pag = Sizes.Length \ 2 - 1, 0, IfdEnd + Wid * Hgt), 4)
+      Out.AddRange(Enumerable.Repeat(CByte(128), Wid * Hgt))
+    Next
+    File.WriteAllBytes(Fil, Out.ToArray)
+  End Sub
+
+  ''' <summary>ImgFaxIns: each page of the fax file chosen becomes a picture beside it, placed across from the point given at the scale given.</summary>
+  <Fact>
+  Public Sub FaxInsertsEachPage()
+    Dim Dwg As New Drawing
+    Dim Fax As String = Path.Combine(NewDir("fax"), "fax.tif")
+    TiffFile(Fax, 3, 2, 4, 1)
+    Using Frm As Form = Dialog("ImgFax")
+      Assert.Equal({"Select Image File"}, Answer({Fax}, Sub() Run(Frm, "FilLod_Click", Nothing, EventArgs.Empty)))
+      Assert.Equal(2, CInt(Ctl(Frm, "PagLst").SelectedItems.Count))
+      Ctl(Frm, "InsHor").Text = "100" : Ctl(Frm, "InsVer").Text = "50" : Ctl(Frm, "InsScl").Text = "2"
+      Ctl(Frm, "ArrAcr").Checked = True
+      Assert.Contains("DS> Fax pages inserted", Drawing.Feed("", Sub() Run(Frm, "InsSelected_Click", Nothing, EventArgs.Empty)))
+    End Using
+    Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(Fax), "fax-02.png")))
+    Dim Imgs As List(Of RasterImage) = ModelEntities(Of RasterImage)(Dwg.Doc.Database)
+    Assert.Equal(2, Imgs.Count)
+    Assert.Equal(New Point3d(106, 50, 0), Imgs(1).Orientation.Origin)
+    Assert.Equal(8.0, Imgs(1).Orientation.Xaxis.Length, 6)
+  End Sub
+
+  ''' <summary>A PDF of the pages given (width and height in points), each its own media box.</summary>
+  Private Shared Function PdfFile(Fil As String, ParamArray Sizes As Integer()()) As String
+    Dim Objs As New List(Of String) From {"<< /Type /Catalog /Pages 2 0 R >>", ""}
+    Dim Kids As New List(Of String)
+    For Each Siz As Integer() In Sizes
+      Objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 " & Siz(0) & " " & Siz(1) & "] >>")
+      Kids.Add(Objs.Count & " 0 R")
+    Next
+    Objs(1) = "<< /Type /Pages /Kids [" & String.Join(" ", Kids) & "] /Count " & Kids.Count & " >>"
+    Dim Pdf As New Text.StringBuilder("%PDF-1.4" & vbLf), Offsets As New List(Of Integer)
+    For Idx As Integer = 0 To Objs.Count - 1
+      Offsets.Add(Pdf.Length)
+      Pdf.Append(Idx + 1 & " 0 obj" & vbLf & Objs(Idx) & vbLf & "endobj" & vbLf)
+    Next
+    Dim XrfPos As Integer = Pdf.Length
+    Pdf.Append("xref" & vbLf & "0 " & Objs.Count + 1 & vbLf & "0000000000 65535 f " & vbLf)
+    For Each Off As Integer In Offsets
+      Pdf.Append(Off.ToString("0000000000") & " 00000 n " & vbLf)
+    Next
+    Pdf.Append("trailer" & vbLf & "<< /Size " & Objs.Count + 1 & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & XrfPos & vbLf & "%%EOF" & vbLf)
+    File.WriteAllText(Fil, Pdf.ToString)
+    Return Fil
+  End Function
+
+  ''' <summary>ImpPdfUnd: every page of the PDF chosen is placed as an underlay, one row a column here, each column right of the widest page and 1 apart.</summary>
+  <Fact>
+  Public Sub PdfPagesPlacesEveryPage()
+    Dim Dwg As New Drawing
+    Dim Fil As String = PdfFile(Path.Combine(NewDir("pdfund"), "plan.pdf"), {612, 792}, {792, 612})
+    Assert.Equal({"Select File"}, Answer({Fil}, Sub() Drawing.Feed("2,3" & vbLf & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.PdfPages)))
+    Dim Refs As List(Of PdfReference) = ModelEntities(Of PdfReference)(Dwg.Doc.Database)
+    Assert.Equal({New Point3d(2, 3, 0), New Point3d(11.5, 3, 0)}, Refs.Select(Function(r) r.Position).ToArray)
+  End Sub
+
+  ''' <summary>Ends a catalog's wait on its browser: Mono's WebBrowser has no engine here and never says it is done, so each tick of the loop that waits says so.</summary>
+  Private Shared Function BrowserDone(Frm As Form) As Timer
+    Dim Tmr As New Timer With {.Interval = 50}
+    Dim Web As Object = Ctl(Frm, "WebWin")
+    Dim Rdy As FieldInfo = GetType(WebBrowserBase).GetField("documentReady", BindingFlags.NonPublic Or BindingFlags.Instance)
+    AddHandler Tmr.Tick, Sub() Rdy.SetValue(Web, True)
+    Tmr.Start()
+    Return Tmr
+  End Function
+
+  ''' <summary>The preview files that a report shows.</summary>
+  Private Shared Function Previews(Htm As String) As String()
+    Return Text.RegularExpressions.Regex.Matches(Htm, "src='([^']*)'").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToArray
+  End Function
+
+  ''' <summary>ImgCatGen: the report of the pictures listed is written, with each one's name, pixel size and preview.</summary>
+  <Fact>
+  Public Sub ImageCatalogWritesReport()
+    Dim Dir As String = NewDir("imgcat")
+    Dim Fils As String() = {PngFile(Path.Combine(Dir, "one.png"), "RRB", "RRW"), PngFile(Path.Combine(Dir, "two.png"), "BBBB")}
+    Using Frm As Form = Dialog("ImgCatalog"), Tmr As Timer = BrowserDone(Frm)
+      Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+      Ctl(Frm, "ShoBmp").Checked = True : Ctl(Frm, "ShoDim").Checked = True : Ctl(Frm, "PreWid").Text = "40"
+      Ctl(Frm, "PrcLst").Items.AddRange(Fils)
+      Drawing.Feed("", Sub() Run(Frm, "PrcGen_Click", Nothing, EventArgs.Empty))
+      Dim Htm As String = File.ReadAllText(CStr(Ctl(Frm, "TmpHtm")))
+      Assert.Contains("one.png", Htm)
+      Assert.Contains("&nbsp;3x2&nbsp;", Htm)
+      Assert.Contains("&nbsp;4x1&nbsp;", Htm)
+      Assert.Equal(2, Previews(Htm).Length)
+      Assert.All(Previews(Htm), Sub(p) Assert.True(File.Exists(p)))
+    End Using
+  End Sub
+
+  ''' <summary>DwgCatGen: the report of the folder's drawings is written, with each one's name and preview.</summary>
+  <Fact>
+  Public Sub DrawingCatalogWritesReport()
+    Dim Dir As String = NewDir("dwgcat")
+    For Each Nam As String In {"first", "second"}
+      Using Dbs As New Database(True, True)
+        Using Tr As Transaction = Dbs.TransactionManager.StartTransaction
+          Dim Ms As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dbs.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
+          Ms.AppendEntity(New Line(New Point3d(0, 0, 0), New Point3d(10, 10, 0)))
+          Tr.Commit()
+        End Using
+        Dbs.SaveAs(Path.Combine(Dir, Nam & ".dwg"), DwgVersion.Current)
+      End Using
+    Next
+    Using Frm As Form = Dialog("DwgCatalog"), Tmr As Timer = BrowserDone(Frm)
+      Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+      Ctl(Frm, "ShoBmp").Checked = True
+      Dim Tre As TreeView = Ctl(Frm, "DirTre").TreVue
+      Tre.SelectedNode = Tre.Nodes.Add(Dir, Dir)
+      Tre.SelectedNode.Tag = Dir
+      Drawing.Feed("", Sub() Run(Frm, "DirTre_PathSelected", Nothing, EventArgs.Empty))
+      Dim Htm As String = File.ReadAllText(CStr(Ctl(Frm, "TmpHtm")))
+      Assert.Contains("(2) Drawings", Htm)
+      Assert.Contains("second", Htm)
+      Assert.Equal(2, Previews(Htm).Length)
+      Assert.All(Previews(Htm), Sub(p) Assert.True(File.Exists(p)))
+    End Using
+  End Sub
+End Class
