@@ -234,14 +234,14 @@ Public Class ImgMoreTests
     Return Text.RegularExpressions.Regex.Matches(Htm, "src='([^']*)'").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToArray
   End Function
 
-  ''' <summary>ImgCatGen: the report of the pictures listed is written, with each one's name, pixel size and preview.</summary>
+  ''' <summary>ImgCatGen: the report of the pictures listed is written, with each one's name, pixel size and preview; closing deletes the previews (not kept).</summary>
   <Fact>
   Public Sub ImageCatalogWritesReport()
     Dim Dir As String = NewDir("imgcat")
     Dim Fils As String() = {PngFile(Path.Combine(Dir, "one.png"), "RRB", "RRW"), PngFile(Path.Combine(Dir, "two.png"), "BBBB")}
     Using Frm As Form = Dialog("ImgCatalog"), Tmr As Timer = BrowserDone(Frm)
       Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-      Ctl(Frm, "ShoBmp").Checked = True : Ctl(Frm, "ShoDim").Checked = True : Ctl(Frm, "PreWid").Text = "40"
+      Ctl(Frm, "ShoBmp").Checked = True : Ctl(Frm, "ShoDim").Checked = True : Ctl(Frm, "RetBmp").Checked = False : Ctl(Frm, "PreWid").Text = "40"
       Ctl(Frm, "PrcLst").Items.AddRange(Fils)
       Drawing.Feed("", Sub() Run(Frm, "PrcGen_Click", Nothing, EventArgs.Empty))
       Dim Htm As String = File.ReadAllText(CStr(Ctl(Frm, "TmpHtm")))
@@ -250,10 +250,12 @@ Public Class ImgMoreTests
       Assert.Contains("&nbsp;4x1&nbsp;", Htm)
       Assert.Equal(2, Previews(Htm).Length)
       Assert.All(Previews(Htm), Sub(p) Assert.True(File.Exists(p)))
+      Run(Frm, "MainForm_FormClosing", Frm, New FormClosingEventArgs(CloseReason.UserClosing, False))
+      Assert.All(Previews(Htm), Sub(p) Assert.False(File.Exists(p)))
     End Using
   End Sub
 
-  ''' <summary>DwgCatGen: the report of the folder's drawings is written, with each one's name and preview.</summary>
+  ''' <summary>DwgCatGen: the report of the folder's drawings is written, with each one's name and preview; closing deletes the previews (not kept).</summary>
   <Fact>
   Public Sub DrawingCatalogWritesReport()
     Dim Dir As String = NewDir("dwgcat")
@@ -269,7 +271,7 @@ Public Class ImgMoreTests
     Next
     Using Frm As Form = Dialog("DwgCatalog"), Tmr As Timer = BrowserDone(Frm)
       Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-      Ctl(Frm, "ShoBmp").Checked = True
+      Ctl(Frm, "ShoBmp").Checked = True : Ctl(Frm, "RetBmp").Checked = False
       Dim Tre As TreeView = Ctl(Frm, "DirTre").TreVue
       Tre.SelectedNode = Tre.Nodes.Add(Dir, Dir)
       Tre.SelectedNode.Tag = Dir
@@ -279,6 +281,8 @@ Public Class ImgMoreTests
       Assert.Contains("second", Htm)
       Assert.Equal(2, Previews(Htm).Length)
       Assert.All(Previews(Htm), Sub(p) Assert.True(File.Exists(p)))
+      Run(Frm, "MainForm_FormClosing", Frm, New FormClosingEventArgs(CloseReason.UserClosing, False))
+      Assert.All(Previews(Htm), Sub(p) Assert.False(File.Exists(p)))
     End Using
   End Sub
 End Class
