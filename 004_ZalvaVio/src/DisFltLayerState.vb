@@ -1,7 +1,7 @@
-Imports Autodesk.AutoCAD.ApplicationServices
-Imports Autodesk.AutoCAD.DatabaseServices
+Imports Bricscad.ApplicationServices
+Imports Teigha.DatabaseServices
 Public Class DisFltLayerState
-    Private Sub DocChanged(ByVal sender As System.Object, ByVal e As Autodesk.AutoCAD.ApplicationServices.DocumentCollectionEventArgs)
+    Private Sub DocChanged(ByVal sender As System.Object, ByVal e As Bricscad.ApplicationServices.DocumentCollectionEventArgs)
         UpdateList()
     End Sub
     Private Sub MainForm_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed

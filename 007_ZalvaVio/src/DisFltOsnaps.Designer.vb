@@ -44,7 +44,7 @@ Partial Class DisFltOsnaps
       Me.MemSto2 = New System.Windows.Forms.Button
       Me.MemRec1 = New System.Windows.Forms.Button
       Me.MemRec2 = New System.Windows.Forms.Button
-      Me.OsnTog = New System.Windows.Forms.RadioButton
+      Me.OsnTog = New System.Windows.Forms.CheckBox
       Me.ObjFrm.SuspendLayout()
       Me.MemFrm.SuspendLayout()
       Me.SuspendLayout()
@@ -287,7 +287,7 @@ Partial Class DisFltOsnaps
   Public WithEvents MemSto2 As System.Windows.Forms.Button
   Public WithEvents MemRec1 As System.Windows.Forms.Button
   Public WithEvents MemRec2 As System.Windows.Forms.Button
-  Friend WithEvents OsnTog As System.Windows.Forms.RadioButton
+  Friend WithEvents OsnTog As System.Windows.Forms.CheckBox
   Public WithEvents SelAll As System.Windows.Forms.Button
   Public WithEvents ClrAll As System.Windows.Forms.Button
 End Class

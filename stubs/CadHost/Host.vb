@@ -177,18 +177,18 @@ Namespace CadHost
 
     ''' <summary>Text that the plug-in sends to the command line (SendStringToExecute); run after the current command.</summary>
     Friend Shared Sub Enqueue(doc As Document, text As String)
-      For Each part As String In text.Split(New Char() {ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-        If part.Trim <> "" Then _queue.Enqueue(part.Trim)
-      Next
+      TypeIn(text)
     End Sub
 
     ''' <summary>Runs one command line: a command name or a lisp call; then what the command queued.</summary>
     Public Shared Sub Execute(line As String)
       If line.StartsWith("(") Then RunLisp(line) Else RunCommand(line)
+      EnterTyped()
       While _queue.Count > 0
         Dim q As String = _queue.Dequeue
         Console.Out.WriteLine(vbLf & "Command: " & q)
         If q.StartsWith("(") Then RunLisp(q) Else RunCommand(q)
+        EnterTyped()
       End While
     End Sub
 
