@@ -271,10 +271,10 @@ Partial Class PolyEditor
         '
         'PrcGrd
         '
-        Me.PrcGrd.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.PrcGrd.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.PrcGrd.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.PrcGrd.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.VtxHor, Me.VtxVer, Me.VtxElv, Me.BegWid, Me.EndWid, Me.BulFac})
+        Me.PrcGrd.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.PrcGrd.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PrcGrd.Location = New System.Drawing.Point(6, 31)
         Me.PrcGrd.Name = "PrcGrd"
