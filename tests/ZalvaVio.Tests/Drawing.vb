@@ -45,4 +45,11 @@ Public Class Drawing
     End Try
     Return Out.ToString
   End Function
+
+  ''' <summary>Mono's file dialogs open in the last folder used (its MWFConfig setting), slow in a crowded one such as /tmp: this sets it to the small folder given (made if missing) and returns that folder.</summary>
+  Public Shared Function DialogFolder(Dir As String) As String
+    Directory.CreateDirectory(Dir)
+    GetType(System.Windows.Forms.Form).Assembly.GetType("System.Windows.Forms.MWFConfig")?.GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", Dir})
+    Return Dir
+  End Function
 End Class

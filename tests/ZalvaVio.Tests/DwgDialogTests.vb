@@ -361,8 +361,10 @@ Public Class DwgDialogTests
   ''' <summary>
   ''' Answers the next modal file dialog (Mono's own window) with the files given, as typing them
   ''' and pressing Open does: a timer of the same thread fills its file name box and clicks Open.
+  ''' The dialog opens in the files' folder (Mono's setting of the last one), not in a crowded one.
   ''' </summary>
   Private Shared Function AnswerFileDialog(ParamArray Files() As String) As Timer
+    Drawing.DialogFolder(Path.GetDirectoryName(Files(0)))
     Dim Tmr As New Timer With {.Interval = 100}
     AddHandler Tmr.Tick, Sub()
                            For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList

@@ -71,8 +71,7 @@ Public Class MesTests
   ''' dialogs open in the files' folder (Mono's setting of the last one), not in a crowded one.
   ''' </summary>
   Private Shared Function AnswerFileDialogs(ParamArray Files() As String) As Timer
-    Dim MwfCfg As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig")
-    If MwfCfg IsNot Nothing Then MwfCfg.GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", Path.GetDirectoryName(Files(0))})
+    Drawing.DialogFolder(Path.GetDirectoryName(Files(0)))
     Dim Tmr As New Timer With {.Interval = 100}
     Dim Nxt As Integer = 0
     AddHandler Tmr.Tick, Sub()
