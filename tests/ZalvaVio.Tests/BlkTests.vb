@@ -756,6 +756,7 @@ Public Class BlkTests
 
   ''' <summary>Runs the action while a timer answers the first file dialog that opens with the file name and its Open button.</summary>
   Private Shared Sub Opening(FilNam As String, Act As Action)
+    Drawing.DialogFolder(IO.Path.GetDirectoryName(FilNam))
     Dim Tmr As New Timer With {.Interval = 50}
     AddHandler Tmr.Tick, Sub()
                            Dim Dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
