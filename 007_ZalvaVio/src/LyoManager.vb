@@ -858,7 +858,7 @@ Public Class LyoManager
         ' Selects the row of the current layout. IsInit is raised while this runs.
         If PrcGrd.Item(2, i).Value = lytMan.CurrentLayout Then
           PrcGrd.Rows(i).Selected = True
-          PrcGrd.FirstDisplayedCell = PrcGrd.CurrentCell
+          If PrcGrd.CurrentCell IsNot Nothing Then PrcGrd.FirstDisplayedCell = PrcGrd.CurrentCell
           Exit For
         End If
       Next
