@@ -177,7 +177,7 @@ Public Class PaletteTests
                                            End Sub)
   End Sub
 
-  ''' <summary>LyoMgrDia: the layouts are listed; Set Current makes the highlighted one current.</summary>
+  ''' <summary>LyoMgrDia: the layouts are listed; Set Current makes the highlighted one current, and the list follows.</summary>
   <Fact>
   Public Sub LayoutManagerSetsCurrent()
     Dim Dwg As New Drawing
@@ -187,6 +187,8 @@ Public Class PaletteTests
                                             Dim Row As System.Windows.Forms.DataGridViewRow = Grd.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Single(Function(r) CStr(r.Cells(2).Value) = "Sheet2")
                                             Grd.CurrentCell = Row.Cells(2)
                                             Click(Pal, "SetCur")
+                                            ' The switch refills the list with the new current layout's row selected.
+                                            Assert.True(Grd.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Single(Function(r) CStr(r.Cells(2).Value) = "Sheet2").Selected)
                                           End Sub)
     Assert.Equal("Sheet2", LayoutManager.Current.CurrentLayout)
   End Sub
