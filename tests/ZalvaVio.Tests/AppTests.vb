@@ -14,9 +14,9 @@ Public Class AppTests
   End Property
 
   ''' <summary>Runs CadRunner.exe under mono on the plug-in with the command lines given; returns what it printed.</summary>
-  Private Shared Function RunHost(Input As String) As String
+  Private Shared Function RunHost(Input As String, Optional Opts As String = "") As String
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True) 'the one-time notice is a modal box
-    Dim Psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(PlgDir, "CadRunner.exe") & """ """ & Path.Combine(PlgDir, "ZalvaVio.dll") & """") With {
+    Dim Psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(PlgDir, "CadRunner.exe") & """ " & Opts & """" & Path.Combine(PlgDir, "ZalvaVio.dll") & """") With {
       .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = PlgDir}
     Psi.EnvironmentVariables("MONO_IOMAP") = "all"
     Using P As Diagnostics.Process = Diagnostics.Process.Start(Psi)
@@ -29,22 +29,28 @@ Public Class AppTests
   End Function
 
   ''' <summary>
-  ''' TESTTP, TPCLEAR, SupShoHlp and the open lisp functions run from the runner by name; dstp_isvalid and
+  ''' TESTTP, TPCLEAR, SupShoHlp and the open lisp functions run from the runner by name (the plain start loads the shipped
+  ''' menu file; help pages open through the host's help call, a missing one is reported); dstp_isvalid and
   ''' one gated command of each area (palette commands among them) stop at the licence gate.
   ''' </summary>
   <Fact>
   Public Sub RunnerReachesCommandsAndLispFunctions()
     Dim Gated() As String = {"AnnAliSeg", "DimObjJoi", "MtxModCmd", "BlkAttAcq", "CnvLeaMle", "DrwArcCmp", "DisFltDwg", "DwgBakAll", "ExpGraFil", "HatBufOfs",
       "ImgAliFlt", "ImpPdfFil", "InqAreTwo", "LyoBatPrc", "LayLitObj", "GenAidDel", "ObjAliStk", "PthBrkOpt", "PlnClsChk", "SolConHul", "SurBrkObj", "TblCnvAtt", "XrfAttMul", "AnnKeyNot"}
+    Dim HlpDir As String = Path.Combine(PlgDir, "Help")
+    Directory.CreateDirectory(HlpDir)
+    File.WriteAllText(Path.Combine(HlpDir, "index.htm"), "<html><title>ZalvaVio</title></html>")
     Dim Out As String = RunHost(String.Join(vbLf, {"TESTTP", "TPCLEAR", "SupShoHlp", "(dstp_loaded)", "(dstp_echoline ""hello there"")", "(dstp_echoline 42)",
       "(dstp_showhelp ""layers.htm"")", "(dstp_getfonts)", "(dstp_isvalid)"}.Concat(Gated)) & vbLf)
+    Directory.Delete(HlpDir, True)
+    Assert.DoesNotContain("Unable to load menu file", Out)
     Assert.DoesNotContain("Unknown command", Out)
     Assert.DoesNotContain("; error", Out)
     Assert.Contains("(dstp_loaded)" & vbLf & vbLf & "(T)", Out)
     Assert.Contains(vbLf & "hello there" & vbLf & "(T)", Out)
     Assert.Contains(vbLf & "42" & vbLf & "(T)", Out)
-    Assert.Contains("DS> Help page not found: index.htm", Out)
-    Assert.Contains("DS> Help page not found: layers.htm", Out)
+    Assert.Contains("Help: " & Path.Combine(HlpDir, "index.htm"), Out)
+    Assert.Contains("Unable to open help file: " & Path.Combine(HlpDir, "layers.htm"), Out)
     Assert.Contains("(""" & System.Drawing.FontFamily.Families(0).Name & """ ", Out)
     Assert.Contains("command cancelled !!!" & vbLf & "(nil)", Out)
     Assert.Equal(Gated.Length + 1, Text.RegularExpressions.Regex.Matches(Out, GatMsg).Count)
@@ -71,11 +77,12 @@ Public Class AppTests
     Directory.Delete(TmpDir, True)
   End Sub
 
-  ''' <summary>TPCUI: Enter skips the icons and reloads the menu; Red recolours the ribbon icons of both archives into the .resz and reloads it again.</summary>
+  ''' <summary>TPCUI: Enter skips the icons and reloads the menu; Red recolours the ribbon icons of both archives into the .resz and reloads it again.
+  ''' The test's own archives stand in for the shipped ones, which are put back afterwards.</summary>
   <Fact>
   Public Sub TpcuiRecoloursIconsAndReloadsMenu()
-    Dim CuiFil As String = Path.Combine(PlgDir, "ZalvaVio.cui"), ResFil As String = Path.Combine(PlgDir, "ZalvaVio.resz"), IcoFil As String = Path.Combine(PlgDir, "IconSource.zip")
-    File.WriteAllText(CuiFil, "<menu/>")
+    Dim ResFil As String = Path.Combine(PlgDir, "ZalvaVio.resz"), IcoFil As String = Path.Combine(PlgDir, "IconSource.zip")
+    Dim Shipped As Dictionary(Of String, Byte()) = {ResFil, IcoFil}.ToDictionary(Function(F) F, Function(F) File.ReadAllBytes(F))
     WriteZip(ResFil, "a.png", System.Drawing.Color.FromArgb(0, 0, 255))
     WriteZip(IcoFil, "b.png", System.Drawing.Color.FromArgb(0, 128, 0))
     Try
@@ -92,7 +99,9 @@ Public Class AppTests
       Next
       Directory.Delete(TmpDir, True)
     Finally
-      File.Delete(CuiFil) : File.Delete(ResFil) : File.Delete(IcoFil)
+      For Each Fil In Shipped
+        File.WriteAllBytes(Fil.Key, Fil.Value)
+      Next
     End Try
   End Sub
 
@@ -156,6 +165,61 @@ Public Class AppTests
                End Sub)
     Assert.Equal({"1", PckFil}, File.ReadAllLines(CStr(Res)))
     File.Delete(CStr(Res)) : File.Delete(PckFil)
+  End Sub
+
+  ''' <summary>
+  ''' Runs the command lines from a start with command layers on (CmdLayer.dat sends TPCLEAR to layer CMDLAY; the shipped
+  ''' file and the setting are put back) and saves the drawing; True when CMDLAY was made in it.
+  ''' </summary>
+  Private Shared Function CmdLayerMade(Input As String) As Boolean
+    Dim DatFil As String = Path.Combine(PlgDir, "Data", "CmdLayer.dat"), DwgFil As String = Path.GetTempFileName
+    Dim Shipped() As Byte = File.ReadAllBytes(DatFil)
+    File.WriteAllText(DatFil, "TPCLEAR¦CMDLAY" & vbCrLf, Text.Encoding.Default)
+    SetReaCmdLay(Sub(Key) Key.SetValue("ReaCmdLay", "1"))
+    Try
+      Assert.Contains("DS> Command Layers Reactors Initializing", RunHost(Input, "--save """ & DwgFil & """ "))
+      Using Db As New Database(False, True)
+        Db.ReadDwgFile(DwgFil, FileShare.Read, True, "")
+        Using Tr As Transaction = Db.TransactionManager.StartTransaction
+          Return CType(Tr.GetObject(Db.LayerTableId, OpenMode.ForRead), LayerTable).Has("CMDLAY")
+        End Using
+      End Using
+    Finally
+      File.WriteAllBytes(DatFil, Shipped) : File.Delete(DwgFil)
+      SetReaCmdLay(Sub(Key) Key.DeleteValue("ReaCmdLay", False))
+    End Try
+  End Function
+
+  ''' <summary>Changes the command layers setting where the runner reads it (Mono writes the registry out late unless flushed).</summary>
+  Private Shared Sub SetReaCmdLay(Act As Action(Of Microsoft.Win32.RegistryKey))
+    Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\AlreMex\ZalvaVio\AppGenSet")
+      Act(Key)
+      Key.Flush()
+    End Using
+  End Sub
+
+  ''' <summary>LayCmdOff: the command layer is no longer taken.</summary>
+  <Fact>
+  Public Sub LayCmdOffStopsCommandLayers()
+    Assert.False(CmdLayerMade("LayCmdOff" & vbLf & "TPCLEAR" & vbLf))
+  End Sub
+
+  ''' <summary>LayCmdOnn: after LayCmdOff, the command layer is taken again.</summary>
+  <Fact>
+  Public Sub LayCmdOnnRestartsCommandLayers()
+    Assert.True(CmdLayerMade("LayCmdOff" & vbLf & "LayCmdOnn" & vbLf & "TPCLEAR" & vbLf))
+  End Sub
+
+  ''' <summary>InqProPrp: a message box says the function is not supported.</summary>
+  <Fact>
+  Public Sub InqProPrpSaysNotSupported()
+    Dim Txt As String = ""
+    WithDialog(AddressOf AppCommands.InqProPrp,
+               Sub(Dlg)
+                 Txt = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Dlg))
+                 Dlg.Close()
+               End Sub)
+    Assert.Equal("CAD engine does not support this function.", Txt)
   End Sub
 
   Private Shared Function AllControls(Ctl As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)

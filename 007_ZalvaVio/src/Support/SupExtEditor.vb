@@ -147,18 +147,13 @@ Public Module SupExtEditor
     End Get
   End Property
 
-  ''' <summary>Opens the help page of a topic (a page name, ".htm" optional; "@" and "!" mark the index and setting pages) from the Help folder beside the plug-in.</summary>
+  ''' <summary>Opens the help page of a topic (a page name, ".htm" optional; "@" and "!" mark the index and setting pages) from the Help folder beside the plug-in, through the host's help call.</summary>
   <Extension()>
   Public Sub ShowHelp(ByVal CurEdt As Editor, ByVal HlpTpc As String)
     Dim PagNam As String = HlpTpc.TrimStart("@"c, "!"c)
     If PagNam = "" Then PagNam = "index"
     If IO.Path.GetExtension(PagNam) = "" Then PagNam &= ".htm"
-    Dim HlpFil As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SupExtEditor).Assembly.Location), "Help", PagNam)
-    If IO.File.Exists(HlpFil) Then
-      Process.Start(HlpFil)
-    Else
-      EchoString(CurEdt, "DS> Help page not found: " & PagNam, True)
-    End If
+    Application.ShowHelp(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SupExtEditor).Assembly.Location), "Help", PagNam))
   End Sub
 
   ''' <summary>True when the host shows its dark colour theme (COLORTHEME 0).</summary>
