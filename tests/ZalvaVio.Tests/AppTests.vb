@@ -148,10 +148,12 @@ Public Class AppTests
   ''' <summary>dstp_getfilem: the files picked are listed in a temp file (their count, then one path a line), whose name it returns.</summary>
   <Fact>
   Public Sub GetFilemListsPickedFiles()
-    Dim PckFil As String = Path.Combine(Path.GetTempPath, "c5pick.dwg")
+    ' A folder of its own: Mono's file dialog is slow (X11 BadAlloc) in a crowded one such as /tmp.
+    Dim PckDir As String = Path.Combine(Path.GetTempPath, "c5pick"), PckFil As String = Path.Combine(PckDir, "c5pick.dwg")
+    Directory.CreateDirectory(PckDir)
     File.WriteAllText(PckFil, "")
     Dim Res As Object = Nothing
-    WithDialog(Sub() Res = AppCommands.dstp_getfilem(Args("Pick drawings", Path.GetTempPath, "dwg")),
+    WithDialog(Sub() Res = AppCommands.dstp_getfilem(Args("Pick drawings", PckDir, "dwg")),
                Sub(Dlg)
                  ' Mono's file dialog fills its controls after it shows: wait for its name box and Open button.
                  Dim Until As Date = Now.AddSeconds(10)
@@ -164,7 +166,7 @@ Public Class AppTests
                  Loop While Now < Until
                End Sub)
     Assert.Equal({"1", PckFil}, File.ReadAllLines(CStr(Res)))
-    File.Delete(CStr(Res)) : File.Delete(PckFil)
+    File.Delete(CStr(Res)) : Directory.Delete(PckDir, True)
   End Sub
 
   ''' <summary>
