@@ -148,7 +148,7 @@ Public Class AppTests
   ''' <summary>dstp_getfilem: the files picked are listed in a temp file (their count, then one path a line), whose name it returns.</summary>
   <Fact>
   Public Sub GetFilemListsPickedFiles()
-    ' A folder of its own: Mono's file dialog is slow (X11 BadAlloc) in a crowded one such as /tmp.
+    ' A folder of its own: Mono's file dialog is slow (X11 BadAlloc) in a crowded one such as /tmp, and opens in the last one used.
     Dim PckDir As String = Path.Combine(Path.GetTempPath, "c5pick"), PckFil As String = Path.Combine(PckDir, "c5pick.dwg")
     Directory.CreateDirectory(PckDir)
     File.WriteAllText(PckFil, "")
@@ -166,7 +166,7 @@ Public Class AppTests
                  Loop While Now < Until
                End Sub)
     Assert.Equal({"1", PckFil}, File.ReadAllLines(CStr(Res)))
-    File.Delete(CStr(Res)) : Directory.Delete(PckDir, True)
+    File.Delete(CStr(Res)) : File.Delete(PckFil) 'the folder stays: the file dialog opens there next time
   End Sub
 
   ''' <summary>
