@@ -112,7 +112,11 @@ Public Class AppTests
                            Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) Not F.IsDisposed AndAlso F.Visible AndAlso F.Modal)
                            If Dlg Is Nothing Then Return
                            Tmr.Stop()
-                           OnDlg(Dlg)
+                           Try
+                             OnDlg(Dlg)
+                           Catch
+                             Dlg.Close() ' an answer that fails leaves no dialog waiting; the assertions then fail
+                           End Try
                          End Sub
     Tmr.Start()
     Try
