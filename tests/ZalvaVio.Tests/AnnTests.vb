@@ -87,23 +87,6 @@ Public Class AnnTests
     Assert.Equal("1'-6"" FT", Dwg.TextOf(Dwg.TextId))
   End Sub
 
-  ''' <summary>Runs the action while a timer hands the dialog that opens (of the kind given, by its type's name) to OnDlg (which closes it).</summary>
-  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form), Optional Kind As String = "")
-    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) Not F.IsDisposed AndAlso F.Visible AndAlso F.Modal AndAlso (Kind = "" OrElse F.GetType.Name = Kind))
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           OnDlg(Dlg)
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
-  End Sub
-
   ''' <summary>The dialog's control of the name (the forms keep their controls Friend).</summary>
   Private Shared Function Ctl(Dlg As System.Windows.Forms.Control, Nam As String) As System.Windows.Forms.Control
     Return Dlg.Controls.Find(Nam, True).First
@@ -141,7 +124,7 @@ Public Class AnnTests
     SetText(Dwg, Dwg.TextId, "2 x 6")
     SetText(Dwg, Dwg.MtextId, "4")
     Dim Title As String = ""
-    WithDialog(Sub() Drawing.Feed(Dwg.Texts & vbLf, AddressOf AnnCmdUtils.NumericEval),
+    Drawing.WithDialog(Sub() Drawing.Feed(Dwg.Texts & vbLf, AddressOf AnnCmdUtils.NumericEval),
                Sub(Dlg)
                  Title = Dlg.Text
                  Dim Msg As Reflection.FieldInfo = Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
@@ -157,7 +140,7 @@ Public Class AnnTests
   <Fact>
   Public Sub ValueEditWritesDialogText()
     Dim Dwg As New AnnDrawing
-    WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ValueEdit),
+    Drawing.WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ValueEdit),
                Sub(Dlg)
                  Ctl(Dlg, "TxtBox").Text &= vbCrLf & "line 2"
                  CType(Ctl(Dlg, "Accept"), System.Windows.Forms.Button).PerformClick()
@@ -292,7 +275,7 @@ Public Class AnnTests
   <Fact>
   Public Sub MultiFormatRefuses()
     Dim Msg As String = ""
-    WithDialog(AddressOf MtxCmdUtils.MultiFormat,
+    Drawing.WithDialog(AddressOf MtxCmdUtils.MultiFormat,
                Sub(Dlg)
                  Dim Fld As Reflection.FieldInfo = Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                  Msg = CStr(Fld.GetValue(Dlg))
@@ -336,7 +319,7 @@ Public Class AnnTests
     Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5link.txt")
     File.Delete(FilNam)
     Try
-      WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
+      Drawing.WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("two Words", File.ReadAllText(FilNam))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing
       Assert.True(GenOther.ObjXdataGetX(Dwg.MtextId.Handle.Value, "DSTP_EXTMTXT", Flg, Val))
@@ -353,7 +336,7 @@ Public Class AnnTests
     Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5place.txt")
     File.WriteAllText(FilNam, "placed")
     Try
-      WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
+      Drawing.WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
         Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
         Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents = "placed")
@@ -374,7 +357,7 @@ Public Class AnnTests
     File.WriteAllText(FilNam, "changed")
     Try
       Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetDirectoryName(FilNam), "a5gone.txt"))
-      WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
+      Drawing.WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("changed", Dwg.TextOf(Lnk))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing
       GenOther.ObjXdataGetX(Lnk.Handle.Value, "DSTP_EXTMTXT", Flg, Val)
@@ -426,7 +409,7 @@ Public Class AnnTests
   Public Sub HandlePasteWritesTextsBack()
     Dim Dwg As New AnnDrawing
     System.Windows.Forms.Clipboard.Clear()
-    Assert.Equal("Clipboard Does Not Contain Text", MessageOf(Sub() Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)))
+    Assert.Equal("Clipboard Does Not Contain Text", Drawing.MessageOf(Sub() Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)))
     System.Windows.Forms.Clipboard.SetText("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "NEW" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "a" & vbCrLf & "b" & vbCrLf & "*99999*" & vbCrLf & "x" & vbCrLf)
     Dim Out As String = Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
     Assert.Equal("NEW", Dwg.TextOf(Dwg.TextId))
@@ -479,7 +462,7 @@ Public Class AnnTests
     Using Frm As New AnnFindReplace
       Dim Msg As String = ""
       Frm.Show()
-      WithDialog(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick(),
+      Drawing.WithDialog(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick(),
                  Sub(Dlg)
                    Msg = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
                    Dlg.Close()
@@ -546,16 +529,6 @@ Public Class AnnTests
     Return Frm.GetType.GetProperty(Nam, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(Frm)
   End Function
 
-  ''' <summary>The text of the message box that the action opens (closed at once).</summary>
-  Private Shared Function MessageOf(Act As Action) As String
-    Dim Msg As String = ""
-    WithDialog(Act, Sub(Dlg)
-                      Msg = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg))
-                      Dlg.Close()
-                    End Sub)
-    Return Msg
-  End Function
-
   ''' <summary>AnnGenNot: Place Mtext puts the note's text at the first point, as wide as the two points are apart; an empty note says so.</summary>
   <Fact>
   Public Sub GenNotesPlacesNote()
@@ -563,7 +536,7 @@ Public Class AnnTests
     Using Frm As New AnnGenNotes
       Frm.Show()
       Dim Prc As System.Windows.Forms.ToolStripButton = Member(Frm, "CmdPrc")
-      Assert.Equal("No Text Content", MessageOf(Sub() Prc.PerformClick()))
+      Assert.Equal("No Text Content", Drawing.MessageOf(Sub() Prc.PerformClick()))
       CType(Member(Frm, "UseSty"), System.Windows.Forms.ToolStripButton).Checked = False
       CType(Member(Frm, "CmdLst"), System.Windows.Forms.ToolStripComboBox).Text = "Place Mtext"
       CType(Member(Frm, "RtfBox"), System.Windows.Forms.RichTextBox).Text = "General note"
@@ -666,7 +639,7 @@ Public Class AnnTests
       Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
       Src.SelectedItems.Add("Old")
       Ctl(Frm, "TarLst").Text = "Old"
-      Assert.Equal("Target Style Included in Source List", MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
+      Assert.Equal("Target Style Included in Source List", Drawing.MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
       Ctl(Frm, "TarLst").Text = "Standard"
       CType(Ctl(Frm, "PrcSng"), System.Windows.Forms.RadioButton).Checked = True
       CType(Ctl(Frm, "PurSty"), System.Windows.Forms.CheckBox).Checked = True
@@ -784,7 +757,7 @@ Public Class AnnTests
       Frm.Show()
       Click(Frm, "ObjSel", Dwg.CircleId.Handle.ToString & vbLf)
       Ctl(Frm, "TplTxt").Text = ""
-      Assert.Equal("Template Text is Blank !", MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
+      Assert.Equal("Template Text is Blank !", Drawing.MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
       Ctl(Frm, "TplTxt").Text = "R=%<\AcObjProp Object(%<\_ObjId OBJECTID>%).Radius \f ""%lu2%pr1"">%"
       Click(Frm, "Accept")
     End Using
@@ -853,7 +826,7 @@ Public Class AnnTests
       Member(Pal, "PlcTxt").Text = "KN-1 SEE DETAIL"
       Member(Pal, "CmdOpt").Text = "Block"
       Member(Pal, "BlkLst").Text = ""
-      Assert.Equal("No Block Definition Selected", MessageOf(Sub() Prc.PerformClick()))
+      Assert.Equal("No Block Definition Selected", Drawing.MessageOf(Sub() Prc.PerformClick()))
       Member(Pal, "CmdOpt").Text = "LeaderText"
       Drawing.Feed("30,5" & vbLf & "35,8" & vbLf, Sub() Prc.PerformClick())
     End Using

@@ -52,26 +52,6 @@ Public Class AppSetTests
     End Try
   End Sub
 
-  ''' <summary>The text of the message box that the action shows (closed as soon as seen).</summary>
-  Private Shared Function MessageOf(Act As Action) As String
-    Dim Msg As String = ""
-    Dim Tmr As New Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           Msg = CStr(Dlg.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dlg))
-                           Dlg.Close()
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
-    Return Msg
-  End Function
-
   ''' <summary>GenSysDef: the dialog opens with the saved settings and command layers; OK writes the changed ones back to the keys and file that AppStartup reads.</summary>
   <Fact>
   Public Sub GenSysDefOpensAndSavesSettings()
@@ -117,7 +97,7 @@ Public Class AppSetTests
                Using Frm As New AppSettings
                  Frm.Show()
                  Frm.ReaSavCnt.Text = "501"
-                 Assert.Equal("Invalid Command Count, Entry Ignored!", MessageOf(AddressOf Frm.Accept.PerformClick))
+                 Assert.Equal("Invalid Command Count, Entry Ignored!", Drawing.MessageOf(AddressOf Frm.Accept.PerformClick))
                End Using
                Assert.Equal("50", CStr(Reg("AppGenSet", "ReaSavCnt")))
              End Sub)
@@ -199,7 +179,7 @@ Public Class AppSetTests
     Kept({Src, Usr}, Sub()
                        File.Delete(Src) : File.Delete(Usr)
                        Using Frm As New QuickKeys
-                         Assert.Equal("Quick Keys Source File Not Found! ", MessageOf(AddressOf Frm.Show))
+                         Assert.Equal("Quick Keys Source File Not Found! ", Drawing.MessageOf(AddressOf Frm.Show))
                          Assert.False(Ctl(Of Button)(Frm, "Accept").Enabled)
                        End Using
                      End Sub)

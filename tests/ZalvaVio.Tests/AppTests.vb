@@ -6,28 +6,6 @@ Imports ZalvaVio
 Public Class AppTests
   Private Const GatMsg As String = "DS> No ZalvaVio licence found"
 
-  ''' <summary>The plug-in's folder (the tests' own: ZalvaVio.dll and CadRunner.exe are copied there).</summary>
-  Private Shared ReadOnly Property PlgDir As String
-    Get
-      Return Path.GetDirectoryName(New Uri(GetType(AppTests).Assembly.CodeBase).LocalPath)
-    End Get
-  End Property
-
-  ''' <summary>Runs CadRunner.exe under mono on the plug-in with the command lines given; returns what it printed.</summary>
-  Private Shared Function RunHost(Input As String, Optional Opts As String = "") As String
-    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True) 'the one-time notice is a modal box
-    Dim Psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(PlgDir, "CadRunner.exe") & """ " & Opts & """" & Path.Combine(PlgDir, "ZalvaVio.dll") & """") With {
-      .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = PlgDir}
-    Psi.EnvironmentVariables("MONO_IOMAP") = "all"
-    Using P As Diagnostics.Process = Diagnostics.Process.Start(Psi)
-      P.StandardInput.Write(Input) : P.StandardInput.Close()
-      Dim Out As String = P.StandardOutput.ReadToEnd
-      P.WaitForExit()
-      Assert.Equal(0, P.ExitCode)
-      Return Out
-    End Using
-  End Function
-
   ''' <summary>
   ''' TESTTP, TPCLEAR, SupShoHlp and the open lisp functions run from the runner by name (the plain start loads the shipped
   ''' menu file; help pages open through the host's help call, a missing one is reported); dstp_isvalid and
@@ -37,10 +15,10 @@ Public Class AppTests
   Public Sub RunnerReachesCommandsAndLispFunctions()
     Dim Gated() As String = {"AnnAliSeg", "DimObjJoi", "MtxModCmd", "BlkAttAcq", "CnvLeaMle", "DrwArcCmp", "DisFltDwg", "DwgBakAll", "ExpGraFil", "HatBufOfs",
       "ImgAliFlt", "ImpPdfFil", "InqAreTwo", "LyoBatPrc", "LayLitObj", "GenAidDel", "ObjAliStk", "PthBrkOpt", "PlnClsChk", "SolConHul", "SurBrkObj", "TblCnvAtt", "XrfAttMul", "AnnKeyNot"}
-    Dim HlpDir As String = Path.Combine(PlgDir, "Help")
+    Dim HlpDir As String = Path.Combine(Drawing.PlgDir, "Help")
     Directory.CreateDirectory(HlpDir)
     File.WriteAllText(Path.Combine(HlpDir, "index.htm"), "<html><title>ZalvaVio</title></html>")
-    Dim Out As String = RunHost(String.Join(vbLf, {"TESTTP", "TPCLEAR", "SupShoHlp", "(dstp_loaded)", "(dstp_echoline ""hello there"")", "(dstp_echoline 42)",
+    Dim Out As String = Drawing.RunHost(String.Join(vbLf, {"TESTTP", "TPCLEAR", "SupShoHlp", "(dstp_loaded)", "(dstp_echoline ""hello there"")", "(dstp_echoline 42)",
       "(dstp_showhelp ""layers.htm"")", "(dstp_getfonts)", "(dstp_isvalid)"}.Concat(Gated)) & vbLf)
     Directory.Delete(HlpDir, True)
     Assert.DoesNotContain("Unable to load menu file", Out)
@@ -81,12 +59,12 @@ Public Class AppTests
   ''' The test's own archives stand in for the shipped ones, which are put back afterwards.</summary>
   <Fact>
   Public Sub TpcuiRecoloursIconsAndReloadsMenu()
-    Dim ResFil As String = Path.Combine(PlgDir, "ZalvaVio.resz"), IcoFil As String = Path.Combine(PlgDir, "IconSource.zip")
+    Dim ResFil As String = Path.Combine(Drawing.PlgDir, "ZalvaVio.resz"), IcoFil As String = Path.Combine(Drawing.PlgDir, "IconSource.zip")
     Dim Shipped As Dictionary(Of String, Byte()) = {ResFil, IcoFil}.ToDictionary(Function(F) F, Function(F) File.ReadAllBytes(F))
     WriteZip(ResFil, "a.png", System.Drawing.Color.FromArgb(0, 0, 255))
     WriteZip(IcoFil, "b.png", System.Drawing.Color.FromArgb(0, 128, 0))
     Try
-      Dim Out As String = RunHost("TPCUI" & vbLf & vbLf & "TPCUI" & vbLf & "Red" & vbLf)
+      Dim Out As String = Drawing.RunHost("TPCUI" & vbLf & vbLf & "TPCUI" & vbLf & "Red" & vbLf)
       Assert.DoesNotContain("Unable to load menu file", Out)
       Assert.DoesNotContain("; error", Out)
       Assert.Single(Text.RegularExpressions.Regex.Matches(Out, "Seconds").Cast(Of Object))
@@ -105,27 +83,6 @@ Public Class AppTests
     End Try
   End Sub
 
-  ''' <summary>Answers the first modal dialog that shows while the action runs.</summary>
-  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
-    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) Not F.IsDisposed AndAlso F.Visible AndAlso F.Modal)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           Try
-                             OnDlg(Dlg)
-                           Catch
-                             Dlg.Close() ' an answer that fails leaves no dialog waiting; the assertions then fail
-                           End Try
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
-  End Sub
-
   Private Shared Function Args(ParamArray Vals() As String) As ResultBuffer
     Return New ResultBuffer(Vals.Select(Function(V) New TypedValue(CInt(LispDataType.Text), V)).ToArray)
   End Function
@@ -134,17 +91,17 @@ Public Class AppTests
   <Fact>
   Public Sub DialogLispFunctionsReturnTheAnswer()
     Dim Res As Object = Nothing
-    WithDialog(Sub() Res = AppCommands.dstp_textedit(Args("old text")),
+    Drawing.WithDialog(Sub() Res = AppCommands.dstp_textedit(Args("old text")),
                Sub(Dlg)
                  Dlg.Controls.Find("TxtBox", True).First.Text = "new text"
                  CType(Dlg.Controls.Find("Accept", True).First, System.Windows.Forms.Button).PerformClick()
                End Sub)
     Assert.Equal("new text", Res)
     Dim TmpDir As String = Path.GetTempPath.TrimEnd(Path.DirectorySeparatorChar)
-    WithDialog(Sub() Res = AppCommands.dstp_getfolder(Args("Pick a folder", TmpDir)),
+    Drawing.WithDialog(Sub() Res = AppCommands.dstp_getfolder(Args("Pick a folder", TmpDir)),
                Sub(Dlg) Dlg.AcceptButton.PerformClick())
     Assert.Equal(TmpDir, Res)
-    WithDialog(Sub() Res = AppCommands.dstp_getfolder(Args("Pick a folder", TmpDir)),
+    Drawing.WithDialog(Sub() Res = AppCommands.dstp_getfolder(Args("Pick a folder", TmpDir)),
                Sub(Dlg) Dlg.CancelButton.PerformClick())
     Assert.Equal("", Res)
   End Sub
@@ -157,15 +114,15 @@ Public Class AppTests
     Directory.CreateDirectory(PckDir)
     File.WriteAllText(PckFil, "")
     Dim Res As Object = Nothing
-    WithDialog(Sub() Res = AppCommands.dstp_getfilem(Args("Pick drawings", PckDir, "dwg")),
+    Drawing.WithDialog(Sub() Res = AppCommands.dstp_getfilem(Args("Pick drawings", PckDir, "dwg")),
                Sub(Dlg)
                  ' Mono's file dialog fills its controls after it shows: wait for its name box and Open button.
                  Dim Until As Date = Now.AddSeconds(10)
                  Do
                    System.Windows.Forms.Application.DoEvents()
                    Threading.Thread.Sleep(50)
-                   Dim Box = AllControls(Dlg).OfType(Of System.Windows.Forms.ComboBox).FirstOrDefault(Function(C) C.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown AndAlso C.GetType Is GetType(System.Windows.Forms.ComboBox))
-                   Dim Btn = AllControls(Dlg).OfType(Of System.Windows.Forms.Button).FirstOrDefault(Function(B) B.Text = "Open" AndAlso B.IsHandleCreated)
+                   Dim Box = Drawing.AllControls(Dlg).OfType(Of System.Windows.Forms.ComboBox).FirstOrDefault(Function(C) C.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown AndAlso C.GetType Is GetType(System.Windows.Forms.ComboBox))
+                   Dim Btn = Drawing.AllControls(Dlg).OfType(Of System.Windows.Forms.Button).FirstOrDefault(Function(B) B.Text = "Open" AndAlso B.IsHandleCreated)
                    If Box IsNot Nothing AndAlso Btn IsNot Nothing Then Box.Text = PckFil : Btn.PerformClick() : Exit Do
                  Loop While Now < Until
                End Sub)
@@ -178,12 +135,12 @@ Public Class AppTests
   ''' file and the setting are put back) and saves the drawing; True when CMDLAY was made in it.
   ''' </summary>
   Private Shared Function CmdLayerMade(Input As String) As Boolean
-    Dim DatFil As String = Path.Combine(PlgDir, "Data", "CmdLayer.dat"), DwgFil As String = Path.GetTempFileName
+    Dim DatFil As String = Path.Combine(Drawing.PlgDir, "Data", "CmdLayer.dat"), DwgFil As String = Path.GetTempFileName
     Dim Shipped() As Byte = File.ReadAllBytes(DatFil)
     File.WriteAllText(DatFil, "TPCLEAR¦CMDLAY" & vbCrLf, Text.Encoding.Default)
     SetReaCmdLay(Sub(Key) Key.SetValue("ReaCmdLay", "1"))
     Try
-      Assert.Contains("DS> Command Layers Reactors Initializing", RunHost(Input, "--save """ & DwgFil & """ "))
+      Assert.Contains("DS> Command Layers Reactors Initializing", Drawing.RunHost(Input, "--save """ & DwgFil & """ "))
       Using Db As New Database(False, True)
         Db.ReadDwgFile(DwgFil, FileShare.Read, True, "")
         Using Tr As Transaction = Db.TransactionManager.StartTransaction
@@ -220,7 +177,7 @@ Public Class AppTests
   <Fact>
   Public Sub InqProPrpSaysNotSupported()
     Dim Txt As String = ""
-    WithDialog(AddressOf AppCommands.InqProPrp,
+    Drawing.WithDialog(AddressOf AppCommands.InqProPrp,
                Sub(Dlg)
                  Txt = CStr(Dlg.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Dlg))
                  Dlg.Close()
@@ -228,7 +185,4 @@ Public Class AppTests
     Assert.Equal("CAD engine does not support this function.", Txt)
   End Sub
 
-  Private Shared Function AllControls(Ctl As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
-    Return Ctl.Controls.Cast(Of System.Windows.Forms.Control).SelectMany(Function(C) {C}.Concat(AllControls(C)))
-  End Function
 End Class

@@ -391,23 +391,13 @@ Public Class BlkTests
 
   ''' <summary>Runs the action while a timer answers the first modal list dialog that opens: the items named are chosen and OK pressed.</summary>
   Private Shared Sub Choosing(Items As String(), Act As Action)
-    Dim Tmr As New Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           Dim Lst As ListBox = Dlg.Controls.OfType(Of ListBox).First
-                           For Each Itm In Items
-                             Lst.SetSelected(Lst.Items.IndexOf(Itm), True)
-                           Next
-                           Dlg.DialogResult = DialogResult.OK
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
+    Drawing.WithDialog(Act, Sub(Dlg)
+                              Dim Lst As ListBox = Dlg.Controls.OfType(Of ListBox).First
+                              For Each Itm In Items
+                                Lst.SetSelected(Lst.Items.IndexOf(Itm), True)
+                              Next
+                              Dlg.DialogResult = DialogResult.OK
+                            End Sub)
   End Sub
 
   ''' <summary>BlkInsSng: the block chosen is inserted at each point until Enter; a drawing without blocks says so.</summary>
@@ -754,40 +744,13 @@ Public Class BlkTests
     Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref2).Name)
   End Sub
 
-  ''' <summary>Runs the action while a timer answers the first file dialog that opens with the file name and its Open button.</summary>
-  Private Shared Sub Opening(FilNam As String, Act As Action)
-    Drawing.DialogFolder(IO.Path.GetDirectoryName(FilNam))
-    Dim Tmr As New Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.Modal)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           Dim All As New List(Of Control)
-                           Dim Walk As Action(Of Control) = Sub(C)
-                                                              All.Add(C)
-                                                              For Each K As Control In C.Controls
-                                                                Walk(K)
-                                                              Next
-                                                            End Sub
-                           Walk(Dlg)
-                           All.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = FilNam
-                           All.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = "Open").PerformClick()
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
-  End Sub
-
   ''' <summary>BlkDatImp: each row of the file chosen goes to the insert of its .Handle: its place and the attributes of its columns.</summary>
   <Fact>
   Public Sub DataImportAppliesRowsToTheirInserts()
     Dim Dwg As New BlkDrawing
     Dim CsvFil As String = Path.Combine(Scratch(), "imp.csv")
     File.WriteAllLines(CsvFil, {".Handle,.INSPTX,.INSPTY,.INSPTZ,DESC", "'" & Dwg.Ref2.Handle.ToString & ",30,40,0,imported"})
-    Opening(CsvFil, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
+    Drawing.AnswerFiles({CsvFil}, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
     Assert.Equal("imported", Dwg.Atts(Dwg.Ref2)("DESC"))
     Assert.Equal(New Point3d(30, 40, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
     Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))

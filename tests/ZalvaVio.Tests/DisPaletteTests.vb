@@ -26,14 +26,6 @@ Public Class DisPaletteTests
     Return CType(Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
   End Function
 
-  ''' <summary>Runs what the palette typed on the command line (the host enters it after the current command); returns the echo.</summary>
-  Private Shared Function Typed(Act As Action) As String
-    Return Drawing.Feed("", Sub()
-                              Act()
-                              CadHost.Host.Execute("_.REDRAW")
-                            End Sub)
-  End Function
-
   Private Shared Function Osmode() As Integer
     Return CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("OSMODE"))
   End Function
@@ -44,7 +36,7 @@ Public Class DisPaletteTests
     Dim D As New Drawing
     Dim P As New DisFltNumPad
     Using Pal As PaletteSet = Palette("DisFltNum", "NumPad", P)
-      Dim Out As String = Typed(Sub()
+      Dim Out As String = Drawing.Queued(Sub()
                                   For Each Key As String In {"N1", "N2", "ND", "N7", "NB", "N5", "NE"}
                                     Click(Fld(Of Button)(P, Key))
                                   Next
@@ -60,7 +52,7 @@ Public Class DisPaletteTests
     Dim P As New DisFltKeyboard
     Using Pal As PaletteSet = Palette("DisFltKey", "Keyboard", P)
       Dim Keys As Control.ControlCollection = Fld(Of FlowLayoutPanel)(P, "KeyPnl").Controls
-      Dim Out As String = Typed(Sub()
+      Dim Out As String = Drawing.Queued(Sub()
                                   For Each Key As String In {"Z", "X", "Back", "W", "Enter"}
                                     Click(Keys.Cast(Of Button).First(Function(B) B.Text = Key))
                                   Next
@@ -77,7 +69,7 @@ Public Class DisPaletteTests
     Using Pal As PaletteSet = Palette("DisFltRel", "Relative", P)
       Fld(Of TextBox)(P, "DisTxt").Text = "3"
       Dim Btn As Button = Fld(Of FlowLayoutPanel)(P, "DirPnl").Controls.Cast(Of Button).First(Function(B) CInt(B.Tag) = 225)
-      Assert.Contains("Command: @3<225", Typed(Sub() Click(Btn)))
+      Assert.Contains("Command: @3<225", Drawing.Queued(Sub() Click(Btn)))
     End Using
   End Sub
 

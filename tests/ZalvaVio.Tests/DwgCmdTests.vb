@@ -57,80 +57,22 @@ Public Class DwgCmdTests
     End Get
   End Property
 
-  ''' <summary>
-  ''' Runs the action answering Mono's modal windows: each file dialog gets the next file (typed in
-  ''' its name box, then Open or Save), each message box is read and answered OK (or Yes).
-  ''' The file dialogs open in the work folder (Mono's setting of the last one). Returns the messages.
-  ''' </summary>
-  Private Shared Function Answer(Files() As String, Act As Action) As List(Of String)
-    Dim MwfCfg As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig")
-    If MwfCfg IsNot Nothing Then MwfCfg.GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", WrkDir})
-    Dim Msgs As New List(Of String)
-    Dim Nxt As Integer = 0
-    Dim Tmr As New Timer With {.Interval = 100}
-    AddHandler Tmr.Tick, Sub()
-                           For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
-                             If Not Frm.Visible OrElse Not Frm.IsHandleCreated OrElse "done".Equals(Frm.Tag) Then Continue For
-                             Dim All As List(Of Control) = AllControls(Frm)
-                             If Frm.GetType.Name = "MessageBoxForm" Then
-                               Frm.Tag = "done"
-                               Msgs.Add(CStr(Frm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)))
-                               Dim Yes As Button = All.OfType(Of Button).First(Function(b) {"OK", "Yes"}.Contains(b.Text.Replace("&", "")))
-                               Frm.BeginInvoke(New Action(AddressOf Yes.PerformClick))
-                               Exit For
-                             End If
-                             Dim Box As ComboBox = All.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                             Dim Btn As Button = All.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
-                             If Box Is Nothing OrElse Btn Is Nothing OrElse Nxt >= Files.Length Then Continue For
-                             Frm.Tag = "done"
-                             Box.Text = Files(Nxt) : Nxt += 1
-                             ' Clicked after this tick: a message box that Save shows (overwrite?) needs the timer.
-                             Frm.BeginInvoke(New Action(AddressOf Btn.PerformClick))
-                             Exit For
-                           Next
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
-    Return Msgs
-  End Function
-  Private Shared Function AllControls(Ctl As Control) As List(Of Control)
-    Dim Res As New List(Of Control)
-    For Each Sub1 As Control In Ctl.Controls
-      Res.Add(Sub1)
-      Res.AddRange(AllControls(Sub1))
-    Next
-    Return Res
-  End Function
-
   ''' <summary>DwgBakFol: the folder chosen becomes the backup folder that DwgBakCur copies to; once it is gone, the backup gives its message.</summary>
   <Fact>
   Public Sub BackupFolSetsTheFolderUsed()
     Dim BakDir As String = Directory.CreateDirectory(Path.Combine(WrkDir, "bakfol")).FullName
     CloseAll()
     CadApp.DocumentManager.Open(DwgFile("fol.dwg"))
-    Dim Tmr As New Timer With {.Interval = 100}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           Application.DoEvents()
-                           Dim Fbd As FolderBrowserDialog = Dlg.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dlg)
-                           Fbd.SelectedPath = BakDir
-                           CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Fbd), Button).PerformClick()
-                         End Sub
     Try
-      Tmr.Start()
-      DwgCmdUtils.BackupFol()
-      Tmr.Dispose()
+      Drawing.AnswerDialogForm(Sub(Fbd)
+                                 Fbd.SelectedPath = BakDir
+                                 CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Fbd), Button).PerformClick()
+                               End Sub, AddressOf DwgCmdUtils.BackupFol)
       Assert.Equal(BakDir, DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", "AppGenSet", "BakFol", ""))
       Drawing.Feed("", AddressOf DwgCmdUtils.BackupCur)
       Assert.True(File.Exists(Path.Combine(BakDir, "fol.dwg")))
       Directory.Delete(BakDir, True)
-      Assert.Equal({"Backup Folder Not Found"}, Answer({}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.BackupCur)))
+      Assert.Equal({"Backup Folder Not Found"}, Drawing.AnswerFiles({}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.BackupCur), WrkDir))
     Finally
       ' The module keeps the folder; other tests set theirs in the registry.
       GetType(DwgCmdUtils).GetField("BakFol", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, "")
@@ -148,7 +90,7 @@ Public Class DwgCmdTests
     Dim Unt As New Drawing
     Dim SetFil As String = Path.Combine(WrkDir, "save.dfc")
     Dim Out As String = ""
-    Answer({SetFil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionSave))
+    Drawing.AnswerFiles({SetFil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionSave), WrkDir)
     Assert.Contains("DS> Set With (2) Drawings Saved to " & SetFil, Out)
     Assert.Equal({"ZalvaVio Drawing Set", "1.0", Fils(0) & "¦Model", Fils(1) & "¦Model"}, File.ReadAllLines(SetFil, Text.Encoding.Default))
     Assert.Equal(SetFil, DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", "DwgColSet", "LstSet", ""))
@@ -163,7 +105,7 @@ Public Class DwgCmdTests
     Dim SetFil As String = Path.Combine(WrkDir, "load.dfc")
     File.WriteAllLines(SetFil, {"ZalvaVio Drawing Set", "1.0", Fils(0) & "¦Model", Fils(1) & "¦Model"}, Text.Encoding.Default)
     Dim Out As String = ""
-    Answer({SetFil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionLoad))
+    Drawing.AnswerFiles({SetFil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionLoad), WrkDir)
     Assert.Contains("DS> Set With (2) Drawings Loaded from " & SetFil, Out)
     Assert.Equal({Path.GetFileName(Dwg.Doc.Name), "l1.dwg", "l2.dwg"}, OpenNames)
     Assert.Same(Dwg.Doc, CadApp.DocumentManager.MdiActiveDocument)
@@ -178,7 +120,7 @@ Public Class DwgCmdTests
     Dim SetFil As String = Path.Combine(WrkDir, "xref.dfc")
     File.WriteAllLines(SetFil, {"ZalvaVio Drawing Set", "1.0", Fils(0) & "¦Model", Gone & "¦Model", Fils(1) & "¦Model"}, Text.Encoding.Default)
     Dim Out As String = ""
-    Answer({SetFil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionAttach))
+    Drawing.AnswerFiles({SetFil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.CollectionAttach), WrkDir)
     Assert.Contains("DS> Attachment of [" & Fils(1) & "] Succeeded.", Out)
     Assert.Contains("DS> Attachment of [" & Gone & "] Failed !!!", Out)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
@@ -196,13 +138,13 @@ Public Class DwgCmdTests
     Dim Dwg As New Drawing
     Dim Bak As String = Path.Combine(WrkDir, "ob.bak")
     File.Move(DwgFile("ob.dwg"), Bak)
-    Answer({Bak}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.OpenBackup))
+    Drawing.AnswerFiles({Bak}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.OpenBackup), WrkDir)
     Assert.False(File.Exists(Bak))
     Assert.Equal(Path.Combine(WrkDir, "ob.dwg"), CadApp.DocumentManager.MdiActiveDocument.Name)
     Assert.Equal({"Line", "Circle"}, Entities(CadApp.DocumentManager.MdiActiveDocument.Database))
     File.Copy(Path.Combine(WrkDir, "ob.dwg"), Bak)
     File.Copy(Bak, Bak & ".dwg")
-    Assert.Equal({"File: " & Bak & ".dwg already exists, couldn't rename"}, Answer({Bak}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.OpenBackup)))
+    Assert.Equal({"File: " & Bak & ".dwg already exists, couldn't rename"}, Drawing.AnswerFiles({Bak}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.OpenBackup), WrkDir))
     Assert.True(File.Exists(Bak))
   End Sub
 
@@ -225,7 +167,7 @@ Public Class DwgCmdTests
     Dwg.Doc.Database.SummaryInfo = Summary("Exported")
     Dim Fil As String = DwgFile("exp.dwg", "Before")
     Dim Out As String = ""
-    Answer({Fil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.PropsExport))
+    Drawing.AnswerFiles({Fil}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.PropsExport), WrkDir)
     Assert.Contains("DS> Exporting Drawing Properties ... ", Out)
     Using Db As New Database(False, True)
       Db.ReadDwgFile(Fil, FileShare.Read, False, "")
@@ -243,7 +185,7 @@ Public Class DwgCmdTests
   Public Sub PropsImportReadsPropertiesFromFile()
     Dim Dwg As New Drawing
     Dim Fil As String = DwgFile("imp.dwg", "Imported")
-    Answer({Fil}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.PropsImport))
+    Drawing.AnswerFiles({Fil}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.PropsImport), WrkDir)
     Dim Inf As New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo)
     Assert.Equal("Imported", Inf.Title)
     Assert.Equal("B", Inf.CustomPropertyTable("Rev"))
@@ -254,12 +196,12 @@ Public Class DwgCmdTests
   Public Sub RecoverBringsInTheDrawing()
     Dim Dwg As New Drawing
     Dim Fil As String = DwgFile("rec.dwg")
-    Answer({Fil}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.Recover))
+    Drawing.AnswerFiles({Fil}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.Recover), WrkDir)
     Assert.Equal({"Line", "Circle", "DBText", "Line", "Circle"}, Entities(Dwg.Doc.Database))
     Dim Bad As String = Path.Combine(WrkDir, "bad.dwg")
     File.WriteAllText(Bad, "not a drawing")
     Dim Out As String = ""
-    Answer({Bad}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.Recover))
+    Drawing.AnswerFiles({Bad}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.Recover), WrkDir)
     Assert.Contains("Exception", Out)
     Assert.Equal(5, Entities(Dwg.Doc.Database).Count)
   End Sub

@@ -370,7 +370,7 @@ Public Class DwgDialogTests
                            For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
                              If Not Frm.Visible OrElse Not Frm.IsHandleCreated Then Continue For
                              If Frm.Tag IsNot "seen" Then Frm.Tag = "seen" : Continue For
-                             Dim All As List(Of Control) = AllControls(Frm)
+                             Dim All As List(Of Control) = Drawing.AllControls(Frm)
                              Dim Box As ComboBox = All.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                              Dim Btn As Button = All.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
                              If Box Is Nothing OrElse Btn Is Nothing Then Continue For
@@ -382,14 +382,6 @@ Public Class DwgDialogTests
                          End Sub
     Tmr.Start()
     Return Tmr
-  End Function
-  Private Shared Function AllControls(Ctl As Control) As List(Of Control)
-    Dim Res As New List(Of Control)
-    For Each Sub1 As Control In Ctl.Controls
-      Res.Add(Sub1)
-      Res.AddRange(AllControls(Sub1))
-    Next
-    Return Res
   End Function
 
   ''' <summary>DwgEdtMul: the picked drawings' entities fill the grids; an edited text is saved back into its drawing.</summary>

@@ -14,25 +14,6 @@ Public Class DwgMoreTests
   Private Shared Sub Fire(Frm As Object, Handler As String)
     Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {Frm, EventArgs.Empty})
   End Sub
-  ''' <summary>The text of the message box that the action shows (closed as soon as seen).</summary>
-  Private Shared Function MessageOf(Act As Action) As String
-    Dim Msg As String = ""
-    Dim Tmr As New Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           Msg = CStr(Dlg.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dlg))
-                           Dlg.Close()
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
-    Return Msg
-  End Function
 
   ''' <summary>DwgEduScn: a folder of the stand-in's drawings holds none with the flag, a file that is no drawing is named unreadable; no folder gives the message.</summary>
   <Fact>
@@ -49,7 +30,7 @@ Public Class DwgMoreTests
     File.WriteAllText(Path.Combine(Dir, "bad.dwg"), "not a drawing")
     Using Frm As New DwgEduScan
       Frm.Show()
-      Assert.Equal("No Valid Folder Designated", MessageOf(Sub() Fire(Frm, "Accept_Click")))
+      Assert.Equal("No Valid Folder Designated", Drawing.MessageOf(Sub() Fire(Frm, "Accept_Click")))
       Ctl(Of TextBox)(Frm, "FolNam").Text = Dir
       Fire(Frm, "Accept_Click")
       Assert.Equal({"bad.dwg : Unreadable", "(0) Educational Drawings Found"}, Ctl(Of ListBox)(Frm, "ResLst").Items.Cast(Of String).ToArray)
@@ -73,7 +54,7 @@ Public Class DwgMoreTests
     End Using
     Using Frm As New BlkInsertOnObj
       Frm.Show()
-      Assert.Equal("No Objects Selected", MessageOf(Sub() Fire(Frm, "Accept_Click")))
+      Assert.Equal("No Objects Selected", Drawing.MessageOf(Sub() Fire(Frm, "Accept_Click")))
       Drawing.Feed(Dwg.LineId.Handle.ToString & " " & LdrId.Handle.ToString & vbLf, Sub() Fire(Frm, "ObjSel_Click"))
       Ctl(Of RadioButton)(Frm, "InsBlk").Checked = True
       Ctl(Of ListBox)(Frm, "BlkLst").SelectedItem = "MARK"

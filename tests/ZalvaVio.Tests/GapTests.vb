@@ -110,7 +110,7 @@ Public Class GapTests
     Next
     Dim Out As String = ""
     Try
-      Answering(Sub(Dlg) Btn(Dlg, "okButton").PerformClick(), Sub() Out = Drawing.Feed("No" & vbLf, AddressOf DwgCmdUtils.PurgeLocks))
+      Drawing.AnswerDialogForm(Sub(Dlg) Btn(Dlg, "okButton").PerformClick(), Sub() Out = Drawing.Feed("No" & vbLf, AddressOf DwgCmdUtils.PurgeLocks))
       Assert.False(File.Exists(Locks(0)) OrElse File.Exists(Locks(1)), Out)
       Assert.Contains("DS> Lock File [" & Locks(1) & "] Deleted.", Out)
       Assert.True(File.Exists(Path.Combine(WrkDir, "p1.dwg")))
@@ -119,40 +119,11 @@ Public Class GapTests
     End Try
   End Sub
 
-  ''' <summary>Answers the next of Mono's common dialogs (its form is a DialogForm): Answer gets the dialog once it has read its folder; a timer ticks in the dialog's own loop.</summary>
-  Private Shared Sub Answering(Answer As Action(Of Object), Act As Action)
-    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
-    AddHandler Tmr.Tick, Sub(s, e)
-                           For Each Frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
-                             If Frm.GetType.Name = "DialogForm" AndAlso Frm.Visible Then
-                               Tmr.Stop()
-                               For i As Integer = 1 To 10
-                                 Threading.Thread.Sleep(50) : System.Windows.Forms.Application.DoEvents()
-                               Next
-                               Answer(Frm.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm))
-                               Exit For
-                             End If
-                           Next
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Dispose()
-    End Try
-  End Sub
   ''' <summary>A button of a dialog (of its class or the file dialog's base class) by its field name.</summary>
   Private Shared Function Btn(Dlg As Object, Name As String) As System.Windows.Forms.Button
     Dim Flg As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
     Dim Fld As Reflection.FieldInfo = If(Dlg.GetType.GetField(Name, Flg), Dlg.GetType.BaseType.GetField(Name, Flg))
     Return CType(Fld.GetValue(Dlg), System.Windows.Forms.Button)
-  End Function
-  ''' <summary>Answers a file dialog with the file named and OK.</summary>
-  Private Shared Function PickFile(FilNam As String) As Action(Of Object)
-    Return Sub(Dlg)
-             Dlg.GetType.BaseType.GetField("fileNameComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dlg).Text = FilNam
-             Btn(Dlg, "openSaveButton").PerformClick()
-           End Sub
   End Function
 
   ''' <summary>GenPtsImp: each line "X,Y,Z" of the file chosen becomes a point; other lines are skipped.</summary>
@@ -162,7 +133,7 @@ Public Class GapTests
     Directory.CreateDirectory(WrkDir)
     Dim FilNam As String = Path.Combine(WrkDir, "pts.csv")
     File.WriteAllLines(FilNam, {"1,2,3", "", "4,5,6", "7,8"})
-    Answering(PickFile(FilNam), Sub() Drawing.Feed("", AddressOf MiscCmdUtils.PointFile))
+    Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed("", AddressOf MiscCmdUtils.PointFile))
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Pts As List(Of Point3d) = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId) _
         .Select(Function(Id) Tr.GetObject(Id, OpenMode.ForRead)).OfType(Of DBPoint).Select(Function(P) P.Position).ToList
@@ -178,7 +149,7 @@ Public Class GapTests
     Dim FilNam As String = Path.Combine(WrkDir, "out.svg")
     File.Delete(FilNam)
     Dim Out As String = ""
-    Answering(PickFile(FilNam), Sub() Out = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf & "2" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Drawing.AnswerFiles({FilNam}, Sub() Out = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf & "2" & vbLf, AddressOf MiscCmdUtils.SvgExport))
     Assert.True(File.Exists(FilNam), Out)
     Dim Svg As String = File.ReadAllText(FilNam)
     Assert.Contains("<svg xmlns='http://www.w3.org/2000/svg' version='1.1' viewbox=", Svg)

@@ -40,38 +40,6 @@ Public Class ImgMoreTests
     Return Fil
   End Function
 
-  ''' <summary>
-  ''' Runs the action and answers the file dialogs it opens (Mono's own windows), one reply each:
-  ''' the reply is typed as the file name and Open or Save is pressed. The dialogs open in the test
-  ''' folder (Mono keeps the last one in its settings), not in a crowded one. Returns their titles.
-  ''' </summary>
-  Private Shared Function Answer(Replies As String(), Act As Action) As List(Of String)
-    Dim Seen As New List(Of String), Done As New HashSet(Of Form), Nxt As Integer = 0
-    Dim Inst As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-    GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", WrkDir})
-    Using Tmr As New Timer With {.Interval = 50}
-      AddHandler Tmr.Tick,
-        Sub()
-          For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Done.Contains(Frm) OrElse Not Frm.Visible Then Continue For
-            Dim OwnFld As FieldInfo = Frm.GetType.GetField("owner", Inst)
-            Dim FilDlg As FileDialog = If(OwnFld Is Nothing, Nothing, TryCast(OwnFld.GetValue(Frm), FileDialog))
-            If FilDlg Is Nothing Then Continue For
-            Done.Add(Frm) : Seen.Add(FilDlg.Title)
-            If Nxt < Replies.Length Then
-              CType(GetType(FileDialog).GetField("fileNameComboBox", Inst).GetValue(FilDlg), ComboBox).Text = Replies(Nxt) : Nxt += 1
-              Frm.BeginInvoke(Sub() GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Inst).Invoke(FilDlg, {Nothing, EventArgs.Empty}))
-            Else
-              Frm.BeginInvoke(Sub() Frm.Close())
-            End If
-          Next
-        End Sub
-      Tmr.Start()
-      Act()
-    End Using
-    Return Seen
-  End Function
-
   Private Shared Function ModelEntities(Of T As Entity)(Dbs As Database) As List(Of T)
     Using Tr As Transaction = Dbs.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dbs.CurrentSpaceId, OpenMode.ForRead)
@@ -92,13 +60,13 @@ Public Class ImgMoreTests
     Dim Dwg As New Drawing
     Dim Fil As String = WorldPicture(NewDir("wldins"))
     Dim Out As String = ""
-    Assert.Equal({"Select Image Files"}, Answer({Fil}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert)))
+    Assert.Equal({"Select Image Files"}, Drawing.AnswerWindows(WrkDir, {Fil}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert)))
     Assert.Contains("Total of (1) images inserted", Out)
     Dim Img As RasterImage = ModelEntities(Of RasterImage)(Dwg.Doc.Database).Single
     Assert.True(Img.Orientation.Origin.DistanceTo(New Point3d(0, 12, 0)) < 0.000001, Img.Orientation.Origin.ToString)
     Assert.Equal(New Vector3d(30, 0, 0), Img.Orientation.Xaxis)
     Dim Bare As String = PngFile(Path.Combine(Path.GetDirectoryName(Fil), "bare.png"), "R")
-    Answer({Bare}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert))
+    Drawing.AnswerWindows(WrkDir, {Bare}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert))
     Assert.Contains("DS> [bare] World File Not Found !!!", Out)
   End Sub
 
@@ -108,7 +76,7 @@ Public Class ImgMoreTests
     Dim Dwg As New Drawing
     Dim Fil As String = WorldPicture(NewDir("wldkey"))
     Dim Out As String = ""
-    Answer({Fil}, Sub() Out = Drawing.Feed("", AddressOf ImgCmdUtils.WorldMakeDwgs))
+    Drawing.AnswerWindows(WrkDir, {Fil}, Sub() Out = Drawing.Feed("", AddressOf ImgCmdUtils.WorldMakeDwgs))
     Assert.Contains("Total of (1) drawings created from world files.", Out)
     Using Dbs As New Database(False, True)
       Dbs.ReadDwgFile(Path.ChangeExtension(Fil, ".dwg"), FileShare.Read, True, "")
@@ -129,23 +97,6 @@ Public Class ImgMoreTests
     Clipboard.Clear()
     Assert.Contains("DS> Clipboard Does Not Appear to Contain an Image !!!", Drawing.Feed("", AddressOf ImgCmdUtils.ClipPaste))
     Assert.Contains("DS> Clipboard Does Not Appear to Contain an Image !!!", Drawing.Feed("", AddressOf ImgCmdUtils.ClipUpdate))
-  End Sub
-
-  ''' <summary>A dialog of the plug-in, made (not shown) as its command makes it.</summary>
-  Private Shared Function Dialog(Name As String) As Form
-    Return Activator.CreateInstance(GetType(AppSupport).Assembly.GetType("ZalvaVio." & Name))
-  End Function
-
-  ''' <summary>A dialog's control or private field, by name.</summary>
-  Private Shared Function Ctl(Frm As Object, Name As String) As Object
-    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, Any)
-    If Prp IsNot Nothing Then Return Prp.GetValue(Frm)
-    Return Frm.GetType.GetField(Name, Any).GetValue(Frm)
-  End Function
-
-  ''' <summary>Runs a dialog's private method.</summary>
-  Private Shared Sub Run(Frm As Object, Name As String, ParamArray Args() As Object)
-    Frm.GetType.GetMethod(Name, Any).Invoke(Frm, Args)
   End Sub
 
   ''' <summary>A TIFF file of grey pages of the sizes given (width, height, width, height ...): GDI+ here writes no second page, so its bytes are laid out here.</summary>
@@ -171,12 +122,12 @@ Public Class ImgMoreTests
     Dim Dwg As New Drawing
     Dim Fax As String = Path.Combine(NewDir("fax"), "fax.tif")
     TiffFile(Fax, 3, 2, 4, 1)
-    Using Frm As Form = Dialog("ImgFax")
-      Assert.Equal({"Select Image File"}, Answer({Fax}, Sub() Run(Frm, "FilLod_Click", Nothing, EventArgs.Empty)))
-      Assert.Equal(2, CInt(Ctl(Frm, "PagLst").SelectedItems.Count))
-      Ctl(Frm, "InsHor").Text = "100" : Ctl(Frm, "InsVer").Text = "50" : Ctl(Frm, "InsScl").Text = "2"
-      Ctl(Frm, "ArrAcr").Checked = True
-      Assert.Contains("DS> Fax pages inserted", Drawing.Feed("", Sub() Run(Frm, "InsSelected_Click", Nothing, EventArgs.Empty)))
+    Using Frm As Form = Drawing.Dialog("ImgFax")
+      Assert.Equal({"Select Image File"}, Drawing.AnswerWindows(WrkDir, {Fax}, Sub() Drawing.Run(Frm, "FilLod_Click", Nothing, EventArgs.Empty)))
+      Assert.Equal(2, CInt(Drawing.Ctl(Frm, "PagLst").SelectedItems.Count))
+      Drawing.Ctl(Frm, "InsHor").Text = "100" : Drawing.Ctl(Frm, "InsVer").Text = "50" : Drawing.Ctl(Frm, "InsScl").Text = "2"
+      Drawing.Ctl(Frm, "ArrAcr").Checked = True
+      Assert.Contains("DS> Fax pages inserted", Drawing.Feed("", Sub() Drawing.Run(Frm, "InsSelected_Click", Nothing, EventArgs.Empty)))
     End Using
     Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(Fax), "fax-02.png")))
     Dim Imgs As List(Of RasterImage) = ModelEntities(Of RasterImage)(Dwg.Doc.Database)
@@ -214,7 +165,7 @@ Public Class ImgMoreTests
   Public Sub PdfPagesPlacesEveryPage()
     Dim Dwg As New Drawing
     Dim Fil As String = PdfFile(Path.Combine(NewDir("pdfund"), "plan.pdf"), {612, 792}, {792, 612})
-    Assert.Equal({"Select File"}, Answer({Fil}, Sub() Drawing.Feed("2,3" & vbLf & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.PdfPages)))
+    Assert.Equal({"Select File"}, Drawing.AnswerWindows(WrkDir, {Fil}, Sub() Drawing.Feed("2,3" & vbLf & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.PdfPages)))
     Dim Refs As List(Of PdfReference) = ModelEntities(Of PdfReference)(Dwg.Doc.Database)
     Assert.Equal({New Point3d(2, 3, 0), New Point3d(11.5, 3, 0)}, Refs.Select(Function(r) r.Position).ToArray)
   End Sub
@@ -222,7 +173,7 @@ Public Class ImgMoreTests
   ''' <summary>Ends a catalog's wait on its browser: Mono's WebBrowser has no engine here and never says it is done, so each tick of the loop that waits says so.</summary>
   Private Shared Function BrowserDone(Frm As Form) As Timer
     Dim Tmr As New Timer With {.Interval = 50}
-    Dim Web As Object = Ctl(Frm, "WebWin")
+    Dim Web As Object = Drawing.Ctl(Frm, "WebWin")
     Dim Rdy As FieldInfo = GetType(WebBrowserBase).GetField("documentReady", BindingFlags.NonPublic Or BindingFlags.Instance)
     AddHandler Tmr.Tick, Sub() Rdy.SetValue(Web, True)
     Tmr.Start()
@@ -239,18 +190,18 @@ Public Class ImgMoreTests
   Public Sub ImageCatalogWritesReport()
     Dim Dir As String = NewDir("imgcat")
     Dim Fils As String() = {PngFile(Path.Combine(Dir, "one.png"), "RRB", "RRW"), PngFile(Path.Combine(Dir, "two.png"), "BBBB")}
-    Using Frm As Form = Dialog("ImgCatalog"), Tmr As Timer = BrowserDone(Frm)
-      Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-      Ctl(Frm, "ShoBmp").Checked = True : Ctl(Frm, "ShoDim").Checked = True : Ctl(Frm, "RetBmp").Checked = False : Ctl(Frm, "PreWid").Text = "40"
-      Ctl(Frm, "PrcLst").Items.AddRange(Fils)
-      Drawing.Feed("", Sub() Run(Frm, "PrcGen_Click", Nothing, EventArgs.Empty))
-      Dim Htm As String = File.ReadAllText(CStr(Ctl(Frm, "TmpHtm")))
+    Using Frm As Form = Drawing.Dialog("ImgCatalog"), Tmr As Timer = BrowserDone(Frm)
+      Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+      Drawing.Ctl(Frm, "ShoBmp").Checked = True : Drawing.Ctl(Frm, "ShoDim").Checked = True : Drawing.Ctl(Frm, "RetBmp").Checked = False : Drawing.Ctl(Frm, "PreWid").Text = "40"
+      Drawing.Ctl(Frm, "PrcLst").Items.AddRange(Fils)
+      Drawing.Feed("", Sub() Drawing.Run(Frm, "PrcGen_Click", Nothing, EventArgs.Empty))
+      Dim Htm As String = File.ReadAllText(CStr(Drawing.Ctl(Frm, "TmpHtm")))
       Assert.Contains("one.png", Htm)
       Assert.Contains("&nbsp;3x2&nbsp;", Htm)
       Assert.Contains("&nbsp;4x1&nbsp;", Htm)
       Assert.Equal(2, Previews(Htm).Length)
       Assert.All(Previews(Htm), Sub(p) Assert.True(File.Exists(p)))
-      Run(Frm, "MainForm_FormClosing", Frm, New FormClosingEventArgs(CloseReason.UserClosing, False))
+      Drawing.Run(Frm, "MainForm_FormClosing", Frm, New FormClosingEventArgs(CloseReason.UserClosing, False))
       Assert.All(Previews(Htm), Sub(p) Assert.False(File.Exists(p)))
     End Using
   End Sub
@@ -269,19 +220,19 @@ Public Class ImgMoreTests
         Dbs.SaveAs(Path.Combine(Dir, Nam & ".dwg"), DwgVersion.Current)
       End Using
     Next
-    Using Frm As Form = Dialog("DwgCatalog"), Tmr As Timer = BrowserDone(Frm)
-      Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-      Ctl(Frm, "ShoBmp").Checked = True : Ctl(Frm, "RetBmp").Checked = False
-      Dim Tre As TreeView = Ctl(Frm, "DirTre").TreVue
+    Using Frm As Form = Drawing.Dialog("DwgCatalog"), Tmr As Timer = BrowserDone(Frm)
+      Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+      Drawing.Ctl(Frm, "ShoBmp").Checked = True : Drawing.Ctl(Frm, "RetBmp").Checked = False
+      Dim Tre As TreeView = Drawing.Ctl(Frm, "DirTre").TreVue
       Tre.SelectedNode = Tre.Nodes.Add(Dir, Dir)
       Tre.SelectedNode.Tag = Dir
-      Drawing.Feed("", Sub() Run(Frm, "DirTre_PathSelected", Nothing, EventArgs.Empty))
-      Dim Htm As String = File.ReadAllText(CStr(Ctl(Frm, "TmpHtm")))
+      Drawing.Feed("", Sub() Drawing.Run(Frm, "DirTre_PathSelected", Nothing, EventArgs.Empty))
+      Dim Htm As String = File.ReadAllText(CStr(Drawing.Ctl(Frm, "TmpHtm")))
       Assert.Contains("(2) Drawings", Htm)
       Assert.Contains("second", Htm)
       Assert.Equal(2, Previews(Htm).Length)
       Assert.All(Previews(Htm), Sub(p) Assert.True(File.Exists(p)))
-      Run(Frm, "MainForm_FormClosing", Frm, New FormClosingEventArgs(CloseReason.UserClosing, False))
+      Drawing.Run(Frm, "MainForm_FormClosing", Frm, New FormClosingEventArgs(CloseReason.UserClosing, False))
       Assert.All(Previews(Htm), Sub(p) Assert.False(File.Exists(p)))
     End Using
   End Sub

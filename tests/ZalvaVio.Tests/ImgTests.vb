@@ -10,23 +10,6 @@ Public Class ImgTests
   Private Declare Function unlink Lib "libc" (Path As String) As Integer
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
-  ''' <summary>A dialog of the plug-in, made (not shown) as its command makes it.</summary>
-  Private Shared Function Dialog(Name As String) As Object
-    Return Activator.CreateInstance(GetType(AppSupport).Assembly.GetType("ZalvaVio." & Name))
-  End Function
-
-  ''' <summary>A dialog's control or private field, by name.</summary>
-  Private Shared Function Ctl(Frm As Object, Name As String) As Object
-    Dim Prp As PropertyInfo = Frm.GetType.GetProperty(Name, Any)
-    If Prp IsNot Nothing Then Return Prp.GetValue(Frm)
-    Return Frm.GetType.GetField(Name, Any).GetValue(Frm)
-  End Function
-
-  ''' <summary>Runs a dialog's private method.</summary>
-  Private Shared Sub Run(Frm As Object, Name As String, ParamArray Args() As Object)
-    Frm.GetType.GetMethod(Name, Any).Invoke(Frm, Args)
-  End Sub
-
   ''' <summary>A small PNG file of the pixels given, one string per row: R red, B blue, others white.</summary>
   Private Shared Function ImageFile(ParamArray Rows() As String) As String
     Dim Fil As String = Path.Combine(Path.GetTempPath, "a10img" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".png")
@@ -54,13 +37,13 @@ Public Class ImgTests
   <Fact>
   Public Sub BindSingleMakesBlockOfMergedPixels()
     Dim Dwg As New Drawing
-    Dim Frm As Object = Dialog("ImgBindSng")
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Ctl(Frm, "OptMth").SelectedIndex = 0
-    Ctl(Frm, "ColTol").SelectedIndex = 0
-    Run(Frm, "ViewLoad", ImageFile("RRB", "RRW"))
-    Ctl(Frm, "BlkFld").Text = "Pix"
-    Dim Out As String = Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Dim Frm As Object = Drawing.Dialog("ImgBindSng")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "OptMth").SelectedIndex = 0
+    Drawing.Ctl(Frm, "ColTol").SelectedIndex = 0
+    Drawing.Run(Frm, "ViewLoad", ImageFile("RRB", "RRW"))
+    Drawing.Ctl(Frm, "BlkFld").Text = "Pix"
+    Dim Out As String = Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Assert.Contains("Block Complete: 2 Objects", Out)
     Dim Refs As List(Of BlockReference) = BlockRefs(Dwg, "Pix")
@@ -333,12 +316,12 @@ Public Class ImgTests
   Public Sub AttachPlacesPicture()
     Dim Dwg As New Drawing
     Dim Fil As String = ImageFile("RRB", "RRW")
-    Dim Frm As Object = Dialog("ImgAttach")
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Dim Frm As Object = Drawing.Dialog("ImgAttach")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
     Frm.GetType.GetField("ImgFil", Any).SetValue(Frm, Fil)
-    Ctl(Frm, "InsHor").Text = "5" : Ctl(Frm, "InsVer").Text = "7"
-    Ctl(Frm, "RotAng").Text = "90" : Ctl(Frm, "SclFac").Text = "96"
-    Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "InsHor").Text = "5" : Drawing.Ctl(Frm, "InsVer").Text = "7"
+    Drawing.Ctl(Frm, "RotAng").Text = "90" : Drawing.Ctl(Frm, "SclFac").Text = "96"
+    Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
     Frm.Dispose()
     Dim Ref As RasterImage = ModelEntities(Of RasterImage)(Dwg).Single
     Near(New Point3d(5, 7, 0), Ref.Origin)
@@ -355,12 +338,12 @@ Public Class ImgTests
   Public Sub SplitCutsPictureIntoTiles()
     Dim Fil As String = ImageFile("RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "WWWWWWWW", "WWWWWWWW")
     Dim Dwg As New Drawing
-    Dim Frm As Object = Dialog("ImgSplit")
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Dim Frm As Object = Drawing.Dialog("ImgSplit")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
     Frm.GetType.GetField("FilNam", Any).SetValue(Frm, Fil)
     Frm.GetType.GetField("WrkBmp", Any).SetValue(Frm, Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fil))
-    Run(Frm, "AppSpl_Click", Nothing, EventArgs.Empty)
-    Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Drawing.Run(Frm, "AppSpl_Click", Nothing, EventArgs.Empty)
+    Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Dim Root As String = Path.GetDirectoryName(Fil) & "\" & Path.GetFileNameWithoutExtension(Fil)
     Dim Tiles As List(Of String) = Directory.GetFiles("/").Where(Function(f) f.StartsWith("/" & Root.TrimStart("/"c) & " (R")).ToList
@@ -379,14 +362,14 @@ Public Class ImgTests
   <Fact>
   Public Sub JoinComposesGrid()
     Dim Dwg As New Drawing
-    Dim Frm As Object = Dialog("ImgJoin")
-    Run(Frm, "ColAdd_Click", Nothing, EventArgs.Empty)
-    Run(Frm, "RowAdd_Click", Nothing, EventArgs.Empty)
-    Dim Grd As Object = Ctl(Frm, "PrcGrd")
+    Dim Frm As Object = Drawing.Dialog("ImgJoin")
+    Drawing.Run(Frm, "ColAdd_Click", Nothing, EventArgs.Empty)
+    Drawing.Run(Frm, "RowAdd_Click", Nothing, EventArgs.Empty)
+    Dim Grd As Object = Drawing.Ctl(Frm, "PrcGrd")
     Grd.Item(0, 0).Value = ImageFile("RRR", "RRR")
     Grd.Item(1, 0).Value = ImageFile("B", "B", "B")
-    Drawing.Feed("", Sub() Run(Frm, "ResGen_Click", Nothing, EventArgs.Empty))
-    Dim Res As Object = Ctl(Frm, "TmpBmp")
+    Drawing.Feed("", Sub() Drawing.Run(Frm, "ResGen_Click", Nothing, EventArgs.Empty))
+    Dim Res As Object = Drawing.Ctl(Frm, "TmpBmp")
     Assert.Equal(4, CInt(Res.Width))
     Assert.Equal(3, CInt(Res.Height))
     Assert.Equal(-16776961, CInt(Res.GetPixel(3, 2).ToArgb))
@@ -399,11 +382,11 @@ Public Class ImgTests
   Public Sub ProcessorDialogInvertsFiles()
     Dim Dwg As New Drawing
     Dim Fil As String = ImageFile("RRB", "RRW")
-    Dim Frm As Object = Dialog("ImgProcessor")
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Ctl(Frm, "PrcLst").Items.Add(Fil)
-    Ctl(Frm, "ColInv").Checked = True
-    Drawing.Feed("", Sub() Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
+    Dim Frm As Object = Drawing.Dialog("ImgProcessor")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "PrcLst").Items.Add(Fil)
+    Drawing.Ctl(Frm, "ColInv").Checked = True
+    Drawing.Feed("", Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
       Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
@@ -419,14 +402,14 @@ Public Class ImgTests
     Dim Gone As String = ImageFile("B")
     Img.Value.Add(AddImage(Img.Key, Gone, New Point3d(100, 0, 0)))
     File.Delete(Gone)
-    Dim Pal As Object = Dialog("ImgBrowse")
+    Dim Pal As Object = Drawing.Dialog("ImgBrowse")
     Pal.CreateControl()
-    Dim Lst As Object = Ctl(Pal, "LnkLst")
+    Dim Lst As Object = Drawing.Ctl(Pal, "LnkLst")
     Assert.Equal(2, CInt(Lst.Items.Count))
     Dim Row As Object = Enumerable.Range(0, 2).Select(Function(i) Lst.Items(i)).Single(Function(r) r.SubItems(1).Text = "Missing")
     Row.Selected = True
     Dim NewFil As String = ImageFile("BBBB")
-    Run(Pal, "Relink", NewFil)
+    Drawing.Run(Pal, "Relink", NewFil)
     Assert.Equal(0, Enumerable.Range(0, 2).Count(Function(i) Lst.Items(i).SubItems(1).Text = "Missing"))
     Pal.Dispose()
     Assert.Equal(4, Img.Key.Open(Of RasterImage)(Img.Value(1)).ImageWidth)
@@ -440,12 +423,12 @@ Public Class ImgTests
   Public Sub ExifEditorLoadsAndSaves()
     Dim Dwg As New Drawing
     Dim Fil As String = ImageFile("RRB", "RRW")
-    Dim Frm As Object = Dialog("ImgExifEditor")
-    Assert.False(CBool(Ctl(Frm, "Accept").Enabled))
-    Run(Frm, "TagsLoad", Fil)
-    Assert.True(CBool(Ctl(Frm, "Accept").Enabled))
-    Assert.Equal(Fil, CStr(Ctl(Frm, "FilTxt").Text))
-    Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+    Dim Frm As Object = Drawing.Dialog("ImgExifEditor")
+    Assert.False(CBool(Drawing.Ctl(Frm, "Accept").Enabled))
+    Drawing.Run(Frm, "TagsLoad", Fil)
+    Assert.True(CBool(Drawing.Ctl(Frm, "Accept").Enabled))
+    Assert.Equal(Fil, CStr(Drawing.Ctl(Frm, "FilTxt").Text))
+    Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
     Frm.Dispose()
     Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
       Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
@@ -458,12 +441,12 @@ Public Class ImgTests
   <Fact>
   Public Sub BindMultipleReplacesImagesByBlocks()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
-    Dim Frm As Object = Dialog("ImgBindMul")
+    Dim Frm As Object = Drawing.Dialog("ImgBindMul")
     Frm.CreateControl()
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Ctl(Frm, "ColTol").Text = "0"
-    Ctl(Frm, "OptMth").SelectedIndex = 0
-    Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "ColTol").Text = "0"
+    Drawing.Ctl(Frm, "OptMth").SelectedIndex = 0
+    Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Assert.Empty(ModelEntities(Of RasterImage)(Img.Key))
     Dim Refs As List(Of BlockReference) = ModelEntities(Of BlockReference)(Img.Key)
@@ -480,23 +463,23 @@ Public Class ImgTests
   <Fact>
   Public Sub EditorOpensPickedPictureAndDraws()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
-    Dim Frm As Object = Dialog("ImgEditor")
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Drawing.Feed(Img.Value(1).Handle.ToString & vbLf, Sub() Run(Frm, "ImgPik_Click", Nothing, EventArgs.Empty))
-    Dim Pic As Object = Ctl(Frm, "PicBox")
+    Dim Frm As Object = Drawing.Dialog("ImgEditor")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Feed(Img.Value(1).Handle.ToString & vbLf, Sub() Drawing.Run(Frm, "ImgPik_Click", Nothing, EventArgs.Empty))
+    Dim Pic As Object = Drawing.Ctl(Frm, "PicBox")
     Assert.Equal(3, CInt(Pic.Image.Width))
-    Run(Frm, "MnuInv_Click", Nothing, EventArgs.Empty)
+    Drawing.Run(Frm, "MnuInv_Click", Nothing, EventArgs.Empty)
     Assert.Equal(-16711681, CInt(Pic.Image.GetPixel(0, 0).ToArgb))
-    Ctl(Frm, "DisMod").Checked = True
-    Run(Frm, "DisMod_Click", Nothing, EventArgs.Empty)
-    Run(Frm, "ModLin_Click", Nothing, EventArgs.Empty)
-    Dim Bak As Object = Ctl(Frm, "BakCol")
+    Drawing.Ctl(Frm, "DisMod").Checked = True
+    Drawing.Run(Frm, "DisMod_Click", Nothing, EventArgs.Empty)
+    Drawing.Run(Frm, "ModLin_Click", Nothing, EventArgs.Empty)
+    Dim Bak As Object = Drawing.Ctl(Frm, "BakCol")
     Dim Steps As Integer = Bak.Count
     Dim Press As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 1, 0)
-    Run(Frm, "PicBox_MouseUp", Pic, Press)
+    Drawing.Run(Frm, "PicBox_MouseUp", Pic, Press)
     Assert.Equal(Steps, CInt(Bak.Count))
-    Run(Frm, "PicBox_MouseDown", Pic, Press)
-    Run(Frm, "PicBox_MouseUp", Pic, Press)
+    Drawing.Run(Frm, "PicBox_MouseDown", Pic, Press)
+    Drawing.Run(Frm, "PicBox_MouseUp", Pic, Press)
     Assert.Equal(Steps + 1, CInt(Bak.Count))
     Frm.Dispose()
   End Sub
@@ -520,7 +503,7 @@ Public Class ImgTests
     Dim Keep As ObjectId = AddImage(Img.Key, ImageFile("B"), New Point3d(200, 0, 0))
     Dim DefNam As String = Img.Key.Open(Of RasterImage)(Img.Value(0)).Name
     OnDialog("GenSelectCls", Sub(f)
-                               Ctl(f, "LstBox").SelectedItems.Add(DefNam)
+                               Drawing.Ctl(f, "LstBox").SelectedItems.Add(DefNam)
                                f.DialogResult = System.Windows.Forms.DialogResult.OK
                              End Sub)
     Dim Out As String = Drawing.Feed("", AddressOf ImgCmdUtils.PurgeByDefs)
@@ -545,11 +528,11 @@ Public Class ImgTests
     Dim Dwg As New Drawing
     Assert.Equal("Current Drawing Contains No Images", MsgOf(AddressOf ImgCmdUtils.ClearAreas))
     Assert.Equal("Current Drawing Contains No Images", MsgOf(AddressOf ImgCmdUtils.WindowsView))
-    Dim Spl As Object = Dialog("ImgSplit")
-    Assert.Equal("Nothing to do!", MsgOf(Sub() Run(Spl, "Accept_Click", Nothing, EventArgs.Empty)))
+    Dim Spl As Object = Drawing.Dialog("ImgSplit")
+    Assert.Equal("Nothing to do!", MsgOf(Sub() Drawing.Run(Spl, "Accept_Click", Nothing, EventArgs.Empty)))
     Spl.Dispose()
-    Dim Prc As Object = Dialog("ImgProcessor")
-    Assert.Equal("Nothing To Do!", MsgOf(Sub() Run(Prc, "StartStop_Click", Nothing, EventArgs.Empty)))
+    Dim Prc As Object = Drawing.Dialog("ImgProcessor")
+    Assert.Equal("Nothing To Do!", MsgOf(Sub() Drawing.Run(Prc, "StartStop_Click", Nothing, EventArgs.Empty)))
     Prc.Dispose()
   End Sub
 
@@ -566,12 +549,12 @@ Public Class ImgTests
   <Fact>
   Public Sub BindSingleRefusesTakenName()
     Dim Dwg As New Drawing
-    Dim Frm As Object = Dialog("ImgBindSng")
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Ctl(Frm, "ColTol").SelectedIndex = 0
-    Run(Frm, "ViewLoad", ImageFile("RRB", "RRW"))
-    Ctl(Frm, "BlkFld").Text = "*Model_Space"
-    Assert.Equal("Block Name Already Exists!", MsgOf(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Dim Frm As Object = Drawing.Dialog("ImgBindSng")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "ColTol").SelectedIndex = 0
+    Drawing.Run(Frm, "ViewLoad", ImageFile("RRB", "RRW"))
+    Drawing.Ctl(Frm, "BlkFld").Text = "*Model_Space"
+    Assert.Equal("Block Name Already Exists!", MsgOf(Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
     Frm.Dispose()
   End Sub
 
@@ -582,11 +565,11 @@ Public Class ImgTests
   <Fact>
   Public Sub CaptureStopsAtWindowsCall()
     Dim Dwg As New Drawing
-    Dim Frm As Object = Dialog("ImgCaptureIns")
-    Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Assert.Equal("0", CStr(Ctl(Frm, "TarLLX").Text))
-    Assert.Equal("12", CStr(Ctl(Frm, "TarURY").Text))
-    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Drawing.Feed("", Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Dim Frm As Object = Drawing.Dialog("ImgCaptureIns")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Assert.Equal("0", CStr(Drawing.Ctl(Frm, "TarLLX").Text))
+    Assert.Equal("12", CStr(Drawing.Ctl(Frm, "TarURY").Text))
+    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
     Assert.IsType(Of EntryPointNotFoundException)(Err.InnerException)
     Frm.Dispose()
   End Sub
@@ -595,10 +578,10 @@ Public Class ImgTests
   <Fact>
   Public Sub VectorizeNeedsFileAndVectorizer()
     Dim Dwg As New Drawing
-    Dim Frm As Object = Dialog("ImgVecSng")
-    Assert.Equal("Select an image file first!", MsgOf(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
-    Ctl(Frm, "FilTxt").Text = ImageFile("RRB", "RRW")
-    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    Dim Frm As Object = Drawing.Dialog("ImgVecSng")
+    Assert.Equal("Select an image file first!", MsgOf(Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Drawing.Ctl(Frm, "FilTxt").Text = ImageFile("RRB", "RRW")
+    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
     Assert.IsType(Of ComponentModel.Win32Exception)(Err.InnerException)
     Frm.Dispose()
   End Sub

@@ -302,25 +302,17 @@ Public Class InqTests
     End Using
   End Sub
 
-  ''' <summary>Runs what the palette buttons queued on the command line (as the host does after the current command) and returns the echo.</summary>
-  Private Shared Function Queued(Act As Action) As String
-    Return Drawing.Feed("", Sub()
-                              Act()
-                              CadHost.Host.Execute("_.REDRAW")
-                            End Sub)
-  End Function
-
   ''' <summary>DisFltNum and DisFltKey: a key sends its character to the command line.</summary>
   <Fact>
   Public Sub KeyPadsSendCharacters()
     Dim D As New Drawing
     Using P As New DisFltNumPad
-      Assert.Contains("Command: 5", Queued(Sub() Fire(P, "N5_Click")))
+      Assert.Contains("Command: 5", Drawing.Queued(Sub() Fire(P, "N5_Click")))
     End Using
     Using P As New DisFltKeyboard
       Fire(P, "MainForm_Load")
       Dim Btn As Button = Fld(Of FlowLayoutPanel)(P, "KeyPnl").Controls.Cast(Of Button).First(Function(B) B.Text = "Q")
-      Assert.Contains("Command: Q", Queued(Sub() Btn.PerformClick()))
+      Assert.Contains("Command: Q", Drawing.Queued(Sub() Btn.PerformClick()))
     End Using
   End Sub
 
@@ -331,9 +323,9 @@ Public Class InqTests
     Using P As New DisFltRelative
       Fire(P, "MainForm_Load")
       Dim Btn As Button = Fld(Of FlowLayoutPanel)(P, "DirPnl").Controls.Cast(Of Button).First(Function(B) CInt(B.Tag) = 90)
-      Assert.Contains("DS> Enter a Distance first", Queued(Sub() Btn.PerformClick()))
+      Assert.Contains("DS> Enter a Distance first", Drawing.Queued(Sub() Btn.PerformClick()))
       Fld(Of TextBox)(P, "DisTxt").Text = "2.5"
-      Assert.Contains("Command: @2.5<90", Queued(Sub() Btn.PerformClick()))
+      Assert.Contains("Command: @2.5<90", Drawing.Queued(Sub() Btn.PerformClick()))
     End Using
   End Sub
 
@@ -370,7 +362,7 @@ Public Class InqTests
   <Fact>
   Public Sub ZoomCommandZoomsToObjects()
     Dim D As New Drawing
-    Dim Out As String = Queued(Sub() Drawing.Feed("Objects" & vbLf & D.CircleId.Handle.ToString & vbLf, Sub() DisCmdUtils.ZoomCommand()))
+    Dim Out As String = Drawing.Queued(Sub() Drawing.Feed("Objects" & vbLf & D.CircleId.Handle.ToString & vbLf, Sub() DisCmdUtils.ZoomCommand()))
     Assert.Contains("Command: _.ZOOM _Window 7.8,7.8 12.2,12.2", Out)
   End Sub
 
@@ -384,7 +376,7 @@ Public Class InqTests
       Lin = Ms.AppendEntity(New Line(New Point3d(0, 20, 0), New Point3d(8, 20, 0)))
       Tr.Commit()
     End Using
-    Dim Out As String = Queued(Sub() Drawing.Feed(Lin.Handle.ToString & " 1,20" & vbLf, Sub() InqCmdUtils.QuarterSnap()))
+    Dim Out As String = Drawing.Queued(Sub() Drawing.Feed(Lin.Handle.ToString & " 1,20" & vbLf, Sub() InqCmdUtils.QuarterSnap()))
     Assert.Matches("Command: 2,20,0", Out)
   End Sub
 
@@ -398,7 +390,7 @@ Public Class InqTests
       Lin = Ms.AppendEntity(New Line(New Point3d(0, 20, 0), New Point3d(8, 20, 0)))
       Tr.Commit()
     End Using
-    Dim Out As String = Queued(Sub() Drawing.Feed(Lin.Handle.ToString & vbLf & "3" & vbLf & "2" & vbLf, Sub() InqCmdUtils.PntStaOffset()))
+    Dim Out As String = Drawing.Queued(Sub() Drawing.Feed(Lin.Handle.ToString & vbLf & "3" & vbLf & "2" & vbLf, Sub() InqCmdUtils.PntStaOffset()))
     Assert.Matches("Command: 3(\.0+\d*)?,(18|22)(\.0+\d*|\.9+\d*|,)", Out)
   End Sub
 
@@ -409,14 +401,14 @@ Public Class InqTests
     Dim Old As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC")
     Try
       Using F As New VariableEdit
-        Queued(Sub() Fire(F, "MainForm_Load"))
+        Drawing.Queued(Sub() Fire(F, "MainForm_Load"))
         Dim Lst As ListBox = Fld(Of ListBox)(F, "VarLst")
         Lst.SelectedItem = "LUPREC"
         Assert.Equal(CStr(Old), Fld(Of TextBox)(F, "VarVal").Text)
         Fld(Of TextBox)(F, "VarVal").Text = "6"
         Fire(F, "VarChg_Click")
         Assert.Equal(6, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC")))
-        Queued(Sub() Fire(F, "Accept_Click"))
+        Drawing.Queued(Sub() Fire(F, "Accept_Click"))
       End Using
     Finally
       Bricscad.ApplicationServices.Application.SetSystemVariable("LUPREC", Old)

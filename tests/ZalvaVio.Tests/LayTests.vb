@@ -653,18 +653,6 @@ Public Class LayTests
     Assert.Equal(CByte(127), Roof.Transparency.Alpha)
   End Sub
 
-  ''' <summary>Takes a disposed control's handlers off a host object's events (the palette joins them for the session).</summary>
-  Private Shared Sub Unhook(Src As Object, Target As Object)
-    For Each Fld As FieldInfo In Src.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
-      Dim Del As [Delegate] = TryCast(Fld.GetValue(Src), [Delegate])
-      If Del Is Nothing Then Continue For
-      For Each Itm As [Delegate] In Del.GetInvocationList.Where(Function(d) d.Target Is Target)
-        Del = [Delegate].Remove(Del, Itm)
-      Next
-      Fld.SetValue(Src, Del)
-    Next
-  End Sub
-
   <Fact>
   Public Sub LyoMgrDia_UppercasesTickedLayoutNames()
     Dim Dwg As New LayDrawing
@@ -681,8 +669,8 @@ Public Class LayTests
       Assert.Contains("Layout1", SupExtEditor.LayoutList(SupExtEditor.ActEdt))
     Finally
       Mgr.Dispose()
-      Unhook(LayoutManager.Current, Mgr)
-      Unhook(Bricscad.ApplicationServices.Application.DocumentManager, Mgr)
+      Drawing.Unhook(LayoutManager.Current, Mgr)
+      Drawing.Unhook(Bricscad.ApplicationServices.Application.DocumentManager, Mgr)
     End Try
   End Sub
 End Class

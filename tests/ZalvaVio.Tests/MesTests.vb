@@ -18,14 +18,6 @@ Public Class MesTests
         Tr.Commit()
       End Using
     End Sub
-    ''' <summary>Adds an entity to model space; its id.</summary>
-    Public Function Add(Ent As Entity) As ObjectId
-      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
-        Dim Id As ObjectId = CType(Tr.GetObject(Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Ent)
-        Tr.Commit()
-        Return Id
-      End Using
-    End Function
     ''' <summary>The model space's objects of the type.</summary>
     Public Function All(Of T As Entity)() As List(Of T)
       Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
@@ -65,41 +57,6 @@ Public Class MesTests
     Return FilNam
   End Function
 
-  ''' <summary>
-  ''' Answers the next modal file dialogs (Mono's own windows), one file each, as typing the name and
-  ''' pressing Open or Save does: a timer of the same thread fills the file name box and clicks. The
-  ''' dialogs open in the files' folder (Mono's setting of the last one), not in a crowded one.
-  ''' </summary>
-  Private Shared Function AnswerFileDialogs(ParamArray Files() As String) As Timer
-    Drawing.DialogFolder(Path.GetDirectoryName(Files(0)))
-    Dim Tmr As New Timer With {.Interval = 100}
-    Dim Nxt As Integer = 0
-    AddHandler Tmr.Tick, Sub()
-                           For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
-                             If Not Frm.Visible OrElse Not Frm.IsHandleCreated OrElse "done".Equals(Frm.Tag) Then Continue For
-                             Dim All As List(Of Control) = AllControls(Frm)
-                             Dim Box As ComboBox = All.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                             Dim Btn As Button = All.OfType(Of Button).FirstOrDefault(Function(b) {"Open", "Save"}.Contains(b.Text.Replace("&", "")))
-                             If Box Is Nothing OrElse Btn Is Nothing Then Continue For
-                             Frm.Tag = "done"
-                             Box.Text = Files(Nxt) : Nxt += 1
-                             If Nxt = Files.Length Then Tmr.Stop()
-                             Btn.PerformClick()
-                             Exit For
-                           Next
-                         End Sub
-    Tmr.Start()
-    Return Tmr
-  End Function
-  Private Shared Function AllControls(Ctl As Control) As List(Of Control)
-    Dim Res As New List(Of Control)
-    For Each Sub1 As Control In Ctl.Controls
-      Res.Add(Sub1)
-      Res.AddRange(AllControls(Sub1))
-    Next
-    Return Res
-  End Function
-
   ''' <summary>SurDrwCon: a line is refused; the sloped mesh at interval 5 gives the 0 level once (its bottom edge) and the 5 level across both of its triangles.</summary>
   <Fact>
   Public Sub ContourDrawsTheLevelsAcrossTheMesh()
@@ -117,7 +74,7 @@ Public Class MesTests
   Public Sub EdgesOuterDrawsTheBoundaryOfAPolyfaceMesh()
     Dim Dwg As New MeshDrawing
     Dim Pfm As New PolyFaceMesh
-    Dim PfmId As ObjectId = Dwg.Add(Pfm)
+    Dim PfmId As ObjectId = Drawing.Add(Dwg, Pfm)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Pfm = Tr.GetObject(PfmId, OpenMode.ForWrite)
       For Each P As Point3d In {New Point3d(0, 0, 0), New Point3d(20, 0, 0), New Point3d(20, 20, 4), New Point3d(0, 20, 0)}
@@ -137,7 +94,7 @@ Public Class MesTests
   Public Sub ExplodeMeshTurnsTrianglesIntoOutlines()
     Dim Dwg As New MeshDrawing
     Dim Pfm As New PolyFaceMesh
-    Dim PfmId As ObjectId = Dwg.Add(Pfm)
+    Dim PfmId As ObjectId = Drawing.Add(Dwg, Pfm)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Pfm = Tr.GetObject(PfmId, OpenMode.ForWrite)
       For Each P As Point3d In {New Point3d(30, 0, 0), New Point3d(40, 0, 0), New Point3d(30, 10, 2)}
@@ -161,7 +118,7 @@ Public Class MesTests
   Public Sub StatisticsReportsPolygonAndPolyfaceMeshes()
     Dim Dwg As New MeshDrawing
     Dim Pgm As New PolygonMesh With {.MSize = 2, .NSize = 2}, Pfm As New PolyFaceMesh
-    Dim PgmId As ObjectId = Dwg.Add(Pgm), PfmId As ObjectId = Dwg.Add(Pfm)
+    Dim PgmId As ObjectId = Drawing.Add(Dwg, Pgm), PfmId As ObjectId = Drawing.Add(Dwg, Pfm)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Pgm = Tr.GetObject(PgmId, OpenMode.ForWrite) : Pfm = Tr.GetObject(PfmId, OpenMode.ForWrite)
       For Each P As Point3d In {New Point3d(0, 0, 0), New Point3d(10, 0, 0), New Point3d(0, 10, 0), New Point3d(10, 10, 5)}
@@ -183,10 +140,8 @@ Public Class MesTests
   Public Sub ImportFileMakesASolidOfAClosedMesh()
     Dim Dwg As New MeshDrawing
     Dim StlNam As String = TetraStl("tetra.stl")
-    Dim Out As String
-    Using AnswerFileDialogs(StlNam)
-      Out = Drawing.Feed("", Mes("ImportFile"))
-    End Using
+    Dim Out As String = ""
+    Drawing.AnswerFiles({StlNam}, Sub() Out = Drawing.Feed("", Mes("ImportFile")))
     Assert.True(Dwg.All(Of Solid3d).Count = 1, Out)
     Dim Sol As Solid3d = Dwg.All(Of Solid3d).Single
     Assert.Equal(4, Sol.GetFaces.Count)
@@ -204,10 +159,8 @@ Public Class MesTests
     File.WriteAllText(Temp("two.mtl"), "newmtl Red" & vbLf & "Kd 1 0 0" & vbLf & "newmtl Blue" & vbLf & "Kd 0 0 1" & vbLf)
     File.WriteAllText(ObjNam, "mtllib two.mtl" & vbLf & "v 0 0 0" & vbLf & "v 10 0 0" & vbLf & "v 10 10 0" & vbLf & "v 0 10 0" & vbLf &
                               "usemtl Red" & vbLf & "f 1 2 3" & vbLf & "usemtl Blue" & vbLf & "f 1/1 3/3 4/4" & vbLf)
-    Dim Out As String
-    Using AnswerFileDialogs(ObjNam)
-      Out = Drawing.Feed("", Mes("ImportFile"))
-    End Using
+    Dim Out As String = ""
+    Drawing.AnswerFiles({ObjNam}, Sub() Out = Drawing.Feed("", Mes("ImportFile")))
     Assert.Contains("too complex to turn into a solid", Out)
     Dim Msh As SubDMesh = Dwg.All(Of SubDMesh).Single(Function(M) M.ObjectId <> Dwg.MeshId)
     Dim Red As Teigha.Colors.Color = Msh.GetSubentColor(New SubentityId(SubentityType.Face, New IntPtr(0)))
@@ -230,10 +183,8 @@ Public Class MesTests
         Wrt.Write(0US)
       Next
     End Using
-    Dim Dwg As New MeshDrawing, Out As String
-    Using AnswerFileDialogs(StlNam, ObjNam)
-      Out = Drawing.Feed("", Mes("ConvertFile"))
-    End Using
+    Dim Dwg As New MeshDrawing, Out As String = ""
+    Drawing.AnswerFiles({StlNam, ObjNam}, Sub() Out = Drawing.Feed("", Mes("ConvertFile")))
     Assert.True(File.Exists(ObjNam), Out)
     Dim Lns As String() = File.ReadAllLines(ObjNam)
     Assert.Equal(4, Lns.Count(Function(L) L.StartsWith("v ")))

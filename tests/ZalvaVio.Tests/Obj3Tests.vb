@@ -3,13 +3,6 @@ Imports Teigha.Geometry
 Imports ZalvaVio
 
 Public Class Obj3Tests
-  Private Shared Function Add(Dwg As Drawing, Ent As Entity) As ObjectId
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      Add = Ms.AppendEntity(Ent)
-      Tr.Commit()
-    End Using
-  End Function
 
   Private Shared Function Erased(Dwg As Drawing, Id As ObjectId) As Boolean
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
@@ -22,7 +15,7 @@ Public Class Obj3Tests
   Public Sub DeleteDupsErasesTheRepeat()
     Dim Dwg As New Drawing
     Assert.Contains("No Duplicate Objects Found", Drawing.Feed(Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.DeleteDups))
-    Dim CpyId As ObjectId = Add(Dwg, New Line(New Point3d(0, 0, 0), New Point3d(10, 0, 5)))
+    Dim CpyId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 0, 0), New Point3d(10, 0, 5)))
     Assert.Contains("Total of (1) Duplicate Found", Drawing.Feed(Dwg.HandleList & " " & CpyId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.DeleteDups))
     Assert.True(Erased(Dwg, CpyId))
     Assert.False(Erased(Dwg, Dwg.LineId) OrElse Erased(Dwg, Dwg.CircleId) OrElse Erased(Dwg, Dwg.TextId))
@@ -32,8 +25,8 @@ Public Class Obj3Tests
   <Fact>
   Public Sub DelNullTextErasesEmptyTexts()
     Dim Dwg As New Drawing
-    Dim TxtId As ObjectId = Add(Dwg, New DBText With {.Position = New Point3d(0, 5, 0), .Height = 1, .TextString = ""})
-    Dim MtxId As ObjectId = Add(Dwg, New MText With {.Location = New Point3d(0, 8, 0), .Contents = "\A1;"})
+    Dim TxtId As ObjectId = Drawing.Add(Dwg, New DBText With {.Position = New Point3d(0, 5, 0), .Height = 1, .TextString = ""})
+    Dim MtxId As ObjectId = Drawing.Add(Dwg, New MText With {.Location = New Point3d(0, 8, 0), .Contents = "\A1;"})
     Assert.Contains("Total of (2) Empty Text Objects Deleted", Drawing.Feed("", AddressOf ObjCmdUtils.DelNullText))
     Assert.True(Erased(Dwg, TxtId) AndAlso Erased(Dwg, MtxId))
     Assert.False(Erased(Dwg, Dwg.TextId))
@@ -44,7 +37,7 @@ Public Class Obj3Tests
   Public Sub DelProxiesErasesProxies()
     Dim Dwg As New Drawing
     Assert.Contains("No Proxy Objects found", Drawing.Feed("", AddressOf ObjCmdUtils.DelProxies))
-    Dim PrxId As ObjectId = Add(Dwg, New ProxyEntity)
+    Dim PrxId As ObjectId = Drawing.Add(Dwg, New ProxyEntity)
     Assert.Contains("Model (1) Proxy Objects Erased.", Drawing.Feed("", AddressOf ObjCmdUtils.DelProxies))
     Assert.True(Erased(Dwg, PrxId))
     Assert.False(Erased(Dwg, Dwg.LineId) OrElse Erased(Dwg, Dwg.CircleId))
@@ -54,8 +47,8 @@ Public Class Obj3Tests
   <Fact>
   Public Sub DelZeroLenErasesShortCurves()
     Dim Dwg As New Drawing
-    Dim DotId As ObjectId = Add(Dwg, New Line(New Point3d(5, 5, 0), New Point3d(5, 5, 0)))
-    Dim ShtId As ObjectId = Add(Dwg, New Line(New Point3d(5, 5, 0), New Point3d(5.5, 5, 0)))
+    Dim DotId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(5, 5, 0), New Point3d(5, 5, 0)))
+    Dim ShtId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(5, 5, 0), New Point3d(5.5, 5, 0)))
     Dim LupPrc As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC")
     Dim Sel As String = Dwg.HandleList & " " & DotId.Handle.ToString & " " & ShtId.Handle.ToString
     Assert.Contains("(2) Qualifying objects removed", Drawing.Feed(Sel & vbLf & "1" & vbLf, AddressOf ObjCmdUtils.DelZeroLen))
@@ -68,7 +61,7 @@ Public Class Obj3Tests
   <Fact>
   Public Sub ElevateAnnoLiftsNumericText()
     Dim Dwg As New Drawing
-    Dim NumId As ObjectId = Add(Dwg, New DBText With {.Position = New Point3d(0, 5, 0), .Height = 1, .TextString = "12.5"})
+    Dim NumId As ObjectId = Drawing.Add(Dwg, New DBText With {.Position = New Point3d(0, 5, 0), .Height = 1, .TextString = "12.5"})
     Drawing.Feed(Dwg.HandleList & " " & NumId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ElevateAnno)
     Assert.Equal(12.5, Dwg.Open(Of DBText)(NumId).Position.Z, 6)
     Assert.Equal(0.0, Dwg.Open(Of DBText)(Dwg.TextId).Position.Z, 6)

@@ -6,13 +6,6 @@ Imports ZalvaVio
 
 ''' <summary>ObjModFlt (ObjCmdUtils.Flatten) and ObjPrpGrd (the property grid dialog), as AppCommands runs them.</summary>
 Public Class Obj5Tests
-  Private Shared Function Add(Dwg As Drawing, Ent As Entity) As ObjectId
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      Add = Ms.AppendEntity(Ent)
-      Tr.Commit()
-    End Using
-  End Function
   Private Shared Function Ctl(Of T)(Frm As Object, Name As String) As T
     Return CType(Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
   End Function
@@ -21,11 +14,11 @@ Public Class Obj5Tests
   <Fact>
   Public Sub FlattenSetsElevationAndDropsTiltedObjects()
     Dim Dwg As New Drawing
-    Dim TltId As ObjectId = Add(Dwg, New Circle(New Point3d(0, 20, 7), Vector3d.XAxis, 1))
-    Dim DimId As ObjectId = Add(Dwg, New RotatedDimension With {.XLine1Point = New Point3d(0, 0, 2), .XLine2Point = New Point3d(5, 0, 2), .DimLinePoint = New Point3d(0, 2, 2)})
+    Dim TltId As ObjectId = Drawing.Add(Dwg, New Circle(New Point3d(0, 20, 7), Vector3d.XAxis, 1))
+    Dim DimId As ObjectId = Drawing.Add(Dwg, New RotatedDimension With {.XLine1Point = New Point3d(0, 0, 2), .XLine2Point = New Point3d(5, 0, 2), .DimLinePoint = New Point3d(0, 2, 2)})
     Dim Msh As New SubDMesh
     Msh.SetSubDMesh(New Point3dCollection({New Point3d(0, 0, 1), New Point3d(1, 0, 2), New Point3d(0, 1, 4)}), New Int32Collection From {3, 0, 1, 2}, 0)
-    Dim MshId As ObjectId = Add(Dwg, Msh)
+    Dim MshId As ObjectId = Drawing.Add(Dwg, Msh)
     Dim Hnd As String = String.Join(" ", {Dwg.HandleList, TltId.Handle.ToString, DimId.Handle.ToString, MshId.Handle.ToString})
     Dim Out As String = Drawing.Feed(Hnd & vbLf & "Yes" & vbLf & "3" & vbLf, AddressOf ObjCmdUtils.Flatten)
     Assert.Contains("Total of (1) Objects Removed", Out)

@@ -15,14 +15,6 @@ Public Class ObjMore2Tests
     Return Lst
   End Function
 
-  Private Shared Function Add(Dwg As Drawing, Ent As Entity) As ObjectId
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      Add = Ms.AppendEntity(Ent)
-      Tr.Commit()
-    End Using
-  End Function
-
   ''' <summary>ObjAliStk: Left moves every left edge onto the combined left; both axes None is refused.</summary>
   <Fact>
   Public Sub AlignStackAlignsLeftEdges()
@@ -38,7 +30,7 @@ Public Class ObjMore2Tests
   Public Sub BreakDivideSplitsIntoEqualParts()
     Dim Dwg As New Drawing
     Assert.Contains("Select Object Was Not Linear", Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "3" & vbLf, AddressOf ObjCmdUtils.BreakDivide))
-    Dim LinId As ObjectId = Add(Dwg, New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
+    Dim LinId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
     Drawing.Feed(LinId.Handle.ToString & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.BreakDivide)
     Dim Lines = Ents(Of Line)(Dwg).Where(Function(L) L.StartPoint.Y = 20).ToList
     Assert.Equal(4, Lines.Count)
@@ -49,7 +41,7 @@ Public Class ObjMore2Tests
   <Fact>
   Public Sub BreakMeasureSplitsByLength()
     Dim Dwg As New Drawing
-    Dim LinId As ObjectId = Add(Dwg, New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
+    Dim LinId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
     Drawing.Feed(LinId.Handle.ToString & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.BreakMeasure)
     Dim Lens = Ents(Of Line)(Dwg).Where(Function(L) L.StartPoint.Y = 20).Select(Function(L) Math.Round(Math.Abs(L.EndPoint.X - L.StartPoint.X), 6)).OrderBy(Function(V) V).ToList
     Assert.Equal({2.0, 4.0, 4.0}, Lens)
@@ -76,7 +68,7 @@ Public Class ObjMore2Tests
   <Fact>
   Public Sub CircleRestoreMovesEndsToCentre()
     Dim Dwg As New Drawing
-    Dim LinId As ObjectId = Add(Dwg, New Line(New Point3d(12, 10, 0), New Point3d(20, 20, 0)))
+    Dim LinId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(12, 10, 0), New Point3d(20, 20, 0)))
     Assert.Contains("No Circle Objects Selected", Drawing.Feed(LinId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.CircleRestore))
     Drawing.Feed(LinId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.CircleRestore)
     Assert.Equal(New Point3d(10, 10, 0), Dwg.Open(Of Line)(LinId).StartPoint)
@@ -105,7 +97,7 @@ Public Class ObjMore2Tests
     Pln.AddVertexAt(1, New Point2d(5, 0), 0, 0, 0)
     Pln.AddVertexAt(2, New Point2d(5, 5), 0, 0, 0)
     Pln.ConstantWidth = 2
-    Add(Dwg, Pln)
+    Drawing.Add(Dwg, Pln)
     Drawing.Feed("Polyline" & vbLf & "Mline" & vbLf & Dwg.HandleList & " " & Pln.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
     Assert.Empty(Ents(Of Polyline)(Dwg))
     Dim Mln As Mline = Assert.Single(Ents(Of Mline)(Dwg))

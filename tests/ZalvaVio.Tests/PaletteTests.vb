@@ -22,20 +22,9 @@ Public Class PaletteTests
     Finally
       Pal.Dispose()
       For Each Src As Object In {Application.DocumentManager, Application.DocumentManager.MdiActiveDocument, LayoutManager.Current}
-        Unhook(Src, Ctl)
+        Drawing.Unhook(Src, Ctl)
       Next
     End Try
-  End Sub
-  Private Shared Sub Unhook(Src As Object, Target As Object)
-    If Src Is Nothing Then Return
-    For Each Fld As FieldInfo In Src.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
-      Dim Del As [Delegate] = TryCast(Fld.GetValue(Src), [Delegate])
-      If Del Is Nothing Then Continue For
-      For Each Itm As [Delegate] In Del.GetInvocationList.Where(Function(d) d.Target Is Target)
-        Del = [Delegate].Remove(Del, Itm)
-      Next
-      Fld.SetValue(Src, Del)
-    Next
   End Sub
   ''' <summary>A control (or tool strip item) of the palette control by its field's name.</summary>
   Private Shared Function Member(Ctl As Object, Name As String) As Object
@@ -44,25 +33,6 @@ Public Class PaletteTests
   ''' <summary>Clicks the button named with the command line answered by the lines given; returns what it wrote.</summary>
   Private Shared Function Click(Ctl As Object, Name As String, Optional Answers As String = "") As String
     Return Drawing.Feed(Answers, Sub() Member(Ctl, Name).PerformClick())
-  End Function
-  ''' <summary>The text of the message box that the action opens (closed at once by a timer of the message box's own loop).</summary>
-  Private Shared Function MessageOf(Act As Action) As String
-    Dim Msg As String = ""
-    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           Msg = CStr(Dlg.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dlg))
-                           Dlg.Close()
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Dispose()
-    End Try
-    Return Msg
   End Function
   Private Shared Function Entities(Of T As Entity)(Dwg As Drawing) As List(Of T)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
@@ -155,7 +125,7 @@ Public Class PaletteTests
                                                    Tbl.SubSelection = CellRange.Create(Tbl, 1, 0, 1, 1)
                                                    Tr.Commit()
                                                  End Using
-                                                 Assert.Equal("Cannot fill multiple columns.", MessageOf(Sub() Click(Pal, "AppPrc")))
+                                                 Assert.Equal("Cannot fill multiple columns.", Drawing.MessageOf(Sub() Click(Pal, "AppPrc")))
                                                End Sub)
     Dim Cells As Table = Dwg.Open(Of Table)(TblId)
     Assert.Equal({"", "P-1", "P-3", "P-5"}, Enumerable.Range(0, 4).Select(Function(r) Cells.Cells(r, 0).TextString).ToArray)
@@ -247,7 +217,7 @@ Public Class PaletteTests
                                              End Using
                                              Doc.CloseAndDiscard()
                                              File.Delete(FilNam)
-                                             Assert.StartsWith("Drawing Not Found!", MessageOf(Reopen))
+                                             Assert.StartsWith("Drawing Not Found!", Drawing.MessageOf(Reopen))
                                            End Sub)
   End Sub
 End Class

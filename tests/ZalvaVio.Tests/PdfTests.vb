@@ -52,54 +52,6 @@ Public Class PdfTests
     Return PdfFil
   End Function
 
-  ''' <summary>
-  ''' Runs the action and answers the windows it opens: a message box is closed (as by Esc); a file
-  ''' dialog takes the next reply as its file name(s) and is accepted (cancelled when none is left);
-  ''' an input box takes the next reply (Nothing keeps its default) and is accepted. Returns the
-  ''' message texts, file dialog titles and input prompts in the order they came (also kept in Seen
-  ''' when given, for an action that throws).
-  ''' </summary>
-  Private Shared Function Answer(Replies As String(), Act As Action, Optional Seen As List(Of String) = Nothing) As List(Of String)
-    If Seen Is Nothing Then Seen = New List(Of String)
-    Dim Done As New HashSet(Of Form), Nxt As Integer = 0
-    Dim Inst As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-    ' A file dialog that names no folder opens in Mono's last one (kept per user): the test folder,
-    ' not a crowded one that other runs left there.
-    GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", WrkDir})
-    Using Tmr As New Timer With {.Interval = 50}
-      AddHandler Tmr.Tick,
-        Sub()
-          For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Done.Contains(Frm) OrElse Not Frm.Visible Then Continue For
-            Dim TxtFld As FieldInfo = Frm.GetType.GetField("msgbox_text", Inst)
-            Dim OwnFld As FieldInfo = Frm.GetType.GetField("owner", Inst)
-            Dim FilDlg As FileDialog = If(OwnFld Is Nothing, Nothing, TryCast(OwnFld.GetValue(Frm), FileDialog))
-            If TxtFld IsNot Nothing Then
-              Done.Add(Frm) : Seen.Add(CStr(TxtFld.GetValue(Frm))) : Frm.Close()
-            ElseIf FilDlg IsNot Nothing Then
-              Done.Add(Frm) : Seen.Add(FilDlg.Title)
-              If Nxt < Replies.Length Then
-                CType(GetType(FileDialog).GetField("fileNameComboBox", Inst).GetValue(FilDlg), ComboBox).Text = Replies(Nxt) : Nxt += 1
-                Frm.BeginInvoke(Sub() GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Inst).Invoke(FilDlg, {Nothing, EventArgs.Empty}))
-              Else
-                Frm.BeginInvoke(Sub() Frm.Close())
-              End If
-            ElseIf Frm.GetType Is GetType(Form) AndAlso Frm.AcceptButton IsNot Nothing Then
-              Done.Add(Frm) : Seen.Add(Frm.Controls.OfType(Of Label).First.Text)
-              If Nxt < Replies.Length Then
-                If Replies(Nxt) IsNot Nothing Then Frm.Controls.OfType(Of TextBox).First.Text = Replies(Nxt)
-                Nxt += 1
-              End If
-              Frm.BeginInvoke(Sub() Frm.AcceptButton.PerformClick())
-            End If
-          Next
-        End Sub
-      Tmr.Start()
-      Act()
-    End Using
-    Return Seen
-  End Function
-
   ''' <summary>Calls the form's event handler of the name, as its control's event does.</summary>
   Private Shared Sub Handler(Frm As Object, Name As String)
     Frm.GetType.GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Frm, {Nothing, EventArgs.Empty})
@@ -123,8 +75,8 @@ Public Class PdfTests
     AppSupport.FrmOpt = "TabIns"
     Using Frm As New PdfManager
       Frm.Show() : Application.DoEvents()
-      Assert.Equal({"No File Loaded"}, Answer({}, Sub() Handler(Frm, "Process_Click")))
-      Assert.Equal({"Select File"}, Answer({PdfFil}, Sub() Handler(Frm, "FilLod_Click")))
+      Assert.Equal({"No File Loaded"}, Drawing.AnswerWindows(WrkDir, {}, Sub() Handler(Frm, "Process_Click")))
+      Assert.Equal({"Select File"}, Drawing.AnswerWindows(WrkDir, {PdfFil}, Sub() Handler(Frm, "FilLod_Click")))
       Assert.Equal(1, Frm.PagLst.SelectedIndices.Count)
       Frm.InsHor.Text = "100" : Frm.InsVer.Text = "50" : Frm.InsScl.Text = "2"
       Frm.InsExp.Checked = True : Frm.ZomExt.Checked = False : Frm.ImpFil.Checked = False
@@ -156,14 +108,14 @@ Public Class PdfTests
     AppSupport.FrmOpt = "TabToo"
     Using Frm As New PdfManager
       Frm.Show() : Application.DoEvents()
-      Assert.Equal({"Select Files"}, Answer({PdfFil}, Sub() Handler(Frm, "TooOpn_Click")))
-      Assert.Contains("DS> File Named [plan] Already Loaded", Drawing.Feed("", Sub() Answer({PdfFil}, Sub() Handler(Frm, "TooOpn_Click"))))
+      Assert.Equal({"Select Files"}, Drawing.AnswerWindows(WrkDir, {PdfFil}, Sub() Handler(Frm, "TooOpn_Click")))
+      Assert.Contains("DS> File Named [plan] Already Loaded", Drawing.Feed("", Sub() Drawing.AnswerWindows(WrkDir, {PdfFil}, Sub() Handler(Frm, "TooOpn_Click"))))
       Dim TopNod As TreeNode = CType(Frm.Controls.Find("PdfTre", True).Single, TreeView).Nodes(0)
       Assert.Equal(1, TopNod.Nodes.Count)
-      Answer({"Second"}, Sub() Handler(Frm, "TooPagSrcTxt_Click"))
+      Drawing.AnswerWindows(WrkDir, {"Second"}, Sub() Handler(Frm, "TooPagSrcTxt_Click"))
       Assert.Equal({"PagStd", "PagFnd"}, TopNod.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(Nod) Nod.ImageKey))
       Handler(Frm, "TooPagSelAll_Click")
-      Assert.Equal({"Designate Output File"}, Answer({MrgFil}, Sub() Handler(Frm, "TopAssPdf_Click")))
+      Assert.Equal({"Designate Output File"}, Drawing.AnswerWindows(WrkDir, {MrgFil}, Sub() Handler(Frm, "TopAssPdf_Click")))
       Assert.Equal({"plan", "merged"}, TopNod.Nodes.Cast(Of TreeNode).Select(Function(Nod) Nod.Name))
       Assert.Equal(2, TopNod.Nodes(1).Nodes.Count)
       Handler(Frm, "TooPagSelAll_Click")
@@ -186,14 +138,14 @@ Public Class PdfTests
     AppSupport.FrmOpt = "TabToo"
     Using Frm As New PdfManager
       Frm.Show() : Application.DoEvents()
-      Answer({PdfFil}, Sub() Handler(Frm, "TooOpn_Click"))
+      Drawing.AnswerWindows(WrkDir, {PdfFil}, Sub() Handler(Frm, "TooOpn_Click"))
       Dim PdfTre As TreeView = Frm.Controls.Find("PdfTre", True).Single
       PdfTre.SelectedNode = PdfTre.Nodes(0).Nodes(0)
       Handler(Frm, "TooPagSelAll_Click")
-      Assert.Equal({"Layout named 'Source' not found"}, Answer({}, Sub() Handler(Frm, "PdfExpLyo_Click")))
+      Assert.Equal({"Layout named 'Source' not found"}, Drawing.AnswerWindows(WrkDir, {}, Sub() Handler(Frm, "PdfExpLyo_Click")))
       LayoutManager.Current.RenameLayout("Layout1", "Source")
       Assert.Equal({"Enter the scale factor for placing the block into the paper space sheets, this value is usually a very small number."},
-                   Answer({"0.5"}, Sub() Handler(Frm, "PdfExpLyo_Click")))
+                   Drawing.AnswerWindows(WrkDir, {"0.5"}, Sub() Handler(Frm, "PdfExpLyo_Click")))
       Assert.Equal("PagStd", PdfTre.Nodes(0).Nodes(0).Nodes(0).ImageKey)
       Frm.Close()
     End Using
@@ -221,12 +173,12 @@ Public Class PdfTests
       Frm.Show() : Application.DoEvents()
       CType(Frm.Controls.Find("MinSiz", True).Single, TextBox).Text = "256"
       Dim Seen As List(Of String) = Nothing
-      Drawing.Feed("", Sub() Seen = Answer({PdfFil}, Sub() Handler(Frm, "FilSel_Click")))
+      Drawing.Feed("", Sub() Seen = Drawing.AnswerWindows(WrkDir, {PdfFil}, Sub() Handler(Frm, "FilSel_Click")))
       Assert.Equal({"Select Document File"}, Seen)
       Dim WrkGrd As DataGridView = Frm.Controls.Find("WrkGrd", True).Single
       ' The 10 x 10 image (100 pixels) is under the minimum of 256.
       Assert.Equal({"pics-1-Im1"}, WrkGrd.Rows.Cast(Of DataGridViewRow).Select(Function(Row) CStr(Row.Cells(2).Value)))
-      Assert.Equal({"No Record Selected"}, Answer({}, Sub() Handler(Frm, "Accept_Click")))
+      Assert.Equal({"No Record Selected"}, Drawing.AnswerWindows(WrkDir, {}, Sub() Handler(Frm, "Accept_Click")))
       WrkGrd.CurrentCell = WrkGrd(2, 0)
       Drawing.Feed("*cancel*" & vbLf, Sub() Handler(Frm, "Accept_Click"))
       Assert.True(Frm.Visible)
@@ -268,11 +220,11 @@ Public Class PdfTests
     Using Frm As New PlotFileMgr
       Frm.PrtLst.Text = "LPT1:" : Frm.NumCpy.Text = "2" : Frm.PauSec.Text = "0"
       Dim PrcGrd As DataGridView = Frm.Controls.Find("PrcGrd", True).Single
-      Assert.Equal({"Select Files"}, Answer({"""" & PltOne & """ """ & PltTwo & """"}, Sub() Handler(Frm, "AddPlt_Click")))
-      Assert.Equal({"Designate Output File"}, Answer({LstFil}, Sub() Handler(Frm, "SavLst_Click")))
+      Assert.Equal({"Select Files"}, Drawing.AnswerWindows(WrkDir, {"""" & PltOne & """ """ & PltTwo & """"}, Sub() Handler(Frm, "AddPlt_Click")))
+      Assert.Equal({"Designate Output File"}, Drawing.AnswerWindows(WrkDir, {LstFil}, Sub() Handler(Frm, "SavLst_Click")))
       Handler(Frm, "NewLst_Click")
       Assert.Equal(0, PrcGrd.Rows.Cast(Of DataGridViewRow).Count(Function(Row) Not Row.IsNewRow))
-      Assert.Equal({"Select Data Source"}, Answer({LstFil}, Sub() Handler(Frm, "OpnLst_Click")))
+      Assert.Equal({"Select Data Source"}, Drawing.AnswerWindows(WrkDir, {LstFil}, Sub() Handler(Frm, "OpnLst_Click")))
       Assert.Equal({PltOne, "LPT1:", "2", "0"}, PrcGrd.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(Cel) CStr(Cel.Value)))
       Assert.Equal(PltTwo, PrcGrd(0, 1).Value)
       File.Delete(PltOne) : File.Delete(PltTwo)
@@ -301,14 +253,14 @@ Public Class PdfTests
       Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Hnds(1) & vbLf, Sub() Handler(Frm, "InsSel_Click"))
       Assert.Contains("Select only INSERT objects !!!", Out)
       Assert.Equal("TITLE", BlkLst.Text)
-      Drawing.Feed("", Sub() Answer({CsvFil}, Sub() Handler(Frm, "TbrOpn_Click")))
+      Drawing.Feed("", Sub() Drawing.AnswerWindows(WrkDir, {CsvFil}, Sub() Handler(Frm, "TbrOpn_Click")))
       Dim PltFld As ComboBox = Frm.Controls.Find("PltFld", True).Single
       Assert.Equal({"Depth", "WellName"}, PltFld.Items.Cast(Of String))
       Assert.Equal(2, CType(Frm.Controls.Find("PrcGrd", True).Single, DataGridView).Rows.Cast(Of DataGridViewRow).Count(Function(Row) Not Row.IsNewRow))
     End Using
     Dim Empty As New Drawing
     Using Frm As New PlotMailMerge
-      Assert.Equal({"No inserts with attributes found"}, Answer({}, Sub() Frm.Show()))
+      Assert.Equal({"No inserts with attributes found"}, Drawing.AnswerWindows(WrkDir, {}, Sub() Frm.Show()))
       Assert.False(Frm.Accept.Enabled)
     End Using
   End Sub
@@ -405,9 +357,9 @@ Public Class PdfTests
       Tr.Commit()
     End Using
     Dim Seen As List(Of String) = Nothing
-    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() Seen = Answer({OutPdf}, AddressOf ImgCmdUtils.PdfExport))
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, Sub() Seen = Drawing.AnswerWindows(WrkDir, {OutPdf}, AddressOf ImgCmdUtils.PdfExport))
     Assert.Empty(Seen)
-    Drawing.Feed(String.Join(" ", Hnds) & vbLf, Sub() Seen = Answer({OutPdf}, AddressOf ImgCmdUtils.PdfExport))
+    Drawing.Feed(String.Join(" ", Hnds) & vbLf, Sub() Seen = Drawing.AnswerWindows(WrkDir, {OutPdf}, AddressOf ImgCmdUtils.PdfExport))
     Assert.Equal({"Specify Document File"}, Seen)
     Using PdfDoc As New O2S.Components.PDF4NET.PDFDocument(OutPdf)
       Assert.Equal(2, PdfDoc.Pages.Count)
@@ -425,11 +377,11 @@ Public Class PdfTests
     File.Delete(OutPdf)
     Dim ImgOne As String = MakePng("imgOne"), ImgTwo As String = MakePng("imgTwo")
     Dim Seen As List(Of String) = Nothing
-    Drawing.Feed("3" & vbLf, Sub() Seen = Answer({}, AddressOf ImgCmdUtils.PdfTools))
+    Drawing.Feed("3" & vbLf, Sub() Seen = Drawing.AnswerWindows(WrkDir, {}, AddressOf ImgCmdUtils.PdfTools))
     Assert.Empty(Seen)
     Dim Err As Exception = Nothing
     Seen = New List(Of String)
-    Dim Out As String = Drawing.Feed("1" & vbLf, Sub() Err = Record.Exception(Sub() Answer({"""" & ImgOne & """ """ & ImgTwo & """", OutPdf}, AddressOf ImgCmdUtils.PdfTools, Seen)))
+    Dim Out As String = Drawing.Feed("1" & vbLf, Sub() Err = Record.Exception(Sub() Drawing.AnswerWindows(WrkDir, {"""" & ImgOne & """ """ & ImgTwo & """", OutPdf}, AddressOf ImgCmdUtils.PdfTools, Seen)))
     Assert.Equal({"Select Image Files", "Specify Document File"}, Seen)
     Assert.Contains("DS> Building PDF File ... ", Out)
     Using PdfDoc As New O2S.Components.PDF4NET.PDFDocument(OutPdf)

@@ -70,22 +70,6 @@ End Class
 
 ''' <summary>PlnVtxEdt, whose dialog (PolyVtxEditDia) is answered while it shows.</summary>
 Public Class PolyVtxEdtTests
-  ''' <summary>Answers the modal dialog of the given type once it shows.</summary>
-  Private Shared Sub WithDialog(Act As Action, OnDlg As Action(Of System.Windows.Forms.Form))
-    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 50}
-    AddHandler Tmr.Tick, Sub()
-                           Dim Dlg As System.Windows.Forms.Form = System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).LastOrDefault(Function(F) F.Visible AndAlso F.Modal)
-                           If Dlg Is Nothing Then Return
-                           Tmr.Stop()
-                           OnDlg(Dlg)
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop() : Tmr.Dispose()
-    End Try
-  End Sub
 
   ''' <summary>The vertex picked near (9,1) is moved to easting 12, northing 3; a text in a box gives its message.</summary>
   <Fact>
@@ -101,14 +85,14 @@ Public Class PolyVtxEdtTests
       PlId = Ms.AppendEntity(Pl)
       Tr.Commit()
     End Using
-    Dim Answer = Sub(Nor As String, Eas As String) WithDialog(Sub() Drawing.Feed(PlId.Handle.ToString & vbLf & "9,1" & vbLf, AddressOf PolyCmdUtils.VertexEdit),
+    Dim Answer = Sub(Nor As String, Eas As String) Drawing.WithDialog(Sub() Drawing.Feed(PlId.Handle.ToString & vbLf & "9,1" & vbLf, AddressOf PolyCmdUtils.VertexEdit),
       Sub(Dlg)
         Dlg.Controls.Find("VtxNor", True).First.Text = Nor
         Dlg.Controls.Find("VtxEas", True).First.Text = Eas
         CType(Dlg.Controls.Find("Accept", True).First, System.Windows.Forms.Button).PerformClick()
       End Sub)
     Dim Out As String = Nothing
-    WithDialog(Sub() Out = Drawing.Feed(PlId.Handle.ToString & vbLf & "9,1" & vbLf, AddressOf PolyCmdUtils.VertexEdit),
+    Drawing.WithDialog(Sub() Out = Drawing.Feed(PlId.Handle.ToString & vbLf & "9,1" & vbLf, AddressOf PolyCmdUtils.VertexEdit),
       Sub(Dlg)
         Dlg.Controls.Find("VtxNor", True).First.Text = "abc"
         CType(Dlg.Controls.Find("Accept", True).First, System.Windows.Forms.Button).PerformClick()

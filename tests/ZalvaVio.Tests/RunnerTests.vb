@@ -2,20 +2,6 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 
 Public Class RunnerTests
-  ''' <summary>Runs CadRunner.exe under mono on the plug-in with the command lines given.</summary>
-  Private Shared Function RunHost(Args As String, Input As String) As String
-    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True) 'the one-time notice is a modal box
-    Dim Dir As String = Path.GetDirectoryName(New Uri(GetType(RunnerTests).Assembly.CodeBase).LocalPath)
-    Dim Psi As New Diagnostics.ProcessStartInfo("mono", """" & Path.Combine(Dir, "CadRunner.exe") & """ " & Args & " """ & Path.Combine(Dir, "ZalvaVio.dll") & """") With {
-      .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = Dir}
-    Using P As Diagnostics.Process = Diagnostics.Process.Start(Psi)
-      P.StandardInput.Write(Input) : P.StandardInput.Close()
-      Dim Out As String = P.StandardOutput.ReadToEnd
-      P.WaitForExit()
-      Assert.Equal(0, P.ExitCode)
-      Return Out
-    End Using
-  End Function
 
   ''' <summary>Job 1: the plug-in starts (AppStartup.Initialize) in a new drawing and in an opened drawing file.</summary>
   <Fact>
@@ -24,7 +10,7 @@ Public Class RunnerTests
     Dim InFil As String = Path.GetTempFileName
     Dwg.Doc.Database.SaveAs(InFil, DwgVersion.Current)
     For Each Args As String In {"", "--open """ & InFil & """"}
-      Dim Out As String = RunHost(Args, "")
+      Dim Out As String = Drawing.RunHost("", Args & " ")
       Assert.Matches("DS> AlreMex ZalvaVio \d+\.\d+ \(\d+bit\) for .* Loaded\.", Out)
       Assert.Contains("DS> Use TPCUI Command to Reload Menus & Ribbon.", Out)
     Next
@@ -37,8 +23,8 @@ Public Class RunnerTests
     Dim Dwg As New Drawing
     Dim InFil As String = Path.GetTempFileName, OutFil As String = Path.GetTempFileName
     Dwg.Doc.Database.SaveAs(InFil, DwgVersion.Current)
-    Dim Out As String = RunHost("--open """ & InFil & """ --save """ & OutFil & """",
-      "zalvavio.scalexyz" & vbLf & Dwg.LineId.Handle.ToString & vbLf & "0,0" & vbLf & "2" & vbLf & "1" & vbLf & "1" & vbLf)
+    Dim Out As String = Drawing.RunHost("zalvavio.scalexyz" & vbLf & Dwg.LineId.Handle.ToString & vbLf & "0,0" & vbLf & "2" & vbLf & "1" & vbLf & "1" & vbLf,
+      "--open """ & InFil & """ --save """ & OutFil & """ ")
     Assert.Contains("DS> X-Scale Factor", Out)
     Dim Db As New Database(False, True)
     Db.ReadDwgFile(OutFil, FileShare.Read, True, "")
