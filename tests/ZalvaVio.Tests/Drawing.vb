@@ -274,4 +274,19 @@ Public Class Drawing
       Tmr.Dispose()
     End Try
   End Sub
+
+  ''' <summary>A small PNG file of the pixels given, one string per row: R red, B blue, others white (System.Drawing reached by name).</summary>
+  Public Shared Function PngFile(Fil As String, ParamArray Rows() As String) As String
+    Const Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
+    Dim ClrTyp As Type = Type.GetType("System.Drawing.Color" & Drw)
+    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Rows(0).Length, Rows.Length)
+    For y As Integer = 0 To Rows.Length - 1
+      For x As Integer = 0 To Rows(y).Length - 1
+        Bmp.SetPixel(x, y, ClrTyp.GetProperty(If(Rows(y)(x) = "R"c, "Red", If(Rows(y)(x) = "B"c, "Blue", "White"))).GetValue(Nothing))
+      Next
+    Next
+    Bmp.Save(Fil)
+    Bmp.Dispose()
+    Return Fil
+  End Function
 End Class

@@ -9,7 +9,6 @@ Imports ZalvaVio
 ''' each run as AppCommands runs it, behind the licence gate. System.Drawing is reached late-bound.
 ''' </summary>
 Public Class ImgMoreTests
-  Private Const Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
   Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "d6img")).FullName
 
@@ -18,26 +17,6 @@ Public Class ImgMoreTests
     Dim Dir As String = Path.Combine(WrkDir, Name)
     If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
     Return Directory.CreateDirectory(Dir).FullName
-  End Function
-
-  ''' <summary>A bitmap of the pixels given, one string per row: R red, B blue, others white.</summary>
-  Private Shared Function Bitmap(ParamArray Rows() As String) As Object
-    Dim ClrTyp As Type = Type.GetType("System.Drawing.Color" & Drw)
-    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Rows(0).Length, Rows.Length)
-    For y As Integer = 0 To Rows.Length - 1
-      For x As Integer = 0 To Rows(y).Length - 1
-        Bmp.SetPixel(x, y, ClrTyp.GetProperty(If(Rows(y)(x) = "R"c, "Red", If(Rows(y)(x) = "B"c, "Blue", "White"))).GetValue(Nothing))
-      Next
-    Next
-    Return Bmp
-  End Function
-
-  ''' <summary>A PNG file of the pixels given.</summary>
-  Private Shared Function PngFile(Fil As String, ParamArray Rows() As String) As String
-    Dim Bmp As Object = Bitmap(Rows)
-    Bmp.Save(Fil)
-    Bmp.Dispose()
-    Return Fil
   End Function
 
   Private Shared Function ModelEntities(Of T As Entity)(Dbs As Database) As List(Of T)
@@ -49,7 +28,7 @@ Public Class ImgMoreTests
 
   ''' <summary>A picture of 3 by 2 pixels with its world file: 10 units a pixel, the upper left pixel's middle at (5,27), so its lower left corner is at (0,12).</summary>
   Private Shared Function WorldPicture(Dir As String) As String
-    Dim Fil As String = PngFile(Path.Combine(Dir, "site.png"), "RRB", "RRW")
+    Dim Fil As String = Drawing.PngFile(Path.Combine(Dir, "site.png"), "RRB", "RRW")
     File.WriteAllText(Path.ChangeExtension(Fil, ".pgw"), "10" & vbCrLf & "0" & vbCrLf & "0" & vbCrLf & "-10" & vbCrLf & "5" & vbCrLf & "27" & vbCrLf)
     Return Fil
   End Function
@@ -65,7 +44,7 @@ Public Class ImgMoreTests
     Dim Img As RasterImage = ModelEntities(Of RasterImage)(Dwg.Doc.Database).Single
     Assert.True(Img.Orientation.Origin.DistanceTo(New Point3d(0, 12, 0)) < 0.000001, Img.Orientation.Origin.ToString)
     Assert.Equal(New Vector3d(30, 0, 0), Img.Orientation.Xaxis)
-    Dim Bare As String = PngFile(Path.Combine(Path.GetDirectoryName(Fil), "bare.png"), "R")
+    Dim Bare As String = Drawing.PngFile(Path.Combine(Path.GetDirectoryName(Fil), "bare.png"), "R")
     Drawing.AnswerWindows(WrkDir, {Bare}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert))
     Assert.Contains("DS> [bare] World File Not Found !!!", Out)
   End Sub
@@ -189,7 +168,7 @@ Public Class ImgMoreTests
   <Fact>
   Public Sub ImageCatalogWritesReport()
     Dim Dir As String = NewDir("imgcat")
-    Dim Fils As String() = {PngFile(Path.Combine(Dir, "one.png"), "RRB", "RRW"), PngFile(Path.Combine(Dir, "two.png"), "BBBB")}
+    Dim Fils As String() = {Drawing.PngFile(Path.Combine(Dir, "one.png"), "RRB", "RRW"), Drawing.PngFile(Path.Combine(Dir, "two.png"), "BBBB")}
     Using Frm As Form = Drawing.Dialog("ImgCatalog"), Tmr As Timer = BrowserDone(Frm)
       Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
       Drawing.Ctl(Frm, "ShoBmp").Checked = True : Drawing.Ctl(Frm, "ShoDim").Checked = True : Drawing.Ctl(Frm, "RetBmp").Checked = False : Drawing.Ctl(Frm, "PreWid").Text = "40"

@@ -12,17 +12,7 @@ Public Class ImgTests
 
   ''' <summary>A small PNG file of the pixels given, one string per row: R red, B blue, others white.</summary>
   Private Shared Function ImageFile(ParamArray Rows() As String) As String
-    Dim Fil As String = Path.Combine(Path.GetTempPath, "a10img" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".png")
-    Dim ClrTyp As Type = Type.GetType("System.Drawing.Color" & Drw)
-    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Rows(0).Length, Rows.Length)
-    For y As Integer = 0 To Rows.Length - 1
-      For x As Integer = 0 To Rows(y).Length - 1
-        Bmp.SetPixel(x, y, ClrTyp.GetProperty(If(Rows(y)(x) = "R"c, "Red", If(Rows(y)(x) = "B"c, "Blue", "White"))).GetValue(Nothing))
-      Next
-    Next
-    Bmp.Save(Fil)
-    Bmp.Dispose()
-    Return Fil
+    Return Drawing.PngFile(Path.Combine(Path.GetTempPath, "a10img" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".png"), Rows)
   End Function
 
   Private Shared Function BlockRefs(Dwg As Drawing, BlkNam As String) As List(Of BlockReference)
