@@ -9,7 +9,8 @@ Imports System.Windows.Forms
 Imports System.Security
 Imports Microsoft.Win32
 
-Public Module ImgCmdUtils
+Partial Public Module ImgCmdUtils
+#If False Then ' 009's copy holds these
 
 #Region "Variables"
 
@@ -516,6 +517,7 @@ Public Module ImgCmdUtils
       End If
    End Sub
 
+#End If
    Public Sub DrawObjects()
       SetCommandHelp(ActEdt(), "")
       Dim ImgOid As ObjectId = GetOrSelectImage()
@@ -597,6 +599,7 @@ Public Module ImgCmdUtils
          RegPutValue("ZalvaVio", "AppGenSet", "DrwCol", DrwCol)
       End If
    End Sub
+#If False Then ' 009's copy holds these
 
    Public Sub Extract()
       Dim ImgOid As ObjectId = GetOrSelectImage()
@@ -1660,4 +1663,5 @@ Public Module ImgCmdUtils
 
 #End Region
 
+#End If
 End Module

@@ -8,7 +8,7 @@ Imports O2S.Components.PDF4NET.Graphics
 Imports IntelliCAD.ApplicationServices
 Imports IntelliCAD.EditorInput
 
-Public Module ImgCmdUtils
+Partial Public Module ImgCmdUtils
 
   ''' <summary>
   ''' One entry per tile in Consolidate. InsPnt holds the first point from Corners, which
@@ -931,87 +931,11 @@ Public Module ImgCmdUtils
     End If
   End Function
 
+#If False Then ' 003's DrawObjects is built: this one is empty
   Public Sub DrawObjects()
-    SetCommandHelp(ActEdt(), "")
-    Dim ImgOid As ObjectId = GetOrSelectImage()
-    If ImgOid.IsValid Then
-      Dim DelObj As Boolean = CType(RegGetValue("ZalvaVio", "AppGenSet", "DelObj", True), Boolean)
-      Dim DrwCol As String = CStr(RegGetValue("ZalvaVio", "AppGenSet", "DrwCol", "Object"))
-      Dim UsrCan As Boolean = False
-      While Not UsrCan
-        Dim MsgStr As String = "DS> "
-        MsgStr &= "Color:" & DrwCol & ",  "
-        MsgStr &= "Delete:" & DelObj.ToString
-        EchoString(ActEdt, MsgStr, True)
-        Try
-          Dim SelOpt As New PromptSelectionOptions
-          SelOpt.Keywords.Add("COlor")
-          SelOpt.Keywords.Add("DElete")
-          SelOpt.MessageForAdding = vbLf & "DS> Select Objects or " & SelOpt.Keywords.GetDisplayString(True)
-          SelOpt.MessageForRemoval = vbLf & "DS> Remove Objects or " & SelOpt.Keywords.GetDisplayString(True)
-          ' A typed keyword does not end GetSelection, so the handler throws an exception
-          ' carrying the keyword to break out. The Catch below handles it and the While
-          ' loop prompts again.
-          AddHandler SelOpt.KeywordInput, AddressOf PromptKeywordInput
-          Try
-            Dim SelRes As PromptSelectionResult = ActEdt.GetSelection(SelOpt)
-            If SelRes.Status = PromptStatus.OK Then
-              Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
-                Using EdtObj As New ImgEditorObj(ImgOid)
-                  If EdtObj.IsValid Then
-                    ' Only the first letter of the color keyword is passed: B, O or
-                    ' W.
-                    EdtObj.DrawObjects(New List(Of ObjectId)(SelRes.Value.GetObjectIds), DrwCol.Substring(0, 1))
-                    EdtObj.Save()
-                  End If
-                End Using
-                ' Objects are erased after the editor has saved, inside the same
-                ' transaction.
-                If DelObj Then
-                  Dim EntOid As ObjectId
-                  For Each EntOid In SelRes.Value.GetObjectIds
-                    Dim Ent As Entity = CType(EntOid.GetObject(OpenMode.ForWrite), Entity)
-                    Ent.Erase()
-                  Next
-                End If
-                Trans.Commit()
-              End Using
-            End If
-            ' This is reached whenever GetSelection returns normally, with objects or
-            ' cancelled, and either way it ends the loop.
-            UsrCan = True
-          Catch Excep As Exception
-            ' ErrorStatus.OK marks the exception as the keyword signal rather than a
-            ' failure. The message ends with the keyword text.
-            If TypeOf Excep Is Teigha.Runtime.Exception AndAlso CType(Excep, Teigha.Runtime.Exception).ErrorStatus = Teigha.Runtime.ErrorStatus.OK Then
-              Dim ChkStr As String = Excep.Message
-              If ChkStr.EndsWith("COLOR") Then
-                Dim ColOpt As New PromptKeywordOptions(vbCrLf & "DS> Draw Color:")
-                ColOpt.Keywords.Add("Black")
-                ColOpt.Keywords.Add("Object")
-                ColOpt.Keywords.Add("White")
-                ColOpt.Keywords.Default = DrwCol
-                ColOpt.AllowNone = True
-                Dim DrwRes As PromptResult = ActEdt.GetKeywords(ColOpt)
-                If DrwRes.Status = PromptStatus.OK Or DrwRes.Status = PromptStatus.Keyword Then
-                  DrwCol = DrwRes.StringResult
-                End If
-              ElseIf ChkStr.EndsWith("DELETE") Then
-                DelObj = Not DelObj
-              End If
-            End If
-          End Try
-          RemoveHandler SelOpt.KeywordInput, AddressOf PromptKeywordInput
-        Catch Excep As Exception
-          MsgBox(Excep.Message)
-        End Try
-      End While
-      ' Settings are written back only when the loop ends, so a toggled Delete or a new
-      ' Color carries over to the next run.
-      RegPutValue("ZalvaVio", "AppGenSet", "DelObj", DelObj)
-      RegPutValue("ZalvaVio", "AppGenSet", "DrwCol", DrwCol)
-    End If
+
   End Sub
+#End If
 
   ''' <summary>
   ''' Saves the windowed region to a new file next to the source. The name is the source name, a
