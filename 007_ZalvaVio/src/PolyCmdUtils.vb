@@ -172,14 +172,7 @@ Public Module PolyCmdUtils
                 Next
                 NewPts.Add(New Point3d(Vtx.X, Vtx.Y, VtxZ))
             Next
-            Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
-                Dim OldEnt As Entity = Tx.GetObject(Sid, OpenMode.ForWrite)
-                Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, NewPts)
-                NewPl3.Closed = PlnDat.Closed
-                NewPl3.SetPropertiesFrom(OldEnt)
-                OldEnt.Erase()
-                Tx.Commit()
-            End Using
+            Replace3d(Sid, NewPts, PlnDat.Closed)
             CnvCnt += 1
         Next
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polylines converted: " & CnvCnt, True)
@@ -373,14 +366,7 @@ Public Module PolyCmdUtils
                 End If
                 NewPts.Add(New Point3d(T.Item2.X, T.Item2.Y, StaZ))
             Next
-            Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
-                Dim OldEnt As Entity = Tx.GetObject(Sid, OpenMode.ForWrite)
-                Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, NewPts)
-                NewPl3.Closed = PlnDat.Closed
-                NewPl3.SetPropertiesFrom(OldEnt)
-                OldEnt.Erase()
-                Tx.Commit()
-            End Using
+            Replace3d(Sid, NewPts, PlnDat.Closed)
             CnvCnt += 1
         Next
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Polylines converted: " & CnvCnt, True)
@@ -499,10 +485,15 @@ Public Module PolyCmdUtils
             GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
             Exit Sub
         End If
+        Replace3d(SupExtDatabase.ActDbs.GetObjectId(False, New Handle(PlnDat.Handle), 0), PlnDat.VtxPts.Select(Function(V) O2N(V)).ToList, PlnDat.Closed)
+    End Sub
+
+    ''' <summary>The polyline is replaced by a 3D polyline through the points, with its properties.</summary>
+    Private Sub Replace3d(ByVal OldId As ObjectId, ByVal Pts As List(Of Point3d), ByVal Closed As Boolean)
         Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
-            Dim OldEnt As Entity = Tx.GetObject(SupExtDatabase.ActDbs.GetObjectId(False, New Handle(PlnDat.Handle), 0), OpenMode.ForWrite)
-            Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, PlnDat.VtxPts.Select(Function(V) O2N(V)).ToList)
-            NewPl3.Closed = PlnDat.Closed
+            Dim OldEnt As Entity = Tx.GetObject(OldId, OpenMode.ForWrite)
+            Dim NewPl3 As Polyline3d = SupExtBlockRec.Add3dPolyline(SupExtEditor.ActSpc, Pts)
+            NewPl3.Closed = Closed
             NewPl3.SetPropertiesFrom(OldEnt)
             OldEnt.Erase()
             Tx.Commit()
