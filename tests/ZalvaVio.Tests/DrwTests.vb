@@ -104,16 +104,18 @@ Public Class DrwTests
       Tr.Commit()
     End Using
     Dim OldDir As String = Environment.CurrentDirectory
-    Environment.CurrentDirectory = "/tmp/a13"
+    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a13pat" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
+    Environment.CurrentDirectory = Dir
     Try
       Dim Out As String = Drawing.Feed("a/b" & vbLf, AddressOf HatchCmdUtils.MakePattern)
       Assert.Contains("DS> Invalid Pattern Name !", Out)
       Out = Drawing.Feed("tee" & vbLf & "100,100" & vbLf & "10" & vbLf & H(L1) & " " & H(L2) & " " & H(L3) & " " & H(Dwg.CircleId) & vbLf, AddressOf HatchCmdUtils.MakePattern)
       Assert.Contains("DS> Line [" & H(L3) & "] Not Across or Up, Skipped !", Out)
       Assert.Contains("DS> Pattern File: TEE.pat", Out)
-      Assert.Equal({"*TEE, TEE (3 lines)", "0,0,5,0,10", "90,5,0,0,-10,4,-6"}, File.ReadAllLines("/tmp/a13/TEE.pat"))
+      Assert.Equal({"*TEE, TEE (3 lines)", "0,0,5,0,10", "90,5,0,0,-10,4,-6"}, File.ReadAllLines(Path.Combine(Dir, "TEE.pat")))
     Finally
       Environment.CurrentDirectory = OldDir
+      Directory.Delete(Dir, True)
     End Try
   End Sub
 

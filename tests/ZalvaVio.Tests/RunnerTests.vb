@@ -34,4 +34,49 @@ Public Class RunnerTests
     End Using
     File.Delete(InFil) : File.Delete(OutFil)
   End Sub
+
+  ''' <summary>Issue 21: the README's start (the runner from its own build folder on 007's ZalvaVio.dll) opens AboutZalvaVio's dialog with the version (read from the screen's window names).</summary>
+  <Fact>
+  Public Sub ReadmeStartOpensAbout()
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True) 'the one-time notice is a modal box
+    Dim Psi As New Diagnostics.ProcessStartInfo("mono", "stubs/CadHost/Runner/bin/Debug/net48/CadRunner.exe 007_ZalvaVio/src/bin/Debug/net48/ZalvaVio.dll") With {
+      .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = Path.GetFullPath(Path.Combine(Drawing.PlgDir, "..", "..", "..", "..", ".."))}
+    Psi.EnvironmentVariables("MONO_IOMAP") = "all"
+    Dim Dsp As IntPtr = XOpenDisplay(IntPtr.Zero), Seen As List(Of String) = Nothing
+    Using P As Diagnostics.Process = Diagnostics.Process.Start(Psi)
+      P.StandardInput.Write("AboutZalvaVio" & vbLf) : P.StandardInput.Close()
+      Dim Until As Date = Now.AddSeconds(60)
+      Do
+        Threading.Thread.Sleep(500)
+        Seen = WinNames(Dsp, XDefaultRootWindow(Dsp), False)
+      Loop Until Seen.Any(Function(n) n.StartsWith("Version ")) OrElse P.HasExited OrElse Now > Until
+      If Not P.HasExited Then P.Kill()
+      Dim Out As String = P.StandardOutput.ReadToEnd
+      XCloseDisplay(Dsp)
+      Assert.True(Seen.Any(Function(n) Text.RegularExpressions.Regex.IsMatch(n, "^Version \d+\.\d+")), Out)
+    End Using
+  End Sub
+
+  ''' <summary>The names of the X windows under W that lie in a window named "About ZalvaVio" (Inside: W lies in one).</summary>
+  Private Shared Function WinNames(Dsp As IntPtr, W As IntPtr, Inside As Boolean) As List(Of String)
+    Dim Res As New List(Of String), Nam, Rt, Par, Kids As IntPtr, N As Integer
+    If XFetchName(Dsp, W, Nam) <> 0 AndAlso Nam <> IntPtr.Zero Then
+      Dim S As String = Runtime.InteropServices.Marshal.PtrToStringAnsi(Nam)
+      XFree(Nam)
+      If Inside Then Res.Add(S)
+      Inside = Inside OrElse S = "About ZalvaVio"
+    End If
+    If XQueryTree(Dsp, W, Rt, Par, Kids, N) = 0 Then Return Res
+    For i As Integer = 0 To N - 1
+      Res.AddRange(WinNames(Dsp, Runtime.InteropServices.Marshal.ReadIntPtr(Kids, i * IntPtr.Size), Inside))
+    Next
+    If Kids <> IntPtr.Zero Then XFree(Kids)
+    Return Res
+  End Function
+  Private Declare Function XOpenDisplay Lib "libX11" (Name As IntPtr) As IntPtr
+  Private Declare Function XCloseDisplay Lib "libX11" (Dsp As IntPtr) As Integer
+  Private Declare Function XDefaultRootWindow Lib "libX11" (Dsp As IntPtr) As IntPtr
+  Private Declare Function XQueryTree Lib "libX11" (Dsp As IntPtr, W As IntPtr, ByRef Rt As IntPtr, ByRef Par As IntPtr, ByRef Kids As IntPtr, ByRef N As Integer) As Integer
+  Private Declare Function XFetchName Lib "libX11" (Dsp As IntPtr, W As IntPtr, ByRef Nam As IntPtr) As Integer
+  Private Declare Function XFree Lib "libX11" (P As IntPtr) As Integer
 End Class

@@ -41,6 +41,13 @@ Public Class Session
       doc = Application.DocumentManager.Add("")
     End If
     Console.Out.WriteLine("Drawing: " & doc.Name)
+    ' As a host does, the plug-in's own assemblies (those beside it) load from its folder.
+    Dim plgDir As String = IO.Path.GetDirectoryName(IO.Path.GetFullPath(plugin))
+    AddHandler AppDomain.CurrentDomain.AssemblyResolve,
+      Function(s, e)
+        Dim fil As String = IO.Path.Combine(plgDir, New Reflection.AssemblyName(e.Name).Name & ".dll")
+        Return If(IO.File.Exists(fil), Reflection.Assembly.LoadFrom(fil), Nothing)
+      End Function
     CadHost.Host.LoadExtension(plugin)
     CadHost.Host.Run()
     CadHost.Host.Terminate()
