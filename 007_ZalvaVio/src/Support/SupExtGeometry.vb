@@ -73,3 +73,10 @@ Partial Module SupGenCircularArc
     Return DotNetSupp.GenStrings.ToSingle(ChkStr)
   End Function
 End Module
+
+Partial Module SupExtMath
+  ''' <summary>Arc sine in radians (beside ArcCosine; CircularArcBy's ChordRadius calls it).</summary>
+  Public Function ArcSin(ByVal SinVal As Double) As Double
+    Return Math.Asin(SinVal)
+  End Function
+End Module
