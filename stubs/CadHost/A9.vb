@@ -57,8 +57,17 @@ Namespace Teigha.DatabaseServices
 
     ''' <summary>Kept the picture as read when saved (the stand-in keeps it either way).</summary>
     Public Property RetainOriginalThumbnailBitmap As Boolean
-    ''' <summary>The drawing's preview picture; Nothing when the drawing has none.</summary>
+    Private _Thumbnail As System.Drawing.Bitmap
+    ''' <summary>The drawing's preview picture; a drawing given none has a blank one (180 by 120), as every host drawing has one.</summary>
     Public Property ThumbnailBitmap As System.Drawing.Bitmap
+      Get
+        If _Thumbnail Is Nothing Then _Thumbnail = New System.Drawing.Bitmap(180, 120)
+        Return _Thumbnail
+      End Get
+      Set(value As System.Drawing.Bitmap)
+        _Thumbnail = value
+      End Set
+    End Property
 
     ''' <summary>Reads a drawing exchange file: here the stand-in's own plain-text drawing form; a log of the read goes to logFilename.</summary>
     Public Sub DxfIn(fileName As String, logFilename As String)

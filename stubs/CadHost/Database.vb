@@ -528,7 +528,7 @@ Namespace Teigha.DatabaseServices
       If buildDefaultDrawing Then BuildDefault()
     End Sub
 
-    ''' <summary>What a new drawing holds: the tables, model and paper space, layer 0, the standard line types, text style and app, the named-objects dictionary with its layouts.</summary>
+    ''' <summary>What a new drawing holds: the tables, model and paper space, layer 0, the standard line types, text style and app, the named-objects dictionary with its layouts and the "Standard" table style.</summary>
     Private Sub BuildDefault()
       Dim nod As New DBDictionary
       Header("NamedObjectsDictionary") = AddObject(nod, 0)
@@ -559,6 +559,7 @@ Namespace Teigha.DatabaseServices
       CType(RawObject(ms), BlockTableRecord)._LayoutId = lyd.SetAt("Model", lm)
       CType(RawObject(ps), BlockTableRecord)._LayoutId = lyd.SetAt("Layout1", l1)
       nod.SetAt("ACAD_GROUP", New DBDictionary)
+      CType(RawObject(nod.SetAt("ACAD_TABLESTYLE", New DBDictionary)), DBDictionary).SetAt("Standard", New TableStyle)
       Header("CurrentSpace") = ms
     End Sub
 
@@ -832,6 +833,7 @@ Namespace Teigha.DatabaseServices
         Next
         parent.Created.AddRange(Created)
       End If
+      If i = 0 Then DrawTables()
       Finish()
     End Sub
     Public Sub Abort()

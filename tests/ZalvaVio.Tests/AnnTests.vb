@@ -623,7 +623,7 @@ Public Class AnnTests
       Tr.AddNewlyCreatedDBObject(Tr.GetObject(OldId, OpenMode.ForRead), True)
       StdId = StyTbl("Standard")
       CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).TextStyleId = OldId
-      ' A drawing's table styles (the host makes ACAD_TABLESTYLE with each drawing; the stand-in's new drawing has none).
+      ' The drawing's table styles made anew: a "Standard" style whose data rows use Old.
       Dim Nod As DBDictionary = Tr.GetObject(Dwg.Doc.Database.NamedObjectsDictionaryId, OpenMode.ForWrite)
       Dim TsDic As New DBDictionary
       Nod.SetAt("ACAD_TABLESTYLE", TsDic)
@@ -704,7 +704,6 @@ Public Class AnnTests
       TblId = Ms.AppendEntity(Tbl)
       Tr.AddNewlyCreatedDBObject(Tbl, True)
       Tbl.Cells(0, 0).TextString = "A1" : Tbl.Cells(0, 1).TextString = "B1" : Tbl.Cells(1, 0).TextString = "A2" : Tbl.Cells(1, 1).TextString = "B2"
-      Tbl.RecomputeTableBlock(True)
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(TblId.Handle.ToString & vbLf & "1,49" & vbLf & "9,47" & vbLf, AddressOf FldCmdUtils.TableMtext)

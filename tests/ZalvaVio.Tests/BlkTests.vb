@@ -744,7 +744,7 @@ Public Class BlkTests
     Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref2).Name)
   End Sub
 
-  ''' <summary>BlkDatImp: each row of the file chosen goes to the insert of its .Handle: its place and the attributes of its columns.</summary>
+  ''' <summary>BlkDatImp: each row of the file chosen goes to the insert of its .Handle, or (without .Handle) to the insert whose attribute of the tag chosen holds the row's value: its place and the attributes of its columns.</summary>
   <Fact>
   Public Sub DataImportAppliesRowsToTheirInserts()
     Dim Dwg As New BlkDrawing
@@ -754,5 +754,14 @@ Public Class BlkTests
     Assert.Equal("imported", Dwg.Atts(Dwg.Ref2)("DESC"))
     Assert.Equal(New Point3d(30, 40, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
     Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
+    Dim KeyFil As String = Path.Combine(Path.GetDirectoryName(CsvFil), "key.csv")
+    File.WriteAllLines(KeyFil, {"KEY,.BLOCKNAME,DESC", "A1,TAG,keyed"})
+    Dim PickKey As Action(Of Form) = Sub(Dlg)
+                                       Drawing.Ctl(Dlg, "LstBox").SelectedItem = "KEY"
+                                       Dlg.DialogResult = DialogResult.OK
+                                     End Sub
+    Drawing.AnswerFiles({KeyFil}, Sub() Drawing.WithDialog(Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport), PickKey, "GenSelectCls"))
+    Assert.Equal("keyed", Dwg.Atts(Dwg.Ref1)("DESC"))
+    Assert.Equal(2, Dwg.All(Of BlockReference).Count)
   End Sub
 End Class

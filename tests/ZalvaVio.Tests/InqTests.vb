@@ -210,8 +210,6 @@ Public Class InqTests
     Dim D As New Drawing
     Dim FilNam As String = Path.Combine(Path.GetTempPath, "tempfile.htm")
     If File.Exists(FilNam) Then File.Delete(FilNam)
-    ' A saved drawing has its preview picture.
-    D.Doc.Database.ThumbnailBitmap = New System.Drawing.Bitmap(180, 120)
     Try
       Drawing.Feed("", Sub() InqCmdUtils.DrawingReport())
     Catch Ex As System.ComponentModel.Win32Exception

@@ -8,15 +8,8 @@ Public Class TblTests
   ''' <summary>The test drawing (a line, a circle, the text "ABC") with the "Standard" table style and a parts table: title, header, three rows.</summary>
   Private Class TblDrawing
     Inherits Drawing
-    Public TableId, StyleId As ObjectId
+    Public TableId As ObjectId
     Public Sub New()
-      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
-        Dim Nod As DBDictionary = Tr.GetObject(Doc.Database.NamedObjectsDictionaryId, OpenMode.ForWrite)
-        Dim StyDic As New DBDictionary
-        Nod.SetAt("ACAD_TABLESTYLE", StyDic)
-        StyleId = StyDic.SetAt("Standard", New TableStyle)
-        Tr.Commit()
-      End Using
       TableId = AddTable(New Point3d(50, 0, 0), 2, "Parts", "", "Name", "Qty", "Nut", "3", "Bolt", "12", "Axle", "7")
     End Sub
     Public Function AddTable(Pos As Point3d, Cols As Integer, ParamArray Texts() As String) As ObjectId
@@ -32,6 +25,14 @@ Public Class TblTests
         Return Id
       End Using
     End Function
+    ''' <summary>The drawing's "Standard" table style (a new drawing holds it).</summary>
+    Public ReadOnly Property StyleId As ObjectId
+      Get
+        Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+          Return CType(Tr.GetObject(Doc.Database.TableStyleDictionaryId, OpenMode.ForRead), DBDictionary).GetAt("Standard")
+        End Using
+      End Get
+    End Property
     ''' <summary>The table's cells, "|" between cells, "/" between rows.</summary>
     Public Function Cells(Id As ObjectId) As String
       Dim Tbl As Table = Open(Of Table)(Id)
