@@ -91,10 +91,11 @@ Partial Public Module ImgCmdUtils
     'Calculate Insertion Offset
     Dim IntPnt As New Point3d
     ' A positive return is taken as an intersection of the two direction lines in IntPnt. The
-    ' rotation is then the angle there from RefPnt to NewRef. Otherwise the rotation is the
-    ' difference of the two azimuths, with 360 added before normalizing.
+    ' rotation is then the angle there from the first line's direction (base to reference) to the
+    ' second's. Otherwise the rotation is the difference of the two azimuths, with 360 added
+    ' before normalizing.
     If PntIntDirDir(BasPnt.Value, RefPnt.Value, NewBas.Value, NewRef.Value, IntPnt) > 0 Then
-      AliRot = Angle3P(IntPnt, RefPnt.Value, NewRef.Value, False)
+      AliRot = Angle3P(IntPnt, IntPnt + BasPnt.Value.GetVectorTo(RefPnt.Value), IntPnt + NewBas.Value.GetVectorTo(NewRef.Value), False)
     Else
       AliRot = AzimuthNormal(Azimuth(BasPnt.Value, RefPnt.Value) + 360) - _
           AzimuthNormal(Azimuth(NewBas.Value, NewRef.Value) + 360)

@@ -414,7 +414,7 @@ Public Class DrwTests
     Dim Ids As New List(Of ObjectId)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      For Each P As Point3d In {New Point3d(50, 50, 0), New Point3d(60, 50, 0), New Point3d(60, 60, 0), New Point3d(50, 60, 0), New Point3d(55, 55, 0)}
+      For Each P As Point3d In {New Point3d(50, 50, 0), New Point3d(60, 50, 0), New Point3d(60, 60, 0), New Point3d(50, 60, 0), New Point3d(54, 55, 0)}
         Ids.Add(Ms.AppendEntity(New DBPoint(P)))
       Next
       Tr.Commit()

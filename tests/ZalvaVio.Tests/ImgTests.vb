@@ -207,6 +207,11 @@ Public Class ImgTests
     Near(New Point3d(200, 200, 0), Fst.Origin)
     Assert.Equal(-60.0, Fst.U.X, 6)
     Near(New Point3d(0, 200, 0), Img.Key.Open(Of RasterImage)(Img.Value(1)).Origin)
+    ' Pairs that meet (at 0,20): east to north, moved by -10,-20, scaled by 2 and turned 90 degrees about the new base.
+    Drawing.Feed("10,20" & vbLf & "14,20" & vbLf & "0,0" & vbLf & "0,8" & vbLf & "No" & vbLf & HandleText({Img.Value(0)}) & vbLf, AddressOf ImgCmdUtils.AlignFloat)
+    Fst = Img.Key.Open(Of RasterImage)(Img.Value(0))
+    Near(New Point3d(-360, 380, 0), Fst.Origin)
+    Assert.Equal(-120.0, Fst.U.Y, 6)
   End Sub
 
   ''' <summary>ImgSclRot: each image scales and turns about the chosen corner; 1 and 0 say there is nothing to do.</summary>

@@ -13,7 +13,7 @@ Public Module SupExtMath
   ''' The angle at the vertex VtxPnt from the ray to Pnt1 to the ray to Pnt2, in degrees 0 to 360:
   ''' clockwise (ClkWis) or counter-clockwise.
   ''' </summary>
-  Public Function Angle3P(ByVal Pnt1 As Point3d, ByVal VtxPnt As Point3d, ByVal Pnt2 As Point3d, ByVal ClkWis As Boolean) As Double
+  Public Function Angle3P(ByVal VtxPnt As Point3d, ByVal Pnt1 As Point3d, ByVal Pnt2 As Point3d, ByVal ClkWis As Boolean) As Double
     Dim AngDeg As Double = (Azimuth(VtxPnt, Pnt2) - Azimuth(VtxPnt, Pnt1)) * If(ClkWis, 1, -1)
     Return DotNetSupp.GenMath.AzimuthNormal(AngDeg)
   End Function
