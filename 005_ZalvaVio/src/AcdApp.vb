@@ -217,7 +217,7 @@ Public Module AcdApp
                         Case "REGION" : EntOpt.AddAllowedClass(GetType(Teigha.DatabaseServices.Region), True)
                         Case "SOLID" : EntOpt.AddAllowedClass(GetType(Solid), True)
                         Case "SPLINE" : EntOpt.AddAllowedClass(GetType(Spline), True)
-                        Case "TABLE" : EntOpt.AddAllowedClass(GetType(Table), True)
+                        Case "TABLE", "ACAD_TABLE" : EntOpt.AddAllowedClass(GetType(Table), True)
                         Case "TEXT" : EntOpt.AddAllowedClass(GetType(DBText), True)
                         Case "VIEWPORT" : EntOpt.AddAllowedClass(GetType(Viewport), True)
                     End Select

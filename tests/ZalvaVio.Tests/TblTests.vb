@@ -62,13 +62,14 @@ Public Class TblTests
     Return If(Prp IsNot Nothing, Prp.GetValue(Frm), Frm.GetType.GetField(Name, Flg).GetValue(Frm))
   End Function
 
-  ''' <summary>TblModJoi: the secondary table's rows go below the primary's and it is erased; tables of other column counts are left alone.</summary>
+  ''' <summary>TblModJoi: only tables are taken; the secondary table's rows go below the primary's and it is erased; tables of other column counts are left alone.</summary>
   <Fact>
   Public Sub JoinTwoAppendsRowsAndErasesSecond()
     Dim Dwg As New TblDrawing
     Dim Sec As ObjectId = Dwg.AddTable(New Point3d(50, -20, 0), 2, "Pin", "4", "", "5")
     Dim Odd As ObjectId = Dwg.AddTable(New Point3d(50, -40, 0), 1, "Odd")
-    Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf & Odd.Handle.ToString & vbLf, AddressOf TblCmdUtils.JoinTwo)
+    ' A line is no table: it is refused and the next pick taken.
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & Dwg.TableId.Handle.ToString & vbLf & Odd.Handle.ToString & vbLf, AddressOf TblCmdUtils.JoinTwo)
     Assert.Equal("Parts|/Name|Qty/Nut|3/Bolt|12/Axle|7", Dwg.Cells(Dwg.TableId))
     Assert.False(Odd.IsErased)
     Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf & Sec.Handle.ToString & vbLf, AddressOf TblCmdUtils.JoinTwo)
