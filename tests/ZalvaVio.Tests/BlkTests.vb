@@ -674,7 +674,7 @@ Public Class BlkTests
     Assert.Equal("15", Dwg.Atts(Brs.Single(Function(b) b.Position = New Point3d(2, 2, 0)).ObjectId)("KEY"))
   End Sub
 
-  ''' <summary>BlkInqRev: the dialog lists the blocks and shows a picture of the one chosen (its circle drawn black).</summary>
+  ''' <summary>BlkInqRev: the dialog lists the blocks and shows a picture of the one chosen (its circle drawn black); Export to DWG writes it.</summary>
   <Fact>
   Public Sub ReviewShowsThePictureOfTheBlock()
     Dim Dwg As New BlkDrawing
@@ -684,6 +684,10 @@ Public Class BlkTests
       Dim Bmp As System.Drawing.Bitmap = Ctl(Of PictureBox)(Frm, "PicBox").Image
       Dim Dark As Boolean = Enumerable.Range(0, Bmp.Width).Any(Function(x) Enumerable.Range(0, Bmp.Height).Any(Function(y) Bmp.GetPixel(x, y).R < 128))
       Assert.True(Dark)
+      ' Export to DWG writes the chosen block to the file named.
+      Dim DwgFil As String = Path.Combine(Scratch(), "TAG.dwg")
+      Drawing.AnswerFiles({DwgFil}, Sub() Ctl(Of ToolStripItem)(Frm, "TbrExp").PerformClick())
+      Assert.True(File.Exists(DwgFil))
     End Using
   End Sub
 

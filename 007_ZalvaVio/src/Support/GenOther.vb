@@ -919,10 +919,12 @@ Public Module GenOther
   End Sub
   ''' <summary>Writes the named block of the active drawing to a drawing file of its own (its entities in model space); False when there is no such block.</summary>
   Public Function BlockWriteX(ByVal BlkNam As String, ByVal FilNam As String) As Boolean
-    Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
-    If BlkRec Is Nothing Then Return False
-    Using NewDbs As Database = ActDbs.Wblock(BlkRec.ObjectId)
-      NewDbs.SaveAs(FilNam, DwgVersion.Current)
+    Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
+      Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, BlkNam, OpenMode.ForRead)
+      If BlkRec Is Nothing Then Return False
+      Using NewDbs As Database = ActDbs.Wblock(BlkRec.ObjectId)
+        NewDbs.SaveAs(FilNam, DwgVersion.Current)
+      End Using
     End Using
     Return True
   End Function
