@@ -215,19 +215,24 @@ Public Class PathTests
     Assert.Matches("Planar \(Flat\) Area: +100.0000", Out)
   End Sub
 
-  ''' <summary>SurBrkObj: a line is not a surface; the 3D line through the surface is broken where it meets it.</summary>
+  ''' <summary>SurBrkObj: a line is not a surface; the 3D line and a 3D polyline along it through the surface are broken where they meet it.</summary>
   <Fact>
   Public Sub BreakCutsAtTheSurface()
     Dim Dwg As New PathDrawing
     Dim CrsId As ObjectId
     Dim SurId As ObjectId = MakeSurface(Dwg, CrsId, Nothing)
+    Dim PlnId As ObjectId = Drawing.Add(Dwg, New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection({New Point3d(2, 3, -10), New Point3d(2, 3, 10)}), False))
     Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & SurId.Handle.ToString & vbLf & CrsId.Handle.ToString & vbLf, Sur("Break"))
     Assert.Contains("DS> Selection Error !", Out)
+    Drawing.Feed(SurId.Handle.ToString & vbLf & PlnId.Handle.ToString & vbLf, Sur("Break"))
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Ends = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Line).Where(Function(L) L.StartPoint.X = 2).Select(Function(L) Math.Round(L.EndPoint.Z, 6)).OrderBy(Function(Z) Z).ToList
       Assert.Equal(2, Ends.Count)
       Assert.Equal(10, Ends(1))
+      Assert.True(PlnId.IsErased)
+      Dim Pcs = Ms.Cast(Of ObjectId).Where(Function(I) Not I.IsErased).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline3d).Select(Function(P) SupExtEntity.Points(P, 0)).Where(Function(P) P(0).X = 2).ToList
+      Assert.Equal({Ends(0), 10}, Pcs.Select(Function(P) Math.Round(P.Last.Z, 6)).OrderBy(Function(Z) Z))
     End Using
   End Sub
 
@@ -425,14 +430,17 @@ Public Class PathTests
     Assert.Equal(New Point3d(20, 0, 0), Pts.Last)
   End Sub
 
-  ''' <summary>PthBrkOpt: Elevation 2.5 breaks the line (0 to 5 high) where it passes that height.</summary>
+  ''' <summary>PthBrkOpt: Elevation 1 breaks the line (0 to 5 high) and the 3D polyline (0 to 2 high) where they pass that height.</summary>
   <Fact>
   Public Sub BreakAtAnElevation()
     Dim Dwg As New PathDrawing
-    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & "Elevation" & vbLf & "2.5" & vbLf, AddressOf PathCmdUtils.Break)
+    Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.Pl3Id.Handle.ToString & vbLf & "Elevation" & vbLf & "1" & vbLf, AddressOf PathCmdUtils.Break)
     Assert.True(Dwg.LineId.IsErased)
     Dim Ends = IdsOf(Of Line)(Dwg).Select(Function(I) Dwg.Open(Of Line)(I)).Select(Function(L) L.EndPoint).OrderBy(Function(P) P.Z).ToList
-    Assert.Equal({New Point3d(5, 0, 2.5), New Point3d(10, 0, 5)}, Ends)
+    Assert.Equal({New Point3d(2, 0, 1), New Point3d(10, 0, 5)}, Ends)
+    Assert.True(Dwg.Pl3Id.IsErased)
+    Dim Pcs = IdsOf(Of Polyline3d)(Dwg).Where(Function(I) Not I.IsErased).Select(Function(I) String.Join(" ", PointsOf(Dwg, I).Select(Function(P) P.ToString))).ToList
+    Assert.Equal({"(0,0,0) (25,0,1)", "(25,0,1) (50,0,2) (50,30,2)"}, Pcs)
   End Sub
 
   ''' <summary>PthVtxDen: the half circle's arc is cut into vertices no farther apart than the distance.</summary>

@@ -202,9 +202,9 @@ Public NotInheritable Class SupExtEntity
   End Function
 
   ''' <summary>
-  ''' Breaks the line or lightweight polyline at the points (each taken to its nearest point on it) into
-  ''' pieces of the same kind and properties, added to its space in the top transaction; the entity is
-  ''' erased when EraOrg. Returns the pieces' ids (none for other entities).
+  ''' Breaks the line, lightweight polyline or 2D/3D polyline at the points (each taken to its nearest point
+  ''' on it) into pieces of the same kind and properties, added to its space in the top transaction; the
+  ''' entity is erased when EraOrg. Returns the pieces' ids (none for other entities).
   ''' </summary>
   Public Shared Function Break(ByVal CurEnt As Entity, ByVal BrkPts As List(Of Point3d), ByVal EraOrg As Boolean) As List(Of ObjectId)
     Dim RetLst As New List(Of ObjectId)
@@ -217,6 +217,14 @@ Public NotInheritable Class SupExtEntity
       Dim VtxCnt As Integer = CurPln.NumberOfVertices
       For VtxIdx As Integer = 0 To If(CurPln.Closed, VtxCnt - 1, VtxCnt - 2)
         SpnLst.Add(Tuple.Create(CurPln.GetPoint3dAt(VtxIdx), CurPln.GetPoint3dAt((VtxIdx + 1) Mod VtxCnt), CurPln.GetBulgeAt(VtxIdx)))
+      Next
+    ElseIf TypeOf CurEnt Is Polyline2d OrElse TypeOf CurEnt Is Polyline3d Then
+      ' A heavy polyline's spans run between its vertices (a 2D one's bulged as its vertices say).
+      Dim CurCrv As Curve = CType(CurEnt, Curve)
+      Dim VtxIds As List(Of ObjectId) = CType(CurEnt, IEnumerable).Cast(Of ObjectId).ToList
+      For VtxIdx As Integer = 0 To CInt(CurCrv.EndParam) - 1
+        Dim VtxBul As Double = If(TypeOf CurEnt Is Polyline2d, CType(VtxIds(VtxIdx).GetObject(OpenMode.ForRead), Vertex2d).Bulge, 0.0)
+        SpnLst.Add(Tuple.Create(CurCrv.GetPointAtParameter(VtxIdx), CurCrv.GetPointAtParameter(VtxIdx + 1), VtxBul))
       Next
     Else
       Return RetLst
@@ -232,12 +240,14 @@ Public NotInheritable Class SupExtEntity
         Dim CurDst As Double = (P + D * ShrVal).DistanceTo(BrkPnt)
         If CurDst < BstDst Then BstDst = CurDst : BstPos = SpnIdx + ShrVal
       Next
-      If BstPos > 0 AndAlso BstPos < SpnLst.Count AndAlso Not CutLst.Contains(BstPos) Then CutLst.Add(BstPos)
+      ' Spots within a millionth of a span of an end or of another cut (a 3D polyline's vertices come
+      ' a hundred-millionth inside its ends) cut nothing.
+      If BstPos > 0.000001 AndAlso BstPos < SpnLst.Count - 0.000001 AndAlso Not CutLst.Any(Function(CutPos) Math.Abs(CutPos - BstPos) < 0.000001) Then CutLst.Add(BstPos)
     Next
     CutLst.Sort()
     If CutLst.Count = 0 Then Return RetLst
     ' A closed polyline broken once or more starts its first piece at its first break.
-    Dim PlnCls As Boolean = TypeOf CurEnt Is Polyline AndAlso CType(CurEnt, Polyline).Closed
+    Dim PlnCls As Boolean = TypeOf CurEnt Is Curve AndAlso CType(CurEnt, Curve).Closed
     Dim BndLst As New List(Of Double)
     If PlnCls Then
       BndLst.AddRange(CutLst) : BndLst.Add(CutLst(0) + SpnLst.Count)
@@ -264,6 +274,10 @@ Public NotInheritable Class SupExtEntity
       Dim NewEnt As Entity
       If TypeOf CurEnt Is Line Then
         NewEnt = New Line(PceVtx(0).Item1, PceVtx(PceVtx.Count - 1).Item1)
+      ElseIf TypeOf CurEnt Is Polyline3d Then
+        NewEnt = New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(PceVtx.Select(Function(PceTup) PceTup.Item1).ToArray), False)
+      ElseIf TypeOf CurEnt Is Polyline2d Then
+        NewEnt = New Polyline2d With {.Elevation = CType(CurEnt, Polyline2d).Elevation}
       Else
         Dim NewPln As New Polyline
         For VtxIdx As Integer = 0 To PceVtx.Count - 1
@@ -275,6 +289,14 @@ Public NotInheritable Class SupExtEntity
       NewEnt.SetPropertiesFrom(CurEnt)
       RetLst.Add(SpcRec.AppendEntity(NewEnt))
       CurEnt.Database.TransactionManager.AddNewlyCreatedDBObject(NewEnt, True)
+      ' A 2D polyline takes its vertices once it is in the drawing.
+      If TypeOf NewEnt Is Polyline2d Then
+        For Each PceTup As Tuple(Of Point3d, Double) In PceVtx
+          Dim NewVtx As New Vertex2d(PceTup.Item1, PceTup.Item2, 0, 0, 0)
+          CType(NewEnt, Polyline2d).AppendVertex(NewVtx)
+          CurEnt.Database.TransactionManager.AddNewlyCreatedDBObject(NewVtx, True)
+        Next
+      End If
     Next
     If EraOrg Then
       If Not CurEnt.IsWriteEnabled Then CurEnt.UpgradeOpen()
