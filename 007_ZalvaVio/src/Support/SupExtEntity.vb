@@ -202,9 +202,9 @@ Public NotInheritable Class SupExtEntity
   End Function
 
   ''' <summary>
-  ''' Breaks the line, lightweight polyline or 2D/3D polyline at the points (each taken to its nearest point
-  ''' on it) into pieces of the same kind and properties, added to its space in the top transaction; the
-  ''' entity is erased when EraOrg. Returns the pieces' ids (none for other entities).
+  ''' Breaks the line, arc, lightweight polyline or 2D/3D polyline at the points (each taken to its nearest
+  ''' point on it) into pieces of the same kind and properties, added to its space in the top transaction;
+  ''' the entity is erased when EraOrg. Returns the pieces' ids (none for other entities).
   ''' </summary>
   Public Shared Function Break(ByVal CurEnt As Entity, ByVal BrkPts As List(Of Point3d), ByVal EraOrg As Boolean) As List(Of ObjectId)
     Dim RetLst As New List(Of ObjectId)
@@ -212,6 +212,8 @@ Public NotInheritable Class SupExtEntity
     Dim SpnLst As New List(Of Tuple(Of Point3d, Point3d, Double))
     If TypeOf CurEnt Is Line Then
       SpnLst.Add(Tuple.Create(CType(CurEnt, Line).StartPoint, CType(CurEnt, Line).EndPoint, 0.0))
+    ElseIf TypeOf CurEnt Is Arc Then
+      SpnLst.Add(Tuple.Create(CType(CurEnt, Arc).StartPoint, CType(CurEnt, Arc).EndPoint, Math.Tan(CType(CurEnt, Arc).TotalAngle / 4)))
     ElseIf TypeOf CurEnt Is Polyline Then
       Dim CurPln As Polyline = CType(CurEnt, Polyline)
       Dim VtxCnt As Integer = CurPln.NumberOfVertices
@@ -232,12 +234,13 @@ Public NotInheritable Class SupExtEntity
     If SpnLst.Count = 0 Then Return RetLst
     Dim CutLst As New List(Of Double)
     For Each BrkPnt As Point3d In BrkPts
-      ' The nearest spot: span index plus the share along that span's chord.
+      ' The nearest spot: span index plus the share along that span's chord, or its arc when bulged.
       Dim BstPos As Double = 0, BstDst As Double = Double.MaxValue
       For SpnIdx As Integer = 0 To SpnLst.Count - 1
         Dim P As Point3d = SpnLst(SpnIdx).Item1, D As Vector3d = P.GetVectorTo(SpnLst(SpnIdx).Item2)
         Dim ShrVal As Double = If(D.Length = 0, 0, Math.Max(0, Math.Min(1, P.GetVectorTo(BrkPnt).DotProduct(D) / D.DotProduct(D))))
-        Dim CurDst As Double = (P + D * ShrVal).DistanceTo(BrkPnt)
+        If SpnLst(SpnIdx).Item3 <> 0 AndAlso D.Length > 0 Then ShrVal = ArcShare(SpnLst(SpnIdx), BrkPnt)
+        Dim CurDst As Double = SpanAt(SpnLst(SpnIdx), ShrVal).DistanceTo(BrkPnt)
         If CurDst < BstDst Then BstDst = CurDst : BstPos = SpnIdx + ShrVal
       Next
       ' Spots within a millionth of a span of an end or of another cut (a 3D polyline's vertices come
@@ -274,6 +277,9 @@ Public NotInheritable Class SupExtEntity
       Dim NewEnt As Entity
       If TypeOf CurEnt Is Line Then
         NewEnt = New Line(PceVtx(0).Item1, PceVtx(PceVtx.Count - 1).Item1)
+      ElseIf TypeOf CurEnt Is Arc Then
+        Dim ArcCen As Point3d = CType(CurEnt, Arc).Center
+        NewEnt = New Arc(ArcCen, CType(CurEnt, Arc).Radius, Math.Atan2(PceVtx(0).Item1.Y - ArcCen.Y, PceVtx(0).Item1.X - ArcCen.X), Math.Atan2(LstPnt.Y - ArcCen.Y, LstPnt.X - ArcCen.X))
       ElseIf TypeOf CurEnt Is Polyline3d Then
         NewEnt = New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(PceVtx.Select(Function(PceTup) PceTup.Item1).ToArray), False)
       ElseIf TypeOf CurEnt Is Polyline2d Then
@@ -303,6 +309,17 @@ Public NotInheritable Class SupExtEntity
       CurEnt.Erase()
     End If
     Return RetLst
+  End Function
+
+  ''' <summary>The share (0 to 1) of the bulged span at its spot nearest the point: the best of 64 steps along its arc, narrowed.</summary>
+  Private Shared Function ArcShare(ByVal CurSpn As Tuple(Of Point3d, Point3d, Double), ByVal CurPnt As Point3d) As Double
+    Dim ShrVal As Double = Enumerable.Range(0, 65).Select(Function(StpIdx) StpIdx / 64).OrderBy(Function(StpShr) SpanAt(CurSpn, StpShr).DistanceTo(CurPnt)).First
+    Dim LowShr As Double = Math.Max(0, ShrVal - 1 / 64), HghShr As Double = Math.Min(1, ShrVal + 1 / 64)
+    For StpIdx As Integer = 1 To 100
+      Dim OneThr As Double = LowShr + (HghShr - LowShr) / 3, TwoThr As Double = HghShr - (HghShr - LowShr) / 3
+      If SpanAt(CurSpn, OneThr).DistanceTo(CurPnt) < SpanAt(CurSpn, TwoThr).DistanceTo(CurPnt) Then HghShr = TwoThr Else LowShr = OneThr
+    Next
+    Return (LowShr + HghShr) / 2
   End Function
 
   ''' <summary>The point at the share (0 to 1) of the span: along its chord when straight, else along its arc.</summary>
