@@ -202,9 +202,9 @@ Public NotInheritable Class SupExtEntity
   End Function
 
   ''' <summary>
-  ''' Breaks the line or lightweight polyline at the points (each taken to its nearest point on it) into
-  ''' pieces of the same kind and properties, added to its space in the top transaction; the entity is
-  ''' erased when EraOrg. Returns the pieces' ids (none for other entities).
+  ''' Breaks the line, arc, lightweight polyline or 2D/3D polyline at the points (each taken to its nearest
+  ''' point on it) into pieces of the same kind and properties, added to its space in the top transaction;
+  ''' the entity is erased when EraOrg. Returns the pieces' ids (none for other entities).
   ''' </summary>
   Public Shared Function Break(ByVal CurEnt As Entity, ByVal BrkPts As List(Of Point3d), ByVal EraOrg As Boolean) As List(Of ObjectId)
     Dim RetLst As New List(Of ObjectId)
@@ -212,11 +212,21 @@ Public NotInheritable Class SupExtEntity
     Dim SpnLst As New List(Of Tuple(Of Point3d, Point3d, Double))
     If TypeOf CurEnt Is Line Then
       SpnLst.Add(Tuple.Create(CType(CurEnt, Line).StartPoint, CType(CurEnt, Line).EndPoint, 0.0))
+    ElseIf TypeOf CurEnt Is Arc Then
+      SpnLst.Add(Tuple.Create(CType(CurEnt, Arc).StartPoint, CType(CurEnt, Arc).EndPoint, Math.Tan(CType(CurEnt, Arc).TotalAngle / 4)))
     ElseIf TypeOf CurEnt Is Polyline Then
       Dim CurPln As Polyline = CType(CurEnt, Polyline)
       Dim VtxCnt As Integer = CurPln.NumberOfVertices
       For VtxIdx As Integer = 0 To If(CurPln.Closed, VtxCnt - 1, VtxCnt - 2)
         SpnLst.Add(Tuple.Create(CurPln.GetPoint3dAt(VtxIdx), CurPln.GetPoint3dAt((VtxIdx + 1) Mod VtxCnt), CurPln.GetBulgeAt(VtxIdx)))
+      Next
+    ElseIf TypeOf CurEnt Is Polyline2d OrElse TypeOf CurEnt Is Polyline3d Then
+      ' A heavy polyline's spans run between its vertices (a 2D one's bulged as its vertices say).
+      Dim CurCrv As Curve = CType(CurEnt, Curve)
+      Dim VtxIds As List(Of ObjectId) = CType(CurEnt, IEnumerable).Cast(Of ObjectId).ToList
+      For VtxIdx As Integer = 0 To CInt(CurCrv.EndParam) - 1
+        Dim VtxBul As Double = If(TypeOf CurEnt Is Polyline2d, CType(VtxIds(VtxIdx).GetObject(OpenMode.ForRead), Vertex2d).Bulge, 0.0)
+        SpnLst.Add(Tuple.Create(CurCrv.GetPointAtParameter(VtxIdx), CurCrv.GetPointAtParameter(VtxIdx + 1), VtxBul))
       Next
     Else
       Return RetLst
@@ -224,20 +234,23 @@ Public NotInheritable Class SupExtEntity
     If SpnLst.Count = 0 Then Return RetLst
     Dim CutLst As New List(Of Double)
     For Each BrkPnt As Point3d In BrkPts
-      ' The nearest spot: span index plus the share along that span's chord.
+      ' The nearest spot: span index plus the share along that span's chord, or its arc when bulged.
       Dim BstPos As Double = 0, BstDst As Double = Double.MaxValue
       For SpnIdx As Integer = 0 To SpnLst.Count - 1
         Dim P As Point3d = SpnLst(SpnIdx).Item1, D As Vector3d = P.GetVectorTo(SpnLst(SpnIdx).Item2)
         Dim ShrVal As Double = If(D.Length = 0, 0, Math.Max(0, Math.Min(1, P.GetVectorTo(BrkPnt).DotProduct(D) / D.DotProduct(D))))
-        Dim CurDst As Double = (P + D * ShrVal).DistanceTo(BrkPnt)
+        If SpnLst(SpnIdx).Item3 <> 0 AndAlso D.Length > 0 Then ShrVal = ArcShare(SpnLst(SpnIdx), BrkPnt)
+        Dim CurDst As Double = SpanAt(SpnLst(SpnIdx), ShrVal).DistanceTo(BrkPnt)
         If CurDst < BstDst Then BstDst = CurDst : BstPos = SpnIdx + ShrVal
       Next
-      If BstPos > 0 AndAlso BstPos < SpnLst.Count AndAlso Not CutLst.Contains(BstPos) Then CutLst.Add(BstPos)
+      ' Spots within a millionth of a span of an end or of another cut (a 3D polyline's vertices come
+      ' a hundred-millionth inside its ends) cut nothing.
+      If BstPos > 0.000001 AndAlso BstPos < SpnLst.Count - 0.000001 AndAlso Not CutLst.Any(Function(CutPos) Math.Abs(CutPos - BstPos) < 0.000001) Then CutLst.Add(BstPos)
     Next
     CutLst.Sort()
     If CutLst.Count = 0 Then Return RetLst
     ' A closed polyline broken once or more starts its first piece at its first break.
-    Dim PlnCls As Boolean = TypeOf CurEnt Is Polyline AndAlso CType(CurEnt, Polyline).Closed
+    Dim PlnCls As Boolean = TypeOf CurEnt Is Curve AndAlso CType(CurEnt, Curve).Closed
     Dim BndLst As New List(Of Double)
     If PlnCls Then
       BndLst.AddRange(CutLst) : BndLst.Add(CutLst(0) + SpnLst.Count)
@@ -264,6 +277,13 @@ Public NotInheritable Class SupExtEntity
       Dim NewEnt As Entity
       If TypeOf CurEnt Is Line Then
         NewEnt = New Line(PceVtx(0).Item1, PceVtx(PceVtx.Count - 1).Item1)
+      ElseIf TypeOf CurEnt Is Arc Then
+        Dim ArcCen As Point3d = CType(CurEnt, Arc).Center
+        NewEnt = New Arc(ArcCen, CType(CurEnt, Arc).Radius, Math.Atan2(PceVtx(0).Item1.Y - ArcCen.Y, PceVtx(0).Item1.X - ArcCen.X), Math.Atan2(LstPnt.Y - ArcCen.Y, LstPnt.X - ArcCen.X))
+      ElseIf TypeOf CurEnt Is Polyline3d Then
+        NewEnt = New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(PceVtx.Select(Function(PceTup) PceTup.Item1).ToArray), False)
+      ElseIf TypeOf CurEnt Is Polyline2d Then
+        NewEnt = New Polyline2d With {.Elevation = CType(CurEnt, Polyline2d).Elevation}
       Else
         Dim NewPln As New Polyline
         For VtxIdx As Integer = 0 To PceVtx.Count - 1
@@ -275,12 +295,31 @@ Public NotInheritable Class SupExtEntity
       NewEnt.SetPropertiesFrom(CurEnt)
       RetLst.Add(SpcRec.AppendEntity(NewEnt))
       CurEnt.Database.TransactionManager.AddNewlyCreatedDBObject(NewEnt, True)
+      ' A 2D polyline takes its vertices once it is in the drawing.
+      If TypeOf NewEnt Is Polyline2d Then
+        For Each PceTup As Tuple(Of Point3d, Double) In PceVtx
+          Dim NewVtx As New Vertex2d(PceTup.Item1, PceTup.Item2, 0, 0, 0)
+          CType(NewEnt, Polyline2d).AppendVertex(NewVtx)
+          CurEnt.Database.TransactionManager.AddNewlyCreatedDBObject(NewVtx, True)
+        Next
+      End If
     Next
     If EraOrg Then
       If Not CurEnt.IsWriteEnabled Then CurEnt.UpgradeOpen()
       CurEnt.Erase()
     End If
     Return RetLst
+  End Function
+
+  ''' <summary>The share (0 to 1) of the bulged span at its spot nearest the point: the best of 64 steps along its arc, narrowed.</summary>
+  Private Shared Function ArcShare(ByVal CurSpn As Tuple(Of Point3d, Point3d, Double), ByVal CurPnt As Point3d) As Double
+    Dim ShrVal As Double = Enumerable.Range(0, 65).Select(Function(StpIdx) StpIdx / 64).OrderBy(Function(StpShr) SpanAt(CurSpn, StpShr).DistanceTo(CurPnt)).First
+    Dim LowShr As Double = Math.Max(0, ShrVal - 1 / 64), HghShr As Double = Math.Min(1, ShrVal + 1 / 64)
+    For StpIdx As Integer = 1 To 100
+      Dim OneThr As Double = LowShr + (HghShr - LowShr) / 3, TwoThr As Double = HghShr - (HghShr - LowShr) / 3
+      If SpanAt(CurSpn, OneThr).DistanceTo(CurPnt) < SpanAt(CurSpn, TwoThr).DistanceTo(CurPnt) Then HghShr = TwoThr Else LowShr = OneThr
+    Next
+    Return (LowShr + HghShr) / 2
   End Function
 
   ''' <summary>The point at the share (0 to 1) of the span: along its chord when straight, else along its arc.</summary>
