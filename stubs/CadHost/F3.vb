@@ -1053,7 +1053,7 @@ Namespace Teigha.DatabaseServices
         tr.Commit()
       End Using
     End Sub
-    ''' <summary>Makes (or redefines) the block of the name from the other drawing's model space; returns its id.</summary>
+    ''' <summary>Makes (or redefines) the block of the name from the other drawing's model space, with the blocks that it uses; returns its id.</summary>
     Public Function Insert(blockName As String, dataBase As Database, preserveSourceDatabase As Boolean) As ObjectId
       Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
       Dim srcMs As BlockTableRecord = CType(dataBase.RawObject(CType(dataBase.RawObject(dataBase.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)), BlockTableRecord)
@@ -1068,15 +1068,32 @@ Namespace Teigha.DatabaseServices
             CType(tr.GetObject(old, OpenMode.ForWrite), Entity).Erase()
           Next
         End If
-        For Each src As ObjectId In srcMs
-          Dim e As Entity = CType(Copy(src.Slot.Obj), Entity)
-          Adopt(e, tr)
-          btr.AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
-        Next
+        CopyBlockEntities(srcMs, btr, tr)
         tr.Commit()
         Return btr.ObjectId
       End Using
     End Function
+    ''' <summary>
+    ''' Copies the entities of the other drawing's block into the block; a block reference takes this drawing's block of
+    ''' its name, the other's copied in first (with the blocks that its own references use) where there is none.
+    ''' </summary>
+    Private Sub CopyBlockEntities(src As BlockTableRecord, btr As BlockTableRecord, tr As Transaction)
+      Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
+      For Each id As ObjectId In src
+        Dim e As Entity = CType(Copy(id.Slot.Obj), Entity)
+        Adopt(e, tr)
+        If TypeOf e Is BlockReference Then
+          Dim def As BlockTableRecord = CType(CType(e, BlockReference).BlockTableRecord.Slot.Obj, BlockTableRecord)
+          If Not bt.Has(def.Name) Then
+            Dim nb As New BlockTableRecord With {.Name = def.Name, .Origin = def.Origin}
+            tr.OpenForWrite(bt) : bt.Add(nb) : tr.AddNewlyCreatedDBObject(nb, True)
+            CopyBlockEntities(def, nb, tr)
+          End If
+          CType(e, BlockReference).BlockTableRecord = bt(def.Name)
+        End If
+        btr.AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
+      Next
+    End Sub
     ''' <summary>Leaves in the collection only the ids that nothing uses: layers, line types, text styles and blocks in use (and layer 0, the current layer, the standard records, the spaces) are taken out.</summary>
     Public Sub Purge(ids As ObjectIdCollection)
       Dim used As New HashSet(Of ObjectId)

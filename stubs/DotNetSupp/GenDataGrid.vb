@@ -454,13 +454,13 @@ Public Module GenDataGrid
 
     ''' <summary>
     ''' Asks for an Excel workbook and fills the grid (its columns replaced) from the first sheet,
-    ''' the first used row giving the column headers.
+    ''' the first used row giving the column headers where the grid shows them, a row where it doesn't.
     ''' </summary>
     Public Sub FillFromExcel(ByVal Grd As DataGridView)
         Using Dlg As New OpenFileDialog With {.Filter = "Microsoft Excel Spreadsheet (*.xlsx)|*.xlsx", .Title = "Select Workbook"}
             If Dlg.ShowDialog <> DialogResult.OK Then Exit Sub
             Dim Tbl As New DataTable
-            GenDataTable.LoadXLSx(Tbl, Dlg.FileName)
+            GenDataTable.LoadXLSx(Tbl, Dlg.FileName, Grd.ColumnHeadersVisible)
             Grd.Rows.Clear() : Grd.Columns.Clear()
             For Each Col As DataColumn In Tbl.Columns
                 Grd.Columns.Add(Col.ColumnName, Col.ColumnName)

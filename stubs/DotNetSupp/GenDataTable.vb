@@ -153,8 +153,13 @@ Public Module GenDataTable
     ''' used row giving the column names.
     ''' </summary>
     Public Sub LoadXLSx(ByVal Tbl As DataTable, ByVal FileName As String)
+        LoadXLSx(Tbl, FileName, True)
+    End Sub
+
+    ' The same, the first used row a row of the table where Headers is off.
+    Friend Sub LoadXLSx(ByVal Tbl As DataTable, ByVal FileName As String, ByVal Headers As Boolean)
         Using Wbk As New XLWorkbook(FileName)
-            If Wbk.Worksheets.Count > 0 Then SheetToTable(Wbk.Worksheet(1), Tbl)
+            If Wbk.Worksheets.Count > 0 Then SheetToTable(Wbk.Worksheet(1), Tbl, Headers)
         End Using
     End Sub
 
@@ -167,13 +172,13 @@ Public Module GenDataTable
             For Each Sht As IXLWorksheet In Wbk.Worksheets
                 If Set1.Tables.Contains(Sht.Name) Then Set1.Tables.Remove(Sht.Name)
                 Dim Tbl As New DataTable(Sht.Name)
-                SheetToTable(Sht, Tbl)
+                SheetToTable(Sht, Tbl, True)
                 Set1.Tables.Add(Tbl)
             Next
         End Using
     End Sub
 
-    Private Sub SheetToTable(ByVal Sht As IXLWorksheet, ByVal Tbl As DataTable)
+    Private Sub SheetToTable(ByVal Sht As IXLWorksheet, ByVal Tbl As DataTable, ByVal Headers As Boolean)
         Dim Rows As New List(Of List(Of String))
         Dim Rng As IXLRange = Sht.RangeUsed
         If Rng IsNot Nothing Then
@@ -181,7 +186,7 @@ Public Module GenDataTable
                 Rows.Add(Row.Cells.Select(Function(C) C.GetFormattedString).ToList)
             Next
         End If
-        FillTable(Tbl, Rows, True)
+        FillTable(Tbl, Rows, Headers)
     End Sub
 
     ''' <summary>

@@ -12,16 +12,28 @@ Public Module GenRichTextBox
     ''' (\C, \c), 8 font (\F, \f), 16 underline (\L, \l), 32 overline (\O, \o), 64 oblique (\Q),
     ''' 128 tracking (\T), 256 width (\W), 512 paragraph (\p), 1024 non-breaking space (\~),
     ''' 2048 line feed (\P), 4096 alignment (\A), 8192 stacking (\S, the fraction stays as "1/2").
-    ''' Tabs, non-breaking spaces and line feeds become a space. Escaped \\, \{ and \} stay.
+    ''' Tabs, non-breaking spaces and line feeds become a space. Escaped \\, \{ and \} stay; the braces of a
+    ''' group go when no code in it stays.
     ''' </summary>
     Public Function StripMtext(ByVal Text As String, ByVal Flags As Integer) As String
         If String.IsNullOrEmpty(Text) Then Return If(Text, "")
         Dim Res As New StringBuilder
+        ' The open braces: where each stands in the result, and 1 once a code kept inside it needs it.
+        Dim Grp As New Stack(Of Integer())
         Dim I As Integer = 0
         Do While I < Text.Length
             Dim Chr As Char = Text(I)
             If Chr = "^"c AndAlso I + 1 < Text.Length AndAlso Text(I + 1) = "I"c AndAlso (Flags And 1) <> 0 Then
                 Res.Append(" "c) : I += 2 : Continue Do
+            End If
+            If Chr = "{"c Then
+                Grp.Push({Res.Length, 0}) : Res.Append(Chr) : I += 1 : Continue Do
+            End If
+            If Chr = "}"c AndAlso Grp.Count > 0 Then
+                ' A group whose codes were all stripped loses its braces too.
+                Dim Opn() As Integer = Grp.Pop()
+                If Opn(1) = 0 Then Res.Remove(Opn(0), 1) Else Res.Append(Chr)
+                I += 1 : Continue Do
             End If
             If Chr <> "\"c OrElse I + 1 >= Text.Length Then
                 Res.Append(Chr) : I += 1 : Continue Do
@@ -29,7 +41,8 @@ Public Module GenRichTextBox
             Dim Cod As Char = Text(I + 1)
             Dim Bit As Integer = CodeBit(Cod)
             If Bit = 0 OrElse (Flags And Bit) = 0 Then
-                ' Not a code to strip: it stays, with its argument, as it is.
+                ' Not a code to strip: it stays, with its argument, as it is (and so do the braces around it).
+                If "\{}".IndexOf(Cod) < 0 AndAlso Grp.Count > 0 Then Grp.Peek()(1) = 1
                 Res.Append(Chr).Append(Cod) : I += 2 : Continue Do
             End If
             Select Case Cod

@@ -17,8 +17,8 @@ Public Class DwgCmdTests
     Directory.CreateDirectory(WrkDir)
   End Sub
 
-  ''' <summary>A drawing file of the work folder with a line and a circle; a title given goes in its properties with the custom entry Rev=B.</summary>
-  Private Shared Function DwgFile(Name As String, Optional Title As String = "") As String
+  ''' <summary>A drawing file of the work folder with a line and a circle (and with Blocks an insert of block B1, which holds an insert of B2, a circle); a title given goes in its properties with the custom entry Rev=B.</summary>
+  Private Shared Function DwgFile(Name As String, Optional Title As String = "", Optional Blocks As Boolean = False) As String
     Dim Fil As String = Path.Combine(WrkDir, Name)
     Using Db As New Database(True, True)
       Using Tr As Transaction = Db.TransactionManager.StartTransaction
@@ -26,6 +26,14 @@ Public Class DwgCmdTests
         For Each Ent As Entity In {New Line(Point3d.Origin, New Point3d(10, 0, 0)), New Circle(New Point3d(5, 5, 0), Vector3d.ZAxis, 2)}
           Ms.AppendEntity(Ent) : Tr.AddNewlyCreatedDBObject(Ent, True)
         Next
+        Dim Inner As Entity = New Circle(Point3d.Origin, Vector3d.ZAxis, 1)
+        For Each Nam As String In If(Blocks, {"B2", "B1"}, New String() {})
+          Dim Blk As New BlockTableRecord With {.Name = Nam}
+          CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
+          Blk.AppendEntity(Inner) : Tr.AddNewlyCreatedDBObject(Inner, True)
+          Inner = New BlockReference(New Point3d(20, 0, 0), Blk.ObjectId)
+        Next
+        If Blocks Then Ms.AppendEntity(Inner) : Tr.AddNewlyCreatedDBObject(Inner, True)
         Tr.Commit()
       End Using
       If Title <> "" Then Db.SummaryInfo = Summary(Title)
@@ -191,18 +199,25 @@ Public Class DwgCmdTests
     Assert.Equal("B", Inf.CustomPropertyTable("Rev"))
   End Sub
 
-  ''' <summary>DwgRecFil: the chosen drawing's objects come into the current drawing at their own places; a file that is no drawing gives the error on the command line.</summary>
+  ''' <summary>DwgRecFil: the chosen drawing's objects come into the current drawing at their own places, its inserts with the blocks they use (nested ones too); a file that is no drawing gives the error on the command line.</summary>
   <Fact>
   Public Sub RecoverBringsInTheDrawing()
     Dim Dwg As New Drawing
-    Dim Fil As String = DwgFile("rec.dwg")
+    Dim Fil As String = DwgFile("rec.dwg", "", True)
     Drawing.AnswerFiles({Fil}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.Recover), WrkDir)
-    Assert.Equal({"Line", "Circle", "DBText", "Line", "Circle"}, Entities(Dwg.Doc.Database))
+    Assert.Equal({"Line", "Circle", "DBText", "Line", "Circle", "BlockReference"}, Entities(Dwg.Doc.Database))
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead)
+      Dim Ref As BlockReference = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Last, OpenMode.ForRead)
+      Assert.Equal(Bt("B1"), Ref.BlockTableRecord)
+      Dim B1 As BlockTableRecord = Tr.GetObject(Bt("B1"), OpenMode.ForRead)
+      Assert.Equal(Bt("B2"), CType(Tr.GetObject(B1.Cast(Of ObjectId).Single, OpenMode.ForRead), BlockReference).BlockTableRecord)
+    End Using
     Dim Bad As String = Path.Combine(WrkDir, "bad.dwg")
     File.WriteAllText(Bad, "not a drawing")
     Dim Out As String = ""
     Drawing.AnswerFiles({Bad}, Sub() Out = Drawing.Feed("", AddressOf DwgCmdUtils.Recover), WrkDir)
     Assert.Contains("Exception", Out)
-    Assert.Equal(5, Entities(Dwg.Doc.Database).Count)
+    Assert.Equal(6, Entities(Dwg.Doc.Database).Count)
   End Sub
 End Class

@@ -80,9 +80,9 @@ Public Class TblTests
   <Fact>
   Public Sub StripCodesLeavesPlainText()
     Dim Dwg As New TblDrawing
-    Dim Cod As ObjectId = Dwg.AddTable(New Point3d(50, -20, 0), 2, "\C1;Red", "\LUnder\l")
+    Dim Cod As ObjectId = Dwg.AddTable(New Point3d(50, -20, 0), 3, "\C1;Red", "\LUnder\l", "{\fArial|b1;Elbow}")
     Drawing.Feed(Cod.Handle.ToString & " " & Dwg.LineId.Handle.ToString & vbLf, AddressOf TblCmdUtils.StripCodes)
-    Assert.Equal("Red|Under", Dwg.Cells(Cod))
+    Assert.Equal("Red|Under|Elbow", Dwg.Cells(Cod))
   End Sub
 
   ''' <summary>TblSrtRow: the data rows below the header are sorted by the chosen column; cell properties go with their text.</summary>
@@ -548,7 +548,7 @@ Public Class TblTests
     Assert.Equal(0.5, Lnd.Y, 6)
   End Sub
 
-  ''' <summary>TblImpXls: the first sheet of the workbook chosen becomes a table, its first row the column names.</summary>
+  ''' <summary>TblImpXls: every used row of the first sheet of the workbook chosen becomes a row of a table.</summary>
   <Fact>
   Public Sub ImportExcelMakesTable()
     Dim Dwg As New TblDrawing
@@ -561,6 +561,6 @@ Public Class TblTests
     End Using
     AnsweringFile(FilNam, Sub() Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.Excel)))
     File.Delete(FilNam)
-    Assert.Contains("Bolt|12", Dwg.Cells(Dwg.All(Of Table).Last))
+    Assert.Equal("Name|Qty/Bolt|12", Dwg.Cells(Dwg.All(Of Table).Last))
   End Sub
 End Class
