@@ -12,9 +12,10 @@ Imports ClosedXML.Excel
 Public Module GenDataTable
 
     ''' <summary>
-    ''' CSV files have the column names on their first line (read and written).
+    ''' CSV files have the column names on their first line (read and written); off, every line is
+    ''' a row. BlkDataExport sets it from its "output header" box before writing.
     ''' </summary>
-    Public CsvHdr As Boolean = True
+    Public CsvHdr As Boolean = False
 
     ''' <summary>
     ''' SaveCSV puts every value in double quotes; without it only values holding a comma, a quote
@@ -79,6 +80,11 @@ Public Module GenDataTable
     ''' with double quotes where needed, the column names on the first line when CsvHdr is on.
     ''' </summary>
     Public Sub LoadCSV(ByVal Tbl As DataTable, ByVal FileName As String)
+        LoadCSV(Tbl, FileName, CsvHdr)
+    End Sub
+
+    ' The same, the column names on the first line where Headers is on.
+    Friend Sub LoadCSV(ByVal Tbl As DataTable, ByVal FileName As String, ByVal Headers As Boolean)
         Using Prs As New FileIO.TextFieldParser(FileName, Latin)
             Prs.TextFieldType = FileIO.FieldType.Delimited
             Prs.SetDelimiters(",")
@@ -87,7 +93,7 @@ Public Module GenDataTable
             Do While Not Prs.EndOfData
                 Rows.Add(New List(Of String)(Prs.ReadFields))
             Loop
-            FillTable(Tbl, Rows, CsvHdr)
+            FillTable(Tbl, Rows, Headers)
         End Using
     End Sub
 

@@ -61,7 +61,7 @@ Public Module GenDatabase
         Return Res
     End Function
 
-    ' The data source as a data set, by its extension.
+    ' The data source as a data set, by its extension (a CSV file's first line giving the names).
     Private Function ReadSource(ByVal FileName As String) As DataSet
         Dim Res As New DataSet
         Dim Nam As String = Path.GetFileNameWithoutExtension(FileName)
@@ -76,7 +76,7 @@ Public Module GenDatabase
                 Res.Tables.Add(Tbl)
             Case Else
                 Dim Tbl As New DataTable(Nam)
-                GenDataTable.LoadCSV(Tbl, FileName)
+                GenDataTable.LoadCSV(Tbl, FileName, True)
                 Res.Tables.Add(Tbl)
         End Select
         Return Res

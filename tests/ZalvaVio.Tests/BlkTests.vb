@@ -466,6 +466,7 @@ Public Class BlkTests
       Ctl(Of TextBox)(Frm, "FilNam").Text = CsvFil
       Frm.Accept.PerformClick()
     End Using
+    DotNetSupp.GenDataTable.CsvHdr = False ' the library's default again for the other tests' imports
     Dim Lines As String() = File.ReadAllLines(CsvFil)
     Assert.Equal(3, Lines.Length)
     Assert.Contains("KEY", Lines(0))
@@ -750,7 +751,12 @@ Public Class BlkTests
     Dim Dwg As New BlkDrawing
     Dim CsvFil As String = Path.Combine(Scratch(), "imp.csv")
     File.WriteAllLines(CsvFil, {".Handle,.INSPTX,.INSPTY,.INSPTZ,DESC", "'" & Dwg.Ref2.Handle.ToString & ",30,40,0,imported"})
-    Drawing.AnswerFiles({CsvFil}, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
+    DotNetSupp.GenDataTable.CsvHdr = True ' as BlkDatExp sets it when it writes the header line
+    Try
+      Drawing.AnswerFiles({CsvFil}, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
+    Finally
+      DotNetSupp.GenDataTable.CsvHdr = False
+    End Try
     Assert.Equal("imported", Dwg.Atts(Dwg.Ref2)("DESC"))
     Assert.Equal(New Point3d(30, 40, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
     Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))

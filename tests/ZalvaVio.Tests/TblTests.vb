@@ -502,7 +502,7 @@ Public Class TblTests
     Assert.Contains("Axle,7", Txt)
   End Sub
 
-  ''' <summary>TblImpFil: a comma separated file becomes a table; a file of a kind it does not read gives the no-data message.</summary>
+  ''' <summary>TblImpFil: every line of a comma separated file becomes a row of a table; a file of a kind it does not read gives the no-data message.</summary>
   <Fact>
   Public Sub ImportFileMakesTable()
     Dim Dwg As New TblDrawing
@@ -510,7 +510,7 @@ Public Class TblTests
     File.WriteAllText(FilNam, "Name,Qty" & vbCrLf & "Bolt,12" & vbCrLf & "Nut,3" & vbCrLf)
     Dim Out As String = ""
     AnsweringFile(FilNam, Sub() Out = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
-    Assert.Contains("Bolt|12/Nut|3", Dwg.Cells(Dwg.All(Of Table).Last))
+    Assert.Equal("Name|Qty/Bolt|12/Nut|3", Dwg.Cells(Dwg.All(Of Table).Last))
     File.Move(FilNam, Path.ChangeExtension(FilNam, ".txt"))
     AnsweringFile(Path.ChangeExtension(FilNam, ".txt"), Sub() Out = Drawing.Feed("", Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
     File.Delete(Path.ChangeExtension(FilNam, ".txt"))
