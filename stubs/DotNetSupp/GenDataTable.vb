@@ -12,9 +12,10 @@ Imports ClosedXML.Excel
 Public Module GenDataTable
 
     ''' <summary>
-    ''' CSV files have the column names on their first line (read and written).
+    ''' CSV files have the column names on their first line (read and written); off, every line is
+    ''' a row. BlkDataExport sets it from its "output header" box before writing.
     ''' </summary>
-    Public CsvHdr As Boolean = True
+    Public CsvHdr As Boolean = False
 
     ''' <summary>
     ''' SaveCSV puts every value in double quotes; without it only values holding a comma, a quote
@@ -79,6 +80,11 @@ Public Module GenDataTable
     ''' with double quotes where needed, the column names on the first line when CsvHdr is on.
     ''' </summary>
     Public Sub LoadCSV(ByVal Tbl As DataTable, ByVal FileName As String)
+        LoadCSV(Tbl, FileName, CsvHdr)
+    End Sub
+
+    ' The same, the column names on the first line where Headers is on.
+    Friend Sub LoadCSV(ByVal Tbl As DataTable, ByVal FileName As String, ByVal Headers As Boolean)
         Using Prs As New FileIO.TextFieldParser(FileName, Latin)
             Prs.TextFieldType = FileIO.FieldType.Delimited
             Prs.SetDelimiters(",")
@@ -87,7 +93,7 @@ Public Module GenDataTable
             Do While Not Prs.EndOfData
                 Rows.Add(New List(Of String)(Prs.ReadFields))
             Loop
-            FillTable(Tbl, Rows, CsvHdr)
+            FillTable(Tbl, Rows, Headers)
         End Using
     End Sub
 
@@ -153,8 +159,13 @@ Public Module GenDataTable
     ''' used row giving the column names.
     ''' </summary>
     Public Sub LoadXLSx(ByVal Tbl As DataTable, ByVal FileName As String)
+        LoadXLSx(Tbl, FileName, True)
+    End Sub
+
+    ' The same, the first used row a row of the table where Headers is off.
+    Friend Sub LoadXLSx(ByVal Tbl As DataTable, ByVal FileName As String, ByVal Headers As Boolean)
         Using Wbk As New XLWorkbook(FileName)
-            If Wbk.Worksheets.Count > 0 Then SheetToTable(Wbk.Worksheet(1), Tbl)
+            If Wbk.Worksheets.Count > 0 Then SheetToTable(Wbk.Worksheet(1), Tbl, Headers)
         End Using
     End Sub
 
@@ -167,13 +178,13 @@ Public Module GenDataTable
             For Each Sht As IXLWorksheet In Wbk.Worksheets
                 If Set1.Tables.Contains(Sht.Name) Then Set1.Tables.Remove(Sht.Name)
                 Dim Tbl As New DataTable(Sht.Name)
-                SheetToTable(Sht, Tbl)
+                SheetToTable(Sht, Tbl, True)
                 Set1.Tables.Add(Tbl)
             Next
         End Using
     End Sub
 
-    Private Sub SheetToTable(ByVal Sht As IXLWorksheet, ByVal Tbl As DataTable)
+    Private Sub SheetToTable(ByVal Sht As IXLWorksheet, ByVal Tbl As DataTable, ByVal Headers As Boolean)
         Dim Rows As New List(Of List(Of String))
         Dim Rng As IXLRange = Sht.RangeUsed
         If Rng IsNot Nothing Then
@@ -181,7 +192,7 @@ Public Module GenDataTable
                 Rows.Add(Row.Cells.Select(Function(C) C.GetFormattedString).ToList)
             Next
         End If
-        FillTable(Tbl, Rows, True)
+        FillTable(Tbl, Rows, Headers)
     End Sub
 
     ''' <summary>
