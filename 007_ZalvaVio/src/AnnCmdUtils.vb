@@ -388,9 +388,9 @@ Public Module AnnCmdUtils
             If textList.Count > 0 Then
                 Dim stg As New System.Text.StringBuilder(10000)
                 For Each ln As String In textList
-                    ' AppendLine ends every entry, including the last, with CRLF. HandlePaste
+                    ' Every entry, including the last, ends with CRLF. HandlePaste
                     ' splits on the CR of that pair.
-                    stg.AppendLine(ln)
+                    stg.Append(ln & vbCrLf)
                 Next
                 Dim strTxt As String = stg.ToString
                 My.Computer.Clipboard.SetText(strTxt)

@@ -35,7 +35,7 @@ Public Class BlkInsertIncr
         ' define scale
         con.Scale = New PointXYZ(CDbl(SclHor.Text), CDbl(SclVer.Text), CDbl(SclElv.Text))
         ' define rotation
-        con.Rotate = GenConvert.Rad2Deg(CDbl(InsRot.Text))
+        con.Rotate = GenMath.Deg2Rad(CDbl(InsRot.Text))
 
         Dim EndExe As Boolean = False
         ' define tag value

@@ -36,7 +36,7 @@ Public Class DwgCatalog
    ''' BuildFileList must run before BuildReport, because the report lists only the drawings
    ''' selected in FilLst.
    ''' </summary>
-   Private Sub DirTre_PathSelected(sender As Object, e As EventArgs)
+   Private Sub DirTre_PathSelected(sender As Object, e As EventArgs) Handles DirTre.PathSelected
       If Not IsInit Then
          BuildImages()
          BuildProperties()

@@ -19,12 +19,12 @@ Partial Public Class DwgOpen
         Select Case OptTab.SelectedTab.Text
             Case "List"
                 For I As Int16 = 0 To LstVue.SelectedItems.Count - 1
-                    AppSupport.OpnCol.Add(CStr(DirTre.Path & "\" & LstVue.SelectedItems.Item(I).Text))
+                    AppSupport.OpnCol.Add(CStr(IO.Path.Combine(DirTre.Path, LstVue.SelectedItems.Item(I).Text)))
                 Next
             Case "Details"
                 For I As Int32 = 0 To FilGrd.Rows.Count - 1
                     ' Each selected row's file name is taken from the "_Name" column.
-                    If Me.FilGrd.Rows(I).Selected Then AppSupport.OpnCol.Add(CStr(DirTre.Path & "\" & Me.FilGrd.Item("_Name", I).Value))
+                    If Me.FilGrd.Rows(I).Selected Then AppSupport.OpnCol.Add(CStr(IO.Path.Combine(DirTre.Path, Me.FilGrd.Item("_Name", I).Value)))
                 Next
         End Select
         Me.Close()

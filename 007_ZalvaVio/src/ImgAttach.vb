@@ -113,7 +113,7 @@ Public Class ImgAttach
         Me.Close()
     End Sub
 
-    Private Sub DirTre_PathSelected(sender As Object, e As EventArgs)
+    Private Sub DirTre_PathSelected(sender As Object, e As EventArgs) Handles DirTre.PathSelected
         If Not IsInit Then FileListFill()
     End Sub
 
@@ -127,7 +127,7 @@ Public Class ImgAttach
             ' Lets the wait cursor paint before the file is read.
             GenSystem.DoEvents()
 
-            ImgFil = DirTre.Path & "\" & LstVue.SelectedItems(0).Text
+            ImgFil = IO.Path.Combine(DirTre.Path, LstVue.SelectedItems(0).Text)
 
             If File.Exists(ImgFil) Then
 

@@ -35,7 +35,7 @@ Public Class ImgPdfImport
                 Dim BitImg As Bitmap = ImgDic.Item(ObjKey)
                 ' The PNG is written next to the PDF, named after its key, so the inserted image
                 ' refers to that file.
-                Dim BitPth As String = OutPth & "\" & ObjKey & ".png"
+                Dim BitPth As String = IO.Path.Combine(OutPth, ObjKey & ".png")
                 BitImg.Save(BitPth, ImageFormat.Png)
 
                 ' The image height in drawing units follows DIMSCALE.

@@ -86,7 +86,7 @@ Public Class ImgSplit
                     Using WrkImg As Bitmap = WrkBmp.Clone(WrkRect, WrkBmp.PixelFormat)
                         ' Tiles get two-digit row and column numbers, which fits the 1-99 choices
                         ' in the combos.
-                        NewNam = FilDir & "\" & FilNamBase & " (R" & Format(ihb + 1, "00") & "-C" & Format(ivb + 1, "00") & ")" & FilNamExt.ToLower
+                        NewNam = IO.Path.Combine(FilDir, FilNamBase & " (R" & Format(ihb + 1, "00") & "-C" & Format(ivb + 1, "00") & ")" & FilNamExt.ToLower)
                         WrkImg.Save(NewNam)
                     End Using
 

@@ -450,7 +450,7 @@ Partial Public Module PathCmdUtils
                             strSDs = Format(dblDifDis, "0.000")
                             ' Segment rows sit between the vertex rows, and the station and
                             ' elevation cells of each one are shaded.
-                            dtaGrdFig.Rows.Add("", "", strGrd, strSlp, strRat, strHDs, strVDs, strSDs, "")
+                            dtaGrdFig.Rows.Add("", "", strGrd, strSlp, strRat, strHDs, strVDs, strSDs)
                             dtaGrdFig.Item(0, dtaGrdFig.Rows.Count - 1).Style.BackColor = Color.Gainsboro
                             dtaGrdFig.Item(1, dtaGrdFig.Rows.Count - 1).Style.BackColor = Color.Gainsboro
                         End If

@@ -398,8 +398,8 @@ Public Class AnnTests
     Dim Dwg As New AnnDrawing
     Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
     Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
-    ' One entry a line, ended by the system's line end (StringBuilder.AppendLine: LF alone under Mono).
-    Dim Nl As String = Environment.NewLine
+    ' One entry a line, each ended by CRLF, as HandlePaste splits them.
+    Dim Nl As String = vbCrLf
     Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & Nl & "ABC" & Nl & "*" & Dwg.MtextId.Handle.Value & "*" & Nl & "two Words" & Nl,
                  System.Windows.Forms.Clipboard.GetText)
   End Sub

@@ -655,7 +655,7 @@ Public Class BlkTests
     End Using
   End Sub
 
-  ''' <summary>BlkInsInc: the block is inserted at each point until cancel, the tag chosen numbered from the start by the step.</summary>
+  ''' <summary>BlkInsInc: the block is inserted at each point until cancel, turned by the angle typed in degrees, the tag chosen numbered from the start by the step.</summary>
   <Fact>
   Public Sub InsertIncrementNumbersEachInsert()
     Dim Dwg As New BlkDrawing
@@ -665,13 +665,14 @@ Public Class BlkTests
                                                                      Ctl(Of ListBox)(Frm, "AttLst").SelectedItem = "KEY"
                                                                      Ctl(Of TextBox)(Frm, "BegVal").Text = "10"
                                                                      Ctl(Of TextBox)(Frm, "IncVal").Text = "5"
-                                                                     Ctl(Of TextBox)(Frm, "InsRot").Text = "0"
+                                                                     Ctl(Of TextBox)(Frm, "InsRot").Text = "90"
                                                                      Frm.Accept.PerformClick()
                                                                    End Using
                                                                  End Sub)
     Dim Brs = Dwg.All(Of BlockReference)()
     Assert.Equal(4, Brs.Count)
     Assert.Equal("15", Dwg.Atts(Brs.Single(Function(b) b.Position = New Point3d(2, 2, 0)).ObjectId)("KEY"))
+    Assert.Equal(Math.PI / 2, Brs.Single(Function(b) b.Position = New Point3d(2, 2, 0)).Rotation, 9)
   End Sub
 
   ''' <summary>BlkInqRev: the dialog lists the blocks and shows a picture of the one chosen (its circle drawn black).</summary>

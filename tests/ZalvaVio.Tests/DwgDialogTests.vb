@@ -330,7 +330,7 @@ Public Class DwgDialogTests
       Grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("_Name").Value) = "p2.dwg").Selected = True
       Fire(Frm, "Accept_Click")
     End Using
-    Assert.Equal({Dir & "\p2.dwg"}, AppSupport.OpnCol.ToArray)
+    Assert.Equal({Path.Combine(Dir, "p2.dwg")}, AppSupport.OpnCol.ToArray)
   End Sub
 
   ''' <summary>DwgPrpPst: copied drawing properties on the clipboard are pasted into the active drawing, only the checked ones; other clipboard text leaves OK off.</summary>

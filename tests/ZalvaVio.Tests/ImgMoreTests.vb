@@ -185,9 +185,10 @@ Public Class ImgMoreTests
     End Using
   End Sub
 
-  ''' <summary>DwgCatGen: the report of the folder's drawings is written, with each one's name and preview; closing deletes the previews (not kept).</summary>
+  ''' <summary>DwgCatGen: the report of the folder chosen in the tree is written, with each drawing's name and preview; closing deletes the previews (not kept).</summary>
   <Fact>
   Public Sub DrawingCatalogWritesReport()
+    Dim Dwg As New Drawing
     Dim Dir As String = NewDir("dwgcat")
     For Each Nam As String In {"first", "second"}
       Using Dbs As New Database(True, True)
@@ -203,9 +204,8 @@ Public Class ImgMoreTests
       Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
       Drawing.Ctl(Frm, "ShoBmp").Checked = True : Drawing.Ctl(Frm, "RetBmp").Checked = False
       Dim Tre As TreeView = Drawing.Ctl(Frm, "DirTre").TreVue
-      Tre.SelectedNode = Tre.Nodes.Add(Dir, Dir)
-      Tre.SelectedNode.Tag = Dir
-      Drawing.Feed("", Sub() Drawing.Run(Frm, "DirTre_PathSelected", Nothing, EventArgs.Empty))
+      Tre.Nodes.Add(Dir, Dir).Tag = Dir
+      Drawing.Feed("", Sub() Tre.SelectedNode = Tre.Nodes(Dir))
       Dim Htm As String = File.ReadAllText(CStr(Drawing.Ctl(Frm, "TmpHtm")))
       Assert.Contains("(2) Drawings", Htm)
       Assert.Contains("second", Htm)

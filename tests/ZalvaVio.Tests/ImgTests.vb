@@ -7,7 +7,6 @@ Imports ZalvaVio
 ' controls and bitmaps are reached late-bound (Option Strict Off).
 Public Class ImgTests
   Private Const Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
-  Private Declare Function unlink Lib "libc" (Path As String) As Integer
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
   ''' <summary>A small PNG file of the pixels given, one string per row: R red, B blue, others white.</summary>
@@ -301,14 +300,17 @@ Public Class ImgTests
     Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
   End Sub
 
-  ''' <summary>ImgAttFil: the chosen picture is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units).</summary>
+  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units).</summary>
   <Fact>
   Public Sub AttachPlacesPicture()
     Dim Dwg As New Drawing
-    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a10att" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
+    Drawing.PngFile(Path.Combine(Dir, "pic.png"), "RRB", "RRW")
     Dim Frm As Object = Drawing.Dialog("ImgAttach")
-    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Frm.GetType.GetField("ImgFil", Any).SetValue(Frm, Fil)
+    Frm.Show()
+    Dim Tre As Object = Drawing.Ctl(Frm, "DirTre").TreVue, Nod As Object = Tre.Nodes.Add(Dir, Dir)
+    Nod.Tag = Dir : Tre.SelectedNode = Nod
+    Drawing.Ctl(Frm, "LstVue").Items(0).Selected = True
     Drawing.Ctl(Frm, "InsHor").Text = "5" : Drawing.Ctl(Frm, "InsVer").Text = "7"
     Drawing.Ctl(Frm, "RotAng").Text = "90" : Drawing.Ctl(Frm, "SclFac").Text = "96"
     Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
@@ -320,10 +322,7 @@ Public Class ImgTests
     Assert.Equal(3.0, Ref.Width, 6)
   End Sub
 
-  ''' <summary>
-  ''' ImgSplMul: the picture is cut into row and column tiles saved beside it. The file names are built
-  ''' with "\" and saved by GDI+, which Mono does not map: the tiles land as "/tmp\name (Rnn-Cnn).png".
-  ''' </summary>
+  ''' <summary>ImgSplMul: the picture is cut into row and column tiles saved beside it.</summary>
   <Fact>
   Public Sub SplitCutsPictureIntoTiles()
     Dim Fil As String = ImageFile("RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "RRRRBBBB", "WWWWWWWW", "WWWWWWWW")
@@ -335,17 +334,15 @@ Public Class ImgTests
     Drawing.Run(Frm, "AppSpl_Click", Nothing, EventArgs.Empty)
     Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
-    Dim Root As String = Path.GetDirectoryName(Fil) & "\" & Path.GetFileNameWithoutExtension(Fil)
-    Dim Tiles As List(Of String) = Directory.GetFiles("/").Where(Function(f) f.StartsWith("/" & Root.TrimStart("/"c) & " (R")).ToList
+    Dim Tiles As List(Of String) = Directory.GetFiles(Path.GetDirectoryName(Fil), Path.GetFileNameWithoutExtension(Fil) & " (R*").ToList
     Assert.Equal(4, Tiles.Count)
     Dim Tile As String = Tiles.Single(Function(f) f.EndsWith("(R01-C02).png"))
-    ' Read and removed by their literal names (GDI+ and libc, which MONO_IOMAP leaves alone).
     Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Tile)
     Assert.Equal(3, CInt(Bmp.Width))
     Assert.Equal(4, CInt(Bmp.Height))
     Assert.Equal(-16776961, CInt(Bmp.GetPixel(0, 0).ToArgb))
     Bmp.Dispose()
-    Tiles.ForEach(Sub(f) unlink(f))
+    Tiles.ForEach(AddressOf File.Delete)
   End Sub
 
   ''' <summary>ImgJoiMul: the grid's pictures are joined into one, each row as tall and each column as wide as its largest picture.</summary>

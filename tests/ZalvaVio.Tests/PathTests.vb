@@ -322,13 +322,14 @@ Public Class PathTests
     Assert.Contains("DS> No Qualifying Figures Found !!!", Drawing.Feed(Pick & "50" & vbLf & "60" & vbLf, AddressOf PathCmdUtils.SelectBy))
   End Sub
 
-  ''' <summary>PthGrdElv: a circle is refused; Elevations from 0 to 8 along the 3D polyline (50 then 30 long) put its middle vertex at 5.</summary>
+  ''' <summary>PthGrdElv: a circle is refused; Elevations from 0 to 8 along the 3D polyline (50 then 30 long) put its middle vertex at 5; Report lists each segment's grade.</summary>
   <Fact>
   Public Sub GradeSetsElevationsByDistance()
     Dim Dwg As New PathDrawing
     Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.Pl3Id.Handle.ToString & vbLf & "Elevations" & vbLf & vbLf & vbLf & "0" & vbLf & "8" & vbLf, AddressOf PathCmdUtils.Grade)
     Assert.Contains("DS> Selection Error !", Out)
     Assert.Equal({0.0, 5.0, 8.0}, PointsOf(Dwg, Dwg.Pl3Id).Select(Function(P) Math.Round(P.Z, 4)))
+    Assert.Contains("10.0%", Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Report" & vbLf, AddressOf PathCmdUtils.Grade))
   End Sub
 
   ''' <summary>PthDrwOfs: Both draws an offset of the line on each side, 3 away in plan and 1 up.</summary>

@@ -161,9 +161,8 @@ Public Class PdfTests
 
   ''' <summary>
   ''' ImgPdfImp: the file's images of at least the minimum pixel count are listed with their page and
-  ''' name; OK without a chosen row says so, and a cancelled pick brings the dialog back with nothing
-  ''' placed. (Placing writes the PNG by Bitmap.Save with a "\" path, which Mono's native image
-  ''' writer takes as part of the file name: MONO_IOMAP does not reach it.)
+  ''' name; OK without a chosen row says so, a cancelled pick brings the dialog back with nothing
+  ''' placed, and a point places the chosen image, written as a PNG beside the PDF.
   ''' </summary>
   <Fact>
   Public Sub ImageImportListsImagesOfMinimumSize()
@@ -182,8 +181,12 @@ Public Class PdfTests
       WrkGrd.CurrentCell = WrkGrd(2, 0)
       Drawing.Feed("*cancel*" & vbLf, Sub() Handler(Frm, "Accept_Click"))
       Assert.True(Frm.Visible)
+      Assert.Empty(ModelObjects(Dwg).OfType(Of RasterImage))
+      File.Delete(Path.Combine(WrkDir, "pics-1-Im1.png"))
+      Drawing.Feed("1,2" & vbLf, Sub() Handler(Frm, "Accept_Click"))
     End Using
-    Assert.Empty(ModelObjects(Dwg).OfType(Of RasterImage))
+    Assert.Single(ModelObjects(Dwg).OfType(Of RasterImage))
+    Assert.True(File.Exists(Path.Combine(WrkDir, "pics-1-Im1.png")))
   End Sub
 
   ''' <summary>Adds blocks to the drawing, each with the attribute tags given, and one reference to each; returns the references' handles.</summary>
