@@ -223,6 +223,11 @@ Public Class ImgBindSng
         GenRegistry.RegPutValue("ZalvaVio", ObjKey, "ColTol", Me.ColTol.Text)
         GenRegistry.RegPutValue("ZalvaVio", ObjKey, "InsTog", Me.InsTog.Checked)
         GenRegistry.RegPutValue("ZalvaVio", ObjKey, "OptMth", Me.OptMth.SelectedIndex)
+    End Sub
+
+    ' The image goes with the form, not at its closing: under Mono the form closes before OK's Click runs.
+    Private Sub MainForm_Disposed(sender As Object, e As EventArgs) _
+    Handles Me.Disposed
         If WrkBmp IsNot Nothing Then WrkBmp.Dispose()
     End Sub
 

@@ -22,17 +22,20 @@ Public Class ImgTests
     End Using
   End Function
 
-  ''' <summary>ImgBndBlk: the picture becomes a block of pixel squares; a run of equal pixels, two rows deep, is one scaled square.</summary>
+  ''' <summary>ImgBndBlk: the picture becomes a block of pixel squares (OK clicked in the dialog shown as the command shows it); a run of equal pixels, two rows deep, is one scaled square.</summary>
   <Fact>
   Public Sub BindSingleMakesBlockOfMergedPixels()
     Dim Dwg As New Drawing
     Dim Frm As Object = Drawing.Dialog("ImgBindSng")
-    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Drawing.Ctl(Frm, "OptMth").SelectedIndex = 0
-    Drawing.Ctl(Frm, "ColTol").SelectedIndex = 0
-    Drawing.Run(Frm, "ViewLoad", ImageFile("RRB", "RRW"))
-    Drawing.Ctl(Frm, "BlkFld").Text = "Pix"
-    Dim Out As String = Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
+    System.Windows.Forms.Clipboard.Clear() 'the dialog opens on a picture of the clipboard where there is one
+    Dim Out As String = Drawing.Feed("", Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(Frm),
+                                                                  Sub(Dlg)
+                                                                    Drawing.Ctl(Dlg, "OptMth").SelectedIndex = 0
+                                                                    Drawing.Ctl(Dlg, "ColTol").SelectedIndex = 0
+                                                                    Drawing.Run(Dlg, "ViewLoad", ImageFile("RRB", "RRW"))
+                                                                    Drawing.Ctl(Dlg, "BlkFld").Text = "Pix"
+                                                                    Drawing.Ctl(Dlg, "Accept").PerformClick()
+                                                                  End Sub))
     Frm.Dispose()
     Assert.Contains("Block Complete: 2 Objects", Out)
     Dim Refs As List(Of BlockReference) = BlockRefs(Dwg, "Pix")
