@@ -757,21 +757,21 @@ Public Class BlkTests
     Dim CsvFil As String = Path.Combine(Scratch(), "imp.csv")
     File.WriteAllLines(CsvFil, {".Handle,.INSPTX,.INSPTY,.INSPTZ,DESC", "'" & Dwg.Ref2.Handle.ToString & ",30,40,0,imported"})
     DotNetSupp.GenDataTable.CsvHdr = True ' as BlkDatExp sets it when it writes the header line
-    Try
-      Drawing.AnswerFiles({CsvFil}, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
-    Finally
-      DotNetSupp.GenDataTable.CsvHdr = False
-    End Try
-    Assert.Equal("imported", Dwg.Atts(Dwg.Ref2)("DESC"))
-    Assert.Equal(New Point3d(30, 40, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
-    Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
     Dim KeyFil As String = Path.Combine(Path.GetDirectoryName(CsvFil), "key.csv")
     File.WriteAllLines(KeyFil, {"KEY,.BLOCKNAME,DESC", "A1,TAG,keyed"})
     Dim PickKey As Action(Of Form) = Sub(Dlg)
                                        Drawing.Ctl(Dlg, "LstBox").SelectedItem = "KEY"
                                        Dlg.DialogResult = DialogResult.OK
                                      End Sub
-    Drawing.AnswerFiles({KeyFil}, Sub() Drawing.WithDialog(Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport), PickKey, "GenSelectCls"))
+    Try
+      Drawing.AnswerFiles({CsvFil}, Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport))
+      Assert.Equal("imported", Dwg.Atts(Dwg.Ref2)("DESC"))
+      Assert.Equal(New Point3d(30, 40, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
+      Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
+      Drawing.AnswerFiles({KeyFil}, Sub() Drawing.WithDialog(Sub() Drawing.Feed("", AddressOf BlkCmdUtils.DataImport), PickKey, "GenSelectCls"))
+    Finally
+      DotNetSupp.GenDataTable.CsvHdr = False
+    End Try
     Assert.Equal("keyed", Dwg.Atts(Dwg.Ref1)("DESC"))
     Assert.Equal(2, Dwg.All(Of BlockReference).Count)
   End Sub
