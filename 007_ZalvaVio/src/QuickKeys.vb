@@ -348,7 +348,12 @@ Public Class QuickKeys
             If markedOnly Then
                 types = New Type() {}
             Else
-                types = asm.GetExportedTypes()
+                Try
+                    types = asm.GetExportedTypes()
+                Catch ex As Reflection.ReflectionTypeLoadException
+                    ' The types that load are listed (ImgCharExtract needs WPF, which isn't everywhere).
+                    types = ex.Types.Where(Function(x) x IsNot Nothing).ToArray
+                End Try
             End If
         End If
         For Each t As Type In types

@@ -11,7 +11,7 @@ Namespace CadHost
 
   Partial Public NotInheritable Class Host
     Private Shared ReadOnly _hostCommands As New Dictionary(Of String, Action(Of Document, Queue(Of String)))(StringComparer.OrdinalIgnoreCase) From {
-      {"REGENALL", AddressOf RegenAll}, {"PURGE", AddressOf Purge}, {"ZOOM", AddressOf Zoom}}
+      {"REGENALL", AddressOf RegenAll}, {"PURGE", AddressOf Purge}, {"ZOOM", AddressOf Zoom}, {"INSERT", AddressOf Insert}}
 
     ''' <summary>Runs a command line of one of the host's own commands; False when its first word names none.</summary>
     Friend Shared Function RunHostCommand(doc As Document, line As String) As Boolean

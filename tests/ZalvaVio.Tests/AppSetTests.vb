@@ -145,7 +145,8 @@ Public Class AppSetTests
     End Using
   End Sub
 
-  ''' <summary>GenQuiKey: the aliases load from quiksrc.dat; OK keeps them in quikusr.dat and writes quikrun.lsp, where a
+  ''' <summary>GenQuiKey, in a session where the host has loaded the plug-in (here its look at ImgCharExtract fails: no WPF):
+  ''' the aliases load from the shipped quiksrc.dat; OK keeps them (and one added) in quikusr.dat and writes quikrun.lsp, where a
   ''' plug-in command (found by its CommandMethod attribute) is run as a command and any other as a lisp call; then loads it.</summary>
   <Fact>
   Public Sub GenQuiKeyListsAndWritesAliases()
@@ -153,17 +154,19 @@ Public Class AppSetTests
     Dim Src As String = Path.Combine(DllDir, "quiksrc.dat"), Usr As String = Path.Combine(DllDir, "quikusr.dat"), Lsp As String = Path.Combine(DllDir, "quikrun.lsp")
     Kept({Src, Usr, Lsp}, Sub()
                             File.Delete(Usr)
-                            File.WriteAllLines(Src, {"2", "ZS", "ScaleXYZ", "Scale by axes", "ML", "MOVE L", "Move last"})
+                            File.WriteAllBytes(Src, File.ReadAllBytes(Path.Combine(Drawing.PlgDir, "quiksrc.dat"))) 'the shipped list, beside the plug-in as loaded (xunit's shadow copy)
+                            DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True)
+                            Drawing.Feed("", Sub() CadHost.Host.LoadExtension(GetType(QuickKeys).Assembly.Location))
                             Dim Out As String = Drawing.Feed("", Sub()
                                                                   Using Frm As New QuickKeys
-                                                                    Frm.Show()
+                                                                    Assert.Equal("", Drawing.MessageOf(AddressOf Frm.Show))
                                                                     Assert.Contains("quiksrc.dat", Frm.Text)
-                                                                    Assert.Equal(2, Ctl(Of DataGridView)(Frm, "PrcGrd").RowCount)
+                                                                    Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("ML", "MOVE L", "Move last")
                                                                     Ctl(Of Button)(Frm, "Accept").PerformClick()
                                                                   End Using
                                                                   CadHost.Host.Execute("(princ)")
                                                                 End Sub)
-                            Assert.Equal({"2", "ZS", "ScaleXYZ", "Scale by axes", "ML", "MOVE L", "Move last"}, File.ReadAllLines(Usr))
+                            Assert.Equal(File.ReadAllLines(Src).Skip(1).Concat({"ML", "MOVE L", "Move last"}), File.ReadAllLines(Usr).Skip(1))
                             Dim Run As String = File.ReadAllText(Lsp).Replace(vbCr, "")
                             Assert.Contains("(defun C:ZS ()" & vbLf & "  (command ""ScaleXYZ"")", Run)
                             Assert.Contains("(defun C:ML ()" & vbLf & "  (c:MOVE L)", Run)

@@ -312,23 +312,41 @@ Public Class BlkTests
     End Using
   End Sub
 
-  ''' <summary>BlkInsPts: the dialog lists the drawings of the Data folder beside the plug-in; OK sets DiaRes to the one chosen, OK with none chosen leaves it empty.</summary>
+  ''' <summary>BlkInsPts: the dialog lists the drawings shipped in the Data folder beside the plug-in (the point block PntCross among them); OK sets DiaRes to the one chosen.</summary>
   <Fact>
   Public Sub PointsDialogChoosesADataDrawing()
-    Dim DatDir As String = Path.Combine(Path.GetDirectoryName(GetType(BlkPoints).Assembly.Location), "Data")
-    IO.Directory.CreateDirectory(DatDir)
-    File.WriteAllText(Path.Combine(DatDir, "PT1.dwg"), "")
-    File.WriteAllText(Path.Combine(DatDir, "PT2.dwg"), "")
+    Dim Dwg As New Drawing
+    Dim PntFil As String = Path.Combine(Path.GetDirectoryName(GetType(BlkPoints).Assembly.Location), "Data", "PntCross.dwg"), Had As Boolean = File.Exists(PntFil)
+    IO.Directory.CreateDirectory(Path.GetDirectoryName(PntFil))
+    File.WriteAllBytes(PntFil, File.ReadAllBytes(Path.Combine(Drawing.PlgDir, "Data", "PntCross.dwg"))) 'the shipped block, beside the plug-in as loaded (xunit's shadow copy)
     Using Frm As New BlkPoints
       Frm.Show()
       Dim Lst As ListBox = Ctl(Of ListBox)(Frm, "BlkLst")
-      Assert.Equal({"PT1", "PT2"}, Lst.Items.Cast(Of String).ToArray)
-      Lst.SelectedIndex = 1
+      Lst.SelectedIndex = Lst.Items.IndexOf("PntCross")
       Frm.Accept.PerformClick()
       Assert.Equal(DialogResult.OK, Frm.DialogResult)
     End Using
-    Assert.Equal("PT2", AppSupport.DiaRes)
-    File.Delete(Path.Combine(DatDir, "PT1.dwg")) : File.Delete(Path.Combine(DatDir, "PT2.dwg"))
+    Assert.Equal("PntCross", AppSupport.DiaRes)
+    If Not Had Then File.Delete(PntFil)
+  End Sub
+
+  ''' <summary>BlkStpIns: what it queues, "_-Insert" with the shipped Data\InfoBlok.dwg and "_S 1.0", run by the host after it, the
+  ''' user giving the insertion point and rotation: the block InfoBlok (a frame and its text) is inserted there.</summary>
+  <Fact>
+  Public Sub StampInsertsTheInfoBlock()
+    Dim Dwg As New Drawing
+    Dim BlkPth As String = Drawing.PlgDir + "\Data\InfoBlok.dwg"
+    Drawing.Queued(Sub() Dwg.Doc.SendStringToExecute("_-Insert" + vbCr + BlkPth + vbCr + "_S 1.0" + vbCr, False, True, True), "5,5" & vbLf & "90" & vbLf)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Dim Ref As BlockReference = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of BlockReference).Single
+      Assert.Equal("InfoBlok", Ref.Name)
+      Assert.Equal(New Point3d(5, 5, 0), Ref.Position)
+      Assert.Equal(Math.PI / 2, Ref.Rotation, 9)
+      Assert.Equal(1.0, Ref.ScaleFactors.X)
+      Dim Blk As BlockTableRecord = Tr.GetObject(Ref.BlockTableRecord, OpenMode.ForRead)
+      Assert.Equal({"Polyline", "DBText"}, Blk.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead).GetType.Name))
+    End Using
   End Sub
 
   ''' <summary>BlkRedPro: each row's drawing becomes its block's definition; with Sync the inserts get its attributes, keeping the texts of tags they had; a missing drawing is named.</summary>

@@ -244,9 +244,9 @@ Public Class Drawing
     Next
   End Sub
 
-  ''' <summary>Runs what the palette buttons queued on the command line (as the host does after the current command) and returns the echo.</summary>
-  Public Shared Function Queued(Act As Action) As String
-    Return Feed("", Sub()
+  ''' <summary>Runs what the palette buttons queued on the command line (as the host does after the current command), its prompts answered by the lines given, and returns the echo.</summary>
+  Public Shared Function Queued(Act As Action, Optional Answers As String = "") As String
+    Return Feed(Answers, Sub()
                       Act()
                       CadHost.Host.Execute("_.REDRAW")
                     End Sub)
