@@ -40,7 +40,7 @@ Namespace CadHost
         ans = psr.StringResult
       End If
       Dim name As String = IO.Path.GetFileNameWithoutExtension(ans.Replace("\"c, "/"c))
-      Dim btrId As ObjectId = ObjectId.Null
+      Dim btrId As ObjectId
       Dim bt As BlockTable = CType(db.RawObject(db.BlockTableId), BlockTable)
       If bt.Has(name) Then
         btrId = bt(name)
