@@ -20,5 +20,9 @@ Public Module GenRegistry
     Public Sub RegPutValue(ByVal RegApp As String, ByVal RegGrp As Object, ByVal RegKey As Object, ByVal SetVal As Object)
         Dim KeyNam As String = RegBas & RegApp & "\" & CStr(RegGrp)
         Microsoft.Win32.Registry.SetValue(KeyNam, CStr(RegKey), SetVal)
+        ' Stored at once, as the Windows registry does (Mono's writes its file some seconds later), so that a program started now reads it.
+        Using Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\AlreMex\" & RegApp & "\" & CStr(RegGrp))
+            Key.Flush()
+        End Using
     End Sub
 End Module
