@@ -388,11 +388,11 @@ Public Module AnnCmdUtils
             If textList.Count > 0 Then
                 Dim stg As New System.Text.StringBuilder(10000)
                 For Each ln As String In textList
-                    ' Every entry, including the last, ends with CRLF. HandlePaste
-                    ' splits on the CR of that pair.
+                    ' Every entry ends with CRLF, which is cut from the last below, so that
+                    ' HandlePaste, splitting on the CR of that pair, adds no break to the last value.
                     stg.Append(ln & vbCrLf)
                 Next
-                Dim strTxt As String = stg.ToString
+                Dim strTxt As String = stg.ToString(0, stg.Length - 2)
                 My.Computer.Clipboard.SetText(strTxt)
             End If
             ' This figure is textList.Count, which holds two entries per copied object.

@@ -392,16 +392,18 @@ Public Class AnnTests
     End Using
   End Sub
 
-  ''' <summary>AnnHndCpy: each text goes to the clipboard under its handle.</summary>
+  ''' <summary>AnnHndCpy: each text goes to the clipboard under its handle, and AnnHndPst gives each back as it was.</summary>
   <Fact>
   Public Sub HandleCopyPutsTextsOnClipboard()
     Dim Dwg As New AnnDrawing
     Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
     Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
-    ' One entry a line, each ended by CRLF, as HandlePaste splits them.
+    ' One entry a line, joined by CRLF (none after the last), as HandlePaste splits them.
     Dim Nl As String = vbCrLf
-    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & Nl & "ABC" & Nl & "*" & Dwg.MtextId.Handle.Value & "*" & Nl & "two Words" & Nl,
+    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & Nl & "ABC" & Nl & "*" & Dwg.MtextId.Handle.Value & "*" & Nl & "two Words",
                  System.Windows.Forms.Clipboard.GetText)
+    Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
+    Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
   ''' <summary>AnnHndPst: the clipboard's texts go back to the objects of their handles; an unknown handle is counted as an error; an empty clipboard says so.</summary>
