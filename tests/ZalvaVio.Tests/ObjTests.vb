@@ -322,7 +322,6 @@ Public Class ObjDialogTests
     Dim Dwg As New Drawing
     Dim XlsFil As String = IO.Path.Combine(IO.Path.GetTempPath, "ObjDatMgr" & Guid.NewGuid.ToString("N") & ".xlsx")
     Using Frm As New ObjDataEdit, Pal As New System.Windows.Forms.Form
-      ' Mono's AppActivate looks for an open form of the caption: the palette's window stands in for the host's.
       Pal.Text = SupExtEditor.Caption(Dwg.Doc.Editor)
       Pal.Controls.Add(Frm)
       Pal.Show()
