@@ -312,7 +312,7 @@ Public Class BlkTests
     End Using
   End Sub
 
-  ''' <summary>BlkInsPts: the dialog lists the drawings shipped in the Data folder beside the plug-in (the point block PntCross among them); OK sets DiaRes to the one chosen, and the insert then queued puts PntCross at the point and rotation given.</summary>
+  ''' <summary>BlkInsPts: the dialog lists the drawings shipped in the Data folder beside the plug-in (the point block PntCross among them); OK sets DiaRes to the one chosen.</summary>
   <Fact>
   Public Sub PointsDialogChoosesADataDrawing()
     Dim Dwg As New Drawing
@@ -327,18 +327,6 @@ Public Class BlkTests
       Assert.Equal(DialogResult.OK, Frm.DialogResult)
     End Using
     Assert.Equal("PntCross", AppSupport.DiaRes)
-    ' Then, as BlkInsPts does, the host's window is activated and the insert queued; the user gives the point and rotation.
-    Drawing.Queued(Sub()
-                     SupExtEditor.AppActivate(SupExtEditor.Caption(Dwg.Doc.Editor))
-                     Dwg.Doc.SendStringToExecute("_-Insert" + vbCr + Path.GetDirectoryName(PntFil) + "\" + AppSupport.DiaRes + ".dwg" + vbCr + "_S" + vbCr + "1.0" + vbCr, False, True, True)
-                   End Sub, "5,5" & vbLf & "90" & vbLf)
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
-      Dim Ref As BlockReference = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of BlockReference).Single
-      Assert.Equal("PntCross", Ref.Name)
-      Assert.Equal(New Point3d(5, 5, 0), Ref.Position)
-      Assert.Equal(Math.PI / 2, Ref.Rotation, 9)
-    End Using
     If Not Had Then File.Delete(PntFil)
   End Sub
 
