@@ -441,12 +441,18 @@ Public Class AnnTests
     End Using
   End Sub
 
-  ''' <summary>AnnRedAlo: the command speaks through System.Speech (Windows only): under Mono it stops before its first prompt.</summary>
+  ''' <summary>AnnRedAlo: the picked text is what gets said (on standard output, the speech stand-in's).</summary>
   <Fact>
-  Public Sub ReadAloudNeedsWindowsSpeech()
+  Public Sub ReadAloudSaysPickedText()
     Dim Dwg As New AnnDrawing
-    Dim Ex As FileNotFoundException = Assert.Throws(Of FileNotFoundException)(Sub() Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ReadAloud))
-    Assert.Contains("System.Speech", Ex.Message)
+    Assert.EndsWith(vbLf & "ABC" & Environment.NewLine, Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ReadAloud))
+  End Sub
+
+  ''' <summary>AnnRedAlo: a line picked is no annotation.</summary>
+  <Fact>
+  Public Sub ReadAloudRefusesLine()
+    Dim Dwg As New AnnDrawing
+    Assert.Contains("does not appear to be an annotation", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf AnnCmdUtils.ReadAloud))
   End Sub
 
   ''' <summary>Clicks the dialog's button (the dialog shown, as the command shows it) with the command line answered by the lines given.</summary>
