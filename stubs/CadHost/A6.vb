@@ -1,7 +1,8 @@
 ' The CAD host stand-in (not the real host): the members that the plug-in's block and attribute
 ' files (Blk*, Att*, BlockRedefine) call, doing their work on the stand-in's in-memory drawing.
-' The stand-in has no dynamic (parametric) blocks: a reference is never dynamic, its dynamic
-' definition is its own block and its list of dynamic properties is empty.
+' Dynamic blocks, plainly (no parametric engine): a definition can be marked dynamic, and a reference
+' that stands on an anonymous *U block (its current geometry) names its dynamic definition and keeps
+' its named properties with their values; all of it is saved in the drawing file.
 Imports Teigha.Geometry
 Imports Bricscad.ApplicationServices
 Imports Teigha.DatabaseServices
@@ -30,24 +31,33 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class BlockReference
+    ''' <summary>The dynamic definition that the reference stands for (on its anonymous *U block, or its own block); Null when it is not dynamic.</summary>
+    Friend _DynBlock As ObjectId
+    Friend _DynProps As New List(Of DynamicBlockReferenceProperty)
     Public ReadOnly Property IsDynamicBlock As Boolean
       Get
-        Return False
+        Return Not _DynBlock.IsNull
       End Get
     End Property
-    Public ReadOnly Property DynamicBlockTableRecord As ObjectId
+    ''' <summary>The dynamic definition; the reference's own block when it is not dynamic.</summary>
+    Public Property DynamicBlockTableRecord As ObjectId
       Get
-        Return BlockTableRecord
+        Return If(_DynBlock.IsNull, BlockTableRecord, _DynBlock)
       End Get
+      Set(value As ObjectId)
+        _DynBlock = value
+      End Set
     End Property
+    ''' <summary>The reference's dynamic properties (name and value), kept with it.</summary>
     Public ReadOnly Property DynamicBlockReferencePropertyCollection As DynamicBlockReferencePropertyCollection
       Get
-        Return New DynamicBlockReferencePropertyCollection
+        Return New DynamicBlockReferencePropertyCollection(_DynProps)
       End Get
     End Property
-    ''' <summary>A reference that is not dynamic is static already.</summary>
+    ''' <summary>Makes a dynamic reference static: it keeps its block (its current geometry) and no longer refers to its dynamic definition; one that is not dynamic throws.</summary>
     Public Sub ConvertToStaticBlock()
       If Not IsDynamicBlock Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
+      _DynBlock = ObjectId.Null : _DynProps.Clear()
     End Sub
   End Class
 
@@ -58,14 +68,14 @@ Namespace Teigha.DatabaseServices
 
   Partial Public Class DynamicBlockReferencePropertyCollection
     Inherits System.Collections.ObjectModel.Collection(Of DynamicBlockReferenceProperty)
+    Friend Sub New(list As List(Of DynamicBlockReferenceProperty))
+      MyBase.New(list)
+    End Sub
   End Class
 
   Partial Public Class BlockTableRecord
-    Public ReadOnly Property IsDynamicBlock As Boolean
-      Get
-        Return False
-      End Get
-    End Property
+    ''' <summary>Marks a dynamic (parametric) definition; the stand-in keeps the mark only.</summary>
+    Public Property IsDynamicBlock As Boolean
     ''' <summary>Moves the entities into this block: their former block no longer holds them.</summary>
     Public Sub AssumeOwnershipOf(entitiesToMove As ObjectIdCollection)
       For Each id As ObjectId In entitiesToMove

@@ -4,7 +4,8 @@
 '   OBJECT <handle hex> <type full name>
 '   <field> <value>            (a list field repeats "<field>[] <value>" per item)
 '   END
-' Values: numbers invariant, points "x,y,z", ids by handle, strings with \\ \n \r \t escaped.
+' Values: numbers invariant, points "x,y,z", ids by handle, strings with \\ \n \r \t escaped; a dynamic
+' property "<name><tab><value's type full name> <value>".
 Imports System.IO
 Imports System.Reflection
 Imports System.Globalization
@@ -145,6 +146,9 @@ Namespace Teigha.DatabaseServices
           Dim tv As TypedValue = v
           If tv.Value Is Nothing Then Return tv.TypeCode & " -"
           Return tv.TypeCode & " " & tv.Value.GetType.FullName & " " & Encode(tv.Value)
+        Case TypeOf v Is DynamicBlockReferenceProperty
+          Dim dp As DynamicBlockReferenceProperty = v
+          Return Esc(dp.PropertyName) & vbTab & dp.Value.GetType.FullName & " " & Encode(dp.Value)
         Case Else
           Throw New NotSupportedException("The stand-in's drawing file does not hold a " & v.GetType.FullName)
       End Select
@@ -167,6 +171,11 @@ Namespace Teigha.DatabaseServices
         Dim p() As String = s.Split(New Char() {" "c}, 3)
         If p(1) = "-" Then Return New TypedValue(CShort(p(0)))
         Return New TypedValue(CShort(p(0)), Decode(Type.GetType(p(1), True), p(2), db))
+      End If
+      If t Is GetType(DynamicBlockReferenceProperty) Then
+        Dim p() As String = s.Split(New Char() {CChar(vbTab)}, 2)
+        Dim v() As String = p(1).Split(New Char() {" "c}, 2)
+        Return New DynamicBlockReferenceProperty With {.PropertyName = Unesc(p(0)), .Value = Decode(Type.GetType(v(0), True), v(1), db)}
       End If
       Return Convert.ChangeType(s, t, CultureInfo.InvariantCulture)
     End Function

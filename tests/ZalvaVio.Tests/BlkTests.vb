@@ -755,8 +755,8 @@ Public Class BlkTests
   End Sub
 
   ''' <summary>
-  ''' BlkDynSta, BlkVisStd: only a dynamic insert is changed; the stand-in has no dynamic blocks, so
-  ''' the picked inserts (the line filtered out, or refused when picked) keep their block.
+  ''' BlkDynSta, BlkVisStd: only a dynamic insert is changed; the picked inserts, which are not
+  ''' dynamic (the line filtered out, or refused when picked), keep their block.
   ''' </summary>
   <Fact>
   Public Sub StaticInsertsStayAsTheyAre()
@@ -766,6 +766,87 @@ Public Class BlkTests
     Assert.Contains("Select only INSERT objects !!!", Out)
     Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref1).Name)
     Assert.Equal("TAG", Dwg.Open(Of BlockReference)(Dwg.Ref2).Name)
+  End Sub
+
+  ''' <summary>The block test drawing with a dynamic block Door and two dynamic inserts of it, each on its anonymous block (a line): Dyn(0) at (0,100) Open and 900 wide, Dyn(1) at (0,200) Closed and 1000 wide.</summary>
+  Private Class DynDrawing
+    Inherits BlkDrawing
+    Public Dyn(1) As ObjectId
+    Public Sub New()
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        Dim Bt As BlockTable = Tr.GetObject(Doc.Database.BlockTableId, OpenMode.ForWrite)
+        Dim Ms As BlockTableRecord = Tr.GetObject(Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+        Dim Def As New BlockTableRecord With {.Name = "Door", .IsDynamicBlock = True}
+        Bt.Add(Def) : Tr.AddNewlyCreatedDBObject(Def, True)
+        Dim States() As String = {"Open", "Closed"}, Widths() As Double = {900, 1000}
+        For i As Integer = 0 To 1
+          Dim Ano As New BlockTableRecord With {.Name = "*U" & (i + 1)}
+          Bt.Add(Ano) : Tr.AddNewlyCreatedDBObject(Ano, True)
+          Ano.AppendEntity(New Line(Point3d.Origin, New Point3d(Widths(i), 0, 0)))
+          Dim Ref As New BlockReference(New Point3d(0, 100 * (i + 1), 0), Ano.ObjectId) With {.DynamicBlockTableRecord = Def.ObjectId}
+          Ref.DynamicBlockReferencePropertyCollection.Add(New DynamicBlockReferenceProperty With {.PropertyName = "Visibility", .Value = States(i)})
+          Ref.DynamicBlockReferencePropertyCollection.Add(New DynamicBlockReferenceProperty With {.PropertyName = "Width", .Value = Widths(i)})
+          Dyn(i) = Ms.AppendEntity(Ref)
+        Next
+        Tr.Commit()
+      End Using
+    End Sub
+  End Class
+
+  ''' <summary>BlkVisStd: the picked dynamic insert becomes an insert of a new block named after its Visibility state (the name offered), holding its geometry.</summary>
+  <Fact>
+  Public Sub VisibilityToStandardMakesTheStatesBlock()
+    Dim Dwg As New DynDrawing
+    Drawing.AnswerWindows(Scratch(), {Nothing}, Sub() Drawing.Feed(Dwg.Dyn(0).Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynVisToStd))
+    Dim NewRef As BlockReference = Dwg.All(Of BlockReference)().Single(Function(b) b.Name = "DoorOpen")
+    Assert.Equal(New Point3d(0, 100, 0), NewRef.Position)
+    Assert.Equal(900.0, NewRef.GeometricExtents.MaxPoint.X, 6)
+    Assert.True(Dwg.Dyn(0).IsErased)
+  End Sub
+
+  ''' <summary>BlkDynSta: the picked dynamic inserts are made static, each keeping its own geometry.</summary>
+  <Fact>
+  Public Sub DynamicToStaticKeepsEachInsertsGeometry()
+    Dim Dwg As New DynDrawing
+    Drawing.Feed(Dwg.Dyn(0).Handle.ToString & " " & Dwg.Dyn(1).Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynToStatic)
+    Dim Brs = Dwg.Dyn.Select(Function(i) Dwg.Open(Of BlockReference)(i)).ToList
+    Assert.All(Brs, Sub(b) Assert.False(b.IsDynamicBlock))
+    Assert.Equal({900.0, 1000.0}, Brs.Select(Function(b) b.GeometricExtents.MaxPoint.X))
+  End Sub
+
+  ''' <summary>BlkLegGen: the dynamic block is chosen as the blocks inserted are, and its inserts get one row for each Visibility state.</summary>
+  <Fact>
+  Public Sub LegendRowsEachVisibilityState()
+    Dim Dwg As New DynDrawing
+    Drawing.Feed("0,-50" & vbLf, Sub()
+                                   Using Frm As New BlkLegend
+                                     Frm.Show()
+                                     Ctl(Of CheckBox)(Frm, "FldNam").Checked = True
+                                     Ctl(Of CheckBox)(Frm, "FldCnt").Checked = True
+                                     Ctl(Of CheckBox)(Frm, "FldSym").Checked = False
+                                     Ctl(Of CheckBox)(Frm, "FldDes").Checked = False
+                                     Frm.Accept.PerformClick()
+                                   End Using
+                                 End Sub)
+    Dim Tbl As Table = Dwg.All(Of Table)().Single
+    Dim Cells = Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
+    Assert.Contains("Door (Open)", Cells)
+    Assert.Contains("Door (Closed)", Cells)
+  End Sub
+
+  ''' <summary>BlkSumRep: dynamic inserts are counted under their dynamic block by the value of the property matched.</summary>
+  <Fact>
+  Public Sub SummaryReportCountsDynamicInsertsByValue()
+    Dim Dwg As New DynDrawing
+    Using Frm As New BlkSumReport
+      Frm.Show()
+      Ctl(Of ToolStripTextBox)(Frm, "PrpMth").Text = "Visibility*,Lookup*"
+      Drawing.Feed(Dwg.Dyn(0).Handle.ToString & " " & Dwg.Dyn(1).Handle.ToString & vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "SelObj").PerformClick())
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+      Assert.Equal({"Door", "Door"}, {Grd.Item("BlkNam", 0).Value, Grd.Item("BlkNam", 1).Value})
+      Assert.Equal({"Closed", "Open"}, {Grd.Item("BlkPrp", 0).Value, Grd.Item("BlkPrp", 1).Value})
+      Assert.Equal({1, 1}, {CInt(Grd.Item("BlkCnt", 0).Value), CInt(Grd.Item("BlkCnt", 1).Value)})
+    End Using
   End Sub
 
   ''' <summary>BlkDatImp: each row of the file chosen goes to the insert of its .Handle, or (without .Handle) to the insert whose attribute of the tag chosen holds the row's value: its place and the attributes of its columns.</summary>

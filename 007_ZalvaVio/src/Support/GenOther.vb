@@ -273,15 +273,14 @@ Public Module GenOther
     Return True
   End Function
 
-  ''' <summary>Points the block reference of the handle from an anonymous (dynamic) copy of a block to the block itself; False when it is no block reference.</summary>
+  ''' <summary>Makes the block reference of the handle static when it is dynamic (it keeps its current geometry); any other is left as it is; False when it is no block reference.</summary>
   Public Function InsertMakeStaticX(ByVal ObjHnd As Long) As Boolean
     Dim CurOid As ObjectId = HndOid(ObjHnd)
     If CurOid.IsNull Then Return False
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim BlkRef As BlockReference = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForWrite), BlockReference)
       If BlkRef Is Nothing Then Return False
-      Dim EffRec As BlockTableRecord = BlockRecByName(ActDbs, SupExtBlockRef.EffectiveName(BlkRef), OpenMode.ForRead)
-      If EffRec IsNot Nothing Then BlkRef.BlockTableRecord = EffRec.ObjectId
+      If BlkRef.IsDynamicBlock Then BlkRef.ConvertToStaticBlock()
       CurTrn.Commit()
     End Using
     Return True

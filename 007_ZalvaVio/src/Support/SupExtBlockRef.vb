@@ -36,9 +36,9 @@ Public NotInheritable Class SupExtBlockRef
     Next
   End Sub
 
-  ''' <summary>The name of the reference's block.</summary>
+  ''' <summary>The name of the reference's block; of its dynamic definition for a dynamic reference (not its anonymous *U block's).</summary>
   Public Shared Function EffectiveName(ByVal BlkRef As BlockReference) As String
-    Return BlkRef.Name
+    Return CType(BlkRef.DynamicBlockTableRecord.GetObject(OpenMode.ForRead), BlockTableRecord).Name
   End Function
 
   ''' <summary>The reference's block objects placed as the reference shows them (in no drawing); with Recurse nested references are broken up too.</summary>
