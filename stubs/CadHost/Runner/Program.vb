@@ -43,6 +43,8 @@ Public Class Session
     Console.Out.WriteLine("Drawing: " & doc.Name)
     ' As a host does, the plug-in's own assemblies (those beside it) load from its folder.
     Dim plgDir As String = IO.Path.GetDirectoryName(IO.Path.GetFullPath(plugin))
+    ' As a host's own folder is, the plug-in's folder is on the search path of the programs that it starts.
+    Environment.SetEnvironmentVariable("PATH", plgDir & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     AddHandler AppDomain.CurrentDomain.AssemblyResolve,
       Function(s, e)
         Dim fil As String = IO.Path.Combine(plgDir, New Reflection.AssemblyName(e.Name).Name & ".dll")
