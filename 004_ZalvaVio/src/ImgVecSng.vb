@@ -37,7 +37,7 @@ Public Class ImgVecSng
             VecPrc.StartInfo.UseShellExecute = False
             VecPrc.StartInfo.CreateNoWindow = True
             VecPrc.StartInfo.Arguments = GenStrings.InQuotes(FilTxt.Text, """") & " " & GenStrings.InQuotes(OutFil, """")
-            VecPrc.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath & "\"
+            VecPrc.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
             VecPrc.StartInfo.FileName = "imagvect.exe"
             VecPrc.Start() : VecPrc.WaitForExit()
         End Using

@@ -1,13 +1,16 @@
 ''' <summary>
-''' The reader of the vector file that the outside vectorizer (imagvect.exe, beside the plug-in)
-''' writes for an image; PdfReader draws what it returns.
+''' The reader of the vector file that the vectorizer (imagvect.exe, beside the plug-in) writes for an
+''' image; ImgVecSng, ImgVecMul and PdfReader draw what it returns into a block.
 ''' </summary>
 Public Module ExtVectorize
     ''' <summary>
-    ''' The objects of the vector file. The vectorizer and the form of its file are not to be had
-    ''' here, so the file is not read.
+    ''' The closed polylines of the vector file, one a line: its corners "x,y" parted by spaces, in
+    ''' pixel units, y up from the image's lower left corner.
     ''' </summary>
     Public Function ReadVectFile(ByVal VctFil As String) As List(Of Object)
-        Throw New NotSupportedException("The vector file of imagvect.exe cannot be read here: " & VctFil)
+        ReadVectFile = New List(Of Object)
+        For Each VctLin As String In IO.File.ReadAllLines(VctFil)
+            ReadVectFile.Add(New GenTypeDef.DsPolylineX With {.VtxPts = VctLin.Split(" "c).Select(AddressOf GenTypeDef.STR2PNT).ToArray, .Closed = True})
+        Next
     End Function
 End Module

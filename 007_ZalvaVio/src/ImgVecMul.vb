@@ -51,8 +51,8 @@ Public Class ImgVecMul
     End Sub
 
     ''' <summary>
-    ''' Traces one image; the vectors, drawn in pixel units, are inserted at the image's corner and
-    ''' scaled back to its drawing size. False when the vectorizer wrote nothing.
+    ''' Traces one image; the vectors, drawn in pixel units, are inserted at the image's lower left
+    ''' corner and scaled back to its drawing size. False when the vectorizer wrote nothing.
     ''' </summary>
     Private Function ImageVectorize(ImgOid As ObjectId) As Boolean
         Dim ImgFil As String, InsObj As New GenTypeDef.DsInsertX
@@ -60,7 +60,7 @@ Public Class ImgVecMul
             Dim RasImg As RasterImage = CurTrn.GetObject(ImgOid, OpenMode.ForRead)
             Dim RasDef As RasterImageDef = CurTrn.GetObject(RasImg.ImageDefId, OpenMode.ForRead)
             ImgFil = RasDef.ActiveFileName
-            InsObj.InsPnt = GenTypeDef.P3D2XYZ(RasImg.Orientation.Origin + RasImg.Orientation.Yaxis)
+            InsObj.InsPnt = GenTypeDef.P3D2XYZ(RasImg.Orientation.Origin)
             InsObj.Scale.X = RasImg.Orientation.Xaxis.Length / RasDef.Size.X
             InsObj.Scale.Y = RasImg.Orientation.Yaxis.Length / RasDef.Size.Y
             InsObj.Scale.Z = (InsObj.Scale.X + InsObj.Scale.Y) / 2.0
@@ -73,7 +73,7 @@ Public Class ImgVecMul
             VecPrc.StartInfo.UseShellExecute = False
             VecPrc.StartInfo.CreateNoWindow = True
             VecPrc.StartInfo.Arguments = GenStrings.InQuotes(ImgFil, """") & " " & GenStrings.InQuotes(OutFil, """")
-            VecPrc.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath & "\"
+            VecPrc.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
             VecPrc.StartInfo.FileName = "imagvect.exe"
             VecPrc.Start() : VecPrc.WaitForExit()
         End Using

@@ -679,7 +679,7 @@ Public Module PdfReader
                                 TesPrc.StartInfo.CreateNoWindow = True
                                 TesPrc.StartInfo.Arguments = GenStrings.InQuotes(DspImg.ImgFil, """") & " " &
                                     GenStrings.InQuotes(OutFil, """")
-                                TesPrc.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath & "\"
+                                TesPrc.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
                                 TesPrc.StartInfo.FileName = "imagvect.exe"
                                 TesPrc.Start() : TesPrc.WaitForExit() 'print returns to StandardOutput
                             End Using
