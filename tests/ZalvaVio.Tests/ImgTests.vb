@@ -569,15 +569,80 @@ Public Class ImgTests
     Frm.Dispose()
   End Sub
 
-  ''' <summary>ImgVecSng: OK wants a picture file; with one, it runs the outside vectorizer, which is not here.</summary>
+  ''' <summary>ImgVecSng: OK wants a picture file.</summary>
   <Fact>
-  Public Sub VectorizeNeedsFileAndVectorizer()
+  Public Sub VectorizeNeedsFile()
     Dim Dwg As New Drawing
     Dim Frm As Object = Drawing.Dialog("ImgVecSng")
     Assert.Equal("Select an image file first!", MsgOf(Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
-    Drawing.Ctl(Frm, "FilTxt").Text = ImageFile("RRB", "RRW")
-    Dim Err As Exception = Assert.Throws(Of TargetInvocationException)(Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
-    Assert.IsType(Of ComponentModel.Win32Exception)(Err.InnerException)
     Frm.Dispose()
+  End Sub
+
+  ''' <summary>Runs the test in a new folder of the temp folder, with the plug-in's folder on the search path as the runner puts it, imagvect.exe beside the plug-in as loaded (xunit's shadow copy); a message shown fails it.</summary>
+  Friend Shared Sub InVectorFolder(Act As Action(Of String))
+    Dim DllDir As String = Path.GetDirectoryName(GetType(ImgVecMul).Assembly.Location)
+    If Not File.Exists(Path.Combine(DllDir, "imagvect.exe")) Then File.Copy(Path.Combine(Drawing.PlgDir, "imagvect.exe"), Path.Combine(DllDir, "imagvect.exe"))
+    Environment.SetEnvironmentVariable("PATH", DllDir & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N"))).FullName
+    Try
+      Assert.Empty(Drawing.AnswerWindows(Dir, {}, Sub() Act(Dir))) 'no message (such as "No vectors were made")
+    Finally
+      Directory.Delete(Dir, True)
+    End Try
+  End Sub
+
+  ''' <summary>A picture of 6 by 4 pixels with a dark bar of 4 by 2 pixels one pixel in from its left, top and bottom.</summary>
+  Private Shared Function BarPicture(Dir As String) As String
+    Return Drawing.PngFile(Path.Combine(Dir, "bar.png"), "      ", " RRRR ", " RRRR ", "      ")
+  End Function
+
+  ''' <summary>The insert's block holds the bar's outline in pixels, y up from the picture's lower left corner: one closed polyline.</summary>
+  Private Shared Sub AssertBarOutline(Dwg As Drawing, Ref As BlockReference)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Btr As BlockTableRecord = Tr.GetObject(Ref.BlockTableRecord, OpenMode.ForRead)
+      Dim Pln As Polyline = (From Id As ObjectId In Btr Select Tr.GetObject(Id, OpenMode.ForRead)).OfType(Of Polyline).Single
+      Assert.True(Pln.Closed)
+      Assert.Equal(8.0, Pln.Area, 6)
+      Assert.Equal({"1,1", "1,3", "5,1", "5,3"}, Enumerable.Range(0, Pln.NumberOfVertices).Select(Function(i) Pln.GetPoint2dAt(i).X & "," & Pln.GetPoint2dAt(i).Y).OrderBy(Function(t) t))
+    End Using
+  End Sub
+
+  ''' <summary>ImgVecSng: the picture's dark region becomes its outline in a block inserted at the dialog's point, scale and rotation (OK clicked in the dialog shown as the command shows it).</summary>
+  <Fact>
+  Public Sub VectorizeInsertsOutlineBlock()
+    InVectorFolder(Sub(Dir)
+                     Dim Dwg As New Drawing
+                     Dim Frm As Object = Drawing.Dialog("ImgVecSng")
+                     Drawing.Feed("", Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(Frm),
+                                                               Sub(Dlg)
+                                                                 Drawing.Ctl(Dlg, "FilTxt").Text = BarPicture(Dir)
+                                                                 Drawing.Ctl(Dlg, "InsHor").Text = "100" : Drawing.Ctl(Dlg, "InsVer").Text = "50"
+                                                                 Drawing.Ctl(Dlg, "InsScl").Text = "2" : Drawing.Ctl(Dlg, "InsRot").Text = "90"
+                                                                 Drawing.Ctl(Dlg, "Accept").PerformClick() : Dlg.Close() 'where a message left it open
+                                                               End Sub))
+                     Frm.Dispose()
+                     Dim Ref As BlockReference = ModelEntities(Of BlockReference)(Dwg).Single
+                     Assert.Equal(New Point3d(100, 50, 0), Ref.Position)
+                     Assert.Equal(New Scale3d(2, 2, 2), Ref.ScaleFactors)
+                     Assert.Equal(Math.PI / 2, Ref.Rotation, 6)
+                     AssertBarOutline(Dwg, Ref)
+                   End Sub)
+  End Sub
+
+  ''' <summary>ImgVecMul: each checked image's dark region becomes its outline in a block over the image, at its lower left corner and scaled to its size.</summary>
+  <Fact>
+  Public Sub VectorizeManyOutlinesEachImage()
+    InVectorFolder(Sub(Dir)
+                     Dim Img = ImageDrawing(BarPicture(Dir), New Point3d(100, 0, 0))
+                     Dim Frm As Object = Drawing.Dialog("ImgVecMul")
+                     Dim Out As String = Drawing.Feed("", Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(Frm),
+                                                                                   Sub(Dlg) Drawing.Ctl(Dlg, "Accept").PerformClick()))
+                     Frm.Dispose()
+                     Assert.Contains("Total of (1) images vectorized", Out)
+                     Dim Ref As BlockReference = ModelEntities(Of BlockReference)(Img.Key).Single
+                     Assert.Equal(New Point3d(100, 0, 0), Ref.Position)
+                     Assert.Equal(New Scale3d(5, 5, 5), Ref.ScaleFactors)
+                     AssertBarOutline(Img.Key, Ref)
+                   End Sub)
   End Sub
 End Class

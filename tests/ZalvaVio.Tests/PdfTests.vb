@@ -334,6 +334,27 @@ Public Class PdfTests
     Assert.Equal(100, Img.Height, 3)
   End Sub
 
+  ''' <summary>With ImgVec each image is traced by the vectorizer and read as an insert of its outlines in pixels, at the image's lower left corner and scaled to its box (this picture is dark all over: its frame).</summary>
+  <Fact>
+  Public Sub VectorizeReplacesImageByOutlines()
+    ImgTests.InVectorFolder(Sub(Dir)
+                              Dim Dwg As New Drawing
+                              Dim PdfFil As String = MakePdf("vector", {"q 100 0 0 100 72 600 cm /Im1 Do Q"}, {10})
+                              Dim Spc As PdfReader.PdfProcSpecs = Specs() : Spc.ImgVec = True
+                              Dim Objs As List(Of Object) = Nothing
+                              Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Spc))
+                              Dim Ins As GenTypeDef.DsInsertX = Objs.OfType(Of GenTypeDef.DsInsertX).Single
+                              Assert.Empty(Objs.OfType(Of GenTypeDef.DsImageX))
+                              Near(72, -192, Ins.InsPnt)
+                              Assert.Equal(10, Ins.Scale.Y, 6)
+                              Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+                                Dim Btr As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)(Ins.BlkNam), OpenMode.ForRead)
+                                Dim Pln As Polyline = Tr.GetObject(Btr.Cast(Of ObjectId).Single, OpenMode.ForRead)
+                                Assert.Equal({"0,0", "0,10", "10,0", "10,10"}, Enumerable.Range(0, Pln.NumberOfVertices).Select(Function(i) Pln.GetPoint2dAt(i).X & "," & Pln.GetPoint2dAt(i).Y).OrderBy(Function(t) t))
+                              End Using
+                            End Sub)
+  End Sub
+
   ''' <summary>A PNG file of one pixel, beside the test PDFs.</summary>
   Private Shared Function MakePng(Name As String) As String
     Dim PngFil As String = Path.Combine(WrkDir, Name & ".png")
