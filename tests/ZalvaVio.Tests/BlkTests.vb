@@ -587,11 +587,17 @@ Public Class BlkTests
   ''' <summary>BlkLegGen: a table of the chosen blocks (name, count) is placed at the point given.</summary>
   <Fact>
   Public Sub LegendTablesTheChosenBlocks()
-    Dim Dwg As New BlkDrawing
+    Dim Cells = LegendCells(New BlkDrawing, True)
+    Assert.Contains("TAG", Cells)
+    Assert.Contains("2", Cells)
+  End Sub
+
+  ''' <summary>The cells of the legend table that BlkLegend places at (0,50) for the drawing's blocks (with PickFirst, the first listed chosen), names and counts.</summary>
+  Private Shared Function LegendCells(Dwg As BlkDrawing, PickFirst As Boolean) As List(Of String)
     Drawing.Feed("0,50" & vbLf, Sub()
                                   Using Frm As New BlkLegend
                                     Frm.Show()
-                                    Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(0, True)
+                                    If PickFirst Then Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(0, True)
                                     Ctl(Of CheckBox)(Frm, "FldNam").Checked = True
                                     Ctl(Of CheckBox)(Frm, "FldCnt").Checked = True
                                     Ctl(Of CheckBox)(Frm, "FldSym").Checked = False
@@ -600,10 +606,8 @@ Public Class BlkTests
                                   End Using
                                 End Sub)
     Dim Tbl As Table = Dwg.All(Of Table)().Single
-    Dim Cells = Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
-    Assert.Contains("TAG", Cells)
-    Assert.Contains("2", Cells)
-  End Sub
+    Return Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
+  End Function
 
   ''' <summary>BlkAttGrd: the picked inserts are rows of their attribute texts; a row edited (marked red) is written back on OK; an empty pick says so.</summary>
   <Fact>
@@ -817,19 +821,7 @@ Public Class BlkTests
   ''' <summary>BlkLegGen: the dynamic block is chosen as the blocks inserted are, and its inserts get one row for each Visibility state.</summary>
   <Fact>
   Public Sub LegendRowsEachVisibilityState()
-    Dim Dwg As New DynDrawing
-    Drawing.Feed("0,-50" & vbLf, Sub()
-                                   Using Frm As New BlkLegend
-                                     Frm.Show()
-                                     Ctl(Of CheckBox)(Frm, "FldNam").Checked = True
-                                     Ctl(Of CheckBox)(Frm, "FldCnt").Checked = True
-                                     Ctl(Of CheckBox)(Frm, "FldSym").Checked = False
-                                     Ctl(Of CheckBox)(Frm, "FldDes").Checked = False
-                                     Frm.Accept.PerformClick()
-                                   End Using
-                                 End Sub)
-    Dim Tbl As Table = Dwg.All(Of Table)().Single
-    Dim Cells = Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
+    Dim Cells = LegendCells(New DynDrawing, False)
     Assert.Contains("Door (Open)", Cells)
     Assert.Contains("Door (Closed)", Cells)
   End Sub
