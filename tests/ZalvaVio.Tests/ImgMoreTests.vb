@@ -123,20 +123,7 @@ Public Class ImgMoreTests
       Objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 " & Siz(0) & " " & Siz(1) & "] >>")
       Kids.Add(Objs.Count & " 0 R")
     Next
-    Objs(1) = "<< /Type /Pages /Kids [" & String.Join(" ", Kids) & "] /Count " & Kids.Count & " >>"
-    Dim Pdf As New Text.StringBuilder("%PDF-1.4" & vbLf), Offsets As New List(Of Integer)
-    For Idx As Integer = 0 To Objs.Count - 1
-      Offsets.Add(Pdf.Length)
-      Pdf.Append(Idx + 1 & " 0 obj" & vbLf & Objs(Idx) & vbLf & "endobj" & vbLf)
-    Next
-    Dim XrfPos As Integer = Pdf.Length
-    Pdf.Append("xref" & vbLf & "0 " & Objs.Count + 1 & vbLf & "0000000000 65535 f " & vbLf)
-    For Each Off As Integer In Offsets
-      Pdf.Append(Off.ToString("0000000000") & " 00000 n " & vbLf)
-    Next
-    Pdf.Append("trailer" & vbLf & "<< /Size " & Objs.Count + 1 & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & XrfPos & vbLf & "%%EOF" & vbLf)
-    File.WriteAllText(Fil, Pdf.ToString)
-    Return Fil
+    Return PdfTests.WritePdf(Objs, Kids, Fil)
   End Function
 
   ''' <summary>ImpPdfUnd: every page of the PDF chosen is placed as an underlay, one row a column here, each column right of the widest page and 1 apart.</summary>

@@ -342,26 +342,6 @@ Public Class ObjDialogTests
     IO.File.Delete(XlsFil)
   End Sub
 
-  ''' <summary>Answers the next modal form of the class named with the result given (a timer that ticks in the form's own loop).</summary>
-  Private Shared Sub Answering(FormName As String, Result As System.Windows.Forms.DialogResult, Act As Action)
-    Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
-    AddHandler Tmr.Tick, Sub(s, e)
-                           For Each Frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
-                             If Frm.GetType.Name = FormName AndAlso Frm.Visible Then
-                               Tmr.Stop()
-                               Frm.DialogResult = Result
-                               Exit For
-                             End If
-                           Next
-                         End Sub
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Dispose()
-    End Try
-  End Sub
-
   ''' <summary>ObjPurExt: after Yes, the external reference (and its insert) and the image definitions are gone; No leaves them.</summary>
   <Fact>
   Public Sub PurgeExternalsDetachesXrefsAndImages()
@@ -377,9 +357,9 @@ Public Class ObjDialogTests
       ImgDicId = Nod.SetAt("ACAD_IMAGE_DICT", New DBDictionary)
       Tr.Commit()
     End Using
-    Answering("MessageBoxForm", System.Windows.Forms.DialogResult.No, AddressOf ObjCmdUtils.PurgeExternals)
+    Drawing.WithDialog(AddressOf ObjCmdUtils.PurgeExternals, Sub(D) D.DialogResult = System.Windows.Forms.DialogResult.No, "MessageBoxForm")
     Assert.False(XrfId.IsErased)
-    Answering("MessageBoxForm", System.Windows.Forms.DialogResult.Yes, AddressOf ObjCmdUtils.PurgeExternals)
+    Drawing.WithDialog(AddressOf ObjCmdUtils.PurgeExternals, Sub(D) D.DialogResult = System.Windows.Forms.DialogResult.Yes, "MessageBoxForm")
     Assert.True(XrfId.IsErased)
     Assert.True(InsId.IsErased)
     Assert.True(ImgDicId.IsErased)

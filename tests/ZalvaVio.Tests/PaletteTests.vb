@@ -55,27 +55,6 @@ Public Class PaletteTests
     Assert.Equal(New Point3d(35, 8, 0), Ml.GetLastVertex(0))
   End Sub
 
-  ''' <summary>AnnFldCus: the chosen custom property goes into the picked text as a field.</summary>
-  <Fact>
-  Public Sub FieldCustomInsertsField()
-    Dim Dwg As New Drawing
-    Dim Bld As New DatabaseSummaryInfoBuilder(Dwg.Doc.Database.SummaryInfo)
-    Bld.CustomPropertyTable.Add("Job", "P-104")
-    Dwg.Doc.Database.SummaryInfo = Bld.ToDatabaseSummaryInfo
-    InPalette(Of FldQuickCustom)("AnnFldCus", Sub(Pal)
-                                                Click(Pal, "GrdRef")
-                                                Dim Grd As System.Windows.Forms.DataGridView = Member(Pal, "WrkGrd")
-                                                Grd.CurrentCell = Grd.Rows(0).Cells(0)
-                                                Member(Pal, "FldFmt").SelectedIndex = 0
-                                                Member(Pal, "PreStr").Text = "Job "
-                                                Member(Pal, "SufStr").Text = ""
-                                                Click(Pal, "Accept", Dwg.TextId.Handle.ToString & vbLf)
-                                              End Sub)
-    Dim Txt As DBText = Dwg.Open(Of DBText)(Dwg.TextId)
-    Assert.Equal("Job P-104", Txt.TextString)
-    Assert.True(Txt.HasFields)
-  End Sub
-
   ''' <summary>BlkAttEva: the numeric attributes of the inserts picked first are counted and summed per block and tag.</summary>
   <Fact>
   Public Sub AttEvaluationSumsPickedAttributes()

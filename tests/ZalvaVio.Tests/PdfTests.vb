@@ -34,6 +34,11 @@ Public Class PdfTests
       Objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 612 792] /Contents " & Objs.Count & " 0 R /Resources << /Font << /F1 3 0 R >> /XObject << " & XObj.ToString & ">> >> >>")
       Kids.Add(Objs.Count & " 0 R")
     Next
+    Return WritePdf(Objs, Kids, Path.Combine(WrkDir, Name & ".pdf"))
+  End Function
+
+  ''' <summary>Writes the PDF of the objects given (the first the catalog, the second set here to the pages of Kids), with its cross-reference table.</summary>
+  Friend Shared Function WritePdf(Objs As List(Of String), Kids As List(Of String), PdfFil As String) As String
     Objs(1) = "<< /Type /Pages /Kids [" & String.Join(" ", Kids) & "] /Count " & Kids.Count & " >>"
     Dim Pdf As New StringBuilder("%PDF-1.4" & vbLf)
     Dim Offsets As New List(Of Integer)
@@ -47,7 +52,6 @@ Public Class PdfTests
       Pdf.Append(Off.ToString("0000000000") & " 00000 n " & vbLf)
     Next
     Pdf.Append("trailer" & vbLf & "<< /Size " & Objs.Count + 1 & " /Root 1 0 R >>" & vbLf & "startxref" & vbLf & XrfPos & vbLf & "%%EOF" & vbLf)
-    Dim PdfFil As String = Path.Combine(WrkDir, Name & ".pdf")
     File.WriteAllBytes(PdfFil, Encoding.GetEncoding(28591).GetBytes(Pdf.ToString))
     Return PdfFil
   End Function

@@ -172,29 +172,6 @@ Public Class TblTests
     Assert.Equal("28", Tbl.Cells(5, 6).TextString)
   End Sub
 
-  ''' <summary>Answers the next modal dialog of the class named: Answer gets the open form (looked for by a timer that ticks in the dialog's own loop).</summary>
-  Private Shared Sub Answering(FormName As String, Answer As Action(Of Object), Act As Action)
-    Dim AppT As Type = Type.GetType("System.Windows.Forms.Application, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
-    Dim Tmr As Object = Activator.CreateInstance(AppT.Assembly.GetType("System.Windows.Forms.Timer"))
-    Tmr.Interval = 100
-    Dim OnTick As EventHandler = Sub(s, e)
-                                   For Each Frm As Object In AppT.GetProperty("OpenForms").GetValue(Nothing)
-                                     If Frm.GetType.Name = FormName AndAlso Frm.Visible Then
-                                       Tmr.Stop()
-                                       Answer(Frm)
-                                       Exit For
-                                     End If
-                                   Next
-                                 End Sub
-    Tmr.GetType.GetEvent("Tick").AddEventHandler(Tmr, OnTick)
-    Tmr.Start()
-    Try
-      Act()
-    Finally
-      Tmr.Stop()
-      Tmr.Dispose()
-    End Try
-  End Sub
   ''' <summary>Picks the item of GenSelectCls's list and closes it with OK.</summary>
   Private Shared Function PickItem(Item As String) As Action(Of Object)
     Return Sub(Frm)
@@ -207,13 +184,13 @@ Public Class TblTests
   <Fact>
   Public Sub StyleScaleScalesHeightsAndMargins()
     Dim Dwg As New TblDrawing
-    Answering("GenSelectCls", PickItem("Standard"), Sub() Drawing.Feed("2" & vbLf, AddressOf TblCmdUtils.StyleScale))
+    Drawing.WithDialog(Sub() Drawing.Feed("2" & vbLf, AddressOf TblCmdUtils.StyleScale), PickItem("Standard"), "GenSelectCls")
     Dim Sty As TableStyle = Dwg.Open(Of Entity)(Dwg.TableId).Database.TransactionManager.StartTransaction.GetObject(Dwg.StyleId, OpenMode.ForRead)
     Assert.Equal(0.36, Sty.TextHeight(RowType.HeaderRow), 6)
     Assert.Equal(0.5, Sty.TextHeight(RowType.TitleRow), 6)
     Assert.Equal(0.12, Sty.HorizontalCellMargin, 6)
     Dim Out As String = ""
-    Answering("GenSelectCls", PickItem("Standard"), Sub() Out = Drawing.Feed("1" & vbLf, AddressOf TblCmdUtils.StyleScale))
+    Drawing.WithDialog(Sub() Out = Drawing.Feed("1" & vbLf, AddressOf TblCmdUtils.StyleScale), PickItem("Standard"), "GenSelectCls")
     Assert.Contains("DS> Scale factor 1.0, nothing to do !!!", Out)
   End Sub
 
@@ -391,7 +368,7 @@ Public Class TblTests
     Dim Dwg As New TblDrawing
     AddTagBlock(Dwg)
     Dim Qty As ObjectId = Add(Dwg, New DBText With {.Position = New Point3d(20, -1.5, 0), .Height = 1, .TextString = "5"})
-    Answering("GenSelectCls", PickItem("TAG"), Sub() Drawing.Feed(vbLf & Dwg.TextId.Handle.ToString & " " & Qty.Handle.ToString & vbLf, AddressOf Conversions.TextToAttMulti))
+    Drawing.WithDialog(Sub() Drawing.Feed(vbLf & Dwg.TextId.Handle.ToString & " " & Qty.Handle.ToString & vbLf, AddressOf Conversions.TextToAttMulti), PickItem("TAG"), "GenSelectCls")
     Dim Ref As BlockReference = Dwg.Open(Of BlockReference)(Dwg.All(Of BlockReference).Except(Dwg.All(Of Table)).Single)
     Dim Atts As Dictionary(Of String, String)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
@@ -463,41 +440,13 @@ Public Class TblTests
 
   ''' <summary>The folder of the test files: the file dialogs open there, so they read no other files.</summary>
   Private Shared ReadOnly FilDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "ZalvaVioA7")).FullName
-  ''' <summary>Answers the file dialog that Act opens with the file named, the dialog opening in the file's folder (its last folder is set for the while).</summary>
-  Private Shared Sub AnsweringFile(FilNam As String, Act As Action)
-    Dim Cfg As Type = Clp.Assembly.GetType("System.Windows.Forms.MWFConfig")
-    Dim Old As Object = Cfg.GetMethod("GetValue", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static, Nothing, {GetType(String), GetType(String)}, Nothing).Invoke(Nothing, {"FileDialog", "LastFolder"})
-    Dim SetVal As MethodInfo = Cfg.GetMethod("SetValue", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static)
-    SetVal.Invoke(Nothing, {"FileDialog", "LastFolder", Path.GetDirectoryName(FilNam)})
-    Try
-      Answering("DialogForm", PickFile(FilNam), Act)
-    Finally
-      If Old IsNot Nothing Then SetVal.Invoke(Nothing, {"FileDialog", "LastFolder", Old})
-    End Try
-  End Sub
-
-  ''' <summary>Answers the next file dialog with the file named and OK, once it has read its folder (its reader thread calls back into the window).</summary>
-  Private Shared Function PickFile(FilNam As String) As Action(Of Object)
-    Return Sub(Frm)
-             Dim AppT As Type = Clp.Assembly.GetType("System.Windows.Forms.Application")
-             For i As Integer = 1 To 10
-               Threading.Thread.Sleep(50)
-               AppT.GetMethod("DoEvents").Invoke(Nothing, Nothing)
-             Next
-             Dim Dlg As Object = Frm.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Frm)
-             Dim Flg As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-             Dlg.GetType.BaseType.GetField("fileNameComboBox", Flg).GetValue(Dlg).Text = FilNam
-             Dlg.GetType.BaseType.GetField("openSaveButton", Flg).GetValue(Dlg).PerformClick()
-           End Sub
-  End Function
-
   ''' <summary>TblExpFil: the picked table's cells are written to the file chosen (comma separated).</summary>
   <Fact>
   Public Sub ExportFileWritesCells()
     Dim Dwg As New TblDrawing
     Dim FilNam As String = Path.Combine(FilDir, "a7export.csv")
     File.Delete(FilNam)
-    AnsweringFile(FilNam, Sub() Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.File)))
+    Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.File)))
     Dim Txt As String = File.ReadAllText(FilNam)
     File.Delete(FilNam)
     Assert.Contains("Bolt,12", Txt)
@@ -511,10 +460,10 @@ Public Class TblTests
     Dim FilNam As String = Path.Combine(FilDir, "a7import.csv")
     File.WriteAllText(FilNam, "Name,Qty" & vbCrLf & "Bolt,12" & vbCrLf & "Nut,3" & vbCrLf)
     Dim Out As String = ""
-    AnsweringFile(FilNam, Sub() Out = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
+    Drawing.AnswerFiles({FilNam}, Sub() Out = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
     Assert.Equal("Name|Qty/Bolt|12/Nut|3", Dwg.Cells(Dwg.All(Of Table).Last))
     File.Move(FilNam, Path.ChangeExtension(FilNam, ".txt"))
-    AnsweringFile(Path.ChangeExtension(FilNam, ".txt"), Sub() Out = Drawing.Feed("", Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
+    Drawing.AnswerFiles({Path.ChangeExtension(FilNam, ".txt")}, Sub() Out = Drawing.Feed("", Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
     File.Delete(Path.ChangeExtension(FilNam, ".txt"))
     Assert.Contains("*** No Table Data Acquired ***", Out)
   End Sub
@@ -528,7 +477,7 @@ Public Class TblTests
     Bmp.Save(FilNam)
     Bmp.Dispose()
     Dim Out As String = ""
-    AnsweringFile(FilNam, Sub() Out = Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf & "51.5,-3.5" & vbLf, AddressOf TblCmdUtils.InsertImage))
+    Drawing.AnswerFiles({FilNam}, Sub() Out = Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf & "51.5,-3.5" & vbLf, AddressOf TblCmdUtils.InsertImage))
     File.Delete(FilNam)
     Assert.Contains("DS> Inserting At Row: 3, Column: 1", Out)
     Dim BlkId As ObjectId = Dwg.Open(Of Table)(Dwg.TableId).BlockTableRecordId(3, 1)
@@ -561,7 +510,7 @@ Public Class TblTests
       Sht.Cell(2, 1).Value = "Bolt" : Sht.Cell(2, 2).Value = "12"
       Wbk.SaveAs(FilNam)
     End Using
-    AnsweringFile(FilNam, Sub() Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.Excel)))
+    Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.Excel)))
     File.Delete(FilNam)
     Assert.Equal("Name|Qty/Bolt|12", Dwg.Cells(Dwg.All(Of Table).Last))
   End Sub
