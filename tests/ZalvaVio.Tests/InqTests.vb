@@ -413,7 +413,7 @@ Public Class InqTests
     End Try
   End Sub
 
-  ''' <summary>ImpGraFil and ImpShpFil read the picked file with LoadFileData (after the file dialog): a CGM polyline (32-bit points) becomes a polyline in the block; an unknown extension is refused.</summary>
+  ''' <summary>ImpGraFil and ImpShpFil read the picked file with LoadFileData (after the file dialog): a CGM polyline (32-bit points) becomes a polyline in the block; an SVG small arc from 0,0 to 2,0 (radius 2) rises to 0.268 only; an unknown extension is refused.</summary>
   <Fact>
   Public Sub LoadFileDataReadsCgmPolyline()
     Dim D As New Drawing
@@ -431,6 +431,10 @@ Public Class InqTests
       Assert.True(LoadFileData(Blk, FilNam))
       Dim Pl As Polyline = Blk.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
       Assert.Equal(New Point2d(100, -50), Pl.GetPoint2dAt(1))
+      File.WriteAllText(Path.ChangeExtension(FilNam, ".svg"), "<svg><path d=""M 0 0 A 2 2 0 0 1 2 0""/></svg>")
+      Assert.True(LoadFileData(Blk, Path.ChangeExtension(FilNam, ".svg")))
+      Dim Arc As Polyline = Blk.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Last
+      Assert.Equal({0.0, 0.268}, {Arc.GeometricExtents.MinPoint.Y, Arc.GeometricExtents.MaxPoint.Y}.Select(Function(Y) Math.Round(Y, 3)))
       Assert.False(LoadFileData(Blk, Path.ChangeExtension(FilNam, ".xyz")))
     End Using
   End Sub

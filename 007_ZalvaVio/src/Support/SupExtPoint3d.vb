@@ -259,9 +259,9 @@ Namespace SupExt
       Return SupExtMath.PntPolar(PartWayTo(Pnt1, Pnt2, Frc), SupExtMath.Azimuth(Pnt1, Pnt2) + 90.0, Dis, Double.MinValue)
     End Function
 
-    ''' <summary>The point Dis from BasPnt at the math angle AngRad (radians, counter-clockwise from +X), same Z.</summary>
-    Public Function PointPolar(ByVal BasPnt As Point3d, ByVal AngRad As Double, ByVal Dis As Double) As Point3d
-      Return New Point3d(BasPnt.X + Dis * Math.Cos(AngRad), BasPnt.Y + Dis * Math.Sin(AngRad), BasPnt.Z)
+    ''' <summary>The point Dis from BasPnt at the azimuth Azi (degrees clockwise from +Y), same Z.</summary>
+    Public Function PointPolar(ByVal BasPnt As Point3d, ByVal Azi As Double, ByVal Dis As Double) As Point3d
+      Return SupExtMath.PntPolar(BasPnt, Azi, Dis, Double.MinValue)
     End Function
 
 
