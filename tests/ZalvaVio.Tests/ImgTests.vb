@@ -177,6 +177,22 @@ Public Class ImgTests
     Assert.Equal(-65536, PixelOf(Img.Key, Img.Value(0), 1, 1))
   End Sub
 
+  ''' <summary>ImgOcrChr's outline option (its dialog needs WPF, which Mono lacks) saves the region as PrcOcr_Click does: the whole 100 x 80 picture, so the OCR's pixel boxes (here a red one at 60..70) stay where they are on the image.</summary>
+  <Fact>
+  Public Sub OcrOutlineRegionKeepsWholePicture()
+    Dim Fil As String = ImageFile(Enumerable.Range(0, 80).Select(Function(y) New String("W"c, 60) & New String(If(y >= 60 AndAlso y <= 70, "R"c, "W"c), 11) & New String("W"c, 29)).ToArray)
+    Dim Dwg As New Drawing, Out As String = Fil & ".ocr.png"
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Img As RasterImage = SupExtBlockRec.AddImage(Ms, SupExtDatabase.ImageLoad(Dwg.Doc.Database, Fil), Point3d.Origin, 100, 80)
+      SupExtRasterRef.SaveRegion(Img, New List(Of Point3d) From {New Point3d(55, 5, 0), New Point3d(75, 5, 0), New Point3d(75, 25, 0), New Point3d(55, 25, 0)}, Out)
+    End Using
+    Dim Bmp As Object = DotNetSupp.GenImage.LoadByStream(Out)
+    Assert.Equal({100, 80}, {Bmp.Width, Bmp.Height})
+    Assert.Equal(-65536, Bmp.GetPixel(65, 65).ToArgb)
+    Bmp.Dispose()
+  End Sub
+
   ''' <summary>ImgDrwObj: selected objects are drawn into the picture; the Delete keyword toggles whether they are erased.</summary>
   <Fact>
   Public Sub DrawObjectsDrawsIntoPicture()

@@ -35,10 +35,10 @@ Public NotInheritable Class SupExtRasterRef
 
   ''' <summary>
   ''' Saves the part of the image's picture inside the drawing outline to the file (its type by the
-  ''' extension): with CutBox only the outline's box of pixels is kept, else the picture keeps its size;
-  ''' pixels outside the outline are white.
+  ''' extension): with CutBox only the outline's box of pixels is kept, else (by default) the picture keeps
+  ''' its size; pixels outside the outline are white.
   ''' </summary>
-  Public Shared Sub SaveRegion(ByVal RasImg As RasterImage, ByVal BndPts As List(Of Point3d), ByVal FilNam As String, Optional ByVal CutBox As Boolean = True)
+  Public Shared Sub SaveRegion(ByVal RasImg As RasterImage, ByVal BndPts As List(Of Point3d), ByVal FilNam As String, Optional ByVal CutBox As Boolean = False)
     Dim ImgDef As RasterImageDef = RasImg.ImageDefId.GetObject(OpenMode.ForRead)
     Dim PixPts() As Point = PixelCoords(RasImg, BndPts).ToArray
     ' Read and written through streams: Mono maps a Windows path (\ separators) for streams, not for GDI+ file calls.
