@@ -226,8 +226,8 @@ Public Module PolyCmdUtils
             Dim VtxCnt As Integer = Pts.Length
             Dim NewDat As GenTypeDef.DsPolylineX = PlnDat
             NewDat.VtxPts = {} : NewDat.HorBul = {} : NewDat.VerBul = {} : NewDat.WidBeg = {} : NewDat.WidEnd = {}
-            ' Bulges are gathered apart, as VtxAdd clears the one before each vertex added.
-            Dim NewBul As New List(Of Double)
+            ' Bulges and widths are gathered apart, as VtxAdd clears the bulge before each vertex added and gives it the widths before it.
+            Dim NewBul As New List(Of Double), WidIdx As New List(Of Integer)
             For I As Integer = 0 To VtxCnt - 1
                 Dim HasNbr As Boolean = PlnDat.Closed OrElse (I > 0 AndAlso I < VtxCnt - 1)
                 Dim PrvIdx As Integer = (I - 1 + VtxCnt) Mod VtxCnt, NxtIdx As Integer = (I + 1) Mod VtxCnt
@@ -246,9 +246,9 @@ Public Module PolyCmdUtils
                                 Dim Turn As Double = -(VecPrv.X * VecNxt.Y - VecPrv.Y * VecNxt.X)
                                 Dim Bul As Double = Math.Tan((Math.PI - Ang) / 4) * Math.Sign(Turn)
                                 VtxAdd(NewDat, NewDat.VtxPts.Length, New GenTypeDef.PointXYZ With {.X = Pts(I).X + VecPrv.X / LenPrv * TanDis, .Y = Pts(I).Y + VecPrv.Y / LenPrv * TanDis, .Z = Pts(I).Z})
-                                NewBul.Add(Bul)
+                                NewBul.Add(Bul) : WidIdx.Add(I)
                                 VtxAdd(NewDat, NewDat.VtxPts.Length, New GenTypeDef.PointXYZ With {.X = Pts(I).X + VecNxt.X / LenNxt * TanDis, .Y = Pts(I).Y + VecNxt.Y / LenNxt * TanDis, .Z = Pts(I).Z})
-                                NewBul.Add(0)
+                                NewBul.Add(0) : WidIdx.Add(I)
                                 FilCnt += 1 : Done = True
                             End If
                         End If
@@ -256,10 +256,11 @@ Public Module PolyCmdUtils
                 End If
                 If Not Done Then
                     VtxAdd(NewDat, NewDat.VtxPts.Length, Pts(I))
-                    NewBul.Add(PlnDat.HorBul(I))
+                    NewBul.Add(PlnDat.HorBul(I)) : WidIdx.Add(I)
                 End If
             Next
             NewDat.HorBul = NewBul.ToArray
+            NewDat.WidBeg = WidIdx.Select(Function(W) PlnDat.WidBeg(W)).ToArray : NewDat.WidEnd = WidIdx.Select(Function(W) PlnDat.WidEnd(W)).ToArray
             GenOther.PolyUpdateX(PlnDat.Handle, NewDat)
         Next
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Corners filleted: " & FilCnt, True)

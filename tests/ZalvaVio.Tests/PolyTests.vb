@@ -279,11 +279,12 @@ Public Class PolyDrawTests
     Assert.Equal(3, Pl.GetEndWidthAt(2), 9)
   End Sub
 
-  ''' <summary>PlnFilMul: the closed square with radius 2 gets four quarter arcs (bulge tan 22.5 deg, turning left); a radius of 6 is too big for sides of 10.</summary>
+  ''' <summary>PlnFilMul: the closed square with radius 2 gets four quarter arcs (bulge tan 22.5 deg, turning left), its width of 0.5 (PlnProWid) kept; a radius of 6 is too big for sides of 10.</summary>
   <Fact>
   Public Sub FilletRoundsEveryCorner()
     Dim Dwg As New Drawing
     Dim ClsId As ObjectId = Square(Dwg, True), OpnId As ObjectId = Square(Dwg, False)
+    Drawing.Feed(ClsId.Handle.ToString & vbLf & "0.5" & vbLf & "0.5" & vbLf, AddressOf PolyCmdUtils.Proportional)
     Assert.Contains("DS> Corners filleted: 0", Drawing.Feed(ClsId.Handle.ToString & vbLf & "6" & vbLf, AddressOf PolyCmdUtils.Fillet))
     Dim Out As String = Drawing.Feed(ClsId.Handle.ToString & " " & OpnId.Handle.ToString & vbLf & "2" & vbLf, AddressOf PolyCmdUtils.Fillet)
     Assert.Contains("DS> Corners filleted: 6", Out)
@@ -293,5 +294,6 @@ Public Class PolyDrawTests
     Assert.Equal(2, Pl.GetPoint2dAt(1).X, 9)
     Assert.Equal(Math.Tan(Math.PI / 8), Pl.GetBulgeAt(0), 9)
     Assert.Equal(0, Pl.GetBulgeAt(1))
+    Assert.All(Enumerable.Range(0, 8), Sub(I) Assert.Equal({0.5, 0.5}, {Pl.GetStartWidthAt(I), Pl.GetEndWidthAt(I)}))
   End Sub
 End Class
