@@ -62,9 +62,13 @@ Public Module PolyCmdUtils
             Dim SegDis As Double = SegDist(P1, P2, PikPnt)
             If SegDis < NeaDis Then NeaDis = SegDis : NeaIdx = I
         Next
-        ' A picked point without its own elevation takes the one of the segment's start.
-        If PikPnt.Z = 0 Then PikPnt.Z = PlnDat.VtxPts(NeaIdx).Z
+        ' A picked point without its own elevation takes the one on the segment's grade; an arc's bulge is split into the two arcs' (Alf: the turn at its start from the chord to the point).
+        Dim SegBeg As GenTypeDef.PointXYZ = PlnDat.VtxPts(NeaIdx), SegEnd As GenTypeDef.PointXYZ = PlnDat.VtxPts((NeaIdx + 1) Mod (LstIdx + 1))
+        Dim Dx As Double = SegEnd.X - SegBeg.X, Dy As Double = SegEnd.Y - SegBeg.Y, Ex As Double = PikPnt.X - SegBeg.X, Ey As Double = PikPnt.Y - SegBeg.Y
+        If PikPnt.Z = 0 Then PikPnt.Z = SegBeg.Z + (SegEnd.Z - SegBeg.Z) * If(Dx = 0 AndAlso Dy = 0, 0, Math.Max(0, Math.Min(1, (Ex * Dx + Ey * Dy) / (Dx * Dx + Dy * Dy))))
+        Dim Bul As Double = PlnDat.HorBul(NeaIdx), Alf As Double = Math.Atan2(Dx * Ey - Dy * Ex, Dx * Ex + Dy * Ey)
         VtxAdd(PlnDat, NeaIdx + 1, PikPnt)
+        If Bul <> 0 Then PlnDat.HorBul(NeaIdx) = Math.Tan(Math.Atan(Bul) + Alf / 2) : PlnDat.HorBul(NeaIdx + 1) = Math.Tan(-Alf / 2)
         GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
     End Sub
 

@@ -47,7 +47,7 @@ Public Class PolyTests
     Assert.Equal(New Point2d(10, 10), Pl.GetPoint2dAt(1))
   End Sub
 
-  ''' <summary>PlnVtxIns: the point goes into the segment nearest to it.</summary>
+  ''' <summary>PlnVtxIns: the point goes into the segment nearest to it; on the 3D polyline (0,0,0)-(10,0,10) at the segment's elevation, 5; on a half circle (bulge 1) it makes two quarter arcs.</summary>
   <Fact>
   Public Sub VertexInsertSplitsTheNearestSegment()
     Dim Dwg As New PolyDrawing
@@ -55,6 +55,17 @@ Public Class PolyTests
     Dim Pl As Polyline = Dwg.Open(Of Polyline)(Dwg.OpnId)
     Assert.Equal(4, Pl.NumberOfVertices)
     Assert.Equal(New Point2d(11, 5), Pl.GetPoint2dAt(2))
+    Dim Pl3Id As ObjectId = Drawing.Add(Dwg, New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection({Point3d.Origin, New Point3d(10, 0, 10)}), False))
+    Drawing.Feed(Pl3Id.Handle.ToString & vbLf & "5,0" & vbLf, AddressOf PolyCmdUtils.VertexInsert)
+    Dim ArcPl As New Polyline
+    ArcPl.AddVertexAt(0, Point2d.Origin, 1, 0, 0) : ArcPl.AddVertexAt(1, New Point2d(10, 0), 0, 0, 0)
+    Dim ArcId As ObjectId = Drawing.Add(Dwg, ArcPl)
+    Drawing.Feed(ArcId.Handle.ToString & vbLf & "5,-5" & vbLf, AddressOf PolyCmdUtils.VertexInsert)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(New Point3d(5, 0, 5), CType(Tr.GetObject(Pl3Id, OpenMode.ForRead), Polyline3d).GetPointAtParameter(1))
+    End Using
+    Pl = Dwg.Open(Of Polyline)(ArcId)
+    Assert.Equal({0.414213562, 0.414213562}, {Pl.GetBulgeAt(0), Pl.GetBulgeAt(1)}.Select(Function(B) Math.Round(B, 9)))
   End Sub
 
   ''' <summary>PlnVtxDel refuses a polyline of two vertices.</summary>
