@@ -1,7 +1,7 @@
 ' InqPstComp: the dialog of InqPstCmp. Written for the plug-in (no part holds it) from its caller
 ' and name: two plot style tables (.ctb/.stb) are read and the lines in which they differ listed.
-' A table file is two text lines (version, "pmzlibcodec"), twelve bytes (checksum and sizes),
-' then its text packed by zlib.
+' A table file is a 48-byte header (the version line, then "pmzlibcodec" with no line break),
+' twelve bytes (checksum and sizes), then its text packed by zlib.
 
 Imports System.IO
 
@@ -22,13 +22,8 @@ Public Class InqPstComp
     ''' <summary>The text lines of a plot style table file.</summary>
     Public Shared Function TableLines(ByVal FilNam As String) As List(Of String)
         Dim FilByt As Byte() = File.ReadAllBytes(FilNam)
-        Dim LinCnt As Integer = 0, DatPos As Integer = 0
-        While LinCnt < 2 AndAlso DatPos < FilByt.Length
-            If FilByt(DatPos) = 10 Then LinCnt += 1
-            DatPos += 1
-        End While
-        ' Twelve bytes of checksum and sizes, then the two bytes of the zlib header.
-        DatPos += 12 + 2
+        ' The 48-byte header, twelve bytes of checksum and sizes, then the two bytes of the zlib header.
+        Dim DatPos As Integer = 48 + 12 + 2
         If DatPos > FilByt.Length Then Throw New InvalidDataException("Not a plot style table: " & FilNam)
         Using DefStr As New Compression.DeflateStream(New MemoryStream(FilByt, DatPos, FilByt.Length - DatPos), Compression.CompressionMode.Decompress)
             Using TxtRdr As New StreamReader(DefStr, System.Text.Encoding.ASCII)

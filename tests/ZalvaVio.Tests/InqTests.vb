@@ -536,7 +536,7 @@ Public Class InqTests
     End Using
   End Sub
 
-  ''' <summary>InqPstCmp: the lines in which two plot style tables differ are listed; without two files it says so.</summary>
+  ''' <summary>InqPstCmp: the lines in which two plot style tables (in the host's form) differ are listed; without two files it says so.</summary>
   <Fact>
   Public Sub PstCompListsDifferences()
     Dim D As New Drawing
@@ -551,19 +551,21 @@ Public Class InqTests
     End Using
   End Sub
 
-  ''' <summary>A plot style table file: its two text lines, twelve bytes, and the text packed by zlib.</summary>
+  ''' <summary>A plot style table file in the host's form: the 48-byte header (no line break after pmzlibcodec), three 4-byte numbers (checksum, text size, packed size), then the text packed by zlib (header, deflate data, Adler-32).</summary>
   Private Shared Function PlotTable(Name As String, Txt As String) As String
     Dim FilNam As String = Path.Combine(Path.GetTempPath, Name)
-    Using Fs As New FileStream(FilNam, FileMode.Create)
-      Dim Hdr As Byte() = System.Text.Encoding.ASCII.GetBytes("PIAFILEVERSION_2.0,CTBVER1,compress" & vbCrLf & "pmzlibcodec" & vbLf)
-      Fs.Write(Hdr, 0, Hdr.Length)
-      Fs.Write(New Byte(11) {}, 0, 12)
-      Fs.Write({&H78, &H9C}, 0, 2)
-      Using Def As New IO.Compression.DeflateStream(Fs, IO.Compression.CompressionMode.Compress)
-        Dim Dat As Byte() = System.Text.Encoding.ASCII.GetBytes(Txt)
-        Def.Write(Dat, 0, Dat.Length)
-      End Using
+    Dim Dat As Byte() = System.Text.Encoding.ASCII.GetBytes(Txt), Zip As New MemoryStream, A As Integer = 1, B As Integer = 0
+    For Each Byt As Byte In Dat
+      A = (A + Byt) Mod 65521 : B = (B + A) Mod 65521
+    Next
+    Dim Adl As Byte() = BitConverter.GetBytes(B << 16 Or A).Reverse.ToArray
+    Zip.Write({&H78, &H9C}, 0, 2)
+    Using Def As New IO.Compression.DeflateStream(Zip, IO.Compression.CompressionMode.Compress, True)
+      Def.Write(Dat, 0, Dat.Length)
     End Using
+    Zip.Write(Adl, 0, 4)
+    Dim Hdr As Byte() = System.Text.Encoding.ASCII.GetBytes("PIAFILEVERSION_2.0,CTBVER1,compress" & vbCrLf & "pmzlibcodec")
+    File.WriteAllBytes(FilNam, {Hdr, Adl, BitConverter.GetBytes(Dat.Length), BitConverter.GetBytes(CInt(Zip.Length)), Zip.ToArray}.SelectMany(Function(P) P).ToArray)
     Return FilNam
   End Function
 
