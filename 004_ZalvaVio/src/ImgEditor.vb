@@ -456,6 +456,29 @@ Public Class ImgEditor
 
     End Sub
 
+    ''' <summary>
+    ''' While the button is down: a pan drag scrolls the panel by the drag from where it began; a line
+    ''' or rectangle drag moves its end there and redraws its reversible preview (drawn twice it erases).
+    ''' Lines and rectangles are drawn at actual size only, where the picture's pixel is the point.
+    ''' </summary>
+    Private Sub PicBox_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicBox.MouseMove
+
+        If PicBox.Image Is Nothing OrElse e.Button = MouseButtons.None Then Exit Sub
+        If ModPan.Checked Then
+            PicPan.AutoScrollPosition = New Point(-PicPan.AutoScrollPosition.X - (e.X - PanBeg.X), -PicPan.AutoScrollPosition.Y - (e.Y - PanBeg.Y))
+        ElseIf LinAct Then
+            ControlPaint.DrawReversibleLine(BegScr, EndScr, PicBox.BackColor)
+            EndPic = e.Location : EndScr = PicBox.PointToScreen(e.Location)
+            ControlPaint.DrawReversibleLine(BegScr, EndScr, PicBox.BackColor)
+        ElseIf RecAct Then
+            ControlPaint.DrawReversibleFrame(ScrRec, PicBox.BackColor, FrameStyle.Dashed)
+            EndPic = e.Location : EndScr = PicBox.PointToScreen(e.Location)
+            ScrRec = New Rectangle(BegScr, New Size(EndScr.X - BegScr.X, EndScr.Y - BegScr.Y))
+            ControlPaint.DrawReversibleFrame(ScrRec, PicBox.BackColor, FrameStyle.Dashed)
+        End If
+
+    End Sub
+
     Private Sub PicBox_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PicBox.MouseUp
 
         If ModPan.Checked = True Then

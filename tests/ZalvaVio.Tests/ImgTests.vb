@@ -468,31 +468,39 @@ Public Class ImgTests
   End Sub
 
   ''' <summary>
-  ''' ImgPikEdt: the picked image's picture opens in the editor and is inverted; in line mode a press
-  ''' on the picture (PicBox.MouseDown, joined here) starts a line that the release draws, one undo step.
+  ''' ImgPikEdt, its dialog shown as the command shows it: the picked image's picture (100 x 400, white) opens at actual size
+  ''' and is inverted; with red chosen, drags on the picture (PicBox's mouse events) draw a line from 10,10 to 80,80 (one undo
+  ''' step; a release with no press draws nothing) and a rectangle there; in pan mode a drag 40 up scrolls the panel 40 down.
   ''' </summary>
   <Fact>
   Public Sub EditorOpensPickedPictureAndDraws()
-    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
-    Dim Frm As Object = Drawing.Dialog("ImgEditor")
-    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
-    Drawing.Feed(Img.Value(1).Handle.ToString & vbLf, Sub() Drawing.Run(Frm, "ImgPik_Click", Nothing, EventArgs.Empty))
-    Dim Pic As Object = Drawing.Ctl(Frm, "PicBox")
-    Assert.Equal(3, CInt(Pic.Image.Width))
-    Drawing.Run(Frm, "MnuInv_Click", Nothing, EventArgs.Empty)
-    Assert.Equal(-16711681, CInt(Pic.Image.GetPixel(0, 0).ToArgb))
-    Drawing.Ctl(Frm, "DisMod").Checked = True
-    Drawing.Run(Frm, "DisMod_Click", Nothing, EventArgs.Empty)
-    Drawing.Run(Frm, "ModLin_Click", Nothing, EventArgs.Empty)
-    Dim Bak As Object = Drawing.Ctl(Frm, "BakCol")
-    Dim Steps As Integer = Bak.Count
-    Dim Press As New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 1, 0)
-    Drawing.Run(Frm, "PicBox_MouseUp", Pic, Press)
-    Assert.Equal(Steps, CInt(Bak.Count))
-    Drawing.Run(Frm, "PicBox_MouseDown", Pic, Press)
-    Drawing.Run(Frm, "PicBox_MouseUp", Pic, Press)
-    Assert.Equal(Steps + 1, CInt(Bak.Count))
-    Frm.Dispose()
+    Dim Img = ImageDrawing(ImageFile(Enumerable.Repeat(New String("W"c, 100), 400).ToArray), New Point3d(0, 0, 0))
+    Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(Drawing.Dialog("ImgEditor")), Sub(Dlg)
+      Drawing.Ctl(Dlg, "ImgPik").PerformClick()
+      Dim Pic As Object = Drawing.Ctl(Dlg, "PicBox")
+      Drawing.Run(Dlg, "MnuInv_Click", Nothing, EventArgs.Empty)
+      Assert.Equal({100, -16777216}, {CInt(Pic.Image.Width), CInt(Pic.Image.GetPixel(0, 0).ToArgb)})
+      Drawing.AnswerDialogForm(Sub(Cd)
+                                 Cd.Color = System.Drawing.Color.Red
+                                 Drawing.AllControls(Cd.GetType.GetField("form", Any).GetValue(Cd)).OfType(Of System.Windows.Forms.Button).First(Function(B) B.Text = "OK").PerformClick()
+                               End Sub, Sub() Drawing.Ctl(Dlg, "DrwCol").PerformClick())
+      Dim Mouse As Action(Of String, Integer, Integer) = Sub(Evt, X, Y) GetType(System.Windows.Forms.Control).GetMethod("OnMouse" & Evt, Any).Invoke(Pic, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, X, Y, 0)})
+      Dim Drag As Action(Of String, Integer, Integer) = Sub(Mode, FromY, ToY)
+                                                            Drawing.Ctl(Dlg, Mode).PerformClick()
+                                                            Mouse("Down", 10, FromY) : Mouse("Move", 80, ToY) : Mouse("Up", 80, ToY)
+                                                          End Sub
+      Dim Reds As Func(Of Integer) = Function() Enumerable.Range(0, 10000).Count(Function(I) CInt(Pic.Image.GetPixel(I Mod 100, I \ 100).ToArgb) = -65536)
+      Dim Bak As Object = Drawing.Ctl(Dlg, "BakCol"), Steps As Integer = Bak.Count
+      Drawing.Ctl(Dlg, "ModLin").PerformClick()
+      Mouse("Up", 80, 80)
+      Drag("ModLin", 10, 80)
+      Assert.Equal({Steps + 1, 71}, {CInt(Bak.Count), Reds()})
+      Drag("ModRec", 10, 80)
+      Assert.Equal(71 + 280 - 2, Reds())
+      Drag("ModPan", 200, 160)
+      Assert.Equal(-40, CInt(Drawing.Ctl(Dlg, "PicPan").AutoScrollPosition.Y))
+      Dlg.Close()
+    End Sub))
   End Sub
 
   ''' <summary>Answers the next modal dialog of the type named, once it is up, by the action given (run on its message loop).</summary>
