@@ -35,7 +35,7 @@ Partial Public Module PathCmdUtils
         Dim Ent As Entity = Trs.GetObject(Oid, OpenMode.ForRead)
         Dim Lvp As List(Of Vertex3d) = GetData(Ent)
         If Not Vertex3dList.HasBulges(Lvp) Then Continue For
-        Vertex3dList.RemoveArcs(Lvp, Mdo)
+        Vertex3dList.RemoveArcs(Lvp, Mdo, SupExtEntity.IsClosed(Ent))
         SetData(Ent, Lvp)
       Next
       Trs.Commit()
@@ -256,7 +256,7 @@ Partial Public Module PathCmdUtils
             End If
 
           Case "Length"
-            Dim Len As Double = Vertex3dList.Length(Vtx)
+            Dim Len As Double = Vertex3dList.Length(Vtx, SupExtEntity.IsClosed(Ent))
             Dim Pdr As PromptDoubleResult
             Dim Pdo As New PromptDoubleOptions(vbCrLf & "DS> Target Length:")
             Pdo.DefaultValue = Len

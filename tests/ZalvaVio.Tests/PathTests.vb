@@ -308,10 +308,11 @@ Public Class PathTests
     Assert.Equal({New Point3d(0, 0, 0), New Point3d(10, 0, 0), New Point3d(0, 10, 0)}, PointsOf(Dwg, Dwg.SqrId))
   End Sub
 
-  ''' <summary>PthSclOpt: a circle is refused; the square scaled about its corner to area 400 is found by trials and doubles.</summary>
+  ''' <summary>PthSclOpt: the closed 10 x 10 square's length offered is 40; a circle is refused; the square scaled about its corner to area 400 is found by trials and doubles.</summary>
   <Fact>
   Public Sub ScaleFindsTheFactorForTheArea()
     Dim Dwg As New PathDrawing
+    Assert.Contains("DS> Target Length <40.0000>", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "Length" & vbLf & vbLf, AddressOf PathCmdUtils.Scale))
     Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "Area" & vbLf & "400" & vbLf, AddressOf PathCmdUtils.Scale)
     Assert.Contains("DS> Selection Error !", Out)
     Assert.Contains("DS> Final Area ", Out)
@@ -373,7 +374,7 @@ Public Class PathTests
     Assert.True(Dwg.Open(Of Polyline3d)(NewIds(1)).Closed)
   End Sub
 
-  ''' <summary>PthRemArc then PthResArc: a polyline's half circle (bulge 1, 20 across) becomes straight pieces, and the pieces are made one arc again.</summary>
+  ''' <summary>PthRemArc then PthResArc: a polyline's half circle (bulge 1, 20 across) becomes straight pieces, and the pieces are made one arc again; the closed square's closing half circle (bulge 1 on its last vertex) becomes pieces out to x -5.</summary>
   <Fact>
   Public Sub RemoveArcsThenRestoreThem()
     Dim Dwg As New PathDrawing
@@ -384,13 +385,16 @@ Public Class PathTests
       Pln.AddVertexAt(1, New Point2d(20, 0), 0, 0, 0)
       Pln.AddVertexAt(2, New Point2d(40, 0), 0, 0, 0)
       ArcId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Pln)
+      CType(Tr.GetObject(Dwg.SqrId, OpenMode.ForWrite), Polyline).SetBulgeAt(3, 1)
       Tr.Commit()
     End Using
     Drawing.Feed(ArcId.Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf & "0.25" & vbLf, AddressOf PathCmdUtils.RemoveArcs)
     Dim Pln1 As Polyline = Dwg.Open(Of Polyline)(ArcId)
     Assert.True(Pln1.NumberOfVertices > 5)
     Assert.All(Enumerable.Range(0, Pln1.NumberOfVertices), Sub(I) Assert.Equal(0.0, Pln1.GetBulgeAt(I)))
-    Assert.Equal(4, Dwg.Open(Of Polyline)(Dwg.SqrId).NumberOfVertices)
+    Dim Sqr As Polyline = Dwg.Open(Of Polyline)(Dwg.SqrId)
+    Assert.All(Enumerable.Range(0, Sqr.NumberOfVertices), Sub(I) Assert.Equal(0.0, Sqr.GetBulgeAt(I)))
+    Assert.True(Enumerable.Range(0, Sqr.NumberOfVertices).Min(Function(I) Sqr.GetPoint2dAt(I).X) < -4.75)
     Assert.Contains("DS> Restored (1) Arcs on (1) Figures.", Drawing.Feed(ArcId.Handle.ToString & vbLf & "5" & vbLf, AddressOf PathCmdUtils.RestoreArcs))
     Dim Pln2 As Polyline = Dwg.Open(Of Polyline)(ArcId)
     Assert.Equal(3, Pln2.NumberOfVertices)

@@ -76,11 +76,11 @@ Namespace SupExt
       Return Math.Abs(Sum)
     End Function
 
-    ''' <summary>The plan length along the figure's spans, arcs along their curve.</summary>
-    Public Shared Function Length(ByVal VtxLst As List(Of Vertex3d)) As Double
+    ''' <summary>The plan length along the figure's spans (a closed figure's closing span too), arcs along their curve.</summary>
+    Public Shared Function Length(ByVal VtxLst As List(Of Vertex3d), Optional ByVal Closed As Boolean = False) As Double
       Dim Sum As Double = 0.0
-      For Ind As Integer = 1 To VtxLst.Count - 1
-        Dim Chd As Double = SupExtMath.Distance(VtxLst(Ind - 1).Point, VtxLst(Ind).Point)
+      For Ind As Integer = 1 To If(Closed, VtxLst.Count, VtxLst.Count - 1)
+        Dim Chd As Double = SupExtMath.Distance(VtxLst(Ind - 1).Point, VtxLst(Ind Mod VtxLst.Count).Point)
         If VtxLst(Ind - 1).Bulge = 0 OrElse Chd = 0 Then
           Sum += Chd
         Else
@@ -101,15 +101,16 @@ Namespace SupExt
 
     ''' <summary>
     ''' Turns each arc span into straight spans, in place: as few as keep every chord within MidOrd of
-    ''' the arc (its middle ordinate); elevations run evenly along the arc.
+    ''' the arc (its middle ordinate); elevations run evenly along the arc. A closed figure's closing
+    ''' span counts too (its points follow the last vertex).
     ''' </summary>
-    Public Shared Sub RemoveArcs(ByVal VtxLst As List(Of Vertex3d), ByVal MidOrd As Double)
+    Public Shared Sub RemoveArcs(ByVal VtxLst As List(Of Vertex3d), ByVal MidOrd As Double, Optional ByVal Closed As Boolean = False)
       Dim NewLst As New List(Of Vertex3d)
       For Ind As Integer = 0 To VtxLst.Count - 1
         Dim Vtx As Vertex3d = VtxLst(Ind)
         NewLst.Add(New Vertex3d(Vtx.Point, 0, Vtx.Type))
-        If Vtx.Bulge = 0 OrElse Ind = VtxLst.Count - 1 Then Continue For
-        Dim EndPnt As Point3d = VtxLst(Ind + 1).Point
+        If Vtx.Bulge = 0 OrElse (Ind = VtxLst.Count - 1 AndAlso Not Closed) Then Continue For
+        Dim EndPnt As Point3d = VtxLst((Ind + 1) Mod VtxLst.Count).Point
         Dim Chd As Double = SupExtMath.Distance(Vtx.Point, EndPnt)
         If Chd = 0 Then Continue For
         Dim IncAng, Rad As Double
