@@ -661,7 +661,7 @@ Public Class AnnTests
     End Using
   End Sub
 
-  ''' <summary>AnnFldCom: Total places a multiline text whose field adds up the picked texts; AnnFldUpd then updates it when they change.</summary>
+  ''' <summary>AnnFldCom: Total places a multiline text whose field adds up the picked texts; AnnFldUpd then updates it when they change, and evaluates an insert's attribute that holds a field of the text.</summary>
   <Fact>
   Public Sub CombineTotalsAndUpdateAllRefreshes()
     Dim Dwg As New AnnDrawing
@@ -676,10 +676,20 @@ Public Class AnnTests
       Assert.True(Mt.HasFields)
       SumId = Mt.ObjectId
     End Using
+    Dim AttId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Def As New BlockTableRecord With {.Name = "FLD"}
+      Dim DefId As ObjectId = CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Def) : Tr.AddNewlyCreatedDBObject(Def, True)
+      Dim Br As New BlockReference(New Point3d(0, 40, 0), DefId)
+      CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Br) : Tr.AddNewlyCreatedDBObject(Br, True)
+      Dim Ar As New AttributeReference With {.Tag = "VAL", .TextString = "%<\AcObjProp Object(%<\_ObjId " & SupGenObjectId.AsString(Dwg.TextId) & ">%).TextString>%"}
+      AttId = Br.AttributeCollection.AppendAttribute(Ar) : Tr.AddNewlyCreatedDBObject(Ar, True)
+      Tr.Commit()
+    End Using
     SetText(Dwg, Dwg.TextId, "4")
     Dim Out As String = Drawing.Feed("", AddressOf FldCmdUtils.UpdateAll)
     Assert.Contains("DS> Updated (1) Objects.", Out)
-    Assert.Equal("7.5", Dwg.TextOf(SumId))
+    Assert.Equal({"7.5", "4"}, {Dwg.TextOf(SumId), Dwg.TextOf(AttId)})
   End Sub
 
   ''' <summary>AnnFldFnd: the objects a field reads are shown round the picked annotation; one without fields says so.</summary>
