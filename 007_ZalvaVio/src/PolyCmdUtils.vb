@@ -62,9 +62,13 @@ Public Module PolyCmdUtils
             Dim SegDis As Double = SegDist(P1, P2, PikPnt)
             If SegDis < NeaDis Then NeaDis = SegDis : NeaIdx = I
         Next
-        ' A picked point without its own elevation takes the one of the segment's start.
-        If PikPnt.Z = 0 Then PikPnt.Z = PlnDat.VtxPts(NeaIdx).Z
+        ' A picked point without its own elevation takes the one on the segment's grade; an arc's bulge is split into the two arcs' (Alf: the turn at its start from the chord to the point).
+        Dim SegBeg As GenTypeDef.PointXYZ = PlnDat.VtxPts(NeaIdx), SegEnd As GenTypeDef.PointXYZ = PlnDat.VtxPts((NeaIdx + 1) Mod (LstIdx + 1))
+        Dim Dx As Double = SegEnd.X - SegBeg.X, Dy As Double = SegEnd.Y - SegBeg.Y, Ex As Double = PikPnt.X - SegBeg.X, Ey As Double = PikPnt.Y - SegBeg.Y
+        If PikPnt.Z = 0 Then PikPnt.Z = SegBeg.Z + (SegEnd.Z - SegBeg.Z) * If(Dx = 0 AndAlso Dy = 0, 0, Math.Max(0, Math.Min(1, (Ex * Dx + Ey * Dy) / (Dx * Dx + Dy * Dy))))
+        Dim Bul As Double = PlnDat.HorBul(NeaIdx), Alf As Double = Math.Atan2(Dx * Ey - Dy * Ex, Dx * Ex + Dy * Ey)
         VtxAdd(PlnDat, NeaIdx + 1, PikPnt)
+        If Bul <> 0 Then PlnDat.HorBul(NeaIdx) = Math.Tan(Math.Atan(Bul) + Alf / 2) : PlnDat.HorBul(NeaIdx + 1) = Math.Tan(-Alf / 2)
         GenOther.PolyUpdateX(PlnDat.Handle, PlnDat)
     End Sub
 
@@ -226,8 +230,8 @@ Public Module PolyCmdUtils
             Dim VtxCnt As Integer = Pts.Length
             Dim NewDat As GenTypeDef.DsPolylineX = PlnDat
             NewDat.VtxPts = {} : NewDat.HorBul = {} : NewDat.VerBul = {} : NewDat.WidBeg = {} : NewDat.WidEnd = {}
-            ' Bulges are gathered apart, as VtxAdd clears the one before each vertex added.
-            Dim NewBul As New List(Of Double)
+            ' Bulges and widths are gathered apart, as VtxAdd clears the bulge before each vertex added and gives it the widths before it.
+            Dim NewBul As New List(Of Double), WidIdx As New List(Of Integer)
             For I As Integer = 0 To VtxCnt - 1
                 Dim HasNbr As Boolean = PlnDat.Closed OrElse (I > 0 AndAlso I < VtxCnt - 1)
                 Dim PrvIdx As Integer = (I - 1 + VtxCnt) Mod VtxCnt, NxtIdx As Integer = (I + 1) Mod VtxCnt
@@ -246,9 +250,9 @@ Public Module PolyCmdUtils
                                 Dim Turn As Double = -(VecPrv.X * VecNxt.Y - VecPrv.Y * VecNxt.X)
                                 Dim Bul As Double = Math.Tan((Math.PI - Ang) / 4) * Math.Sign(Turn)
                                 VtxAdd(NewDat, NewDat.VtxPts.Length, New GenTypeDef.PointXYZ With {.X = Pts(I).X + VecPrv.X / LenPrv * TanDis, .Y = Pts(I).Y + VecPrv.Y / LenPrv * TanDis, .Z = Pts(I).Z})
-                                NewBul.Add(Bul)
+                                NewBul.Add(Bul) : WidIdx.Add(I)
                                 VtxAdd(NewDat, NewDat.VtxPts.Length, New GenTypeDef.PointXYZ With {.X = Pts(I).X + VecNxt.X / LenNxt * TanDis, .Y = Pts(I).Y + VecNxt.Y / LenNxt * TanDis, .Z = Pts(I).Z})
-                                NewBul.Add(0)
+                                NewBul.Add(0) : WidIdx.Add(I)
                                 FilCnt += 1 : Done = True
                             End If
                         End If
@@ -256,10 +260,11 @@ Public Module PolyCmdUtils
                 End If
                 If Not Done Then
                     VtxAdd(NewDat, NewDat.VtxPts.Length, Pts(I))
-                    NewBul.Add(PlnDat.HorBul(I))
+                    NewBul.Add(PlnDat.HorBul(I)) : WidIdx.Add(I)
                 End If
             Next
             NewDat.HorBul = NewBul.ToArray
+            NewDat.WidBeg = WidIdx.Select(Function(W) PlnDat.WidBeg(W)).ToArray : NewDat.WidEnd = WidIdx.Select(Function(W) PlnDat.WidEnd(W)).ToArray
             GenOther.PolyUpdateX(PlnDat.Handle, NewDat)
         Next
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Corners filleted: " & FilCnt, True)

@@ -47,7 +47,7 @@ Public Class PolyTests
     Assert.Equal(New Point2d(10, 10), Pl.GetPoint2dAt(1))
   End Sub
 
-  ''' <summary>PlnVtxIns: the point goes into the segment nearest to it.</summary>
+  ''' <summary>PlnVtxIns: the point goes into the segment nearest to it; on the 3D polyline (0,0,0)-(10,0,10) at the segment's elevation, 5; on a half circle (bulge 1) it makes two quarter arcs.</summary>
   <Fact>
   Public Sub VertexInsertSplitsTheNearestSegment()
     Dim Dwg As New PolyDrawing
@@ -55,6 +55,17 @@ Public Class PolyTests
     Dim Pl As Polyline = Dwg.Open(Of Polyline)(Dwg.OpnId)
     Assert.Equal(4, Pl.NumberOfVertices)
     Assert.Equal(New Point2d(11, 5), Pl.GetPoint2dAt(2))
+    Dim Pl3Id As ObjectId = Drawing.Add(Dwg, New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection({Point3d.Origin, New Point3d(10, 0, 10)}), False))
+    Drawing.Feed(Pl3Id.Handle.ToString & vbLf & "5,0" & vbLf, AddressOf PolyCmdUtils.VertexInsert)
+    Dim ArcPl As New Polyline
+    ArcPl.AddVertexAt(0, Point2d.Origin, 1, 0, 0) : ArcPl.AddVertexAt(1, New Point2d(10, 0), 0, 0, 0)
+    Dim ArcId As ObjectId = Drawing.Add(Dwg, ArcPl)
+    Drawing.Feed(ArcId.Handle.ToString & vbLf & "5,-5" & vbLf, AddressOf PolyCmdUtils.VertexInsert)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(New Point3d(5, 0, 5), CType(Tr.GetObject(Pl3Id, OpenMode.ForRead), Polyline3d).GetPointAtParameter(1))
+    End Using
+    Pl = Dwg.Open(Of Polyline)(ArcId)
+    Assert.Equal({0.414213562, 0.414213562}, {Pl.GetBulgeAt(0), Pl.GetBulgeAt(1)}.Select(Function(B) Math.Round(B, 9)))
   End Sub
 
   ''' <summary>PlnVtxDel refuses a polyline of two vertices.</summary>
@@ -279,11 +290,12 @@ Public Class PolyDrawTests
     Assert.Equal(3, Pl.GetEndWidthAt(2), 9)
   End Sub
 
-  ''' <summary>PlnFilMul: the closed square with radius 2 gets four quarter arcs (bulge tan 22.5 deg, turning left); a radius of 6 is too big for sides of 10.</summary>
+  ''' <summary>PlnFilMul: the closed square with radius 2 gets four quarter arcs (bulge tan 22.5 deg, turning left), its width of 0.5 (PlnProWid) kept; a radius of 6 is too big for sides of 10.</summary>
   <Fact>
   Public Sub FilletRoundsEveryCorner()
     Dim Dwg As New Drawing
     Dim ClsId As ObjectId = Square(Dwg, True), OpnId As ObjectId = Square(Dwg, False)
+    Drawing.Feed(ClsId.Handle.ToString & vbLf & "0.5" & vbLf & "0.5" & vbLf, AddressOf PolyCmdUtils.Proportional)
     Assert.Contains("DS> Corners filleted: 0", Drawing.Feed(ClsId.Handle.ToString & vbLf & "6" & vbLf, AddressOf PolyCmdUtils.Fillet))
     Dim Out As String = Drawing.Feed(ClsId.Handle.ToString & " " & OpnId.Handle.ToString & vbLf & "2" & vbLf, AddressOf PolyCmdUtils.Fillet)
     Assert.Contains("DS> Corners filleted: 6", Out)
@@ -293,5 +305,6 @@ Public Class PolyDrawTests
     Assert.Equal(2, Pl.GetPoint2dAt(1).X, 9)
     Assert.Equal(Math.Tan(Math.PI / 8), Pl.GetBulgeAt(0), 9)
     Assert.Equal(0, Pl.GetBulgeAt(1))
+    Assert.All(Enumerable.Range(0, 8), Sub(I) Assert.Equal({0.5, 0.5}, {Pl.GetStartWidthAt(I), Pl.GetEndWidthAt(I)}))
   End Sub
 End Class
