@@ -99,13 +99,18 @@ Public Class AnnTests
     End Using
   End Sub
 
-  ''' <summary>AnnNumDec: numbers with a decimal point get the places asked for, whole numbers stay; feet marks are kept.</summary>
+  ''' <summary>AnnNumDec: numbers with a decimal point get the places asked for, whole numbers stay; feet marks are kept; a multileader's text is read and written back.</summary>
   <Fact>
   Public Sub NumericDecFormatsDecimals()
     Dim Dwg As New AnnDrawing
     SetText(Dwg, Dwg.TextId, "12.5"" 7 3.14159")
-    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "2" & vbLf & "Yes" & vbLf, AddressOf AnnCmdUtils.NumericDec)
+    Dim Ldr As New MLeader
+    Ldr.AddLeaderLine(New Point3d(0, 0, 0))
+    Ldr.MText = New MText With {.Contents = "12.5"}
+    Dim LdrId As ObjectId = Drawing.Add(Dwg, Ldr)
+    Drawing.Feed(Dwg.TextId.Handle.ToString & " " & LdrId.Handle.ToString & vbLf & "2" & vbLf & "Yes" & vbLf, AddressOf AnnCmdUtils.NumericDec)
     Assert.Equal("12.50"" 7 3.14", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("12.50", Dwg.Open(Of MLeader)(LdrId).MText.Contents)
   End Sub
 
   ''' <summary>AnnNumFac: each number is changed by the operator and value, with the decimals asked for.</summary>

@@ -10,7 +10,7 @@ Imports Teigha.Geometry
 ''' </summary>
 Public NotInheritable Class SupExtEntity
   ''' <summary>
-  ''' The text of a text, attribute, multiline text or dimension: AsStored gives the string as the drawing
+  ''' The text of a text, attribute, multiline text, dimension or multileader: AsStored gives the string as the drawing
   ''' holds it (multiline text with its format codes), otherwise the plain text; "" for other entities.
   ''' </summary>
   Public Shared Function GetText(ByVal CurEnt As Entity, ByVal AsStored As Boolean) As String
@@ -18,6 +18,7 @@ Public NotInheritable Class SupExtEntity
       Case TypeOf CurEnt Is DBText : Return CType(CurEnt, DBText).TextString
       Case TypeOf CurEnt Is MText : Return If(AsStored, CType(CurEnt, MText).Contents, CType(CurEnt, MText).Text)
       Case TypeOf CurEnt Is Dimension : Return CType(CurEnt, Dimension).DimensionText
+      Case TypeOf CurEnt Is MLeader AndAlso CType(CurEnt, MLeader).MText IsNot Nothing : Return GetText(CType(CurEnt, MLeader).MText, AsStored)
       Case Else : Return ""
     End Select
   End Function
