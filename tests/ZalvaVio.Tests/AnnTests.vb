@@ -602,19 +602,21 @@ Public Class AnnTests
     Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
-  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed.</summary>
+  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed; an ellipse has its major axis along the text, out by the buffer, and the box's height to width as its ratio.</summary>
   <Fact>
   Public Sub SurroundFramesText()
     Dim Dwg As New AnnDrawing
     Dim TxtExt As Extents3d = Dwg.Open(Of DBText)(Dwg.TextId).GeometricExtents
-    Using Frm As New AnnSurround
-      Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() Frm.Show())
-      CType(Ctl(Frm, "BasRec"), System.Windows.Forms.RadioButton).Checked = True
-      CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
-      CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
-      CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
-      Click(Frm, "Accept")
-    End Using
+    For Each Opt As String In {"BasRec", "EllSur"}
+      Using Frm As New AnnSurround
+        Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() Frm.Show())
+        CType(Ctl(Frm, Opt), System.Windows.Forms.RadioButton).Checked = True
+        CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
+        CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
+        CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
+        Click(Frm, "Accept")
+      End Using
+    Next
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Pl As Polyline = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
@@ -622,6 +624,11 @@ Public Class AnnTests
       Assert.Equal(4, Pl.NumberOfVertices)
       Assert.True(Pl.GeometricExtents.MinPoint.DistanceTo(TxtExt.MinPoint - New Vector3d(0.5, 0.5, 0)) < 0.000001)
       Assert.True(Pl.GeometricExtents.MaxPoint.DistanceTo(New Point3d(TxtExt.MaxPoint.X + 0.5, TxtExt.MaxPoint.Y + 0.5, 0)) < 0.000001)
+      Dim Ell As Ellipse = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Ellipse).Single
+      Dim TxtSiz As Vector3d = TxtExt.MinPoint.GetVectorTo(TxtExt.MaxPoint)
+      Assert.Equal(TxtSiz.X / 2 + 0.5, Ell.MajorAxis.X, 6)
+      Assert.Equal(0, Ell.MajorAxis.Y, 6)
+      Assert.Equal(TxtSiz.Y / TxtSiz.X, Ell.RadiusRatio, 6)
     End Using
   End Sub
 

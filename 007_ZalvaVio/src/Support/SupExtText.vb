@@ -4,22 +4,22 @@ Imports Teigha.Geometry
 
 ''' <summary>Text and multiline text helpers of the plug-in: their boxes, contents and fields, conversion to multiline text and to outlines, and text arrays read into a grid (SupGenText points here).</summary>
 Public NotInheritable Class SupExtText
-  ''' <summary>The corners of the text's box in its own direction: lower left, lower right, upper right, upper left.</summary>
+  ''' <summary>The corners of the text's box in its own direction: lower left, upper left, upper right, lower right.</summary>
   Private Shared Function BoxCorners(ByVal CurEnt As Entity, ByVal BasPnt As Point3d, ByVal TxtRot As Double) As List(Of Point3d)
     Dim UnRot As Matrix3d = Matrix3d.Rotation(-TxtRot, Vector3d.ZAxis, BasPnt)
     Dim TxtExt As Extents3d = CurEnt.GetTransformedCopy(UnRot).GeometricExtents
     Dim MinPnt As Point3d = TxtExt.MinPoint, MaxPnt As Point3d = TxtExt.MaxPoint
     Dim BakRot As Matrix3d = Matrix3d.Rotation(TxtRot, Vector3d.ZAxis, BasPnt)
-    Return New List(Of Point3d) From {MinPnt.TransformBy(BakRot), New Point3d(MaxPnt.X, MinPnt.Y, MinPnt.Z).TransformBy(BakRot),
-                                      MaxPnt.TransformBy(BakRot), New Point3d(MinPnt.X, MaxPnt.Y, MinPnt.Z).TransformBy(BakRot)}
+    Return New List(Of Point3d) From {MinPnt.TransformBy(BakRot), New Point3d(MinPnt.X, MaxPnt.Y, MinPnt.Z).TransformBy(BakRot),
+                                      MaxPnt.TransformBy(BakRot), New Point3d(MaxPnt.X, MinPnt.Y, MinPnt.Z).TransformBy(BakRot)}
   End Function
 
-  ''' <summary>The corners of the text's box (lower left, lower right, upper right, upper left).</summary>
+  ''' <summary>The corners of the text's box (lower left, upper left, upper right, lower right).</summary>
   Public Shared Function Boundary(ByVal CurTxt As DBText) As List(Of Point3d)
     Return BoxCorners(CurTxt, CurTxt.Position, CurTxt.Rotation)
   End Function
 
-  ''' <summary>The corners of the multiline text's box (lower left, lower right, upper right, upper left).</summary>
+  ''' <summary>The corners of the multiline text's box (lower left, upper left, upper right, lower right).</summary>
   Public Shared Function Boundary(ByVal CurMtx As MText) As List(Of Point3d)
     Return BoxCorners(CurMtx, CurMtx.Location, CurMtx.Rotation)
   End Function
