@@ -469,18 +469,25 @@ Public Class DwgDialogTests
     Assert.Equal({"Plan-B.dwg", "Section-B.dwg"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(x) x).ToArray)
   End Sub
 
-  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit) come from the listed drawing into model space.</summary>
+  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit), inside the boundary object picked, come from the listed drawing into model space.</summary>
   <Fact>
   Public Sub QueImpBringsOnlyCheckedTypes()
     Dim Src As String = SaveDrawing("query.dwg", Sub(Db, Tr)
                                                   Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
                                                   Ms.AppendEntity(New Line(New Point3d(0, 0, 5), New Point3d(9, 9, 5)))
                                                   Ms.AppendEntity(New Line(New Point3d(0, 0, -5), New Point3d(9, 9, -5)))
+                                                  Ms.AppendEntity(New Line(New Point3d(200, 200, 5), New Point3d(209, 209, 5)))
                                                   Ms.AppendEntity(New Circle(New Point3d(3, 3, 5), Vector3d.ZAxis, 1))
                                                 End Sub)
     Dim Dwg As New Drawing
+    Dim Bnd As New Polyline With {.Closed = True}
+    For Each Xy As Point2d In {New Point2d(-50, -50), New Point2d(50, -50), New Point2d(50, 50), New Point2d(-50, 50)}
+      Bnd.AddVertexAt(Bnd.NumberOfVertices, Xy, 0, 0, 0)
+    Next
+    Dim BndId As ObjectId = Drawing.Add(Dwg, Bnd)
     Using Frm As New DwgQuery
-      Fire(Frm, "MainForm_Load")
+      Frm.Show()
+      Drawing.Feed(BndId.Handle.ToString & vbLf, Sub() Fld(Of ComboBox)(Frm, "LimTyp").Text = "Object")
       Fld(Of DataGridView)(Frm, "PrcGrd").Rows.Add(Src)
       Fld(Of CheckBox)(Frm, "ObjRes").Checked = True
       Dim Lst As CheckedListBox = Fld(Of CheckedListBox)(Frm, "ObjLst")

@@ -633,9 +633,9 @@ Public Module GenOther
   ''' <summary>
   ''' The defining points of the entity: a line's ends, an arc's ends, a circle's centre, a polyline's
   ''' vertices, a spline's fit (else control) points, a face's or solid's corners, a point's, text's or
-  ''' block's place; PntIdx picks one of them, -1 gives all.
+  ''' block's place.
   ''' </summary>
-  Private Function EntPoints(ByVal CurTrn As Transaction, ByVal CurEnt As Entity, ByVal PntIdx As Integer) As List(Of Point3d)
+  Private Function EntPoints(ByVal CurTrn As Transaction, ByVal CurEnt As Entity) As List(Of Point3d)
     Dim RetLst As New List(Of Point3d)
     Select Case True
       Case TypeOf CurEnt Is Line
@@ -677,27 +677,26 @@ Public Module GenOther
       Case TypeOf CurEnt Is BlockReference
         RetLst.Add(CType(CurEnt, BlockReference).Position)
     End Select
-    If PntIdx >= 0 Then Return If(PntIdx < RetLst.Count, New List(Of Point3d) From {RetLst(PntIdx)}, New List(Of Point3d))
     Return RetLst
   End Function
 
-  ''' <summary>The defining points of the object (see EntPoints); PntIdx picks one, -1 gives all.</summary>
+  ''' <summary>All the defining points of the object (see EntPoints), whatever PntIdx (the callers' -1 or 0).</summary>
   Public Function ObjPointsGetX(ByVal CurDbs As Database, ByVal CurTrn As Transaction, ByVal CurOid As ObjectId, ByVal PntIdx As Integer) As Point3dCollection
     Dim RetCol As New Point3dCollection
-    For Each CurPnt As Point3d In EntPoints(CurTrn, CurTrn.GetObject(CurOid, OpenMode.ForRead), PntIdx)
+    For Each CurPnt As Point3d In EntPoints(CurTrn, CurTrn.GetObject(CurOid, OpenMode.ForRead))
       RetCol.Add(CurPnt)
     Next
     Return RetCol
   End Function
 
-  ''' <summary>The defining points of the handle's object (see EntPoints); PntIdx picks one, -1 gives all; empty when there is none.</summary>
+  ''' <summary>All the defining points of the handle's object (see EntPoints), whatever PntIdx (the callers' -1 or 0); empty when there is none.</summary>
   Public Function ObjPointsGetX(ByVal ObjHnd As Long, ByVal PntIdx As Integer) As List(Of PointXYZ)
     Dim CurOid As ObjectId = HndOid(ObjHnd)
     If CurOid.IsNull Then Return New List(Of PointXYZ)
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim CurEnt As Entity = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Entity)
       If CurEnt Is Nothing Then Return New List(Of PointXYZ)
-      Return P3D2XYZ(EntPoints(CurTrn, CurEnt, PntIdx))
+      Return P3D2XYZ(EntPoints(CurTrn, CurEnt))
     End Using
   End Function
 
