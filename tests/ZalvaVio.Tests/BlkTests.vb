@@ -53,6 +53,13 @@ Public Class BlkTests
         Return SupExtBlockRef.GetAttributes(Tr.GetObject(Id, OpenMode.ForRead))
       End Using
     End Function
+    ''' <summary>Gives the insert the scale factors.</summary>
+    Public Sub Rescale(Id As ObjectId, Scl As Scale3d)
+      Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
+        CType(Tr.GetObject(Id, OpenMode.ForWrite), BlockReference).ScaleFactors = Scl
+        Tr.Commit()
+      End Using
+    End Sub
     ''' <summary>The entities of model space of the type.</summary>
     Public Function All(Of T As Entity)() As List(Of T)
       Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
@@ -84,14 +91,15 @@ Public Class BlkTests
     Assert.Equal(2.5, Dwg.Open(Of BlockReference)(Dwg.Ref1).ScaleFactors.X, 6)
   End Sub
 
-  ''' <summary>BlkSclCpy: the source insert's scale goes to the others, which keep their place.</summary>
+  ''' <summary>BlkSclCpy: the source insert's scale (X, Y and Z, mirrored) goes to the others, which keep their place.</summary>
   <Fact>
   Public Sub ScaleCopyTakesTheSourcesScale()
     Dim Dwg As New BlkDrawing
-    Drawing.Feed(Dwg.Ref1.Handle.ToString & vbLf & "3" & vbLf, AddressOf BlkCmdUtils.Scale)
+    Dwg.Rescale(Dwg.Ref1, New Scale3d(-2, 3, 1))
+    Dwg.Rescale(Dwg.Ref2, New Scale3d(1, 4, 1))
     Drawing.Feed(Dwg.Ref1.Handle.ToString & vbLf & Dwg.Ref2.Handle.ToString & vbLf, AddressOf BlkCmdUtils.ScaleCopy)
     Dim Br As BlockReference = Dwg.Open(Of BlockReference)(Dwg.Ref2)
-    Assert.Equal(3.0, Br.ScaleFactors.X, 6)
+    Assert.Equal(New Scale3d(-2, 3, 1), Br.ScaleFactors)
     Assert.Equal(New Point3d(20, 0, 0), Br.Position)
   End Sub
 
@@ -111,16 +119,18 @@ Public Class BlkTests
     Assert.Equal(20.0, Math.Max(Lns(1).StartPoint.X, Lns(1).EndPoint.X), 6)
   End Sub
 
-  ''' <summary>BlkUpdIns: each insert is made anew, with its block, place and attribute texts.</summary>
+  ''' <summary>BlkUpdIns: each insert is made anew, with its block, place, scale (X, Y and Z, mirrored) and attribute texts.</summary>
   <Fact>
   Public Sub ReInsertRemakesTheInserts()
     Dim Dwg As New BlkDrawing
+    Dwg.Rescale(Dwg.Ref2, New Scale3d(-2, 3, 1))
     Drawing.Feed(Dwg.Ref2.Handle.ToString & vbLf, AddressOf BlkCmdUtils.ReInsert)
     Assert.True(Dwg.Ref2.IsErased)
     Dim Brs = Dwg.All(Of BlockReference)()
     Assert.Equal(2, Brs.Count)
     Dim NewRef As BlockReference = Brs.Single(Function(b) b.ObjectId <> Dwg.Ref1)
     Assert.Equal(New Point3d(20, 0, 0), NewRef.Position)
+    Assert.Equal(New Scale3d(-2, 3, 1), NewRef.ScaleFactors)
     Assert.Equal("A2", Dwg.Atts(NewRef.ObjectId)("KEY"))
   End Sub
 

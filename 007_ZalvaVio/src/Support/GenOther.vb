@@ -234,9 +234,9 @@ Public Module GenOther
   End Function
 
   ''' <summary>
-  ''' Adds a reference to the record's block in the space named (see MtextAddX), at its point, scale,
-  ''' rotation, layer and colour, its attributes given their texts by tag from AttDic; returns its
-  ''' handle, 0 when there is no such space or block.
+  ''' Adds a reference to the record's block in the space named (see MtextAddX), at its point, scale
+  ''' (X, Y and Z; the attributes sized by X's size), rotation, layer and colour, its attributes given
+  ''' their texts by tag from AttDic; returns its handle, 0 when there is no such space or block.
   ''' </summary>
   Public Function InsertAddX(ByVal SpcNam As String, ByVal InsDat As DsInsertX, ByVal AttDic As Dictionary(Of String, String)) As Long
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
@@ -244,7 +244,7 @@ Public Module GenOther
       Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, InsDat.BlkNam, OpenMode.ForRead)
       If SpcOid.IsNull OrElse BlkRec Is Nothing Then Return 0
       Dim NewRef As BlockReference = SupExtBlockRec.AddInsert(CurTrn.GetObject(SpcOid, OpenMode.ForWrite), BlkRec, XYZ2P3D(InsDat.InsPnt), 1, InsDat.Rotate, AttDic)
-      If InsDat.Scale.X <> 0 Then NewRef.TransformBy(Matrix3d.Scaling(InsDat.Scale.X, NewRef.Position))
+      If InsDat.Scale.X <> 0 Then NewRef.TransformBy(Matrix3d.Scaling(Math.Abs(InsDat.Scale.X), NewRef.Position)) : NewRef.ScaleFactors = New Scale3d(InsDat.Scale.X, InsDat.Scale.Y, InsDat.Scale.Z)
       LayerColorSet(NewRef, InsDat.Layer, InsDat.Color)
       CurTrn.Commit()
       Return NewRef.Handle.Value
@@ -253,7 +253,8 @@ Public Module GenOther
 
   ''' <summary>
   ''' Writes to the block reference of the handle: the attribute texts of AttDic (by tag) and, unless
-  ''' AttOnly, the record's point, scale, rotation, layer and colour; False when it is no block reference.
+  ''' AttOnly, the record's point, scale (X, Y and Z; the attributes sized by X's size), rotation, layer
+  ''' and colour; False when it is no block reference.
   ''' </summary>
   Public Function InsertUpdateX(ByVal ObjHnd As Long, ByVal InsDat As DsInsertX, ByVal AttDic As Dictionary(Of String, String), ByVal AttOnly As Boolean) As Boolean
     Dim CurOid As ObjectId = HndOid(ObjHnd)
@@ -265,7 +266,7 @@ Public Module GenOther
       If Not AttOnly Then
         BlkRef.TransformBy(Matrix3d.Displacement(BlkRef.Position.GetVectorTo(XYZ2P3D(InsDat.InsPnt))))
         BlkRef.TransformBy(Matrix3d.Rotation(InsDat.Rotate - BlkRef.Rotation, Vector3d.ZAxis, BlkRef.Position))
-        If InsDat.Scale.X > 0 AndAlso BlkRef.ScaleFactors.X <> 0 Then BlkRef.TransformBy(Matrix3d.Scaling(InsDat.Scale.X / BlkRef.ScaleFactors.X, BlkRef.Position))
+        If InsDat.Scale.X <> 0 AndAlso BlkRef.ScaleFactors.X <> 0 Then BlkRef.TransformBy(Matrix3d.Scaling(Math.Abs(InsDat.Scale.X / BlkRef.ScaleFactors.X), BlkRef.Position)) : BlkRef.ScaleFactors = New Scale3d(InsDat.Scale.X, InsDat.Scale.Y, InsDat.Scale.Z)
         LayerColorSet(BlkRef, InsDat.Layer, InsDat.Color)
       End If
       CurTrn.Commit()
