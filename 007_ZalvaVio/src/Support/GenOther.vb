@@ -494,12 +494,13 @@ Public Module GenOther
     Return True
   End Function
 
-  ''' <summary>Adds a lightweight polyline made from the record to the space named (see MtextAddX); returns its handle, 0 when there is no such space.</summary>
+  ''' <summary>Adds a lightweight polyline made from the record (a 3D polyline when its vertices don't all share one elevation) to the space named (see MtextAddX); returns its handle, 0 when there is no such space.</summary>
   Public Function PolyAddX(ByVal SpcNam As String, ByVal PlnDat As DsPolylineX) As Long
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim SpcOid As ObjectId = SpaceOid(CurTrn, SpcNam)
       If SpcOid.IsNull Then Return 0
-      Dim NewPln As Polyline = GenDrawObjs.PolylineOf(PlnDat)
+      Dim NewPln As Curve = GenDrawObjs.PolylineOf(PlnDat)
+      If PlnDat.VtxPts IsNot Nothing AndAlso PlnDat.VtxPts.Any(Function(VtxPnt) VtxPnt.Z <> PlnDat.VtxPts(0).Z) Then NewPln = New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(PlnDat.VtxPts.Select(Function(VtxPnt) XYZ2P3D(VtxPnt)).ToArray), PlnDat.Closed)
       Dim SpcRec As BlockTableRecord = CurTrn.GetObject(SpcOid, OpenMode.ForWrite)
       SpcRec.AppendEntity(NewPln)
       CurTrn.AddNewlyCreatedDBObject(NewPln, True)
