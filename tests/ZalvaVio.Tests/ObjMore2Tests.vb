@@ -25,7 +25,7 @@ Public Class ObjMore2Tests
     Assert.Equal(0.0, Dwg.Open(Of Line)(Dwg.LineId).StartPoint.X, 6)
   End Sub
 
-  ''' <summary>ObjBrkDiv: a line divided in 4 becomes 4 lines; a text is not linear.</summary>
+  ''' <summary>ObjBrkDiv: a line divided in 4 becomes 4 lines; a circle is broken at its breaks (a quarter round each) into arcs; a text is not linear.</summary>
   <Fact>
   Public Sub BreakDivideSplitsIntoEqualParts()
     Dim Dwg As New Drawing
@@ -35,6 +35,14 @@ Public Class ObjMore2Tests
     Dim Lines = Ents(Of Line)(Dwg).Where(Function(L) L.StartPoint.Y = 20).ToList
     Assert.Equal(4, Lines.Count)
     Assert.All(Lines, Sub(L) Assert.Equal(2.5, Math.Abs(L.EndPoint.X - L.StartPoint.X), 6))
+    Dim CirId As ObjectId = Drawing.Add(Dwg, New Circle(New Point3d(50, 50, 0), Vector3d.ZAxis, 10))
+    Drawing.Feed(CirId.Handle.ToString & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.BreakDivide)
+    Assert.True(CirId.IsErased)
+    Dim Arcs = Ents(Of Arc)(Dwg)
+    Assert.All(Arcs, Sub(A) Assert.True(A.Center = New Point3d(50, 50, 0) AndAlso A.Radius = 10))
+    ' Start and end angles, in half turns from east (0 to 2).
+    Dim Turns = Function(Ang As Double) Math.Round((Ang / Math.PI + 2) Mod 2, 6)
+    Assert.Equal({"0.5-1", "1-1.5", "1.5-0.5"}, Arcs.Select(Function(A) Turns(A.StartAngle) & "-" & Turns(A.EndAngle)).OrderBy(Function(T) T, StringComparer.Ordinal))
   End Sub
 
   ''' <summary>ObjBrkMea: a line of 10 measured by 4 becomes pieces of 4, 4 and 2.</summary>

@@ -204,7 +204,7 @@ Public NotInheritable Class SupExtEntity
 
   ''' <summary>
   ''' Breaks the line, arc, lightweight polyline or 2D/3D polyline at the points (each taken to its nearest
-  ''' point on it) into pieces of the same kind and properties, added to its space in the top transaction;
+  ''' point on it) into pieces of the same kind and properties (a circle, closed, into arcs), added to its space in the top transaction;
   ''' the entity is erased when EraOrg. Returns the pieces' ids (none for other entities).
   ''' </summary>
   Public Shared Function Break(ByVal CurEnt As Entity, ByVal BrkPts As List(Of Point3d), ByVal EraOrg As Boolean) As List(Of ObjectId)
@@ -215,6 +215,12 @@ Public NotInheritable Class SupExtEntity
       SpnLst.Add(Tuple.Create(CType(CurEnt, Line).StartPoint, CType(CurEnt, Line).EndPoint, 0.0))
     ElseIf TypeOf CurEnt Is Arc Then
       SpnLst.Add(Tuple.Create(CType(CurEnt, Arc).StartPoint, CType(CurEnt, Arc).EndPoint, Math.Tan(CType(CurEnt, Arc).TotalAngle / 4)))
+    ElseIf TypeOf CurEnt Is Circle Then
+      ' A circle: four quarter spans from its east point round (see Points).
+      Dim QuaPts As List(Of Point3d) = Points(CurEnt, 0)
+      For QuaIdx As Integer = 0 To 3
+        SpnLst.Add(Tuple.Create(QuaPts(QuaIdx), QuaPts((QuaIdx + 1) Mod 4), Math.Tan(Math.PI / 8)))
+      Next
     ElseIf TypeOf CurEnt Is Polyline Then
       Dim CurPln As Polyline = CType(CurEnt, Polyline)
       Dim VtxCnt As Integer = CurPln.NumberOfVertices
@@ -278,9 +284,9 @@ Public NotInheritable Class SupExtEntity
       Dim NewEnt As Entity
       If TypeOf CurEnt Is Line Then
         NewEnt = New Line(PceVtx(0).Item1, PceVtx(PceVtx.Count - 1).Item1)
-      ElseIf TypeOf CurEnt Is Arc Then
-        Dim ArcCen As Point3d = CType(CurEnt, Arc).Center
-        NewEnt = New Arc(ArcCen, CType(CurEnt, Arc).Radius, Math.Atan2(PceVtx(0).Item1.Y - ArcCen.Y, PceVtx(0).Item1.X - ArcCen.X), Math.Atan2(LstPnt.Y - ArcCen.Y, LstPnt.X - ArcCen.X))
+      ElseIf TypeOf CurEnt Is Arc OrElse TypeOf CurEnt Is Circle Then
+        Dim ArcCen As Point3d = If(TypeOf CurEnt Is Arc, CType(CurEnt, Arc).Center, CType(CurEnt, Circle).Center)
+        NewEnt = New Arc(ArcCen, If(TypeOf CurEnt Is Arc, CType(CurEnt, Arc).Radius, CType(CurEnt, Circle).Radius), Math.Atan2(PceVtx(0).Item1.Y - ArcCen.Y, PceVtx(0).Item1.X - ArcCen.X), Math.Atan2(LstPnt.Y - ArcCen.Y, LstPnt.X - ArcCen.X))
       ElseIf TypeOf CurEnt Is Polyline3d Then
         NewEnt = New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(PceVtx.Select(Function(PceTup) PceTup.Item1).ToArray), False)
       ElseIf TypeOf CurEnt Is Polyline2d Then
