@@ -317,7 +317,7 @@ Public Class DwgPropsEdit
     End If
   End Sub
 
-  Private Sub TbrBot_Click(sender As Object, e As EventArgs)
+  Private Sub TbrBot_Click(sender As Object, e As EventArgs) Handles TbrBot.Click
     MoveRowsToBottom(CusGrd)
   End Sub
 
@@ -327,7 +327,7 @@ Public Class DwgPropsEdit
     End If
   End Sub
 
-  Private Sub TbrDnn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub TbrDnn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TbrDnn.Click
     MoveRowsDown(CusGrd)
   End Sub
 

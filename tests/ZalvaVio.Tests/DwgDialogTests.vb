@@ -303,6 +303,26 @@ Public Class DwgDialogTests
     End Using
   End Sub
 
+  ''' <summary>DwgPrpEdt: the custom-property grid's Move Down and Move to Bottom move the selected row.</summary>
+  <Fact>
+  Public Sub PrpEdtMovesCustomRowsDown()
+    Dim Dwg As New Drawing
+    Drawing.WithDialog(Sub() CadApp.ShowModalDialog(New DwgPropsEdit),
+                       Sub(Dlg)
+                         Dim Grd As DataGridView = Fld(Of DataGridView)(Dlg, "CusGrd")
+                         For Each Nam As String In {"A", "B", "C"}
+                           Grd.Rows.Add(Nam, "")
+                         Next
+                         Dim Names = Function() String.Join(" ", Enumerable.Range(0, 3).Select(Function(i) Grd(0, i).Value))
+                         Grd.CurrentCell = Grd(0, 0)
+                         Fld(Of ToolStripButton)(Dlg, "TbrDnn").PerformClick()
+                         Assert.Equal("B A C", Names())
+                         Fld(Of ToolStripButton)(Dlg, "TbrBot").PerformClick()
+                         Assert.Equal("B C A", Names())
+                         Dlg.Close()
+                       End Sub)
+  End Sub
+
   ''' <summary>DwgOpnFil: the Details page lists the folder's drawings with their titles; the selected one is queued to open.</summary>
   <Fact>
   Public Sub OpnFilQueuesSelectedDrawing()
