@@ -408,30 +408,30 @@ Partial Public Class PdfManager
             Cursor = Cursors.Default : GenSystem.DoEvents()
         End If
     End Sub
-    Private Sub VueWin_PageDisplayLayoutChanged(sender As Object, e As EventArgs)
+    Private Sub VueWin_PageDisplayLayoutChanged(sender As Object, e As EventArgs) Handles VueWin.PageDisplayLayoutChanged
         ' The three layout buttons act as one option group. A layout outside the three leaves all
         ' of them unchecked.
         ZomSng.Checked = VueWin.PageDisplayLayout = PDFPageDisplayLayout.SinglePage
         ZomOne.Checked = VueWin.PageDisplayLayout = PDFPageDisplayLayout.OneColumn
         ZomTwo.Checked = VueWin.PageDisplayLayout = PDFPageDisplayLayout.TwoColumnLeft
     End Sub
-    Private Sub VueWin_ZoomModeChanged(sender As Object, e As EventArgs)
+    Private Sub VueWin_ZoomModeChanged(sender As Object, e As EventArgs) Handles VueWin.ZoomModeChanged
         ' The fit buttons mirror the viewer's zoom mode. A numeric zoom clears all three.
         ZomWid.Checked = VueWin.ZoomMode = PDFZoomMode.FitWidth
         ZomHgt.Checked = VueWin.ZoomMode = PDFZoomMode.FitHeight
         ZomVis.Checked = VueWin.ZoomMode = PDFZoomMode.FitVisible
     End Sub
-    Private Sub ZomPer_Click(sender As Object, e As EventArgs)
+    Private Sub ZomPer_Click(sender As Object, e As EventArgs) Handles ZomPer.Click
         If GenStrings.IsValid(ZomPer.Text) Then
             ' Text that is not a number, such as "100%", makes Single.Parse throw.
             VueWin.Zoom = Single.Parse(ZomPer.Text)
         End If
     End Sub
-    Private Sub ZomInn_Click(sender As Object, e As EventArgs)
+    Private Sub ZomInn_Click(sender As Object, e As EventArgs) Handles ZomInn.Click
         ' This only sets the mouse mode; the zoom happens on the next click in the view.
         VueWin.WorkMode = UserInteractiveWorkMode.ZoomIn
     End Sub
-    Private Sub ZomOut_Click(sender As Object, e As EventArgs)
+    Private Sub ZomOut_Click(sender As Object, e As EventArgs) Handles ZomOut.Click
         VueWin.WorkMode = UserInteractiveWorkMode.ZoomOut
     End Sub
     Private Sub ZomDyn_Click(sender As Object, e As EventArgs)

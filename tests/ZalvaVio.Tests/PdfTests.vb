@@ -97,6 +97,38 @@ Public Class PdfTests
   End Sub
 
   ''' <summary>
+  ''' ImpPdfFil's viewer bar: its buttons set the viewer's mouse mode, zoom, zoom mode and page layout,
+  ''' and the fit and layout buttons show the viewer's modes as they change.
+  ''' </summary>
+  <Fact>
+  Public Sub ViewerBarSetsZoomAndLayout()
+    Dim Dwg As New Drawing
+    AppSupport.FrmOpt = "TabIns"
+    Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(New PdfManager),
+                       Sub(Dlg)
+                         Dim Vue As O2S.Components.PDFView4NET.PDFPageView = Drawing.Ctl(Dlg, "VueWin")
+                         Dim Prs = Sub(Nam As String) CType(Drawing.Ctl(Dlg, Nam), ToolStripItem).PerformClick()
+                         Dim Chk = Function(Nams As String()) String.Join(" ", Nams.Where(Function(Nam) CType(Drawing.Ctl(Dlg, Nam), ToolStripButton).Checked))
+                         For Each Pair As String() In {"ZomInn ZoomIn", "ZomOut ZoomOut", "ZomWin Zoom"}.Select(Function(P) P.Split(" "c))
+                           Prs(Pair(0))
+                           Assert.Equal(Pair(1), Vue.WorkMode.ToString)
+                         Next
+                         Dim Fits As String() = {"ZomWid", "ZomHgt", "ZomVis"}, Lyos As String() = {"ZomSng", "ZomOne", "ZomTwo"}
+                         For Each Nam As String In {"ZomWid", "ZomHgt", "ZomVis", "ZomTwo", "ZomOne", "ZomSng"}
+                           Prs(Nam)
+                           Assert.Equal(Nam, Chk(If(Fits.Contains(Nam), Fits, Lyos)))
+                         Next
+                         Prs("ZomAct")
+                         Assert.Equal(100.0, Vue.Zoom)
+                         Assert.Equal("", Chk(Fits))
+                         Drawing.Ctl(Dlg, "ZomPer").Text = "200"
+                         Prs("ZomPer")
+                         Assert.Equal(200.0, Vue.Zoom)
+                         Dlg.Close()
+                       End Sub)
+  End Sub
+
+  ''' <summary>
   ''' GenPdfMan: files are listed (a second file of the same name is refused), a search marks the
   ''' pages that hold the words, the marked pages are merged into a new file that joins the list,
   ''' and the text of marked pages is written beside each file.
