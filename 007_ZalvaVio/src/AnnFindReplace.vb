@@ -241,6 +241,18 @@ Public Class AnnFindReplace
         Me.Close()
     End Sub
 
+    Private Sub CmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAdd.Click
+        GenDataGrid.RowAdd(MulGrd)
+    End Sub
+
+    Private Sub CmdClr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdClr.Click
+        MulGrd.Rows.Clear()
+    End Sub
+
+    Private Sub CmdDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDel.Click
+        GenDataGrid.RowDelete(MulGrd)
+    End Sub
+
     ''' <summary>
     ''' Settings are stored on every close, including Cancel.
     ''' </summary>

@@ -491,6 +491,28 @@ Public Class AnnTests
     Assert.Equal("txo xds", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
+  ''' <summary>AnnFndRep: on the Multiple page, the grid's bar adds rows, deletes the row picked and clears the grid.</summary>
+  <Fact>
+  Public Sub FindReplaceBarEditsMultipleGrid()
+    Dim Dwg As New AnnDrawing
+    Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(New AnnFindReplace),
+                       Sub(Dlg)
+                         CType(Ctl(Dlg, "TabCon"), System.Windows.Forms.TabControl).SelectedTab = Ctl(Dlg, "MulPag")
+                         Dim Grd As System.Windows.Forms.DataGridView = Ctl(Dlg, "MulGrd")
+                         Dim Prs = Sub(Nam As String) CType(Drawing.Ctl(Dlg, Nam), System.Windows.Forms.ToolStripItem).PerformClick()
+                         Dim Rows = Function() Grd.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Count(Function(R) Not R.IsNewRow)
+                         Dim Cnt As Integer = Rows()
+                         Prs("CmdAdd") : Prs("CmdAdd")
+                         Assert.Equal(Cnt + 2, Rows())
+                         Grd.CurrentCell = Grd(0, 0)
+                         Prs("CmdDel")
+                         Assert.Equal(Cnt + 1, Rows())
+                         Prs("CmdClr")
+                         Assert.Equal(0, Rows())
+                         Dlg.Close()
+                       End Sub)
+  End Sub
+
   ''' <summary>AnnIncFil: the picked annotations get prefix, number and suffix, the number rising by the increment after each pick.</summary>
   <Fact>
   Public Sub IncrFillNumbersPicks()
