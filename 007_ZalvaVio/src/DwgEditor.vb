@@ -66,6 +66,19 @@ Public Class DwgEditor
         PlnGrd.Rows.Clear()
         TxtGrd.Rows.Clear()
     End Sub
+    Private Sub ClpCpy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClpCpy.Click
+        GenDataGrid.Copy(CurGrd())
+    End Sub
+    Private Sub ClpCut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClpCut.Click
+        GenDataGrid.Cut(CurGrd())
+    End Sub
+    Private Sub ClpPst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClpPst.Click
+        GenDataGrid.Paste(CurGrd())
+    End Sub
+    ''' <summary>The grid of the current tab, in the page order of TblPrt_Click.</summary>
+    Private Function CurGrd() As DataGridView
+        Return {PrpGrd, ArcGrd, CirGrd, InsGrd, LinGrd, MtxGrd, PntGrd, PlnGrd, TxtGrd}(TabCon.SelectedIndex)
+    End Function
     ''' <summary>
     ''' A new selection replaces the previous set. Paths and grids are cleared first so no old row
     ''' can point into the new list.
@@ -688,7 +701,7 @@ Public Class DwgEditor
     End Sub
     Private Sub TblPrt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TblPrt.Click
         ' Case numbers follow the page order added to TabCon in the designer. Moving a page means
-        ' renumbering here and in TabCon_Selecting.
+        ' renumbering here, in CurGrd and in TabCon_Selecting.
         Select Case TabCon.SelectedIndex
             Case 0 : SendToBrowser(PrpGrd)
             Case 1 : SendToBrowser(ArcGrd)

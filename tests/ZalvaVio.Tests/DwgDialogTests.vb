@@ -432,6 +432,30 @@ Public Class DwgDialogTests
     End Using
   End Sub
 
+  ''' <summary>DwgEdtMul: Copy, Paste and Cut of the bar work on the grid of the current tab (Lines).</summary>
+  <Fact>
+  Public Sub EdtMulCopiesPastesAndCutsCells()
+    Dim Dwg As New Drawing
+    Clipboard.Clear()
+    Drawing.WithDialog(Sub() CadApp.ShowModalDialog(New DwgEditor),
+                       Sub(Dlg)
+                         Fld(Of TabControl)(Dlg, "TabCon").SelectedIndex = 4
+                         Dim Grd As DataGridView = Fld(Of DataGridView)(Dlg, "LinGrd")
+                         Grd.Rows.Add("", "0,0,0", "1,0,0", "0", "Walls", "")
+                         Grd.Rows.Add("", "0,1,0", "1,1,0", "0", "Doors", "")
+                         Dim Prs = Sub(Nam As String, Col As Integer, Row As Integer)
+                                     Grd.CurrentCell = Grd(Col, Row)
+                                     Fld(Of ToolStripButton)(Dlg, Nam).PerformClick()
+                                   End Sub
+                         Prs("ClpCpy", 4, 0) : Prs("ClpPst", 4, 1)
+                         Assert.Equal("Walls", Grd(4, 1).Value)
+                         Prs("ClpCut", 2, 0)
+                         Assert.Equal(Nothing, Grd(2, 0).Value)
+                         Assert.Equal("1,0,0", Clipboard.GetText.Trim)
+                         Dlg.Close()
+                       End Sub)
+  End Sub
+
   ''' <summary>DwgRenLyo: a scan lists the title block and its tags; each paper layout is renamed to the chosen tag's value.</summary>
   <Fact>
   Public Sub RenLyoRenamesLayoutFromTitleBlock()
