@@ -430,6 +430,21 @@ Partial Public Class DwgProcess
         DelBlkTog.Checked = True
     End Sub
 
+    Private Sub DelBarLod_Click(sender As Object, e As EventArgs) Handles DelBarLod.Click
+        Dim FilDlg As New OpenFileDialog
+        FilDlg.Filter = "Block Name List (*.txt)|*.txt"
+        FilDlg.Title = "Load Data File"
+        ' One block name a line, as Save writes them.
+        If FilDlg.ShowDialog = Windows.Forms.DialogResult.OK Then DelBlkFld.Text = String.Join(vbCrLf, IO.File.ReadAllLines(FilDlg.FileName, System.Text.Encoding.Default))
+    End Sub
+
+    Private Sub DelBarSav_Click(sender As Object, e As EventArgs) Handles DelBarSav.Click
+        Dim FilDlg As New SaveFileDialog
+        FilDlg.Filter = "Block Name List (*.txt)|*.txt"
+        FilDlg.Title = "Create Data File"
+        If FilDlg.ShowDialog = Windows.Forms.DialogResult.OK Then IO.File.WriteAllLines(FilDlg.FileName, DelBlkFld.Lines, System.Text.Encoding.Default)
+    End Sub
+
     Private Sub ExtractCopy_Click(sender As Object, e As EventArgs) Handles ExtractCopy.Click
         ExtractResults.Copy()
     End Sub

@@ -146,6 +146,9 @@ OLDNAME=NEWNAME", Me.Text) : If Not StateName.IsValid Then Exit Sub Else StaGrd.
             Case Else
         End Select
     End Sub
+    Private Sub StaDel_Click(sender As Object, e As EventArgs) Handles StaDel.Click
+        GenDataGrid.RowDelete(StaGrd)
+    End Sub
     Private Sub StaMup_Click(sender As Object, e As EventArgs) Handles StaMup.Click
         GenDataGrid.MoveRowsUp(StaGrd)
     End Sub

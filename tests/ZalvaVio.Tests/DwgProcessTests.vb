@@ -435,4 +435,32 @@ Public Class DwgProcessTests
     Assert.Equal({"0", "Walls"}, Layers(Fil).OrderBy(Function(n) n).ToArray)
   End Sub
 
+  ''' <summary>DwgPrcMul: States' Delete Row takes the picked row away; Delete's block names are saved to a file, one a line, and loaded back.</summary>
+  <Fact>
+  Public Sub StatesDeleteRowAndBlockNamesFile()
+    Dim Dwg As New Drawing
+    Dim Fil As String = Path.Combine(WrkDir, "blocks.txt")
+    AppSupport.FrmOpt = ""
+    Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(New DwgProcess),
+                       Sub(Dlg)
+                         Dim Tab As TabControl = Ctl(Dlg, "TabCon")
+                         Dim Prs = Sub(Nam As String) CType(Ctl(Dlg, Nam), ToolStripItem).PerformClick()
+                         Tab.SelectedTab = Tab.TabPages("_States")
+                         Dim Grd As DataGridView = Ctl(Dlg, "StaGrd")
+                         Grd.Rows.Add("Restore", "A") : Grd.Rows.Add("Restore", "B")
+                         Grd.CurrentCell = Grd(1, 0)
+                         Prs("StaDel")
+                         Assert.Equal({"B"}, Grd.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Cells(1).Value))
+                         Tab.SelectedTab = Tab.TabPages("_Delete")
+                         Dim Blk As TextBox = Ctl(Dlg, "DelBlkFld")
+                         Blk.Text = "DOOR" & vbCrLf & "WINDOW"
+                         Drawing.AnswerWindows(WrkDir, {Fil}, Sub() Prs("DelBarSav"))
+                         Assert.Equal({"DOOR", "WINDOW"}, File.ReadAllLines(Fil))
+                         Blk.Text = ""
+                         Drawing.AnswerWindows(WrkDir, {Fil}, Sub() Prs("DelBarLod"))
+                         Assert.Equal("DOOR" & vbCrLf & "WINDOW", Blk.Text)
+                         Dlg.Close()
+                       End Sub)
+  End Sub
+
 End Class
