@@ -268,7 +268,7 @@ Public Class BlkDataLinkMgr
         End If
     End Sub
 
-    Private Sub ShoHlp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShoHlp.Click
+    Private Sub ShoHlp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShoHlp.Click, ToolStripButton1.Click
         ShowHelp(ActEdt(), ObjKey)
     End Sub
 

@@ -285,6 +285,10 @@ Public Class DwgInsMulti
             Next
         End If
     End Sub
+    Private Sub ShoHlp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShoHlp.Click
+        SupExtEditor.ShowHelp(SupExtEditor.ActEdt, ObjKey)
+    End Sub
+
     Private Sub SpcChg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpcMdl.Click, SpcPap.Click
         Dim actSpc As String = ""
         ' One handler serves both buttons and picks the space by control name, so renaming either

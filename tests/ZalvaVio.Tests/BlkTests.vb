@@ -215,6 +215,19 @@ Public Class BlkTests
     Assert.Equal({"Parts"}, XRecordKeysX("DSTP_DATABLOCK").ToArray)
   End Sub
 
+  ''' <summary>BlkDatMgr: the bar's Help opens the dialog's help page.</summary>
+  <Fact>
+  Public Sub DataLinkManagerBarHelpOpensItsPage()
+    Dim Dwg As New BlkDrawing
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "DatWrn", True)
+    Dim Out As String = Drawing.Feed("", Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(New BlkDataLinkMgr),
+                                                                  Sub(Dlg)
+                                                                    Ctl(Of ToolStripButton)(Dlg, "ToolStripButton1").PerformClick()
+                                                                    Dlg.Close()
+                                                                  End Sub))
+    Assert.Contains(Path.Combine("Help", "BlkDatLnk.htm"), Out)
+  End Sub
+
   ''' <summary>The handle of the reference's attribute of the tag.</summary>
   Private Shared Function AttHandle(Dwg As BlkDrawing, RefId As ObjectId, Tag As String) As String
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction

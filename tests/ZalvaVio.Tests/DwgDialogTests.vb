@@ -255,6 +255,18 @@ Public Class DwgDialogTests
     End Using
   End Sub
 
+  ''' <summary>DwgInsMul: Help ... opens the dialog's help page.</summary>
+  <Fact>
+  Public Sub InsMulHelpOpensItsPage()
+    Dim Dwg As New Drawing
+    Dim Out As String = Drawing.Feed("", Sub() Drawing.WithDialog(Sub() CadApp.ShowModalDialog(New DwgInsMulti),
+                                                                  Sub(Dlg)
+                                                                    Fld(Of Button)(Dlg, "ShoHlp").PerformClick()
+                                                                    Dlg.Close()
+                                                                  End Sub))
+    Assert.Contains(Path.Combine("Help", "DwgInsMul.htm"), Out)
+  End Sub
+
   ''' <summary>Points a form's folder tree at a folder, as choosing it in the tree does.</summary>
   Private Shared Sub PickFolder(Frm As Object, Dir As String)
     Dim Tre As DotNetSupp.DirTreeX = Fld(Of DotNetSupp.DirTreeX)(Frm, "DirTre")
