@@ -99,13 +99,18 @@ Public Class AnnTests
     End Using
   End Sub
 
-  ''' <summary>AnnNumDec: numbers with a decimal point get the places asked for, whole numbers stay; feet marks are kept.</summary>
+  ''' <summary>AnnNumDec: numbers with a decimal point get the places asked for, whole numbers stay; feet marks are kept; a multileader's text is read and written back.</summary>
   <Fact>
   Public Sub NumericDecFormatsDecimals()
     Dim Dwg As New AnnDrawing
     SetText(Dwg, Dwg.TextId, "12.5"" 7 3.14159")
-    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "2" & vbLf & "Yes" & vbLf, AddressOf AnnCmdUtils.NumericDec)
+    Dim Ldr As New MLeader
+    Ldr.AddLeaderLine(New Point3d(0, 0, 0))
+    Ldr.MText = New MText With {.Contents = "12.5"}
+    Dim LdrId As ObjectId = Drawing.Add(Dwg, Ldr)
+    Drawing.Feed(Dwg.TextId.Handle.ToString & " " & LdrId.Handle.ToString & vbLf & "2" & vbLf & "Yes" & vbLf, AddressOf AnnCmdUtils.NumericDec)
     Assert.Equal("12.50"" 7 3.14", Dwg.TextOf(Dwg.TextId))
+    Assert.Equal("12.50", Dwg.Open(Of MLeader)(LdrId).MText.Contents)
   End Sub
 
   ''' <summary>AnnNumFac: each number is changed by the operator and value, with the decimals asked for.</summary>
@@ -486,6 +491,28 @@ Public Class AnnTests
     Assert.Equal("txo xds", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
+  ''' <summary>AnnFndRep: on the Multiple page, the grid's bar adds rows, deletes the row picked and clears the grid.</summary>
+  <Fact>
+  Public Sub FindReplaceBarEditsMultipleGrid()
+    Dim Dwg As New AnnDrawing
+    Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(New AnnFindReplace),
+                       Sub(Dlg)
+                         CType(Ctl(Dlg, "TabCon"), System.Windows.Forms.TabControl).SelectedTab = Ctl(Dlg, "MulPag")
+                         Dim Grd As System.Windows.Forms.DataGridView = Ctl(Dlg, "MulGrd")
+                         Dim Prs = Sub(Nam As String) CType(Drawing.Ctl(Dlg, Nam), System.Windows.Forms.ToolStripItem).PerformClick()
+                         Dim Rows = Function() Grd.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Count(Function(R) Not R.IsNewRow)
+                         Dim Cnt As Integer = Rows()
+                         Prs("CmdAdd") : Prs("CmdAdd")
+                         Assert.Equal(Cnt + 2, Rows())
+                         Grd.CurrentCell = Grd(0, 0)
+                         Prs("CmdDel")
+                         Assert.Equal(Cnt + 1, Rows())
+                         Prs("CmdClr")
+                         Assert.Equal(0, Rows())
+                         Dlg.Close()
+                       End Sub)
+  End Sub
+
   ''' <summary>AnnIncFil: the picked annotations get prefix, number and suffix, the number rising by the increment after each pick.</summary>
   <Fact>
   Public Sub IncrFillNumbersPicks()
@@ -597,19 +624,21 @@ Public Class AnnTests
     Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
-  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed.</summary>
+  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed; an ellipse has its major axis along the text, out by the buffer, and the box's height to width as its ratio.</summary>
   <Fact>
   Public Sub SurroundFramesText()
     Dim Dwg As New AnnDrawing
     Dim TxtExt As Extents3d = Dwg.Open(Of DBText)(Dwg.TextId).GeometricExtents
-    Using Frm As New AnnSurround
-      Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() Frm.Show())
-      CType(Ctl(Frm, "BasRec"), System.Windows.Forms.RadioButton).Checked = True
-      CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
-      CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
-      CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
-      Click(Frm, "Accept")
-    End Using
+    For Each Opt As String In {"BasRec", "EllSur"}
+      Using Frm As New AnnSurround
+        Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() Frm.Show())
+        CType(Ctl(Frm, Opt), System.Windows.Forms.RadioButton).Checked = True
+        CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
+        CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
+        CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
+        Click(Frm, "Accept")
+      End Using
+    Next
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Pl As Polyline = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
@@ -617,6 +646,11 @@ Public Class AnnTests
       Assert.Equal(4, Pl.NumberOfVertices)
       Assert.True(Pl.GeometricExtents.MinPoint.DistanceTo(TxtExt.MinPoint - New Vector3d(0.5, 0.5, 0)) < 0.000001)
       Assert.True(Pl.GeometricExtents.MaxPoint.DistanceTo(New Point3d(TxtExt.MaxPoint.X + 0.5, TxtExt.MaxPoint.Y + 0.5, 0)) < 0.000001)
+      Dim Ell As Ellipse = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Ellipse).Single
+      Dim TxtSiz As Vector3d = TxtExt.MinPoint.GetVectorTo(TxtExt.MaxPoint)
+      Assert.Equal(TxtSiz.X / 2 + 0.5, Ell.MajorAxis.X, 6)
+      Assert.Equal(0, Ell.MajorAxis.Y, 6)
+      Assert.Equal(TxtSiz.Y / TxtSiz.X, Ell.RadiusRatio, 6)
     End Using
   End Sub
 

@@ -255,6 +255,18 @@ Public Class DwgDialogTests
     End Using
   End Sub
 
+  ''' <summary>DwgInsMul: Help ... opens the dialog's help page.</summary>
+  <Fact>
+  Public Sub InsMulHelpOpensItsPage()
+    Dim Dwg As New Drawing
+    Dim Out As String = Drawing.Feed("", Sub() Drawing.WithDialog(Sub() CadApp.ShowModalDialog(New DwgInsMulti),
+                                                                  Sub(Dlg)
+                                                                    Fld(Of Button)(Dlg, "ShoHlp").PerformClick()
+                                                                    Dlg.Close()
+                                                                  End Sub))
+    Assert.Contains(Path.Combine("Help", "DwgInsMul.htm"), Out)
+  End Sub
+
   ''' <summary>Points a form's folder tree at a folder, as choosing it in the tree does.</summary>
   Private Shared Sub PickFolder(Frm As Object, Dir As String)
     Dim Tre As DotNetSupp.DirTreeX = Fld(Of DotNetSupp.DirTreeX)(Frm, "DirTre")
@@ -301,6 +313,26 @@ Public Class DwgDialogTests
         Assert.Equal(2, CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
       End Using
     End Using
+  End Sub
+
+  ''' <summary>DwgPrpEdt: the custom-property grid's Move Down and Move to Bottom move the selected row.</summary>
+  <Fact>
+  Public Sub PrpEdtMovesCustomRowsDown()
+    Dim Dwg As New Drawing
+    Drawing.WithDialog(Sub() CadApp.ShowModalDialog(New DwgPropsEdit),
+                       Sub(Dlg)
+                         Dim Grd As DataGridView = Fld(Of DataGridView)(Dlg, "CusGrd")
+                         For Each Nam As String In {"A", "B", "C"}
+                           Grd.Rows.Add(Nam, "")
+                         Next
+                         Dim Names = Function() String.Join(" ", Enumerable.Range(0, 3).Select(Function(i) Grd(0, i).Value))
+                         Grd.CurrentCell = Grd(0, 0)
+                         Fld(Of ToolStripButton)(Dlg, "TbrDnn").PerformClick()
+                         Assert.Equal("B A C", Names())
+                         Fld(Of ToolStripButton)(Dlg, "TbrBot").PerformClick()
+                         Assert.Equal("B C A", Names())
+                         Dlg.Close()
+                       End Sub)
   End Sub
 
   ''' <summary>DwgOpnFil: the Details page lists the folder's drawings with their titles; the selected one is queued to open.</summary>
@@ -412,6 +444,30 @@ Public Class DwgDialogTests
     End Using
   End Sub
 
+  ''' <summary>DwgEdtMul: Copy, Paste and Cut of the bar work on the grid of the current tab (Lines).</summary>
+  <Fact>
+  Public Sub EdtMulCopiesPastesAndCutsCells()
+    Dim Dwg As New Drawing
+    Clipboard.Clear()
+    Drawing.WithDialog(Sub() CadApp.ShowModalDialog(New DwgEditor),
+                       Sub(Dlg)
+                         Fld(Of TabControl)(Dlg, "TabCon").SelectedIndex = 4
+                         Dim Grd As DataGridView = Fld(Of DataGridView)(Dlg, "LinGrd")
+                         Grd.Rows.Add("", "0,0,0", "1,0,0", "0", "Walls", "")
+                         Grd.Rows.Add("", "0,1,0", "1,1,0", "0", "Doors", "")
+                         Dim Prs = Sub(Nam As String, Col As Integer, Row As Integer)
+                                     Grd.CurrentCell = Grd(Col, Row)
+                                     Fld(Of ToolStripButton)(Dlg, Nam).PerformClick()
+                                   End Sub
+                         Prs("ClpCpy", 4, 0) : Prs("ClpPst", 4, 1)
+                         Assert.Equal("Walls", Grd(4, 1).Value)
+                         Prs("ClpCut", 2, 0)
+                         Assert.Equal(Nothing, Grd(2, 0).Value)
+                         Assert.Equal("1,0,0", Clipboard.GetText.Trim)
+                         Dlg.Close()
+                       End Sub)
+  End Sub
+
   ''' <summary>DwgRenLyo: a scan lists the title block and its tags; each paper layout is renamed to the chosen tag's value.</summary>
   <Fact>
   Public Sub RenLyoRenamesLayoutFromTitleBlock()
@@ -469,18 +525,25 @@ Public Class DwgDialogTests
     Assert.Equal({"Plan-B.dwg", "Section-B.dwg"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(x) x).ToArray)
   End Sub
 
-  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit) come from the listed drawing into model space.</summary>
+  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit), inside the boundary object picked, come from the listed drawing into model space.</summary>
   <Fact>
   Public Sub QueImpBringsOnlyCheckedTypes()
     Dim Src As String = SaveDrawing("query.dwg", Sub(Db, Tr)
                                                   Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
                                                   Ms.AppendEntity(New Line(New Point3d(0, 0, 5), New Point3d(9, 9, 5)))
                                                   Ms.AppendEntity(New Line(New Point3d(0, 0, -5), New Point3d(9, 9, -5)))
+                                                  Ms.AppendEntity(New Line(New Point3d(200, 200, 5), New Point3d(209, 209, 5)))
                                                   Ms.AppendEntity(New Circle(New Point3d(3, 3, 5), Vector3d.ZAxis, 1))
                                                 End Sub)
     Dim Dwg As New Drawing
+    Dim Bnd As New Polyline With {.Closed = True}
+    For Each Xy As Point2d In {New Point2d(-50, -50), New Point2d(50, -50), New Point2d(50, 50), New Point2d(-50, 50)}
+      Bnd.AddVertexAt(Bnd.NumberOfVertices, Xy, 0, 0, 0)
+    Next
+    Dim BndId As ObjectId = Drawing.Add(Dwg, Bnd)
     Using Frm As New DwgQuery
-      Fire(Frm, "MainForm_Load")
+      Frm.Show()
+      Drawing.Feed(BndId.Handle.ToString & vbLf, Sub() Fld(Of ComboBox)(Frm, "LimTyp").Text = "Object")
       Fld(Of DataGridView)(Frm, "PrcGrd").Rows.Add(Src)
       Fld(Of CheckBox)(Frm, "ObjRes").Checked = True
       Dim Lst As CheckedListBox = Fld(Of CheckedListBox)(Frm, "ObjLst")

@@ -234,9 +234,9 @@ Public Module GenOther
   End Function
 
   ''' <summary>
-  ''' Adds a reference to the record's block in the space named (see MtextAddX), at its point, scale,
-  ''' rotation, layer and colour, its attributes given their texts by tag from AttDic; returns its
-  ''' handle, 0 when there is no such space or block.
+  ''' Adds a reference to the record's block in the space named (see MtextAddX), at its point, scale
+  ''' (X, Y and Z; the attributes sized by X's size), rotation, layer and colour, its attributes given
+  ''' their texts by tag from AttDic; returns its handle, 0 when there is no such space or block.
   ''' </summary>
   Public Function InsertAddX(ByVal SpcNam As String, ByVal InsDat As DsInsertX, ByVal AttDic As Dictionary(Of String, String)) As Long
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
@@ -244,7 +244,7 @@ Public Module GenOther
       Dim BlkRec As BlockTableRecord = BlockRecByName(ActDbs, InsDat.BlkNam, OpenMode.ForRead)
       If SpcOid.IsNull OrElse BlkRec Is Nothing Then Return 0
       Dim NewRef As BlockReference = SupExtBlockRec.AddInsert(CurTrn.GetObject(SpcOid, OpenMode.ForWrite), BlkRec, XYZ2P3D(InsDat.InsPnt), 1, InsDat.Rotate, AttDic)
-      If InsDat.Scale.X <> 0 Then NewRef.TransformBy(Matrix3d.Scaling(InsDat.Scale.X, NewRef.Position))
+      If InsDat.Scale.X <> 0 Then NewRef.TransformBy(Matrix3d.Scaling(Math.Abs(InsDat.Scale.X), NewRef.Position)) : NewRef.ScaleFactors = New Scale3d(InsDat.Scale.X, InsDat.Scale.Y, InsDat.Scale.Z)
       LayerColorSet(NewRef, InsDat.Layer, InsDat.Color)
       CurTrn.Commit()
       Return NewRef.Handle.Value
@@ -253,7 +253,8 @@ Public Module GenOther
 
   ''' <summary>
   ''' Writes to the block reference of the handle: the attribute texts of AttDic (by tag) and, unless
-  ''' AttOnly, the record's point, scale, rotation, layer and colour; False when it is no block reference.
+  ''' AttOnly, the record's point, scale (X, Y and Z; the attributes sized by X's size), rotation, layer
+  ''' and colour; False when it is no block reference.
   ''' </summary>
   Public Function InsertUpdateX(ByVal ObjHnd As Long, ByVal InsDat As DsInsertX, ByVal AttDic As Dictionary(Of String, String), ByVal AttOnly As Boolean) As Boolean
     Dim CurOid As ObjectId = HndOid(ObjHnd)
@@ -265,7 +266,7 @@ Public Module GenOther
       If Not AttOnly Then
         BlkRef.TransformBy(Matrix3d.Displacement(BlkRef.Position.GetVectorTo(XYZ2P3D(InsDat.InsPnt))))
         BlkRef.TransformBy(Matrix3d.Rotation(InsDat.Rotate - BlkRef.Rotation, Vector3d.ZAxis, BlkRef.Position))
-        If InsDat.Scale.X > 0 AndAlso BlkRef.ScaleFactors.X <> 0 Then BlkRef.TransformBy(Matrix3d.Scaling(InsDat.Scale.X / BlkRef.ScaleFactors.X, BlkRef.Position))
+        If InsDat.Scale.X <> 0 AndAlso BlkRef.ScaleFactors.X <> 0 Then BlkRef.TransformBy(Matrix3d.Scaling(Math.Abs(InsDat.Scale.X / BlkRef.ScaleFactors.X), BlkRef.Position)) : BlkRef.ScaleFactors = New Scale3d(InsDat.Scale.X, InsDat.Scale.Y, InsDat.Scale.Z)
         LayerColorSet(BlkRef, InsDat.Layer, InsDat.Color)
       End If
       CurTrn.Commit()
@@ -493,12 +494,13 @@ Public Module GenOther
     Return True
   End Function
 
-  ''' <summary>Adds a lightweight polyline made from the record to the space named (see MtextAddX); returns its handle, 0 when there is no such space.</summary>
+  ''' <summary>Adds a lightweight polyline made from the record (a 3D polyline when its vertices don't all share one elevation) to the space named (see MtextAddX); returns its handle, 0 when there is no such space.</summary>
   Public Function PolyAddX(ByVal SpcNam As String, ByVal PlnDat As DsPolylineX) As Long
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim SpcOid As ObjectId = SpaceOid(CurTrn, SpcNam)
       If SpcOid.IsNull Then Return 0
-      Dim NewPln As Polyline = GenDrawObjs.PolylineOf(PlnDat)
+      Dim NewPln As Curve = GenDrawObjs.PolylineOf(PlnDat)
+      If PlnDat.VtxPts IsNot Nothing AndAlso PlnDat.VtxPts.Any(Function(VtxPnt) VtxPnt.Z <> PlnDat.VtxPts(0).Z) Then NewPln = New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(PlnDat.VtxPts.Select(Function(VtxPnt) XYZ2P3D(VtxPnt)).ToArray), PlnDat.Closed)
       Dim SpcRec As BlockTableRecord = CurTrn.GetObject(SpcOid, OpenMode.ForWrite)
       SpcRec.AppendEntity(NewPln)
       CurTrn.AddNewlyCreatedDBObject(NewPln, True)
@@ -633,9 +635,9 @@ Public Module GenOther
   ''' <summary>
   ''' The defining points of the entity: a line's ends, an arc's ends, a circle's centre, a polyline's
   ''' vertices, a spline's fit (else control) points, a face's or solid's corners, a point's, text's or
-  ''' block's place; PntIdx picks one of them, -1 gives all.
+  ''' block's place.
   ''' </summary>
-  Private Function EntPoints(ByVal CurTrn As Transaction, ByVal CurEnt As Entity, ByVal PntIdx As Integer) As List(Of Point3d)
+  Private Function EntPoints(ByVal CurTrn As Transaction, ByVal CurEnt As Entity) As List(Of Point3d)
     Dim RetLst As New List(Of Point3d)
     Select Case True
       Case TypeOf CurEnt Is Line
@@ -677,27 +679,26 @@ Public Module GenOther
       Case TypeOf CurEnt Is BlockReference
         RetLst.Add(CType(CurEnt, BlockReference).Position)
     End Select
-    If PntIdx >= 0 Then Return If(PntIdx < RetLst.Count, New List(Of Point3d) From {RetLst(PntIdx)}, New List(Of Point3d))
     Return RetLst
   End Function
 
-  ''' <summary>The defining points of the object (see EntPoints); PntIdx picks one, -1 gives all.</summary>
+  ''' <summary>All the defining points of the object (see EntPoints), whatever PntIdx (the callers' -1 or 0).</summary>
   Public Function ObjPointsGetX(ByVal CurDbs As Database, ByVal CurTrn As Transaction, ByVal CurOid As ObjectId, ByVal PntIdx As Integer) As Point3dCollection
     Dim RetCol As New Point3dCollection
-    For Each CurPnt As Point3d In EntPoints(CurTrn, CurTrn.GetObject(CurOid, OpenMode.ForRead), PntIdx)
+    For Each CurPnt As Point3d In EntPoints(CurTrn, CurTrn.GetObject(CurOid, OpenMode.ForRead))
       RetCol.Add(CurPnt)
     Next
     Return RetCol
   End Function
 
-  ''' <summary>The defining points of the handle's object (see EntPoints); PntIdx picks one, -1 gives all; empty when there is none.</summary>
+  ''' <summary>All the defining points of the handle's object (see EntPoints), whatever PntIdx (the callers' -1 or 0); empty when there is none.</summary>
   Public Function ObjPointsGetX(ByVal ObjHnd As Long, ByVal PntIdx As Integer) As List(Of PointXYZ)
     Dim CurOid As ObjectId = HndOid(ObjHnd)
     If CurOid.IsNull Then Return New List(Of PointXYZ)
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim CurEnt As Entity = TryCast(CurTrn.GetObject(CurOid, OpenMode.ForRead), Entity)
       If CurEnt Is Nothing Then Return New List(Of PointXYZ)
-      Return P3D2XYZ(EntPoints(CurTrn, CurEnt, PntIdx))
+      Return P3D2XYZ(EntPoints(CurTrn, CurEnt))
     End Using
   End Function
 
