@@ -374,8 +374,8 @@ X99:
                                 MD = SupExtBlockRef.ToPolylines(CType(D5, BlockReference), True)
                                 EQ.WriteLine(StrDup(2, " ") & "<g id=""" & GenDateTime.DateTimeKey(Nothing) & """>")
                                 For Each HA In MD
-                                    DQ = SupExtCurve.Points(HA)
-                                    FA = CStr(IIf(SupExtEntity.IsClosed(D5), "<polygon", "<polyline"))
+                                    DQ = SupExtEntity.Points(HA, -1)
+                                    FA = CStr(IIf(SupExtEntity.IsClosed(HA), "<polygon", "<polyline"))
                                     FA &= " points='"
                                     For I = 0 To DQ.Count - 1 : EP = DQ(I)
                                         FA &= CStr(IIf(I > 0 And I < DQ.Count, " ", ""))

@@ -141,21 +141,35 @@ Public Class GapTests
     End Using
   End Sub
 
-  ''' <summary>ExpGraFil: the picked line and circle, scaled by the factor, are written to the SVG file chosen in the frame of their extents; the drawing keeps its scale.</summary>
+  ''' <summary>ExpGraFil: the picked line, circle and block reference, scaled by the factor, are written to the SVG file chosen in the frame of their extents (the block's circle as a closed figure along the circle); the drawing keeps its scale.</summary>
   <Fact>
   Public Sub SvgExportWritesTheObjects()
     Dim Dwg As New Drawing
     Directory.CreateDirectory(WrkDir)
     Dim FilNam As String = Path.Combine(WrkDir, "out.svg")
     File.Delete(FilNam)
+    Dim RefHnd As String
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim BlkRec As New BlockTableRecord With {.Name = "RING"}
+      CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(BlkRec)
+      BlkRec.AppendEntity(New Circle(Point3d.Origin, Vector3d.ZAxis, 5))
+      RefHnd = SupExtBlockRec.AddInsert(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlkRec, New Point3d(6, 6, 0), 1, 0, Nothing).Handle.ToString
+      Tr.Commit()
+    End Using
     Dim Out As String = ""
-    Drawing.AnswerFiles({FilNam}, Sub() Out = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & vbLf & "2" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Drawing.AnswerFiles({FilNam}, Sub() Out = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & " " & RefHnd & vbLf & "2" & vbLf, AddressOf MiscCmdUtils.SvgExport))
     Assert.True(File.Exists(FilNam), Out)
     Dim Svg As String = File.ReadAllText(FilNam)
     Assert.Contains("<svg xmlns='http://www.w3.org/2000/svg' version='1.1' viewbox=", Svg)
     ' Scaled by 2 about the lower left corner (0,0): the circle's radius is 4, y counts down from the top (24).
     Assert.Contains("<circle cx=""20.000"" cy=""4.000"" r=""4.000""", Svg)
     Assert.Contains("<line x1=""0.000"" y1=""24.000"" x2=""20.000"" y2=""24.000""", Svg)
+    ' The block's circle, radius 10 about (12,12) once scaled.
+    Dim RefPts As Double() = Svg.Split({"<polygon points="""}, StringSplitOptions.None)(1).Split(""""c)(0).Split(" "c).Select(AddressOf Double.Parse).ToArray
+    Assert.True(RefPts.Length > 8)
+    For PntIdx As Integer = 0 To RefPts.Length - 2 Step 2
+      Assert.Equal(10.0, Math.Sqrt((RefPts(PntIdx) - 12) ^ 2 + (RefPts(PntIdx + 1) - 12) ^ 2), 3)
+    Next
     Assert.Equal(2.0, Dwg.Open(Of Circle)(Dwg.CircleId).Radius)
   End Sub
 
