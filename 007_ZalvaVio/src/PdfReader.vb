@@ -335,6 +335,9 @@ Public Module PdfReader
                                                         TmpArc.BegPnt = P3D2XYZ(TmpCrv.BegPnt)
                                                         TmpArc.EndPnt = P3D2XYZ(TmpCrv.EndPnt)
                                                         TmpArc.ClkWis = TmpCrv.ClkWis
+                                                        ' The drawn arc runs counterclockwise, so a clockwise one runs from its end point to its begin point.
+                                                        TmpArc.BegAng = Math.Atan2(If(TmpArc.ClkWis, TmpArc.EndPnt, TmpArc.BegPnt).Y - TmpArc.CenPnt.Y, If(TmpArc.ClkWis, TmpArc.EndPnt, TmpArc.BegPnt).X - TmpArc.CenPnt.X)
+                                                        TmpArc.EndAng = Math.Atan2(If(TmpArc.ClkWis, TmpArc.BegPnt, TmpArc.EndPnt).Y - TmpArc.CenPnt.Y, If(TmpArc.ClkWis, TmpArc.BegPnt, TmpArc.EndPnt).X - TmpArc.CenPnt.X)
                                                         TmpArc.Color = TmpPln.Color
                                                         TmpArc.Layer = TmpPln.Layer
                                                         ReadFile.Add(TmpArc)

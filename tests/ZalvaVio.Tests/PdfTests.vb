@@ -316,7 +316,7 @@ Public Class PdfTests
 
   ''' <summary>
   ''' With CnvRnd a closed round path is read as a circle (centre, mean radius) and an open one as an
-  ''' arc through its first, middle and last point; a square stays a polyline.
+  ''' arc through its first, middle and last point, drawn over its top; a square stays a polyline.
   ''' </summary>
   <Fact>
   Public Sub RoundPathsBecomeCirclesAndArcs()
@@ -336,6 +336,10 @@ Public Class PdfTests
     Assert.Equal(50, Arc.Radius, 1)
     Assert.True(Arc.ClkWis)
     Assert.Equal(4, Objs.OfType(Of GenTypeDef.DsPolylineX).Single.VtxPts.Length)
+    GenDrawObjs.DbDrawObjects(Dwg.Doc.Database, "Model", Objs, "DSMW_XDATA")
+    Dim DrwArc As Arc = ModelObjects(Dwg).OfType(Of Arc).Single
+    Assert.Equal(0, DrwArc.StartAngle, 3)
+    Assert.Equal(Math.PI, DrwArc.EndAngle, 3)
   End Sub
 
   ''' <summary>A filled path is read as a solid hatch in its colour; a fill in the drawing's background colour only with BakSol.</summary>
