@@ -69,8 +69,8 @@ Public Class PdfTests
   End Function
 
   ''' <summary>
-  ''' ImpPdfFil: the page's path and text are drawn into a block inserted at the point given, then
-  ''' exploded (the block and its reference go); Process without a file says so.
+  ''' ImpPdfFil: the page's path (in its blue) and text are drawn into a block inserted at the point
+  ''' given, then exploded (the block and its reference go); Process without a file says so.
   ''' </summary>
   <Fact>
   Public Sub ImportDrawsPageAtPoint()
@@ -92,6 +92,7 @@ Public Class PdfTests
     ' PDF (72,72) is 720 below the top of the page: (72,-720), doubled and moved to (100,50).
     Assert.True(Pln.GetPoint3dAt(0).DistanceTo(New Point3d(244, -1390, 0)) < 0.001, Pln.GetPoint3dAt(0).ToString)
     Assert.True(Pln.GetPoint3dAt(2).DistanceTo(New Point3d(444, -1246, 0)) < 0.001, Pln.GetPoint3dAt(2).ToString)
+    Assert.Equal({0, 0, 255}, {Pln.Color.Red, Pln.Color.Green, Pln.Color.Blue})
     Assert.Contains("Hello PDF", Objs.OfType(Of MText).Single.Contents)
     Assert.Empty(Objs.OfType(Of BlockReference))
   End Sub

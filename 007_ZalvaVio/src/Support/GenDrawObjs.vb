@@ -187,10 +187,11 @@ Public Module GenDrawObjs
     Return CurDbs.Textstyle
   End Function
 
-  ''' <summary>Gives the new object its layer (made when missing), colour (an index 0-256) and the application's extended data strings.</summary>
+  ''' <summary>Gives the new object its layer (made when missing), colour (an index 0-256, a larger value RGB packed as R + 256 G + 65536 B) and the application's extended data strings.</summary>
   Private Sub SetCommon(ByVal CurTrn As Transaction, ByVal CurDbs As Database, ByVal NewEnt As Entity, ByVal LayNam As String, ByVal ColVal As Integer, ByVal AppNam As String, ByVal XdaLst As List(Of String))
     If Not String.IsNullOrEmpty(LayNam) Then NewEnt.LayerId = LayerAdd(CurDbs, LayNam)
     If ColVal >= 0 AndAlso ColVal <= 256 Then NewEnt.Color = Color.FromColorIndex(ColorMethod.ByAci, CShort(ColVal))
+    If ColVal > 256 Then NewEnt.Color = Color.FromRgb(ColVal And 255, (ColVal >> 8) And 255, (ColVal >> 16) And 255)
     If XdaLst IsNot Nothing AndAlso XdaLst.Count > 0 Then
       Dim ResBuf As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, AppNam))
       For Each XdaStr As String In XdaLst
