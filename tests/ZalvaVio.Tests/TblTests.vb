@@ -379,7 +379,7 @@ Public Class TblTests
     Assert.True(Dwg.TextId.IsErased AndAlso Qty.IsErased)
   End Sub
 
-  ''' <summary>TblCnvTxt: a rectangular array of texts becomes a table, a row per line of texts.</summary>
+  ''' <summary>TblCnvTxt: a rectangular array of texts becomes a table under its title, a row per line of texts.</summary>
   <Fact>
   Public Sub ConvTextTabulatesArray()
     Dim Dwg As New TblDrawing
@@ -397,7 +397,7 @@ Public Class TblTests
     Finally
       Frm.Dispose()
     End Try
-    Assert.Contains("A|B/C|D", Dwg.Cells(Dwg.All(Of Table).Last))
+    Assert.Equal("Grid|/A|B/C|D", Dwg.Cells(Dwg.All(Of Table).Last))
   End Sub
 
   ''' <summary>TblSubSel: the palette's chosen process (upper case) changes only the sub-selected cells of the preselected table.</summary>

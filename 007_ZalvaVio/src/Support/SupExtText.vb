@@ -209,6 +209,7 @@ Public NotInheritable Class SupExtText
     Next
     Dim RetGrd As New DataGridView
     RetGrd.AllowUserToAddRows = False
+    RetGrd.ColumnHeadersVisible = False
     RetGrd.ColumnCount = ColCnt
     For RowIdx As Integer = 0 To RowCnt - 1
       Dim RowVal(ColCnt - 1) As Object
