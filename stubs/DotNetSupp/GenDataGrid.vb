@@ -296,7 +296,8 @@ Public Module GenDataGrid
 
     ''' <summary>
     ''' Asks for a file of the kind described ("Name (*.ext)") and fills the grid's rows from its
-    ''' tab separated lines (as FileSave writes them); the start folder or file may be given.
+    ''' lines: comma separated (quoted fields as SendToFile writes them) where the kind names CSV,
+    ''' else tab separated (as FileSave writes them); the start folder or file may be given.
     ''' </summary>
     Public Sub FileLoad(ByVal Grd As DataGridView, ByVal Filter As String, ByVal StartPath As String)
         Using Dlg As New OpenFileDialog With {.Filter = DialogFilter(Filter), .Title = "Load File"}
@@ -305,19 +306,21 @@ Public Module GenDataGrid
             End If
             If Dlg.ShowDialog <> DialogResult.OK Then Exit Sub
             Grd.Rows.Clear()
-            For Each Lin As String In File.ReadAllLines(Dlg.FileName)
-                If Lin = "" Then Continue For
-                Dim Flds() As String = Lin.Split(ControlChars.Tab)
-                Dim Idx As Integer = Grd.Rows.Add()
-                For C As Integer = 0 To System.Math.Min(Flds.Length, Grd.ColumnCount) - 1
-                    Dim Cel As DataGridViewCell = Grd(C, Idx)
-                    If TypeOf Cel Is DataGridViewCheckBoxCell Then
-                        Cel.Value = GenStrings.ToBoolean(Flds(C))
-                    Else
-                        Cel.Value = Flds(C)
-                    End If
-                Next
-            Next
+            Using Prs As New FileIO.TextFieldParser(Dlg.FileName) With {.TrimWhiteSpace = False, .HasFieldsEnclosedInQuotes = Filter.ToUpperInvariant.Contains("CSV")}
+                Prs.SetDelimiters(If(Prs.HasFieldsEnclosedInQuotes, ",", ControlChars.Tab))
+                Do Until Prs.EndOfData
+                    Dim Flds() As String = Prs.ReadFields
+                    Dim Idx As Integer = Grd.Rows.Add()
+                    For C As Integer = 0 To System.Math.Min(Flds.Length, Grd.ColumnCount) - 1
+                        Dim Cel As DataGridViewCell = Grd(C, Idx)
+                        If TypeOf Cel Is DataGridViewCheckBoxCell Then
+                            Cel.Value = GenStrings.ToBoolean(Flds(C))
+                        Else
+                            Cel.Value = Flds(C)
+                        End If
+                    Next
+                Loop
+            End Using
         End Using
     End Sub
 
@@ -334,8 +337,8 @@ Public Module GenDataGrid
     End Sub
 
     ''' <summary>
-    ''' Asks for a file name and writes the grid to it with its column headers, as CSV, tab
-    ''' separated text or an HTML page after the extension chosen.
+    ''' Asks for a file name and writes the grid to it with its column headers where it shows them, as
+    ''' CSV, tab separated text or an HTML page after the extension chosen.
     ''' </summary>
     Public Sub SendToFile(ByVal Grd As DataGridView)
         Grd.EndEdit()
@@ -476,13 +479,13 @@ Public Module GenDataGrid
         Return Grd.Columns.Cast(Of DataGridViewColumn).Where(Function(C) C.Visible OrElse Not VisibleOnly).OrderBy(Function(C) C.DisplayIndex).ToList
     End Function
 
-    ' The grid as text: headers, then one line per row, fields quoted CSV style when Quote.
+    ' The grid as text: headers (where the grid shows them), then one line per row, fields quoted CSV style when Quote.
     Private Function GridText(ByVal Grd As DataGridView, ByVal Sep As Char, ByVal Quote As Boolean, ByVal RowsOnly As Boolean) As String
         Dim Cols As List(Of DataGridViewColumn) = If(RowsOnly, Grd.Columns.Cast(Of DataGridViewColumn).ToList, ShownColumns(Grd, True))
         Dim Fld = Function(S As String) If(Quote AndAlso (S.IndexOfAny(New Char() {Sep, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0),
                                            """" & S.Replace("""", """""") & """", S)
         Dim Res As New StringBuilder
-        If Not RowsOnly Then Res.AppendLine(String.Join(Sep, Cols.Select(Function(C) Fld(C.HeaderText))))
+        If Not RowsOnly AndAlso Grd.ColumnHeadersVisible Then Res.AppendLine(String.Join(Sep, Cols.Select(Function(C) Fld(C.HeaderText))))
         For Each Row As DataGridViewRow In Grd.Rows
             If Row.IsNewRow Then Continue For
             Res.AppendLine(String.Join(Sep, Cols.Select(Function(C) Fld(CellString(Row.Cells(C.Index))))))
