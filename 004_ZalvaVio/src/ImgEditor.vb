@@ -301,11 +301,12 @@ Public Class ImgEditor
     Private Sub MnuCrp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCrp.Click
 
         BakCol.Add(New Bitmap(PicBox.Image))
-        ' The image shown now is disposed at End Using, after its clone has replaced it; the undo
-        ' copy was taken first.
+        ' The image shown now is disposed at End Using, after a clone of its crop has replaced it;
+        ' the undo copy was taken first.
         Using BakBmp As Bitmap = PicBox.Image
-            AutoCrop(BakBmp)
-            PicBox.Image = BakBmp.Clone()
+            Dim CrpBmp As Bitmap = BakBmp
+            AutoCrop(CrpBmp)
+            PicBox.Image = CrpBmp.Clone()
         End Using
         Call ShowImgInfo()
 

@@ -330,15 +330,15 @@ Public Module GenImage
         Return Res
     End Function
 
-    ' Runs every pixel through the mapping, replacing an indexed bitmap by a 32 bit copy first.
+    ' Runs every pixel through the mapping; an indexed bitmap's palette, in place.
     Private Sub MapPixels(ByRef Bmp As Bitmap, ByVal Map As Func(Of Color, Color))
         If (Bmp.PixelFormat And PixelFormat.Indexed) <> 0 Then
-            Dim Cpy As New Bitmap(Bmp.Width, Bmp.Height, PixelFormat.Format32bppArgb)
-            If Bmp.HorizontalResolution > 0 AndAlso Bmp.VerticalResolution > 0 Then Cpy.SetResolution(Bmp.HorizontalResolution, Bmp.VerticalResolution)
-            Using Gra As Graphics = Graphics.FromImage(Cpy)
-                Gra.DrawImage(Bmp, 0, 0, Bmp.Width, Bmp.Height)
-            End Using
-            Bmp = Cpy
+            Dim Pal As ColorPalette = Bmp.Palette
+            For I As Integer = 0 To Pal.Entries.Length - 1
+                Pal.Entries(I) = Map(Pal.Entries(I))
+            Next
+            Bmp.Palette = Pal
+            Exit Sub
         End If
         Dim Pix() As Integer = ReadPixels(Bmp)
         For I As Integer = 0 To Pix.Length - 1

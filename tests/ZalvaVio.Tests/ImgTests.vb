@@ -471,11 +471,16 @@ Public Class ImgTests
   ''' ImgPikEdt, its dialog shown as the command shows it: the picked image's picture (100 x 400, white) opens at actual size
   ''' and is inverted; with red chosen, drags on the picture (PicBox's mouse events) draw a line from 10,10 to 80,80 (one undo
   ''' step; a release with no press draws nothing) and a rectangle there; in pan mode a drag 40 up scrolls the panel 40 down.
+  ''' A second picked picture, a GIF (its colours in a palette), is inverted and cropped to what differs from its corner.
   ''' </summary>
   <Fact>
   Public Sub EditorOpensPickedPictureAndDraws()
     Dim Img = ImageDrawing(ImageFile(Enumerable.Repeat(New String("W"c, 100), 400).ToArray), New Point3d(0, 0, 0))
-    Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(Drawing.Dialog("ImgEditor")), Sub(Dlg)
+    ' Rows RRB and RRW (red, blue, white) of a palette of red, blue, white and black.
+    Dim GifFil As String = Path.Combine(Path.GetTempPath, "a10img" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".gif")
+    File.WriteAllBytes(GifFil, System.Convert.FromBase64String("R0lGODlhAwACAIEAAP8AAAAA/////wAAACwAAAAAAwACAAACBQTBEARVADs="))
+    Dim GifImg As ObjectId = AddImage(Img.Key, GifFil, New Point3d(100, 0, 0))
+    Drawing.Feed(Img.Value(0).Handle.ToString & vbLf & GifImg.Handle.ToString & vbLf, Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(Drawing.Dialog("ImgEditor")), Sub(Dlg)
       Drawing.Ctl(Dlg, "ImgPik").PerformClick()
       Dim Pic As Object = Drawing.Ctl(Dlg, "PicBox")
       Drawing.Run(Dlg, "MnuInv_Click", Nothing, EventArgs.Empty)
@@ -499,6 +504,11 @@ Public Class ImgTests
       Assert.Equal(71 + 280 - 2, Reds())
       Drag("ModPan", 200, 160)
       Assert.Equal(-40, CInt(Drawing.Ctl(Dlg, "PicPan").AutoScrollPosition.Y))
+      Drawing.Ctl(Dlg, "ImgPik").PerformClick()
+      Drawing.Run(Dlg, "MnuInv_Click", Nothing, EventArgs.Empty)
+      Assert.Equal(-16711681, CInt(Pic.Image.GetPixel(0, 0).ToArgb))
+      Drawing.Run(Dlg, "MnuCrp_Click", Nothing, EventArgs.Empty)
+      Assert.Equal({1, 2}, {CInt(Pic.Image.Width), CInt(Pic.Image.Height)})
       Dlg.Close()
     End Sub))
   End Sub
