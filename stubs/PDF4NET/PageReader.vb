@@ -79,8 +79,6 @@ Namespace O2S.Components.PDF4NET
     ''' <summary>One page as PdfPig reads it, with what the page objects and text runs are made of.</summary>
     Friend Class PigPage
         Friend ReadOnly Page As Pig.Content.Page
-        Private ReadOnly OrgX As Double
-        Private ReadOnly OrgY As Double
         Private ImgLst As List(Of Pig.Content.IPdfImage)
         Private RunLst As List(Of PigRun)
         Private LayLst As Dictionary(Of Object, String)
@@ -88,15 +86,6 @@ Namespace O2S.Components.PDF4NET
 
         Friend Sub New(pigPag As Pig.Content.Page)
             Page = pigPag
-            ' An unturned page keeps the crop box's own origin; a turned one is already moved by
-            ' PdfPig to start at 0,0.
-            If pigPag.Rotation.Value = 0 Then
-                OrgX = pigPag.CropBox.Bounds.Left
-                OrgY = pigPag.CropBox.Bounds.Top
-            Else
-                OrgX = 0.0
-                OrgY = pigPag.Height
-            End If
         End Sub
 
         ''' <summary>Width and height of the page as shown, in points.</summary>
@@ -106,8 +95,9 @@ Namespace O2S.Components.PDF4NET
             End Get
         End Property
 
+        ''' <summary>A point as PdfPig gives it (from the lower left corner of the crop box as shown, Y upward) in display coordinates.</summary>
         Friend Function ToDisplay(pnt As PigPoint) As PointF
-            Return New PointF(CSng(pnt.X - OrgX), CSng(OrgY - pnt.Y))
+            Return New PointF(CSng(pnt.X), CSng(Page.Height - pnt.Y))
         End Function
 
         ''' <summary>The axis-parallel box around the given points, in display coordinates.</summary>
