@@ -241,8 +241,9 @@ Namespace O2S.Components.PDF4NET
         End Function
 
         ''' <summary>
-        ''' The image as a bitmap: JPEG data as stored, other data through PdfPig's PNG conversion;
-        ''' Nothing for data that neither reads (JPEG 2000, JBIG2 and the like).
+        ''' The image as a bitmap: JPEG data as stored, other data through PdfPig's PNG conversion (an
+        ''' image of 1 bit as a 1-bit bitmap); Nothing for data that neither reads (JPEG 2000, JBIG2 and
+        ''' the like).
         ''' </summary>
         Friend Shared Function ImageBitmap(img As Pig.Content.IPdfImage) As Bitmap
             Dim imgDat As Byte() = img.RawMemory.ToArray
@@ -251,7 +252,7 @@ Namespace O2S.Components.PDF4NET
                     Return LoadBitmap(imgDat)
                 End If
                 Dim pngDat As Byte() = Nothing
-                If img.TryGetPng(pngDat) Then Return LoadBitmap(pngDat)
+                If img.TryGetPng(pngDat) Then Return If(img.BitsPerComponent = 1, OneBit(LoadBitmap(pngDat)), LoadBitmap(pngDat))
             Catch ex As Exception
             End Try
             Return Nothing
@@ -262,6 +263,23 @@ Namespace O2S.Components.PDF4NET
             Using memStm As New MemoryStream(imgDat), tmpBmp As New Bitmap(memStm)
                 Return New Bitmap(tmpBmp)
             End Using
+        End Function
+
+        ''' <summary>The bitmap as a 1-bit bitmap (black and white): white where a pixel is light.</summary>
+        Private Shared Function OneBit(srcBmp As Bitmap) As Bitmap
+            Dim bitBmp As New Bitmap(srcBmp.Width, srcBmp.Height, Imaging.PixelFormat.Format1bppIndexed)
+            Dim bitDat As Imaging.BitmapData = bitBmp.LockBits(New Rectangle(0, 0, srcBmp.Width, srcBmp.Height), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format1bppIndexed)
+            Dim rowDat(bitDat.Stride - 1) As Byte
+            For y As Integer = 0 To srcBmp.Height - 1
+                Array.Clear(rowDat, 0, rowDat.Length)
+                For x As Integer = 0 To srcBmp.Width - 1
+                    If srcBmp.GetPixel(x, y).GetBrightness >= 0.5 Then rowDat(x \ 8) = rowDat(x \ 8) Or CByte(&H80 >> (x Mod 8))
+                Next
+                Runtime.InteropServices.Marshal.Copy(rowDat, 0, bitDat.Scan0 + y * bitDat.Stride, rowDat.Length)
+            Next
+            bitBmp.UnlockBits(bitDat)
+            srcBmp.Dispose()
+            Return bitBmp
         End Function
 
         ''' <summary>A font's name without the six-letter tag of a subset ("ABCDEF+Arial" gives "Arial").</summary>
