@@ -44,7 +44,7 @@ Namespace O2S.Components.PDF4NET.PageObjects
         End Sub
     End Class
 
-    ''' <summary>Where an image's corners lie in PDF space (Y upward).</summary>
+    ''' <summary>Where an image's corners lie in PDF space (Y upward), on the page before its own turn (/Rotate).</summary>
     Public Class PDFObjectBounds
         ''' <summary>Y of the image's first corner (lower left of the image itself).</summary>
         Public ReadOnly Property LLY As Double
@@ -64,18 +64,19 @@ Namespace O2S.Components.PDF4NET.PageObjects
         Public ReadOnly Property PDFBounds As PDFObjectBounds
         ''' <summary>The box the image covers on the page as shown.</summary>
         Public ReadOnly Property DisplayBounds As RectangleF
-        ''' <summary>The angle of the image's bottom edge (0 when drawn upright).</summary>
+        ''' <summary>The angle of the image's bottom edge on the page before its own turn (0 when drawn upright).</summary>
         Public ReadOnly Property Orientation As Double
 
         Friend Sub New(pigPag As PigPage, pigImg As Pig.Content.IPdfImage, imgBmp As Bitmap)
             MyBase.New(pigPag.LayerOf(pigImg))
             Image = imgBmp
-            ' PdfPig's corners are where the image's own corners land: bottom left is its (0,0),
-            ' bottom right its (1,0) and top right its (1,1).
+            ' PdfPig's corners are where the image's own corners land on the page as shown: bottom
+            ' left is its (0,0), bottom right its (1,0) and top right its (1,1).
             Dim imgBox = pigImg.BoundingBox
-            PDFBounds = New PDFObjectBounds(imgBox.BottomLeft.Y, imgBox.TopRight.Y)
+            Dim botLft = pigPag.Unturned(imgBox.BottomLeft), botRgt = pigPag.Unturned(imgBox.BottomRight)
+            PDFBounds = New PDFObjectBounds(botLft.Y, pigPag.Unturned(imgBox.TopRight).Y)
             DisplayBounds = pigPag.DisplayBox(PigPage.Corners(imgBox))
-            Orientation = PigPage.Degrees(imgBox.BottomRight.X - imgBox.BottomLeft.X, imgBox.BottomRight.Y - imgBox.BottomLeft.Y)
+            Orientation = PigPage.Degrees(botRgt.X - botLft.X, botRgt.Y - botLft.Y)
         End Sub
     End Class
 

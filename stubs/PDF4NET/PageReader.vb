@@ -100,6 +100,16 @@ Namespace O2S.Components.PDF4NET
             Return New PointF(CSng(pnt.X), CSng(Page.Height - pnt.Y))
         End Function
 
+        ''' <summary>Where a point as PdfPig gives it lies on the page before the page's own turn (/Rotate), from the crop box's lower left corner.</summary>
+        Friend Function Unturned(pnt As PigPoint) As PigPoint
+            Select Case Page.Rotation.Value
+                Case 90 : Return New PigPoint(Page.Height - pnt.Y, pnt.X)
+                Case 180 : Return New PigPoint(Page.Width - pnt.X, Page.Height - pnt.Y)
+                Case 270 : Return New PigPoint(pnt.Y, Page.Width - pnt.X)
+            End Select
+            Return pnt
+        End Function
+
         ''' <summary>The axis-parallel box around the given points, in display coordinates.</summary>
         Friend Function DisplayBox(pnts As IEnumerable(Of PigPoint)) As RectangleF
             Dim minX = Double.MaxValue, minY = Double.MaxValue, maxX = Double.MinValue, maxY = Double.MinValue

@@ -377,7 +377,8 @@ Public Class PdfTests
 
   ''' <summary>
   ''' The import reads a page as it shows: on a page whose crop box starts at 100,100 an image, a 1-bit
-  ''' image over it (its white keyed out) and a path scaled by half, placed from the crop box's corner.
+  ''' image over it (its white keyed out) and a path scaled by half, placed from the crop box's corner;
+  ''' on a page turned a quarter, an image drawn upright, turned with the page.
   ''' </summary>
   <Fact>
   Public Sub ImportReadsPagesAsShown()
@@ -387,22 +388,29 @@ Public Class PdfTests
       "<< /Type /XObject /Subtype /Image /Width 4 /Height 2 /ColorSpace /DeviceRGB /BitsPerComponent 8 /Length 24 >>" & vbLf & "stream" & vbLf & New String(ChrW(200), 24) & vbLf & "endstream",
       "<< /Type /XObject /Subtype /Image /Width 8 /Height 2 /ColorSpace /DeviceGray /BitsPerComponent 1 /Length 2 >>" & vbLf & "stream" & vbLf & ChrW(&HF0) & ChrW(&HF) & vbLf & "endstream"}
     Dim Kids As New List(Of String)
-    For Each Pag As String() In {New String() {"/CropBox [100 100 512 692]", "q 100 0 0 100 150 150 cm /Im1 Do Q q 80 0 0 20 150 200 cm /Im2 Do Q q 0.5 0 0 0.5 0 0 cm 4 w 400 400 m 600 400 l S Q"}}
+    For Each Pag As String() In {New String() {"/CropBox [100 100 512 692]", "q 100 0 0 100 150 150 cm /Im1 Do Q q 80 0 0 20 150 200 cm /Im2 Do Q q 0.5 0 0 0.5 0 0 cm 4 w 400 400 m 600 400 l S Q"},
+                                       New String() {"/Rotate 90", "q 200 0 0 100 0 0 cm /Im1 Do Q"}}
       Objs.Add("<< /Length " & Pag(1).Length & " >>" & vbLf & "stream" & vbLf & Pag(1) & vbLf & "endstream")
       Objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 612 792] " & Pag(0) & " /Contents " & Objs.Count & " 0 R /Resources << /Font << /F1 3 0 R >> /XObject << /Im1 4 0 R /Im2 5 0 R >> >> >>")
       Kids.Add(Objs.Count & " 0 R")
     Next
     Dim PdfFil As String = WritePdf(Objs, Kids, Path.Combine(WrkDir, "shown.pdf"))
     Dim Spc As PdfReader.PdfProcSpecs = Specs() : Spc.UseWgt = True
-    Dim Objs1 As List(Of Object) = Nothing
-    Drawing.Feed("", Sub() Objs1 = PdfReader.ReadFile(PdfFil, 1, Spc))
+    Dim PagObj As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() PagObj = PdfReader.ReadFile(PdfFil, 1, Spc))
     ' Y runs up from the top of the 592 high crop box: the image's corner at 150,150 is 50,-542.
-    Near(50, -542, Objs1.OfType(Of GenTypeDef.DsImageX).First.InsPnt)
+    Near(50, -542, PagObj.OfType(Of GenTypeDef.DsImageX).First.InsPnt)
     ' White is keyed out of the 1-bit image over the first.
-    Assert.Equal({False, True}, Objs1.OfType(Of GenTypeDef.DsImageX).Select(Function(Img) Img.UseTrn))
-    Dim Pln As GenTypeDef.DsPolylineX = Objs1.OfType(Of GenTypeDef.DsPolylineX).Single
+    Assert.Equal({False, True}, PagObj.OfType(Of GenTypeDef.DsImageX).Select(Function(Img) Img.UseTrn))
+    Dim Pln As GenTypeDef.DsPolylineX = PagObj.OfType(Of GenTypeDef.DsPolylineX).Single
     Near(100, -492, Pln.VtxPts(0))
     Near(200, -492, Pln.VtxPts(1))
+    ' The page turned a quarter turns the 4 x 2 image drawn upright on it: it is written 2 wide, 4 high (the PNG header's width and height).
+    Dim PngFil As String = Path.Combine(WrkDir, "shown (002-IM1).png")
+    File.Delete(PngFil)
+    Drawing.Feed("", Sub() PagObj = PdfReader.ReadFile(PdfFil, 2, Spc))
+    Dim PngDat As Byte() = File.ReadAllBytes(PngFil)
+    Assert.Equal({2, 4}, {BitConverter.ToInt32(PngDat.Skip(16).Take(4).Reverse.ToArray, 0), BitConverter.ToInt32(PngDat.Skip(20).Take(4).Reverse.ToArray, 0)})
   End Sub
 
   ''' <summary>With ImgVec each image is traced by the vectorizer and read as an insert of its outlines in pixels, at the image's lower left corner and scaled to its box (this picture is dark all over: its frame).</summary>
