@@ -109,9 +109,10 @@ Namespace O2S.Components.PDF4NET.PageObjects
         Public ReadOnly Property FillColor As PDFColor
         ''' <summary>The stroke color, or Nothing when the path is not stroked.</summary>
         Public ReadOnly Property StrokeColor As PDFColor
+        ''' <summary>The width of the stroke, in the units of the path's points.</summary>
         Public ReadOnly Property LineWidth As Double
 
-        Friend Sub New(pigPag As PigPage, pigPth As PigPath)
+        Friend Sub New(pigPag As PigPage, pigPth As PigPath, sharpPage As PdfSharp.Pdf.PdfPage)
             MyBase.New(pigPag.LayerOf(pigPth))
             Dim oprLst As New List(Of PDFPathPageObjectOperatorType)
             Dim pntLst As New List(Of PDFPoint())
@@ -153,7 +154,8 @@ Namespace O2S.Components.PDF4NET.PageObjects
             ' A page that sets no color paints in the initial one, black (PdfPig gives none then).
             If pigPth.IsFilled Then FillColor = If(PDFColor.FromPig(pigPth.FillColor), New PDFGrayColor(0.0))
             If pigPth.IsStroked Then StrokeColor = If(PDFColor.FromPig(pigPth.StrokeColor), New PDFGrayColor(0.0))
-            LineWidth = pigPth.LineWidth
+            ' PdfPig gives the width in the path's own units, the points in the page's.
+            LineWidth = pigPth.LineWidth * pigPag.LineScale(pigPth, sharpPage)
         End Sub
     End Class
 

@@ -15,6 +15,8 @@ Imports SharpDoc = PdfSharp.Pdf.PdfDocument
 Imports SharpDict = PdfSharp.Pdf.PdfDictionary
 Imports SharpOpen = PdfSharp.Pdf.IO.PdfDocumentOpenMode
 Imports SharpReader = PdfSharp.Pdf.IO.PdfReader
+Imports PdfSharp.Pdf.Content
+Imports PdfSharp.Pdf.Content.Objects
 
 Namespace O2S.Components.PDF4NET
 
@@ -79,6 +81,7 @@ Namespace O2S.Components.PDF4NET
     ''' <summary>One page as PdfPig reads it, with what the page objects and text runs are made of.</summary>
     Friend Class PigPage
         Friend ReadOnly Page As Pig.Content.Page
+        Private SclDic As Dictionary(Of Pig.Graphics.PdfPath, Double)
         Private ImgLst As List(Of Pig.Content.IPdfImage)
         Private RunLst As List(Of PigRun)
         Private LayLst As Dictionary(Of Object, String)
@@ -168,6 +171,49 @@ Namespace O2S.Components.PDF4NET
             Next
             Return RunLst
         End Function
+
+        ''' <summary>
+        ''' How much the page enlarges the path's own units where it paints the path (the square root of
+        ''' the area scale of the transformation then in force), for its line width; 1 for a path not found.
+        ''' The page's content is read from the same page as PDFsharp holds it.
+        ''' </summary>
+        Friend Function LineScale(pigPth As Pig.Graphics.PdfPath, sharpPage As PdfSharp.Pdf.PdfPage) As Double
+            If SclDic Is Nothing Then
+                ' The painting operators (a form's own where the form is drawn) meet the painted paths in order.
+                Dim sclLst As New List(Of Double)
+                PaintScales(ContentReader.ReadContent(sharpPage), sharpPage.Elements.GetDictionary("/Resources"), 1.0, sclLst, 0)
+                Dim pntLst = Page.Paths.Where(Function(p) p.IsFilled OrElse p.IsStroked).ToList
+                SclDic = New Dictionary(Of Pig.Graphics.PdfPath, Double)
+                For pthIdx As Integer = 0 To Math.Min(pntLst.Count, sclLst.Count) - 1
+                    SclDic(pntLst(pthIdx)) = sclLst(pthIdx)
+                Next
+            End If
+            Dim pthScl As Double
+            Return If(SclDic.TryGetValue(pigPth, pthScl), pthScl, 1.0)
+        End Function
+
+        ''' <summary>Adds the scale where each painting operator of the content paints, those of the forms it draws included.</summary>
+        Private Shared Sub PaintScales(oprSeq As CSequence, resDic As SharpDict, curScl As Double, sclLst As List(Of Double), depth As Integer)
+            Dim sclStk As New Stack(Of Double)
+            For Each oprItm In oprSeq.OfType(Of COperator)
+                Dim oprNum As Double() = oprItm.Operands.OfType(Of CNumber).Select(Function(n) If(TypeOf n Is CReal, DirectCast(n, CReal).Value, DirectCast(n, CInteger).Value)).ToArray
+                ' OpCodeName by its name: VB doesn't tell the members q and Q apart.
+                Select Case oprItm.OpCode.OpCodeName.ToString
+                    Case "q" : sclStk.Push(curScl)
+                    Case "Q" : If sclStk.Count > 0 Then curScl = sclStk.Pop
+                    Case "cm" : curScl *= Math.Sqrt(Math.Abs(oprNum(0) * oprNum(3) - oprNum(1) * oprNum(2)))
+                    Case "S", "s", "f", "F", "fx", "B", "Bx", "b", "bx" : sclLst.Add(curScl)
+                    Case "Do"
+                        Dim xobDic As SharpDict = If(resDic Is Nothing, Nothing, resDic.Elements.GetDictionary("/XObject"))
+                        Dim frmDic As SharpDict = If(xobDic Is Nothing, Nothing, xobDic.Elements.GetDictionary(oprItm.Operands.OfType(Of CName).First.Name))
+                        If frmDic IsNot Nothing AndAlso frmDic.Elements.GetName("/Subtype") = "/Form" AndAlso depth < 8 Then
+                            Dim frmMtx As PdfSharp.Pdf.PdfArray = frmDic.Elements.GetArray("/Matrix")
+                            Dim frmScl As Double = If(frmMtx Is Nothing, 1.0, Math.Sqrt(Math.Abs(frmMtx.Elements.GetReal(0) * frmMtx.Elements.GetReal(3) - frmMtx.Elements.GetReal(1) * frmMtx.Elements.GetReal(2))))
+                            PaintScales(ContentReader.ReadContent(frmDic.Stream.UnfilteredValue), If(frmDic.Elements.GetDictionary("/Resources"), resDic), curScl * frmScl, sclLst, depth + 1)
+                        End If
+                End Select
+            Next
+        End Sub
 
         ''' <summary>
         ''' The name of the layer (optional content group) that holds a letter, path or image, or an

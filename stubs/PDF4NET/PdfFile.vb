@@ -103,7 +103,7 @@ Namespace O2S.Components.PDF4NET.PDFFile
                 objLst.Add(New PDFImagePageObject(pigPag, pigImg, imgBmp))
             Next
             For Each pigPth In pigPag.Page.Paths
-                If pigPth.IsFilled OrElse pigPth.IsStroked Then objLst.Add(New PDFPathPageObject(pigPag, pigPth))
+                If pigPth.IsFilled OrElse pigPth.IsStroked Then objLst.Add(New PDFPathPageObject(pigPag, pigPth, Page))
             Next
             For Each runItm In pigPag.TextRuns
                 objLst.Add(New PDFTextPageObject(pigPag, runItm))

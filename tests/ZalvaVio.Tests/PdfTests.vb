@@ -377,7 +377,7 @@ Public Class PdfTests
 
   ''' <summary>
   ''' The import reads a page as it shows: on a page whose crop box starts at 100,100 an image, a 1-bit
-  ''' image over it (its white keyed out) and a path scaled by half, placed from the crop box's corner;
+  ''' image over it (its white keyed out) and a path scaled by half (its width too), placed from the crop box's corner;
   ''' on a page turned a quarter, an image drawn upright, turned with the page.
   ''' </summary>
   <Fact>
@@ -405,6 +405,7 @@ Public Class PdfTests
     Dim Pln As GenTypeDef.DsPolylineX = PagObj.OfType(Of GenTypeDef.DsPolylineX).Single
     Near(100, -492, Pln.VtxPts(0))
     Near(200, -492, Pln.VtxPts(1))
+    Assert.Equal(2.0, Pln.Width, 3)
     ' The page turned a quarter turns the 4 x 2 image drawn upright on it: it is written 2 wide, 4 high (the PNG header's width and height).
     Dim PngFil As String = Path.Combine(WrkDir, "shown (002-IM1).png")
     File.Delete(PngFil)
