@@ -373,7 +373,7 @@ Public Module PdfReader
                             AscTxt.BoxHgt = txtPag.DisplayBounds.Height
                             AscTxt.BoxWid = txtPag.DisplayBounds.Width
                             AscTxt.NumLin = 1 'multiple lines separated by "\P", only one line from PDF
-                            AscTxt.Rotation = txtPag.Orientation
+                            AscTxt.Rotation = GenMath.Deg2Rad(txtPag.Orientation) 'the record's rotation is in radians
                             AscTxt.Layer = LayNam
                             AscTxt.Color = ColorNumber(txtPag.FillColor)
                             ReadFile.Add(AscTxt)

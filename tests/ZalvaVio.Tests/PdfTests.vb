@@ -377,8 +377,9 @@ Public Class PdfTests
 
   ''' <summary>
   ''' The import reads a page as it shows: on a page whose crop box starts at 100,100 an image, a 1-bit
-  ''' image over it (its white keyed out) and a path scaled by half (its width too), placed from the crop box's corner;
-  ''' on a page turned a quarter, an image drawn upright, turned with the page.
+  ''' image over it (its white keyed out), a path scaled by half (its width too) and text turned 270
+  ''' degrees, placed from the crop box's corner; on a page turned a quarter, an image drawn upright,
+  ''' turned with the page.
   ''' </summary>
   <Fact>
   Public Sub ImportReadsPagesAsShown()
@@ -388,7 +389,7 @@ Public Class PdfTests
       "<< /Type /XObject /Subtype /Image /Width 4 /Height 2 /ColorSpace /DeviceRGB /BitsPerComponent 8 /Length 24 >>" & vbLf & "stream" & vbLf & New String(ChrW(200), 24) & vbLf & "endstream",
       "<< /Type /XObject /Subtype /Image /Width 8 /Height 2 /ColorSpace /DeviceGray /BitsPerComponent 1 /Length 2 >>" & vbLf & "stream" & vbLf & ChrW(&HF0) & ChrW(&HF) & vbLf & "endstream"}
     Dim Kids As New List(Of String)
-    For Each Pag As String() In {New String() {"/CropBox [100 100 512 692]", "q 100 0 0 100 150 150 cm /Im1 Do Q q 80 0 0 20 150 200 cm /Im2 Do Q q 0.5 0 0 0.5 0 0 cm 4 w 400 400 m 600 400 l S Q"},
+    For Each Pag As String() In {New String() {"/CropBox [100 100 512 692]", "q 100 0 0 100 150 150 cm /Im1 Do Q q 80 0 0 20 150 200 cm /Im2 Do Q q 0.5 0 0 0.5 0 0 cm 4 w 400 400 m 600 400 l S Q BT /F1 10 Tf 0 -1 1 0 300 500 Tm (Down) Tj ET"},
                                        New String() {"/Rotate 90", "q 200 0 0 100 0 0 cm /Im1 Do Q"}}
       Objs.Add("<< /Length " & Pag(1).Length & " >>" & vbLf & "stream" & vbLf & Pag(1) & vbLf & "endstream")
       Objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 612 792] " & Pag(0) & " /Contents " & Objs.Count & " 0 R /Resources << /Font << /F1 3 0 R >> /XObject << /Im1 4 0 R /Im2 5 0 R >> >> >>")
@@ -406,6 +407,8 @@ Public Class PdfTests
     Near(100, -492, Pln.VtxPts(0))
     Near(200, -492, Pln.VtxPts(1))
     Assert.Equal(2.0, Pln.Width, 3)
+    ' The text runs down the page: turned 270 degrees, in radians.
+    Assert.Equal(1.5 * Math.PI, PagObj.OfType(Of GenTypeDef.DsMtextX).Single.Rotation, 3)
     ' The page turned a quarter turns the 4 x 2 image drawn upright on it: it is written 2 wide, 4 high (the PNG header's width and height).
     Dim PngFil As String = Path.Combine(WrkDir, "shown (002-IM1).png")
     File.Delete(PngFil)
