@@ -44,7 +44,7 @@ Namespace O2S.Components.PDF4NET.PageObjects
         End Sub
     End Class
 
-    ''' <summary>Where an image's corners lie in PDF space (Y upward).</summary>
+    ''' <summary>Where an image's corners lie in PDF space (Y upward), on the page before its own turn (/Rotate).</summary>
     Public Class PDFObjectBounds
         ''' <summary>Y of the image's first corner (lower left of the image itself).</summary>
         Public ReadOnly Property LLY As Double
@@ -64,18 +64,19 @@ Namespace O2S.Components.PDF4NET.PageObjects
         Public ReadOnly Property PDFBounds As PDFObjectBounds
         ''' <summary>The box the image covers on the page as shown.</summary>
         Public ReadOnly Property DisplayBounds As RectangleF
-        ''' <summary>The angle of the image's bottom edge (0 when drawn upright).</summary>
+        ''' <summary>The angle of the image's bottom edge on the page before its own turn (0 when drawn upright).</summary>
         Public ReadOnly Property Orientation As Double
 
         Friend Sub New(pigPag As PigPage, pigImg As Pig.Content.IPdfImage, imgBmp As Bitmap)
             MyBase.New(pigPag.LayerOf(pigImg))
             Image = imgBmp
-            ' PdfPig's corners are where the image's own corners land: bottom left is its (0,0),
-            ' bottom right its (1,0) and top right its (1,1).
+            ' PdfPig's corners are where the image's own corners land on the page as shown: bottom
+            ' left is its (0,0), bottom right its (1,0) and top right its (1,1).
             Dim imgBox = pigImg.BoundingBox
-            PDFBounds = New PDFObjectBounds(imgBox.BottomLeft.Y, imgBox.TopRight.Y)
+            Dim botLft = pigPag.Unturned(imgBox.BottomLeft), botRgt = pigPag.Unturned(imgBox.BottomRight)
+            PDFBounds = New PDFObjectBounds(botLft.Y, pigPag.Unturned(imgBox.TopRight).Y)
             DisplayBounds = pigPag.DisplayBox(PigPage.Corners(imgBox))
-            Orientation = PigPage.Degrees(imgBox.BottomRight.X - imgBox.BottomLeft.X, imgBox.BottomRight.Y - imgBox.BottomLeft.Y)
+            Orientation = PigPage.Degrees(botRgt.X - botLft.X, botRgt.Y - botLft.Y)
         End Sub
     End Class
 
@@ -108,9 +109,10 @@ Namespace O2S.Components.PDF4NET.PageObjects
         Public ReadOnly Property FillColor As PDFColor
         ''' <summary>The stroke color, or Nothing when the path is not stroked.</summary>
         Public ReadOnly Property StrokeColor As PDFColor
+        ''' <summary>The width of the stroke, in the units of the path's points.</summary>
         Public ReadOnly Property LineWidth As Double
 
-        Friend Sub New(pigPag As PigPage, pigPth As PigPath)
+        Friend Sub New(pigPag As PigPage, pigPth As PigPath, sharpPage As PdfSharp.Pdf.PdfPage)
             MyBase.New(pigPag.LayerOf(pigPth))
             Dim oprLst As New List(Of PDFPathPageObjectOperatorType)
             Dim pntLst As New List(Of PDFPoint())
@@ -152,7 +154,8 @@ Namespace O2S.Components.PDF4NET.PageObjects
             ' A page that sets no color paints in the initial one, black (PdfPig gives none then).
             If pigPth.IsFilled Then FillColor = If(PDFColor.FromPig(pigPth.FillColor), New PDFGrayColor(0.0))
             If pigPth.IsStroked Then StrokeColor = If(PDFColor.FromPig(pigPth.StrokeColor), New PDFGrayColor(0.0))
-            LineWidth = pigPth.LineWidth
+            ' PdfPig gives the width in the path's own units, the points in the page's.
+            LineWidth = pigPth.LineWidth * pigPag.LineScale(pigPth, sharpPage)
         End Sub
     End Class
 

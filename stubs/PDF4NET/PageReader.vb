@@ -15,6 +15,8 @@ Imports SharpDoc = PdfSharp.Pdf.PdfDocument
 Imports SharpDict = PdfSharp.Pdf.PdfDictionary
 Imports SharpOpen = PdfSharp.Pdf.IO.PdfDocumentOpenMode
 Imports SharpReader = PdfSharp.Pdf.IO.PdfReader
+Imports PdfSharp.Pdf.Content
+Imports PdfSharp.Pdf.Content.Objects
 
 Namespace O2S.Components.PDF4NET
 
@@ -79,8 +81,7 @@ Namespace O2S.Components.PDF4NET
     ''' <summary>One page as PdfPig reads it, with what the page objects and text runs are made of.</summary>
     Friend Class PigPage
         Friend ReadOnly Page As Pig.Content.Page
-        Private ReadOnly OrgX As Double
-        Private ReadOnly OrgY As Double
+        Private SclDic As Dictionary(Of Pig.Graphics.PdfPath, Double)
         Private ImgLst As List(Of Pig.Content.IPdfImage)
         Private RunLst As List(Of PigRun)
         Private LayLst As Dictionary(Of Object, String)
@@ -88,15 +89,6 @@ Namespace O2S.Components.PDF4NET
 
         Friend Sub New(pigPag As Pig.Content.Page)
             Page = pigPag
-            ' An unturned page keeps the crop box's own origin; a turned one is already moved by
-            ' PdfPig to start at 0,0.
-            If pigPag.Rotation.Value = 0 Then
-                OrgX = pigPag.CropBox.Bounds.Left
-                OrgY = pigPag.CropBox.Bounds.Top
-            Else
-                OrgX = 0.0
-                OrgY = pigPag.Height
-            End If
         End Sub
 
         ''' <summary>Width and height of the page as shown, in points.</summary>
@@ -106,8 +98,19 @@ Namespace O2S.Components.PDF4NET
             End Get
         End Property
 
+        ''' <summary>A point as PdfPig gives it (from the lower left corner of the crop box as shown, Y upward) in display coordinates.</summary>
         Friend Function ToDisplay(pnt As PigPoint) As PointF
-            Return New PointF(CSng(pnt.X - OrgX), CSng(OrgY - pnt.Y))
+            Return New PointF(CSng(pnt.X), CSng(Page.Height - pnt.Y))
+        End Function
+
+        ''' <summary>Where a point as PdfPig gives it lies on the page before the page's own turn (/Rotate), from the crop box's lower left corner.</summary>
+        Friend Function Unturned(pnt As PigPoint) As PigPoint
+            Select Case Page.Rotation.Value
+                Case 90 : Return New PigPoint(Page.Height - pnt.Y, pnt.X)
+                Case 180 : Return New PigPoint(Page.Width - pnt.X, Page.Height - pnt.Y)
+                Case 270 : Return New PigPoint(pnt.Y, Page.Width - pnt.X)
+            End Select
+            Return pnt
         End Function
 
         ''' <summary>The axis-parallel box around the given points, in display coordinates.</summary>
@@ -168,6 +171,49 @@ Namespace O2S.Components.PDF4NET
             Next
             Return RunLst
         End Function
+
+        ''' <summary>
+        ''' How much the page enlarges the path's own units where it paints the path (the square root of
+        ''' the area scale of the transformation then in force), for its line width; 1 for a path not found.
+        ''' The page's content is read from the same page as PDFsharp holds it.
+        ''' </summary>
+        Friend Function LineScale(pigPth As Pig.Graphics.PdfPath, sharpPage As PdfSharp.Pdf.PdfPage) As Double
+            If SclDic Is Nothing Then
+                ' The painting operators (a form's own where the form is drawn) meet the painted paths in order.
+                Dim sclLst As New List(Of Double)
+                PaintScales(ContentReader.ReadContent(sharpPage), sharpPage.Elements.GetDictionary("/Resources"), 1.0, sclLst, 0)
+                Dim pntLst = Page.Paths.Where(Function(p) p.IsFilled OrElse p.IsStroked).ToList
+                SclDic = New Dictionary(Of Pig.Graphics.PdfPath, Double)
+                For pthIdx As Integer = 0 To Math.Min(pntLst.Count, sclLst.Count) - 1
+                    SclDic(pntLst(pthIdx)) = sclLst(pthIdx)
+                Next
+            End If
+            Dim pthScl As Double
+            Return If(SclDic.TryGetValue(pigPth, pthScl), pthScl, 1.0)
+        End Function
+
+        ''' <summary>Adds the scale where each painting operator of the content paints, those of the forms it draws included.</summary>
+        Private Shared Sub PaintScales(oprSeq As CSequence, resDic As SharpDict, curScl As Double, sclLst As List(Of Double), depth As Integer)
+            Dim sclStk As New Stack(Of Double)
+            For Each oprItm In oprSeq.OfType(Of COperator)
+                Dim oprNum As Double() = oprItm.Operands.OfType(Of CNumber).Select(Function(n) If(TypeOf n Is CReal, DirectCast(n, CReal).Value, DirectCast(n, CInteger).Value)).ToArray
+                ' OpCodeName by its name: VB doesn't tell the members q and Q apart.
+                Select Case oprItm.OpCode.OpCodeName.ToString
+                    Case "q" : sclStk.Push(curScl)
+                    Case "Q" : If sclStk.Count > 0 Then curScl = sclStk.Pop
+                    Case "cm" : curScl *= Math.Sqrt(Math.Abs(oprNum(0) * oprNum(3) - oprNum(1) * oprNum(2)))
+                    Case "S", "s", "f", "F", "fx", "B", "Bx", "b", "bx" : sclLst.Add(curScl)
+                    Case "Do"
+                        Dim xobDic As SharpDict = If(resDic Is Nothing, Nothing, resDic.Elements.GetDictionary("/XObject"))
+                        Dim frmDic As SharpDict = If(xobDic Is Nothing, Nothing, xobDic.Elements.GetDictionary(oprItm.Operands.OfType(Of CName).First.Name))
+                        If frmDic IsNot Nothing AndAlso frmDic.Elements.GetName("/Subtype") = "/Form" AndAlso depth < 8 Then
+                            Dim frmMtx As PdfSharp.Pdf.PdfArray = frmDic.Elements.GetArray("/Matrix")
+                            Dim frmScl As Double = If(frmMtx Is Nothing, 1.0, Math.Sqrt(Math.Abs(frmMtx.Elements.GetReal(0) * frmMtx.Elements.GetReal(3) - frmMtx.Elements.GetReal(1) * frmMtx.Elements.GetReal(2))))
+                            PaintScales(ContentReader.ReadContent(frmDic.Stream.UnfilteredValue), If(frmDic.Elements.GetDictionary("/Resources"), resDic), curScl * frmScl, sclLst, depth + 1)
+                        End If
+                End Select
+            Next
+        End Sub
 
         ''' <summary>
         ''' The name of the layer (optional content group) that holds a letter, path or image, or an
@@ -251,8 +297,9 @@ Namespace O2S.Components.PDF4NET
         End Function
 
         ''' <summary>
-        ''' The image as a bitmap: JPEG data as stored, other data through PdfPig's PNG conversion;
-        ''' Nothing for data that neither reads (JPEG 2000, JBIG2 and the like).
+        ''' The image as a bitmap: JPEG data as stored, other data through PdfPig's PNG conversion (an
+        ''' image of 1 bit as a 1-bit bitmap); Nothing for data that neither reads (JPEG 2000, JBIG2 and
+        ''' the like).
         ''' </summary>
         Friend Shared Function ImageBitmap(img As Pig.Content.IPdfImage) As Bitmap
             Dim imgDat As Byte() = img.RawMemory.ToArray
@@ -261,7 +308,7 @@ Namespace O2S.Components.PDF4NET
                     Return LoadBitmap(imgDat)
                 End If
                 Dim pngDat As Byte() = Nothing
-                If img.TryGetPng(pngDat) Then Return LoadBitmap(pngDat)
+                If img.TryGetPng(pngDat) Then Return If(img.BitsPerComponent = 1, OneBit(LoadBitmap(pngDat)), LoadBitmap(pngDat))
             Catch ex As Exception
             End Try
             Return Nothing
@@ -272,6 +319,23 @@ Namespace O2S.Components.PDF4NET
             Using memStm As New MemoryStream(imgDat), tmpBmp As New Bitmap(memStm)
                 Return New Bitmap(tmpBmp)
             End Using
+        End Function
+
+        ''' <summary>The bitmap as a 1-bit bitmap (black and white): white where a pixel is light.</summary>
+        Private Shared Function OneBit(srcBmp As Bitmap) As Bitmap
+            Dim bitBmp As New Bitmap(srcBmp.Width, srcBmp.Height, Imaging.PixelFormat.Format1bppIndexed)
+            Dim bitDat As Imaging.BitmapData = bitBmp.LockBits(New Rectangle(0, 0, srcBmp.Width, srcBmp.Height), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format1bppIndexed)
+            Dim rowDat(bitDat.Stride - 1) As Byte
+            For y As Integer = 0 To srcBmp.Height - 1
+                Array.Clear(rowDat, 0, rowDat.Length)
+                For x As Integer = 0 To srcBmp.Width - 1
+                    If srcBmp.GetPixel(x, y).GetBrightness >= 0.5 Then rowDat(x \ 8) = rowDat(x \ 8) Or CByte(&H80 >> (x Mod 8))
+                Next
+                Runtime.InteropServices.Marshal.Copy(rowDat, 0, bitDat.Scan0 + y * bitDat.Stride, rowDat.Length)
+            Next
+            bitBmp.UnlockBits(bitDat)
+            srcBmp.Dispose()
+            Return bitBmp
         End Function
 
         ''' <summary>A font's name without the six-letter tag of a subset ("ABCDEF+Arial" gives "Arial").</summary>

@@ -69,8 +69,8 @@ Public Class PdfTests
   End Function
 
   ''' <summary>
-  ''' ImpPdfFil: the page's path and text are drawn into a block inserted at the point given, then
-  ''' exploded (the block and its reference go); Process without a file says so.
+  ''' ImpPdfFil: the page's path (in its blue) and text are drawn into a block inserted at the point
+  ''' given, then exploded (the block and its reference go); Process without a file says so.
   ''' </summary>
   <Fact>
   Public Sub ImportDrawsPageAtPoint()
@@ -92,6 +92,7 @@ Public Class PdfTests
     ' PDF (72,72) is 720 below the top of the page: (72,-720), doubled and moved to (100,50).
     Assert.True(Pln.GetPoint3dAt(0).DistanceTo(New Point3d(244, -1390, 0)) < 0.001, Pln.GetPoint3dAt(0).ToString)
     Assert.True(Pln.GetPoint3dAt(2).DistanceTo(New Point3d(444, -1246, 0)) < 0.001, Pln.GetPoint3dAt(2).ToString)
+    Assert.Equal({0, 0, 255}, {Pln.Color.Red, Pln.Color.Green, Pln.Color.Blue})
     Assert.Contains("Hello PDF", Objs.OfType(Of MText).Single.Contents)
     Assert.Empty(Objs.OfType(Of BlockReference))
   End Sub
@@ -316,7 +317,7 @@ Public Class PdfTests
 
   ''' <summary>
   ''' With CnvRnd a closed round path is read as a circle (centre, mean radius) and an open one as an
-  ''' arc through its first, middle and last point; a square stays a polyline.
+  ''' arc through its first, middle and last point, drawn over its top; a square stays a polyline.
   ''' </summary>
   <Fact>
   Public Sub RoundPathsBecomeCirclesAndArcs()
@@ -336,6 +337,10 @@ Public Class PdfTests
     Assert.Equal(50, Arc.Radius, 1)
     Assert.True(Arc.ClkWis)
     Assert.Equal(4, Objs.OfType(Of GenTypeDef.DsPolylineX).Single.VtxPts.Length)
+    GenDrawObjs.DbDrawObjects(Dwg.Doc.Database, "Model", Objs, "DSMW_XDATA")
+    Dim DrwArc As Arc = ModelObjects(Dwg).OfType(Of Arc).Single
+    Assert.Equal(0, DrwArc.StartAngle, 3)
+    Assert.Equal(Math.PI, DrwArc.EndAngle, 3)
   End Sub
 
   ''' <summary>A filled path is read as a solid hatch in its colour; a fill in the drawing's background colour only with BakSol.</summary>
@@ -368,6 +373,48 @@ Public Class PdfTests
     Near(72, -192, Img.InsPnt)
     Assert.Equal(100, Img.Width, 3)
     Assert.Equal(100, Img.Height, 3)
+  End Sub
+
+  ''' <summary>
+  ''' The import reads a page as it shows: on a page whose crop box starts at 100,100 an image, a 1-bit
+  ''' image over it (its white keyed out), a path scaled by half (its width too) and text turned 270
+  ''' degrees, placed from the crop box's corner; on a page turned a quarter, an image drawn upright,
+  ''' turned with the page.
+  ''' </summary>
+  <Fact>
+  Public Sub ImportReadsPagesAsShown()
+    Dim Dwg As New Drawing
+    ' Object 4 is a 4 x 2 RGB image, object 5 an 8 x 2 image of 1 bit, half black, half white.
+    Dim Objs As New List(Of String) From {"<< /Type /Catalog /Pages 2 0 R >>", "", "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica >>",
+      "<< /Type /XObject /Subtype /Image /Width 4 /Height 2 /ColorSpace /DeviceRGB /BitsPerComponent 8 /Length 24 >>" & vbLf & "stream" & vbLf & New String(ChrW(200), 24) & vbLf & "endstream",
+      "<< /Type /XObject /Subtype /Image /Width 8 /Height 2 /ColorSpace /DeviceGray /BitsPerComponent 1 /Length 2 >>" & vbLf & "stream" & vbLf & ChrW(&HF0) & ChrW(&HF) & vbLf & "endstream"}
+    Dim Kids As New List(Of String)
+    For Each Pag As String() In {New String() {"/CropBox [100 100 512 692]", "q 100 0 0 100 150 150 cm /Im1 Do Q q 80 0 0 20 150 200 cm /Im2 Do Q q 0.5 0 0 0.5 0 0 cm 4 w 400 400 m 600 400 l S Q BT /F1 10 Tf 0 -1 1 0 300 500 Tm (Down) Tj ET"},
+                                       New String() {"/Rotate 90", "q 200 0 0 100 0 0 cm /Im1 Do Q"}}
+      Objs.Add("<< /Length " & Pag(1).Length & " >>" & vbLf & "stream" & vbLf & Pag(1) & vbLf & "endstream")
+      Objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 612 792] " & Pag(0) & " /Contents " & Objs.Count & " 0 R /Resources << /Font << /F1 3 0 R >> /XObject << /Im1 4 0 R /Im2 5 0 R >> >> >>")
+      Kids.Add(Objs.Count & " 0 R")
+    Next
+    Dim PdfFil As String = WritePdf(Objs, Kids, Path.Combine(WrkDir, "shown.pdf"))
+    Dim Spc As PdfReader.PdfProcSpecs = Specs() : Spc.UseWgt = True
+    Dim PagObj As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() PagObj = PdfReader.ReadFile(PdfFil, 1, Spc))
+    ' Y runs up from the top of the 592 high crop box: the image's corner at 150,150 is 50,-542.
+    Near(50, -542, PagObj.OfType(Of GenTypeDef.DsImageX).First.InsPnt)
+    ' White is keyed out of the 1-bit image over the first.
+    Assert.Equal({False, True}, PagObj.OfType(Of GenTypeDef.DsImageX).Select(Function(Img) Img.UseTrn))
+    Dim Pln As GenTypeDef.DsPolylineX = PagObj.OfType(Of GenTypeDef.DsPolylineX).Single
+    Near(100, -492, Pln.VtxPts(0))
+    Near(200, -492, Pln.VtxPts(1))
+    Assert.Equal(2.0, Pln.Width, 3)
+    ' The text runs down the page: turned 270 degrees, in radians.
+    Assert.Equal(1.5 * Math.PI, PagObj.OfType(Of GenTypeDef.DsMtextX).Single.Rotation, 3)
+    ' The page turned a quarter turns the 4 x 2 image drawn upright on it: it is written 2 wide, 4 high (the PNG header's width and height).
+    Dim PngFil As String = Path.Combine(WrkDir, "shown (002-IM1).png")
+    File.Delete(PngFil)
+    Drawing.Feed("", Sub() PagObj = PdfReader.ReadFile(PdfFil, 2, Spc))
+    Dim PngDat As Byte() = File.ReadAllBytes(PngFil)
+    Assert.Equal({2, 4}, {BitConverter.ToInt32(PngDat.Skip(16).Take(4).Reverse.ToArray, 0), BitConverter.ToInt32(PngDat.Skip(20).Take(4).Reverse.ToArray, 0)})
   End Sub
 
   ''' <summary>With ImgVec each image is traced by the vectorizer and read as an insert of its outlines in pixels, at the image's lower left corner and scaled to its box (this picture is dark all over: its frame).</summary>
