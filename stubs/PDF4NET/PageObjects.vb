@@ -62,7 +62,7 @@ Namespace O2S.Components.PDF4NET.PageObjects
         ''' <summary>The image as stored, its Tag holding its resource name (for example "/Im1").</summary>
         Public ReadOnly Property Image As Bitmap
         Public ReadOnly Property PDFBounds As PDFObjectBounds
-        ''' <summary>The box the image covers on the page as shown.</summary>
+        ''' <summary>The box the image covers on the page before its own turn (/Rotate), Y down from its top.</summary>
         Public ReadOnly Property DisplayBounds As RectangleF
         ''' <summary>The angle of the image's bottom edge on the page before its own turn (0 when drawn upright).</summary>
         Public ReadOnly Property Orientation As Double
@@ -75,7 +75,7 @@ Namespace O2S.Components.PDF4NET.PageObjects
             Dim imgBox = pigImg.BoundingBox
             Dim botLft = pigPag.Unturned(imgBox.BottomLeft), botRgt = pigPag.Unturned(imgBox.BottomRight)
             PDFBounds = New PDFObjectBounds(botLft.Y, pigPag.Unturned(imgBox.TopRight).Y)
-            DisplayBounds = pigPag.DisplayBox(PigPage.Corners(imgBox))
+            DisplayBounds = pigPag.DisplayBox(PigPage.Corners(imgBox), True)
             Orientation = PigPage.Degrees(botRgt.X - botLft.X, botRgt.Y - botLft.Y)
         End Sub
     End Class

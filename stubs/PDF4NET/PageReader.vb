@@ -113,11 +113,12 @@ Namespace O2S.Components.PDF4NET
             Return pnt
         End Function
 
-        ''' <summary>The axis-parallel box around the given points, in display coordinates.</summary>
-        Friend Function DisplayBox(pnts As IEnumerable(Of PigPoint)) As RectangleF
+        ''' <summary>The axis-parallel box around the given points, in display coordinates (of the page before its own turn where unturn).</summary>
+        Friend Function DisplayBox(pnts As IEnumerable(Of PigPoint), Optional unturn As Boolean = False) As RectangleF
             Dim minX = Double.MaxValue, minY = Double.MaxValue, maxX = Double.MinValue, maxY = Double.MinValue
             For Each pnt In pnts
                 Dim dsp = ToDisplay(pnt)
+                If unturn Then dsp = New PointF(CSng(Unturned(pnt).X), CSng(If(Page.Rotation.Value Mod 180 = 0, Page.Height, Page.Width) - Unturned(pnt).Y))
                 minX = Math.Min(minX, dsp.X) : maxX = Math.Max(maxX, dsp.X)
                 minY = Math.Min(minY, dsp.Y) : maxY = Math.Max(maxY, dsp.Y)
             Next

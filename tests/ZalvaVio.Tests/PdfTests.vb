@@ -409,12 +409,15 @@ Public Class PdfTests
     Assert.Equal(2.0, Pln.Width, 3)
     ' The text runs down the page: turned 270 degrees, in radians.
     Assert.Equal(1.5 * Math.PI, PagObj.OfType(Of GenTypeDef.DsMtextX).Single.Rotation, 3)
-    ' The page turned a quarter turns the 4 x 2 image drawn upright on it: it is written 2 wide, 4 high (the PNG header's width and height).
+    ' The page turned a quarter turns the 4 x 2 image drawn upright on it: it is written 2 wide, 4 high (the PNG header's width and height), in the 100 x 200 box the page shows at its top left corner.
     Dim PngFil As String = Path.Combine(WrkDir, "shown (002-IM1).png")
     File.Delete(PngFil)
     Drawing.Feed("", Sub() PagObj = PdfReader.ReadFile(PdfFil, 2, Spc))
     Dim PngDat As Byte() = File.ReadAllBytes(PngFil)
     Assert.Equal({2, 4}, {BitConverter.ToInt32(PngDat.Skip(16).Take(4).Reverse.ToArray, 0), BitConverter.ToInt32(PngDat.Skip(20).Take(4).Reverse.ToArray, 0)})
+    Dim TrnImg As GenTypeDef.DsImageX = PagObj.OfType(Of GenTypeDef.DsImageX).Single
+    Near(0, -200, TrnImg.InsPnt)
+    Assert.Equal({100.0, 200.0}, {Math.Round(TrnImg.Width, 3), Math.Round(TrnImg.Height, 3)})
   End Sub
 
   ''' <summary>With ImgVec each image is traced by the vectorizer and read as an insert of its outlines in pixels, at the image's lower left corner and scaled to its box (this picture is dark all over: its frame).</summary>
