@@ -865,10 +865,10 @@ Namespace Teigha.DatabaseServices
       hisSlot.Obj = Me : Slot = hisSlot : _OwnerHandle = other._OwnerHandle
       other.Slot = mySlot : other._OwnerHandle = myOwner
       If mySlot IsNot Nothing Then mySlot.Obj = other
-      If Not swapXdata Then
+      If swapXdata Then
         Dim x As List(Of TypedValue) = _XData : _XData = other._XData : other._XData = x
       End If
-      If Not swapExtDicts Then
+      If swapExtDicts Then
         Dim e As ObjectId = _ExtDict : _ExtDict = other._ExtDict : other._ExtDict = e
       End If
       ' A block's attributes follow the reference that now owns the id.

@@ -241,7 +241,7 @@ Public Class ObjMoreTests
     Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
   End Sub
 
-  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place; a tilted one becomes a 3D polyline under its own id.</summary>
+  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place; a tilted one becomes a 3D polyline under its own id, with its xdata.</summary>
   <Fact>
   Public Sub FixExtrusionFlipsAndConverts()
     Dim Dwg As New Drawing
@@ -250,6 +250,7 @@ Public Class ObjMoreTests
       CType(Tr.GetObject(Dwg.CircleId, OpenMode.ForWrite), Circle).Normal = -Vector3d.ZAxis
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
       TiltId = Ms.AppendEntity(New Circle(New Point3d(0, 0, 0), Vector3d.XAxis, 1))
+      CType(Tr.GetObject(TiltId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(1001, "ACAD"), New TypedValue(1000, "x"))
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(Dwg.HandleList & " " & TiltId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.FixExtrusion)
@@ -258,6 +259,7 @@ Public Class ObjMoreTests
     Assert.Equal(Vector3d.ZAxis, Ci.Normal)
     Assert.True(New Point3d(10, 10, 0).DistanceTo(Ci.Center) < 0.000001)
     Assert.IsType(Of Polyline3d)(Dwg.Open(Of Entity)(TiltId))
+    Assert.Equal("ACAD", Dwg.Open(Of Entity)(TiltId).XData.AsArray(0).Value)
   End Sub
 End Class
 
