@@ -266,7 +266,7 @@ Namespace Teigha.DatabaseServices
       Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
     End Function
 
-    ''' <summary>A value in the field's format: %luN gives a decimal number of N places; no format, the value as it is.</summary>
+    ''' <summary>A value in the field's format: %luN gives a decimal number, %prN of N places (zeros kept), %ct8[f] times f, %ps[prefix,suffix] between the two; no format, the value as it is.</summary>
     Private Shared Function Formatted(val As Object, fmt As String) As String
       ' %tc1 to %tc4: the text in upper, lower, sentence or title case.
       If fmt.StartsWith("%tc") Then
@@ -281,9 +281,12 @@ Namespace Teigha.DatabaseServices
       End If
       Dim M As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(fmt, "%lu\d%pr(\d)|%lu(\d)")
       If IsNumeric(val) AndAlso fmt <> "" Then
-        Dim Prc As Integer = 6
-        If M.Success AndAlso M.Groups(1).Success Then Prc = CInt(M.Groups(1).Value)
-        Return CDbl(val).ToString("0." & New String("#"c, Prc), CultureInfo.InvariantCulture)
+        Dim Prc As Integer = 6, Dig As Char = "#"c
+        If M.Success AndAlso M.Groups(1).Success Then Prc = CInt(M.Groups(1).Value) : Dig = "0"c
+        Dim Fac As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(fmt, "%ct8\[([^\]]*)\]")
+        Dim Fix As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(fmt, "%ps\[([^,\]]*),([^\]]*)\]")
+        Dim Num As Double = CDbl(val) * If(Fac.Success, Double.Parse(Fac.Groups(1).Value, NumberStyles.Any, CultureInfo.InvariantCulture), 1)
+        Return Fix.Groups(1).Value & Num.ToString("0." & New String(Dig, Prc), CultureInfo.InvariantCulture) & Fix.Groups(2).Value
       End If
       If TypeOf val Is Double Then Return CDbl(val).ToString(CultureInfo.InvariantCulture)
       Return Convert.ToString(val, CultureInfo.InvariantCulture)

@@ -800,7 +800,7 @@ Public Class AnnTests
     Assert.Equal(3S, Dm2.Dimtfillclr.ColorIndex)
   End Sub
 
-  ''' <summary>AnnFldAdd: each picked object gets a label at its middle whose field shows the template's property of that object; a blank template says so.</summary>
+  ''' <summary>AnnFldAdd: each picked object gets a label at its middle whose field shows the template's property of that object in its format (places, factor, prefix and suffix); a blank template says so.</summary>
   <Fact>
   Public Sub LabelObjLabelsObjects()
     Dim Dwg As New AnnDrawing
@@ -809,13 +809,13 @@ Public Class AnnTests
       Click(Frm, "ObjSel", Dwg.CircleId.Handle.ToString & vbLf)
       Ctl(Frm, "TplTxt").Text = ""
       Assert.Equal("Template Text is Blank !", Drawing.MessageOf(Sub() CType(Ctl(Frm, "Accept"), System.Windows.Forms.Button).PerformClick()))
-      Ctl(Frm, "TplTxt").Text = "R=%<\AcObjProp Object(%<\_ObjId OBJECTID>%).Radius \f ""%lu2%pr1"">%"
+      Ctl(Frm, "TplTxt").Text = "%<\AcObjProp Object(%<\_ObjId OBJECTID>%).Radius \f ""%lu2%pr3%ps[R=, m]%ct8[0.5]"">%"
       Click(Frm, "Accept")
     End Using
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Mt As MText = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents.StartsWith("R="))
-      Assert.Equal("R=2", Mt.Contents)
+      Assert.Equal("R=1.000 m", Mt.Contents)
       Assert.Equal(New Point3d(10, 10, 0), Mt.Location)
     End Using
   End Sub
