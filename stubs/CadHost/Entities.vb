@@ -419,7 +419,7 @@ Namespace Teigha.DatabaseServices
     End Property
     Public Overrides Property StartPoint As Point3d
       Get
-        Return New Point3d(Center.X + Radius * Math.Cos(StartAngle), Center.Y + Radius * Math.Sin(StartAngle), Center.Z)
+        Return GetPointAtParameter(StartAngle)
       End Get
       Set(value As Point3d)
         Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
@@ -427,7 +427,7 @@ Namespace Teigha.DatabaseServices
     End Property
     Public Overrides Property EndPoint As Point3d
       Get
-        Return New Point3d(Center.X + Radius * Math.Cos(EndAngle), Center.Y + Radius * Math.Sin(EndAngle), Center.Z)
+        Return GetPointAtParameter(EndAngle)
       End Get
       Set(value As Point3d)
         Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
@@ -956,8 +956,10 @@ Namespace Teigha.DatabaseServices
     Public Function GetPoint2dAt(index As Integer) As Point2d
       Return _Points(index)
     End Function
+    ''' <summary>A vertex in world coordinates: its 2D point and the elevation are in the polyline's own system (axes by the arbitrary-axis rule from Normal).</summary>
     Public Function GetPoint3dAt(index As Integer) As Point3d
-      Return New Point3d(_Points(index).X, _Points(index).Y, Elevation)
+      Dim Pln As New Plane(Point3d.Origin, Normal)
+      Return Point3d.Origin + Pln.UAxis * _Points(index).X + Pln.VAxis * _Points(index).Y + Pln.Normal * Elevation
     End Function
     Public Sub SetPointAt(index As Integer, pt As Point2d)
       _Points(index) = pt
@@ -1097,7 +1099,7 @@ Namespace Teigha.DatabaseServices
     Public Overrides Sub TransformBy(transform As Matrix3d)
       Dim s As Double = UniformScale(transform)
       For i As Integer = 0 To _Points.Count - 1
-        Dim p As Point3d = GetPoint3dAt(i).TransformBy(transform)
+        Dim p As Point3d = New Point3d(_Points(i).X, _Points(i).Y, Elevation).TransformBy(transform)
         _Points(i) = New Point2d(p.X, p.Y)
         _StartWidths(i) *= s : _EndWidths(i) *= s
         If i = 0 Then Elevation = p.Z

@@ -316,8 +316,10 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Arc
+    ''' <summary>The point at an angle in the arc's own plane (axes by the arbitrary-axis rule from Normal).</summary>
     Public Overrides Function GetPointAtParameter(param As Double) As Point3d
-      Return New Point3d(Center.X + Radius * Math.Cos(param), Center.Y + Radius * Math.Sin(param), Center.Z)
+      Dim Pln As New Plane(Point3d.Origin, Normal)
+      Return Center + Pln.UAxis * (Radius * Math.Cos(param)) + Pln.VAxis * (Radius * Math.Sin(param))
     End Function
   End Class
 
