@@ -1226,6 +1226,26 @@ Namespace Teigha.DatabaseServices
       Dim p As Point3d = CType(v, Vertex2d).Position
       Return New Point3d(p.X, p.Y, Elevation)
     End Function
+    ''' <summary>The same outline as a lightweight polyline (each vertex's point and bulge), which measures the arcs.</summary>
+    Private Function Light() As Polyline
+      Dim Pl As New Polyline With {.Elevation = Elevation, ._Closed = _Closed}
+      For Each id As ObjectId In Me
+        Dim v As Vertex2d = CType(id.Slot.Obj, Vertex2d)
+        Pl.AddVertexAt(Pl.NumberOfVertices, New Point2d(v.Position.X, v.Position.Y), v.Bulge, 0, 0)
+      Next
+      Return Pl
+    End Function
+    Public Overrides Function GetDistanceAtParameter(param As Double) As Double
+      Return Light.GetDistanceAtParameter(param)
+    End Function
+    Public Overrides Function GetPointAtParameter(param As Double) As Point3d
+      Return Light.GetPointAtParameter(param)
+    End Function
+    Public Overrides ReadOnly Property Area As Double
+      Get
+        Return Light.Area
+      End Get
+    End Property
     Friend Overrides ReadOnly Property ClassName As String
       Get
         Return "AcDb2dPolyline"

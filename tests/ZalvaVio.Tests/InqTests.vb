@@ -569,14 +569,23 @@ Public Class InqTests
     Return FilNam
   End Function
 
-  ''' <summary>InqDisCal: distances picked are added to the running value, and after Subtract taken from it, until eXit.</summary>
+  ''' <summary>InqDisCal: distances picked are added to the running value, and after Subtract taken from it, until eXit; an object adds its length (a heavy polyline's arcs measured along).</summary>
   <Fact>
   Public Sub DistCalculatorKeepsRunningValue()
     Dim D As New Drawing
-    Dim Ans As String = String.Join(vbLf, {"Points", "0,0", "3,4", "", "Subtract", "Points", "0,0", "1,0", "", "eXit"}) & vbLf
+    Dim Pl As New Polyline2d
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Pl)
+      For Each Vx As Vertex2d In {New Vertex2d(New Point3d(0, 0, 0), 1, 0, 0, 0), New Vertex2d(New Point3d(10, 0, 0), 0, 0, 0, 0)}
+        Pl.AppendVertex(Vx) : Tr.AddNewlyCreatedDBObject(Vx, True)
+      Next
+      Tr.Commit()
+    End Using
+    Dim Ans As String = String.Join(vbLf, {"Points", "0,0", "3,4", "", "Subtract", "Points", "0,0", "1,0", "", "Add", "Objects", Pl.Handle.ToString, "eXit"}) & vbLf
     Dim Out As String = Drawing.Feed(Ans, Sub() InqCmdUtils.DistCalculator())
     Assert.Contains("DS> Running Distance Value: 5.0000", Out)
     Assert.Contains("DS> Running Distance Value: 4.0000", Out)
+    Assert.Contains("DS> Running Distance Value: 19.7080", Out)
   End Sub
 
   ''' <summary>InqPntClo: the picked inserts by their ID attribute with their distance to the line.</summary>
