@@ -280,7 +280,13 @@ Namespace Teigha.DatabaseServices
       If GetPointAtParameter(prm).DistanceTo(pnt) > 0.000001 * Math.Max(1, pnt.GetAsVector.Length) Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.InvalidInput)
       Return prm
     End Function
+    ''' <summary>The point of the curve nearest to the point given; with extend, a line's may fall on its extension beyond its ends and an arc's anywhere on its circle.</summary>
     Public Function GetClosestPointTo(pnt As Point3d, extend As Boolean) As Point3d
+      If extend AndAlso TypeOf Me Is Line Then Return GetPointAtParameter(StartPoint.GetVectorTo(EndPoint).GetNormal.DotProduct(StartPoint.GetVectorTo(pnt)))
+      If extend AndAlso TypeOf Me Is Arc Then
+        Dim Pln As New Plane(Point3d.Origin, CType(Me, Arc).Normal), v As Vector3d = CType(Me, Arc).Center.GetVectorTo(pnt)
+        Return GetPointAtParameter(Math.Atan2(v.DotProduct(Pln.VAxis), v.DotProduct(Pln.UAxis)))
+      End If
       Return GetPointAtParameter(ClosestParameter(pnt))
     End Function
     ''' <summary>The parameter nearest to the point: each unit span sampled, then narrowed by golden-section search.</summary>

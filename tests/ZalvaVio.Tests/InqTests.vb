@@ -588,7 +588,7 @@ Public Class InqTests
     Assert.Contains("DS> Running Distance Value: 19.7080", Out)
   End Sub
 
-  ''' <summary>InqPntClo: the picked inserts by their ID attribute with their distance to the line.</summary>
+  ''' <summary>InqPntClo: the picked inserts by their ID attribute with their distance to the line (its extension beyond its ends too).</summary>
   <Fact>
   Public Sub ClosestToListsInsertDistances()
     Dim D As New Drawing
@@ -599,7 +599,7 @@ Public Class InqTests
       Dim DefId As ObjectId = Bt.Add(Def) : Tr.AddNewlyCreatedDBObject(Def, True)
       Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
       Lin = Ms.AppendEntity(New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
-      For Each Pt As Point3d In {New Point3d(2, 23, 0), New Point3d(5, 16, 0)}
+      For Each Pt As Point3d In {New Point3d(2, 23, 0), New Point3d(5, 16, 0), New Point3d(12, 21, 0)}
         Dim Br As New BlockReference(Pt, DefId)
         Ins.Add(Ms.AppendEntity(Br).Handle.ToString) : Tr.AddNewlyCreatedDBObject(Br, True)
         Dim Ar As New AttributeReference With {.Tag = "ID", .TextString = "P" & Ins.Count, .Position = Pt}
@@ -610,6 +610,7 @@ Public Class InqTests
     Dim Out As String = Drawing.Feed(Lin.Handle.ToString & vbLf & String.Join(" ", Ins) & vbLf, Sub() InqCmdUtils.ClosestTo())
     Assert.Matches("P1\s+3\.0+\s+2\.0+\s+23\.0+", Out)
     Assert.Matches("P2\s+4\.0+\s+5\.0+\s+16\.0+", Out)
+    Assert.Matches("P3\s+1\.0+\s+12\.0+\s+21\.0+", Out)
   End Sub
 
   ''' <summary>ImpShpFil reads the picked shapefile with LoadFileData: each point record becomes a point on a layer named after the file.</summary>
