@@ -708,10 +708,9 @@ End Namespace
 Namespace Teigha.DatabaseServices
 
   Partial Public Class MText
-    ''' <summary>The width of the text: the box's width when set, else its longest line at one text height a letter.</summary>
+    ''' <summary>The width of the text: its longest line at one text height a letter.</summary>
     Public ReadOnly Property ActualWidth As Double
       Get
-        If Width > 0 Then Return Width
         Return Text.Split(New String() {vbCrLf}, StringSplitOptions.None).Max(Function(l) l.Length) * TextHeight
       End Get
     End Property

@@ -173,7 +173,7 @@ Public Class AnnTests
     Assert.Equal(Math.PI / 2, Dwg.Open(Of MText)(Dwg.MtextId).Rotation, 6)
   End Sub
 
-  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text.</summary>
+  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text ("two Words", 9 letters at height 1).</summary>
   <Fact>
   Public Sub SetMinSizeFitsBox()
     Dim Dwg As New AnnDrawing
@@ -183,8 +183,8 @@ Public Class AnnTests
     End Using
     Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & vbLf, AddressOf AnnCmdUtils.SetMinSize)
     Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
-    Assert.Equal(Mt.ActualWidth, Mt.Width, 6)
-    Assert.Equal(Mt.ActualHeight, Mt.Height, 6)
+    Assert.Equal(9, Mt.Width, 6)
+    Assert.Equal(1, Mt.Height, 6)
   End Sub
 
   ''' <summary>AnnStyDis: an inline font code becomes a text style of that font (made once) and leaves the text.</summary>
