@@ -607,15 +607,16 @@ Public Class BlkTests
     End Using
   End Sub
 
-  ''' <summary>BlkLegGen: a table of the chosen blocks (name, count) is placed at the point given.</summary>
+  ''' <summary>BlkLegGen: a table of the chosen blocks (symbol, name, count) is placed at the point given; the symbol cell shows the block.</summary>
   <Fact>
   Public Sub LegendTablesTheChosenBlocks()
     Dim Cells = LegendCells(New BlkDrawing, True)
+    Assert.Contains("block TAG", Cells)
     Assert.Contains("TAG", Cells)
     Assert.Contains("2", Cells)
   End Sub
 
-  ''' <summary>The cells of the legend table that BlkLegend places at (0,50) for the drawing's blocks (with PickFirst, the first listed chosen), names and counts.</summary>
+  ''' <summary>The cells of the legend table that BlkLegend places at (0,50) for the drawing's blocks (with PickFirst, the first listed chosen), symbols, names and counts: a cell's text, or "block NAME" for a cell that shows a block.</summary>
   Private Shared Function LegendCells(Dwg As BlkDrawing, PickFirst As Boolean) As List(Of String)
     Drawing.Feed("0,50" & vbLf, Sub()
                                   Using Frm As New BlkLegend
@@ -623,13 +624,15 @@ Public Class BlkTests
                                     If PickFirst Then Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(0, True)
                                     Ctl(Of CheckBox)(Frm, "FldNam").Checked = True
                                     Ctl(Of CheckBox)(Frm, "FldCnt").Checked = True
-                                    Ctl(Of CheckBox)(Frm, "FldSym").Checked = False
+                                    Ctl(Of CheckBox)(Frm, "FldSym").Checked = True
                                     Ctl(Of CheckBox)(Frm, "FldDes").Checked = False
                                     Frm.Accept.PerformClick()
                                   End Using
                                 End Sub)
     Dim Tbl As Table = Dwg.All(Of Table)().Single
-    Return Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Return Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) If(Tbl.BlockTableRecordId(r, c).IsNull, Tbl.Cells(r, c).TextString, "block " & CType(Tr.GetObject(Tbl.BlockTableRecordId(r, c), OpenMode.ForRead), BlockTableRecord).Name))).ToList
+    End Using
   End Function
 
   ''' <summary>BlkAttGrd: the picked inserts are rows of their attribute texts; a row edited (marked red) is written back on OK; an empty pick says so.</summary>

@@ -52,7 +52,7 @@ Public Module SupExtDataGrid
   ''' <summary>
   ''' Places the grid as a table in the current space at a point given: a title row when the grid's
   ''' Tag holds a title, the column headers when the grid shows them, then the visible rows, at the
-  ''' drawing's text size.
+  ''' drawing's text size. A cell "&lt;&lt;name&gt;&gt;" whose drawing holds a block of that name shows the block.
   ''' </summary>
   <Extension()>
   Public Sub SendToTable(ByVal Grd As DataGridView)
@@ -73,6 +73,7 @@ Public Module SupExtDataGrid
         NewTbl.SetRowHeight(TxtHgt * 2)
         If TitStr <> "" Then NewTbl.Cells(0, 0).TextString = TitStr
         Dim MaxLen As Integer = 1
+        Dim BlkTbl As BlockTable = TblTrn.GetObject(ActDbs.BlockTableId, OpenMode.ForRead)
         For ColIdx As Integer = 0 To Cols.Count - 1
           If Grd.ColumnHeadersVisible Then
             NewTbl.Cells(TopRow - 1, ColIdx).TextString = Cols(ColIdx).HeaderText
@@ -80,7 +81,12 @@ Public Module SupExtDataGrid
           End If
           For RowIdx As Integer = 0 To Rows.Count - 1
             Dim TxtStr As String = CellText(Rows(RowIdx).Cells(Cols(ColIdx).Index))
-            NewTbl.Cells(RowIdx + TopRow, ColIdx).TextString = TxtStr
+            Dim BlkNam As String = If(TxtStr.StartsWith("<<") AndAlso TxtStr.EndsWith(">>"), TxtStr.Substring(2, TxtStr.Length - 4), "")
+            If BlkNam <> "" AndAlso BlkTbl.Has(BlkNam) Then
+              NewTbl.SetBlockTableRecordId(RowIdx + TopRow, ColIdx, BlkTbl(BlkNam), True)
+            Else
+              NewTbl.Cells(RowIdx + TopRow, ColIdx).TextString = TxtStr
+            End If
             MaxLen = Math.Max(MaxLen, TxtStr.Length)
           Next
         Next
