@@ -70,13 +70,13 @@ Namespace Teigha.DatabaseServices
 
   Partial Public Class RasterImageDef
     Friend _MMPerPixel As Vector2d
-    ''' <summary>Millimetres per pixel from the image file's resolution (dots per inch), read by Load.</summary>
+    ''' <summary>Millimetres per pixel from the image file's resolution (dots per inch), read by Load; 96 dpi where the file gives none.</summary>
     Public ReadOnly Property ResolutionMMPerPixel As Vector2d
       Get
         If Not _Loaded Then Return New Vector2d(0, 0)
         Dim fil As String = If(ActiveFileName <> "", ActiveFileName, SourceFileName)
         Using fs As New IO.FileStream(fil, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite), img As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
-          Return New Vector2d(25.4 / img.HorizontalResolution, 25.4 / img.VerticalResolution)
+          Return New Vector2d(25.4 / If(img.HorizontalResolution > 0, img.HorizontalResolution, 96), 25.4 / If(img.VerticalResolution > 0, img.VerticalResolution, 96))
         End Using
       End Get
     End Property

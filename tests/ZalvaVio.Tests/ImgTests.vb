@@ -324,26 +324,33 @@ Public Class ImgTests
     Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
   End Sub
 
-  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units).</summary>
+  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units), a JPEG that gives none at 96 dpi.</summary>
   <Fact>
   Public Sub AttachPlacesPicture()
     Dim Dwg As New Drawing
     Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a10att" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
     Drawing.PngFile(Path.Combine(Dir, "pic.png"), "RRB", "RRW")
-    Dim Frm As Object = Drawing.Dialog("ImgAttach")
-    Frm.Show()
-    Dim Tre As Object = Drawing.Ctl(Frm, "DirTre").TreVue, Nod As Object = Tre.Nodes.Add(Dir, Dir)
-    Nod.Tag = Dir : Tre.SelectedNode = Nod
-    Drawing.Ctl(Frm, "LstVue").Items(0).Selected = True
-    Drawing.Ctl(Frm, "InsHor").Text = "5" : Drawing.Ctl(Frm, "InsVer").Text = "7"
-    Drawing.Ctl(Frm, "RotAng").Text = "90" : Drawing.Ctl(Frm, "SclFac").Text = "96"
-    Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
-    Frm.Dispose()
-    Dim Ref As RasterImage = ModelEntities(Of RasterImage)(Dwg).Single
-    Near(New Point3d(5, 7, 0), Ref.Origin)
-    Assert.Equal(0.0, Ref.U.X, 6)
-    Assert.Equal(1.5, Ref.Width / Ref.Height, 6)
-    Assert.Equal(3.0, Ref.Width, 6)
+    Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), 3, 2)
+    Bmp.Save(Path.Combine(Dir, "pic.jpg"), Type.GetType("System.Drawing.Imaging.ImageFormat" & Drw).GetProperty("Jpeg").GetValue(Nothing)) ' Mono writes no resolution in it
+    Bmp.Dispose()
+    For Each Fil As String In {"pic.png", "pic.jpg"}
+      Dim Frm As Object = Drawing.Dialog("ImgAttach")
+      Frm.Show()
+      Dim Tre As Object = Drawing.Ctl(Frm, "DirTre").TreVue, Nod As Object = Tre.Nodes.Add(Dir, Dir)
+      Nod.Tag = Dir : Tre.SelectedNode = Nod
+      CType(Drawing.Ctl(Frm, "LstVue").Items, System.Collections.IEnumerable).Cast(Of Object).Single(Function(I) I.Text = Fil).Selected = True
+      Drawing.Ctl(Frm, "InsHor").Text = "5" : Drawing.Ctl(Frm, "InsVer").Text = "7"
+      Drawing.Ctl(Frm, "RotAng").Text = "90" : Drawing.Ctl(Frm, "SclFac").Text = "96"
+      Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+      Frm.Dispose()
+    Next
+    For Each Ref As RasterImage In ModelEntities(Of RasterImage)(Dwg)
+      Near(New Point3d(5, 7, 0), Ref.Origin)
+      Assert.Equal(0.0, Ref.U.X, 6)
+      Assert.Equal(1.5, Ref.Width / Ref.Height, 6)
+      Assert.Equal(3.0, Ref.Width, 6)
+    Next
+    Assert.Equal(2, ModelEntities(Of RasterImage)(Dwg).Count)
   End Sub
 
   ''' <summary>ImgSplMul: the picture is cut into row and column tiles saved beside it.</summary>
