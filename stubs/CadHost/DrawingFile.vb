@@ -1,5 +1,6 @@
 ' Stand-in's own drawing file (not DWG): plain text, one block per object, each field on a line.
 '   CADHOST-DRAWING 1
+'   INSBASE <x,y,z>            (the insertion base; a file without it has the origin)
 '   HEADER <name> <handle hex>
 '   OBJECT <handle hex> <type full name>
 '   <field> <value>            (a list field repeats "<field>[] <value>" per item)
@@ -22,6 +23,7 @@ Namespace Teigha.DatabaseServices
         w.WriteLine(Magic)
         w.WriteLine("FINGERPRINT " & db.FingerprintGuid)
         w.WriteLine("INSUNITS " & db.Insunits)
+        w.WriteLine("INSBASE " & db.Insbase.Serialize)
         For Each f As FieldInfo In GetType(DatabaseSummaryInfo).GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(String))
           w.WriteLine("SUMMARY " & f.Name & " " & Esc(CStr(f.GetValue(db.SummaryInfo))))
         Next
@@ -70,6 +72,8 @@ Namespace Teigha.DatabaseServices
               GetType(Database).GetField("_FingerprintGuid", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(db, rest)
             Case "INSUNITS"
               db.Insunits = CInt(rest)
+            Case "INSBASE"
+              db.Insbase = Point3d.Parse(rest)
             Case "SUMMARY"
               Dim p() As String = rest.Split(New Char() {" "c}, 2)
               GetType(DatabaseSummaryInfo).GetField(p(0), BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(db.SummaryInfo, Unesc(p(1)))

@@ -662,10 +662,13 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Database
-    ''' <summary>A new drawing holding copies of the block's entities in its model space (their layers made there too).</summary>
+    ''' <summary>The drawing's insertion base (INSBASE): a block made of it by Insert takes it as its origin.</summary>
+    Public Property Insbase As Point3d
+    ''' <summary>A new drawing holding copies of the block's entities in its model space (their layers made there too), its insertion base the block's origin.</summary>
     Public Function Wblock(blockId As ObjectId) As Database
       Dim db As New Database(True, True)
       Dim src As BlockTableRecord = CType(RawObject(blockId), BlockTableRecord)
+      db.Insbase = src.Origin
       Dim lt As LayerTable = CType(db.RawObject(db.LayerTableId), LayerTable)
       Dim ms As BlockTableRecord = CType(db.RawObject(CType(db.RawObject(db.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)), BlockTableRecord)
       Using tr As Transaction = db.TransactionManager.StartTransaction
@@ -1052,7 +1055,7 @@ Namespace Teigha.DatabaseServices
         tr.Commit()
       End Using
     End Sub
-    ''' <summary>Makes (or redefines) the block of the name from the other drawing's model space, with the blocks that it uses; returns its id.</summary>
+    ''' <summary>Makes (or redefines) the block of the name from the other drawing's model space, with the blocks that it uses, its origin the other's insertion base; returns its id.</summary>
     Public Function Insert(blockName As String, dataBase As Database, preserveSourceDatabase As Boolean) As ObjectId
       Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
       Dim srcMs As BlockTableRecord = CType(dataBase.RawObject(CType(dataBase.RawObject(dataBase.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)), BlockTableRecord)
@@ -1067,6 +1070,7 @@ Namespace Teigha.DatabaseServices
             CType(tr.GetObject(old, OpenMode.ForWrite), Entity).Erase()
           Next
         End If
+        btr.Origin = dataBase.Insbase
         CopyBlockEntities(srcMs, btr, tr)
         tr.Commit()
         Return btr.ObjectId

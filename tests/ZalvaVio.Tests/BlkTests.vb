@@ -765,6 +765,31 @@ Public Class BlkTests
     Assert.False(Explodable())
   End Sub
 
+  ''' <summary>BlkDefMgr: Clone copies the block chosen under a new name at its base point.</summary>
+  <Fact>
+  Public Sub DefinitionManagerClonesAtTheBasePoint()
+    Dim Dwg As New BlkDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim B1 As New BlockTableRecord With {.Name = "B1", .Origin = New Point3d(5, 5, 0)}
+      CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(B1) : Tr.AddNewlyCreatedDBObject(B1, True)
+      B1.AppendEntity(New Circle(New Point3d(5, 5, 0), Vector3d.ZAxis, 1))
+      Tr.Commit()
+    End Using
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+      Dim Row As DataGridViewRow = Grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("BlkNam").Value) = "B1")
+      Grd.CurrentCell = Row.Cells(0) : Grd.ClearSelection() : Row.Selected = True
+      Ctl(Of ToolStripItem)(Frm, "TbrClo").PerformClick()
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead)
+      Dim Cln As BlockTableRecord = Bt.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), BlockTableRecord)).Single(Function(b) b.Name.StartsWith("B1-"))
+      Assert.Equal(New Point3d(5, 5, 0), Cln.Origin)
+    End Using
+  End Sub
+
   ''' <summary>BlkAttEva: the panel sums up the numeric attributes of the current selection by block and tag, again each time the selection changes.</summary>
   <Fact>
   Public Sub EvaluationSumsNumericAttributesOfTheSelection()
