@@ -664,23 +664,14 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Database
     ''' <summary>The drawing's insertion base (INSBASE): a block made of it by Insert takes it as its origin.</summary>
     Public Property Insbase As Point3d
-    ''' <summary>A new drawing holding copies of the block's entities in its model space (their layers made there too), its insertion base the block's origin.</summary>
+    ''' <summary>A new drawing holding copies of the block's entities in its model space (their layers and the blocks that they use made there too), its insertion base the block's origin.</summary>
     Public Function Wblock(blockId As ObjectId) As Database
       Dim db As New Database(True, True)
       Dim src As BlockTableRecord = CType(RawObject(blockId), BlockTableRecord)
       db.Insbase = src.Origin
-      Dim lt As LayerTable = CType(db.RawObject(db.LayerTableId), LayerTable)
       Dim ms As BlockTableRecord = CType(db.RawObject(CType(db.RawObject(db.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)), BlockTableRecord)
       Using tr As Transaction = db.TransactionManager.StartTransaction
-        For Each id As ObjectId In src
-          Dim e As Entity = CType(CType(id.Slot.Obj, Entity).Clone, Entity)
-          If e._Layer <> "" AndAlso Not lt.Has(e._Layer) Then
-            Dim lay As New LayerTableRecord With {.Name = e._Layer}
-            lt.Add(lay) : tr.AddNewlyCreatedDBObject(lay, True)
-          End If
-          If Not CType(db.RawObject(db.LinetypeTableId), LinetypeTable).Has(e._Linetype) Then e._Linetype = "ByLayer"
-          ms.AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
-        Next
+        db.CopyBlockEntities(src, ms, tr)
         tr.Commit()
       End Using
       Return db
@@ -1021,7 +1012,8 @@ Namespace Teigha.DatabaseServices
     ''' <summary>
     ''' Copies the objects (entities, or table records) of this or another drawing into the owner (a block
     ''' or a table of its drawing); a record whose name the table holds is left (Ignore) or written over
-    ''' (Replace). The mapping gets each source id with its copy's.
+    ''' (Replace). An entity from another drawing brings its layer and the block that it uses where the
+    ''' owner's drawing has none of that name. The mapping gets each source id with its copy's.
     ''' </summary>
     Public Sub WblockCloneObjects(identifiers As ObjectIdCollection, id As ObjectId, mapping As IdMapping, cloning As DuplicateRecordCloning, deferTranslation As Boolean)
       Dim dst As Database = id.Slot.Database
@@ -1032,7 +1024,7 @@ Namespace Teigha.DatabaseServices
           Dim newId As ObjectId
           If TypeOf owner Is BlockTableRecord AndAlso TypeOf o Is Entity Then
             Dim e As Entity = CType(Copy(o), Entity)
-            If src.Slot.Database IsNot dst Then dst.Adopt(e, tr)
+            If src.Slot.Database IsNot dst Then dst.Adopt(e, tr) : dst.AdoptBlock(e, tr)
             tr.OpenForWrite(owner)
             newId = CType(owner, BlockTableRecord).AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
           ElseIf TypeOf owner Is SymbolTable AndAlso TypeOf o Is SymbolTableRecord Then
@@ -1081,21 +1073,24 @@ Namespace Teigha.DatabaseServices
     ''' its name, the other's copied in first (with the blocks that its own references use) where there is none.
     ''' </summary>
     Private Sub CopyBlockEntities(src As BlockTableRecord, btr As BlockTableRecord, tr As Transaction)
-      Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
       For Each id As ObjectId In src
         Dim e As Entity = CType(Copy(id.Slot.Obj), Entity)
         Adopt(e, tr)
-        If TypeOf e Is BlockReference Then
-          Dim def As BlockTableRecord = CType(CType(e, BlockReference).BlockTableRecord.Slot.Obj, BlockTableRecord)
-          If Not bt.Has(def.Name) Then
-            Dim nb As New BlockTableRecord With {.Name = def.Name, .Origin = def.Origin}
-            tr.OpenForWrite(bt) : bt.Add(nb) : tr.AddNewlyCreatedDBObject(nb, True)
-            CopyBlockEntities(def, nb, tr)
-          End If
-          CType(e, BlockReference).BlockTableRecord = bt(def.Name)
-        End If
+        AdoptBlock(e, tr)
         btr.AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
       Next
+    End Sub
+    ''' <summary>Points a block reference copied from the other drawing at this drawing's block of its name, the other's copied in first where there is none.</summary>
+    Private Sub AdoptBlock(e As Entity, tr As Transaction)
+      If Not TypeOf e Is BlockReference Then Return
+      Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
+      Dim def As BlockTableRecord = CType(CType(e, BlockReference).BlockTableRecord.Slot.Obj, BlockTableRecord)
+      If Not bt.Has(def.Name) Then
+        Dim nb As New BlockTableRecord With {.Name = def.Name, .Origin = def.Origin}
+        tr.OpenForWrite(bt) : bt.Add(nb) : tr.AddNewlyCreatedDBObject(nb, True)
+        CopyBlockEntities(def, nb, tr)
+      End If
+      CType(e, BlockReference).BlockTableRecord = bt(def.Name)
     End Sub
     ''' <summary>Leaves in the collection only the ids that nothing uses: layers, line types, text styles and blocks in use (and layer 0, the current layer, the standard records, the spaces) are taken out.</summary>
     Public Sub Purge(ids As ObjectIdCollection)

@@ -765,28 +765,53 @@ Public Class BlkTests
     Assert.False(Explodable())
   End Sub
 
-  ''' <summary>BlkDefMgr: Clone copies the block chosen under a new name at its base point.</summary>
+  ''' <summary>BlkDefMgr: Clone copies the block chosen under a new name at its base point; Export writes a block (B2, holding an insert of B1) with the blocks that it uses to a drawing that Import makes a block of in another drawing.</summary>
   <Fact>
-  Public Sub DefinitionManagerClonesAtTheBasePoint()
-    Dim Dwg As New BlkDrawing
+  Public Sub DefinitionManagerClonesExportsAndImports()
+    Dim Dwg As New BlkDrawing, Dir As String = Scratch()
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim B1 As New BlockTableRecord With {.Name = "B1", .Origin = New Point3d(5, 5, 0)}
-      CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(B1) : Tr.AddNewlyCreatedDBObject(B1, True)
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim B1 As New BlockTableRecord With {.Name = "B1", .Origin = New Point3d(5, 5, 0)}, B2 As New BlockTableRecord With {.Name = "B2"}
+      Bt.Add(B1) : Tr.AddNewlyCreatedDBObject(B1, True)
       B1.AppendEntity(New Circle(New Point3d(5, 5, 0), Vector3d.ZAxis, 1))
+      Bt.Add(B2) : Tr.AddNewlyCreatedDBObject(B2, True)
+      B2.AppendEntity(New BlockReference(Point3d.Origin, B1.ObjectId))
       Tr.Commit()
     End Using
+    Dim Pick = Sub(Frm As BlkDefManager, Nam As String)
+                 Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+                 Dim Row As DataGridViewRow = Grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("BlkNam").Value) = Nam)
+                 Grd.CurrentCell = Row.Cells(0) : Grd.ClearSelection() : Row.Selected = True
+               End Sub
     Using Frm As New BlkDefManager
       Frm.Show()
-      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
-      Dim Row As DataGridViewRow = Grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("BlkNam").Value) = "B1")
-      Grd.CurrentCell = Row.Cells(0) : Grd.ClearSelection() : Row.Selected = True
+      Pick(Frm, "B1")
       Ctl(Of ToolStripItem)(Frm, "TbrClo").PerformClick()
+      Pick(Frm, "B2")
+      Drawing.AnswerDialogForm(Sub(Fbd)
+                                 Fbd.SelectedPath = Dir
+                                 CType(GetType(FolderBrowserDialog).GetField("okButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Fbd), Button).PerformClick()
+                               End Sub, Sub() Ctl(Of ToolStripItem)(Frm, "TbrExp").PerformClick())
       Ctl(Of Button)(Frm, "Accept").PerformClick()
     End Using
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead)
-      Dim Cln As BlockTableRecord = Bt.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), BlockTableRecord)).Single(Function(b) b.Name.StartsWith("B1-"))
-      Assert.Equal(New Point3d(5, 5, 0), Cln.Origin)
+    Dim Blocks = Function(D As Drawing) As Dictionary(Of String, BlockTableRecord)
+                   Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+                     Return CType(Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable).Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), BlockTableRecord)).ToDictionary(Function(b) b.Name)
+                   End Using
+                 End Function
+    Assert.Equal(New Point3d(5, 5, 0), Blocks(Dwg).Single(Function(b) b.Key.StartsWith("B1-")).Value.Origin)
+    Dim Other As New Drawing
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Drawing.AnswerFiles({Path.Combine(Dir, "B2.dwg")}, Sub() Ctl(Of ToolStripItem)(Frm, "TbrImp").PerformClick())
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Dim Imp As Dictionary(Of String, BlockTableRecord) = Blocks(Other)
+    Using Tr As Transaction = Other.Doc.Database.TransactionManager.StartTransaction
+      Dim Ins As BlockReference = Tr.GetObject(Imp("B2").Cast(Of ObjectId).Single, OpenMode.ForRead)
+      Assert.Equal(Imp("B1").ObjectId, Ins.BlockTableRecord)
+      Assert.Equal(New Point3d(5, 5, 0), Imp("B1").Origin)
+      Assert.IsType(Of Circle)(Tr.GetObject(Imp("B1").Cast(Of ObjectId).Single, OpenMode.ForRead))
     End Using
   End Sub
 

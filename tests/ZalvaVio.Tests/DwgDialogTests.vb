@@ -525,7 +525,7 @@ Public Class DwgDialogTests
     Assert.Equal({"Plan-B.dwg", "Section-B.dwg"}, Directory.GetFiles(Dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(x) x).ToArray)
   End Sub
 
-  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit), inside the boundary object picked, come from the listed drawing into model space.</summary>
+  ''' <summary>DwgQueImp: only the objects of the checked types (and above the lower limit), inside the boundary object picked, come from the listed drawing into model space, an insert with its block.</summary>
   <Fact>
   Public Sub QueImpBringsOnlyCheckedTypes()
     Dim Src As String = SaveDrawing("query.dwg", Sub(Db, Tr)
@@ -534,6 +534,10 @@ Public Class DwgDialogTests
                                                   Ms.AppendEntity(New Line(New Point3d(0, 0, -5), New Point3d(9, 9, -5)))
                                                   Ms.AppendEntity(New Line(New Point3d(200, 200, 5), New Point3d(209, 209, 5)))
                                                   Ms.AppendEntity(New Circle(New Point3d(3, 3, 5), Vector3d.ZAxis, 1))
+                                                  Dim Valve As New BlockTableRecord With {.Name = "VALVE"}
+                                                  CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Valve) : Tr.AddNewlyCreatedDBObject(Valve, True)
+                                                  Valve.AppendEntity(New Line(New Point3d(0, 0, 0), New Point3d(1, 0, 0)))
+                                                  Ms.AppendEntity(New BlockReference(New Point3d(2, 2, 5), Valve.ObjectId))
                                                 End Sub)
     Dim Dwg As New Drawing
     Dim Bnd As New Polyline With {.Closed = True}
@@ -548,7 +552,7 @@ Public Class DwgDialogTests
       Fld(Of CheckBox)(Frm, "ObjRes").Checked = True
       Dim Lst As CheckedListBox = Fld(Of CheckedListBox)(Frm, "ObjLst")
       For I As Integer = 0 To Lst.Items.Count - 1
-        Lst.SetItemChecked(I, CStr(Lst.Items(I)) = "Line")
+        Lst.SetItemChecked(I, {"Line", "BlockReference"}.Contains(CStr(Lst.Items(I))))
       Next
       Fld(Of TextBox)(Frm, "ElvMin").Text = "0"
       Fire(Frm, "Accept_Click")
@@ -559,6 +563,7 @@ Public Class DwgDialogTests
       Assert.Equal(2, Ents.OfType(Of Line).Count)
       Assert.Equal(5.0, Ents.OfType(Of Line).Last.StartPoint.Z)
       Assert.Equal(1, Ents.OfType(Of Circle).Count)
+      Assert.Equal(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("VALVE"), Ents.OfType(Of BlockReference).Single.BlockTableRecord)
     End Using
   End Sub
 
