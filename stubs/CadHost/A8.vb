@@ -310,7 +310,7 @@ Namespace Teigha.DatabaseServices
 
   ''' <summary>Layer states: descriptions, renaming, a dictionary entry per state, and .las files (DXF group codes: 1 state name, 91 mask, 301 description, 8 layer, 90 flags, 62 colour, 6 line type, 370 line weight).</summary>
   Partial Public Class LayerStateManager
-    Private ReadOnly _descriptions As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    Friend ReadOnly _descriptions As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
     Public Sub SetLayerStateDescription(name As String, description As String)
       If Not _states.ContainsKey(name) Then Throw New Teigha.Runtime.Exception(ErrorStatus.KeyNotFound)
       _descriptions(name) = description

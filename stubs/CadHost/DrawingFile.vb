@@ -2,6 +2,7 @@
 '   CADHOST-DRAWING 1
 '   INSBASE <x,y,z>            (the insertion base; a file without it has the origin)
 '   HEADER <name> <handle hex>
+'   LAYERSTATE <mask> <name><tab><description>, then per layer: STATELAYER, its fields as an object's, END
 '   OBJECT <handle hex> <type full name>
 '   <field> <value>            (a list field repeats "<field>[] <value>" per item)
 '   END
@@ -33,24 +34,35 @@ Namespace Teigha.DatabaseServices
         For Each kv In db.Header
           w.WriteLine("HEADER " & kv.Key & " " & kv.Value.Handle.Value.ToString("X"))
         Next
+        For Each st In db.LayerStateManager._states
+          w.WriteLine("LAYERSTATE " & CInt(st.Value.Key) & " " & Esc(st.Key) & vbTab & Esc(db.LayerStateManager.GetLayerStateDescription(st.Key)))
+          For Each l As LayerTableRecord In st.Value.Value.Values
+            w.WriteLine("STATELAYER")
+            WriteFields(w, l)
+            w.WriteLine("END")
+          Next
+        Next
         For Each kv In db.Slots.OrderBy(Function(x) x.Key)
           Dim o As DBObject = kv.Value.Obj
           If o Is Nothing Then Continue For
           w.WriteLine("OBJECT " & kv.Key.ToString("X") & " " & o.GetType.FullName)
-          For Each f As FieldInfo In DBObject.StateFields(o.GetType)
-            Dim v As Object = f.GetValue(o)
-            If v Is Nothing Then Continue For
-            If TypeOf v Is IList AndAlso v.GetType.IsGenericType Then
-              For Each item As Object In CType(v, IList)
-                w.WriteLine(f.Name & "[] " & Encode(item))
-              Next
-            Else
-              w.WriteLine(f.Name & " " & Encode(v))
-            End If
-          Next
+          WriteFields(w, o)
           w.WriteLine("END")
         Next
       End Using
+    End Sub
+    Private Sub WriteFields(w As StreamWriter, o As DBObject)
+      For Each f As FieldInfo In DBObject.StateFields(o.GetType)
+        Dim v As Object = f.GetValue(o)
+        If v Is Nothing Then Continue For
+        If TypeOf v Is IList AndAlso v.GetType.IsGenericType Then
+          For Each item As Object In CType(v, IList)
+            w.WriteLine(f.Name & "[] " & Encode(item))
+          Next
+        Else
+          w.WriteLine(f.Name & " " & Encode(v))
+        End If
+      Next
     End Sub
 
     Sub Read(db As Database, fileName As String)
@@ -60,6 +72,7 @@ Namespace Teigha.DatabaseServices
       Dim cur As DBObject = Nothing
       Dim fields As Dictionary(Of String, FieldInfo) = Nothing
       Dim cleared As New HashSet(Of String)
+      Dim stateLays As Dictionary(Of String, LayerTableRecord) = Nothing
       For n As Integer = 1 To lines.Length - 1
         Dim line As String = lines(n)
         If line = "" Then Continue For
@@ -83,6 +96,15 @@ Namespace Teigha.DatabaseServices
             Case "HEADER"
               Dim p() As String = rest.Split(" "c)
               db.Header(p(0)) = db.IdOf(Long.Parse(p(1), NumberStyles.HexNumber))
+            Case "LAYERSTATE"
+              Dim p() As String = rest.Split(New Char() {" "c}, 2), nd() As String = p(1).Split(CChar(vbTab))
+              stateLays = New Dictionary(Of String, LayerTableRecord)(StringComparer.OrdinalIgnoreCase)
+              db.LayerStateManager._states(Unesc(nd(0))) = New KeyValuePair(Of LayerStateMasks, Dictionary(Of String, LayerTableRecord))(CType(CInt(p(0)), LayerStateMasks), stateLays)
+              db.LayerStateManager._descriptions(Unesc(nd(0))) = Unesc(nd(1))
+            Case "STATELAYER"
+              cur = New LayerTableRecord
+              fields = DBObject.StateFields(cur.GetType).ToDictionary(Function(f) f.Name)
+              cleared.Clear()
             Case "OBJECT"
               Dim p() As String = rest.Split(" "c)
               Dim t As Type = GetType(DBObject).Assembly.GetType(p(1), True)
@@ -95,6 +117,7 @@ Namespace Teigha.DatabaseServices
               Throw New FormatException("Line " & (n + 1) & ": " & line)
           End Select
         ElseIf key = "END" Then
+          If cur.Slot Is Nothing Then stateLays(CType(cur, LayerTableRecord).Name) = cur
           cur = Nothing
         Else
           Dim isItem As Boolean = key.EndsWith("[]")

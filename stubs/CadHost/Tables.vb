@@ -388,7 +388,7 @@ Namespace Teigha.DatabaseServices
   Partial Public Class LayerStateManager
     Implements IDisposable
     Private ReadOnly _db As Database
-    Private ReadOnly _states As New Dictionary(Of String, KeyValuePair(Of LayerStateMasks, Dictionary(Of String, LayerTableRecord)))(StringComparer.OrdinalIgnoreCase)
+    Friend ReadOnly _states As New Dictionary(Of String, KeyValuePair(Of LayerStateMasks, Dictionary(Of String, LayerTableRecord)))(StringComparer.OrdinalIgnoreCase)
     Friend Sub New(db As Database)
       _db = db
     End Sub

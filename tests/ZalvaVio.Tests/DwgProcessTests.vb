@@ -389,6 +389,20 @@ Public Class DwgProcessTests
     End Using
   End Function
 
+  ''' <summary>DwgLaySta: a layer state imported into a drawing stays in its file: a later run restores it (layer Used off) and exports it.</summary>
+  <Fact>
+  Public Sub StatesKeptInTheDrawingFile()
+    Dim Fil As String = DwgFile("states"), Las As String = Path.Combine(WrkDir, "Plan.las"), OutDir As String = Directory.CreateDirectory(Path.Combine(WrkDir, "stateout")).FullName
+    File.WriteAllLines(Las, {"0", "LAYERSTATEDICTIONARY", "0", "LAYERSTATE", "1", "Plan", "91", "2047", "301", "for plans", "8", "Used", "90", "1", "62", "7", "6", "Continuous", "370", "-3"})
+    RunProcess("States", {Fil}, Sub(F) Ctl(F, "StaGrd").Rows.Add("Import", Las)).Close()
+    RunProcess("States", {Fil}, Sub(F)
+                                  Ctl(F, "StaGrd").Rows.Add("Restore", "Plan")
+                                  Ctl(F, "StaGrd").Rows.Add("Export", OutDir)
+                                End Sub).Close()
+    Assert.True(LayerOf(Fil, "Used").IsOff)
+    Assert.Contains("for plans", File.ReadAllLines(Path.Combine(OutDir, "Plan.las")))
+  End Sub
+
   ''' <summary>DwgLayRen: a layer's properties are set from its row; a rename onto a layer that exists gives the message.</summary>
   <Fact>
   Public Sub LayerSetsProperties()
