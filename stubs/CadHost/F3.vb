@@ -112,9 +112,10 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class AttributeReference
-    ''' <summary>Takes the definition's tag, text and look, placed by the block reference's transform.</summary>
+    ''' <summary>Takes the definition's tag, text and look (multiline, with its width, where the definition is), placed by the block reference's transform.</summary>
     Public Sub SetAttributeFromBlock(attDef As AttributeDefinition, blkXform As Matrix3d)
       Tag = attDef.Tag : Invisible = attDef.Invisible : TextString = attDef.TextString
+      _MText = If(attDef.IsMTextAttributeDefinition, CType(attDef.MTextAttributeDefinition.Clone, MText), Nothing)
       Height = attDef.Height : WidthFactor = attDef.WidthFactor : Oblique = attDef.Oblique : Rotation = attDef.Rotation
       TextStyleId = attDef.TextStyleId : HorizontalMode = attDef.HorizontalMode : VerticalMode = attDef.VerticalMode
       _Layer = attDef._Layer : _Color = attDef._Color : _Linetype = attDef._Linetype

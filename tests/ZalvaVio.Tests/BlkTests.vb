@@ -658,7 +658,7 @@ Public Class BlkTests
     Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
   End Sub
 
-  ''' <summary>BlkAttMul: the single-line tag chosen becomes multiline in the definition (at the width given); the inserts' attributes are remade keeping their texts.</summary>
+  ''' <summary>BlkAttMul: the single-line tag chosen becomes multiline in the definition (at the width given); the inserts' attributes are remade from it, multiline at that width, keeping their texts.</summary>
   <Fact>
   Public Sub MultilineTurnsTheChosenTagMultiline()
     Dim Dwg As New BlkDrawing
@@ -677,6 +677,9 @@ Public Class BlkTests
       Assert.True(Desc.IsMTextAttributeDefinition)
       Assert.Equal(5.0, Desc.MTextAttributeDefinition.Width)
       Assert.False(Defs.Single(Function(d) d.Tag = "KEY").IsMTextAttributeDefinition)
+      Dim Att As AttributeReference = CType(Tr.GetObject(Dwg.Ref2, OpenMode.ForRead), BlockReference).AttributeCollection.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), AttributeReference)).Single(Function(a) a.Tag = "DESC")
+      Assert.True(Att.IsMTextAttribute)
+      Assert.Equal(5.0, Att.MTextAttribute.Width)
     End Using
     Assert.Equal("d2", Dwg.Atts(Dwg.Ref2)("DESC"))
   End Sub
