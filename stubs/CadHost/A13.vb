@@ -224,22 +224,40 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Solid3d
     Friend _Base As New List(Of Point3d)
     Friend _Height As Double
-    ''' <summary>Extrudes the region's outer loop along its normal (Z) by the height; taper must be 0 here.</summary>
+    ''' <summary>Extrudes each of the region's loops along its normal (Z) by the height, a loop inside another (an odd number of others) as a hole; taper must be 0 here.</summary>
     Public Sub Extrude(region As Region, height As Double, taperAngle As Double)
       If taperAngle <> 0 Then Throw New Teigha.Runtime.Exception(ErrorStatus.NotImplementedYet, "Taper")
-      Dim outer As List(Of Point3d) = region.Loops.FirstOrDefault
-      If outer Is Nothing OrElse outer.Count < 3 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
-      _Base = New List(Of Point3d)(outer) : _Height = height
-      ' the faceted form that the other solid members read: base, top, and a side face per edge
-      Dim n As Integer = outer.Count
-      _Vertices = New List(Of Point3d)(outer)
-      _Vertices.AddRange(outer.Select(Function(p) p + New Vector3d(0, 0, height)))
-      _Faces = New List(Of Integer)
-      For i As Integer = 0 To n - 1
-        _Faces.AddRange({4, i, (i + 1) Mod n, n + (i + 1) Mod n, n + i})
+      Dim rings As List(Of Clipper2Lib.PathD) = region.Loops.Select(Function(r) New Clipper2Lib.PathD(r.Select(Function(p) New Clipper2Lib.PointD(p.X, p.Y)))).ToList
+      If rings.Count = 0 OrElse rings.Any(Function(r) r.Count < 3) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+      _Base = New List(Of Point3d)(region._Pts) : _Height = height
+      ' The faceted form that the other solid members read: each loop's base and top rings with a side
+      ' face per edge, and a base and a top face per outer loop, its holes joined in by a slit each.
+      _Vertices = New List(Of Point3d) : _Faces = New List(Of Integer)
+      Dim first As New List(Of Integer)
+      For Each r As List(Of Point3d) In region.Loops
+        Dim s As Integer = _Vertices.Count, n As Integer = r.Count
+        first.Add(s)
+        _Vertices.AddRange(r) : _Vertices.AddRange(r.Select(Function(p) p + New Vector3d(0, 0, height)))
+        For i As Integer = 0 To n - 1
+          _Faces.AddRange({4, s + i, s + (i + 1) Mod n, s + n + (i + 1) Mod n, s + n + i})
+        Next
       Next
-      _Faces.Add(n) : _Faces.AddRange(Enumerable.Range(0, n).Reverse)
-      _Faces.Add(n) : _Faces.AddRange(Enumerable.Range(n, n))
+      Dim within = Function(a As Integer, b As Integer) a <> b AndAlso Clipper2Lib.Clipper.PointInPolygon(rings(a)(0), rings(b)) = Clipper2Lib.PointInPolygonResult.IsInside
+      Dim depth As List(Of Integer) = Enumerable.Range(0, rings.Count).Select(Function(a) Enumerable.Range(0, rings.Count).Count(Function(b) within(a, b))).ToList
+      For o As Integer = 0 To rings.Count - 1
+        If depth(o) Mod 2 = 1 Then Continue For
+        Dim cap As List(Of Integer) = Enumerable.Range(first(o), rings(o).Count).ToList
+        For h As Integer = 0 To rings.Count - 1
+          If depth(h) <> depth(o) + 1 OrElse Not within(h, o) Then Continue For
+          Dim hole As List(Of Integer) = Enumerable.Range(first(h), rings(h).Count).ToList
+          If Math.Sign(Clipper2Lib.Clipper.Area(rings(h))) = Math.Sign(Clipper2Lib.Clipper.Area(rings(o))) Then hole.Reverse()
+          Dim k As Integer = Enumerable.Range(0, cap.Count).OrderBy(Function(i) _Vertices(cap(i)).DistanceTo(_Vertices(hole(0)))).First
+          cap.InsertRange(k + 1, hole.Concat({hole(0), cap(k)}))
+        Next
+        Dim top As List(Of Integer) = cap.Select(Function(i) i + rings(first.FindLastIndex(Function(f) f <= i)).Count).ToList
+        _Faces.Add(cap.Count) : _Faces.AddRange(Enumerable.Reverse(cap))
+        _Faces.Add(top.Count) : _Faces.AddRange(top)
+      Next
     End Sub
   End Class
 

@@ -460,7 +460,7 @@ Public Class DrwTests
       Fire(Frm, "MainForm_Load")
       Dim Fnt As ComboBox = Fld(Of ComboBox)(Frm, "FntNam")
       Fnt.SelectedIndex = Math.Max(0, Fnt.Items.IndexOf("DejaVu Sans"))
-      Fld(Of TextBox)(Frm, "FntTxt").Text = "IO"
+      Fld(Of TextBox)(Frm, "FntTxt").Text = "IA"
       Fld(Of TextBox)(Frm, "FntSiz").Text = "10"
       Fld(Of TextBox)(Frm, "InsHor").Text = "200"
       Fld(Of TextBox)(Frm, "InsVer").Text = "0"
@@ -473,7 +473,7 @@ Public Class DrwTests
     Dim Hgt As Double = Outs.Max(Function(o) o.GeometricExtents.MaxPoint.Y - o.GeometricExtents.MinPoint.Y)
     Assert.InRange(Hgt, 9.5, 10.5)
   End Sub
-  ''' <summary>DrwTxtOut as solids: the outlines become a region extruded to the height given, and the outlines go.</summary>
+  ''' <summary>DrwTxtOut as solids: the outlines become a region extruded to the height given (every letter, a top face each, the A's hole none), and the outlines go.</summary>
   <Fact>
   Public Sub TextOutlineExtrudesSolid()
     Dim Dwg As New DrwDrawing
@@ -482,7 +482,7 @@ Public Class DrwTests
       Fire(Frm, "MainForm_Load")
       Dim Fnt As ComboBox = Fld(Of ComboBox)(Frm, "FntNam")
       Fnt.SelectedIndex = Math.Max(0, Fnt.Items.IndexOf("DejaVu Sans"))
-      Fld(Of TextBox)(Frm, "FntTxt").Text = "I"
+      Fld(Of TextBox)(Frm, "FntTxt").Text = "IA"
       Fld(Of TextBox)(Frm, "FntSiz").Text = "10"
       Fld(Of TextBox)(Frm, "InsHor").Text = "200"
       Fld(Of TextBox)(Frm, "InsVer").Text = "0"
@@ -491,9 +491,11 @@ Public Class DrwTests
       Fire(Frm, "Accept_Click")
     End Using
     Assert.Equal(Before, Dwg.Added(Of Polyline).Count)
-    Dim Ext As Extents3d = Dwg.Added(Of Solid3d).Single.GeometricExtents
+    Dim Sol As Solid3d = Dwg.Added(Of Solid3d).Single, Ext As Extents3d = Sol.GeometricExtents
     Assert.Equal(5.0, Ext.MaxPoint.Z - Ext.MinPoint.Z, 9)
     Assert.InRange(Ext.MaxPoint.Y - Ext.MinPoint.Y, 9.5, 10.5)
+    Assert.InRange(Ext.MaxPoint.X - Ext.MinPoint.X, 11, 13)
+    Assert.Equal(2, Sol.GetFaces.AsEnumerable.Count(Function(f) f.All(Function(p) Math.Abs(p.Z - Ext.MaxPoint.Z) < 0.000000001)))
   End Sub
   ''' <summary>DrwLabPrp: the chosen property (1, Area, always offered) labels each picked object with its field until Enter.</summary>
   <Fact>
