@@ -28,12 +28,15 @@ Namespace Teigha.DatabaseServices
   Partial Public Class Polyline3d
     Public Sub New()
     End Sub
-    ''' <summary>A 3D polyline through the points given; its vertices are made when it joins a drawing.</summary>
+    ''' <summary>A 3D polyline through the points given; its vertex objects are made when it joins a drawing, its points are there at once.</summary>
     Public Sub New(polyType As Poly3dType, vertices As Point3dCollection, closed As Boolean)
       Me.PolyType = polyType
       _NewPoints = vertices.ToList
       _Closed = closed
     End Sub
+    Friend Overrides Function Positions() As List(Of Point3d)
+      Return If(_NewPoints IsNot Nothing, _NewPoints.ToList, MyBase.Positions)
+    End Function
     Friend Overrides Sub OnAdded()
       MyBase.OnAdded()
       If _NewPoints Is Nothing Then Return

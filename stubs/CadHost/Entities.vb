@@ -1120,7 +1120,7 @@ Namespace Teigha.DatabaseServices
       Return id
     End Function
     Friend MustOverride Function VertexPosition(v As Entity) As Point3d
-    Friend Function Positions() As List(Of Point3d)
+    Friend Overridable Function Positions() As List(Of Point3d)
       Return Me.Where(Function(i) Not TypeOf i.Slot.Obj Is FaceRecord).Select(Function(i) VertexPosition(CType(i.Slot.Obj, Entity))).ToList
     End Function
     Public Overrides Property Closed As Boolean
@@ -1227,7 +1227,7 @@ Namespace Teigha.DatabaseServices
       Return New Point3d(p.X, p.Y, Elevation)
     End Function
     ''' <summary>The same outline as a lightweight polyline (each vertex's point and bulge), which measures the arcs.</summary>
-    Private Function Light() As Polyline
+    Friend Function Light() As Polyline
       Dim Pl As New Polyline With {.Elevation = Elevation, ._Closed = _Closed}
       For Each id As ObjectId In Me
         Dim v As Vertex2d = CType(id.Slot.Obj, Vertex2d)

@@ -268,7 +268,7 @@ Namespace Teigha.DatabaseServices
         Return a
       End Get
     End Property
-    ''' <summary>The points of a closed curve, arcs cut into short chords.</summary>
+    ''' <summary>The points of a closed curve (a circle, a full ellipse, a closed lightweight polyline, or a closed planar 2D or 3D polyline), arcs cut into short chords.</summary>
     Friend Shared Function Ring(c As Curve) As List(Of Point3d)
       Dim r As New List(Of Point3d)
       If TypeOf c Is Circle Then
@@ -276,6 +276,15 @@ Namespace Teigha.DatabaseServices
         For k As Integer = 0 To 63
           r.Add(ci.Center + New Vector3d(ci.Radius * Math.Cos(k * Math.PI / 32), ci.Radius * Math.Sin(k * Math.PI / 32), 0))
         Next
+      ElseIf TypeOf c Is Ellipse AndAlso Math.Abs(CType(c, Ellipse).EndAngle - CType(c, Ellipse).StartAngle - 2 * Math.PI) < 0.000000001 Then
+        Dim el As Ellipse = CType(c, Ellipse), minor As Vector3d = el.Normal.CrossProduct(el.MajorAxis).GetNormal * el.MinorRadius
+        For k As Integer = 0 To 63
+          r.Add(el.Center + el.MajorAxis * Math.Cos(k * Math.PI / 32) + minor * Math.Sin(k * Math.PI / 32))
+        Next
+      ElseIf TypeOf c Is Polyline2d AndAlso c.Closed AndAlso c.IsPlanar Then
+        r = Ring(CType(c, Polyline2d).Light)
+      ElseIf TypeOf c Is Polyline3d AndAlso c.Closed AndAlso c.IsPlanar Then
+        r = CType(c, Polyline3d).Positions
       ElseIf TypeOf c Is Polyline AndAlso CType(c, Polyline).Closed Then
         Dim pl As Polyline = CType(c, Polyline)
         For i As Integer = 0 To pl.NumberOfVertices - 1
@@ -301,7 +310,7 @@ Namespace Teigha.DatabaseServices
       End If
       Return r
     End Function
-    ''' <summary>One region per closed curve (circles and closed polylines) of the set.</summary>
+    ''' <summary>One region per closed curve (circles, full ellipses and closed planar polylines) of the set.</summary>
     Public Shared Function CreateFromCurves(curveSegments As DBObjectCollection) As DBObjectCollection
       Dim res As New DBObjectCollection
       For Each o As DBObject In curveSegments

@@ -96,6 +96,18 @@ Public Class ObjMore2Tests
     Assert.Single(Ents(Of Circle)(Dwg))
   End Sub
 
+  ''' <summary>ObjCnvTyp: a 3D face becomes (Extruded) the closed outline of its region.</summary>
+  <Fact>
+  Public Sub ConvertTypeFaceToExtruded()
+    Dim Dwg As New Drawing
+    Dim Fce As New Face(New Point3d(0, 0, 0), New Point3d(4, 0, 0), New Point3d(4, 3, 0), New Point3d(0, 3, 0), True, True, True, True)
+    Drawing.Add(Dwg, Fce)
+    Drawing.Feed("Face" & vbLf & "Extruded" & vbLf & Fce.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Dim Pln As Polyline = Assert.Single(Ents(Of Polyline)(Dwg))
+    Assert.True(Pln.Closed)
+    Assert.Equal(14.0, Pln.Length, 6)
+  End Sub
+
   ''' <summary>ObjCnvTyp: a polyline becomes a multiline through its vertices, its width as the scale.</summary>
   <Fact>
   Public Sub ConvertTypePolylineToMline()

@@ -153,14 +153,15 @@ Public Class PathTests
     Assert.Matches("\n +10 +10 +0\s*\n", Out)
   End Sub
 
-  ''' <summary>PthGeoAud: the square has no duplicate vertices; a polyline with one repeated is marked.</summary>
+  ''' <summary>PthGeoAud: the square has no duplicate vertices; a polyline with one repeated is marked; a closed square 3D polyline makes a region.</summary>
   <Fact>
   Public Sub AuditFindsDuplicateVertices()
     Dim Dwg As New PathDrawing
     Assert.Contains("DS> No errors detected in selected geometry.", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "Duplicates" & vbLf, AddressOf PathCmdUtils.Audit))
-    Dim DupId As ObjectId
+    Dim DupId, SqrId As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      SqrId = Ms.AppendEntity(New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection({New Point3d(0, 0, 1), New Point3d(10, 0, 1), New Point3d(10, 10, 1), New Point3d(0, 10, 1)}), True))
       Dim Dup As New Polyline
       For Each P As Point2d In {New Point2d(0, 0), New Point2d(5, 0), New Point2d(5, 0), New Point2d(5, 5)}
         Dup.AddVertexAt(Dup.NumberOfVertices, P, 0, 0, 0)
@@ -169,6 +170,7 @@ Public Class PathTests
       Tr.Commit()
     End Using
     Assert.Contains("DS> Use the REGENALL command to remove markers.", Drawing.Feed(Dwg.SqrId.Handle.ToString & " " & DupId.Handle.ToString & vbLf & "Duplicates" & vbLf, AddressOf PathCmdUtils.Audit))
+    Assert.Contains("DS> No errors detected in selected geometry.", Drawing.Feed(SqrId.Handle.ToString & vbLf & "Region" & vbLf, AddressOf PathCmdUtils.Audit))
   End Sub
 
   ''' <summary>A member of the plug-in's module SurCmdUtils (a Friend module, as its file declares it) as AppCommands calls it.</summary>
@@ -268,13 +270,15 @@ Public Class PathTests
     Assert.Equal(4, IdsOf(Of Face)(Dwg).Count)
   End Sub
 
-  ''' <summary>SolExtPth: a square profile 2 x 2 swept along the 3D polyline makes a solid reaching its far end.</summary>
+  ''' <summary>SolExtPth: a square profile 2 x 2, then an ellipse, swept along the 3D polyline makes a solid reaching its far end.</summary>
   <Fact>
   Public Sub ExtrudePathSweepsTheProfile()
     Dim Dwg As New PathDrawing
     Dim Out As String = Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Rectangle" & vbLf & "1" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
-    Dim Ext As Extents3d = Dwg.Open(Of Solid3d)(IdsOf(Of Solid3d)(Dwg).Single).GeometricExtents
-    Assert.True(Ext.MaxPoint.Y >= 30, Out)
+    Out &= Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Ellipse" & vbLf & "1" & vbLf & "2" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Dim Sols As List(Of ObjectId) = IdsOf(Of Solid3d)(Dwg)
+    Assert.Equal(2, Sols.Count)
+    Assert.All(Sols, Sub(S) Assert.True(Dwg.Open(Of Solid3d)(S).GeometricExtents.MaxPoint.Y >= 30, Out))
   End Sub
 
   ''' <summary>PthElvOpt: Raise lifts the line's and the 3D polyline's vertices by the value.</summary>
