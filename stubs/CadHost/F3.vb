@@ -217,11 +217,8 @@ Namespace Teigha.DatabaseServices
       For Each id As ObjectId In CType(BlockTableRecord.Slot.Obj, BlockTableRecord)
         Dim e As Entity = CType(id.Slot.Obj, Entity)
         If TypeOf e Is AttributeDefinition Then Continue For
-        Dim c As Entity = e.GetTransformedCopy(m)
-        ' Entities on layer 0 take the reference's layer; ByBlock colour takes its colour.
-        If c._Layer = "0" OrElse c._Layer = "" Then c._Layer = _Layer
-        If c._Color.ColorMethod = Teigha.Colors.ColorMethod.ByBlock Then c._Color = _Color
-        entitySet.Add(c)
+        ' Each piece keeps its own layer and colour (layer 0 and ByBlock too), as the host's Explode gives them.
+        entitySet.Add(e.GetTransformedCopy(m))
       Next
     End Sub
   End Class

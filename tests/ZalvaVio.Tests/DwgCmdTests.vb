@@ -199,14 +199,21 @@ Public Class DwgCmdTests
     Assert.Equal("B", Inf.CustomPropertyTable("Rev"))
   End Sub
 
-  ''' <summary>DwgRecFil: the chosen drawing's objects come into the current drawing at their own places, its inserts with the blocks they use (nested ones too); a file that is no drawing gives the error on the command line.</summary>
+  ''' <summary>DwgRecFil: the chosen drawing's objects come into the current drawing at their own places and on their own layers (0, not the current L2), its inserts with the blocks they use (nested ones too); a file that is no drawing gives the error on the command line.</summary>
   <Fact>
   Public Sub RecoverBringsInTheDrawing()
     Dim Dwg As New Drawing
     Dim Fil As String = DwgFile("rec.dwg", "", True)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim L2 As New LayerTableRecord With {.Name = "L2"}
+      CType(Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(L2) : Tr.AddNewlyCreatedDBObject(L2, True)
+      Dwg.Doc.Database.Clayer = L2.ObjectId
+      Tr.Commit()
+    End Using
     Drawing.AnswerFiles({Fil}, Sub() Drawing.Feed("", AddressOf DwgCmdUtils.Recover), WrkDir)
     Assert.Equal({"Line", "Circle", "DBText", "Line", "Circle", "BlockReference"}, Entities(Dwg.Doc.Database))
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal("0", CType(Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).ElementAt(4), OpenMode.ForRead), Entity).Layer)
       Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead)
       Dim Ref As BlockReference = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Last, OpenMode.ForRead)
       Assert.Equal(Bt("B1"), Ref.BlockTableRecord)
