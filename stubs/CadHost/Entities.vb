@@ -419,7 +419,7 @@ Namespace Teigha.DatabaseServices
     End Property
     Public Overrides Property StartPoint As Point3d
       Get
-        Return New Point3d(Center.X + Radius * Math.Cos(StartAngle), Center.Y + Radius * Math.Sin(StartAngle), Center.Z)
+        Return GetPointAtParameter(StartAngle)
       End Get
       Set(value As Point3d)
         Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
@@ -427,7 +427,7 @@ Namespace Teigha.DatabaseServices
     End Property
     Public Overrides Property EndPoint As Point3d
       Get
-        Return New Point3d(Center.X + Radius * Math.Cos(EndAngle), Center.Y + Radius * Math.Sin(EndAngle), Center.Z)
+        Return GetPointAtParameter(EndAngle)
       End Get
       Set(value As Point3d)
         Throw New Teigha.Runtime.Exception(ErrorStatus.NotApplicable)
@@ -956,8 +956,10 @@ Namespace Teigha.DatabaseServices
     Public Function GetPoint2dAt(index As Integer) As Point2d
       Return _Points(index)
     End Function
+    ''' <summary>A vertex in world coordinates: its 2D point and the elevation are in the polyline's own system (axes by the arbitrary-axis rule from Normal).</summary>
     Public Function GetPoint3dAt(index As Integer) As Point3d
-      Return New Point3d(_Points(index).X, _Points(index).Y, Elevation)
+      Dim Pln As New Plane(Point3d.Origin, Normal)
+      Return Point3d.Origin + Pln.UAxis * _Points(index).X + Pln.VAxis * _Points(index).Y + Pln.Normal * Elevation
     End Function
     Public Sub SetPointAt(index As Integer, pt As Point2d)
       _Points(index) = pt
@@ -1097,7 +1099,7 @@ Namespace Teigha.DatabaseServices
     Public Overrides Sub TransformBy(transform As Matrix3d)
       Dim s As Double = UniformScale(transform)
       For i As Integer = 0 To _Points.Count - 1
-        Dim p As Point3d = GetPoint3dAt(i).TransformBy(transform)
+        Dim p As Point3d = New Point3d(_Points(i).X, _Points(i).Y, Elevation).TransformBy(transform)
         _Points(i) = New Point2d(p.X, p.Y)
         _StartWidths(i) *= s : _EndWidths(i) *= s
         If i = 0 Then Elevation = p.Z
@@ -1118,7 +1120,7 @@ Namespace Teigha.DatabaseServices
       Return id
     End Function
     Friend MustOverride Function VertexPosition(v As Entity) As Point3d
-    Friend Function Positions() As List(Of Point3d)
+    Friend Overridable Function Positions() As List(Of Point3d)
       Return Me.Where(Function(i) Not TypeOf i.Slot.Obj Is FaceRecord).Select(Function(i) VertexPosition(CType(i.Slot.Obj, Entity))).ToList
     End Function
     Public Overrides Property Closed As Boolean
@@ -1224,6 +1226,26 @@ Namespace Teigha.DatabaseServices
       Dim p As Point3d = CType(v, Vertex2d).Position
       Return New Point3d(p.X, p.Y, Elevation)
     End Function
+    ''' <summary>The same outline as a lightweight polyline (each vertex's point and bulge), which measures the arcs.</summary>
+    Friend Function Light() As Polyline
+      Dim Pl As New Polyline With {.Elevation = Elevation, ._Closed = _Closed}
+      For Each id As ObjectId In Me
+        Dim v As Vertex2d = CType(id.Slot.Obj, Vertex2d)
+        Pl.AddVertexAt(Pl.NumberOfVertices, New Point2d(v.Position.X, v.Position.Y), v.Bulge, 0, 0)
+      Next
+      Return Pl
+    End Function
+    Public Overrides Function GetDistanceAtParameter(param As Double) As Double
+      Return Light.GetDistanceAtParameter(param)
+    End Function
+    Public Overrides Function GetPointAtParameter(param As Double) As Point3d
+      Return Light.GetPointAtParameter(param)
+    End Function
+    Public Overrides ReadOnly Property Area As Double
+      Get
+        Return Light.Area
+      End Get
+    End Property
     Friend Overrides ReadOnly Property ClassName As String
       Get
         Return "AcDb2dPolyline"

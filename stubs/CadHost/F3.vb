@@ -112,9 +112,10 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class AttributeReference
-    ''' <summary>Takes the definition's tag, text and look, placed by the block reference's transform.</summary>
+    ''' <summary>Takes the definition's tag, text and look (multiline, with its width, where the definition is), placed by the block reference's transform.</summary>
     Public Sub SetAttributeFromBlock(attDef As AttributeDefinition, blkXform As Matrix3d)
       Tag = attDef.Tag : Invisible = attDef.Invisible : TextString = attDef.TextString
+      _MText = If(attDef.IsMTextAttributeDefinition, CType(attDef.MTextAttributeDefinition.Clone, MText), Nothing)
       Height = attDef.Height : WidthFactor = attDef.WidthFactor : Oblique = attDef.Oblique : Rotation = attDef.Rotation
       TextStyleId = attDef.TextStyleId : HorizontalMode = attDef.HorizontalMode : VerticalMode = attDef.VerticalMode
       _Layer = attDef._Layer : _Color = attDef._Color : _Linetype = attDef._Linetype
@@ -216,11 +217,8 @@ Namespace Teigha.DatabaseServices
       For Each id As ObjectId In CType(BlockTableRecord.Slot.Obj, BlockTableRecord)
         Dim e As Entity = CType(id.Slot.Obj, Entity)
         If TypeOf e Is AttributeDefinition Then Continue For
-        Dim c As Entity = e.GetTransformedCopy(m)
-        ' Entities on layer 0 take the reference's layer; ByBlock colour takes its colour.
-        If c._Layer = "0" OrElse c._Layer = "" Then c._Layer = _Layer
-        If c._Color.ColorMethod = Teigha.Colors.ColorMethod.ByBlock Then c._Color = _Color
-        entitySet.Add(c)
+        ' Each piece keeps its own layer and colour (layer 0 and ByBlock too), as the host's Explode gives them.
+        entitySet.Add(e.GetTransformedCopy(m))
       Next
     End Sub
   End Class
@@ -267,7 +265,7 @@ Namespace Teigha.DatabaseServices
         Return a
       End Get
     End Property
-    ''' <summary>The points of a closed curve, arcs cut into short chords.</summary>
+    ''' <summary>The points of a closed curve (a circle, a full ellipse, a closed lightweight polyline, or a closed planar 2D or 3D polyline), arcs cut into short chords.</summary>
     Friend Shared Function Ring(c As Curve) As List(Of Point3d)
       Dim r As New List(Of Point3d)
       If TypeOf c Is Circle Then
@@ -275,6 +273,15 @@ Namespace Teigha.DatabaseServices
         For k As Integer = 0 To 63
           r.Add(ci.Center + New Vector3d(ci.Radius * Math.Cos(k * Math.PI / 32), ci.Radius * Math.Sin(k * Math.PI / 32), 0))
         Next
+      ElseIf TypeOf c Is Ellipse AndAlso Math.Abs(CType(c, Ellipse).EndAngle - CType(c, Ellipse).StartAngle - 2 * Math.PI) < 0.000000001 Then
+        Dim el As Ellipse = CType(c, Ellipse), minor As Vector3d = el.Normal.CrossProduct(el.MajorAxis).GetNormal * el.MinorRadius
+        For k As Integer = 0 To 63
+          r.Add(el.Center + el.MajorAxis * Math.Cos(k * Math.PI / 32) + minor * Math.Sin(k * Math.PI / 32))
+        Next
+      ElseIf TypeOf c Is Polyline2d AndAlso c.Closed AndAlso c.IsPlanar Then
+        r = Ring(CType(c, Polyline2d).Light)
+      ElseIf TypeOf c Is Polyline3d AndAlso c.Closed AndAlso c.IsPlanar Then
+        r = CType(c, Polyline3d).Positions
       ElseIf TypeOf c Is Polyline AndAlso CType(c, Polyline).Closed Then
         Dim pl As Polyline = CType(c, Polyline)
         For i As Integer = 0 To pl.NumberOfVertices - 1
@@ -300,7 +307,7 @@ Namespace Teigha.DatabaseServices
       End If
       Return r
     End Function
-    ''' <summary>One region per closed curve (circles and closed polylines) of the set.</summary>
+    ''' <summary>One region per closed curve (circles, full ellipses and closed planar polylines) of the set.</summary>
     Public Shared Function CreateFromCurves(curveSegments As DBObjectCollection) As DBObjectCollection
       Dim res As New DBObjectCollection
       For Each o As DBObject In curveSegments
@@ -662,22 +669,16 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Database
-    ''' <summary>A new drawing holding copies of the block's entities in its model space (their layers made there too).</summary>
+    ''' <summary>The drawing's insertion base (INSBASE): a block made of it by Insert takes it as its origin.</summary>
+    Public Property Insbase As Point3d
+    ''' <summary>A new drawing holding copies of the block's entities in its model space (their layers and the blocks that they use made there too), its insertion base the block's origin.</summary>
     Public Function Wblock(blockId As ObjectId) As Database
       Dim db As New Database(True, True)
       Dim src As BlockTableRecord = CType(RawObject(blockId), BlockTableRecord)
-      Dim lt As LayerTable = CType(db.RawObject(db.LayerTableId), LayerTable)
+      db.Insbase = src.Origin
       Dim ms As BlockTableRecord = CType(db.RawObject(CType(db.RawObject(db.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)), BlockTableRecord)
       Using tr As Transaction = db.TransactionManager.StartTransaction
-        For Each id As ObjectId In src
-          Dim e As Entity = CType(CType(id.Slot.Obj, Entity).Clone, Entity)
-          If e._Layer <> "" AndAlso Not lt.Has(e._Layer) Then
-            Dim lay As New LayerTableRecord With {.Name = e._Layer}
-            lt.Add(lay) : tr.AddNewlyCreatedDBObject(lay, True)
-          End If
-          If Not CType(db.RawObject(db.LinetypeTableId), LinetypeTable).Has(e._Linetype) Then e._Linetype = "ByLayer"
-          ms.AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
-        Next
+        db.CopyBlockEntities(src, ms, tr)
         tr.Commit()
       End Using
       Return db
@@ -708,10 +709,9 @@ End Namespace
 Namespace Teigha.DatabaseServices
 
   Partial Public Class MText
-    ''' <summary>The width of the text: the box's width when set, else its longest line at one text height a letter.</summary>
+    ''' <summary>The width of the text: its longest line at one text height a letter.</summary>
     Public ReadOnly Property ActualWidth As Double
       Get
-        If Width > 0 Then Return Width
         Return Text.Split(New String() {vbCrLf}, StringSplitOptions.None).Max(Function(l) l.Length) * TextHeight
       End Get
     End Property
@@ -865,10 +865,10 @@ Namespace Teigha.DatabaseServices
       hisSlot.Obj = Me : Slot = hisSlot : _OwnerHandle = other._OwnerHandle
       other.Slot = mySlot : other._OwnerHandle = myOwner
       If mySlot IsNot Nothing Then mySlot.Obj = other
-      If Not swapXdata Then
+      If swapXdata Then
         Dim x As List(Of TypedValue) = _XData : _XData = other._XData : other._XData = x
       End If
-      If Not swapExtDicts Then
+      If swapExtDicts Then
         Dim e As ObjectId = _ExtDict : _ExtDict = other._ExtDict : other._ExtDict = e
       End If
       ' A block's attributes follow the reference that now owns the id.
@@ -1019,7 +1019,8 @@ Namespace Teigha.DatabaseServices
     ''' <summary>
     ''' Copies the objects (entities, or table records) of this or another drawing into the owner (a block
     ''' or a table of its drawing); a record whose name the table holds is left (Ignore) or written over
-    ''' (Replace). The mapping gets each source id with its copy's.
+    ''' (Replace). An entity from another drawing brings its layer and the block that it uses where the
+    ''' owner's drawing has none of that name. The mapping gets each source id with its copy's.
     ''' </summary>
     Public Sub WblockCloneObjects(identifiers As ObjectIdCollection, id As ObjectId, mapping As IdMapping, cloning As DuplicateRecordCloning, deferTranslation As Boolean)
       Dim dst As Database = id.Slot.Database
@@ -1030,7 +1031,7 @@ Namespace Teigha.DatabaseServices
           Dim newId As ObjectId
           If TypeOf owner Is BlockTableRecord AndAlso TypeOf o Is Entity Then
             Dim e As Entity = CType(Copy(o), Entity)
-            If src.Slot.Database IsNot dst Then dst.Adopt(e, tr)
+            If src.Slot.Database IsNot dst Then dst.Adopt(e, tr) : dst.AdoptBlock(e, tr)
             tr.OpenForWrite(owner)
             newId = CType(owner, BlockTableRecord).AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
           ElseIf TypeOf owner Is SymbolTable AndAlso TypeOf o Is SymbolTableRecord Then
@@ -1053,7 +1054,7 @@ Namespace Teigha.DatabaseServices
         tr.Commit()
       End Using
     End Sub
-    ''' <summary>Makes (or redefines) the block of the name from the other drawing's model space, with the blocks that it uses; returns its id.</summary>
+    ''' <summary>Makes (or redefines) the block of the name from the other drawing's model space, with the blocks that it uses, its origin the other's insertion base; returns its id.</summary>
     Public Function Insert(blockName As String, dataBase As Database, preserveSourceDatabase As Boolean) As ObjectId
       Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
       Dim srcMs As BlockTableRecord = CType(dataBase.RawObject(CType(dataBase.RawObject(dataBase.BlockTableId), BlockTable)(BlockTableRecord.ModelSpace)), BlockTableRecord)
@@ -1068,6 +1069,7 @@ Namespace Teigha.DatabaseServices
             CType(tr.GetObject(old, OpenMode.ForWrite), Entity).Erase()
           Next
         End If
+        btr.Origin = dataBase.Insbase
         CopyBlockEntities(srcMs, btr, tr)
         tr.Commit()
         Return btr.ObjectId
@@ -1078,21 +1080,24 @@ Namespace Teigha.DatabaseServices
     ''' its name, the other's copied in first (with the blocks that its own references use) where there is none.
     ''' </summary>
     Private Sub CopyBlockEntities(src As BlockTableRecord, btr As BlockTableRecord, tr As Transaction)
-      Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
       For Each id As ObjectId In src
         Dim e As Entity = CType(Copy(id.Slot.Obj), Entity)
         Adopt(e, tr)
-        If TypeOf e Is BlockReference Then
-          Dim def As BlockTableRecord = CType(CType(e, BlockReference).BlockTableRecord.Slot.Obj, BlockTableRecord)
-          If Not bt.Has(def.Name) Then
-            Dim nb As New BlockTableRecord With {.Name = def.Name, .Origin = def.Origin}
-            tr.OpenForWrite(bt) : bt.Add(nb) : tr.AddNewlyCreatedDBObject(nb, True)
-            CopyBlockEntities(def, nb, tr)
-          End If
-          CType(e, BlockReference).BlockTableRecord = bt(def.Name)
-        End If
+        AdoptBlock(e, tr)
         btr.AppendEntity(e) : tr.AddNewlyCreatedDBObject(e, True)
       Next
+    End Sub
+    ''' <summary>Points a block reference copied from the other drawing at this drawing's block of its name, the other's copied in first where there is none.</summary>
+    Private Sub AdoptBlock(e As Entity, tr As Transaction)
+      If Not TypeOf e Is BlockReference Then Return
+      Dim bt As BlockTable = CType(RawObject(BlockTableId), BlockTable)
+      Dim def As BlockTableRecord = CType(CType(e, BlockReference).BlockTableRecord.Slot.Obj, BlockTableRecord)
+      If Not bt.Has(def.Name) Then
+        Dim nb As New BlockTableRecord With {.Name = def.Name, .Origin = def.Origin}
+        tr.OpenForWrite(bt) : bt.Add(nb) : tr.AddNewlyCreatedDBObject(nb, True)
+        CopyBlockEntities(def, nb, tr)
+      End If
+      CType(e, BlockReference).BlockTableRecord = bt(def.Name)
     End Sub
     ''' <summary>Leaves in the collection only the ids that nothing uses: layers, line types, text styles and blocks in use (and layer 0, the current layer, the standard records, the spaces) are taken out.</summary>
     Public Sub Purge(ids As ObjectIdCollection)

@@ -607,15 +607,16 @@ Public Class BlkTests
     End Using
   End Sub
 
-  ''' <summary>BlkLegGen: a table of the chosen blocks (name, count) is placed at the point given.</summary>
+  ''' <summary>BlkLegGen: a table of the chosen blocks (symbol, name, count) is placed at the point given; the symbol cell shows the block.</summary>
   <Fact>
   Public Sub LegendTablesTheChosenBlocks()
     Dim Cells = LegendCells(New BlkDrawing, True)
+    Assert.Contains("block TAG", Cells)
     Assert.Contains("TAG", Cells)
     Assert.Contains("2", Cells)
   End Sub
 
-  ''' <summary>The cells of the legend table that BlkLegend places at (0,50) for the drawing's blocks (with PickFirst, the first listed chosen), names and counts.</summary>
+  ''' <summary>The cells of the legend table that BlkLegend places at (0,50) for the drawing's blocks (with PickFirst, the first listed chosen), symbols, names and counts: a cell's text, or "block NAME" for a cell that shows a block.</summary>
   Private Shared Function LegendCells(Dwg As BlkDrawing, PickFirst As Boolean) As List(Of String)
     Drawing.Feed("0,50" & vbLf, Sub()
                                   Using Frm As New BlkLegend
@@ -623,13 +624,15 @@ Public Class BlkTests
                                     If PickFirst Then Ctl(Of ListBox)(Frm, "BlkLst").SetSelected(0, True)
                                     Ctl(Of CheckBox)(Frm, "FldNam").Checked = True
                                     Ctl(Of CheckBox)(Frm, "FldCnt").Checked = True
-                                    Ctl(Of CheckBox)(Frm, "FldSym").Checked = False
+                                    Ctl(Of CheckBox)(Frm, "FldSym").Checked = True
                                     Ctl(Of CheckBox)(Frm, "FldDes").Checked = False
                                     Frm.Accept.PerformClick()
                                   End Using
                                 End Sub)
     Dim Tbl As Table = Dwg.All(Of Table)().Single
-    Return Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) Tbl.Cells(r, c).TextString)).ToList
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Return Enumerable.Range(0, Tbl.Rows.Count).SelectMany(Function(r) Enumerable.Range(0, Tbl.Columns.Count).Select(Function(c) If(Tbl.BlockTableRecordId(r, c).IsNull, Tbl.Cells(r, c).TextString, "block " & CType(Tr.GetObject(Tbl.BlockTableRecordId(r, c), OpenMode.ForRead), BlockTableRecord).Name))).ToList
+    End Using
   End Function
 
   ''' <summary>BlkAttGrd: the picked inserts are rows of their attribute texts; a row edited (marked red) is written back on OK; an empty pick says so.</summary>
@@ -655,7 +658,7 @@ Public Class BlkTests
     Assert.Equal("d1", Dwg.Atts(Dwg.Ref1)("DESC"))
   End Sub
 
-  ''' <summary>BlkAttMul: the single-line tag chosen becomes multiline in the definition (at the width given); the inserts' attributes are remade keeping their texts.</summary>
+  ''' <summary>BlkAttMul: the single-line tag chosen becomes multiline in the definition (at the width given); the inserts' attributes are remade from it, multiline at that width, keeping their texts.</summary>
   <Fact>
   Public Sub MultilineTurnsTheChosenTagMultiline()
     Dim Dwg As New BlkDrawing
@@ -674,6 +677,9 @@ Public Class BlkTests
       Assert.True(Desc.IsMTextAttributeDefinition)
       Assert.Equal(5.0, Desc.MTextAttributeDefinition.Width)
       Assert.False(Defs.Single(Function(d) d.Tag = "KEY").IsMTextAttributeDefinition)
+      Dim Att As AttributeReference = CType(Tr.GetObject(Dwg.Ref2, OpenMode.ForRead), BlockReference).AttributeCollection.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), AttributeReference)).Single(Function(a) a.Tag = "DESC")
+      Assert.True(Att.IsMTextAttribute)
+      Assert.Equal(5.0, Att.MTextAttribute.Width)
     End Using
     Assert.Equal("d2", Dwg.Atts(Dwg.Ref2)("DESC"))
   End Sub
@@ -760,6 +766,56 @@ Public Class BlkTests
       Ctl(Of Button)(Frm, "Accept").PerformClick()
     End Using
     Assert.False(Explodable())
+  End Sub
+
+  ''' <summary>BlkDefMgr: Clone copies the block chosen under a new name at its base point; Export writes a block (B2, holding an insert of B1) with the blocks that it uses to a drawing that Import makes a block of in another drawing.</summary>
+  <Fact>
+  Public Sub DefinitionManagerClonesExportsAndImports()
+    Dim Dwg As New BlkDrawing, Dir As String = Scratch()
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite)
+      Dim B1 As New BlockTableRecord With {.Name = "B1", .Origin = New Point3d(5, 5, 0)}, B2 As New BlockTableRecord With {.Name = "B2"}
+      Bt.Add(B1) : Tr.AddNewlyCreatedDBObject(B1, True)
+      B1.AppendEntity(New Circle(New Point3d(5, 5, 0), Vector3d.ZAxis, 1))
+      Bt.Add(B2) : Tr.AddNewlyCreatedDBObject(B2, True)
+      B2.AppendEntity(New BlockReference(Point3d.Origin, B1.ObjectId))
+      Tr.Commit()
+    End Using
+    Dim Pick = Sub(Frm As BlkDefManager, Nam As String)
+                 Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+                 Dim Row As DataGridViewRow = Grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("BlkNam").Value) = Nam)
+                 Grd.CurrentCell = Row.Cells(0) : Grd.ClearSelection() : Row.Selected = True
+               End Sub
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Pick(Frm, "B1")
+      Ctl(Of ToolStripItem)(Frm, "TbrClo").PerformClick()
+      Pick(Frm, "B2")
+      Drawing.AnswerDialogForm(Sub(Fbd)
+                                 Fbd.SelectedPath = Dir
+                                 CType(GetType(FolderBrowserDialog).GetField("okButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Fbd), Button).PerformClick()
+                               End Sub, Sub() Ctl(Of ToolStripItem)(Frm, "TbrExp").PerformClick())
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Dim Blocks = Function(D As Drawing) As Dictionary(Of String, BlockTableRecord)
+                   Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+                     Return CType(Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable).Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), BlockTableRecord)).ToDictionary(Function(b) b.Name)
+                   End Using
+                 End Function
+    Assert.Equal(New Point3d(5, 5, 0), Blocks(Dwg).Single(Function(b) b.Key.StartsWith("B1-")).Value.Origin)
+    Dim Other As New Drawing
+    Using Frm As New BlkDefManager
+      Frm.Show()
+      Drawing.AnswerFiles({Path.Combine(Dir, "B2.dwg")}, Sub() Ctl(Of ToolStripItem)(Frm, "TbrImp").PerformClick())
+      Ctl(Of Button)(Frm, "Accept").PerformClick()
+    End Using
+    Dim Imp As Dictionary(Of String, BlockTableRecord) = Blocks(Other)
+    Using Tr As Transaction = Other.Doc.Database.TransactionManager.StartTransaction
+      Dim Ins As BlockReference = Tr.GetObject(Imp("B2").Cast(Of ObjectId).Single, OpenMode.ForRead)
+      Assert.Equal(Imp("B1").ObjectId, Ins.BlockTableRecord)
+      Assert.Equal(New Point3d(5, 5, 0), Imp("B1").Origin)
+      Assert.IsType(Of Circle)(Tr.GetObject(Imp("B1").Cast(Of ObjectId).Single, OpenMode.ForRead))
+    End Using
   End Sub
 
   ''' <summary>BlkAttEva: the panel sums up the numeric attributes of the current selection by block and tag, again each time the selection changes.</summary>

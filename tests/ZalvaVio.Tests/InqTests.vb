@@ -569,17 +569,26 @@ Public Class InqTests
     Return FilNam
   End Function
 
-  ''' <summary>InqDisCal: distances picked are added to the running value, and after Subtract taken from it, until eXit.</summary>
+  ''' <summary>InqDisCal: distances picked are added to the running value, and after Subtract taken from it, until eXit; an object adds its length (a heavy polyline's arcs measured along).</summary>
   <Fact>
   Public Sub DistCalculatorKeepsRunningValue()
     Dim D As New Drawing
-    Dim Ans As String = String.Join(vbLf, {"Points", "0,0", "3,4", "", "Subtract", "Points", "0,0", "1,0", "", "eXit"}) & vbLf
+    Dim Pl As New Polyline2d
+    Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(Pl)
+      For Each Vx As Vertex2d In {New Vertex2d(New Point3d(0, 0, 0), 1, 0, 0, 0), New Vertex2d(New Point3d(10, 0, 0), 0, 0, 0, 0)}
+        Pl.AppendVertex(Vx) : Tr.AddNewlyCreatedDBObject(Vx, True)
+      Next
+      Tr.Commit()
+    End Using
+    Dim Ans As String = String.Join(vbLf, {"Points", "0,0", "3,4", "", "Subtract", "Points", "0,0", "1,0", "", "Add", "Objects", Pl.Handle.ToString, "eXit"}) & vbLf
     Dim Out As String = Drawing.Feed(Ans, Sub() InqCmdUtils.DistCalculator())
     Assert.Contains("DS> Running Distance Value: 5.0000", Out)
     Assert.Contains("DS> Running Distance Value: 4.0000", Out)
+    Assert.Contains("DS> Running Distance Value: 19.7080", Out)
   End Sub
 
-  ''' <summary>InqPntClo: the picked inserts by their ID attribute with their distance to the line.</summary>
+  ''' <summary>InqPntClo: the picked inserts by their ID attribute with their distance to the line (its extension beyond its ends too).</summary>
   <Fact>
   Public Sub ClosestToListsInsertDistances()
     Dim D As New Drawing
@@ -590,7 +599,7 @@ Public Class InqTests
       Dim DefId As ObjectId = Bt.Add(Def) : Tr.AddNewlyCreatedDBObject(Def, True)
       Dim Ms As BlockTableRecord = Tr.GetObject(D.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
       Lin = Ms.AppendEntity(New Line(New Point3d(0, 20, 0), New Point3d(10, 20, 0)))
-      For Each Pt As Point3d In {New Point3d(2, 23, 0), New Point3d(5, 16, 0)}
+      For Each Pt As Point3d In {New Point3d(2, 23, 0), New Point3d(5, 16, 0), New Point3d(12, 21, 0)}
         Dim Br As New BlockReference(Pt, DefId)
         Ins.Add(Ms.AppendEntity(Br).Handle.ToString) : Tr.AddNewlyCreatedDBObject(Br, True)
         Dim Ar As New AttributeReference With {.Tag = "ID", .TextString = "P" & Ins.Count, .Position = Pt}
@@ -601,6 +610,7 @@ Public Class InqTests
     Dim Out As String = Drawing.Feed(Lin.Handle.ToString & vbLf & String.Join(" ", Ins) & vbLf, Sub() InqCmdUtils.ClosestTo())
     Assert.Matches("P1\s+3\.0+\s+2\.0+\s+23\.0+", Out)
     Assert.Matches("P2\s+4\.0+\s+5\.0+\s+16\.0+", Out)
+    Assert.Matches("P3\s+1\.0+\s+12\.0+\s+21\.0+", Out)
   End Sub
 
   ''' <summary>ImpShpFil reads the picked shapefile with LoadFileData: each point record becomes a point on a layer named after the file.</summary>
