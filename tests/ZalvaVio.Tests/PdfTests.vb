@@ -407,6 +407,9 @@ Public Class PdfTests
     Near(100, -492, Pln.VtxPts(0))
     Near(200, -492, Pln.VtxPts(1))
     Assert.Equal(2.0, Pln.Width, 3)
+    ' Drawn, the polyline takes that width at each vertex.
+    GenDrawObjs.DbDrawObjects(Dwg.Doc.Database, "Model", New List(Of Object) From {Pln}, "DSMW_XDATA")
+    Assert.Equal(2.0, ModelObjects(Dwg).OfType(Of Polyline).Single.GetStartWidthAt(0), 3)
     ' The text runs down the page: turned 270 degrees, in radians.
     Assert.Equal(1.5 * Math.PI, PagObj.OfType(Of GenTypeDef.DsMtextX).Single.Rotation, 3)
     ' The page turned a quarter turns the 4 x 2 image drawn upright on it: it is written 2 wide, 4 high (the PNG header's width and height), in the 100 x 200 box the page shows at its top left corner.
