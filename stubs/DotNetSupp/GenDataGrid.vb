@@ -297,7 +297,8 @@ Public Module GenDataGrid
     ''' <summary>
     ''' Asks for a file of the kind described ("Name (*.ext)") and fills the grid's rows from its
     ''' lines: comma separated (quoted fields as SendToFile writes them) where the kind names CSV,
-    ''' else tab separated (as FileSave writes them); the start folder or file may be given.
+    ''' else tab separated (as FileSave writes them), adding text columns for fields beyond the
+    ''' grid's; the start folder or file may be given.
     ''' </summary>
     Public Sub FileLoad(ByVal Grd As DataGridView, ByVal Filter As String, ByVal StartPath As String)
         Using Dlg As New OpenFileDialog With {.Filter = DialogFilter(Filter), .Title = "Load File"}
@@ -310,6 +311,7 @@ Public Module GenDataGrid
                 Prs.SetDelimiters(If(Prs.HasFieldsEnclosedInQuotes, ",", ControlChars.Tab))
                 Do Until Prs.EndOfData
                     Dim Flds() As String = Prs.ReadFields
+                    Do While Grd.ColumnCount < Flds.Length : ColumnAdd(Grd) : Loop
                     Dim Idx As Integer = Grd.Rows.Add()
                     For C As Integer = 0 To System.Math.Min(Flds.Length, Grd.ColumnCount) - 1
                         Dim Cel As DataGridViewCell = Grd(C, Idx)

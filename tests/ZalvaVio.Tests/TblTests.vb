@@ -134,7 +134,7 @@ Public Class TblTests
     Assert.Equal(New Point3d(0, -30, 0), Dwg.Open(Of Table)(NewTbl).Position)
   End Sub
 
-  ''' <summary>TblMakNew: the grid typed in the dialog, saved as CSV and loaded again (Save As, Load File), goes to the drawing under its title (the grid shows no headers).</summary>
+  ''' <summary>TblMakNew: the grid typed in the dialog, a column added, saved as CSV and loaded again into a new 3 by 3 grid (Save As, Load File), goes to the drawing under its title (the grid shows no headers).</summary>
   <Fact>
   Public Sub CreateNewSendsGridToTable()
     Dim Dwg As New TblDrawing
@@ -145,12 +145,14 @@ Public Class TblTests
       Raise(Frm, "MainForm_Load")
       Dim Grd As Object = Ctl(Frm, "PrcGrd")
       Grd.Item(0, 0).Value = "A1" : Grd.Item(1, 0).Value = "1,000" : Grd.Item(2, 2).Value = "C3"
+      Raise(Frm, "ColAdd_Click") : Grd.Item(3, 0).Value = "D1"
       Drawing.AnswerFiles({CsvFil}, Sub() Raise(Frm, "FilSav_Click"))
+      Raise(Frm, "TblNew_Click")
       Grd.Item(0, 0).Value = "" : Grd.Item(1, 1).Value = "B2"
       Drawing.AnswerFiles({CsvFil}, Sub() Raise(Frm, "FilLod_Click"))
       Ctl(Frm, "TblTit").Text = "New"
       Drawing.Feed("0,-30" & vbLf, Sub() Raise(Frm, "TblMak_Click"))
-      Assert.Equal("New||/A1|1,000|/||/||C3", Dwg.Cells(Dwg.All(Of Table).Last))
+      Assert.Equal("New|||/A1|1,000||D1/|||/||C3|", Dwg.Cells(Dwg.All(Of Table).Last))
     Finally
       Frm.Dispose()
     End Try
