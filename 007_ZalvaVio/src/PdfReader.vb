@@ -277,8 +277,10 @@ Public Module PdfReader
                                         Dim StkClr As Long = ColorNumber(pthPag.StrokeColor)
                                         Dim TmpPln As New DsPolylineX()
                                         ReDim TmpPln.VtxPts(CurPts.Count - 1)
-                                        ' The bulge array gets one entry per vertex; with no width arrays the polyline takes Width.
+                                        ' The bulge and width arrays get one entry per vertex.
                                         ReDim TmpPln.HorBul(CurPts.Count - 1)
+                                        ReDim TmpPln.WidBeg(CurPts.Count - 1)
+                                        ReDim TmpPln.WidEnd(CurPts.Count - 1)
                                         TmpPln.VtxPts = CurPts.ToArray
                                         TmpPln.Closed = CurClo
                                         TmpPln.Color = StkClr

@@ -167,10 +167,12 @@ Public Module GenDrawObjs
   Friend Function PolylineOf(ByVal PlnRec As DsPolylineX) As Polyline
     Dim NewPln As New Polyline
     If PlnRec.VtxPts Is Nothing Then Return NewPln
+    ' The per-vertex widths where any is set, else the record's Width.
+    Dim VtxWid As Boolean = {PlnRec.WidBeg, PlnRec.WidEnd}.Any(Function(A) A IsNot Nothing AndAlso A.Any(Function(W) W <> 0))
     For VtxIdx As Integer = 0 To PlnRec.VtxPts.Length - 1
       Dim VtxBul As Double = If(PlnRec.HorBul IsNot Nothing AndAlso VtxIdx < PlnRec.HorBul.Length, PlnRec.HorBul(VtxIdx), 0)
-      Dim WidBeg As Double = If(PlnRec.WidBeg IsNot Nothing AndAlso VtxIdx < PlnRec.WidBeg.Length, PlnRec.WidBeg(VtxIdx), PlnRec.Width)
-      Dim WidEnd As Double = If(PlnRec.WidEnd IsNot Nothing AndAlso VtxIdx < PlnRec.WidEnd.Length, PlnRec.WidEnd(VtxIdx), PlnRec.Width)
+      Dim WidBeg As Double = If(VtxWid AndAlso PlnRec.WidBeg IsNot Nothing AndAlso VtxIdx < PlnRec.WidBeg.Length, PlnRec.WidBeg(VtxIdx), PlnRec.Width)
+      Dim WidEnd As Double = If(VtxWid AndAlso PlnRec.WidEnd IsNot Nothing AndAlso VtxIdx < PlnRec.WidEnd.Length, PlnRec.WidEnd(VtxIdx), PlnRec.Width)
       NewPln.AddVertexAt(VtxIdx, New Point2d(PlnRec.VtxPts(VtxIdx).X, PlnRec.VtxPts(VtxIdx).Y), VtxBul, WidBeg, WidEnd)
     Next
     If PlnRec.VtxPts.Length > 0 Then NewPln.Elevation = PlnRec.VtxPts(0).Z
