@@ -384,12 +384,12 @@ Public Class TblTests
     Assert.True(Dwg.TextId.IsErased AndAlso Qty.IsErased)
   End Sub
 
-  ''' <summary>TblCnvTxt: a rectangular array of texts becomes a table under its title, a row per line of texts.</summary>
+  ''' <summary>TblCnvTxt: a rectangular array of texts becomes a table under its title, a row per line of texts, left-aligned texts of different lengths in one column.</summary>
   <Fact>
   Public Sub ConvTextTabulatesArray()
     Dim Dwg As New TblDrawing
     Dim Ids As New List(Of String)
-    For Each T As Tuple(Of Double, Double, String) In {Tuple.Create(0.0, 40.0, "A"), Tuple.Create(10.0, 40.0, "B"), Tuple.Create(0.0, 37.0, "C"), Tuple.Create(10.0, 37.0, "D")}
+    For Each T As Tuple(Of Double, Double, String) In {Tuple.Create(0.0, 40.0, "N"), Tuple.Create(10.0, 40.0, "B"), Tuple.Create(0.0, 37.0, "Bolt"), Tuple.Create(10.0, 37.0, "D")}
       Ids.Add(Add(Dwg, New DBText With {.Position = New Point3d(T.Item1, T.Item2, 0), .Height = 1, .TextString = T.Item3}).Handle.ToString)
     Next
     Dim Frm As Object = NewForm("TblConvText")
@@ -402,7 +402,7 @@ Public Class TblTests
     Finally
       Frm.Dispose()
     End Try
-    Assert.Equal("Grid|/A|B/C|D", Dwg.Cells(Dwg.All(Of Table).Last))
+    Assert.Equal("Grid|/N|B/Bolt|D", Dwg.Cells(Dwg.All(Of Table).Last))
   End Sub
 
   ''' <summary>TblSubSel: the palette's chosen process (upper case) changes only the sub-selected cells of the preselected table.</summary>

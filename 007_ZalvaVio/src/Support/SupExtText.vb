@@ -104,18 +104,20 @@ Public NotInheritable Class SupExtText
     Return RetLst
   End Function
 
-  ''' <summary>The insertion point of a text or multiline text, and its string without format codes; False for other objects.</summary>
-  Private Shared Function TextAt(ByVal CurEnt As Entity, ByRef TxtPnt As Point3d, ByRef TxtStr As String, ByRef TxtHgt As Double) As Boolean
+  ''' <summary>The insertion point of a text or multiline text, half its box's width along X, and its string without format codes; False for other objects.</summary>
+  Private Shared Function TextAt(ByVal CurEnt As Entity, ByRef TxtPnt As Point3d, ByRef TxtHlf As Double, ByRef TxtStr As String, ByRef TxtHgt As Double) As Boolean
     If TypeOf CurEnt Is MText Then
       Dim CurMtx As MText = CType(CurEnt, MText)
       Dim TxtBox As List(Of Point3d) = Boundary(CurMtx)
       TxtPnt = New Point3d((TxtBox(0).X + TxtBox(2).X) / 2, (TxtBox(0).Y + TxtBox(2).Y) / 2, 0)
+      TxtHlf = (TxtBox.Max(Function(P) P.X) - TxtBox.Min(Function(P) P.X)) / 2
       TxtStr = CurMtx.Text : TxtHgt = CurMtx.TextHeight
       Return True
     ElseIf TypeOf CurEnt Is DBText Then
       Dim CurTxt As DBText = CType(CurEnt, DBText)
       Dim TxtBox As List(Of Point3d) = Boundary(CurTxt)
       TxtPnt = New Point3d((TxtBox(0).X + TxtBox(2).X) / 2, (TxtBox(0).Y + TxtBox(2).Y) / 2, 0)
+      TxtHlf = (TxtBox.Max(Function(P) P.X) - TxtBox.Min(Function(P) P.X)) / 2
       TxtStr = CurTxt.TextString : TxtHgt = CurTxt.Height
       Return True
     End If
@@ -138,9 +140,9 @@ Public NotInheritable Class SupExtText
   ''' are joined by a line break (AddRet) or a space.
   ''' </summary>
   Public Shared Function Array2Table(ByVal OidLst As List(Of ObjectId), ByVal UseLin As Boolean, ByVal AddRet As Boolean) As DataGridView
-    Dim TxtLst As New List(Of Tuple(Of Point3d, String, Double))
+    Dim TxtLst As New List(Of Tuple(Of Point3d, String, Double, Double))
     Dim RowBnd As List(Of Double), ColBnd As List(Of Double)
-    Dim TxtPnt As Point3d, TxtStr As String = "", TxtHgt As Double
+    Dim TxtPnt As Point3d, TxtHlf As Double, TxtStr As String = "", TxtHgt As Double
     If UseLin Then
       Dim HorVal As New List(Of Double), VerVal As New List(Of Double)
       Dim SpcOid As ObjectId = ObjectId.Null
@@ -166,26 +168,28 @@ Public NotInheritable Class SupExtText
       ColBnd = Bands(VerVal, 0.000001)
       If RowBnd.Count < 2 OrElse ColBnd.Count < 2 OrElse SpcOid.IsNull Then Return Nothing
       For Each EntOid As ObjectId In CType(SpcOid.GetObject(OpenMode.ForRead), BlockTableRecord)
-        If TextAt(EntOid.GetObject(OpenMode.ForRead), TxtPnt, TxtStr, TxtHgt) Then TxtLst.Add(Tuple.Create(TxtPnt, TxtStr, TxtHgt))
+        If TextAt(EntOid.GetObject(OpenMode.ForRead), TxtPnt, TxtHlf, TxtStr, TxtHgt) Then TxtLst.Add(Tuple.Create(TxtPnt, TxtStr, TxtHgt, TxtHlf))
       Next
     Else
       For Each CurOid As ObjectId In OidLst
-        If TextAt(CurOid.GetObject(OpenMode.ForRead), TxtPnt, TxtStr, TxtHgt) Then TxtLst.Add(Tuple.Create(TxtPnt, TxtStr, TxtHgt))
+        If TextAt(CurOid.GetObject(OpenMode.ForRead), TxtPnt, TxtHlf, TxtStr, TxtHgt) Then TxtLst.Add(Tuple.Create(TxtPnt, TxtStr, TxtHgt, TxtHlf))
       Next
       If TxtLst.Count = 0 Then Return Nothing
-      ' Rows and columns: texts whose centres lie within a text height of each other.
+      ' Rows: texts whose centres lie within a text height of each other.
       Dim BndTol As Double = TxtLst.Max(Function(T) T.Item3)
       Dim RowCen As List(Of Double) = Bands(TxtLst.Select(Function(T) T.Item1.Y), BndTol)
-      Dim ColCen As List(Of Double) = Bands(TxtLst.Select(Function(T) T.Item1.X), BndTol)
       ' Cell borders half way between neighbouring centres.
       RowBnd = New List(Of Double) From {Double.MinValue}
       For BndIdx As Integer = 1 To RowCen.Count - 1
         RowBnd.Add((RowCen(BndIdx - 1) + RowCen(BndIdx)) / 2)
       Next
       RowBnd.Add(Double.MaxValue)
+      ' Columns: texts whose boxes overlap along X, borders half way between neighbouring columns.
       ColBnd = New List(Of Double) From {Double.MinValue}
-      For BndIdx As Integer = 1 To ColCen.Count - 1
-        ColBnd.Add((ColCen(BndIdx - 1) + ColCen(BndIdx)) / 2)
+      Dim ColEnd As Double = TxtLst.Min(Function(T) T.Item1.X - T.Item4)
+      For Each CurTxt In TxtLst.OrderBy(Function(T) T.Item1.X - T.Item4)
+        If CurTxt.Item1.X - CurTxt.Item4 > ColEnd Then ColBnd.Add((ColEnd + CurTxt.Item1.X - CurTxt.Item4) / 2)
+        ColEnd = Math.Max(ColEnd, CurTxt.Item1.X + CurTxt.Item4)
       Next
       ColBnd.Add(Double.MaxValue)
     End If
