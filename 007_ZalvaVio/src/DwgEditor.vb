@@ -71,9 +71,18 @@ Public Class DwgEditor
     End Sub
     Private Sub ClpCut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClpCut.Click
         GenDataGrid.Cut(CurGrd())
+        ' The emptied cells' rows are marked changed as an edit marks them.
+        For Each Cel As DataGridViewCell In CurGrd().SelectedCells
+            CellEndEdit(CurGrd(), New DataGridViewCellEventArgs(Cel.ColumnIndex, Cel.RowIndex))
+        Next
     End Sub
     Private Sub ClpPst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ClpPst.Click
+        Dim RowCnt As Integer = CurGrd().RowCount
         GenDataGrid.Paste(CurGrd())
+        ' Paste turns the cells it changed red; their rows (not those it added) are marked changed as an edit marks them.
+        For Each Cel As DataGridViewCell In CurGrd().Rows.Cast(Of DataGridViewRow).Take(RowCnt).SelectMany(Function(R) R.Cells.Cast(Of DataGridViewCell))
+            If Cel.Style.ForeColor = Color.Red Then CellEndEdit(CurGrd(), New DataGridViewCellEventArgs(Cel.ColumnIndex, Cel.RowIndex))
+        Next
     End Sub
     ''' <summary>The grid of the current tab, in the page order of TblPrt_Click.</summary>
     Private Function CurGrd() As DataGridView

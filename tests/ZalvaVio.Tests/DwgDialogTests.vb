@@ -444,7 +444,7 @@ Public Class DwgDialogTests
     End Using
   End Sub
 
-  ''' <summary>DwgEdtMul: Copy, Paste and Cut of the bar work on the grid of the current tab (Lines).</summary>
+  ''' <summary>DwgEdtMul: Copy, Paste and Cut of the bar work on the grid of the current tab (Lines) and mark the rows they change as edited.</summary>
   <Fact>
   Public Sub EdtMulCopiesPastesAndCutsCells()
     Dim Dwg As New Drawing
@@ -461,9 +461,11 @@ Public Class DwgDialogTests
                                    End Sub
                          Prs("ClpCpy", 4, 0) : Prs("ClpPst", 4, 1)
                          Assert.Equal("Walls", Grd(4, 1).Value)
+                         Assert.Equal({Nothing, "*"}, {Grd(0, 0).Tag, Grd(0, 1).Tag})
                          Prs("ClpCut", 2, 0)
                          Assert.Equal(Nothing, Grd(2, 0).Value)
                          Assert.Equal("1,0,0", Clipboard.GetText.Trim)
+                         Assert.Equal("*", Grd(0, 0).Tag) : Assert.Equal(System.Drawing.Color.Red, Grd(2, 0).Style.ForeColor)
                          Dlg.Close()
                        End Sub)
   End Sub
