@@ -153,7 +153,7 @@ Partial Public Module ObjCmdUtils
 						selPline.Normal = Vector3d.ZAxis
 						For i As Integer = 0 To selPline.NumberOfVertices - 1
 							selPline.SetPointAt(i, SupExtPoint3d.To2D(myVertices(i).Point))
-							selPline.SetBulgeAt(i, myVertices(i).Bulge)
+							selPline.SetBulgeAt(i, If(SupExtVector3d.IsInverted(nrm) = True, -myVertices(i).Bulge, myVertices(i).Bulge))
 						Next
 
 						' If every vertex has the same Z at this precision, the polyline stays

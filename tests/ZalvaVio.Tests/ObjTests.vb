@@ -241,7 +241,7 @@ Public Class ObjMoreTests
     Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
   End Sub
 
-  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world; a tilted circle becomes a 3D polyline under its own id, with its xdata.</summary>
+  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a 3D polyline under its own id, with its xdata.</summary>
   <Fact>
   Public Sub FixExtrusionFlipsAndConverts()
     Dim Dwg As New Drawing
@@ -253,7 +253,7 @@ Public Class ObjMoreTests
       CType(Tr.GetObject(TiltId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(1001, "ACAD"), New TypedValue(1000, "x"))
       ArcId = Ms.AppendEntity(New Arc(New Point3d(10, 10, 0), 5, 0, Math.PI / 2) With {.Normal = -Vector3d.ZAxis})
       Dim Pl As New Polyline With {.Normal = -Vector3d.ZAxis, .Elevation = 5}
-      Pl.AddVertexAt(0, New Point2d(1, 2), 0, 0, 0) : Pl.AddVertexAt(1, New Point2d(3, 2), 0, 0, 0)
+      Pl.AddVertexAt(0, New Point2d(1, 2), 0.5, 0, 0) : Pl.AddVertexAt(1, New Point2d(3, 2), 0, 0, 0)
       PlId = Ms.AppendEntity(Pl)
       Tr.Commit()
     End Using
@@ -264,6 +264,7 @@ Public Class ObjMoreTests
     Dim P2 As Polyline = Dwg.Open(Of Polyline)(PlId)
     Assert.Equal({New Point2d(-1, 2), New Point2d(-3, 2)}, {P2.GetPoint2dAt(0), P2.GetPoint2dAt(1)})
     Assert.Equal(-5.0, P2.Elevation)
+    Assert.Equal(-0.5, P2.GetBulgeAt(0))
     Dim Ci As Circle = Dwg.Open(Of Circle)(Dwg.CircleId)
     Assert.Equal(Vector3d.ZAxis, Ci.Normal)
     Assert.True(New Point3d(10, 10, 0).DistanceTo(Ci.Center) < 0.000001)
