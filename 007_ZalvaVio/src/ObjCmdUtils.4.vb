@@ -94,6 +94,8 @@ Partial Public Module ObjCmdUtils
 							Dim arcTol As Double = selCircle.Radius * 0.001
 
 							newPoints = ExtCircularArc.Points(cArc3d, arcTol)
+							newPoints.Insert(0, cArc3d.StartPoint)
+							isPolyClosed = True
 						End If
 						selCircle.Normal = Vector3d.ZAxis
 						countProcessed += 1

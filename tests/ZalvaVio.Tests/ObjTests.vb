@@ -241,7 +241,7 @@ Public Class ObjMoreTests
     Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
   End Sub
 
-  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a 3D polyline under its own id, with its xdata.</summary>
+  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a closed 3D polyline through its start under its own id, with its xdata.</summary>
   <Fact>
   Public Sub FixExtrusionFlipsAndConverts()
     Dim Dwg As New Drawing
@@ -268,7 +268,12 @@ Public Class ObjMoreTests
     Dim Ci As Circle = Dwg.Open(Of Circle)(Dwg.CircleId)
     Assert.Equal(Vector3d.ZAxis, Ci.Normal)
     Assert.True(New Point3d(10, 10, 0).DistanceTo(Ci.Center) < 0.000001)
-    Assert.IsType(Of Polyline3d)(Dwg.Open(Of Entity)(TiltId))
+    Dim P3 As Polyline3d = Dwg.Open(Of Polyline3d)(TiltId)
+    Assert.True(P3.Closed)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Pts As List(Of Point3d) = SupExtEntity.Points(P3, 0)
+      Assert.Equal(Pts(0).DistanceTo(Pts(1)), Pts(Pts.Count - 1).DistanceTo(Pts(0)), 9)
+    End Using
     Assert.Equal("ACAD", Dwg.Open(Of Entity)(TiltId).XData.AsArray(0).Value)
   End Sub
 End Class
