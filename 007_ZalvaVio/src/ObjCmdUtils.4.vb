@@ -94,6 +94,8 @@ Partial Public Module ObjCmdUtils
 							Dim arcTol As Double = selCircle.Radius * 0.001
 
 							newPoints = ExtCircularArc.Points(cArc3d, arcTol)
+							newPoints.Insert(0, cArc3d.StartPoint)
+							isPolyClosed = True
 						End If
 						selCircle.Normal = Vector3d.ZAxis
 						countProcessed += 1
@@ -153,7 +155,7 @@ Partial Public Module ObjCmdUtils
 						selPline.Normal = Vector3d.ZAxis
 						For i As Integer = 0 To selPline.NumberOfVertices - 1
 							selPline.SetPointAt(i, SupExtPoint3d.To2D(myVertices(i).Point))
-							selPline.SetBulgeAt(i, myVertices(i).Bulge)
+							selPline.SetBulgeAt(i, If(SupExtVector3d.IsInverted(nrm) = True, -myVertices(i).Bulge, myVertices(i).Bulge))
 						Next
 
 						' If every vertex has the same Z at this precision, the polyline stays

@@ -241,7 +241,7 @@ Public Class ObjMoreTests
     Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
   End Sub
 
-  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world; a tilted circle becomes a 3D polyline under its own id, with its xdata.</summary>
+  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a closed 3D polyline through its start under its own id, with its xdata.</summary>
   <Fact>
   Public Sub FixExtrusionFlipsAndConverts()
     Dim Dwg As New Drawing
@@ -253,7 +253,7 @@ Public Class ObjMoreTests
       CType(Tr.GetObject(TiltId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(1001, "ACAD"), New TypedValue(1000, "x"))
       ArcId = Ms.AppendEntity(New Arc(New Point3d(10, 10, 0), 5, 0, Math.PI / 2) With {.Normal = -Vector3d.ZAxis})
       Dim Pl As New Polyline With {.Normal = -Vector3d.ZAxis, .Elevation = 5}
-      Pl.AddVertexAt(0, New Point2d(1, 2), 0, 0, 0) : Pl.AddVertexAt(1, New Point2d(3, 2), 0, 0, 0)
+      Pl.AddVertexAt(0, New Point2d(1, 2), 0.5, 0, 0) : Pl.AddVertexAt(1, New Point2d(3, 2), 0, 0, 0)
       PlId = Ms.AppendEntity(Pl)
       Tr.Commit()
     End Using
@@ -264,10 +264,16 @@ Public Class ObjMoreTests
     Dim P2 As Polyline = Dwg.Open(Of Polyline)(PlId)
     Assert.Equal({New Point2d(-1, 2), New Point2d(-3, 2)}, {P2.GetPoint2dAt(0), P2.GetPoint2dAt(1)})
     Assert.Equal(-5.0, P2.Elevation)
+    Assert.Equal(-0.5, P2.GetBulgeAt(0))
     Dim Ci As Circle = Dwg.Open(Of Circle)(Dwg.CircleId)
     Assert.Equal(Vector3d.ZAxis, Ci.Normal)
     Assert.True(New Point3d(10, 10, 0).DistanceTo(Ci.Center) < 0.000001)
-    Assert.IsType(Of Polyline3d)(Dwg.Open(Of Entity)(TiltId))
+    Dim P3 As Polyline3d = Dwg.Open(Of Polyline3d)(TiltId)
+    Assert.True(P3.Closed)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Pts As List(Of Point3d) = SupExtEntity.Points(P3, 0)
+      Assert.Equal(Pts(0).DistanceTo(Pts(1)), Pts(Pts.Count - 1).DistanceTo(Pts(0)), 9)
+    End Using
     Assert.Equal("ACAD", Dwg.Open(Of Entity)(TiltId).XData.AsArray(0).Value)
   End Sub
 End Class
