@@ -7,7 +7,7 @@
 '   <field> <value>            (a list field repeats "<field>[] <value>" per item)
 '   END
 ' Values: numbers invariant, points "x,y,z", ids by handle, strings with \\ \n \r \t escaped; a dynamic
-' property "<name><tab><value's type full name> <value>".
+' property "<name><tab><value's type full name> <value>"; an attribute's multiline text its MTextMembers' values, by tabs.
 Imports System.IO
 Imports System.Reflection
 Imports System.Globalization
@@ -18,6 +18,8 @@ Namespace Teigha.DatabaseServices
 
   Partial Friend Module DrawingFile
     Private Const Magic As String = "CADHOST-DRAWING 1"
+    ''' <summary>The members of an attribute's multiline text that the plug-in reads and sets.</summary>
+    Private ReadOnly MTextMembers() As String = {"Location", "TextHeight", "Rotation", "Contents", "Width", "BackgroundFill", "BackgroundFillColor", "BackgroundScaleFactor", "UseBackgroundColor"}
 
     Sub Write(db As Database, fileName As String)
       Using w As New StreamWriter(fileName, False, New Text.UTF8Encoding(False))
@@ -176,6 +178,8 @@ Namespace Teigha.DatabaseServices
         Case TypeOf v Is DynamicBlockReferenceProperty
           Dim dp As DynamicBlockReferenceProperty = v
           Return Esc(dp.PropertyName) & vbTab & dp.Value.GetType.FullName & " " & Encode(dp.Value)
+        Case TypeOf v Is MText
+          Return String.Join(vbTab, MTextMembers.Select(Function(m) Encode(GetType(MText).GetProperty(m).GetValue(v))))
         Case Else
           Throw New NotSupportedException("The stand-in's drawing file does not hold a " & v.GetType.FullName)
       End Select
@@ -203,6 +207,14 @@ Namespace Teigha.DatabaseServices
         Dim p() As String = s.Split(New Char() {CChar(vbTab)}, 2)
         Dim v() As String = p(1).Split(New Char() {" "c}, 2)
         Return New DynamicBlockReferenceProperty With {.PropertyName = Unesc(p(0)), .Value = Decode(Type.GetType(v(0), True), v(1), db)}
+      End If
+      If t Is GetType(MText) Then
+        Dim m As New MText, p() As String = s.Split(CChar(vbTab))
+        For i As Integer = 0 To MTextMembers.Length - 1
+          Dim pi As PropertyInfo = GetType(MText).GetProperty(MTextMembers(i))
+          pi.SetValue(m, Decode(pi.PropertyType, p(i), db))
+        Next
+        Return m
       End If
       Return Convert.ChangeType(s, t, CultureInfo.InvariantCulture)
     End Function

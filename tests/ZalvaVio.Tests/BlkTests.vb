@@ -682,6 +682,22 @@ Public Class BlkTests
       Assert.Equal(5.0, Att.MTextAttribute.Width)
     End Using
     Assert.Equal("d2", Dwg.Atts(Dwg.Ref2)("DESC"))
+    ' Saved and read back, the definition and the attribute are still multiline at that width.
+    Dim Fil As String = Path.Combine(Scratch(), "mul.dwg")
+    Dwg.Doc.Database.SaveAs(Fil, DwgVersion.Current)
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Db.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
+        Dim Desc As AttributeDefinition = Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of AttributeDefinition).Single(Function(d) d.Tag = "DESC")
+        Assert.True(Desc.IsMTextAttributeDefinition)
+        Assert.Equal(5.0, Desc.MTextAttributeDefinition.Width)
+        Dim Att As AttributeReference = CType(Tr.GetObject(Db.GetObjectId(False, Dwg.Ref2.Handle, 0), OpenMode.ForRead), BlockReference).AttributeCollection.Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), AttributeReference)).Single(Function(a) a.Tag = "DESC")
+        Assert.True(Att.IsMTextAttribute)
+        Assert.Equal(5.0, Att.MTextAttribute.Width)
+        Assert.Equal("d2", Att.TextString)
+      End Using
+    End Using
   End Sub
 
   ''' <summary>BlkAttOrd: Reverse puts the tags in the other order; OK redefines the block in that order and renames each insert's attributes to follow it, each keeping its text.</summary>
