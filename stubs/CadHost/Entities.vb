@@ -474,6 +474,12 @@ Namespace Teigha.DatabaseServices
     Public Property StartAngle As Double
     Public Property EndAngle As Double = 2 * Math.PI
     Public Property Normal As Vector3d = Vector3d.ZAxis
+    Public Overrides Sub TransformBy(transform As Matrix3d)
+      UniformScale(transform)
+      Center = Center.TransformBy(transform)
+      MajorAxis = MajorAxis.TransformBy(transform)
+      Normal = Normal.TransformBy(transform).GetNormal
+    End Sub
   End Class
 
   ''' <summary>Single-line text. The stand-in's font is fixed-pitch: each glyph is height x width factor wide.</summary>

@@ -270,14 +270,15 @@ Public Class PathTests
     Assert.Equal(4, IdsOf(Of Face)(Dwg).Count)
   End Sub
 
-  ''' <summary>SolExtPth: a square profile 2 x 2, then an ellipse, swept along the 3D polyline makes a solid reaching its far end.</summary>
+  ''' <summary>SolExtPth: a square profile 2 x 2, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end.</summary>
   <Fact>
   Public Sub ExtrudePathSweepsTheProfile()
     Dim Dwg As New PathDrawing
     Dim Out As String = Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Rectangle" & vbLf & "1" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
     Out &= Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Ellipse" & vbLf & "1" & vbLf & "2" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Out &= Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Ellipse" & vbLf & "1" & vbLf & "2" & vbLf & "30" & vbLf, Sol("ExtrudePath"))
     Dim Sols As List(Of ObjectId) = IdsOf(Of Solid3d)(Dwg)
-    Assert.Equal(2, Sols.Count)
+    Assert.Equal(3, Sols.Count)
     Assert.All(Sols, Sub(S) Assert.True(Dwg.Open(Of Solid3d)(S).GeometricExtents.MaxPoint.Y >= 30, Out))
   End Sub
 
