@@ -236,7 +236,7 @@ Namespace Teigha.DatabaseServices
     BoolSubtract = 2
   End Enum
 
-  ''' <summary>A plane area: its loops as closed point rings (the first outer, the others holes), flattened with their sizes.</summary>
+  ''' <summary>A plane area: its loops as closed point rings (one inside an odd number of the others a hole), flattened with their sizes.</summary>
   Partial Public Class Region
     Friend _Pts As New List(Of Point3d)
     Friend _LoopSizes As New List(Of Integer)
@@ -258,9 +258,11 @@ Namespace Teigha.DatabaseServices
     End Function
     Public ReadOnly Property Area As Double
       Get
-        Dim a As Double = 0, first As Boolean = True
-        For Each r In Loops()
-          a += If(first, 1, -1) * RingArea(r) : first = False
+        Dim lps As List(Of List(Of Point3d)) = Loops.ToList, a As Double = 0
+        Dim pds As List(Of Clipper2Lib.PathD) = lps.Select(Function(r) New Clipper2Lib.PathD(r.Select(Function(p) New Clipper2Lib.PointD(p.X, p.Y)))).ToList
+        For i As Integer = 0 To lps.Count - 1
+          Dim n As Integer = Enumerable.Range(0, pds.Count).Count(Function(k) k <> i AndAlso Clipper2Lib.Clipper.PointInPolygon(pds(i)(0), pds(k)) = Clipper2Lib.PointInPolygonResult.IsInside)
+          a += If(n Mod 2 = 1, -1, 1) * RingArea(lps(i))
         Next
         Return a
       End Get

@@ -818,6 +818,28 @@ Public Class AnnTests
       Assert.Equal("R=1.000 m", Mt.Contents)
       Assert.Equal(New Point3d(10, 10, 0), Mt.Location)
     End Using
+    ' A region of two squares apart (10 x 10, then 5 x 5): its area is both squares'.
+    Dim Sqr = Function(X As Double, S As Double) As Region
+                Dim Pl As New Polyline
+                For Each P As Point2d In {New Point2d(X, 0), New Point2d(X + S, 0), New Point2d(X + S, S), New Point2d(X, S)}
+                  Pl.AddVertexAt(Pl.NumberOfVertices, P, 0, 0, 0)
+                Next
+                Pl.Closed = True
+                Return Region.CreateFromCurves(New DBObjectCollection From {Pl})(0)
+              End Function
+    Dim Reg As Region = Sqr(30, 10)
+    Reg.BooleanOperation(BooleanOperationType.BoolUnite, Sqr(50, 5))
+    Dim RegId As ObjectId = Drawing.Add(Dwg, Reg)
+    Using Frm As New FldLabelObj
+      Frm.Show()
+      Click(Frm, "ObjSel", RegId.Handle.ToString & vbLf)
+      Ctl(Frm, "TplTxt").Text = "A=%<\AcObjProp Object(%<\_ObjId OBJECTID>%).Area>%"
+      Click(Frm, "Accept")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
+      Assert.Equal("A=125", Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents.StartsWith("A=")).Contents)
+    End Using
   End Sub
 
   ''' <summary>AnnFldCus: the picked text becomes a field of the drawing's custom property chosen, in the case chosen, with prefix and suffix.</summary>
