@@ -120,6 +120,19 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Region
+    ''' <summary>The normal of the region's plane: its first loop's by Newell's rule, turned to have Z not below 0.</summary>
+    Public ReadOnly Property Normal As Vector3d
+      Get
+        Dim n As New Vector3d(0, 0, 0)
+        For Each r As List(Of Point3d) In Loops.Take(1)
+          For i As Integer = 0 To r.Count - 1
+            Dim p As Point3d = r(i), q As Point3d = r((i + 1) Mod r.Count)
+            n += New Vector3d((p.Y - q.Y) * (p.Z + q.Z), (p.Z - q.Z) * (p.X + q.X), (p.X - q.X) * (p.Y + q.Y))
+          Next
+        Next
+        Return If(n.Z < 0, -n, n).GetNormal
+      End Get
+    End Property
     ''' <summary>The region's edges as lines, loop by loop, each taking the region's layer and colour.</summary>
     Public Sub Explode(entitySet As DBObjectCollection)
       For Each r As List(Of Point3d) In Loops()

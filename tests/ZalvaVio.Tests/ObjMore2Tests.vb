@@ -96,7 +96,7 @@ Public Class ObjMore2Tests
     Assert.Single(Ents(Of Circle)(Dwg))
   End Sub
 
-  ''' <summary>ObjCnvTyp: a 3D face becomes (Extruded) the closed outline of its region.</summary>
+  ''' <summary>ObjCnvTyp: a 3D face becomes (Extruded) the closed outline of its region, in the face's plane where it is tilted.</summary>
   <Fact>
   Public Sub ConvertTypeFaceToExtruded()
     Dim Dwg As New Drawing
@@ -106,6 +106,13 @@ Public Class ObjMore2Tests
     Dim Pln As Polyline = Assert.Single(Ents(Of Polyline)(Dwg))
     Assert.True(Pln.Closed)
     Assert.Equal(14.0, Pln.Length, 6)
+    Dim Crn() As Point3d = {New Point3d(10, 0, 0), New Point3d(14, 0, 2), New Point3d(14, 3, 2), New Point3d(10, 3, 0)}
+    Dim Tlt As New Face(Crn(0), Crn(1), Crn(2), Crn(3), True, True, True, True)
+    Drawing.Add(Dwg, Tlt)
+    Drawing.Feed("Face" & vbLf & "Extruded" & vbLf & Tlt.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Dim Out As Polyline = Ents(Of Polyline)(Dwg).Single(Function(P) P.ObjectId <> Pln.ObjectId)
+    Dim Vts As List(Of Point3d) = Enumerable.Range(0, Out.NumberOfVertices).Select(Function(I) Out.GetPoint3dAt(I)).ToList
+    Assert.All(Crn, Sub(C) Assert.Contains(Vts, Function(V) V.DistanceTo(C) < 0.000001))
   End Sub
 
   ''' <summary>ObjCnvTyp: a polyline becomes a multiline through its vertices, its width as the scale.</summary>

@@ -8,8 +8,8 @@ Imports System.Runtime.CompilerServices
 Public Module SupExtRegion
   ''' <summary>
   ''' The region's loops as closed polylines (not in any drawing), each made of the region's edges
-  ''' joined end to end, lines as straight segments and arcs by their bulge; layer and colour are
-  ''' the region's.
+  ''' joined end to end, lines as straight segments and arcs by their bulge, in the region's plane
+  ''' (its normal, the points in that plane's system); layer and colour are the region's.
   ''' </summary>
   <Extension()>
   Public Function ToPolylines(ByVal CurReg As Region) As DBObjectCollection
@@ -18,12 +18,13 @@ Public Module SupExtRegion
     CurReg.Explode(EdgCol)
     Dim EdgLst As List(Of Curve) = EdgCol.OfType(Of Curve).ToList
     Dim Tol As New Tolerance(0.000001, 0.000001)
+    Dim RegPln As New Plane(Point3d.Origin, CurReg.Normal)
     While EdgLst.Count > 0
       Dim NewPln As New Polyline
       Dim CurEdg As Curve = EdgLst(0)
       EdgLst.RemoveAt(0)
       Dim BegPnt As Point3d = CurEdg.StartPoint
-      NewPln.AddVertexAt(0, New Point2d(BegPnt.X, BegPnt.Y), EdgeBulge(CurEdg, False), 0, 0)
+      NewPln.AddVertexAt(0, BegPnt.Convert2d(RegPln), EdgeBulge(CurEdg, False), 0, 0)
       Dim EndPnt As Point3d = CurEdg.EndPoint
       While Not EndPnt.IsEqualTo(BegPnt, Tol)
         Dim NxtIdx As Integer = EdgLst.FindIndex(Function(E) E.StartPoint.IsEqualTo(EndPnt, Tol) OrElse E.EndPoint.IsEqualTo(EndPnt, Tol))
@@ -31,12 +32,13 @@ Public Module SupExtRegion
         Dim NxtEdg As Curve = EdgLst(NxtIdx)
         EdgLst.RemoveAt(NxtIdx)
         Dim RevEdg As Boolean = Not NxtEdg.StartPoint.IsEqualTo(EndPnt, Tol)
-        NewPln.AddVertexAt(NewPln.NumberOfVertices, New Point2d(EndPnt.X, EndPnt.Y), EdgeBulge(NxtEdg, RevEdg), 0, 0)
+        NewPln.AddVertexAt(NewPln.NumberOfVertices, EndPnt.Convert2d(RegPln), EdgeBulge(NxtEdg, RevEdg), 0, 0)
         EndPnt = If(RevEdg, NxtEdg.StartPoint, NxtEdg.EndPoint)
       End While
       NewPln.Closed = EndPnt.IsEqualTo(BegPnt, Tol)
-      If Not NewPln.Closed Then NewPln.AddVertexAt(NewPln.NumberOfVertices, New Point2d(EndPnt.X, EndPnt.Y), 0, 0, 0)
-      NewPln.Elevation = BegPnt.Z
+      If Not NewPln.Closed Then NewPln.AddVertexAt(NewPln.NumberOfVertices, EndPnt.Convert2d(RegPln), 0, 0, 0)
+      NewPln.Normal = RegPln.Normal
+      NewPln.Elevation = BegPnt.GetAsVector.DotProduct(RegPln.Normal)
       NewPln.Layer = CurReg.Layer
       NewPln.Color = CurReg.Color
       RetCol.Add(NewPln)
