@@ -58,6 +58,16 @@ Public Class DrawTextOutline
                             , CSng(FntRes.Text) _
                             , New Point(0, 0) _
                             , StringFormat.GenericTypographic)
+              ' Flatten keeps the figures and their order but, under Mono, not their closing marks, so
+              ' each figure's closed state is read before it.
+              Dim Clsd As New List(Of Boolean)
+              Using PthIter As New GraphicsPathIterator(Pth)
+                For Forms As Integer = 0 To PthIter.SubpathCount - 1 Step 1
+                  Dim IsClsd As Boolean
+                  Call PthIter.NextSubpath(0, 0, IsClsd)
+                  Call Clsd.Add(IsClsd)
+                Next
+              End Using
               ' Flatten turns the glyph curves into straight segments so each path point can be a
               ' polyline vertex. Its flatness tolerance is in path units, so a larger Res gives
               ' more vertices per glyph.
@@ -88,8 +98,8 @@ Public Class DrawTextOutline
                     Call PlyL.AddVertexAt(Points, MyPnt, 0.0, 0.0, 0.0)
                     Call PntLst.Add(New PointXYZ(MyPnt.X, MyPnt.Y))
                   Next
-                  ' Each figure keeps the closed state GDI+ reported for it.
-                  PlyL.Closed = IsClsd
+                  ' Each figure keeps the closed state it had before Flatten.
+                  PlyL.Closed = Clsd(Forms)
                   ' Add Polyline to Active Drawing
                   Call ActSpc.AppendEntity(PlyL)
                   ' Add holder to transaction

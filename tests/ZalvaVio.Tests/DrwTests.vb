@@ -451,7 +451,7 @@ Public Class DrwTests
       Assert.Equal({"100 E", "110 E", "120 E"}, Ents.OfType(Of MText).Select(Function(m) m.Contents))
     End Using
   End Sub
-  ''' <summary>DrwTxtOut: Accept draws the text's outlines as polylines, a capital as tall as the size given.</summary>
+  ''' <summary>DrwTxtOut: Accept draws the text's outlines as closed polylines (curved letters' too), a capital as tall as the size given.</summary>
   <Fact>
   Public Sub TextOutlineDrawsOutlines()
     Dim Dwg As New DrwDrawing
@@ -460,7 +460,7 @@ Public Class DrwTests
       Fire(Frm, "MainForm_Load")
       Dim Fnt As ComboBox = Fld(Of ComboBox)(Frm, "FntNam")
       Fnt.SelectedIndex = Math.Max(0, Fnt.Items.IndexOf("DejaVu Sans"))
-      Fld(Of TextBox)(Frm, "FntTxt").Text = "IA"
+      Fld(Of TextBox)(Frm, "FntTxt").Text = "OB"
       Fld(Of TextBox)(Frm, "FntSiz").Text = "10"
       Fld(Of TextBox)(Frm, "InsHor").Text = "200"
       Fld(Of TextBox)(Frm, "InsVer").Text = "0"
@@ -470,10 +470,11 @@ Public Class DrwTests
     End Using
     Dim Outs As List(Of Polyline) = Dwg.Added(Of Polyline).Skip(Before).ToList
     Assert.True(Outs.Count >= 3)
+    Assert.True(Outs.All(Function(o) o.Closed))
     Dim Hgt As Double = Outs.Max(Function(o) o.GeometricExtents.MaxPoint.Y - o.GeometricExtents.MinPoint.Y)
     Assert.InRange(Hgt, 9.5, 10.5)
   End Sub
-  ''' <summary>DrwTxtOut as solids: the outlines become a region extruded to the height given (every letter, a top face each, the A's hole none), and the outlines go.</summary>
+  ''' <summary>DrwTxtOut as solids: the outlines, curved letters' too, become a region extruded to the height given (every letter, a top face each, its holes left out), and the outlines go.</summary>
   <Fact>
   Public Sub TextOutlineExtrudesSolid()
     Dim Dwg As New DrwDrawing
@@ -482,7 +483,7 @@ Public Class DrwTests
       Fire(Frm, "MainForm_Load")
       Dim Fnt As ComboBox = Fld(Of ComboBox)(Frm, "FntNam")
       Fnt.SelectedIndex = Math.Max(0, Fnt.Items.IndexOf("DejaVu Sans"))
-      Fld(Of TextBox)(Frm, "FntTxt").Text = "IA"
+      Fld(Of TextBox)(Frm, "FntTxt").Text = "OB"
       Fld(Of TextBox)(Frm, "FntSiz").Text = "10"
       Fld(Of TextBox)(Frm, "InsHor").Text = "200"
       Fld(Of TextBox)(Frm, "InsVer").Text = "0"
@@ -494,8 +495,12 @@ Public Class DrwTests
     Dim Sol As Solid3d = Dwg.Added(Of Solid3d).Single, Ext As Extents3d = Sol.GeometricExtents
     Assert.Equal(5.0, Ext.MaxPoint.Z - Ext.MinPoint.Z, 9)
     Assert.InRange(Ext.MaxPoint.Y - Ext.MinPoint.Y, 9.5, 10.5)
-    Assert.InRange(Ext.MaxPoint.X - Ext.MinPoint.X, 11, 13)
-    Assert.Equal(2, Sol.GetFaces.AsEnumerable.Count(Function(f) f.All(Function(p) Math.Abs(p.Z - Ext.MaxPoint.Z) < 0.000000001)))
+    Assert.InRange(Ext.MaxPoint.X - Ext.MinPoint.X, 17, 20)
+    ' A top face each letter, its holes left out: the middle of the O is on no part of its face.
+    Dim Tps As List(Of Point3d()) = Sol.GetFaces.Where(Function(f) f.All(Function(p) Math.Abs(p.Z - Ext.MaxPoint.Z) < 0.000000001)).ToList
+    Assert.Equal(2, Tps.Count)
+    Dim O As List(Of GenTypeDef.PointXYZ) = Tps.OrderBy(Function(f) f.Min(Function(p) p.X)).First.Select(Function(p) New GenTypeDef.PointXYZ(p.X, p.Y)).ToList
+    Assert.False(PntInPolyX(New GenTypeDef.PointXYZ((O.Min(Function(p) p.X) + O.Max(Function(p) p.X)) / 2, (Ext.MinPoint.Y + Ext.MaxPoint.Y) / 2), O, False))
   End Sub
   ''' <summary>DrwLabPrp: the chosen property (1, Area, always offered) labels each picked object with its field until Enter.</summary>
   <Fact>
