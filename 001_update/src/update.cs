@@ -50,6 +50,7 @@ namespace update
         private string LicStr = "";
         private bool PrcAct = false;
         private bool IsDone = false;
+        private bool DlErr = false;
         private WebClient _WebCli = new System.Net.WebClient();
         private WebClient WebCli
         {
@@ -75,6 +76,7 @@ namespace update
 
         private void DownloadCompleteCallback(object sender, AsyncCompletedEventArgs e)
         {
+            DlErr = e.Error != null || e.Cancelled;
             CurBar.Value = 100; DoEvents();
             IsDone = true;
         }
@@ -503,7 +505,7 @@ namespace update
                     WebCli.DownloadFileAsync(Uri, TmpFil);
                     while (IsDone == false)
                         DoEvents();
-                    RetVal = true;
+                    RetVal = !DlErr;
                 }
                 catch (Exception X)
                 {
@@ -683,7 +685,7 @@ namespace update
             {
                 Cursor = Cursors.WaitCursor;
                 DoEvents();
-                for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo; I++)
+                for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo && PrcAct; I++)
                 {
                     if (Operators.ConditionalCompareObjectEqual(WrkGrd[0, I].Value, true, false))
                     {
@@ -800,8 +802,9 @@ namespace update
             using (GZipStream comp = new GZipStream(SrcFil, CompressionMode.Decompress, false))
             {
                 Console.WriteLine("Decompressing {0} to {1}.", SrcFil.Name, TarZip.Name);
-                int I = comp.Read(Data, 0, Data.Length);
-                TarZip.Write(Data, 0, I);
+                int I;
+                while ((I = comp.Read(Data, 0, Data.Length)) > 0)
+                    TarZip.Write(Data, 0, I);
             }
             SrcFil.Close();
             TarZip.Close();

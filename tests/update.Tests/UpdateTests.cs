@@ -217,8 +217,10 @@ namespace update.Tests
         [Fact]
         public void StartButton_UpdatesUnpacksDatesAndRemoves()
         {
+            // help.chm unpacks to far more than five times its packed size
+            string help = string.Concat(Enumerable.Repeat("HELP", 50000));
             Put("new.dll", Bytes("NEW"), New);
-            Put("help.chm.gz", Gz("HELP"), New);
+            Put("help.chm.gz", Gz(help), New);
             Line("old.dll", New, 0);
             Installed("old.dll", "OLD", Old);
             using (var web = new Web(Src))
@@ -238,7 +240,7 @@ namespace update.Tests
             }
             Assert.Equal("NEW", File.ReadAllText(Path.Combine(App, "new.dll")));
             Assert.Equal(New, File.GetLastWriteTime(Path.Combine(App, "new.dll")));
-            Assert.Equal("HELP", File.ReadAllText(Path.Combine(App, "help.chm")));
+            Assert.Equal(help, File.ReadAllText(Path.Combine(App, "help.chm")));
             Assert.False(File.Exists(Path.Combine(App, "old.dll")));
         }
 
@@ -265,6 +267,7 @@ namespace update.Tests
         {
             Put("a.dll", Bytes("A"), New);
             Put("help.chm.gz", Gz("HELP"), New);
+            Line("gone.dll", New, 4); // listed, not served: left out
             var zip = Path.Combine(Dir, "upd.zip");
             using (var web = new Web(Src))
             {
