@@ -58,6 +58,7 @@ Partial Public Module ObjCmdUtils
 
                         Dim dicHorLns As New Dictionary(Of Double, List(Of Double))
                         Dim dicVerLns As New Dictionary(Of Double, List(Of Double))
+                        Dim lstEra As New List(Of Db.ObjectId)
 
                         Dim tra As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
                         Try
@@ -70,6 +71,7 @@ Partial Public Module ObjCmdUtils
                                 lin = oid.GetObject(OpenMode.ForRead)
                                 seg = New Segment(lin.StartPoint, lin.EndPoint)
                                 If seg.IsHorz(5) Then
+                                    lstEra.Add(oid)
                                     lngTpv = DotNetSupp.GenDouble.RoundTo(lin.StartPoint.Y, 8)
                                     If Not dicHorLns.ContainsKey(lngTpv) Then
                                         dicHorLns.Add(lngTpv, New List(Of Double)(New Double() {DotNetSupp.GenDouble.RoundTo(lin.StartPoint.X, 8), _
@@ -79,6 +81,7 @@ Partial Public Module ObjCmdUtils
                                         dicHorLns(lngTpv).Add(lin.EndPoint.X)
                                     End If
                                 ElseIf seg.IsVert(5) Then
+                                    lstEra.Add(oid)
                                     lngTpv = DotNetSupp.GenDouble.RoundTo(lin.StartPoint.X, 8)
                                     If Not dicVerLns.ContainsKey(lngTpv) Then
                                         dicVerLns.Add(lngTpv, New List(Of Double)(New Double() {DotNetSupp.GenDouble.RoundTo(lin.StartPoint.Y, 8), _
@@ -90,7 +93,7 @@ Partial Public Module ObjCmdUtils
                                 End If
                             Next
 
-                            SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, uPrtSSG.Value.GetObjectIds)
+                            SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, lstEra)
 
                             For Each kvp In dicHorLns
                                 SupExtBlockRec.AddLine(SupExtEditor.ActSpc, _
@@ -473,6 +476,7 @@ Partial Public Module ObjCmdUtils
                         For Each uOid As Db.ObjectId In lstSSt
 
                             Dim uDbsEnt As Db.Entity = uTraSS.GetObject(uOid, OpenMode.ForWrite)
+                            If uDbsEnt.ColorIndex = 0 OrElse uDbsEnt.ColorIndex = 256 Then Continue For
                             strNew = uPrtRes.StringResult & uDbsEnt.ColorIndex.ToString("000")
 
                             If Not dicLay.ContainsKey(strNew) Then

@@ -44,6 +44,7 @@ namespace ZalvaVio
 					{
 						var XLineData = new Dictionary<double, List<double>>();
 						var YLineData = new Dictionary<double, List<double>>();
+						var EraLst = new List<ObjectId>();
 						using (var EntTrans = SupExtDatabase.ActDbs().TransactionManager.StartTransaction())
 						{
 							foreach (ObjectId ObjPtr in SelRes.Value.GetObjectIds())
@@ -52,6 +53,7 @@ namespace ZalvaVio
 								var ObjSegment = new Segment(ObjLine.StartPoint, ObjLine.EndPoint);
 								if (ObjSegment.IsHorz(5))
 								{
+									EraLst.Add(ObjPtr);
 									double Key = DotNetSupp.GenDouble.RoundTo(ObjLine.StartPoint.Y, 8);
 									if (XLineData.ContainsKey(Key))
 									{
@@ -65,6 +67,7 @@ namespace ZalvaVio
 								}
 								else if (ObjSegment.IsVert(5))
 								{
+									EraLst.Add(ObjPtr);
 									double Key = DotNetSupp.GenDouble.RoundTo(ObjLine.StartPoint.X, 8);
 									if (YLineData.ContainsKey(Key))
 									{
@@ -78,7 +81,7 @@ namespace ZalvaVio
 								}
 							}
 
-							SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs(), SelRes.Value.GetObjectIds());
+							SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs(), EraLst.ToArray());
 							foreach (var TmpKey in XLineData)
 								SupExtBlockRec.AddLine(SupExtEditor.ActSpc(), DotNetSupp.GenDouble.Minimum(TmpKey.Value), TmpKey.Key, DotNetSupp.GenDouble.Maximum(TmpKey.Value), TmpKey.Key);
 							foreach (var TmpKey in YLineData)
@@ -372,6 +375,8 @@ namespace ZalvaVio
 							foreach (ObjectId ObjPtr in SelLst)
 							{
 								var EntDat = (Entity) EntTrans.GetObject(ObjPtr, OpenMode.ForWrite);
+								if (EntDat.ColorIndex == 0 || EntDat.ColorIndex == 256)
+									continue;
 								string LayNam = NamRes.StringResult + EntDat.ColorIndex.ToString("000");
 								if (!TmpDic.ContainsKey(LayNam))
 								{

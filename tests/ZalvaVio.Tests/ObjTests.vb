@@ -19,7 +19,7 @@ Public Class ObjTests
     Assert.Equal("TEXT", LayerOf(Dwg, Dwg.TextId))
   End Sub
 
-  ''' <summary>ObjLayCol: objects go onto prefix + colour index layers and turn ByLayer; a bad prefix is refused.</summary>
+  ''' <summary>ObjLayCol: objects go onto prefix + colour index layers and turn ByLayer; a bad prefix is refused; a ByLayer object stays.</summary>
   <Fact>
   Public Sub LayerByColorMakesPrefixedColourLayers()
     Dim Dwg As New Drawing
@@ -35,6 +35,7 @@ Public Class ObjTests
     Assert.Equal("P-001", LayerOf(Dwg, Dwg.LineId))
     Assert.Equal("P-032", LayerOf(Dwg, Dwg.CircleId))
     Assert.Equal(256, Dwg.Open(Of Entity)(Dwg.LineId).ColorIndex)
+    Assert.Equal("0", LayerOf(Dwg, Dwg.TextId))
   End Sub
 End Class
 
@@ -194,25 +195,27 @@ Public Class ObjMoreTests
     Assert.Contains("DS> Handle: " & Dwg.CircleId.Handle.ToString & ", ObjectId: ", Out)
   End Sub
 
-  ''' <summary>ObjGluLin Grid: overlapping lines on one horizontal become one line from the lowest to the highest X.</summary>
+  ''' <summary>ObjGluLin Grid: overlapping lines on one horizontal become one line from the lowest to the highest X; a slanted line stays.</summary>
   <Fact>
   Public Sub GlueLinesGridJoinsCollinearLines()
     Dim Dwg As New Drawing
     Dim Db As Database = Dwg.Doc.Database
-    Dim SecId As ObjectId
+    Dim SecId, SlnId As ObjectId
     Using Tr As Transaction = Db.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
       SecId = Ms.AppendEntity(New Line(New Point3d(8, 0, 0), New Point3d(15, 0, 0)))
+      SlnId = Ms.AppendEntity(New Line(New Point3d(0, 0, 0), New Point3d(5, 5, 0)))
       Tr.Commit()
     End Using
-    Drawing.Feed("Grid" & vbLf & Dwg.HandleList & " " & SecId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.GlueLines)
+    Drawing.Feed("Grid" & vbLf & Dwg.HandleList & " " & SecId.Handle.ToString & " " & SlnId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.GlueLines)
     Dim Lns As New List(Of Line)
     Using Tr As Transaction = Db.TransactionManager.StartTransaction
       For Each Id As ObjectId In CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord)
         Dim Ln As Line = TryCast(Tr.GetObject(Id, OpenMode.ForRead), Line)
-        If Ln IsNot Nothing Then Lns.Add(Ln)
+        If Ln IsNot Nothing AndAlso Id <> SlnId Then Lns.Add(Ln)
       Next
     End Using
+    Assert.False(SlnId.IsErased)
     Assert.Single(Lns)
     Assert.Equal(0.0, Lns(0).StartPoint.X, 6)
     Assert.Equal(15.0, Lns(0).EndPoint.X, 6)
