@@ -142,7 +142,7 @@ namespace update
             }
             else
             {
-                Interaction.MsgBox((object)"Error Unable To Determine Product", MsgBoxStyle.Exclamation, (object)Text);
+                Interaction.MsgBox("Error Unable To Determine Product", MsgBoxStyle.Exclamation, Text);
             }
         }
 
@@ -187,12 +187,12 @@ namespace update
         private void MainForm_Load(object sender, EventArgs e)
         {
             StartPosition = FormStartPosition.Manual; // Mono centers the form after Load, .NET before it
-            Top = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmTop", Top));
-            Left = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmLft", Left));
-            Width = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmWid", Width));
-            Height = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmHgt", Height));
+            Top = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmTop", Top));
+            Left = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmLft", Left));
+            Width = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmWid", Width));
+            Height = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmHgt", Height));
             SrcLoc.Text = Conversions.ToString(RegGetValue(AppKey, ObjKey, "UpdLoc", "server.alremex.com"));
-            int SkpCnt = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "SkpCnt", 0));
+            int SkpCnt = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "SkpCnt", 0));
             for (int i = 0, loopTo = SkpCnt - 1; i <= loopTo; i++)
             {
                 string A = Conversions.ToString(RegGetValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), ""));
@@ -310,7 +310,7 @@ namespace update
                 }
                 else
                 {
-                    Interaction.MsgBox((object)"No Source Files Found", MsgBoxStyle.Exclamation, (object)Text);
+                    Interaction.MsgBox("No Source Files Found", MsgBoxStyle.Exclamation, Text);
                 }
                 for (int I = 0, loopTo1 = WrkGrd.RowCount - 1; I <= loopTo1; I++)
                 {
@@ -372,7 +372,7 @@ namespace update
             Msg += "\r\n";
             Msg += "While it is processing, you can click the same\r\n";
             Msg += "button to end the update process.\r\n";
-            Interaction.MsgBox((object)Msg, MsgBoxStyle.OkOnly, (object)"Source Selection");
+            Interaction.MsgBox(Msg, MsgBoxStyle.OkOnly, "Source Selection");
         }
 
         private void StartStop_Click(object sender, EventArgs e)
@@ -399,7 +399,7 @@ namespace update
                 }
                 else
                 {
-                    Interaction.MsgBox((object)"CAD application appears to be running!\r\n\r\nPlease close all sessions before\r\nprocessing the updates.", MsgBoxStyle.Exclamation, (object)Text);
+                    Interaction.MsgBox("CAD application appears to be running!\r\n\r\nPlease close all sessions before\r\nprocessing the updates.", MsgBoxStyle.Exclamation, Text);
                 }
             }
             else
@@ -726,7 +726,7 @@ namespace update
             else
             {
                 StartStop.Text = "Start";
-                Interaction.MsgBox((object)"Nothing To Do", MsgBoxStyle.Exclamation, (object)Text);
+                Interaction.MsgBox("Nothing To Do", MsgBoxStyle.Exclamation, Text);
             }
             PrcAct = false;
             ActFil.Text = "";
@@ -798,7 +798,7 @@ namespace update
             byte[] Data;
             FileStream SrcFil = File.OpenRead(SrcZip);
             FileStream TarZip = File.Create(TarFil);
-            Data = new byte[(int)(((int)FileSystem.FileLen(SrcZip) * 5L) + 1)];
+            Data = new byte[(int)FileSystem.FileLen(SrcZip) * 5 + 1];
             using (GZipStream comp = new GZipStream(SrcFil, CompressionMode.Decompress, false))
             {
                 Console.WriteLine("Decompressing {0} to {1}.", SrcFil.Name, TarZip.Name);
