@@ -174,7 +174,7 @@ namespace update
             RegPutValue(AppKey, ObjKey, "FrmHgt", Height);
             RegPutValue(AppKey, ObjKey, "UpdLoc", SrcLoc.Text);
             RegPutValue(AppKey, ObjKey, "SkpCnt", SkpLst.Count);
-            for (int i = 0, loopTo = SkpLst.Count - 1; i <= loopTo; i++)
+            for (int i = 0; i < SkpLst.Count; i++)
             {
                 string A = "Skp" + Strings.Format(i, "000");
                 string B = SkpLst[i];
@@ -193,7 +193,7 @@ namespace update
             Height = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmHgt", Height));
             SrcLoc.Text = Conversions.ToString(RegGetValue(AppKey, ObjKey, "UpdLoc", "server.alremex.com"));
             int SkpCnt = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "SkpCnt", 0));
-            for (int i = 0, loopTo = SkpCnt - 1; i <= loopTo; i++)
+            for (int i = 0; i < SkpCnt; i++)
             {
                 string A = Conversions.ToString(RegGetValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), ""));
                 SkpLst.Add(A);
@@ -252,7 +252,7 @@ namespace update
                     }
                     RegistryKey ZwCadKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"Software\ZWSOFT\ZWCAD");
                     bool IsZwCad = (ZwCadKey != null);
-                    for (int FilCnt = 0, loopTo = FilLst.Count - 1; FilCnt <= loopTo; FilCnt++)
+                    for (int FilCnt = 0; FilCnt < FilLst.Count; FilCnt++)
                     {
                         string Sta = "";
                         bool UpdSta = true;
@@ -312,7 +312,7 @@ namespace update
                 {
                     Interaction.MsgBox("No Source Files Found", MsgBoxStyle.Exclamation, Text);
                 }
-                for (int I = 0, loopTo1 = WrkGrd.RowCount - 1; I <= loopTo1; I++)
+                for (int I = 0; I < WrkGrd.RowCount; I++)
                 {
                     if (SkpLst.Contains(Conversions.ToString(WrkGrd[1, I].Value)))
                     {
@@ -331,7 +331,7 @@ namespace update
 
         private void SelAll_Click(object sender, EventArgs e)
         {
-            for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo; I++)
+            for (int I = 0; I < WrkGrd.RowCount; I++)
             {
                 if (WrkGrd.Rows[I].ReadOnly == false)
                 {
@@ -342,7 +342,7 @@ namespace update
 
         private void SelNon_Click(object sender, EventArgs e)
         {
-            for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo; I++)
+            for (int I = 0; I < WrkGrd.RowCount; I++)
             {
                 if (WrkGrd.Rows[I].ReadOnly == false)
                 {
@@ -673,7 +673,7 @@ namespace update
         private void ProcessUpdate()
         {
             bool NotAny = true;
-            for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo; I++)
+            for (int I = 0; I < WrkGrd.RowCount; I++)
             {
                 if (Operators.ConditionalCompareObjectEqual(WrkGrd[0, I].Value, true, false))
                 {
