@@ -176,9 +176,7 @@ namespace update
             RegPutValue(AppKey, ObjKey, "SkpCnt", SkpLst.Count);
             for (int i = 0; i < SkpLst.Count; i++)
             {
-                string A = "Skp" + Strings.Format(i, "000");
-                string B = SkpLst[i];
-                RegPutValue(AppKey, ObjKey, A, B);
+                RegPutValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), SkpLst[i]);
             }
             WebCli.DownloadProgressChanged -= DownloadProgressCallback;
             WebCli.DownloadFileCompleted -= DownloadCompleteCallback;
@@ -195,8 +193,7 @@ namespace update
             int SkpCnt = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "SkpCnt", 0));
             for (int i = 0; i < SkpCnt; i++)
             {
-                string A = Conversions.ToString(RegGetValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), ""));
-                SkpLst.Add(A);
+                SkpLst.Add(Conversions.ToString(RegGetValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), "")));
             }
             if (Debugger.IsAttached == true)
             {
