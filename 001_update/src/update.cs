@@ -504,7 +504,7 @@ namespace update
                         DoEvents();
                     RetVal = !DlErr;
                 }
-                catch (Exception X)
+                catch (Exception)
                 {
                     WebProxy Proxy = new WebProxy();
                     Proxy.UseDefaultCredentials = true;
