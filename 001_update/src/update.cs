@@ -582,7 +582,7 @@ namespace update
                         Url = Url + "zalvavio";
                     }
 
-                    Url = Url + "/v" + Conversions.ToSingle(((LicStr).Substring(2, 4))).ToString("0.0") + "/";
+                    Url = Url + "/v" + Conversions.ToSingle(LicStr.Substring(2, 4)).ToString("0.0") + "/";
                     SrcFol = Url;
                 }
                 else
