@@ -793,18 +793,18 @@ namespace update
         private void UncompressFile(string SrcZip, string TarFil)
         {
             byte[] Data;
-            FileStream SrcFil = File.OpenRead(SrcZip);
-            FileStream TarZip = File.Create(TarFil);
+            FileStream SrcStm = File.OpenRead(SrcZip);
+            FileStream TarStm = File.Create(TarFil);
             Data = new byte[(int)FileSystem.FileLen(SrcZip) * 5 + 1];
-            using (GZipStream comp = new GZipStream(SrcFil, CompressionMode.Decompress, false))
+            using (GZipStream comp = new GZipStream(SrcStm, CompressionMode.Decompress, false))
             {
-                Console.WriteLine("Decompressing {0} to {1}.", SrcFil.Name, TarZip.Name);
+                Console.WriteLine("Decompressing {0} to {1}.", SrcStm.Name, TarStm.Name);
                 int I;
                 while ((I = comp.Read(Data, 0, Data.Length)) > 0)
-                    TarZip.Write(Data, 0, I);
+                    TarStm.Write(Data, 0, I);
             }
-            SrcFil.Close();
-            TarZip.Close();
+            SrcStm.Close();
+            TarStm.Close();
         }
         private string GetHash(string plainText)
         {
