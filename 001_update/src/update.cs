@@ -142,7 +142,7 @@ namespace update
             }
             else
             {
-                Interaction.MsgBox((object)"Error Unable To Determine Product", MsgBoxStyle.Exclamation, (object)Text);
+                Interaction.MsgBox("Error Unable To Determine Product", MsgBoxStyle.Exclamation, Text);
             }
         }
 
@@ -174,11 +174,9 @@ namespace update
             RegPutValue(AppKey, ObjKey, "FrmHgt", Height);
             RegPutValue(AppKey, ObjKey, "UpdLoc", SrcLoc.Text);
             RegPutValue(AppKey, ObjKey, "SkpCnt", SkpLst.Count);
-            for (int i = 0, loopTo = SkpLst.Count - 1; i <= loopTo; i++)
+            for (int i = 0; i < SkpLst.Count; i++)
             {
-                string A = "Skp" + Strings.Format(i, "000");
-                string B = SkpLst[i];
-                RegPutValue(AppKey, ObjKey, A, B);
+                RegPutValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), SkpLst[i]);
             }
             WebCli.DownloadProgressChanged -= DownloadProgressCallback;
             WebCli.DownloadFileCompleted -= DownloadCompleteCallback;
@@ -187,16 +185,15 @@ namespace update
         private void MainForm_Load(object sender, EventArgs e)
         {
             StartPosition = FormStartPosition.Manual; // Mono centers the form after Load, .NET before it
-            Top = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmTop", Top));
-            Left = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmLft", Left));
-            Width = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmWid", Width));
-            Height = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmHgt", Height));
+            Top = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmTop", Top));
+            Left = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmLft", Left));
+            Width = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmWid", Width));
+            Height = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "FrmHgt", Height));
             SrcLoc.Text = Conversions.ToString(RegGetValue(AppKey, ObjKey, "UpdLoc", "server.alremex.com"));
-            int SkpCnt = (int)Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "SkpCnt", 0));
-            for (int i = 0, loopTo = SkpCnt - 1; i <= loopTo; i++)
+            int SkpCnt = Conversions.ToInteger(RegGetValue(AppKey, ObjKey, "SkpCnt", 0));
+            for (int i = 0; i < SkpCnt; i++)
             {
-                string A = Conversions.ToString(RegGetValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), ""));
-                SkpLst.Add(A);
+                SkpLst.Add(Conversions.ToString(RegGetValue(AppKey, ObjKey, "Skp" + Strings.Format(i, "000"), "")));
             }
             if (Debugger.IsAttached == true)
             {
@@ -252,7 +249,7 @@ namespace update
                     }
                     RegistryKey ZwCadKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"Software\ZWSOFT\ZWCAD");
                     bool IsZwCad = (ZwCadKey != null);
-                    for (int FilCnt = 0, loopTo = FilLst.Count - 1; FilCnt <= loopTo; FilCnt++)
+                    for (int FilCnt = 0; FilCnt < FilLst.Count; FilCnt++)
                     {
                         string Sta = "";
                         bool UpdSta = true;
@@ -310,9 +307,9 @@ namespace update
                 }
                 else
                 {
-                    Interaction.MsgBox((object)"No Source Files Found", MsgBoxStyle.Exclamation, (object)Text);
+                    Interaction.MsgBox("No Source Files Found", MsgBoxStyle.Exclamation, Text);
                 }
-                for (int I = 0, loopTo1 = WrkGrd.RowCount - 1; I <= loopTo1; I++)
+                for (int I = 0; I < WrkGrd.RowCount; I++)
                 {
                     if (SkpLst.Contains(Conversions.ToString(WrkGrd[1, I].Value)))
                     {
@@ -331,7 +328,7 @@ namespace update
 
         private void SelAll_Click(object sender, EventArgs e)
         {
-            for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo; I++)
+            for (int I = 0; I < WrkGrd.RowCount; I++)
             {
                 if (WrkGrd.Rows[I].ReadOnly == false)
                 {
@@ -342,7 +339,7 @@ namespace update
 
         private void SelNon_Click(object sender, EventArgs e)
         {
-            for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo; I++)
+            for (int I = 0; I < WrkGrd.RowCount; I++)
             {
                 if (WrkGrd.Rows[I].ReadOnly == false)
                 {
@@ -372,7 +369,7 @@ namespace update
             Msg += "\r\n";
             Msg += "While it is processing, you can click the same\r\n";
             Msg += "button to end the update process.\r\n";
-            Interaction.MsgBox((object)Msg, MsgBoxStyle.OkOnly, (object)"Source Selection");
+            Interaction.MsgBox(Msg, MsgBoxStyle.OkOnly, "Source Selection");
         }
 
         private void StartStop_Click(object sender, EventArgs e)
@@ -399,7 +396,7 @@ namespace update
                 }
                 else
                 {
-                    Interaction.MsgBox((object)"CAD application appears to be running!\r\n\r\nPlease close all sessions before\r\nprocessing the updates.", MsgBoxStyle.Exclamation, (object)Text);
+                    Interaction.MsgBox("CAD application appears to be running!\r\n\r\nPlease close all sessions before\r\nprocessing the updates.", MsgBoxStyle.Exclamation, Text);
                 }
             }
             else
@@ -507,7 +504,7 @@ namespace update
                         DoEvents();
                     RetVal = !DlErr;
                 }
-                catch (Exception X)
+                catch (Exception)
                 {
                     WebProxy Proxy = new WebProxy();
                     Proxy.UseDefaultCredentials = true;
@@ -585,7 +582,7 @@ namespace update
                         Url = Url + "zalvavio";
                     }
 
-                    Url = Url + "/v" + Conversions.ToSingle(((LicStr).Substring(2, 4))).ToString("0.0") + "/";
+                    Url = Url + "/v" + Conversions.ToSingle(LicStr.Substring(2, 4)).ToString("0.0") + "/";
                     SrcFol = Url;
                 }
                 else
@@ -673,7 +670,7 @@ namespace update
         private void ProcessUpdate()
         {
             bool NotAny = true;
-            for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo; I++)
+            for (int I = 0; I < WrkGrd.RowCount; I++)
             {
                 if (Operators.ConditionalCompareObjectEqual(WrkGrd[0, I].Value, true, false))
                 {
@@ -726,7 +723,7 @@ namespace update
             else
             {
                 StartStop.Text = "Start";
-                Interaction.MsgBox((object)"Nothing To Do", MsgBoxStyle.Exclamation, (object)Text);
+                Interaction.MsgBox("Nothing To Do", MsgBoxStyle.Exclamation, Text);
             }
             PrcAct = false;
             ActFil.Text = "";
@@ -796,18 +793,18 @@ namespace update
         private void UncompressFile(string SrcZip, string TarFil)
         {
             byte[] Data;
-            FileStream SrcFil = File.OpenRead(SrcZip);
-            FileStream TarZip = File.Create(TarFil);
-            Data = new byte[(int)(((int)FileSystem.FileLen(SrcZip) * 5L) + 1)];
-            using (GZipStream comp = new GZipStream(SrcFil, CompressionMode.Decompress, false))
+            FileStream SrcStm = File.OpenRead(SrcZip);
+            FileStream TarStm = File.Create(TarFil);
+            Data = new byte[(int)FileSystem.FileLen(SrcZip) * 5 + 1];
+            using (GZipStream comp = new GZipStream(SrcStm, CompressionMode.Decompress, false))
             {
-                Console.WriteLine("Decompressing {0} to {1}.", SrcFil.Name, TarZip.Name);
+                Console.WriteLine("Decompressing {0} to {1}.", SrcStm.Name, TarStm.Name);
                 int I;
                 while ((I = comp.Read(Data, 0, Data.Length)) > 0)
-                    TarZip.Write(Data, 0, I);
+                    TarStm.Write(Data, 0, I);
             }
-            SrcFil.Close();
-            TarZip.Close();
+            SrcStm.Close();
+            TarStm.Close();
         }
         private string GetHash(string plainText)
         {
