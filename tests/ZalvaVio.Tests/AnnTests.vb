@@ -2,7 +2,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Annotation, field and multiline text jobs (issue 5), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Annotation, field and multiline text jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class AnnTests
   ''' <summary>The test drawing (a line, a circle and the text "ABC") with a multiline text "two Words".</summary>
   Private Class AnnDrawing

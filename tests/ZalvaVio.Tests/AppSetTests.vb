@@ -1,4 +1,4 @@
-' Issue 17: the settings dialog (GenSysDef), the about box (AboutZalvaVio) and the quick keys
+' The settings dialog (GenSysDef), the about box (AboutZalvaVio) and the quick keys
 ' editor (GenQuiKey). Each dialog is made as its command makes it (behind the licence gate), shown
 ' (not modal: its Load runs), its controls set and its OK button clicked. The registry keys and
 ' the files beside the plug-in that a test touches are put back afterwards.

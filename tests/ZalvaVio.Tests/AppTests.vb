@@ -2,7 +2,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Runtime
 Imports ZalvaVio
 
-''' <summary>The plug-in's start (issue 17): AppCommands' commands and lisp functions found by name from the runner, as the host finds them.</summary>
+''' <summary>The plug-in's start: AppCommands' commands and lisp functions found by name from the runner, as the host finds them.</summary>
 Public Class AppTests
   Private Const GatMsg As String = "DS> No ZalvaVio licence found"
 

@@ -3,7 +3,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Block and attribute jobs (issue 6), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Block and attribute jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class BlkTests
   Implements IDisposable
 

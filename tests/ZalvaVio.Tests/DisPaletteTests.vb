@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports Bricscad.Windows
 Imports ZalvaVio
 
-''' <summary>The floating palettes (issue 16, DisFlt*), each built as its command body builds it (a palette set holding the
+''' <summary>The floating palettes (DisFlt*), each built as its command body builds it (a palette set holding the
 ''' control, shown) and worked through the control's own handlers, behind the licence gate.</summary>
 Public Class DisPaletteTests
 

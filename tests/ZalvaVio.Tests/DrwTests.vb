@@ -1,4 +1,4 @@
-' Issue 13, the drawing aids (Drw*, Hat*, Dim*): each job run as AppCommands runs it, behind the
+' The drawing aids (Drw*, Hat*, Dim*): each job run as AppCommands runs it, behind the
 ' licence gate, on the test drawing with the objects each needs; dialogs made under Xvfb and their
 ' handlers called as a click calls them.
 Imports System.Reflection

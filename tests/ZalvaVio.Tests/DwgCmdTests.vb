@@ -1,4 +1,4 @@
-' Issue 8: the DwgCmdUtils jobs that ask for a folder or a file (backup folder, drawing collections,
+' The DwgCmdUtils jobs that ask for a folder or a file (backup folder, drawing collections,
 ' backups and recovery, drawing properties), behind the licence gate. Mono's own dialogs are
 ' answered by a timer of the test's thread, as typing a name and pressing the button does.
 Imports System.Reflection

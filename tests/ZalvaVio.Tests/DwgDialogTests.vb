@@ -1,4 +1,4 @@
-' Issue 9, the drawing dialogs: each dialog is made as its command makes it (behind the licence
+' The drawing dialogs: each dialog is made as its command makes it (behind the licence
 ' gate), its controls set and its button handlers called as a click calls them. A file picked in
 ' a modal file dialog is given to the form as that pick leaves it (its side drawing and list).
 Imports System.Reflection

@@ -5,7 +5,7 @@ Imports Teigha.Geometry
 Imports Bricscad.ApplicationServices
 Imports ZalvaVio
 
-''' <summary>Drawing batch processing jobs (issue 8): DwgProcess, DwgCmdUtils, DwgSaveClose, DwgPurgeBak, behind the licence gate.</summary>
+''' <summary>Drawing batch processing jobs: DwgProcess, DwgCmdUtils, DwgSaveClose, DwgPurgeBak, behind the licence gate.</summary>
 Public Class DwgProcessTests
   Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath(), "a8tests")
 

@@ -5,7 +5,7 @@ Imports Teigha.Geometry
 Imports ZalvaVio
 
 ''' <summary>
-''' More image jobs (issue 10), the PDF pages import (issue 11) and the drawing catalog (issue 9),
+''' More image jobs, the PDF pages import and the drawing catalog,
 ''' each run as AppCommands runs it, behind the licence gate. System.Drawing is reached late-bound.
 ''' </summary>
 Public Class ImgMoreTests

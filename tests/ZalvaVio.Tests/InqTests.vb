@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports ZalvaVio
 
-''' <summary>Inquiry, display and general jobs (issue 16), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Inquiry, display and general jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class InqTests
 
   ''' <summary>InqAreTwo: two corners give the box's size and area; Esc at the first corner ends quietly.</summary>

@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports Teigha.DatabaseServices
 Imports ZalvaVio
 
-''' <summary>The layer state compare, layer manager and layout underlay dialogs (issue 15), as AppCommands opens them.</summary>
+''' <summary>The layer state compare, layer manager and layout underlay dialogs, as AppCommands opens them.</summary>
 Public Class LayMoreTests
   ''' <summary>A drawing whose line and circle are on layer "Walls".</summary>
   Private Shared Function WallsDrawing() As Drawing

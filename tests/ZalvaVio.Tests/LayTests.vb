@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Teigha.DatabaseServices
 Imports ZalvaVio
 
-''' <summary>Layer, layout, line type and xref jobs (issue 15), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Layer, layout, line type and xref jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class LayTests
   ''' <summary>The test drawing with the line and circle on layer "Walls", the text on "0".</summary>
   Private Class LayDrawing

@@ -1,7 +1,7 @@
 Imports ZalvaVio
 
 Public Class LicenceTests
-  ''' <summary>Job 3: with no zalvavio.lic beside the plug-in the gate refuses and says so.</summary>
+  ''' <summary>With no zalvavio.lic beside the plug-in the gate refuses and says so.</summary>
   <Fact>
   Public Sub GateRefusesWithoutLicence()
     Dim Dwg As New Drawing

@@ -3,7 +3,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>The mesh jobs (issue 14: MesCmdUtils), each run as AppCommands runs it, behind the licence gate; mesh files are written here.</summary>
+''' <summary>The mesh jobs (MesCmdUtils), each run as AppCommands runs it, behind the licence gate; mesh files are written here.</summary>
 Public Class MesTests
   ''' <summary>The test drawing (a line, a circle and a text) with a mesh of one four-sided face: (0,0,0) (10,0,0) (10,10,10) (0,10,10).</summary>
   Private Class MeshDrawing

@@ -3,7 +3,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Path, polyline, surface, solid and mesh jobs (issue 14), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Path, polyline, surface, solid and mesh jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class PathTests
   ''' <summary>A dialog's control by its name; the designer keeps them Friend.</summary>
   Private Shared Function Ctl(Of T)(Frm As Form, Name As String) As T

@@ -2,7 +2,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Polyline jobs whose module (PolyCmdUtils) no part held, each run as AppCommands runs it.</summary>
+''' <summary>Polyline jobs (PolyCmdUtils), each run as AppCommands runs it.</summary>
 Public Class PolyTests
   ''' <summary>The test drawing with an open square whose last vertex lies on the first, and a polyline (0,0)-(10,0)-(10,10).</summary>
   Private Class PolyDrawing

@@ -3,7 +3,7 @@ Imports Teigha.Geometry
 
 Public Class RunnerTests
 
-  ''' <summary>Job 1: the plug-in starts (AppStartup.Initialize) in a new drawing and in an opened drawing file.</summary>
+  ''' <summary>The plug-in starts (AppStartup.Initialize) in a new drawing and in an opened drawing file.</summary>
   <Fact>
   Public Sub PluginStartsInNewAndOpenedDrawing()
     Dim Dwg As New Drawing
@@ -17,7 +17,7 @@ Public Class RunnerTests
     File.Delete(InFil)
   End Sub
 
-  ''' <summary>Job 1 (host part): the runner loads the plug-in into an opened drawing file, runs a command by name and saves.</summary>
+  ''' <summary>The runner loads the plug-in into an opened drawing file, runs a command by name and saves.</summary>
   <Fact>
   Public Sub RunnerOpensRunsAndSaves()
     Dim Dwg As New Drawing
@@ -35,7 +35,7 @@ Public Class RunnerTests
     File.Delete(InFil) : File.Delete(OutFil)
   End Sub
 
-  ''' <summary>Issue 21: the README's start (the runner from its own build folder on 007's ZalvaVio.dll) opens AboutZalvaVio's dialog with the version (read from the screen's window names).</summary>
+  ''' <summary>The README's start (the runner from its own build folder on 007's ZalvaVio.dll) opens AboutZalvaVio's dialog with the version (read from the screen's window names).</summary>
   <Fact>
   Public Sub ReadmeStartOpensAbout()
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "AppCuiWrn", True) 'the one-time notice is a modal box

@@ -7,7 +7,7 @@ Public Class ScaleXYZTests
     Assert.True(Expected.DistanceTo(Actual) < 0.000001, "expected " & Expected.ToString & " got " & Actual.ToString)
   End Sub
 
-  ''' <summary>Job 2: each object is scaled about the base point by X, Y and Z; the factors become the next defaults.</summary>
+  ''' <summary>Each object is scaled about the base point by X, Y and Z; the factors become the next defaults.</summary>
   <Fact>
   Public Sub ScalesEachObjectAboutBaseAndKeepsFactors()
     Dim Dwg As New Drawing

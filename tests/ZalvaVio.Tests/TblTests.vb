@@ -3,7 +3,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Table and conversion jobs (issue 7), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Table and conversion jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class TblTests
   ''' <summary>The test drawing (a line, a circle, the text "ABC") with the "Standard" table style and a parts table: title, header, three rows.</summary>
   Private Class TblDrawing
