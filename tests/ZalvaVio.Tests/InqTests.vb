@@ -69,7 +69,7 @@ Public Class InqTests
       Dim Ra As New RegAppTableRecord With {.Name = "ZVTEST"}
       At.Add(Ra) : Tr.AddNewlyCreatedDBObject(Ra, True)
       Dim L As Entity = Tr.GetObject(D.LineId, OpenMode.ForWrite)
-      L.XData = New ResultBuffer(New TypedValue(1001, "ZVTEST"), New TypedValue(1000, "x"))
+      L.XData = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, "ZVTEST"), New TypedValue(DxfCode.ExtendedDataAsciiString, "x"))
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(D.LineId.Handle.ToString & " " & D.CircleId.Handle.ToString & vbLf, Sub() MiscCmdUtils.AppIdList())
@@ -647,7 +647,7 @@ Public Class InqTests
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
       Dim Ra As New RegAppTableRecord With {.Name = Name}
       At.Add(Ra) : Tr.AddNewlyCreatedDBObject(Ra, True)
-      If Used Then CType(Tr.GetObject(D.CircleId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(1001, Name), New TypedValue(1000, "x"))
+      If Used Then CType(Tr.GetObject(D.CircleId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, Name), New TypedValue(DxfCode.ExtendedDataAsciiString, "x"))
       Tr.Commit()
     End Using
   End Sub

@@ -253,7 +253,7 @@ Public Class ObjMoreTests
       CType(Tr.GetObject(Dwg.CircleId, OpenMode.ForWrite), Circle).Normal = -Vector3d.ZAxis
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
       TiltId = Ms.AppendEntity(New Circle(New Point3d(0, 0, 0), Vector3d.XAxis, 1))
-      CType(Tr.GetObject(TiltId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(1001, "ACAD"), New TypedValue(1000, "x"))
+      CType(Tr.GetObject(TiltId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, "ACAD"), New TypedValue(DxfCode.ExtendedDataAsciiString, "x"))
       ArcId = Ms.AppendEntity(New Arc(New Point3d(10, 10, 0), 5, 0, Math.PI / 2) With {.Normal = -Vector3d.ZAxis})
       Dim Pl As New Polyline With {.Normal = -Vector3d.ZAxis, .Elevation = 5}
       Pl.AddVertexAt(0, New Point2d(1, 2), 0.5, 0, 0) : Pl.AddVertexAt(1, New Point2d(3, 2), 0, 0, 0)
