@@ -404,8 +404,7 @@ Public Class AnnTests
     Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
     Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
     ' One entry a line, joined by CRLF (none after the last), as HandlePaste splits them.
-    Dim Nl As String = vbCrLf
-    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & Nl & "ABC" & Nl & "*" & Dwg.MtextId.Handle.Value & "*" & Nl & "two Words",
+    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "ABC" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "two Words",
                  System.Windows.Forms.Clipboard.GetText)
     Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
     Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
@@ -852,13 +851,13 @@ Public Class AnnTests
     Using Host As New System.Windows.Forms.Form, Pal As New FldQuickCustom
       Host.Controls.Add(Pal)
       Host.Show()
-      CType(Member(Pal, "GrdRef"), Object).PerformClick()
+      Member(Pal, "GrdRef").PerformClick()
       Dim Grd As System.Windows.Forms.DataGridView = Member(Pal, "WrkGrd")
       Grd.CurrentCell = Grd.Rows(0).Cells(0)
-      CType(Member(Pal, "FldFmt"), Object).SelectedIndex = 1
+      Member(Pal, "FldFmt").SelectedIndex = 1
       Ctl(Pal, "PreStr").Text = "For: "
       Ctl(Pal, "SufStr").Text = ""
-      Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, Sub() CType(Member(Pal, "Accept"), Object).PerformClick())
+      Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, Sub() Member(Pal, "Accept").PerformClick())
     End Using
     Assert.Equal("For: ACME WORKS", Dwg.TextOf(Dwg.MtextId))
     Assert.True(Dwg.Open(Of MText)(Dwg.MtextId).HasFields)

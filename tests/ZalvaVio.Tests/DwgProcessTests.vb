@@ -365,9 +365,8 @@ Public Class DwgProcessTests
   <Fact>
   Public Sub SetVarSetsDrawingSetting()
     Dim Fil As String = DwgFile("setvar")
-    Dim Out As String = Nothing
     Dim Frm As DwgProcess = Nothing
-    Out = Drawing.Feed("", Sub() Frm = RunProcess("SetVar", {Fil}, Sub(F)
+    Dim Out As String = Drawing.Feed("", Sub() Frm = RunProcess("SetVar", {Fil}, Sub(F)
                                                                      Ctl(F, "VarGrd").Rows.Add("Insunits", "x")
                                                                      Ctl(F, "VarGrd").Rows.Add("Insunits", "4")
                                                                    End Sub))

@@ -648,7 +648,7 @@ Public Class LayTests
     End Using
     Dim Roof As LayerTableRecord = Dwg.Layer("Roof")
     Assert.True(Roof.IsLocked)
-    Assert.Equal(CShort(1), Roof.Color.ColorIndex)
+    Assert.Equal(1S, Roof.Color.ColorIndex)
     Assert.Equal("roof lines", Roof.Description)
     Assert.Equal(CByte(127), Roof.Transparency.Alpha)
   End Sub
