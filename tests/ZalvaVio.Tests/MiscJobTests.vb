@@ -2,8 +2,8 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Leftover jobs of the area issues, each run as AppCommands runs it, behind the licence gate.</summary>
-Public Class GapTests
+''' <summary>Jobs of several areas (fields, path vertex tags, table export, drawing sets and lock files, point import, SVG export), each run as AppCommands runs it, behind the licence gate.</summary>
+Public Class MiscJobTests
 
   ''' <summary>AnnFldDel: the fields of the picked text, multiline text and table cell become their values as plain text.</summary>
   <Fact>

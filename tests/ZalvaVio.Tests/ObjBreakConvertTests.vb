@@ -2,7 +2,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-Public Class ObjMore2Tests
+Public Class ObjBreakConvertTests
   Private Shared Function Ents(Of T As Entity)(Dwg As Drawing) As List(Of T)
     Dim Lst As New List(Of T)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction

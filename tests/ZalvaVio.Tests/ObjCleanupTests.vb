@@ -2,7 +2,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-Public Class Obj3Tests
+Public Class ObjCleanupTests
 
   Private Shared Function Erased(Dwg As Drawing, Id As ObjectId) As Boolean
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction

@@ -5,7 +5,7 @@ Imports Teigha.Geometry
 Imports ZalvaVio
 
 ''' <summary>ObjModFlt (ObjCmdUtils.Flatten) and ObjPrpGrd (the property grid dialog), as AppCommands runs them.</summary>
-Public Class Obj5Tests
+Public Class ObjFlattenPropGridTests
   Private Shared Function Ctl(Of T)(Frm As Object, Name As String) As T
     Return CType(Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
   End Function
