@@ -321,7 +321,7 @@ Public Class AnnTests
   <Fact>
   Public Sub ExtLinkWritesAndLinksFile()
     Dim Dwg As New AnnDrawing
-    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5link.txt")
+    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "zalvavio-tests-textlinks")), "link.txt")
     File.Delete(FilNam)
     Try
       Drawing.WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
@@ -338,7 +338,7 @@ Public Class AnnTests
   <Fact>
   Public Sub ExtPlacePlacesLinkedText()
     Dim Dwg As New AnnDrawing
-    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5place.txt")
+    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "zalvavio-tests-textlinks")), "place.txt")
     File.WriteAllText(FilNam, "placed")
     Try
       Drawing.WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
@@ -358,10 +358,10 @@ Public Class AnnTests
   <Fact>
   Public Sub ExtChangeRepointsLink()
     Dim Dwg As New AnnDrawing
-    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5change.txt")
+    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "zalvavio-tests-textlinks")), "change.txt")
     File.WriteAllText(FilNam, "changed")
     Try
-      Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetDirectoryName(FilNam), "a5gone.txt"))
+      Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetDirectoryName(FilNam), "gone.txt"))
       Drawing.WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("changed", Dwg.TextOf(Lnk))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing

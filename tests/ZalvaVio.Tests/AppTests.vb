@@ -110,7 +110,7 @@ Public Class AppTests
   <Fact>
   Public Sub GetFilemListsPickedFiles()
     ' A folder of its own: Mono's file dialog is slow (X11 BadAlloc) in a crowded one such as /tmp, and opens in the last one used.
-    Dim PckDir As String = Path.Combine(Path.GetTempPath, "c5pick"), PckFil As String = Path.Combine(PckDir, "c5pick.dwg")
+    Dim PckDir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-getfilem"), PckFil As String = Path.Combine(PckDir, "picked.dwg")
     Directory.CreateDirectory(PckDir)
     File.WriteAllText(PckFil, "")
     Dim Res As Object = Nothing

@@ -10,7 +10,7 @@ Public Class BlkTests
   ''' <summary>The scratch folders of the test, removed when it ends (a file dialog lists the folder it last showed).</summary>
   Private ReadOnly Scratches As New List(Of String)
   Private Function Scratch() As String
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6" & Guid.NewGuid.ToString("N").Substring(0, 8))
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-blocks-" & Guid.NewGuid.ToString("N").Substring(0, 8))
     IO.Directory.CreateDirectory(Dir)
     Scratches.Add(Dir)
     Return Dir

@@ -104,7 +104,7 @@ Public Class DrwTests
       Tr.Commit()
     End Using
     Dim OldDir As String = Environment.CurrentDirectory
-    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a13pat" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
+    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-pattern-" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
     Environment.CurrentDirectory = Dir
     Try
       Dim Out As String = Drawing.Feed("a/b" & vbLf, AddressOf HatchCmdUtils.MakePattern)

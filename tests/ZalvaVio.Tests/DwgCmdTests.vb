@@ -10,7 +10,7 @@ Imports Document = Bricscad.ApplicationServices.Document
 Imports ZalvaVio
 
 Public Class DwgCmdTests
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "d3tests")
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-dwgcmd")
 
   Shared Sub New()
     If Directory.Exists(WrkDir) Then Directory.Delete(WrkDir, True)

@@ -23,7 +23,7 @@ Public Class DwgDialogTests
     Frm.GetType.GetMethod(Handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, If(Args, {Frm, EventArgs.Empty}))
   End Sub
   Private Shared Function Temp(Name As String) As String
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a9tests")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-dwgdialog")
     Directory.CreateDirectory(Dir)
     Return Path.Combine(Dir, Name)
   End Function

@@ -19,7 +19,7 @@ Public Class DwgMoreTests
   <Fact>
   Public Sub EduScanFindsNoFlag()
     Dim Dwg As New Drawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "b9edu")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-eduscan")
     If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
     Directory.CreateDirectory(Dir)
     For Each Nam As String In {"one.dwg", "two.dwg"}

@@ -7,7 +7,7 @@ Imports ZalvaVio
 
 ''' <summary>Drawing batch processing jobs: DwgProcess, DwgCmdUtils, DwgSaveClose, DwgPurgeBak, behind the licence gate.</summary>
 Public Class DwgProcessTests
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath(), "a8tests")
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath(), "zalvavio-tests-dwgprocess")
 
   Shared Sub New()
     If Directory.Exists(WrkDir) Then Directory.Delete(WrkDir, True)

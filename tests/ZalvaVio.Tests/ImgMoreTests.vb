@@ -10,7 +10,7 @@ Imports ZalvaVio
 ''' </summary>
 Public Class ImgMoreTests
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "d6img")).FullName
+  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-imgmore")).FullName
 
   ''' <summary>A fresh folder of the test folder.</summary>
   Private Shared Function NewDir(Name As String) As String

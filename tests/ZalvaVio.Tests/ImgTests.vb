@@ -11,7 +11,7 @@ Public Class ImgTests
 
   ''' <summary>A small PNG file of the pixels given, one string per row: R red, B blue, others white.</summary>
   Private Shared Function ImageFile(ParamArray Rows() As String) As String
-    Return Drawing.PngFile(Path.Combine(Path.GetTempPath, "a10img" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".png"), Rows)
+    Return Drawing.PngFile(Path.Combine(Path.GetTempPath, "zalvavio-tests-image-" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".png"), Rows)
   End Function
 
   Private Shared Function BlockRefs(Dwg As Drawing, BlkNam As String) As List(Of BlockReference)
@@ -328,7 +328,7 @@ Public Class ImgTests
   <Fact>
   Public Sub AttachPlacesPicture()
     Dim Dwg As New Drawing
-    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a10att" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
+    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-attach-" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
     Drawing.PngFile(Path.Combine(Dir, "pic.png"), "RRB", "RRW")
     Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), 3, 2)
     Bmp.Save(Path.Combine(Dir, "pic.jpg"), Type.GetType("System.Drawing.Imaging.ImageFormat" & Drw).GetProperty("Jpeg").GetValue(Nothing)) ' Mono writes no resolution in it
@@ -484,7 +484,7 @@ Public Class ImgTests
   Public Sub EditorOpensPickedPictureAndDraws()
     Dim Img = ImageDrawing(ImageFile(Enumerable.Repeat(New String("W"c, 100), 400).ToArray), New Point3d(0, 0, 0))
     ' Rows RRB and RRW (red, blue, white) of a palette of red, blue, white and black.
-    Dim GifFil As String = Path.Combine(Path.GetTempPath, "a10img" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".gif")
+    Dim GifFil As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-image-" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".gif")
     File.WriteAllBytes(GifFil, System.Convert.FromBase64String("R0lGODlhAwACAIEAAP8AAAAA/////wAAACwAAAAAAwACAAACBQTBEARVADs="))
     Dim GifImg As ObjectId = AddImage(Img.Key, GifFil, New Point3d(100, 0, 0))
     Drawing.Feed(Img.Value(0).Handle.ToString & vbLf & GifImg.Handle.ToString & vbLf, Sub() Drawing.WithDialog(Sub() Bricscad.ApplicationServices.Application.ShowModalDialog(Drawing.Dialog("ImgEditor")), Sub(Dlg)

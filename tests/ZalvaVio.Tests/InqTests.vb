@@ -117,7 +117,7 @@ Public Class InqTests
   <Fact>
   Public Sub PntExportWritesTemplate()
     Dim D As New Drawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16pnt.csv")
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-pointexport.csv")
     Using F As New PntExport
       ' The pick shows the form again, which loads it (its saved settings) the first time.
       Drawing.Feed(D.LineId.Handle.ToString & vbLf, Sub() Fire(F, "SelObj_Click"))
@@ -417,7 +417,7 @@ Public Class InqTests
   <Fact>
   Public Sub LoadFileDataReadsCgmPolyline()
     Dim D As New Drawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16.cgm")
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-graphic.cgm")
     Dim Byts As New List(Of Byte)
     Dim Wrd As Action(Of Integer) = Sub(W) Byts.AddRange({CByte((W >> 8) And 255), CByte(W And 255)})
     Dim Int As Action(Of Integer) = Sub(V) Byts.AddRange(BitConverter.GetBytes(V).Reverse)
@@ -540,8 +540,8 @@ Public Class InqTests
   <Fact>
   Public Sub PstCompListsDifferences()
     Dim D As New Drawing
-    Dim One As String = PlotTable("a16one.ctb", "description=""one""" & vbLf & "scale_factor=1.0")
-    Dim Two As String = PlotTable("a16two.ctb", "description=""one""" & vbLf & "scale_factor=2.0")
+    Dim One As String = PlotTable("zalvavio-tests-styles1.ctb", "description=""one""" & vbLf & "scale_factor=1.0")
+    Dim Two As String = PlotTable("zalvavio-tests-styles2.ctb", "description=""one""" & vbLf & "scale_factor=2.0")
     Using F As New InqPstComp
       Assert.Contains("DS> Select Two Plot Style Tables", Drawing.Feed("", Sub() Fire(F, "Compare_Click")))
       Fld(Of TextBox)(F, "FilNm1").Text = One

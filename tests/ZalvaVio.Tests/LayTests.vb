@@ -158,7 +158,7 @@ Public Class LayTests
   <Fact>
   Public Sub XrfDetMul_DetachesXrefsFromListedDrawings()
     Dim Dwg As New Drawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15tests")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-xrefs")
     Directory.CreateDirectory(Dir)
     Dim XrfFil As String = Path.Combine(Dir, "base.dwg"), HstFil As String = Path.Combine(Dir, "host.dwg")
     Using Db As New Database(True, True)
@@ -296,7 +296,7 @@ Public Class LayTests
   <Fact>
   Public Sub XrfPthTyp_MakesXrefPathsRelative()
     Dim Dwg As New LayDrawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15tests")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-xrefs")
     Directory.CreateDirectory(Dir)
     Dim Ids As ObjectId() = AddXrefs(Dwg, Path.Combine(Dir, "xr", "base.dwg"), "old.dwg")
     Assert.Contains("Saved First", Drawing.Feed("Relative" & vbLf, AddressOf XrefCmdUtils.ChangePathType))
@@ -456,7 +456,7 @@ Public Class LayTests
   <Fact>
   Public Sub XrfOpnDwg_QueuesTickedXrefsFound()
     Dim Dwg As New LayDrawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15tests")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-xrefs")
     Directory.CreateDirectory(Dir)
     File.WriteAllText(Path.Combine(Dir, "base.dwg"), "")
     Dwg.Doc.Database.SaveAs(Path.Combine(Dir, "open.dwg"), DwgVersion.Current)
@@ -474,7 +474,7 @@ Public Class LayTests
 
   <Fact>
   Public Sub XrfRevRef_FindsDrawingsAttachingThisOne()
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15rev")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-xrefreverse")
     If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
     Directory.CreateDirectory(Dir)
     Dim Dwg As New LayDrawing
@@ -537,7 +537,7 @@ Public Class LayTests
   <Fact>
   Public Sub XrfAttMul_AttachesXrefToListedDrawings()
     Dim Dwg As New LayDrawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15att")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-xrefattach")
     Directory.CreateDirectory(Dir)
     Dim XrfFil As String = Path.Combine(Dir, "site.dwg"), TgtFil As String = Path.Combine(Dir, "sheet.dwg")
     Using Db As New Database(True, True)
@@ -572,7 +572,7 @@ Public Class LayTests
   <Fact>
   Public Sub XrfDwgMan_UnloadsAndReloadsTickedXrefs()
     Dim Dwg As New LayDrawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a15man")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-xrefmanager")
     Directory.CreateDirectory(Dir)
     Dim XrfFil As String = Path.Combine(Dir, "site.dwg")
     Using Db As New Database(True, True)

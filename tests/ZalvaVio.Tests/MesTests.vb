@@ -33,7 +33,7 @@ Public Class MesTests
   End Function
 
   Private Shared Function Temp(Name As String) As String
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "c3tests")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-mesh")
     Directory.CreateDirectory(Dir)
     Dim FilNam As String = Path.Combine(Dir, Name)
     If File.Exists(FilNam) Then File.Delete(FilNam)

@@ -68,7 +68,7 @@ Public Class MiscJobTests
   End Sub
 
   ''' <summary>The folder of this class's drawing files, and an empty drawing file in it.</summary>
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "c8gap")
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-miscjobs")
   Private Shared Function DwgFile(Name As String) As String
     Directory.CreateDirectory(WrkDir)
     Dim Fil As String = Path.Combine(WrkDir, Name & ".dwg")

@@ -149,7 +149,7 @@ Public Class PaletteTests
     Dim Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
     Dim Files As New List(Of String)
     For Each Nam As String In {"plan", "site"}
-      Files.Add(Path.Combine(Path.GetTempPath, "d1" & Nam & Guid.NewGuid.ToString("N").Substring(0, 6) & ".png"))
+      Files.Add(Path.Combine(Path.GetTempPath, "zalvavio-tests-imagelink-" & Nam & Guid.NewGuid.ToString("N").Substring(0, 6) & ".png"))
       Using Bmp As IDisposable = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), 4, 3)
         CObj(Bmp).Save(Files.Last)
       End Using
@@ -177,7 +177,7 @@ Public Class PaletteTests
   <Fact>
   Public Sub HistoryReopensClosedDrawing()
     Dim Dwg As New Drawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "d1hist" & Guid.NewGuid.ToString("N").Substring(0, 6) & ".dwg")
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-history-" & Guid.NewGuid.ToString("N").Substring(0, 6) & ".dwg")
     Dwg.Doc.Database.SaveAs(FilNam, DwgVersion.Current)
     InPalette(Of DwgHistory)("DwgHistory", Sub(Pal)
                                              Dim Lst As System.Windows.Forms.ListBox = Member(Pal, "HisLst")

@@ -12,7 +12,7 @@ Imports ZalvaVio
 ''' Test PDFs are written here in plain PDF (Helvetica text, stroked and filled paths, RGB images).
 ''' </summary>
 Public Class PdfTests
-  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "a11pdf")).FullName
+  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-pdf")).FullName
 
   ''' <summary>A PDF of US-letter pages (612 x 792) with the content streams given; Images are square RGB images /Im1, /Im2 ... of the sizes given, on every page.</summary>
   Private Shared Function MakePdf(Name As String, Pages As String(), Optional Images As Integer() = Nothing) As String

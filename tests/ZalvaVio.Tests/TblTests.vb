@@ -139,7 +139,7 @@ Public Class TblTests
   Public Sub CreateNewSendsGridToTable()
     Dim Dwg As New TblDrawing
     Dim Frm As Object = NewForm("TblCreateNew")
-    Dim CsvFil As String = Path.Combine(FilDir, "a7grid.csv")
+    Dim CsvFil As String = Path.Combine(FilDir, "grid.csv")
     File.Delete(CsvFil)
     Try
       Raise(Frm, "MainForm_Load")
@@ -446,12 +446,12 @@ Public Class TblTests
   End Sub
 
   ''' <summary>The folder of the test files: the file dialogs open there, so they read no other files.</summary>
-  Private Shared ReadOnly FilDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "ZalvaVioA7")).FullName
+  Private Shared ReadOnly FilDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-tables")).FullName
   ''' <summary>TblExpFil: the picked table's cells are written to the file chosen (comma separated).</summary>
   <Fact>
   Public Sub ExportFileWritesCells()
     Dim Dwg As New TblDrawing
-    Dim FilNam As String = Path.Combine(FilDir, "a7export.csv")
+    Dim FilNam As String = Path.Combine(FilDir, "export.csv")
     File.Delete(FilNam)
     Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(Dwg.TableId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.File)))
     Dim Txt As String = File.ReadAllText(FilNam)
@@ -464,7 +464,7 @@ Public Class TblTests
   <Fact>
   Public Sub ImportFileMakesTable()
     Dim Dwg As New TblDrawing
-    Dim FilNam As String = Path.Combine(FilDir, "a7import.csv")
+    Dim FilNam As String = Path.Combine(FilDir, "import.csv")
     File.WriteAllText(FilNam, "Name,Qty" & vbCrLf & "Bolt,12" & vbCrLf & "Nut,3" & vbCrLf)
     Dim Out As String = ""
     Drawing.AnswerFiles({FilNam}, Sub() Out = Drawing.Feed("0,-30" & vbLf, Sub() TblCmdUtils.ImportFrom(TblCmdUtils.TblPrcFmt.File)))
@@ -479,7 +479,7 @@ Public Class TblTests
   <Fact>
   Public Sub InsertImageFillsCell()
     Dim Dwg As New TblDrawing
-    Dim FilNam As String = Path.Combine(FilDir, "a7logo.png")
+    Dim FilNam As String = Path.Combine(FilDir, "logo.png")
     Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap, System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"), 4, 4)
     Bmp.Save(FilNam)
     Bmp.Dispose()
@@ -510,7 +510,7 @@ Public Class TblTests
   <Fact>
   Public Sub ImportExcelMakesTable()
     Dim Dwg As New TblDrawing
-    Dim FilNam As String = Path.Combine(FilDir, "a7import.xlsx")
+    Dim FilNam As String = Path.Combine(FilDir, "import.xlsx")
     Using Wbk As New ClosedXML.Excel.XLWorkbook
       Dim Sht = Wbk.Worksheets.Add("Parts")
       Sht.Cell(1, 1).Value = "Name" : Sht.Cell(1, 2).Value = "Qty"
