@@ -425,7 +425,7 @@ Public Class InqTests
     Wrd(2 << 5)
     File.WriteAllBytes(FilNam, Byts.ToArray)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
-      Dim Blk As New BlockTableRecord With {.Name = "A16CGM"}
+      Dim Blk As New BlockTableRecord With {.Name = "IMPORTED"}
       CType(Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk)
       Tr.AddNewlyCreatedDBObject(Blk, True)
       Assert.True(LoadFileData(Blk, FilNam))
@@ -617,7 +617,7 @@ Public Class InqTests
   <Fact>
   Public Sub LoadFileDataReadsShapePoints()
     Dim D As New Drawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16pts.shp")
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-shapepoints.shp")
     Using Bw As New BinaryWriter(File.Create(FilNam))
       Dim Big As Action(Of Integer) = Sub(V) Bw.Write(BitConverter.GetBytes(V).Reverse.ToArray)
       Big(9994)
@@ -633,7 +633,7 @@ Public Class InqTests
       Assert.True(LoadFileData(Ms, FilNam))
       Dim Pts As List(Of DBPoint) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of DBPoint).ToList
       Assert.Equal({New Point3d(1, 2, 0), New Point3d(3, 4, 0)}, Pts.Select(Function(P) P.Position).ToArray)
-      Assert.All(Pts, Sub(P) Assert.Equal("a16pts", P.Layer))
+      Assert.All(Pts, Sub(P) Assert.Equal("zalvavio-tests-shapepoints", P.Layer))
     End Using
   End Sub
 
