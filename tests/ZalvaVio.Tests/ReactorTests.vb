@@ -10,11 +10,11 @@ Imports CadHost
 
 ''' <summary>Commands of the tests, loaded into the host as a plug-in's are, for the reactors to watch.</summary>
 Public Class ReactorCommands
-  <CommandMethod("C7PROBE")>
+  <CommandMethod("TESTPROBE")>
   Public Shared Sub Probe()
     SupExtEditor.ActEdt.WriteMessage(vbLf & "CLAYER=" & CStr(Application.GetSystemVariable("CLAYER")) & vbLf)
   End Sub
-  <CommandMethod("C7SOLID")>
+  <CommandMethod("TESTSOLID")>
   Public Shared Sub AddSolid()
     Dim Db As Database = SupExtEditor.ActDoc.Database
     Using Tr As Transaction = Db.TransactionManager.StartTransaction
@@ -25,11 +25,11 @@ Public Class ReactorCommands
       Tr.Commit()
     End Using
   End Sub
-  <CommandMethod("C7POINT")>
+  <CommandMethod("TESTPOINT")>
   Public Shared Sub PickPoint()
     SupExtEditor.ActEdt.GetPoint("Point: ")
   End Sub
-  <CommandMethod("C7SAVE")>
+  <CommandMethod("TESTSAVE")>
   Public Shared Sub SaveDrawing()
     SupExtEditor.Save(SupExtEditor.ActEdt, SupExtEditor.ActDoc.Name)
   End Sub
@@ -104,10 +104,10 @@ Public Class ReactorTests
   ''' <summary>Command layers: the layer that CmdLayer.dat names for a command is current while it runs, the old one after.</summary>
   <Fact>
   Public Sub CommandLayerIsCurrentWhileTheCommandRuns()
-    DataFile("CmdLayer.dat", "C7PRO*¦CMDLAY" & vbCrLf)
+    DataFile("CmdLayer.dat", "TESTPRO*¦CMDLAY" & vbCrLf)
     Assert.Contains("DS> Command Layers Reactors Initializing", Start("ReaCmdLay"))
     Dim Dwg As New Drawing
-    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("C7PROBE"))
+    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("TESTPROBE"))
     Assert.Contains("CLAYER=CMDLAY", Out)
     Assert.Equal("0", Application.GetSystemVariable("CLAYER"))
   End Sub
@@ -139,7 +139,7 @@ Public Class ReactorTests
   Public Sub SavingLogsTheModification()
     Dim Doc As Document = Application.DocumentManager.Open(SavedFile(New Drawing))
     Start("ReaLogMod")
-    Drawing.Feed("", Sub() Host.Execute("C7SAVE"))
+    Drawing.Feed("", Sub() Host.Execute("TESTSAVE"))
     Dim Db As New Database(False, True)
     Db.ReadDwgFile(Doc.Name, FileShare.Read, True, "")
     Dim Props As IDictionary = New DatabaseSummaryInfoBuilder(Db.SummaryInfo).CustomPropertyTable
@@ -156,10 +156,10 @@ Public Class ReactorTests
     Start("ReaSavDwg")
     Dim Doc As Document = Application.DocumentManager.Open(Fil)
     File.Delete(Doc.Name)
-    Drawing.Feed("", Sub() Host.Execute("C7PROBE"))
-    Drawing.Feed("", Sub() Host.Execute("C7PROBE"))
+    Drawing.Feed("", Sub() Host.Execute("TESTPROBE"))
+    Drawing.Feed("", Sub() Host.Execute("TESTPROBE"))
     Assert.False(File.Exists(Doc.Name))
-    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("C7PROBE"))
+    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("TESTPROBE"))
     Assert.Contains("DS> Command Count Reached, Drawing Saved !!!", Out)
     Assert.True(File.Exists(Doc.Name))
     File.Delete(Doc.Name)
@@ -175,7 +175,7 @@ Public Class ReactorTests
     End Using
     Dim Doc As Document = Application.DocumentManager.Open(SavedFile(Dwg))
     Start("ReaSavPur")
-    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("C7SAVE"))
+    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("TESTSAVE"))
     Assert.Contains("Deleting layer ""JUNK"".", Out)
     Using Tr As Transaction = Doc.Database.TransactionManager.StartTransaction
       Assert.False(CType(Tr.GetObject(Doc.Database.LayerTableId, OpenMode.ForRead), LayerTable).Has("JUNK"))
@@ -186,11 +186,11 @@ Public Class ReactorTests
   ''' <summary>Drawing variables: a new drawing takes the values of zalvavio.vsf.</summary>
   <Fact>
   Public Sub NewDrawingTakesTheVariablesFile()
-    DataFile("zalvavio.vsf", "USERS1¦C7VAR" & vbCrLf)
+    DataFile("zalvavio.vsf", "USERS1¦TESTVALUE" & vbCrLf)
     Start("LodVar", "ReaLogMod")
     Try
       Dim Dwg As New Drawing
-      Assert.Equal("C7VAR", Application.GetSystemVariable("USERS1"))
+      Assert.Equal("TESTVALUE", Application.GetSystemVariable("USERS1"))
     Finally
       Application.SetSystemVariable("USERS1", "")
     End Try
@@ -225,7 +225,7 @@ Public Class ReactorTests
     Start("ReaZomExt")
     Dim Dwg As New Drawing
     Dwg.Doc.Editor.SetCurrentView(New ViewTableRecord With {.CenterPoint = New Point2d(1000, 1000), .Height = 1, .Width = 1})
-    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("C7PROBE"))
+    Dim Out As String = Drawing.Feed("", Sub() Host.Execute("TESTPROBE"))
     Assert.Contains("Command: _.ZOOM _Extents", Out)
     Dim Vue As ViewTableRecord = Dwg.Doc.Editor.GetCurrentView
     Assert.InRange(Vue.CenterPoint.X, 0.0, 25.0)
@@ -237,7 +237,7 @@ Public Class ReactorTests
   Public Sub AddedSolidGoesUnderTheOthers()
     Start("ReaAutSnk", "ReaAutSol")
     Dim Dwg As New Drawing
-    Drawing.Feed("", Sub() Host.Execute("C7SOLID"))
+    Drawing.Feed("", Sub() Host.Execute("TESTSOLID"))
     Dim Db As Database = Dwg.Doc.Database
     Using Tr As Transaction = Db.TransactionManager.StartTransaction
       Dim Spc As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
@@ -254,7 +254,7 @@ Public Class ReactorTests
     Dim Fil As String = SavedFile(New Drawing)
     Start("ReaBlkDuo", "ReaBlkDus")
     Assert.Contains("DS> No Block Data Links in this Drawing !!!", Drawing.Feed("", Sub() Application.DocumentManager.Open(Fil)))
-    Assert.Contains("DS> No Block Data Links in this Drawing !!!", Drawing.Feed("", Sub() Host.Execute("C7SAVE")))
+    Assert.Contains("DS> No Block Data Links in this Drawing !!!", Drawing.Feed("", Sub() Host.Execute("TESTSAVE")))
     File.Delete(Fil)
   End Sub
 
@@ -264,7 +264,7 @@ Public Class ReactorTests
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "Hover", "HovIni", True)
     Assert.Contains("DS> Inquiry Hover Reactors Initializing", Start())
     Dim Dwg As New Drawing
-    Dim Out As String = Drawing.Feed("10,12" & vbLf, Sub() Host.Execute("C7POINT"))
+    Dim Out As String = Drawing.Feed("10,12" & vbLf, Sub() Host.Execute("TESTPOINT"))
     Assert.Contains("T: Circle" & vbNewLine & "C: 10.000,10.000" & vbNewLine & "R: 2.000", Out)
   End Sub
 End Class
