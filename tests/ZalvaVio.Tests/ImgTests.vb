@@ -3,8 +3,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-' The test project has no reference to System.Windows.Forms or System.Drawing: the dialogs, their
-' controls and bitmaps are reached late-bound (Option Strict Off).
+' The dialogs, their controls and bitmaps are mostly reached late-bound (Option Strict Off).
 Public Class ImgTests
   Private Const Drw As String = ", System.Drawing, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
