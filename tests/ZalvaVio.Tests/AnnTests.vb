@@ -2,7 +2,7 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Annotation, field and multiline text jobs (issue 5), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Annotation, field and multiline text jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class AnnTests
   ''' <summary>The test drawing (a line, a circle and the text "ABC") with a multiline text "two Words".</summary>
   Private Class AnnDrawing
@@ -321,7 +321,7 @@ Public Class AnnTests
   <Fact>
   Public Sub ExtLinkWritesAndLinksFile()
     Dim Dwg As New AnnDrawing
-    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5link.txt")
+    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "zalvavio-tests-textlinks")), "link.txt")
     File.Delete(FilNam)
     Try
       Drawing.WithDialog(Sub() Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtLink), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
@@ -338,7 +338,7 @@ Public Class AnnTests
   <Fact>
   Public Sub ExtPlacePlacesLinkedText()
     Dim Dwg As New AnnDrawing
-    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5place.txt")
+    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "zalvavio-tests-textlinks")), "place.txt")
     File.WriteAllText(FilNam, "placed")
     Try
       Drawing.WithDialog(Sub() Drawing.Feed("0,0" & vbLf & "3,4" & vbLf, AddressOf MtxCmdUtils.ExtPlace), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
@@ -358,10 +358,10 @@ Public Class AnnTests
   <Fact>
   Public Sub ExtChangeRepointsLink()
     Dim Dwg As New AnnDrawing
-    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "a5tests")), "a5change.txt")
+    Dim FilNam As String = Path.Combine(Drawing.DialogFolder(Path.Combine(Path.GetTempPath, "zalvavio-tests-textlinks")), "change.txt")
     File.WriteAllText(FilNam, "changed")
     Try
-      Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetDirectoryName(FilNam), "a5gone.txt"))
+      Dim Lnk As ObjectId = LinkedMtext(Dwg, Path.Combine(Path.GetDirectoryName(FilNam), "gone.txt"))
       Drawing.WithDialog(Sub() Drawing.Feed(Lnk.Handle.ToString & vbLf, AddressOf MtxCmdUtils.ExtChange), Sub(Dlg) AnswerFile(Dlg, FilNam), "DialogForm")
       Assert.Equal("changed", Dwg.TextOf(Lnk))
       Dim Flg() As Short = Nothing, Val() As Object = Nothing
@@ -404,8 +404,7 @@ Public Class AnnTests
     Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
     Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
     ' One entry a line, joined by CRLF (none after the last), as HandlePaste splits them.
-    Dim Nl As String = vbCrLf
-    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & Nl & "ABC" & Nl & "*" & Dwg.MtextId.Handle.Value & "*" & Nl & "two Words",
+    Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "ABC" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "two Words",
                  System.Windows.Forms.Clipboard.GetText)
     Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
     Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
@@ -852,13 +851,13 @@ Public Class AnnTests
     Using Host As New System.Windows.Forms.Form, Pal As New FldQuickCustom
       Host.Controls.Add(Pal)
       Host.Show()
-      CType(Member(Pal, "GrdRef"), Object).PerformClick()
+      Member(Pal, "GrdRef").PerformClick()
       Dim Grd As System.Windows.Forms.DataGridView = Member(Pal, "WrkGrd")
       Grd.CurrentCell = Grd.Rows(0).Cells(0)
-      CType(Member(Pal, "FldFmt"), Object).SelectedIndex = 1
+      Member(Pal, "FldFmt").SelectedIndex = 1
       Ctl(Pal, "PreStr").Text = "For: "
       Ctl(Pal, "SufStr").Text = ""
-      Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, Sub() CType(Member(Pal, "Accept"), Object).PerformClick())
+      Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf, Sub() Member(Pal, "Accept").PerformClick())
     End Using
     Assert.Equal("For: ACME WORKS", Dwg.TextOf(Dwg.MtextId))
     Assert.True(Dwg.Open(Of MText)(Dwg.MtextId).HasFields)

@@ -3,14 +3,14 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Block and attribute jobs (issue 6), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Block and attribute jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class BlkTests
   Implements IDisposable
 
   ''' <summary>The scratch folders of the test, removed when it ends (a file dialog lists the folder it last showed).</summary>
   Private ReadOnly Scratches As New List(Of String)
   Private Function Scratch() As String
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "a6" & Guid.NewGuid.ToString("N").Substring(0, 8))
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-blocks-" & Guid.NewGuid.ToString("N").Substring(0, 8))
     IO.Directory.CreateDirectory(Dir)
     Scratches.Add(Dir)
     Return Dir

@@ -5,12 +5,12 @@ Imports Teigha.Geometry
 Imports ZalvaVio
 
 ''' <summary>
-''' More image jobs (issue 10), the PDF pages import (issue 11) and the drawing catalog (issue 9),
+''' More image jobs, the PDF pages import and the drawing catalog,
 ''' each run as AppCommands runs it, behind the licence gate. System.Drawing is reached late-bound.
 ''' </summary>
 Public Class ImgMoreTests
   Private Const Any As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
-  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "d6img")).FullName
+  Private Shared ReadOnly WrkDir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-imgmore")).FullName
 
   ''' <summary>A fresh folder of the test folder.</summary>
   Private Shared Function NewDir(Name As String) As String

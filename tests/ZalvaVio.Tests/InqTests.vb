@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports ZalvaVio
 
-''' <summary>Inquiry, display and general jobs (issue 16), each run as AppCommands runs it, behind the licence gate.</summary>
+''' <summary>Inquiry, display and general jobs, each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class InqTests
 
   ''' <summary>InqAreTwo: two corners give the box's size and area; Esc at the first corner ends quietly.</summary>
@@ -69,7 +69,7 @@ Public Class InqTests
       Dim Ra As New RegAppTableRecord With {.Name = "ZVTEST"}
       At.Add(Ra) : Tr.AddNewlyCreatedDBObject(Ra, True)
       Dim L As Entity = Tr.GetObject(D.LineId, OpenMode.ForWrite)
-      L.XData = New ResultBuffer(New TypedValue(1001, "ZVTEST"), New TypedValue(1000, "x"))
+      L.XData = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, "ZVTEST"), New TypedValue(DxfCode.ExtendedDataAsciiString, "x"))
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(D.LineId.Handle.ToString & " " & D.CircleId.Handle.ToString & vbLf, Sub() MiscCmdUtils.AppIdList())
@@ -117,7 +117,7 @@ Public Class InqTests
   <Fact>
   Public Sub PntExportWritesTemplate()
     Dim D As New Drawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16pnt.csv")
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-pointexport.csv")
     Using F As New PntExport
       ' The pick shows the form again, which loads it (its saved settings) the first time.
       Drawing.Feed(D.LineId.Handle.ToString & vbLf, Sub() Fire(F, "SelObj_Click"))
@@ -417,7 +417,7 @@ Public Class InqTests
   <Fact>
   Public Sub LoadFileDataReadsCgmPolyline()
     Dim D As New Drawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16.cgm")
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-graphic.cgm")
     Dim Byts As New List(Of Byte)
     Dim Wrd As Action(Of Integer) = Sub(W) Byts.AddRange({CByte((W >> 8) And 255), CByte(W And 255)})
     Dim Int As Action(Of Integer) = Sub(V) Byts.AddRange(BitConverter.GetBytes(V).Reverse)
@@ -425,7 +425,7 @@ Public Class InqTests
     Wrd(2 << 5)
     File.WriteAllBytes(FilNam, Byts.ToArray)
     Using Tr As Transaction = D.Doc.Database.TransactionManager.StartTransaction
-      Dim Blk As New BlockTableRecord With {.Name = "A16CGM"}
+      Dim Blk As New BlockTableRecord With {.Name = "IMPORTED"}
       CType(Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk)
       Tr.AddNewlyCreatedDBObject(Blk, True)
       Assert.True(LoadFileData(Blk, FilNam))
@@ -540,8 +540,8 @@ Public Class InqTests
   <Fact>
   Public Sub PstCompListsDifferences()
     Dim D As New Drawing
-    Dim One As String = PlotTable("a16one.ctb", "description=""one""" & vbLf & "scale_factor=1.0")
-    Dim Two As String = PlotTable("a16two.ctb", "description=""one""" & vbLf & "scale_factor=2.0")
+    Dim One As String = PlotTable("zalvavio-tests-styles1.ctb", "description=""one""" & vbLf & "scale_factor=1.0")
+    Dim Two As String = PlotTable("zalvavio-tests-styles2.ctb", "description=""one""" & vbLf & "scale_factor=2.0")
     Using F As New InqPstComp
       Assert.Contains("DS> Select Two Plot Style Tables", Drawing.Feed("", Sub() Fire(F, "Compare_Click")))
       Fld(Of TextBox)(F, "FilNm1").Text = One
@@ -617,7 +617,7 @@ Public Class InqTests
   <Fact>
   Public Sub LoadFileDataReadsShapePoints()
     Dim D As New Drawing
-    Dim FilNam As String = Path.Combine(Path.GetTempPath, "a16pts.shp")
+    Dim FilNam As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-shapepoints.shp")
     Using Bw As New BinaryWriter(File.Create(FilNam))
       Dim Big As Action(Of Integer) = Sub(V) Bw.Write(BitConverter.GetBytes(V).Reverse.ToArray)
       Big(9994)
@@ -633,7 +633,7 @@ Public Class InqTests
       Assert.True(LoadFileData(Ms, FilNam))
       Dim Pts As List(Of DBPoint) = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of DBPoint).ToList
       Assert.Equal({New Point3d(1, 2, 0), New Point3d(3, 4, 0)}, Pts.Select(Function(P) P.Position).ToArray)
-      Assert.All(Pts, Sub(P) Assert.Equal("a16pts", P.Layer))
+      Assert.All(Pts, Sub(P) Assert.Equal("zalvavio-tests-shapepoints", P.Layer))
     End Using
   End Sub
 
@@ -647,7 +647,7 @@ Public Class InqTests
       Dim At As RegAppTable = Tr.GetObject(D.Doc.Database.RegAppTableId, OpenMode.ForWrite)
       Dim Ra As New RegAppTableRecord With {.Name = Name}
       At.Add(Ra) : Tr.AddNewlyCreatedDBObject(Ra, True)
-      If Used Then CType(Tr.GetObject(D.CircleId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(1001, Name), New TypedValue(1000, "x"))
+      If Used Then CType(Tr.GetObject(D.CircleId, OpenMode.ForWrite), Entity).XData = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, Name), New TypedValue(DxfCode.ExtendedDataAsciiString, "x"))
       Tr.Commit()
     End Using
   End Sub

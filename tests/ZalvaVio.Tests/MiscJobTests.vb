@@ -2,8 +2,8 @@ Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 Imports ZalvaVio
 
-''' <summary>Leftover jobs of the area issues, each run as AppCommands runs it, behind the licence gate.</summary>
-Public Class GapTests
+''' <summary>Jobs of several areas (fields, path vertex tags, table export, drawing sets and lock files, point import, SVG export), each run as AppCommands runs it, behind the licence gate.</summary>
+Public Class MiscJobTests
 
   ''' <summary>AnnFldDel: the fields of the picked text, multiline text and table cell become their values as plain text.</summary>
   <Fact>
@@ -68,7 +68,7 @@ Public Class GapTests
   End Sub
 
   ''' <summary>The folder of this class's drawing files, and an empty drawing file in it.</summary>
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "c8gap")
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-miscjobs")
   Private Shared Function DwgFile(Name As String) As String
     Directory.CreateDirectory(WrkDir)
     Dim Fil As String = Path.Combine(WrkDir, Name & ".dwg")
