@@ -83,7 +83,7 @@ Public Module ObjCmdUtils
 
     End Sub
 
-#If False Then ' ScaleXYZ below repeats 007/ObjCmdUtils.6.vb, which is built
+#If False Then ' ScaleXYZ below repeats 007/ObjCmdUtils.ScaleXYZ.vb, which is built
     '=====================================================================
     ' Scale model by arbitrary factors in X- and Y-direction and Z-elevation
     '=====================================================================
