@@ -37,7 +37,7 @@ Partial Public Class Segment
 End Class
 
 ''' <summary>
-''' Lists of segments (issue 14 holds the rest). A class of shared members, not a module, so that its
+''' Lists of segments (only the members that the plug-in calls). A class of shared members, not a module, so that its
 ''' CheckAdd is reached only by name (SegmentList.CheckAdd) and bare CheckAdd calls keep finding the others'.
 ''' </summary>
 Public NotInheritable Class SegmentList

@@ -142,7 +142,7 @@ Public Class Triangle
   End Function
 End Class
 
-''' <summary>Surfaces of triangles (issue 14 holds the rest).</summary>
+''' <summary>Surfaces of triangles (only the members that the plug-in calls).</summary>
 Public Module Triangulation
   ''' <summary>Cut and fill between two surfaces: areas (plan: cut, fill, neither, total; sloped: first and second) and volumes.</summary>
   Public Structure VolResults
