@@ -118,4 +118,43 @@ Public Module GenDouble
         Return (Srt(Mid - 1) + Srt(Mid)) / 2.0
     End Function
 
+    Public Function ToSingle(ByVal Val As Double) As Single
+        Return CSng(Val)
+    End Function
+
+    ''' <summary>
+    ''' The number with its sign turned: 0.4 gives -0.4 (a bulge turned to the other side).
+    ''' </summary>
+    <Extension()>
+    Public Function Inverted(ByVal Val As Double) As Double
+        Return -Val
+    End Function
+
+    ''' <summary>
+    ''' True when the value lies from one bound to the other, both included, in either order.
+    ''' </summary>
+    Public Function Between(ByVal Val As Double, ByVal Bnd1 As Double, ByVal Bnd2 As Double) As Boolean
+        Return Val >= Math.Min(Bnd1, Bnd2) AndAlso Val <= Math.Max(Bnd1, Bnd2)
+    End Function
+
+    ''' <summary>
+    ''' The whole part of the number (toward zero): 2.9 gives 2, -2.9 gives -2.
+    ''' </summary>
+    Public Function ToInteger(ByVal Val As Double) As Integer
+        Return CInt(Math.Truncate(Val))
+    End Function
+
+    ''' <summary>
+    ''' The mean of the numbers, each counted by its weight: (1, 3) weighted (3, 1) gives 1.5.
+    ''' Zero total weight gives 0.
+    ''' </summary>
+    <Extension()>
+    Public Function Average(ByVal Lst As List(Of Double), ByVal Wgt As List(Of Double)) As Double
+        Dim WgtSum As Double = 0.0, ValSum As Double = 0.0
+        For Ind As Integer = 0 To Math.Min(Lst.Count, Wgt.Count) - 1
+            ValSum += Lst(Ind) * Wgt(Ind) : WgtSum += Wgt(Ind)
+        Next
+        Return DivideBy(ValSum, WgtSum)
+    End Function
+
 End Module

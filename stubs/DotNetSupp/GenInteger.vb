@@ -29,4 +29,8 @@ Public NotInheritable Class GenInteger
         Return CDbl(Val)
     End Function
 
+    Public Shared Function ToSingle(ByVal Val As Integer) As Single
+        Return CSng(Val)
+    End Function
+
 End Class

@@ -28,4 +28,12 @@ Public Module GenMath
         Return Res
     End Function
 
+    ''' <summary>
+    ''' An azimuth (degrees, clockwise from north) as a math angle (radians, counterclockwise from
+    ''' east) from 0 to 2 pi: 90 gives 0, 0 gives pi/2.
+    ''' </summary>
+    Public Function Azimuth2Math(ByVal Azimuth As Double) As Double
+        Return AzimuthNormal(90.0 - Azimuth) * Math.PI / 180.0
+    End Function
+
 End Module

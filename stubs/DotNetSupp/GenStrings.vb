@@ -349,4 +349,30 @@ Public Module GenStrings
         Return If(Att Is Nothing, Def, Att.Value)
     End Function
 
+    ''' <summary>The text right-aligned in Count characters, padded on the left with Pad (longer text keeps its last Count characters).</summary>
+    Public Function RightChars(ByVal Str As String, ByVal Count As Integer, ByVal Pad As String) As String
+        If Str Is Nothing Then Str = ""
+        If Str.Length >= Count Then Return Str.Substring(Str.Length - Count)
+        Return Str.PadLeft(Count, If(String.IsNullOrEmpty(Pad), " "c, Pad(0)))
+    End Function
+
+    ''' <summary>
+    ''' Two texts that belong together, such as a name and its description.
+    ''' </summary>
+    Public Structure StringPair
+        Public Item1 As String
+        Public Item2 As String
+        Public Sub New(ByVal Str1 As String, ByVal Str2 As String)
+            Item1 = Str1 : Item2 = Str2
+        End Sub
+    End Structure
+
+    ''' <summary>
+    ''' The whole number as a Double (beside ToDouble of a text, so that a bare ToDouble stays one name).
+    ''' </summary>
+    <Extension()>
+    Public Function ToDouble(ByVal Val As Integer) As Double
+        Return CDbl(Val)
+    End Function
+
 End Module
