@@ -116,7 +116,7 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
-    ' Added when a drawing opens (as A16 does): the size of point markers (0: 5 % of the screen).
+    ' Added when a drawing opens: the size of point markers (0: 5 % of the screen).
     Private ReadOnly _C8Vars As Boolean = Application.C8AddVars()
   End Class
 

@@ -1,4 +1,4 @@
-' Stand-in for the CAD host's runtime namespace (C6's addition): the assembly attribute that names
+' Stand-in for the CAD host's runtime namespace: the assembly attribute that names
 ' a class holding a plug-in's commands, which QuickKeys reads to find the commands to list.
 
 Namespace Teigha.Runtime

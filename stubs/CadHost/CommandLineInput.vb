@@ -1,4 +1,4 @@
-' CAD host stand-in (D2): the command line's input line. Text that the plug-in sends to the command
+' CAD host stand-in: the command line's input line. Text that the plug-in sends to the command
 ' line (SendStringToExecute) is typed there key by key: Enter (CR or LF) enters the line typed so
 ' far, backspace (Chr(8)) takes back its last character, Esc (Chr(27)) clears it. The stand-in has
 ' no live command line to keep a line in, so a line typed and not entered is entered after the

@@ -1,6 +1,6 @@
 ' Stand-in for the CAD host's geometry library (Teigha.Geometry) and curve members (Teigha.DatabaseServices):
-' helper F2's additions — circular arcs, planes, coordinate systems, and points/distances/parameters along
-' curves — with real math; only what ZalvaVio's geometry layer calls.
+' circular arcs, planes, coordinate systems, and points/distances/parameters along curves, with real
+' math; only what ZalvaVio's geometry layer calls.
 Imports Teigha.Geometry
 
 Namespace Teigha.Geometry

@@ -1,4 +1,4 @@
-' Stand-in for the CAD host's .NET API (A11's additions): the system variable DIMSCALE (the overall
+' Stand-in for the CAD host's .NET API: the system variable DIMSCALE (the overall
 ' scale of dimensions, 1 in a new drawing), which the PDF image import reads for the height of a
 ' placed image.
 Namespace Bricscad.ApplicationServices

@@ -1,4 +1,4 @@
-' Stand-in for the CAD host's .NET API (A13's additions, for the drawing aids): entity jigs (a jig's
+' Stand-in for the CAD host's .NET API, for the drawing aids: entity jigs (a jig's
 ' sampler asks its prompts on the command line like any other prompt, so a drag is the next line of
 ' standard input), the variables DIMTAD, MODEMACRO, SORTENTS, HPNAME, HPSCALE and HPANG, knot lists
 ' and splines by control points, intersections of straight-edged curves, extruded solids, wipeouts,
@@ -113,7 +113,7 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
-    ' Added when a drawing opens, as A11 adds its own.
+    ' Added when a drawing opens.
     Private ReadOnly _A13Vars As Boolean = Application.A13AddVars()
   End Class
 

@@ -1,4 +1,4 @@
-' Stand-in for the CAD host (issue 9, the drawing dialogs): UCS and view record details, the
+' Stand-in for the CAD host (Teigha.*), for the drawing dialogs: UCS and view record details, the
 ' viewport table, underlays (DGN, DWF, PDF), fields, feature control frames, multileader block
 ' content, table cell text, DXF input, explode into the owner space, line type files, summary
 ' hyperlink base and the drawing's thumbnail.

@@ -321,7 +321,7 @@ Namespace Teigha.DatabaseServices
       Next
       Return res
     End Function
-    ''' <summary>Subtract: the other region's outer loop becomes a hole when it lies inside this one's; unite: its loops join when apart, or the outlines merge when they overlap (A13.vb). Others are not done.</summary>
+    ''' <summary>Subtract: the other region's outer loop becomes a hole when it lies inside this one's; unite: its loops join when apart, or the outlines merge when they overlap (DrawingAids.vb). Others are not done.</summary>
     Public Sub BooleanOperation(operation As BooleanOperationType, otherRegion As Region)
       Dim mine As Extents3d = GeometricExtents, his As Extents3d = otherRegion.GeometricExtents
       Dim inside As Boolean = his.MinPoint.X >= mine.MinPoint.X AndAlso his.MinPoint.Y >= mine.MinPoint.Y AndAlso his.MaxPoint.X <= mine.MaxPoint.X AndAlso his.MaxPoint.Y <= mine.MaxPoint.Y

@@ -1,9 +1,8 @@
-' Stand-in for the CAD host's .NET API (F4's additions): the members that the plug-in's point read/write
+' Stand-in for the CAD host's .NET API: the members that the plug-in's point read/write
 ' per entity (SupGenObjectId) and its conversions (Conversions) call: a hatch's plane and loops, the
 ' leaders, doglegs and vertices of a multileader, a leader's last vertex, scale and evaluation, the
 ' drawing's DIMSCALE, a 3D face from its corners, an MText's contents set in one call and a region's
-' edges. The same members, word for word, stand in branch a5's A5.vb (hatch, multileader vertices) and
-' a7's A7.vb (the rest): where those join the build, one copy goes.
+' edges.
 Imports Teigha.Runtime
 Imports Teigha.Geometry
 

@@ -1,4 +1,4 @@
-' CAD host stand-in (issue 17, D4): the host's help call. The stand-in has no help viewer: it shows
+' CAD host stand-in: the host's help call. The stand-in has no help viewer: it shows
 ' a help file as it shows an alert, on the command line, naming the file it opened; a missing file
 ' is reported there instead.
 Namespace Bricscad.ApplicationServices

@@ -1,4 +1,4 @@
-' Stand-in for the CAD host (issue 15, layers, layouts, line types and xrefs): layout events,
+' Stand-in for the CAD host (layers, layouts, line types and xrefs): layout events,
 ' and the other members the layer, layout, line type and xref dialogs and commands call.
 Imports Teigha.Runtime
 Imports Teigha.Geometry
@@ -356,7 +356,7 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
-    ' Added when a drawing opens (as A11.vb does): the line type scale variable.
+    ' Added when a drawing opens: the line type scale variable.
     Private ReadOnly _A15Vars As Boolean = Application.A15AddVars()
   End Class
 

@@ -1,4 +1,4 @@
-' CAD host stand-in (issue 17, C5): a menu group unloads itself from the host's menu groups
+' CAD host stand-in: a menu group unloads itself from the host's menu groups
 ' (TPCUI unloads the plug-in's menu, then loads it again).
 Namespace Bricscad.ApplicationServices
   Partial Public Class MenuGroup

@@ -242,7 +242,7 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
-    ' Added when a drawing opens, as A11's are.
+    ' Added when a drawing opens.
     Private ReadOnly _A14Vars As Boolean = Application.A14AddVars()
   End Class
 

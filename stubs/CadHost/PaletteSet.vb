@@ -1,4 +1,4 @@
-' CAD host stand-in (issue 17): the host's palette set, a window that holds the plug-in's palette
+' CAD host stand-in: the host's palette set, a window that holds the plug-in's palette
 ' controls, one tab each; the host keeps it by its GUID, the plug-in keeps the instance.
 Namespace Bricscad.Windows
   Partial Public Class PaletteSet

@@ -1,4 +1,4 @@
-' Stand-in for the CAD host's .NET API (D6's additions): a placed PDF page's extents, from the
+' Stand-in for the CAD host's .NET API: a placed PDF page's extents, from the
 ' page's media box in its file (PDF points, 72 to the drawing unit) at the reference's scale and
 ' rotation about its position, the lower left corner.
 Imports Teigha.Geometry

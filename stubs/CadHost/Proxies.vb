@@ -22,7 +22,7 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
-    ' Added when a drawing opens (as A16 does): whether fields show on a grey background (on).
+    ' Added when a drawing opens: whether fields show on a grey background (on).
     Private ReadOnly _C1Vars As Boolean = Application.C1AddVars()
   End Class
 

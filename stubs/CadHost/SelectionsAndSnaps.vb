@@ -1,4 +1,4 @@
-' Stand-in for the CAD host's .NET API (F1's additions): the members that the plug-in's command-line
+' Stand-in for the CAD host's .NET API: the members that the plug-in's command-line
 ' support (SupExtEditor) and its prompt helpers (AcdApp) call: nested picks, selections by window,
 ' crossing, polygon and fence (by each entity's extents box), layout delete and rename, and the
 ' session variables that they read (COLORTHEME, LUPREC, CECOLOR, BKGCOLOR); temporary vectors (cleared by a

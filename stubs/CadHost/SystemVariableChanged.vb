@@ -1,4 +1,4 @@
-' Stand-in for the CAD host's .NET API (A16's additions): the event that tells of a changed
+' Stand-in for the CAD host's .NET API: the event that tells of a changed
 ' system variable, which the display palettes (object snaps, pick list) follow.
 Namespace Bricscad.ApplicationServices
 
@@ -15,7 +15,7 @@ Namespace Bricscad.ApplicationServices
   Public Delegate Sub SystemVariableChangedEventHandler(sender As Object, e As SystemVariableChangedEventArgs)
 
   Partial Public Class Document
-    ' Added when a drawing opens (as A11 does): the linear units (2 decimal, 4 architectural...),
+    ' Added when a drawing opens: the linear units (2 decimal, 4 architectural...),
     ' their precision, the last point, and the screen's display switches.
     Private ReadOnly _A16Vars As Boolean = Application.A16AddVars()
   End Class
@@ -72,7 +72,7 @@ End Namespace
 
 Namespace Teigha.Geometry
 
-  ''' <summary>LineSegment2d's Length (the class is not Partial in the geometry file, so it is given here).</summary>
+  ''' <summary>LineSegment2d's Length (the class is not Partial in Curves.vb, so it is given here).</summary>
   Public Module A16LineSegment2d
     <System.Runtime.CompilerServices.Extension()>
     Public Function Length(ByVal Seg As LineSegment2d) As Double

@@ -1,4 +1,4 @@
-' CAD host stand-in (issue 23, I23a): a table's block is drawn when the transaction that made or
+' CAD host stand-in: a table's block is drawn when the transaction that made or
 ' changed the table commits, as the host draws it when the table is closed, so the block and its
 ' multiline texts (one a cell) stay in the drawing and keep their ids through later aborts.
 Namespace Teigha.DatabaseServices

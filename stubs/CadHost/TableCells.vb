@@ -371,7 +371,7 @@ Namespace Teigha.DatabaseServices
       End Set
     End Property
 
-    ''' <summary>Fits the cells' properties to the rows and columns and draws the table's block again (A5.vb: DrawTableBlock).</summary>
+    ''' <summary>Fits the cells' properties to the rows and columns and draws the table's block again (DrawTableBlock, in Annotation.vb).</summary>
     Public Sub RecomputeTableBlock(forceUpdate As Boolean)
       FitProps()
       DrawTableBlock()
