@@ -523,7 +523,7 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public NotInheritable Class Application
     ''' <summary>Adds DIMTXSTY (the text style of new dimensions, by name) and DIMSCALE (their overall scale) to the host's variables, once.</summary>
-    Friend Shared Function A5AddVars() As Boolean
+    Friend Shared Function AddDimensionVars() As Boolean
       If _vars Is Nothing Then Return False
       If Not _vars.ContainsKey("DIMTXSTY") Then _vars("DIMTXSTY") = "Standard"
       If Not _vars.ContainsKey("DIMSCALE") Then _vars("DIMSCALE") = 1.0
@@ -534,7 +534,7 @@ Namespace Bricscad.ApplicationServices
   Partial Public Class Document
     ' The variables are added when the first document is made: by then the host's variables stand
     ' (a field of Application itself here would start before them, this file coming first).
-    Private Shared ReadOnly _A5Vars As Boolean = Application.A5AddVars()
+    Private Shared ReadOnly _DimensionVars As Boolean = Application.AddDimensionVars()
   End Class
 
 End Namespace

@@ -349,7 +349,7 @@ Namespace Bricscad.ApplicationServices
       If Not _vars.ContainsKey(name) Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
       Dim old As Object = _vars(name)
       _vars(name) = If(old Is Nothing, value, Convert.ChangeType(value, old.GetType, Globalization.CultureInfo.InvariantCulture))
-      A16VarChanged(name)
+      OnSystemVariableChanged(name)
     End Sub
     Public Shared Function ShowModalDialog(form As Form) As DialogResult
       Return form.ShowDialog()

@@ -117,11 +117,11 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
     ' Added when a drawing opens: the size of point markers (0: 5 % of the screen).
-    Private ReadOnly _C8Vars As Boolean = Application.C8AddVars()
+    Private ReadOnly _PdsizeVar As Boolean = Application.AddPdsizeVar()
   End Class
 
   Partial Public NotInheritable Class Application
-    Friend Shared Function C8AddVars() As Boolean
+    Friend Shared Function AddPdsizeVar() As Boolean
       If Not _vars.ContainsKey("PDSIZE") Then _vars("PDSIZE") = 0.0
       Return True
     End Function

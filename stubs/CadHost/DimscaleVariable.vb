@@ -6,11 +6,11 @@ Namespace Bricscad.ApplicationServices
   Partial Public Class Document
     ' Added when a drawing opens: the host's variables are made by then (this file's shared
     ' initializers may run before Application.vb's).
-    Private ReadOnly _A11Vars As Boolean = Application.A11AddVars()
+    Private ReadOnly _DimscaleVar As Boolean = Application.AddDimscaleVar()
   End Class
 
   Partial Public NotInheritable Class Application
-    Friend Shared Function A11AddVars() As Boolean
+    Friend Shared Function AddDimscaleVar() As Boolean
       If Not _vars.ContainsKey("DIMSCALE") Then _vars("DIMSCALE") = 1.0
       Return True
     End Function

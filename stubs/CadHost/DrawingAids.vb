@@ -114,11 +114,11 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
     ' Added when a drawing opens.
-    Private ReadOnly _A13Vars As Boolean = Application.A13AddVars()
+    Private ReadOnly _DrawingAidVars As Boolean = Application.AddDrawingAidVars()
   End Class
 
   Partial Public NotInheritable Class Application
-    Friend Shared Function A13AddVars() As Boolean
+    Friend Shared Function AddDrawingAidVars() As Boolean
       ' DIMTAD: the place of dimension text, 0 centred on the line (a new drawing's).
       If Not _vars.ContainsKey("DIMTAD") Then _vars("DIMTAD") = CShort(0)
       ' MODEMACRO: the text shown in the status bar, empty by default.

@@ -1138,8 +1138,8 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public NotInheritable Class Application
     ''' <summary>Adds TEXTSIZE (the default text height) to the host's variables when the class starts.</summary>
-    Private Shared ReadOnly _F3Vars As Boolean = F3AddVars()
-    Private Shared Function F3AddVars() As Boolean
+    Private Shared ReadOnly _TextsizeVar As Boolean = AddTextsizeVar()
+    Private Shared Function AddTextsizeVar() As Boolean
       _vars("TEXTSIZE") = 0.2
       Return True
     End Function

@@ -357,11 +357,11 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
     ' Added when a drawing opens: the line type scale variable.
-    Private ReadOnly _A15Vars As Boolean = Application.A15AddVars()
+    Private ReadOnly _LtscaleVar As Boolean = Application.AddLtscaleVar()
   End Class
 
   Partial Public NotInheritable Class Application
-    Friend Shared Function A15AddVars() As Boolean
+    Friend Shared Function AddLtscaleVar() As Boolean
       If Not _vars.ContainsKey("LTSCALE") Then _vars("LTSCALE") = 1.0
       Return True
     End Function

@@ -243,12 +243,12 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
     ' Added when a drawing opens.
-    Private ReadOnly _A14Vars As Boolean = Application.A14AddVars()
+    Private ReadOnly _MeshAndSolidVars As Boolean = Application.AddMeshAndSolidVars()
   End Class
 
   Partial Public NotInheritable Class Application
     ''' <summary>DELOBJ (3 in a new drawing: the objects a new one is made from are deleted, with a prompt), MODEMACRO (the status line's text) and CMLSCALE (1).</summary>
-    Friend Shared Function A14AddVars() As Boolean
+    Friend Shared Function AddMeshAndSolidVars() As Boolean
       If Not _vars.ContainsKey("DELOBJ") Then _vars("DELOBJ") = CShort(3)
       If Not _vars.ContainsKey("MODEMACRO") Then _vars("MODEMACRO") = ""
       If Not _vars.ContainsKey("CMLSCALE") Then _vars("CMLSCALE") = 1.0

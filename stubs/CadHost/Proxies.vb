@@ -23,11 +23,11 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
     ' Added when a drawing opens: whether fields show on a grey background (on).
-    Private ReadOnly _C1Vars As Boolean = Application.C1AddVars()
+    Private ReadOnly _FielddisplayVar As Boolean = Application.AddFielddisplayVar()
   End Class
 
   Partial Public NotInheritable Class Application
-    Friend Shared Function C1AddVars() As Boolean
+    Friend Shared Function AddFielddisplayVar() As Boolean
       If Not _vars.ContainsKey("FIELDDISPLAY") Then _vars("FIELDDISPLAY") = CShort(1)
       Return True
     End Function

@@ -17,11 +17,11 @@ Namespace Bricscad.ApplicationServices
   Partial Public Class Document
     ' Added when a drawing opens: the linear units (2 decimal, 4 architectural...),
     ' their precision, the last point, and the screen's display switches.
-    Private ReadOnly _A16Vars As Boolean = Application.A16AddVars()
+    Private ReadOnly _UnitAndDisplayVars As Boolean = Application.AddUnitAndDisplayVars()
   End Class
 
   Partial Public NotInheritable Class Application
-    Friend Shared Function A16AddVars() As Boolean
+    Friend Shared Function AddUnitAndDisplayVars() As Boolean
       If Not _vars.ContainsKey("LUNITS") Then _vars("LUNITS") = CShort(2)
       If Not _vars.ContainsKey("LUPREC") Then _vars("LUPREC") = CShort(4)
       If Not _vars.ContainsKey("LASTPOINT") Then _vars("LASTPOINT") = Teigha.Geometry.Point3d.Origin
@@ -35,7 +35,7 @@ Namespace Bricscad.ApplicationServices
     End Function
     Public Shared Event SystemVariableChanged As SystemVariableChangedEventHandler
     ''' <summary>Raised after SetSystemVariable has stored a value.</summary>
-    Friend Shared Sub A16VarChanged(name As String)
+    Friend Shared Sub OnSystemVariableChanged(name As String)
       RaiseEvent SystemVariableChanged(Nothing, New SystemVariableChangedEventArgs(name, True))
     End Sub
   End Class
@@ -55,15 +55,15 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class Layout
-    Private _A16Thumb As System.Drawing.Bitmap
+    Private _Thumbnail As System.Drawing.Bitmap
     ''' <summary>The layout's preview image; the stand-in renders none, and reading one that was never set throws, as the host does.</summary>
     Public Property Thumbnail As System.Drawing.Bitmap
       Get
-        If _A16Thumb Is Nothing Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
-        Return _A16Thumb
+        If _Thumbnail Is Nothing Then Throw New Teigha.Runtime.Exception(Teigha.Runtime.ErrorStatus.NotApplicable)
+        Return _Thumbnail
       End Get
       Set(value As System.Drawing.Bitmap)
-        _A16Thumb = value
+        _Thumbnail = value
       End Set
     End Property
   End Class
@@ -73,7 +73,7 @@ End Namespace
 Namespace Teigha.Geometry
 
   ''' <summary>LineSegment2d's Length (the class is not Partial in Curves.vb, so it is given here).</summary>
-  Public Module A16LineSegment2d
+  Public Module LineSegment2dLength
     <System.Runtime.CompilerServices.Extension()>
     Public Function Length(ByVal Seg As LineSegment2d) As Double
       Return Seg.StartPoint.GetDistanceTo(Seg.EndPoint)
