@@ -1,16 +1,12 @@
 ' Stand-in for the CAD host (Teigha.*): the members that the plug-in's drawing batch processing
-' (DwgProcess, DwgCmdUtils) calls: line type files, layer filters and layer state files, plot
-' settings, annotation scales, hyperlinks, the records' properties that the table report lists,
-' and a dictionary entry read as a plain DictionaryEntry.
+' (DwgProcess, DwgCmdUtils) calls: layer state descriptions and files, plot settings, annotation
+' scales, hyperlinks, the records' properties that the table report lists, and attached xrefs.
 Imports System.IO
 Imports System.Globalization
 Imports Teigha.Geometry
 Imports Teigha.Runtime
 
 Namespace Teigha.DatabaseServices
-
-  Partial Public Structure DBDictionaryEntry
-  End Structure
 
   Partial Public Class DBDictionary
     Public Sub Remove(id As ObjectId)
@@ -124,9 +120,6 @@ Namespace Teigha.DatabaseServices
   End Class
 
   Partial Public Class LayerTableRecord
-  End Class
-
-  Partial Public Class LayerTableRecord
     ''' <summary>A layer joins the drawing with the line type Continuous when it names none, as the host's layers do.</summary>
     Friend Overrides Sub OnAdded()
       MyBase.OnAdded()
@@ -169,9 +162,6 @@ Namespace Teigha.DatabaseServices
     Public Property IsVertical As Boolean
   End Class
 
-  Partial Public Class UcsTableRecord
-  End Class
-
   Partial Public Class ViewTableRecord
     Public Property CategoryName As String = ""
     Public Property IsPaperspaceView As Boolean
@@ -193,9 +183,6 @@ Namespace Teigha.DatabaseServices
     Public Property HorizontalCellMargin As Double = 0.06
     Public Property VerticalCellMargin As Double = 0.06
     Public Property IsHeaderSuppressed As Boolean
-  End Class
-
-  Partial Public Class Table
   End Class
 
   Public Enum PlotPaperUnit
@@ -406,8 +393,6 @@ Namespace Teigha.DatabaseServices
   Partial Public Class DatabaseSummaryInfo
     Friend _HyperlinkBase As String = ""
   End Class
-  Partial Public Class DatabaseSummaryInfoBuilder
-  End Class
 
 
   Partial Public Class Database
@@ -423,9 +408,4 @@ Namespace Teigha.DatabaseServices
     End Function
   End Class
 
-End Namespace
-
-Namespace Teigha.Colors
-  Partial Public NotInheritable Class Color
-  End Class
 End Namespace

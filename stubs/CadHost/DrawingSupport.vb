@@ -801,11 +801,6 @@ Namespace Teigha.DatabaseServices
 
 End Namespace
 
-Namespace Teigha.Geometry
-
-
-End Namespace
-
 Namespace Teigha.DatabaseServices
 
   Partial Public Class RasterImage

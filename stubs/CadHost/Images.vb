@@ -39,9 +39,6 @@ End Namespace
 
 Namespace Teigha.DatabaseServices
 
-  Partial Public Structure DBDictionaryEntry
-  End Structure
-
   Partial Public Class Solid
     Public Sub New()
     End Sub

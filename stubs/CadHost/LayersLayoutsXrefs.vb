@@ -255,9 +255,6 @@ Namespace Teigha.DatabaseServices
     Friend _Value As String = ""
   End Class
 
-  Partial Public Class Polyline
-  End Class
-
   Partial Public Class Viewport
     ''' <summary>Layers frozen in this viewport only (by id).</summary>
     Friend _FrozenLayers As New List(Of ObjectId)

@@ -64,9 +64,6 @@ Namespace Teigha.DatabaseServices
       Next
     End Sub
   End Class
-
-  Partial Public NotInheritable Class SymbolUtilityServices
-  End Class
 End Namespace
 
 Namespace Bricscad.EditorInput

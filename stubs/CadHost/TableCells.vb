@@ -1,7 +1,6 @@
 ' Stand-in for the CAD host (Teigha.DatabaseServices): the members that the plug-in's table and
 ' conversion work (TblCmdUtils, TblSortRows, TblSubSelection, Conversions) calls: a table's rows,
-' columns and cell properties, its style and sub-selection, table style text heights and margins,
-' multileader leaders and doglegs, leader vertices, a region's edges and 3D faces from corners.
+' columns and cell properties, its style and sub-selection, and table style text heights.
 Imports Teigha.Runtime
 Imports Teigha.Colors
 Imports Teigha.Geometry
@@ -406,25 +405,6 @@ Namespace Teigha.DatabaseServices
       If (rowTypes And RowType.HeaderRow) <> 0 Then _HeaderHeight = height
       If (rowTypes And RowType.DataRow) <> 0 Then _DataHeight = height
     End Sub
-  End Class
-
-  ''' <summary>A multileader's leaders: each its dogleg direction, its leader lines added empty and given vertices at either end.</summary>
-  Partial Public Class MLeader
-  End Class
-
-  Partial Public Class MText
-  End Class
-
-  Partial Public Class Leader
-  End Class
-
-  Partial Public Class Database
-  End Class
-
-  Partial Public Class Face
-  End Class
-
-  Partial Public Class Region
   End Class
 
 End Namespace
