@@ -195,7 +195,7 @@ Namespace Bricscad.EditorInput
       Dim r As New List(Of ObjectId)
       If ObjectId.IsNull Then Return r.ToArray
       Dim db As Database = ObjectId.Database
-      Dim own As BlockTableRecord = TryCast(db.RawObject(CType(ObjectId.Slot.Obj, DBObject).OwnerId), BlockTableRecord)
+      Dim own As BlockTableRecord = TryCast(db.RawObject(ObjectId.Slot.Obj.OwnerId), BlockTableRecord)
       If own Is Nothing OrElse own.IsLayout Then Return r.ToArray
       Dim first As ObjectId = ObjectId.Null
       For Each id As ObjectId In CType(db.RawObject(db.CurrentSpaceId), BlockTableRecord)

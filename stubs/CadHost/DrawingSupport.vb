@@ -409,7 +409,7 @@ Namespace Teigha.DatabaseServices
     End Sub
     Public ReadOnly Property Area As Double
       Get
-        Dim a As Double = 0, k As Integer = 0, first As Boolean = True
+        Dim a As Double = 0, first As Boolean = True
         For Each id As ObjectId In _Boundary
           Dim r As List(Of Point3d) = Region.Ring(CType(id.Slot.Obj, Curve))
           a += If(first, 1, -1) * Region.RingArea(r) : first = False
@@ -898,7 +898,7 @@ Namespace Teigha.DatabaseServices
     Public Sub SetDatabaseDefaults(db As Database)
       If db Is Nothing Then Throw New Teigha.Runtime.Exception(ErrorStatus.NullObjectId)
       _Layer = CType(db.RawObject(db.Clayer), LayerTableRecord).Name
-      _Color = Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
+      _Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
       _Linetype = "ByLayer" : _LinetypeScale = 1 : _LineWeight = LineWeight.ByLayer
       If TypeOf Me Is MText Then CType(Me, MText).TextStyleId = db.Textstyle
       If TypeOf Me Is DBText Then CType(Me, DBText).TextStyleId = db.Textstyle

@@ -212,8 +212,7 @@ Namespace Teigha.DatabaseServices
       Dim i As Integer = 0
       While i < faces.Count
         Dim n As Integer = faces(i)
-        Dim f As Integer = i
-        r.Add(Enumerable.Range(f + 1, n).Select(Function(k) vertices(faces(k))).ToArray)
+        r.Add(Enumerable.Range(i + 1, n).Select(Function(k) vertices(faces(k))).ToArray)
         i += n + 1
       End While
       Return r

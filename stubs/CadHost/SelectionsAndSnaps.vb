@@ -316,7 +316,7 @@ Namespace Teigha.DatabaseServices
       Dim d As DBDictionary = db.RawObject(db.LayoutDictionaryId)
       ps._LayoutId = d.SetAt(newname, l)
       For Each id As ObjectId In CType(db.RawObject(src.BlockTableRecordId), BlockTableRecord)
-        Dim c As Entity = CType(CType(id.Slot.Obj, Entity).Snapshot(), Entity)
+        Dim c As Entity = CType(id.Slot.Obj.Snapshot(), Entity)
         c.Slot = Nothing
         ps.AppendEntity(c)
       Next
