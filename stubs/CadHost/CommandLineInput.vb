@@ -13,7 +13,7 @@ Namespace CadHost
       For Each c As Char In text
         Select Case c
           Case ControlChars.Cr, ControlChars.Lf : EnterTyped()
-          Case ChrW(8) : If _typed.Length > 0 Then _typed.Length -= 1
+          Case ControlChars.Back : If _typed.Length > 0 Then _typed.Length -= 1
           Case ChrW(27) : _typed.Clear()
           Case Else : _typed.Append(c)
         End Select
