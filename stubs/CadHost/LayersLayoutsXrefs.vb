@@ -1,4 +1,4 @@
-' Stand-in for the CAD host (issue 15, layers, layouts, line types and xrefs): layout events,
+' Stand-in for the CAD host (layers, layouts, line types and xrefs): layout events,
 ' and the other members the layer, layout, line type and xref dialogs and commands call.
 Imports Teigha.Runtime
 Imports Teigha.Geometry
@@ -255,9 +255,6 @@ Namespace Teigha.DatabaseServices
     Friend _Value As String = ""
   End Class
 
-  Partial Public Class Polyline
-  End Class
-
   Partial Public Class Viewport
     ''' <summary>Layers frozen in this viewport only (by id).</summary>
     Friend _FrozenLayers As New List(Of ObjectId)
@@ -356,12 +353,12 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
-    ' Added when a drawing opens (as A11.vb does): the line type scale variable.
-    Private ReadOnly _A15Vars As Boolean = Application.A15AddVars()
+    ' Added when a drawing opens: the line type scale variable.
+    Private ReadOnly _LtscaleVar As Boolean = Application.AddLtscaleVar()
   End Class
 
   Partial Public NotInheritable Class Application
-    Friend Shared Function A15AddVars() As Boolean
+    Friend Shared Function AddLtscaleVar() As Boolean
       If Not _vars.ContainsKey("LTSCALE") Then _vars("LTSCALE") = 1.0
       Return True
     End Function

@@ -1,4 +1,4 @@
-' Stand-in for the CAD host's .NET API (F1's additions): the members that the plug-in's command-line
+' Stand-in for the CAD host's .NET API: the members that the plug-in's command-line
 ' support (SupExtEditor) and its prompt helpers (AcdApp) call: nested picks, selections by window,
 ' crossing, polygon and fence (by each entity's extents box), layout delete and rename, and the
 ' session variables that they read (COLORTHEME, LUPREC, CECOLOR, BKGCOLOR); temporary vectors (cleared by a
@@ -316,7 +316,7 @@ Namespace Teigha.DatabaseServices
       Dim d As DBDictionary = db.RawObject(db.LayoutDictionaryId)
       ps._LayoutId = d.SetAt(newname, l)
       For Each id As ObjectId In CType(db.RawObject(src.BlockTableRecordId), BlockTableRecord)
-        Dim c As Entity = CType(CType(id.Slot.Obj, Entity).Snapshot(), Entity)
+        Dim c As Entity = CType(id.Slot.Obj.Snapshot(), Entity)
         c.Slot = Nothing
         ps.AppendEntity(c)
       Next

@@ -212,8 +212,7 @@ Namespace Teigha.DatabaseServices
       Dim i As Integer = 0
       While i < faces.Count
         Dim n As Integer = faces(i)
-        Dim f As Integer = i
-        r.Add(Enumerable.Range(f + 1, n).Select(Function(k) vertices(faces(k))).ToArray)
+        r.Add(Enumerable.Range(i + 1, n).Select(Function(k) vertices(faces(k))).ToArray)
         i += n + 1
       End While
       Return r
@@ -242,13 +241,13 @@ End Namespace
 Namespace Bricscad.ApplicationServices
 
   Partial Public Class Document
-    ' Added when a drawing opens, as A11's are.
-    Private ReadOnly _A14Vars As Boolean = Application.A14AddVars()
+    ' Added when a drawing opens.
+    Private ReadOnly _MeshAndSolidVars As Boolean = Application.AddMeshAndSolidVars()
   End Class
 
   Partial Public NotInheritable Class Application
     ''' <summary>DELOBJ (3 in a new drawing: the objects a new one is made from are deleted, with a prompt), MODEMACRO (the status line's text) and CMLSCALE (1).</summary>
-    Friend Shared Function A14AddVars() As Boolean
+    Friend Shared Function AddMeshAndSolidVars() As Boolean
       If Not _vars.ContainsKey("DELOBJ") Then _vars("DELOBJ") = CShort(3)
       If Not _vars.ContainsKey("MODEMACRO") Then _vars("MODEMACRO") = ""
       If Not _vars.ContainsKey("CMLSCALE") Then _vars("CMLSCALE") = 1.0

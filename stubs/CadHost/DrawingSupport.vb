@@ -321,7 +321,7 @@ Namespace Teigha.DatabaseServices
       Next
       Return res
     End Function
-    ''' <summary>Subtract: the other region's outer loop becomes a hole when it lies inside this one's; unite: its loops join when apart, or the outlines merge when they overlap (A13.vb). Others are not done.</summary>
+    ''' <summary>Subtract: the other region's outer loop becomes a hole when it lies inside this one's; unite: its loops join when apart, or the outlines merge when they overlap (DrawingAids.vb). Others are not done.</summary>
     Public Sub BooleanOperation(operation As BooleanOperationType, otherRegion As Region)
       Dim mine As Extents3d = GeometricExtents, his As Extents3d = otherRegion.GeometricExtents
       Dim inside As Boolean = his.MinPoint.X >= mine.MinPoint.X AndAlso his.MinPoint.Y >= mine.MinPoint.Y AndAlso his.MaxPoint.X <= mine.MaxPoint.X AndAlso his.MaxPoint.Y <= mine.MaxPoint.Y
@@ -409,7 +409,7 @@ Namespace Teigha.DatabaseServices
     End Sub
     Public ReadOnly Property Area As Double
       Get
-        Dim a As Double = 0, k As Integer = 0, first As Boolean = True
+        Dim a As Double = 0, first As Boolean = True
         For Each id As ObjectId In _Boundary
           Dim r As List(Of Point3d) = Region.Ring(CType(id.Slot.Obj, Curve))
           a += If(first, 1, -1) * Region.RingArea(r) : first = False
@@ -801,11 +801,6 @@ Namespace Teigha.DatabaseServices
 
 End Namespace
 
-Namespace Teigha.Geometry
-
-
-End Namespace
-
 Namespace Teigha.DatabaseServices
 
   Partial Public Class RasterImage
@@ -903,7 +898,7 @@ Namespace Teigha.DatabaseServices
     Public Sub SetDatabaseDefaults(db As Database)
       If db Is Nothing Then Throw New Teigha.Runtime.Exception(ErrorStatus.NullObjectId)
       _Layer = CType(db.RawObject(db.Clayer), LayerTableRecord).Name
-      _Color = Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
+      _Color = Teigha.Colors.Color.FromColorIndex(Teigha.Colors.ColorMethod.ByLayer, 256)
       _Linetype = "ByLayer" : _LinetypeScale = 1 : _LineWeight = LineWeight.ByLayer
       If TypeOf Me Is MText Then CType(Me, MText).TextStyleId = db.Textstyle
       If TypeOf Me Is DBText Then CType(Me, DBText).TextStyleId = db.Textstyle
@@ -1138,8 +1133,8 @@ Namespace Bricscad.ApplicationServices
 
   Partial Public NotInheritable Class Application
     ''' <summary>Adds TEXTSIZE (the default text height) to the host's variables when the class starts.</summary>
-    Private Shared ReadOnly _F3Vars As Boolean = F3AddVars()
-    Private Shared Function F3AddVars() As Boolean
+    Private Shared ReadOnly _TextsizeVar As Boolean = AddTextsizeVar()
+    Private Shared Function AddTextsizeVar() As Boolean
       _vars("TEXTSIZE") = 0.2
       Return True
     End Function
