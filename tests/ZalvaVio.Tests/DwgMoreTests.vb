@@ -1,4 +1,4 @@
-' Issues 9 and 6: the educational-flag scan (DwgEduScn) and blocks on objects (BlkInsObj). Each
+' The educational-flag scan (DwgEduScn) and blocks on objects (BlkInsObj). Each
 ' dialog is made as its command makes it (behind the licence gate), its controls set and its
 ' button handlers called as a click calls them.
 Imports System.Reflection
