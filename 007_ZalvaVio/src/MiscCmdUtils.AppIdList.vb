@@ -5,30 +5,30 @@ Imports SupExt
 
 Partial Public Module MiscCmdUtils
     Public Sub AppIdList()
-        Dim CA As List(Of System.Int64)
-        Dim OT() As Int16
-        Dim GB() As String
-        Dim CB As List(Of System.String)
+        Dim HndLst As List(Of System.Int64)
+        Dim SelTyp() As Int16
+        Dim SelDat() As String
+        Dim AppLst As List(Of System.String)
 
-        ReDim OT(0)
-        ReDim GB(0)
+        ReDim SelTyp(0)
+        ReDim SelDat(0)
 
         ' Group code 0 with "*" filters on entity type and accepts every type.
-        OT(0) = 0
-        GB(0) = "*"
+        SelTyp(0) = 0
+        SelDat(0) = "*"
 
-        CA = AcdApp.PmtGetSelection("DS> Select Objects ...", OT, GB)
+        HndLst = AcdApp.PmtGetSelection("DS> Select Objects ...", SelTyp, SelDat)
 
-        If CA.Count > 0 Then
+        If HndLst.Count > 0 Then
             SupExtEditor.EchoString(SupExtEditor.ActEdt, StrDup(40, "-"), True)
-            For Each B In CA
-                CB = GenOther.ObjXdataNamesX(B)
+            For Each ObjHnd In HndLst
+                AppLst = GenOther.ObjXdataNamesX(ObjHnd)
                 ' The notice for an object without extended data omits its ObjectId; only objects
                 ' that have data are identified by ID.
-                If CB.Count > 0 Then
-                    SupExtEditor.EchoString(SupExtEditor.ActEdt, "ObjectID " & B, True)
-                    For Each C In CB
-                        SupExtEditor.EchoString(SupExtEditor.ActEdt, C, True)
+                If AppLst.Count > 0 Then
+                    SupExtEditor.EchoString(SupExtEditor.ActEdt, "ObjectID " & ObjHnd, True)
+                    For Each AppNam In AppLst
+                        SupExtEditor.EchoString(SupExtEditor.ActEdt, AppNam, True)
                     Next
                     SupExtEditor.EchoString(SupExtEditor.ActEdt, StrDup(40, "-"), True)
                 Else
