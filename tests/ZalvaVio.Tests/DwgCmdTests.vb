@@ -1,4 +1,4 @@
-' Issue 8: the DwgCmdUtils jobs that ask for a folder or a file (backup folder, drawing collections,
+' The DwgCmdUtils jobs that ask for a folder or a file (backup folder, drawing collections,
 ' backups and recovery, drawing properties), behind the licence gate. Mono's own dialogs are
 ' answered by a timer of the test's thread, as typing a name and pressing the button does.
 Imports System.Reflection
@@ -10,7 +10,7 @@ Imports Document = Bricscad.ApplicationServices.Document
 Imports ZalvaVio
 
 Public Class DwgCmdTests
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "d3tests")
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-dwgcmd")
 
   Shared Sub New()
     If Directory.Exists(WrkDir) Then Directory.Delete(WrkDir, True)

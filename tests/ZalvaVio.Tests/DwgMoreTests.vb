@@ -1,4 +1,4 @@
-' Issues 9 and 6: the educational-flag scan (DwgEduScn) and blocks on objects (BlkInsObj). Each
+' The educational-flag scan (DwgEduScn) and blocks on objects (BlkInsObj). Each
 ' dialog is made as its command makes it (behind the licence gate), its controls set and its
 ' button handlers called as a click calls them.
 Imports System.Reflection
@@ -19,7 +19,7 @@ Public Class DwgMoreTests
   <Fact>
   Public Sub EduScanFindsNoFlag()
     Dim Dwg As New Drawing
-    Dim Dir As String = Path.Combine(Path.GetTempPath, "b9edu")
+    Dim Dir As String = Path.Combine(Path.GetTempPath, "zalvavio-tests-eduscan")
     If Directory.Exists(Dir) Then Directory.Delete(Dir, True)
     Directory.CreateDirectory(Dir)
     For Each Nam As String In {"one.dwg", "two.dwg"}

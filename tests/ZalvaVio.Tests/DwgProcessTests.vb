@@ -5,9 +5,9 @@ Imports Teigha.Geometry
 Imports Bricscad.ApplicationServices
 Imports ZalvaVio
 
-''' <summary>Drawing batch processing jobs (issue 8): DwgProcess, DwgCmdUtils, DwgSaveClose, DwgPurgeBak, behind the licence gate.</summary>
+''' <summary>Drawing batch processing jobs: DwgProcess, DwgCmdUtils, DwgSaveClose, DwgPurgeBak, behind the licence gate.</summary>
 Public Class DwgProcessTests
-  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath(), "a8tests")
+  Private Shared ReadOnly WrkDir As String = Path.Combine(Path.GetTempPath(), "zalvavio-tests-dwgprocess")
 
   Shared Sub New()
     If Directory.Exists(WrkDir) Then Directory.Delete(WrkDir, True)
@@ -365,9 +365,8 @@ Public Class DwgProcessTests
   <Fact>
   Public Sub SetVarSetsDrawingSetting()
     Dim Fil As String = DwgFile("setvar")
-    Dim Out As String = Nothing
     Dim Frm As DwgProcess = Nothing
-    Out = Drawing.Feed("", Sub() Frm = RunProcess("SetVar", {Fil}, Sub(F)
+    Dim Out As String = Drawing.Feed("", Sub() Frm = RunProcess("SetVar", {Fil}, Sub(F)
                                                                      Ctl(F, "VarGrd").Rows.Add("Insunits", "x")
                                                                      Ctl(F, "VarGrd").Rows.Add("Insunits", "4")
                                                                    End Sub))
