@@ -79,7 +79,7 @@ Public Module MtxCmdUtils
                 .Title = "Select Text File"
                 If .ShowDialog() = DialogResult.OK Then
                     ' Any existing file at the chosen path is overwritten.
-                    IO.File.WriteAllText(.FileName, txtVal)
+                    IO.File.WriteAllText(.FileName, txtVal, System.Text.Encoding.UTF8)
                     ' Keep this order: readers take the path from index 1.
                     Dim udTyp(1) As Short : Dim udVal(1) As Object
                     udTyp(0) = 1001 : udVal(0) = ExtApp
@@ -376,7 +376,7 @@ SkpAll:
                 Dim flgbit As String = IIf(resKeyOpt.StringResult = "Apply", "True", "False")
                 Using tr As Autodesk.AutoCAD.DatabaseServices.Transaction = ActDbs.TransactionManager.StartTransaction()
                     For Each objId As Autodesk.AutoCAD.DatabaseServices.ObjectId In selRes.Value.GetObjectIds
-                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite, False, True)
                         ' Objects for which no editor can be created are skipped silently.
                         Dim txtEdt As Autodesk.AutoCAD.DatabaseServices.TextEditor = Autodesk.AutoCAD.DatabaseServices.TextEditor.CreateTextEditor(mText)
                         If Not IsNothing(txtEdt) Then
@@ -414,7 +414,7 @@ SkpAll:
                 'Case Upper/Lower
                 Using tr As Autodesk.AutoCAD.DatabaseServices.Transaction = ActDbs.TransactionManager.StartTransaction()
                     For Each objId As Autodesk.AutoCAD.DatabaseServices.ObjectId In selRes.Value.GetObjectIds
-                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite, False, True)
                         Dim txtEdt As Autodesk.AutoCAD.DatabaseServices.TextEditor = Autodesk.AutoCAD.DatabaseServices.TextEditor.CreateTextEditor(mText)
                         If Not IsNothing(txtEdt) Then
                             txtEdt.SelectAll()
@@ -455,7 +455,7 @@ SkpAll:
             Case "Strip"
                 Using tr As Autodesk.AutoCAD.DatabaseServices.Transaction = ActDbs.TransactionManager.StartTransaction()
                     For Each objId As Autodesk.AutoCAD.DatabaseServices.ObjectId In selRes.Value.GetObjectIds
-                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
+                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite, False, True)
                         Dim txtEdt As Autodesk.AutoCAD.DatabaseServices.TextEditor = Autodesk.AutoCAD.DatabaseServices.TextEditor.CreateTextEditor(mText)
                         If Not IsNothing(txtEdt) Then
                             txtEdt.SelectAll()
@@ -518,6 +518,8 @@ SkpAll:
         With selLst1
             .Add(New Autodesk.AutoCAD.DatabaseServices.TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.Start, "MText"))
         End With
+        promptOptions.SetRejectMessage(vbLf & "DS> Object must be Mtext.")
+        promptOptions.AddAllowedClass(GetType(Autodesk.AutoCAD.DatabaseServices.MText), True)
         Dim promptResult As Autodesk.AutoCAD.EditorInput.PromptEntityResult = ActEdt.GetEntity(promptOptions)
         If Not promptResult.Status = Autodesk.AutoCAD.EditorInput.PromptStatus.OK Then GoTo SkpAll
         ' The separator choice is saved only once a base object has been picked.
@@ -766,7 +768,7 @@ SkpAll:
                 RegPutValue("ZalvaVio", AppSec, WidKey, pdResSet3.Value)
                 Using tr As Autodesk.AutoCAD.DatabaseServices.Transaction = ActDbs.TransactionManager.StartTransaction()
                     For Each objId As Autodesk.AutoCAD.DatabaseServices.ObjectId In selRes.Value.GetObjectIds
-                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
+                        Dim mText As Autodesk.AutoCAD.DatabaseServices.MText = objId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite, False, True)
                         mText.Width = pdResSet3.Value
                     Next
                     tr.Commit()

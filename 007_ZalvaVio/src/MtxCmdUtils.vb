@@ -82,7 +82,7 @@ Public Module MtxCmdUtils
         If SaveFileDialog.ShowDialog() = DialogResult.OK Then
           ' This overwrites any existing file with the current MTEXT contents, so the first
           ' refresh reproduces the same text.
-          File.WriteAllText(SaveFileDialog.FileName, LnkTxt)
+          File.WriteAllText(SaveFileDialog.FileName, LnkTxt, Encoding.UTF8)
           'add xdata
           Dim XdpFlg(0 To 1) As Short
           Dim XdpVal(0 To 1) As Object
@@ -335,6 +335,8 @@ Public Module MtxCmdUtils
 
     If Result.Status = PromptStatus.OK Then
       Dim EntOptions As New PromptEntityOptions(vbLf & "DS> Pick Base Mtext Object:")
+      EntOptions.SetRejectMessage(vbLf & "DS> Object must be Mtext.")
+      EntOptions.AddAllowedClass(GetType(MText), True)
       Dim TypedValue As New List(Of TypedValue)
       TypedValue.Add(New TypedValue(DxfCode.Start, "MText"))
       Dim EntResultMain As PromptEntityResult = ActEdt.GetEntity(EntOptions)
@@ -598,8 +600,8 @@ Public Module MtxCmdUtils
               RegPutValue("ZalvaVio", "AnnMtxMod", "DefWid", resWid.Value)
               Using tr As Transaction = ActDbs.TransactionManager.StartTransaction()
                 For Each myId As ObjectId In TxtSet.Value.GetObjectIds()
-                  ' Unlike the other options, this opens without the locked-layer override.
-                  Dim curtxt As MText = myId.GetObject(OpenMode.ForWrite)
+                  ' As in the other options, this opens objects on locked layers too.
+                  Dim curtxt As MText = myId.GetObject(OpenMode.ForWrite, False, True)
                   curtxt.Width = resWid.Value
                 Next
 
