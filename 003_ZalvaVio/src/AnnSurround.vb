@@ -58,7 +58,7 @@ Public Class AnnSurround
                 For Each AntKvp As KeyValuePair(Of ObjectId, List(Of Point3d)) In PntDic
                     ' Reset for each boundary so a fill or outline from the previous entry is not
                     ' reused.
-                    ActEmt = Nothing : JigEmt = Nothing
+                    ActEmt = Nothing : JigEmt = Nothing : ActOli.Clear()
                     If BasRec.Checked = True Then
                         Dim Quad1 As New Quadrangle(AntKvp.Value)
                         Dim Quad2 As Quadrangle = Quad1.Offset(BufDis.Value)
