@@ -76,7 +76,7 @@ Public Module AttCmdUtils
                                         ' selection order to claim a text keeps it, and later
                                         ' inserts look for the next nearest.
                                         If acqedtobjids.Contains(curoid) = False Then
-                                            Dim curedt As Entity = curoid.GetObject(OpenMode.ForWrite)
+                                            Dim curedt As Entity = curoid.GetObject(OpenMode.ForRead)
                                             Dim curpos As New Point3d
                                             If TypeOf curedt Is DBText Then
                                                 Dim dbt As DBText = curedt
@@ -188,7 +188,7 @@ Public Module AttCmdUtils
             Dim pneo As New PromptNestedEntityOptions(vbCrLf & "DS> (Single Mode) Select Attribute:")
             pneo.Keywords.Add("Multiple")
             Dim pner As PromptEntityResult = ActEdt.GetNestedEntity(pneo)
-            If pner.Status = PromptStatus.OK Then
+            If pner.Status = PromptStatus.OK AndAlso pner.ObjectId.ObjectClass.IsDerivedFrom(Teigha.Runtime.RXClass.GetClass(GetType(AttributeReference))) Then
                 Using trx As Transaction = ActDbs.TransactionManager.StartTransaction
                     Dim oldtxt As AttributeReference = pner.ObjectId.GetObject(OpenMode.ForWrite)
                     ' A nested attribute cannot be dragged directly, so a temporary DBText copy is
@@ -233,7 +233,7 @@ Public Module AttCmdUtils
                     If pner.Status = PromptStatus.OK Then
                         Dim ent As Entity = pner.ObjectId.GetObject(OpenMode.ForRead)
                         ' Picks that are not attributes are ignored silently.
-                        If TypeOf ent Is AttributeReference Then
+                        If TypeOf ent Is AttributeReference AndAlso Not maintenoids.Contains(pner.ObjectId) Then
                             maintenoids.Add(pner.ObjectId)
                         End If
                     ElseIf pner.Status = PromptStatus.Cancel Then
@@ -312,7 +312,7 @@ Public Module AttCmdUtils
                     End If
                     trx.Commit()
                 End Using
-            ElseIf pner.Status = PromptStatus.None Then
+            ElseIf pner.Status = PromptStatus.None OrElse pner.Status = PromptStatus.Cancel OrElse pner.Status = PromptStatus.Error Then
                 tocont = True
             End If
         Loop

@@ -287,7 +287,7 @@ Public Module AttCmdUtils
           End If
           T.Commit()
         End Using
-      ElseIf PER.Status = PromptStatus.None Then
+      ElseIf PER.Status = PromptStatus.None OrElse PER.Status = PromptStatus.Cancel OrElse PER.Status = PromptStatus.Error Then
         Done = True
       End If
     Loop
