@@ -104,6 +104,9 @@ Public Class BlkDataExport
           SupExtDataTable.SaveDBF(DatTbl, FilNam.Text)
         Case ".XML"
           SupExtDataTable.SaveXml(DatTbl, FilNam.Text)
+        Case Else
+          MsgBox("Unsupported Output File Format", MsgBoxStyle.Exclamation, Me.Text)
+          Exit Sub
       End Select
       'Close Form
       Me.Close()
