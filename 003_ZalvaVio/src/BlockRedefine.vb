@@ -49,13 +49,14 @@ Module BlockRedefine
                                 If Obje.IsMTextAttribute = True Then
                                     Dim Mtx As Teigha.DatabaseServices.MText
                                     Mtx = Obje.MTextAttribute
-                                    ' A tag that repeats within one insert makes Add throw, which
-                                    ' aborts the whole function. MText attributes keep only their
+                                    ' A tag that repeats within one insert keeps the values of its
+                                    ' last attribute. MText attributes keep only their
                                     ' width, not their position.
-                                    DiznWid.Add(Obje.Tag, Mtx.Width)
+                                    DiznWid(Obje.Tag) = Mtx.Width
+                                    DiznPos.Remove(Obje.Tag)
                                 Else
-                                    DiznWid.Add(Obje.Tag, CType(Obje, Teigha.DatabaseServices.DBText).WidthFactor)
-                                    DiznPos.Add(Obje.Tag, CType(Obje, Teigha.DatabaseServices.DBText).Position)
+                                    DiznWid(Obje.Tag) = CType(Obje, Teigha.DatabaseServices.DBText).WidthFactor
+                                    DiznPos(Obje.Tag) = CType(Obje, Teigha.DatabaseServices.DBText).Position
                                 End If
                                 ' Every old attribute is erased. New ones come only from the
                                 ' current definitions, so tags no longer defined are lost.
@@ -90,14 +91,14 @@ Module BlockRedefine
                                                 AttRef.AdjustAlignment(DatBas)
                                             End If
                                             If PreWid = True AndAlso DiznWid.ContainsKey(AttRef.Tag) Then
-                                                If AttRef.IsMTextAttribute = True Then
+                                                If AttRef.IsMTextAttribute = True AndAlso Not DiznPos.ContainsKey(AttRef.Tag) Then
                                                     Dim Mtx As DatabaseServices.MText
                                                     Mtx = AttRef.MTextAttribute
                                                     Mtx.Width = DiznWid(AttRef.Tag)
                                                     ' Assigning back is what applies the changed width
                                                     ' to the attribute.
                                                     AttRef.MTextAttribute = Mtx
-                                                Else
+                                                ElseIf AttRef.IsMTextAttribute = False AndAlso DiznPos.ContainsKey(AttRef.Tag) Then
                                                     CType(AttRef, Teigha.DatabaseServices.DBText).WidthFactor = DiznWid(AttRef.Tag)
                                                 End If
                                             End If
