@@ -225,7 +225,7 @@ Public Module CircularArcBy
     Public Function RadiusTangent(BegPnt As Point3d, BakPnt As Point3d, RadVal As Double, TanLen As Double, TrnDir As TurnDirection) As CircularArc3d
 
         ' define subtend angle knowing tangent length and radius
-        Dim IntAngle As Double = 2 * Math.Atan(TanLen / RadVal)
+        Dim IntAngle As Double = Rad2Deg(2 * Math.Atan(TanLen / RadVal))
 
         ' call common axillary function to get arc base data
         ' return circular arc given base data
