@@ -22,6 +22,7 @@ Public Class ImgCharExtract
 
     Dim UseExt As New Extents3d
     Dim PrcAct As Boolean = False
+    Dim TxtSet As Boolean = False
     Dim ObjKey As String = "ImgOcrChr"
     Dim UseBnd As New List(Of Point3d)
     Dim ImgDic As New Dictionary(Of String, ObjectId)
@@ -336,6 +337,10 @@ Public Class ImgCharExtract
                             ImgLst.Add(ImgDef)
                             WrkPos = NxtPos + 6
 
+                        Else
+
+                            Exit While
+
                         End If
 
                     End While
@@ -461,8 +466,10 @@ Public Class ImgCharExtract
 
     Private Sub SplGrd_SelectionChanged(sender As Object, e As EventArgs) Handles SplGrd.SelectionChanged
 
-        If Not PrcAct Then
+        If Not PrcAct AndAlso SplGrd.CurrentCell IsNot Nothing Then
+            TxtSet = True
             SplTxt.Text = SplGrd(1, SplGrd.CurrentCell.RowIndex).Value
+            TxtSet = False
         End If
 
     End Sub
@@ -484,6 +491,7 @@ Public Class ImgCharExtract
     End Sub
 
     Private Sub SplTxt_TextChanged(sender As Object, e As EventArgs) Handles SplTxt.TextChanged
+        If TxtSet OrElse SplGrd.CurrentCell Is Nothing Then Exit Sub
         SplGrd(0, SplGrd.CurrentCell.RowIndex).Value = True
         SplGrd(1, SplGrd.CurrentCell.RowIndex).Value = SplTxt.Text
     End Sub
