@@ -233,7 +233,7 @@ Partial Public Module ImgCmdUtils
                               ' below treats them as background.
                               For I = 0 To Hgt - 1
                                  For J = 0 To Wid - 1
-                                    If LckBmp.GetPixel(J, I) = Drawing.Color.Transparent Then
+                                    If LckBmp.GetPixel(J, I).A = 0 Then
                                        LckBmp.SetPixel(J, I, Drawing.Color.White)
                                     End If
                                  Next J
@@ -367,6 +367,7 @@ Partial Public Module ImgCmdUtils
                      BndPnt2D.Add(Pnt.TransformBy(ImgMat).Convert2d(New Plane))
                   Next
                   ImgRef.SetClipBoundary(ClipBoundaryType.Poly, BndPnt2D)
+                  ImgRef.IsClipped = True
                   Trans.Commit()
                End Using
             End If
@@ -586,6 +587,9 @@ Partial Public Module ImgCmdUtils
                      ElseIf ChkStr.EndsWith("DELETE") Then
                         DelObj = Not DelObj
                      End If
+                  Else
+                     MsgBox(Excep.Message)
+                     UsrCan = True
                   End If
                End Try
                RemoveHandler SelOpt.KeywordInput, AddressOf PromptKeywordInput
@@ -774,7 +778,7 @@ Partial Public Module ImgCmdUtils
             Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
                Dim ImgRef As RasterImage = CType(Trans.GetObject(UsrRes.ObjectId, OpenMode.ForRead), RasterImage)
                Dim ImgDef As RasterImageDef = CType(Trans.GetObject(ImgRef.ImageDefId, OpenMode.ForRead, True), RasterImageDef)
-               Dim ImaFil As String = ImgDef.SourceFileName
+               Dim ImaFil As String = ImgDef.ActiveFileName
                ' If the source file is missing, the command ends without a message.
                If File.Exists(ImaFil) Then
                   ' The dot is removed here, and ApplicationForExtension adds it back for the
@@ -969,6 +973,7 @@ Partial Public Module ImgCmdUtils
                      ProOpt = OthRes.StringResult
                   End If
             End Select
+            If ProOpt <> "" Then
             Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
                Dim ImgOid As ObjectId
                Dim ImgRef As RasterImage
@@ -1012,11 +1017,13 @@ Partial Public Module ImgCmdUtils
                   ' written.
                   SaveByStream(UseBmp, OutNam)
                   SetBitmap(ImgDef, OutNam)
+                  UseBmp.Dispose()
                   ProgressBump(ActEdt)
                Next
                ProgressStop(ActEdt)
                Trans.Commit()
             End Using
+            End If
             EchoString(ActEdt, "DS> Applying Process ... " & Now.Subtract(StdNow).TotalSeconds.ToString("0.00 Seconds"), True)
             SupGenSystem.DoEvents()
          End If
@@ -1062,17 +1069,19 @@ Partial Public Module ImgCmdUtils
             ' Every block table record is scanned, not only model space, so references inside
             ' blocks and layouts are removed too.
             For Each BlkOid In BlkTab
-               ModRec = CType(Trans.GetObject(BlkOid, OpenMode.ForWrite), BlockTableRecord)
+               ModRec = CType(Trans.GetObject(BlkOid, OpenMode.ForRead), BlockTableRecord)
                For Each EntOid In ModRec
-                  DrwEnt = CType(Trans.GetObject(EntOid, OpenMode.ForWrite), Entity)
+                  DrwEnt = CType(Trans.GetObject(EntOid, OpenMode.ForRead), Entity)
                   If TypeOf (DrwEnt) Is RasterImage Then
                      ImgRef = CType(DrwEnt, RasterImage)
                      ' References with a null definition id are erased whether or not anything
                      ' was picked.
                      If ImgRef.ImageDefId.IsNull Then
+                        ImgRef.UpgradeOpen()
                         ImgRef.Erase()
                         OrpCnt += 1
                      ElseIf DrpLst.Contains(ImgRef.ImageDefId) Then
+                        ImgRef.UpgradeOpen()
                         ImgRef.Erase()
                         RefCnt += 1
                      End If
@@ -1098,6 +1107,7 @@ Partial Public Module ImgCmdUtils
       Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
          Using DocLck As DocumentLock = ActDoc.LockDocument()
             Dim RasOid As ObjectId = RasterImageDef.GetImageDictionary(ActDbs)
+            If RasOid.IsValid Then
             Dim RasDwg As DBDictionary =
                 CType(RasOid.GetObject(OpenMode.ForRead), DBDictionary)
             For Each DicEnt As System.Collections.DictionaryEntry In RasDwg
@@ -1109,6 +1119,7 @@ Partial Public Module ImgCmdUtils
                RasDef.Unload(True)
                RasDef.Load()
             Next
+            End If
          End Using
          Trans.Commit()
       End Using
@@ -1407,8 +1418,10 @@ Partial Public Module ImgCmdUtils
                Dim TrnBlk As Teigha.DatabaseServices.Transaction = NewDwg.TransactionManager.StartTransaction
                Dim ImgDefNam As String = UCase(IO.Path.GetFileNameWithoutExtension(WrkFil))
                Dim ImgRef As New RasterImage
+               Dim TrnOk As Boolean = False
                ' If any step throws, the Finally disposes the uncommitted transaction and the
-               ' exception ends the command. Files after it are not processed.
+               ' side database, and the exception ends the command. Files after it are not
+               ' processed.
                Try
                   Dim ImgDicId As ObjectId = RasterImageDef.GetImageDictionary(NewDwg)
                   If ImgDicId.IsNull Then ImgDicId = RasterImageDef.CreateImageDictionary(NewDwg)
@@ -1459,8 +1472,13 @@ Partial Public Module ImgCmdUtils
                   ImgRef.AssociateRasterDef(ImgDef)
                   TrnBlk.Commit()
                   ExpCnt += 1
+                  TrnOk = True
                Finally
                   TrnBlk.Dispose()
+                  If Not TrnOk Then
+                     If ImgRef.ObjectId.IsNull Then ImgRef.Dispose()
+                     NewDwg.Dispose()
+                  End If
                End Try
                ' Zoom extents runs before SaveAs, so the new drawing opens on the image.
                DbZoomExtents(NewDwg)

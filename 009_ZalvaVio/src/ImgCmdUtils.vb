@@ -257,7 +257,7 @@ Partial Public Module ImgCmdUtils
             'Change all transparent pixels to white
             For Y As Integer = 0 To ImgHgt - 1
               For X As Integer = 0 To ImgWid - 1
-                If LckRst.GetPixel(X, Y) = Color.Transparent Then LckRst.SetPixel(X, Y, Color.White)
+                If LckRst.GetPixel(X, Y).A = 0 Then LckRst.SetPixel(X, Y, Color.White)
               Next
             Next
 
@@ -441,6 +441,7 @@ Partial Public Module ImgCmdUtils
       Next
 
       CurImg.SetClipBoundary(ClipBoundaryType.Poly, m2d)
+      CurImg.IsClipped = True
       CurTrn.Commit()
     End Using
 
@@ -1160,7 +1161,7 @@ Partial Public Module ImgCmdUtils
 
     Using ImgTrn As Transaction = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
       Dim TopObj As RasterImage = ImgTrn.GetObject(SupMsgVal.ObjectId, OpenMode.ForRead)
-      Dim RefFil As String = CType(ImgTrn.GetObject(TopObj.ImageDefId, OpenMode.ForRead, True), RasterImageDef).SourceFileName
+      Dim RefFil As String = CType(ImgTrn.GetObject(TopObj.ImageDefId, OpenMode.ForRead, True), RasterImageDef).ActiveFileName
       If File.Exists(RefFil) Then
         Dim Extns As String = Path.GetExtension(RefFil).Replace(".", "")
         Dim Appnam As String = ApplicationForExtension(Extns)
@@ -1404,6 +1405,7 @@ Partial Public Module ImgCmdUtils
     End Select
 
     'Process the Selection Set
+    If ColOpt <> "" Then
     Using CurTrn As Transaction = ActDbs.TransactionManager.StartTransaction
 
       'Get ready to process images by loading
@@ -1443,11 +1445,13 @@ Partial Public Module ImgCmdUtils
         'Save the bitmap and load
         SaveByStream(NewBmp, NewFil)
         RasDef.SetBitmap(NewFil)
+        NewBmp.Dispose()
         ProgressBump(ActEdt)
       Next
       ProgressStop(ActEdt)
       CurTrn.Commit()
     End Using
+    End If
     EchoString(ActEdt, "DS> Applying Process ... " & CStr(Now.Subtract(StrTim).TotalSeconds.ToString("0.00 Seconds")), True)
     DoEvents()
 
@@ -1502,7 +1506,7 @@ Partial Public Module ImgCmdUtils
         For Each RecOid As ObjectId In ModTbl
           Dim BtrRec As BlockTableRecord = CurTrn.GetObject(RecOid, OpenMode.ForWrite)
           For Each BtrOid As ObjectId In BtrRec
-            Dim CurEnt As Entity = CurTrn.GetObject(BtrOid, OpenMode.ForWrite)
+            Dim CurEnt As Entity = CurTrn.GetObject(BtrOid, OpenMode.ForRead)
 
             'If a raster image
             If TypeOf (CurEnt) Is RasterImage Then
@@ -1511,11 +1515,13 @@ Partial Public Module ImgCmdUtils
 
               'Orphaned reference
               If RefOid.IsNull Then
+                CurTop.UpgradeOpen()
                 CurTop.Erase()
                 CntOrp += 1
 
                 'No longer valid reference
               ElseIf SrcRef.Contains(CurTop.ImageDefId) Then
+                CurTop.UpgradeOpen()
                 CurTop.Erase()
                 CntRef += 1
               End If
@@ -1552,6 +1558,7 @@ Partial Public Module ImgCmdUtils
     Using CurTrn As Transaction = CurDwg.TransactionManager.StartTransaction
       Using CurLck As DocumentLock = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.LockDocument
         Dim ImgDic As ObjectId = RasterImageDef.GetImageDictionary(CurDwg)
+        If ImgDic.IsNull Then Exit Sub
         Dim InpDic As DBDictionary = ImgDic.GetObject(OpenMode.ForRead)
         For Each CurDef As DictionaryEntry In InpDic
           Dim RdfOid As ObjectId = CType(CurDef.Value, ObjectId)
@@ -2047,6 +2054,7 @@ Partial Public Module ImgCmdUtils
 
         'Create the new database with single image
         Dim CurDwg As Database = New Database(True, False)
+        Try
         Using CurTrn As Transaction = CurDwg.TransactionManager.StartTransaction
 
           'Create the new definition
@@ -2114,7 +2122,9 @@ Partial Public Module ImgCmdUtils
 
         'Save the results
         CurDwg.SaveAs(DwgFil, DwgVersion.Current)
+        Finally
         CurDwg.Dispose()
+        End Try
 
       End If
 
