@@ -426,9 +426,9 @@ Partial Public Module ObjCmdUtils
                                 End Using
                             Case "Solid"
                                 Dim solid = SupGenBlockRec.AddSolid(btr, pts)
-                                btr.AppendEntity(solid)
+                                If (solid.ObjectId.IsNull) Then btr.AppendEntity(solid)
                                 solid.SetPropertiesFrom(face)
-                                tr.AddNewlyCreatedDBObject(solid, True)
+                                If (solid.IsNewObject AndAlso Not solid.IsTransactionResident) Then tr.AddNewlyCreatedDBObject(solid, True)
                                 face.SwapIdWith(solid.ObjectId, True, True)
                         End Select
 
@@ -631,6 +631,9 @@ Partial Public Module ObjCmdUtils
                                     Dim tmp = SupGenBlockRec.AddFace(btr, pts.Item(0), pts.Item(1), pts.Item(2), pts.Item(3))
                                     tmp.SetPropertiesFrom(pline)
                                     pline.SwapIdWith(tmp.ObjectId, True, True)
+                                Else
+                                    SupGenEditor.ProgressBump(SupGenEditor.ActEdt)
+                                    Continue For
                                 End If
                             Case "Mline"
                                 Dim tmp = SupGenBlockRec.AddMline(btr, pts)
@@ -644,6 +647,9 @@ Partial Public Module ObjCmdUtils
                                     Dim tmp = SupGenBlockRec.AddSolid(btr, pts)
                                     tmp.SetPropertiesFrom(pline)
                                     pline.SwapIdWith(tmp.ObjectId, True, True)
+                                Else
+                                    SupGenEditor.ProgressBump(SupGenEditor.ActEdt)
+                                    Continue For
                                 End If
                             Case "Spline"
                                 Dim tmp = SupGenBlockRec.AddSpline(btr, pts)

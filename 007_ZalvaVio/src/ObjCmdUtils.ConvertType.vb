@@ -344,9 +344,7 @@ Partial Public Module ObjCmdUtils
                                 End Using
                             Case "Solid"
                                 Dim obj As Solid = btr.AddSolid(pks)
-                                btr.AppendEntity(obj)
                                 obj.SetPropertiesFrom(fce)
-                                tr.AddNewlyCreatedDBObject(obj, True)
                                 fce.SwapIdWith(obj.ObjectId, True, True)
                         End Select
                         ProgressBump(ActEdt)
@@ -507,7 +505,7 @@ Partial Public Module ObjCmdUtils
                             Case "Face"
                                 ' A face takes only the first four vertices, so a polyline with
                                 ' fewer than four produces no face.
-                                If pts.Count < 4 Then Exit Select
+                                If pts.Count < 4 Then ProgressBump(ActEdt) : Continue For
                                 Dim obj As Face = btr.AddFace(pts(0), pts(1), pts(2), pts(3))
                                 obj.SetPropertiesFrom(pln)
                                 pln.SwapIdWith(obj.ObjectId, True, True)
@@ -521,7 +519,7 @@ Partial Public Module ObjCmdUtils
                             Case "sOlid"
                                 ' A solid needs at least four vertices, so fewer skip the
                                 ' creation.
-                                If pts.Count < 4 Then Exit Select
+                                If pts.Count < 4 Then ProgressBump(ActEdt) : Continue For
                                 Dim obj As Solid = btr.AddSolid(pts)
                                 obj.SetPropertiesFrom(pln)
                                 pln.SwapIdWith(obj.ObjectId, True, True)
