@@ -17,7 +17,7 @@ Partial Public Module ObjCmdUtils
         Dim ents As New List(Of ObjectId)
         Dim killed As New List(Of ObjectId)
         Dim d1 As New List(Of ObjectId)(psr.Value.GetObjectIds)
-        Dim lp As New List(Of String)(New String() {"Handle", "ObjectId"})
+        Dim lp As New List(Of String)(New String() {"Handle", "ObjectId", "UnmanagedObject"})
         Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
             Dim Props As New Dictionary(Of ObjectId, List(Of PropertyInfo))
             For Each id As ObjectId In d1
@@ -41,15 +41,20 @@ Partial Public Module ObjCmdUtils
                             ent2.GeometricExtents) Then
                             Dim List1 = Props(id1)
                             Dim List2 = Props(id2)
+                            Dim AllSame = True
                             For Ctr1 = 0 To List1.Count - 1
                                 Dim prop1 = List1(Ctr1)
                                 Dim prop2 = List2(Ctr1)
-                                If prop1.Equals(prop2) Then
-                                    ents.Add(id2)
-                                    qualifies = False
+                                If (prop1.PropertyType.IsPrimitive OrElse prop1.PropertyType.IsEnum OrElse prop1.PropertyType Is GetType(String)) _
+                                    AndAlso Not Equals(prop1.GetValue(ent, Nothing), prop2.GetValue(ent2, Nothing)) Then
+                                    AllSame = False
                                     Exit For
                                 End If
                             Next
+                            If AllSame Then
+                                ents.Add(id2)
+                                qualifies = False
+                            End If
                         End If
                     Next id2
                 End If
@@ -264,6 +269,7 @@ Partial Public Module ObjCmdUtils
         Dim ToDelete As New List(Of ObjectId)(Pm1.Value.GetObjectIds)
         ' One fixed temp file is overwritten for every selected object.
         Dim tempfile As String = Path.GetTempPath() & "tempfile" & ".wmf"
+        Dim Replaced As New List(Of ObjectId)
         Using Trans = ActDbs.TransactionManager.StartTransaction
             For Each Objid In ToDelete
                 ' The last argument opens objects on locked layers too, so they can be replaced.
@@ -280,10 +286,17 @@ Partial Public Module ObjCmdUtils
                         Ent.GeometricExtents)
                     Dim IdColl As List(Of ObjectId)
                     IdColl = GenMetafile.ImportWMF(ActSpc, tempfile)
+                    If IdColl.Count > 0 Then Replaced.Add(Objid)
                     Dim InsExtents As New Extents3d
+                    Dim FirstExt = True
                     For Each Id3 In IdColl
                         Dim Ent2 As Entity = Id3.GetObject(OpenMode.ForRead)
-                        InsExtents.AddExtents(Ent2.GeometricExtents)
+                        If FirstExt Then
+                            InsExtents = Ent2.GeometricExtents
+                            FirstExt = False
+                        Else
+                            InsExtents.AddExtents(Ent2.GeometricExtents)
+                        End If
                     Next
                     ' The scale is the mean of the height and width ratios of original to imported
                     ' extents. A 10x20 original imported as 100x200 gives 0.1 and 0.1, so 0.1;
@@ -293,6 +306,8 @@ Partial Public Module ObjCmdUtils
                                SupGenExtents3d.Height(InsExtents)
                     Dim InsW = SupGenExtents3d.Width(Ent.GeometricExtents) / _
                                SupGenExtents3d.Width(InsExtents)
+                    If Double.IsNaN(InsH) Then InsH = InsW
+                    If Double.IsNaN(InsW) Then InsW = InsH
                     Dim InsScale = SupGenDouble.MultiplyBy( _
                                    SupGenDouble.Add(InsH, InsW), 0.5)
                     For Each Objid2 In IdColl
@@ -311,10 +326,11 @@ Partial Public Module ObjCmdUtils
                         Ent2.TransformBy(Matrix3d.Displacement(VDisp))
                     Next
                 End If
+                If TypeOf Ent Is MText AndAlso Not Replaced.Contains(Objid) Then CType(Ent, MText).Contents = CType(Ent, MText).Contents.Substring(9)
             Next
             ' Originals are erased only after every replacement has been built, in the same
             ' transaction.
-            SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, ToDelete)
+            SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, Replaced)
             Trans.Commit()
         End Using
     End Sub

@@ -305,7 +305,7 @@ TheEnd:
                     Dim newExtents As Extents3d = New Extents3d()
                     For Each newEnt As ObjectId In newEnts
                         Dim imported As Entity = newEnt.GetObject(OpenMode.ForRead)
-                        newExtents.AddExtents(imported.GeometricExtents)
+                        If newEnt = newEnts(0) Then newExtents = imported.GeometricExtents Else newExtents.AddExtents(imported.GeometricExtents)
                     Next
 
                     'get scale factor, reset & move
