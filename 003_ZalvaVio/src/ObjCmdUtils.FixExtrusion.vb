@@ -77,7 +77,10 @@ Partial Public Module ObjCmdUtils
                             Dim oPos As Point3d = MyBlkRef.Position
                             MyBlkRef.Normal = New Vector3d(0, 0, 1)
                             MyBlkRef.Position = oPos
-                            MyBlkRef.Rotation += Math.PI / 2
+                            Dim oRot As Double = MyBlkRef.Rotation
+                            Dim oScl As Scale3d = MyBlkRef.ScaleFactors
+                            MyBlkRef.Rotation = -oRot
+                            MyBlkRef.ScaleFactors = New Scale3d(-oScl.X, oScl.Y, -oScl.Z)
                         End If
                         iCnvCtr += 1
                     End If
@@ -109,8 +112,7 @@ Partial Public Module ObjCmdUtils
                             MyLine.StartPoint = oPtS
                             MyLine.EndPoint = oPtE
                         Else
-                            Dim MyCircularArc As New CircularArc3d(MyLine.StartPoint, MyLine.MidPoint, MyLine.EndPoint)
-                            Pts = SupGenCircularArc.Points(MyCircularArc, 0.1)
+                            Pts = New List(Of Point3d)
                             Pts.Insert(0, MyLine.StartPoint)
                             Pts.Add(MyLine.EndPoint)
                         End If
@@ -140,6 +142,8 @@ Partial Public Module ObjCmdUtils
                         For I As Integer = 0 To MyPline.NumberOfVertices - 1
                             MyList.Add(New Vertex3d(MyPline.GetPoint3dAt(I), MyPline.GetBulgeAt(I)))
                         Next
+                        Dim oBlgPts As List(Of Point3d) = Nothing
+                        If MyPline.HasBulges Then oBlgPts = SupGenEntity.Points(MyPline, -1)
                         MyPline.Normal = New Vector3d(0, 0, 1)
                         For I As Integer = 0 To MyPline.NumberOfVertices - 1
                             MyPline.SetPointAt(I, MyList(I).Point.To2d)
@@ -151,7 +155,7 @@ Partial Public Module ObjCmdUtils
                             MyPline.Elevation = RoundTo(MyList(0).Point.Z, 2)
                         Else
                             If MyPline.HasBulges Then
-                                Pts = SupGenEntity.Points(MyPline, -1)
+                                Pts = oBlgPts
                             Else
                                 Pts = Vertex3dList.Points(MyList)
                             End If
@@ -169,8 +173,8 @@ Partial Public Module ObjCmdUtils
                         For Each VertId As ObjectId In MyPline2d
                             If Not VertId.IsErased Then
                                 Dim aVert As Vertex2d = VertId.GetObject(OpenMode.ForRead)
-                                dBlgList.Add(aVert.Bulge)
-                                Pts.Add(aVert.Position)
+                                dBlgList.Add(If(IsInverted(MyPline2d.Normal), -aVert.Bulge, aVert.Bulge))
+                                Pts.Add(MyPline2d.VertexPosition(aVert))
                             End If
                         Next
                         bTest = MyPline2d.Closed

@@ -77,7 +77,10 @@ Partial Public Module ObjCmdUtils
 							' Position is captured before the normal changes and written back so
 							' the insertion point stays in place.
 							selBlkRef.Position = pos
-							selBlkRef.Rotation += Math.PI * 0.5
+							' The flipped OCS turns X and Z round, so the angle turns the other way and
+							' X and Z scales change sign: the block stays where and as it was.
+							selBlkRef.Rotation = -selBlkRef.Rotation
+							selBlkRef.ScaleFactors = New Scale3d(-selBlkRef.ScaleFactors.X, selBlkRef.ScaleFactors.Y, -selBlkRef.ScaleFactors.Z)
 						End If
 						countProcessed += 1
 					End If
@@ -114,11 +117,7 @@ Partial Public Module ObjCmdUtils
 							selLine.StartPoint = pt1
 							selLine.EndPoint = pt2
 						Else
-							' Convert LINE to 3dPOLYLINE
-							Dim cArc3d As CircularArc3d = New CircularArc3d(selLine.StartPoint, SupExtLine.MidPoint(selLine), selLine.EndPoint)
-							Dim arcTol As Double = 0.1
-
-							newPoints = ExtCircularArc.Points(cArc3d, arcTol)
+							' Convert LINE to 3dPOLYLINE: a straight line needs only its end points
 							newPoints.Insert(0, selLine.StartPoint)
 							newPoints.Add(selLine.EndPoint)
 						End If
@@ -152,6 +151,8 @@ Partial Public Module ObjCmdUtils
 							' written back as 2D points. The Z value goes into Elevation instead.
 							myVertices.Add(New Vertex3d(selPline.GetPoint3dAt(i), selPline.GetBulgeAt(i)))
 						Next
+						' A bulged polyline is sampled before the normal changes, in its own 3D place.
+						Dim bulgePoints As List(Of Point3d) = If(selPline.HasBulges, SupExtEntity.Points(selPline, -1), Nothing)
 						selPline.Normal = Vector3d.ZAxis
 						For i As Integer = 0 To selPline.NumberOfVertices - 1
 							selPline.SetPointAt(i, SupExtPoint3d.To2D(myVertices(i).Point))
@@ -167,7 +168,7 @@ Partial Public Module ObjCmdUtils
 							If selPline.HasBulges = True Then
 								' A bulged polyline is sampled so its arc segments survive as
 								' straight segments. A straight one uses its vertices directly.
-								newPoints = SupExtEntity.Points(selPline, -1)
+								newPoints = bulgePoints
 							Else
 								newPoints = Vertex3dList.Points(myVertices)	' Not Dependent on hasBulges property
 							End If
@@ -188,8 +189,8 @@ Partial Public Module ObjCmdUtils
 						For Each objId As ObjectId In selPline2d
 							If objId.IsErased = False Then
 								Dim vertex As Vertex2d = CType(objId.GetObject(OpenMode.ForRead), Vertex2d)
-								bulges.Add(vertex.Bulge)
-								newPoints.Add(vertex.Position)
+								bulges.Add(If(SupExtVector3d.IsInverted(nrm) = True, -vertex.Bulge, vertex.Bulge))
+								newPoints.Add(New Point3d(vertex.Position.X, vertex.Position.Y, selPline2d.Elevation).TransformBy(selPline2d.Ecs))
 							End If
 						Next
 
