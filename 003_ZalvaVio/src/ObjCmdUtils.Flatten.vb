@@ -98,7 +98,7 @@ Partial Public Module ObjCmdUtils
                 '
                 For Each xOId In xIds
                     '
-                    Dim xEnt As Entity = xOId.GetObject(OpenMode.ForWrite)
+                    Dim xEnt As Entity = xOId.GetObject(OpenMode.ForRead)
                     '
                     Dim xProps As PropertyInfo() = xEnt.GetType.GetProperties
                     '

@@ -31,7 +31,7 @@ Partial Public Module ObjCmdUtils
             Dim ucsRemoveList As New List(Of ObjectId)
             Using tr As Transaction = ActDbs.TransactionManager.StartTransaction
                 For Each objId As ObjectId In entIDs
-                    Dim ent As Entity = objId.GetObject(OpenMode.ForWrite)
+                    Dim ent As Entity = objId.GetObject(OpenMode.ForRead)
                     ' Reflection looks for a property named Normal. An object whose type has no
                     ' such property is never removed, whatever its orientation.
                     Dim allProps As System.Reflection.PropertyInfo() = ent.GetType().GetProperties()
