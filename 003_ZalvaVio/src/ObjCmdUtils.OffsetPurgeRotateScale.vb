@@ -239,16 +239,16 @@ Partial Public Module ObjCmdUtils
                 Else
                   dm = CType(id.GetObject(OpenMode.ForWrite), Dimension)
                   Using dm
-                    ' IIf evaluates both branches, so TextRotation - relpi is always computed. For
+                    ' IIf evaluates both branches, so TextRotation + relpi is always computed. For
                     ' the other options relpi is NaN and that result is thrown away.
-                    roto = CDbl(IIf(wopt = "R", dm.TextRotation - relpi, abspi))
+                    roto = CDbl(IIf(wopt = "R", dm.TextRotation + relpi, abspi))
                     dm.TextRotation = roto
                   End Using
                 End If
               Else
                 mt = CType(id.GetObject(OpenMode.ForWrite), MText)
                 Using mt
-                  roto = CDbl(IIf(wopt = "R", mt.Rotation - relpi, abspi))
+                  roto = CDbl(IIf(wopt = "R", mt.Rotation + relpi, abspi))
                   mt.Rotation = roto
                 End Using
               End If
@@ -257,7 +257,7 @@ Partial Public Module ObjCmdUtils
               Using ml
                 mt = ml.MText
                 Using mt
-                  roto = CDbl(IIf(wopt = "R", mt.Rotation - relpi, abspi))
+                  roto = CDbl(IIf(wopt = "R", mt.Rotation + relpi, abspi))
                   mt.Rotation = roto
                   ' The rotated text is assigned back through the leader's MText property.
                   ml.MText = mt
@@ -267,7 +267,7 @@ Partial Public Module ObjCmdUtils
           Else
             dt = CType(id.GetObject(OpenMode.ForWrite), DBText)
             Using dt
-              roto = CDbl(IIf(wopt = "R", dt.Rotation - relpi, abspi))
+              roto = CDbl(IIf(wopt = "R", dt.Rotation + relpi, abspi))
               dt.Rotation = roto
             End Using
           End If
@@ -323,7 +323,8 @@ Partial Public Module ObjCmdUtils
     Using (tr)
       Dim cv As Curve
       For Each id As ObjectId In selRes.Value.GetObjectIds
-        cv = CType(id.GetObject(OpenMode.ForRead), Curve)
+        cv = TryCast(id.GetObject(OpenMode.ForRead), Curve)
+        If cv Is Nothing Then Continue For
         ' Each curve gets two calls, one with "N" and one with "R". Every id they return is
         ' collected for the layer step below.
         ids.AddRange(SupExtCurve.Offsets(cv, "N", codres.Value, 0))

@@ -99,7 +99,8 @@ Partial Public Module ObjCmdUtils
 
       For Each ID As ObjectId In TRsl.Value.GetObjectIds
 
-        Dim CDBO As Curve = ID.GetObject(OpenMode.ForRead)
+        Dim CDBO As Curve = TryCast(ID.GetObject(OpenMode.ForRead), Curve)
+        If CDBO Is Nothing Then Continue For
 
         OIst.AddRange(SupExtCurve.Offsets(CDBO, "N", PDRs.Value, 0.0))      ' NOtMim .. NOL INtersect, No Not Minsize
         OIst.AddRange(SupExtCurve.Offsets(CDBO, "R", PDRs.Value, 0.0))      ' RemIM .. REM MIN, Remove In out Not Minsize
