@@ -89,7 +89,7 @@ Partial Public Module ObjCmdUtils
                     Case "Ellipse"
                         Dim elipse As Ellipse = entity
                         elipse.Center = SupGenPoint3d.ScaleBy(elipse.Center, ptres1.Value, gScale3d)
-                        elipse.RadiusRatio = elipse.RadiusRatio * SupGenScale3d.Average2d(gScale3d)
+                        elipse.TransformBy(Matrix3d.Scaling(SupGenScale3d.Average2d(gScale3d), elipse.Center))
                     Case "Face"
                         Dim face As Face = entity
                         ' A 3DFACE always has four vertex slots, 0 to 3, and a triangular face

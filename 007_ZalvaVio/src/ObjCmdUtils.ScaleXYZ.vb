@@ -109,7 +109,7 @@ Partial Public Module ObjCmdUtils
                     Case "Ellipse"
                         Dim KEllipse As Ellipse = CType(Ent, Ellipse)
                         KEllipse.Center = SupExtPoint3d.ScaleBy(KEllipse.Center, InsertionPickPoint.Value, ScalXYZ)
-                        KEllipse.RadiusRatio *= SupExtScale3d.Average2d(ScalXYZ)
+                        KEllipse.TransformBy(Matrix3d.Scaling(SupExtScale3d.Average2d(ScalXYZ), KEllipse.Center))
                     Case "Face"
                         Dim KFace As Face = CType(Ent, Face)
                         ' All four corners are moved; a three-sided face still has a fourth
