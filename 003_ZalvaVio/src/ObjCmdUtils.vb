@@ -158,27 +158,27 @@ Partial Public Module ObjCmdUtils
                                 '
                                 'Sort Objects
                                 '
-                                Dim srtLst As New SortedDictionary(Of Double, ObjectId)
+                                Dim srtLst As New List(Of KeyValuePair(Of Double, ObjectId))
                                 For Each objIdn As ObjectId In rstSelObj.Value.GetObjectIds
                                     Dim objEnt As Entity = objIdn.GetObject(OpenMode.ForRead)
                                     ' Key is how far the object's top sits below the top of the
                                     ' whole selection. The topmost object gets 0, so the ascending
-                                    ' sort runs top to bottom. SortedDictionary.Add throws on a
-                                    ' repeated key, so two objects whose tops share one Y value
-                                    ' stop the command before the commit.
+                                    ' sort runs top to bottom. Objects whose tops share one Y value
+                                    ' get equal keys and are all kept.
                                     Dim dblKey As Double = pt3dUpLeft.Y - UpperLeft(objEnt.GeometricExtents).Y
-                                    srtLst.Add(dblKey, objIdn)
+                                    srtLst.Add(New KeyValuePair(Of Double, ObjectId)(dblKey, objIdn))
                                 Next
+                                srtLst.Sort(Function(a, b) a.Key.CompareTo(b.Key))
                                 '
                                 'Align Y
                                 '
                                 Dim sngHgt As Double = 0
                                 For Each prpObjIdn As KeyValuePair(Of Double, ObjectId) In srtLst
                                     Dim objEnt As Entity = prpObjIdn.Value.GetObject(OpenMode.ForWrite)
-                                    ' Only the first object can have key 0, and it stays where it
-                                    ' is as the anchor of the stack. No key can be negative, since
+                                    ' An object already at its place is not moved; the first one,
+                                    ' with key 0, is the anchor of the stack. No key can be negative, since
                                     ' the union top is at or above every object's top.
-                                    If prpObjIdn.Key > 0 Then
+                                    If prpObjIdn.Key <> sngHgt Then
                                         ' Moves the object so its top lands sngHgt below the
                                         ' selection top. Example: the top is at 100 and the first
                                         ' object is 20 high with gap 1, so sngHgt is 21. An object
@@ -253,8 +253,11 @@ Partial Public Module ObjCmdUtils
                     End Select
                     Dim objEnt As Entity = rstSelObj.ObjectId.GetObject(OpenMode.ForWrite)
                     Dim lstNewObj As List(Of ObjectId) = SupGenEntity.Break(objEnt, lstTrgPnt, False)
-                    If lstNewObj.Count = 0 Then EchoString(ActEdt, "DS> Error Breaking Selected Object !!!", True)
-                    ObjectErase(ActDbs, rstSelObj.ObjectId)
+                    If lstNewObj.Count = 0 Then
+                        EchoString(ActEdt, "DS> Error Breaking Selected Object !!!", True)
+                    Else
+                        ObjectErase(ActDbs, rstSelObj.ObjectId)
+                    End If
                     objTrn.Commit()
                 End Using
                 ' The portion prompt comes after the commit, so the pieces Break created exist and
@@ -298,8 +301,8 @@ Partial Public Module ObjCmdUtils
                         ' and 75. The upper bound leaves out the curve's ends. One segment gives
                         ' no break points.
                         Dim dblSeg As Double = dblLen / rstNmbVal.Value
-                        For sng As Double = dblSeg To dblLen - dblSeg Step dblSeg
-                            lstBrkPnt.Add(crv.GetPointAtDist(sng))
+                        For intIdx As Integer = 1 To rstNmbVal.Value - 1
+                            lstBrkPnt.Add(crv.GetPointAtDist(dblSeg * intIdx))
                         Next
                         Dim lstNewObj As List(Of ObjectId) = SupGenEntity.Break(objEnt, lstBrkPnt, False)
                         ' The original is erased only when Break returned pieces, so a failed

@@ -199,17 +199,17 @@ Partial Public Module ObjCmdUtils
                                     ' get top left extent point
                                     Dim TopLeft As Point3d = Extents.UpperLeft
                                     ' build list of entities and heights
-                                    Dim EntLst As New SortedDictionary(Of Double, ObjectId)
+                                    Dim EntLst As New List(Of KeyValuePair(Of Double, ObjectId))
                                     ' Keys are TopLeft.Y minus each object's UpperLeft.Y, so the
-                                    ' sorted dictionary returns objects in order of how far that
-                                    ' point sits below the combined one. Two objects with the same
-                                    ' key cannot both be added: SortedDictionary.Add throws
-                                    ' ArgumentException when the key is already present.
+                                    ' sorted list returns objects in order of how far that
+                                    ' point sits below the combined one. Objects with the same
+                                    ' key are all kept.
                                     For Each ObjId As ObjectId In PmtSelRes.Value.GetObjectIds
                                         Dim AcEntity As Entity = ObjId.GetObject(OpenMode.ForRead)
                                         Dim HgtPnt As Double = TopLeft.Y - AcEntity.GeometricExtents.UpperLeft.Y
-                                        EntLst.Add(HgtPnt, ObjId)
+                                        EntLst.Add(New KeyValuePair(Of Double, ObjectId)(HgtPnt, ObjId))
                                     Next
+                                    EntLst.Sort(Function(a, b) a.Key.CompareTo(b.Key))
                                     ' set initial value to zero
                                     Dim DeltaSum As Double = 0
                                     ' process stacked alignment
@@ -220,9 +220,9 @@ Partial Public Module ObjCmdUtils
                                         ' object's top that far below the common top. For example,
                                         ' a first object with key 0, height 2 and gap 1 leaves
                                         ' DeltaSum at 3, so a second object with key 10 moves up
-                                        ' by 7. An object whose key is zero or less stays in place
+                                        ' by 7. An object already at its place stays there
                                         ' but still adds its height and the gap.
-                                        If HgtEnt.Key > 0 Then
+                                        If HgtEnt.Key <> DeltaSum Then
                                             Dim YDis As Double = HgtEnt.Key - DeltaSum
                                             Dim AliVec As New Vector3d(0, YDis, 0)
                                             AcEntity.TransformBy(Matrix3d.Displacement(AliVec))
@@ -326,10 +326,12 @@ Partial Public Module ObjCmdUtils
             ' test for successful curve break
             If SupExtEntity.Break(PrmEntRes.ObjectId.GetObject(OpenMode.ForWrite), _
                      BrkLst, _
-                     False).Count = 0 Then _
+                     False).Count = 0 Then
                 EchoString(ActEdt, "DS> Error Breaking Selected Object !!!", True)
-            ' erase the original object from the database
-            ObjectErase(ActDbs, PrmEntRes.ObjectId)
+            Else
+                ' erase the original object from the database
+                ObjectErase(ActDbs, PrmEntRes.ObjectId)
+            End If
             ' terminate the active transaction
             Trans.Commit()
         End Using
@@ -399,9 +401,9 @@ Partial Public Module ObjCmdUtils
                 ' calculate modulo to break
                 Dim BrkMod As Double = TotLen / PrmIntRes.Value
                 ' for all breaks within the total length
-                For brk As Double = (BrkMod) To (TotLen - BrkMod) Step BrkMod
+                For brk As Integer = 1 To PrmIntRes.Value - 1
                     ' add break to list
-                    BrkLst.Add(AcCurve.GetPointAtDist(brk))
+                    BrkLst.Add(AcCurve.GetPointAtDist(BrkMod * brk))
                 Next
                 ' flag successful break
                 If SupExtEntity.Break(AcEntity, BrkLst, False).Count > 0 Then
