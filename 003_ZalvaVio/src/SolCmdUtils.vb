@@ -69,7 +69,7 @@ Friend Module SolCmdUtils
                 Next
                 ' Erasing happens before the commit, so if the transaction does not commit, the
                 ' source solids stay.
-                If lclErsObj Then ActDbs.ObjectErase(lclParIdLst)
+                If lclErsObj Then ActDbs.ObjectErase(lclSolFceIdLst)
                 lclAppNewId.Commit()
             End Using
         End If
@@ -146,9 +146,11 @@ Friend Module SolCmdUtils
                                             RegPutValue("ZalvaVio", lclSrcNam, "EllWid", lclPmtDblResWid.Value)
                                             RegPutValue("ZalvaVio", lclSrcNam, "EllHgt", lclPmtDblResHgt.Value)
                                             RegPutValue("ZalvaVio", lclSrcNam, "EllRot", lclPmtDblResRot.Value)
-                                            Dim lclMajVec As New BG.Vector3d(lclPmtDblResWid.Value, lclPmtDblResHgt.Value, 0.0)
-                                            Dim lclMinVec As Double = lclPmtDblResWid.Value / lclPmtDblResHgt.Value
-                                            Dim lclElpEnt As New BDB.Ellipse(New BG.Point3d, lclStpLin.GetVectorTo(lclEdpLin), lclMajVec, lclMinVec, 0.0, 2.0 * Math.PI)
+                                            Dim lclPthNrm As BG.Vector3d = lclStpLin.GetVectorTo(lclEdpLin).GetNormal
+                                            Dim lclWidVec As BG.Vector3d = lclPthNrm.GetPerpendicularVector.GetNormal
+                                            Dim lclMajVec As BG.Vector3d = If(lclPmtDblResWid.Value >= lclPmtDblResHgt.Value, lclWidVec * (lclPmtDblResWid.Value * 0.5), lclPthNrm.CrossProduct(lclWidVec) * (lclPmtDblResHgt.Value * 0.5))
+                                            Dim lclMinVec As Double = Math.Min(lclPmtDblResWid.Value, lclPmtDblResHgt.Value) / Math.Max(lclPmtDblResWid.Value, lclPmtDblResHgt.Value)
+                                            Dim lclElpEnt As New BDB.Ellipse(New BG.Point3d, lclPthNrm, lclMajVec, lclMinVec, 0.0, 2.0 * Math.PI)
                                             ' The angle is entered in degrees and turns the
                                             ' profile about its own normal through the origin;
                                             ' zero skips the transform.
@@ -180,10 +182,10 @@ Friend Module SolCmdUtils
                                             ' give 60.
                                             Dim lclStpAng As Double = 360.0 / lclPmtIntResSid.Value
                                             Dim lclPolEnt As New BDB.Polyline(lclPmtIntResSid.Value)
-                                            ' The loop runs up to 360 inclusive, so when the steps
-                                            ' add up to exactly 360 a last vertex lands on the
-                                            ' first; 4 sides gives angles 0, 90, 180, 270 and 360.
-                                            For lclAngPol As Double = 0.0 To 360.0 Step lclStpAng
+                                            ' The loop stops half a step short of 360, so no last
+                                            ' vertex lands on the first; 4 sides gives angles 0,
+                                            ' 90, 180 and 270.
+                                            For lclAngPol As Double = 0.0 To 360.0 - lclStpAng * 0.5 Step lclStpAng
                                                 ' Vertices lie at half the entered diameter from the
                                                 ' origin.
                                                 Dim lclVtxPnt As BG.Point3d = New BG.Point3d().PointPolar(lclAngPol, lclPmtDblResDia.Value * 0.5)
@@ -217,14 +219,14 @@ Friend Module SolCmdUtils
                                             RegPutValue("ZalvaVio", lclSrcNam, "RecHgt", lclPmtDblResHgt.Value)
                                             RegPutValue("ZalvaVio", lclSrcNam, "RecRot", lclPmtDblResRot.Value)
                                             Dim lclPolEnt As New BDB.Polyline(4)
-                                            ' Corners sit at plus and minus the entered values, so
-                                            ' the outline is twice the width by twice the height;
-                                            ' width 1 and height 1 give a 2 by 2 square centred on
-                                            ' the origin.
-                                            lclPolEnt.AddVertexAt(0, New BG.Point2d(-lclPmtDblResWid.Value, -lclPmtDblResHgt.Value), 0.0, 0.0, 0.0)
-                                            lclPolEnt.AddVertexAt(1, New BG.Point2d(-lclPmtDblResWid.Value, +lclPmtDblResHgt.Value), 0.0, 0.0, 0.0)
-                                            lclPolEnt.AddVertexAt(2, New BG.Point2d(+lclPmtDblResWid.Value, +lclPmtDblResHgt.Value), 0.0, 0.0, 0.0)
-                                            lclPolEnt.AddVertexAt(3, New BG.Point2d(+lclPmtDblResWid.Value, -lclPmtDblResHgt.Value), 0.0, 0.0, 0.0)
+                                            ' Corners sit at plus and minus half the entered values,
+                                            ' so the outline is the width by the height; width 1
+                                            ' and height 1 give a 1 by 1 square centred on the
+                                            ' origin.
+                                            lclPolEnt.AddVertexAt(0, New BG.Point2d(-lclPmtDblResWid.Value * 0.5, -lclPmtDblResHgt.Value * 0.5), 0.0, 0.0, 0.0)
+                                            lclPolEnt.AddVertexAt(1, New BG.Point2d(-lclPmtDblResWid.Value * 0.5, +lclPmtDblResHgt.Value * 0.5), 0.0, 0.0, 0.0)
+                                            lclPolEnt.AddVertexAt(2, New BG.Point2d(+lclPmtDblResWid.Value * 0.5, +lclPmtDblResHgt.Value * 0.5), 0.0, 0.0, 0.0)
+                                            lclPolEnt.AddVertexAt(3, New BG.Point2d(+lclPmtDblResWid.Value * 0.5, -lclPmtDblResHgt.Value * 0.5), 0.0, 0.0, 0.0)
                                             lclPolEnt.Closed() = True
                                             lclPolEnt.Normal() = lclStpLin.GetVectorTo(lclEdpLin)
                                             If Not lclPmtDblResRot.Value.Equals(0.0) Then lclPolEnt.TransformBy(BG.Matrix3d.Rotation(lclPmtDblResRot.Value.ToRadians, lclPolEnt.Normal, New BG.Point3d))
@@ -248,6 +250,9 @@ Friend Module SolCmdUtils
                             ' The region collection is disposed whether or not the sweep
                             ' succeeded.
                             If lclRvdCol IsNot Nothing Then lclRvdCol.Dispose()
+                            For Each lclCrvObj As BDB.DBObject In lclDbObjCol
+                                lclCrvObj.Dispose()
+                            Next
                         End Try
                     Next
                     lclAppNewId.Commit()
@@ -292,6 +297,7 @@ Friend Module SolCmdUtils
                 lclBlkRecMdl.AppendEntity(lclSldFce7)
                 ActTrn.AddNewlyCreatedDBObject(lclSldFce7, True)
                 lclPlyFceId = lclSldFce7.ObjectId
+                lclPlyFce7.Dispose()
             Catch ex As Exception
                 lclBlkRecMdl.AppendEntity(lclPlyFce7)
                 ActTrn.AddNewlyCreatedDBObject(lclPlyFce7, True)

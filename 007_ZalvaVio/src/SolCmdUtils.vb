@@ -107,9 +107,9 @@ Module SolCmdUtils
 
             Next
 
-            ' The erase uses the whole selection, so solids skipped for having too few triangles
-            ' are deleted as well. It runs only after every solid has been read.
-            If delSou Then SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, colId)
+            ' Only the solids turned into faces are erased, so solids skipped for having too few
+            ' triangles stay. It runs only after every solid has been read.
+            If delSou Then SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, newEnt)
 
             dbTrans.Commit()
 
@@ -197,10 +197,14 @@ Module SolCmdUtils
                         GenRegistry.RegPutValue("ZalvaVio", pgpNam, "EllWid", douWid.Value)
                         GenRegistry.RegPutValue("ZalvaVio", pgpNam, "EllHgt", douHgt.Value)
                         GenRegistry.RegPutValue("ZalvaVio", pgpNam, "EllRot", douRot.Value)
-                        Dim eldMjr As Vector3d = New Vector3d(douWid.Value, douHgt.Value, 0)
+                        ' The width lies along the profile plane's own X axis (the arbitrary-axis
+                        ' rule) and the height across it; the major axis is half the larger one.
+                        Dim eldNrm As Vector3d = crvSpt.GetVectorTo(crvEpt).GetNormal
+                        Dim eldWid As Vector3d = If(Math.Abs(eldNrm.X) < 1 / 64 And Math.Abs(eldNrm.Y) < 1 / 64, Vector3d.YAxis, Vector3d.ZAxis).CrossProduct(eldNrm).GetNormal
+                        Dim eldMjr As Vector3d = If(douWid.Value >= douHgt.Value, eldWid * (douWid.Value * 0.5), eldNrm.CrossProduct(eldWid) * (douHgt.Value * 0.5))
                         ' Width 2 and height 4 give a ratio of 0.5.
-                        Dim eldRat As Double = douWid.Value / douHgt.Value
-                        Dim dbEll As Teigha.DatabaseServices.Ellipse = New Teigha.DatabaseServices.Ellipse(Point3d.Origin, crvSpt.GetVectorTo(crvEpt), eldMjr, eldRat, 0, 2 * Math.PI)
+                        Dim eldRat As Double = Math.Min(douWid.Value, douHgt.Value) / Math.Max(douWid.Value, douHgt.Value)
+                        Dim dbEll As Teigha.DatabaseServices.Ellipse = New Teigha.DatabaseServices.Ellipse(Point3d.Origin, eldNrm, eldMjr, eldRat, 0, 2 * Math.PI)
                         ' The angle is entered in degrees and turns the profile about its own
                         ' normal through the origin. It is skipped when zero.
                         If Not douRot.Value.Equals(0) Then dbEll.TransformBy(Matrix3d.Rotation(GenDouble.ToRadians(douRot.Value), dbEll.Normal, Point3d.Origin))
@@ -228,7 +232,8 @@ Module SolCmdUtils
                         ' Six sides give a step of 60.
                         Dim jigAng As Double = 360 / intSid.Value
                         Dim dbPly As New Teigha.DatabaseServices.Polyline(intSid.Value)
-                        For jigAng = 0 To 360 Step jigAng
+                        ' The loop stops half a step short of 360, so no last vertex repeats the first.
+                        For jigAng = 0 To 360 - jigAng * 0.5 Step jigAng
                             ' The radius is half the entered diameter.
                             Dim sclPnt As Point3d = SupExtPoint3d.PointPolar(Point3d.Origin, jigAng, douDia.Value * 0.5)
                             dbPly.AddVertexAt(jigSid, SupExtPoint3d.To2D(sclPnt), 0, 0, 0)
@@ -255,12 +260,12 @@ Module SolCmdUtils
                         GenRegistry.RegPutValue("ZalvaVio", pgpNam, "RecHgt", douHgt.Value)
                         GenRegistry.RegPutValue("ZalvaVio", pgpNam, "RecRot", douRot.Value)
                         Dim dbPly As New Teigha.DatabaseServices.Polyline(4)
-                        ' Corners lie at plus and minus width and height about the origin, so
-                        ' width 1 and height 1 give a 2 by 2 outline.
-                        dbPly.AddVertexAt(0, New Point2d(-douWid.Value, -douHgt.Value), 0, 0, 0)
-                        dbPly.AddVertexAt(1, New Point2d(-douWid.Value, +douHgt.Value), 0, 0, 0)
-                        dbPly.AddVertexAt(2, New Point2d(+douWid.Value, +douHgt.Value), 0, 0, 0)
-                        dbPly.AddVertexAt(3, New Point2d(+douWid.Value, -douHgt.Value), 0, 0, 0)
+                        ' Corners lie at plus and minus half the width and height about the
+                        ' origin, so width 1 and height 1 give a 1 by 1 outline.
+                        dbPly.AddVertexAt(0, New Point2d(-douWid.Value * 0.5, -douHgt.Value * 0.5), 0, 0, 0)
+                        dbPly.AddVertexAt(1, New Point2d(-douWid.Value * 0.5, +douHgt.Value * 0.5), 0, 0, 0)
+                        dbPly.AddVertexAt(2, New Point2d(+douWid.Value * 0.5, +douHgt.Value * 0.5), 0, 0, 0)
+                        dbPly.AddVertexAt(3, New Point2d(+douWid.Value * 0.5, -douHgt.Value * 0.5), 0, 0, 0)
                         dbPly.Closed = True
                         dbPly.Normal = crvSpt.GetVectorTo(crvEpt)
                         If Not douRot.Value.Equals(0) Then dbPly.TransformBy(Matrix3d.Rotation(GenDouble.ToRadians(douRot.Value), dbPly.Normal, Point3d.Origin))
@@ -282,6 +287,10 @@ Module SolCmdUtils
                         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Error Processing " & "[" & SupExtObjectId.AsString(dbpId) & "]", True)
                     End Try
                 End Using
+                ' The profile curves never join the drawing, so they are released here.
+                For Each dbObj As DBObject In dbsColl
+                    dbObj.Dispose()
+                Next
             Next
             dbTrans.Commit()
         End Using
@@ -330,6 +339,7 @@ Module SolCmdUtils
             bltRec.AppendEntity(tstSld)
             SupExtEditor.ActTrn.AddNewlyCreatedDBObject(tstSld, True)
             Dim newObj = tstSld.ObjectId
+            subd.Dispose()
         Catch ex As System.Exception
             bltRec.AppendEntity(subd)
             SupExtEditor.ActTrn.AddNewlyCreatedDBObject(subd, True)
