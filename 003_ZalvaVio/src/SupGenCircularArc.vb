@@ -26,9 +26,9 @@ Public Module SupGenCircularArc
     ''' <param name="CirArc">The CircularArc2d</param>
     ''' <returns>The arc length</returns>
     <Extension()> Public Function ArcLength(CirArc As CircularArc2d) As Double
-        ' EndAngle is used as the swept angle in radians, which matches the arc only when
-        ' StartAngle is zero; radius 50 with EndAngle 0.5 gives 25.
-        Return CirArc.EndAngle * CirArc.Radius
+        ' The swept angle is EndAngle less StartAngle in radians; radius 50 with a sweep of
+        ' 0.5 gives 25.
+        Return (CirArc.EndAngle - CirArc.StartAngle) * CirArc.Radius
     End Function
 
     ''' <summary>
@@ -160,7 +160,10 @@ Public Module SupGenCircularArc
     ''' <param name="CirArc">The CircularArc2d</param>
     ''' <returns>An Arc object</returns>
     <Extension()> Public Function ToArc(CirArc As CircularArc2d) As Arc
-        Return New Arc(CirArc.Center.To3D, CirArc.Radius, CirArc.StartAngle, CirArc.EndAngle)
+        Dim SAng As Double = CirArc.Center.GetVectorTo(CirArc.StartPoint).Angle
+        Dim EAng As Double = CirArc.Center.GetVectorTo(CirArc.EndPoint).Angle
+        If CirArc.IsClockWise Then Return New Arc(CirArc.Center.To3D, CirArc.Radius, EAng, SAng)
+        Return New Arc(CirArc.Center.To3D, CirArc.Radius, SAng, EAng)
     End Function
 
 #End Region
@@ -222,7 +225,7 @@ Public Module SupGenCircularArc
     ''' <returns>The arc length</returns>
     <Extension()>
     Public Function ArcLength3D(CirArc As CircularArc3d) As Double
-        Return CirArc.GetLength(0, 1, 0.00000001)
+        Return CirArc.GetLength(CirArc.StartAngle, CirArc.EndAngle, 0.00000001)
     End Function
 
     ''' <summary>
@@ -510,9 +513,9 @@ Public Module SupGenCircularArc
                 RadLst.Add(CirA.Radius)
             Next
             Dim PntCnt As Double = CirArcLst.Count.ToDouble
-            YAvg = YSum / PntCnt
-            XAvg = XSum / PntCnt
-            ZAvg = ZSum / PntCnt
+            YAvg = YSum
+            XAvg = XSum
+            ZAvg = ZSum
             CirPnt = New Point3d(XAvg, YAvg, ZAvg)
 
             Dim CirRad As Double = RadLst.Average(WgtLst)
@@ -558,9 +561,9 @@ Public Module SupGenCircularArc
     ''' <returns>A CircularArc2d Object</returns>
     <Extension()> Public Function To2D(CirArc As CircularArc3d) As CircularArc2d
 
-        ' The direction flag is always False here, and only X and Y of the center and
-        ' reference vector are kept.
-        Return New CircularArc2d(CirArc.Center.To2D, CirArc.Radius, CirArc.StartAngle, CirArc.EndAngle, New Vector2d(CirArc.ReferenceVector.X, CirArc.ReferenceVector.Y), False)
+        ' The direction flag follows the sign of the normal's Z, and only X and Y of the
+        ' center and reference vector are kept.
+        Return New CircularArc2d(CirArc.Center.To2D, CirArc.Radius, CirArc.StartAngle, CirArc.EndAngle, New Vector2d(CirArc.ReferenceVector.X, CirArc.ReferenceVector.Y), CirArc.Normal.Z < 0)
 
     End Function
 
