@@ -74,7 +74,7 @@ Public Module SupGenFigures
                     ' parameter. The first and last samples are moved 1e-8 inside the parameter
                     ' range.
                     If .PolyType = Poly3dType.SimplePoly AndAlso HasBul = False Then
-                        For Prm As Double = 0 To .EndParam
+                        For Prm As Double = 0 To .EndParam - If(.Closed, 1, 0)
                             Dim Prs As Double = Prm
                             If Prs.Equals(0) Then
                                 Prs += 0.00000001
@@ -92,13 +92,14 @@ Public Module SupGenFigures
                             Tran = ActDbs.TransactionManager.StartTransaction
                             NewTran = True
                         End If
+                        Try
                         For Each VtxOid As ObjectId In CType(PrcEnt, Polyline3d)
                             If Not VtxOid.IsErased Then
                                 Dim Bul As Double = 0
                                 Dim Vtx As PolylineVertex3d = Tran.GetObject(VtxOid, OpenMode.ForRead)
                                 ' 0 marks a control vertex and 1 marks any other vertex type.
                                 Dim VtxTyp As Integer = IIf(Vtx.VertexType = Vertex3dType.ControlVertex, 0, 1)
-                                If HasBul Then
+                                If HasBul AndAlso Vtx.GetXDataForApplication(BulApp) IsNot Nothing Then
                                     Dim Dat As Array = Vtx.GetXDataForApplication(BulApp).AsArray
                                     ' Element 0 of the vertex xdata is the 1001 application name,
                                     ' so the bulge is element 1, which is the 1040 value written
@@ -108,7 +109,9 @@ Public Module SupGenFigures
                                 GetData.Add(New Vertex3d(Vtx.Position, Bul, VtxTyp))
                             End If
                         Next
-                        If NewTran Then Tran.Dispose()
+                        Finally
+                            If NewTran Then Tran.Dispose()
+                        End Try
                     End If
                 End With
             Case "Spline"
@@ -154,7 +157,8 @@ Public Module SupGenFigures
         GetNameDesc = New SupGenStrings.StringPair(ChkEnt.ObjectId.Handle.Value.ToString("X"), "")
         Dim TypStr As String = ChkEnt.ObjectId.ObjectClass.Name
         Dim Dic As Dictionary(Of String, String) = SupGenEntity.GetExtended(ChkEnt, "DSMW_XDATA")
-        If Dic.ContainsKey("NAME") Then GetNameDesc.Item1 = Dic("NAME") Else If Dic.ContainsKey("DESC") Then GetNameDesc.Item2 = Dic("DESC")
+        If Dic.ContainsKey("NAME") Then GetNameDesc.Item1 = Dic("NAME")
+        If Dic.ContainsKey("DESC") Then GetNameDesc.Item2 = Dic("DESC")
     End Function
 
     Public Function GetProperties(ByVal PrcEnt As Entity) As Dictionary(Of String, Object)
@@ -574,6 +578,7 @@ Public Module SupGenFigures
         For I As Integer = IdxEnd - 1 To IdxBeg + 1 Step -1
             VtxLst.RemoveAt(I)
         Next
+        VtxLst(IdxBeg).Bulge = 0
         SetData(PrcEnt, VtxLst)
     End Sub
 
@@ -605,6 +610,7 @@ Public Module SupGenFigures
                     Next
                 End If
             Next
+            If Not .Closed Then PrmLst.Add(.EndParam)
             PrmLst.Sort()
             Dim PntLst As New List(Of Point3d)
             For Each Prm As Double In PrmLst

@@ -530,6 +530,7 @@ Partial Public Module PathCmdUtils
     For JJ As Integer = EndOff - 1 To FstOff + 1 Step -1
       Figpts.RemoveAt(JJ)
     Next
+    Figpts(FstOff).Bulge = 0
 
     GenFigures.SetData(FigObj, Figpts)
 
