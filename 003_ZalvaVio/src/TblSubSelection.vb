@@ -156,6 +156,7 @@ Public Class TblSubSelection
                               For irw As Integer = SubCel.TopRow To SubCel.BottomRow
                                  For icl As Integer = SubCel.LeftColumn To SubCel.RightColumn
                                     Dim CelTxt As String = TblObj.Cells(irw, icl).TextString
+                                    Try
                                     If Uni001.Checked Then '"Decimal to Fractional"
                                        UniAct = Converter.StringToDistance(CelTxt, DistanceUnitFormat.Decimal)
                                        UniVal = Converter.DistanceToString(UniAct, DistanceUnitFormat.Fractional, UniDec)
@@ -181,6 +182,11 @@ Public Class TblSubSelection
                                        UniAct = UniAct / 12.0
                                        UniVal = Converter.DistanceToString(UniAct, DistanceUnitFormat.Decimal, UniDec)
                                     End If
+                                    Catch ex As System.Exception
+                                       ' A cell whose text cannot be read as a distance keeps its
+                                       ' contents.
+                                       Continue For
+                                    End Try
                                     TblObj.Cells(irw, icl).TextString = UniVal
                                  Next icl
                               Next irw

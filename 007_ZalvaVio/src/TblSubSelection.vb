@@ -173,6 +173,7 @@ Public Class TblSubSelection
                                         For RowIdx As Integer = TblRan.TopRow To TblRan.BottomRow
                                             For ColIdx As Integer = TblRan.LeftColumn To TblRan.RightColumn
                                                 Dim TmpStr As String = TmpTbl.Cells(RowIdx, ColIdx).TextString
+                                                Try
                                                 If Uni001.Checked Then
                                                     NewStr = Converter.DistanceToString(Converter.StringToDistance(TmpStr, DistanceUnitFormat.Decimal), DistanceUnitFormat.Fractional, NumDec)
                                                 ElseIf Uni002.Checked Then
@@ -191,6 +192,11 @@ Public Class TblSubSelection
                                                     ' decimal feet. For example, 30 inches gives 2.5.
                                                     NewStr = Converter.DistanceToString(Converter.StringToDistance(TmpStr, DistanceUnitFormat.Architectural) / 12, DistanceUnitFormat.Decimal, NumDec)
                                                 End If
+                                                Catch ex As System.Exception
+                                                    ' A cell whose text cannot be read as a distance
+                                                    ' keeps its contents.
+                                                    Continue For
+                                                End Try
                                                 TmpTbl.Cells(RowIdx, ColIdx).TextString = NewStr
                                             Next
                                         Next
