@@ -593,9 +593,8 @@ Public Module TriangleList
             SrtLst.Audit()
             '------------------------------------------------------------------------------------------
             Dim InsUni As Int32 = SupGenEditor.InsUnits(SupGenEditor.ActEdt)
-            ' False overwrites an existing file rather than appending. Text is written in the
-            ' system default code page.
-            Using MyWrt As New StreamWriter(FilNam, False, Text.Encoding.Default)
+            ' False overwrites an existing file rather than appending. Text is written as UTF-8.
+            Using MyWrt As New StreamWriter(FilNam, False, New Text.UTF8Encoding(False))
                 With MyWrt
                     '------------------------------------------------------------------------------------------
                     ' Write LandXML Header >
@@ -611,7 +610,7 @@ Public Module TriangleList
                       "date='2020-06-29' time='18:14:22' version='1.2' language='English' readOnly='false'>")
                     '------------------------------------------------------------------------------------------
                     ' Write Project Name >
-                    .WriteLine("  <Project name='" & Path.GetFileNameWithoutExtension(FilNam) & "'/>")
+                    .WriteLine("  <Project name='" & System.Security.SecurityElement.Escape(Path.GetFileNameWithoutExtension(FilNam)) & "'/>")
                     '------------------------------------------------------------------------------------------
                     ' Write Units >
                     If InsUni > 0 Then
@@ -637,15 +636,15 @@ Public Module TriangleList
                     '------------------------------------------------------------------------------------------
                     ' Write Surface (Optional) >
                     .WriteLine("  <Surfaces>")
-                    .WriteLine("    <Surface name=" & SupGenStrings.InQuotes(Path.GetFileNameWithoutExtension(FilNam), """") &
-                      " desc=" & SupGenStrings.InQuotes(DesStr, """") & ">")
+                    .WriteLine("    <Surface name=" & SupGenStrings.InQuotes(System.Security.SecurityElement.Escape(Path.GetFileNameWithoutExtension(FilNam)), """") &
+                      " desc=" & SupGenStrings.InQuotes(System.Security.SecurityElement.Escape(DesStr), """") & ">")
                     .WriteLine("      <Definition surfType=" & SupGenStrings.InQuotes("TIN", """") & ">")
                     '-------------------------------------------------------------------------------------
                     .WriteLine("        <Pnts>")
                     For Pa As Long = 0 To SrtLst.Count - 1
                         ' LandXML point text is northing, easting, elevation, hence Y before X.
                         ' The id is the position in SrtLst, starting at 0.
-                        .WriteLine(String.Format("          <P id='{0}'>{1} {2} {3}</P>".Replace("'", """"),
+                        .WriteLine(String.Format(System.Globalization.CultureInfo.InvariantCulture, "          <P id='{0}'>{1} {2} {3}</P>".Replace("'", """"),
                                    Pa, SrtLst(Pa).Y, SrtLst(Pa).X, SrtLst(Pa).Z))
                     Next
                     .WriteLine("        </Pnts>")
