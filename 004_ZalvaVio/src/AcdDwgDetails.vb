@@ -15,6 +15,7 @@ Public Class AcdDwgDetails
             Dim NewImg As New Bitmap(DwgImg.Width, DwgImg.Height)
             Dim pGra As Graphics = Graphics.FromImage(NewImg)
             pGra.DrawImage(DwgImg, 0, 0)
+            pGra.Dispose()
             DwgImg.Dispose()
             PreImg.Image = NewImg
         Else
@@ -27,7 +28,7 @@ Public Class AcdDwgDetails
         Dim pDat As DateTime = FileDateTime(DwgFil)
         sDat = pDat.ToString.Split(" "c)
         FilDat.Text = sDat(0)
-        FilTim.Text = sDat(1)
+        FilTim.Text = String.Join(" ", sDat, 1, sDat.Length - 1)
         Dim Custom As DsProps
         If DwgPropDirect(DwgFil, Custom) Then
             SumTit.Text = Custom.Title
@@ -44,9 +45,9 @@ Public Class AcdDwgDetails
             If Custom.Custom.Length > 0 Then
                 Dim I As Int16
                 For I = 0 To Custom.Custom.Length - 1
-                    ' Each custom entry is split at "=" into the Name and Value columns.
-                    sCus = Custom.Custom(I).Split("="c)
-                    PrcGrd.Rows.Add(sCus(0), sCus(1))
+                    ' Each custom entry is split at the first "=" into the Name and Value columns.
+                    sCus = Custom.Custom(I).Split(New Char() {"="c}, 2)
+                    PrcGrd.Rows.Add(sCus(0), If(sCus.Length > 1, sCus(1), ""))
                 Next
             End If
         End If
