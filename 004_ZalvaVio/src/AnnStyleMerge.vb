@@ -24,22 +24,29 @@ Partial Public Class AnnStyleMerge
             ElseIf PrcMul.Checked Then
                 Dim StrTim As Date = Now
                 Me.Cursor = Cursors.WaitCursor
-                EchoString(ActEdt, "DS> Processing Drawings ... ", False)
-                ' Lets the command line show the message before the long loop blocks the UI
-                ' thread.
-                DotNetSupp.GenSystem.DoEvents()
+                Try
+                    EchoString(ActEdt, "DS> Processing Drawings ... ", False)
+                    ' Lets the command line show the message before the long loop blocks the UI
+                    ' thread.
+                    DotNetSupp.GenSystem.DoEvents()
 
-                For Each FileTyp As String In FilLst.Items
-                    ' An empty database with no document attached. Each file is read into it, so
-                    ' edits never touch the open drawing.
-                    Dim DatBas As New Database(False, True)
-                    DatBas.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
-                    ProcessDatabase(DatBas, FileTyp)
-                Next
+                    For Each FileTyp As String In FilLst.Items
+                        ' An empty database with no document attached. Each file is read into it, so
+                        ' edits never touch the open drawing.
+                        Dim DatBas As New Database(False, True)
+                        Try
+                            DatBas.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
+                            ProcessDatabase(DatBas, FileTyp)
+                        Finally
+                            DatBas.Dispose()
+                        End Try
+                    Next
 
-                EchoString(ActEdt, "DS> Processing Drawings ... " & Now.Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds"), True)
-                DotNetSupp.GenSystem.DoEvents()
-                Me.Cursor = Cursors.Default
+                    EchoString(ActEdt, "DS> Processing Drawings ... " & Now.Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds"), True)
+                    DotNetSupp.GenSystem.DoEvents()
+                Finally
+                    Me.Cursor = Cursors.Default
+                End Try
             End If
 
             Me.Close()
@@ -70,22 +77,23 @@ Partial Public Class AnnStyleMerge
                 For Each FileTyp As String In FilDlg.FileNames
                     If Not FilLst.Items.Contains(FileTyp) Then
                         FilLst.Items.Add(FileTyp)
-                        Dim CurDat As New Database(False, True)
-                        CurDat.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
+                        Using CurDat As New Database(False, True)
+                            CurDat.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
 
-                        Using Trn As Transaction = CurDat.TransactionManager.StartTransaction
-                            Dim TxtSty As TextStyleTable = CurDat.TextStyleTableId.GetObject(OpenMode.ForRead, False)
-                            For Each TxtId As ObjectId In TxtSty
-                                Using CurTxtSty As TextStyleTableRecord = Trn.GetObject(TxtId, OpenMode.ForRead)
-                                    ' Collects the union of style names across all chosen files. A
-                                    ' name is added only once, and shape-file and xref-dependent
-                                    ' styles are left out.
-                                    If Not CurTxtSty.IsErased AndAlso Not CurTxtSty.IsShapeFile AndAlso Not CurTxtSty.IsDependent AndAlso Not SrcLst.Items.Contains(CurTxtSty.Name) Then
-                                        SrcLst.Items.Add(CurTxtSty.Name)
-                                    End If
-                                End Using
-                            Next
-                            Trn.Commit()
+                            Using Trn As Transaction = CurDat.TransactionManager.StartTransaction
+                                Dim TxtSty As TextStyleTable = CurDat.TextStyleTableId.GetObject(OpenMode.ForRead, False)
+                                For Each TxtId As ObjectId In TxtSty
+                                    Using CurTxtSty As TextStyleTableRecord = Trn.GetObject(TxtId, OpenMode.ForRead)
+                                        ' Collects the union of style names across all chosen files. A
+                                        ' name is added only once, and shape-file and xref-dependent
+                                        ' styles are left out.
+                                        If Not CurTxtSty.IsErased AndAlso Not CurTxtSty.IsShapeFile AndAlso Not CurTxtSty.IsDependent AndAlso Not SrcLst.Items.Contains(CurTxtSty.Name) AndAlso CurTxtSty.Name.ToUpper <> "STANDARD" Then
+                                            SrcLst.Items.Add(CurTxtSty.Name)
+                                        End If
+                                    End Using
+                                Next
+                                Trn.Commit()
+                            End Using
                         End Using
                     End If
                 Next
@@ -98,8 +106,9 @@ Partial Public Class AnnStyleMerge
     End Sub
 
     Private Sub MainForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Only the process mode is stored here. PurSty is read at load but not written back.
+        ' The process mode and the purge setting are stored here.
         DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", ObjKey, "PrcSng", PrcSng.Checked)
+        DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", ObjKey, "PurSty", PurSty.Checked)
     End Sub
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -107,6 +116,11 @@ Partial Public Class AnnStyleMerge
         If DarkTheme(ActEdt) Then DotNetSupp.GenForms.SetDark(Me, AppSupport.AppUseBlu)
 
         PurSty.Checked = DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "PurSty", True)
+        If DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "PrcSng", True) Then
+            PrcSng.Checked = True
+        Else
+            PrcMul.Checked = True
+        End If
 
         Dim DatBas As Database = HostApplicationServices.WorkingDatabase
 
@@ -155,12 +169,14 @@ Partial Public Class AnnStyleMerge
 
             Using TxtSty As TextStyleTable = Trn.GetObject(DatBas.TextStyleTableId, OpenMode.ForRead, False)
                 For Each TxtTyp As String In SrcLst.SelectedItems
-                    ' Every selected name must exist in this database, because Item is called with
-                    ' no check first.
-                    Dim CurTxtRec As TextStyleTableRecord = Trn.GetObject(TxtSty.Item(TxtTyp), OpenMode.ForRead)
-                    SrcCol.Add(CurTxtRec.ObjectId)
+                    ' Selected names missing from this database are skipped.
+                    If TxtSty.Has(TxtTyp) Then
+                        Dim CurTxtRec As TextStyleTableRecord = Trn.GetObject(TxtSty.Item(TxtTyp), OpenMode.ForRead)
+                        SrcCol.Add(CurTxtRec.ObjectId)
+                    End If
                 Next
 
+                If Not TxtSty.Has(TarLst.Text) Then Exit Sub
                 Dim TarTxtRec As TextStyleTableRecord = Trn.GetObject(TxtSty.Item(TarLst.Text), OpenMode.ForRead)
                 TarId = TarTxtRec.ObjectId
                 WrtDat = True
@@ -196,10 +212,9 @@ Partial Public Class AnnStyleMerge
                 WrtDat = True
             End If
 
-            ' System variables are read and set on the active document, whatever database is being
-            ' processed.
-            If SrcLst.SelectedItems.Contains(Autodesk.AutoCAD.ApplicationServices.Application.GetSystemVariable("DIMTXSTY").ToString) Then
-                Autodesk.AutoCAD.ApplicationServices.Application.SetSystemVariable("DIMTXSTY", TarLst.Text)
+            ' The dimension text style is read and set on the database being processed.
+            If SrcCol.Contains(DatBas.Dimtxsty) Then
+                DatBas.Dimtxsty = TarId
                 WrtDat = True
             End If
 
@@ -271,20 +286,19 @@ Partial Public Class AnnStyleMerge
 
             If PurSty.Checked Then
                 ' Purge shrinks SrcCol to the ids that nothing references. Only those are erased.
+                Dim AllIds As New List(Of ObjectId)(SrcCol.Cast(Of ObjectId))
                 DatBas.Purge(SrcCol)
                 For Each PurId As ObjectId In SrcCol
                     Dim TxtTyp As TextStyleTableRecord = Trn.GetObject(PurId, OpenMode.ForWrite)
-                    ' Removing a name deselects it in the list. What stays selected is the set of
-                    ' styles that are still referenced. In a batch, later files no longer treat a
-                    ' purged style as a source.
-                    SrcLst.SelectedItems.Remove(TxtTyp.Name)
                     TxtTyp.Erase()
                 Next
-                If SrcLst.SelectedItems.Count > 0 Then
-                    Dim StrMsg As String = "Unable to purge these styles:" & vbCrLf
-                    For Each TxtTyp As String In SrcLst.SelectedItems
-                        StrMsg &= vbCrLf & TxtTyp
-                    Next
+                ' The sources of this drawing that Purge kept are the styles still referenced.
+                Dim StrLst As String = ""
+                For Each PurId As ObjectId In AllIds
+                    If Not SrcCol.Contains(PurId) Then StrLst &= vbCrLf & CType(Trn.GetObject(PurId, OpenMode.ForRead), TextStyleTableRecord).Name
+                Next
+                If StrLst <> "" Then
+                    Dim StrMsg As String = "Unable to purge these styles:" & vbCrLf & StrLst
                     MsgBox(StrMsg, MsgBoxStyle.Information, Me.Text)
                 End If
                 WrtDat = True
@@ -315,6 +329,7 @@ Partial Public Class AnnStyleMerge
                 ' deleted only after SaveAs returns.
                 Dim TmpDwg As String = IO.Path.GetDirectoryName(DwgFil) & "\" & IO.Path.GetFileNameWithoutExtension(DwgFil) & ".tmp"
                 ' Always saves in this one file format, whatever format the file had before.
+                DatBas.CloseInput(True)
                 DatBas.SaveAs(TmpDwg, DwgVersion.AC1024)
 
                 IO.File.Delete(DwgFil)

@@ -19,20 +19,24 @@ Partial Public Class AnnStyleMerge
             ElseIf PrcMul.Checked Then
                 Dim ExeTim As Date = Now
                 Cursor = Cursors.WaitCursor
+                Try
                 EchoString(ActEdt, "DS> Processing Drawings ... ", False)
                 GenSystem.DoEvents()
                 For Each ScrDwg As String In FilLst.Items
                     ' Each drawing is read into its own database with no document attached.
                     ' Processing then saves it back to the same path.
-                    Dim ScrDtb As New Teigha.DatabaseServices.Database(False, True)
+                    Using ScrDtb As New Teigha.DatabaseServices.Database(False, True)
                     ScrDtb.ReadDwgFile(ScrDwg, IO.FileShare.ReadWrite, False, Nothing)
                     ProcessDatabase(ScrDtb, ScrDwg)
+                    End Using
                 Next
                 ' Elapsed time is shown with four decimals, for example 2.5 seconds gives "2.5000
                 ' Seconds".
                 EchoString(ActEdt, "DS> Processing Drawings ... " & Now.Subtract(ExeTim).TotalSeconds.ToString("0.0000 Seconds"), True)
                 GenSystem.DoEvents()
+                Finally
                 Cursor = Cursors.Default
+                End Try
             End If
             Close()
         Else
@@ -57,7 +61,7 @@ Partial Public Class AnnStyleMerge
                 For Each FilNam As String In OpnFil.FileNames
                     If Not FilLst.Items.Contains(FilNam) Then
                         FilLst.Items.Add(FilNam)
-                        Dim SrcDtb As New Teigha.DatabaseServices.Database(False, True)
+                        Using SrcDtb As New Teigha.DatabaseServices.Database(False, True)
                         SrcDtb.ReadDwgFile(FilNam, IO.FileShare.ReadWrite, False, Nothing)
                         Using Trnsaction As Transaction = SrcDtb.TransactionManager.StartTransaction
                             Dim TxtSymTbl As TextStyleTable = CType(SrcDtb.TextStyleTableId.GetObject(OpenMode.ForRead, False), TextStyleTable)
@@ -71,13 +75,14 @@ Partial Public Class AnnStyleMerge
                                         ' The source list holds the union of style names over all
                                         ' picked files plus the current drawing, with no
                                         ' duplicates.
-                                        If Not SrcLst.Items.Contains(TxtSymTblRcd.Name) Then
+                                        If Not SrcLst.Items.Contains(TxtSymTblRcd.Name) AndAlso TxtSymTblRcd.Name.ToUpper <> "STANDARD" Then
                                             SrcLst.Items.Add(TxtSymTblRcd.Name)
                                         End If
                                     End If
                                 End Using
                             Next
                             Trnsaction.Commit()
+                        End Using
                         End Using
                     End If
                 Next
@@ -88,13 +93,15 @@ Partial Public Class AnnStyleMerge
         End Using
     End Sub
     Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Keeps the process mode for the next time the dialog opens.
+        ' Keeps the process mode and the purge setting for the next time the dialog opens.
         GenRegistry.RegPutValue("ZalvaVio", ObjKey, "PrcSng", PrcSng.Checked)
+        GenRegistry.RegPutValue("ZalvaVio", ObjKey, "PurSty", PurSty.Checked)
     End Sub
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         If DarkTheme(ActEdt) Then SetDark(Me, AppUseBlu)
         ' Defaults to True when nothing is stored.
         PurSty.Checked = CBool(GenRegistry.RegGetValue("ZalvaVio", ObjKey, "PurSty", True))
+        If CBool(GenRegistry.RegGetValue("ZalvaVio", ObjKey, "PrcSng", True)) Then PrcSng.Checked = True Else PrcMul.Checked = True
         ' Get the current document and database
         Dim TxtDtb As Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
         ' Start a transaction
@@ -151,12 +158,14 @@ Partial Public Class AnnStyleMerge
             Dim TarId As ObjectId = ObjectId.Null
 
             Using TxtStySymTbl As TextStyleTable = CType(DatBas.TextStyleTableId.GetObject(OpenMode.ForRead, False), TextStyleTable)
-                ' Every selected name and the target must exist in this database's text style
-                ' table, because lookups go by name.
+                ' Selected names missing from this database are skipped; without the target the
+                ' database is left as it is.
                 For Each TxtStykey As String In SrcLst.SelectedItems
+                    If Not TxtStySymTbl.Has(TxtStykey) Then Continue For
                     Dim tempTxtStyle As TextStyleTableRecord = Trnsaction.GetObject(TxtStySymTbl.Item(TxtStykey), OpenMode.ForRead)
                     SrcIds.Add(tempTxtStyle.ObjectId)
                 Next
+                If Not TxtStySymTbl.Has(TarLst.Text) Then Exit Sub
                 TarId = Trnsaction.GetObject(TxtStySymTbl.Item(TarLst.Text), OpenMode.ForRead).ObjectId
                 Fndflg = True
             End Using
@@ -203,8 +212,9 @@ Partial Public Class AnnStyleMerge
                 Fndflg = True
             End If
 
-            ' 4. Update the Text Style the system variable DimTxSty points to
-            If SrcLst.SelectedItems.Contains(Bricscad.ApplicationServices.Application.GetSystemVariable("DIMTXSTY").ToString) Then
+            ' 4. Update the Text Style the system variable DimTxSty points to (the active drawing's
+            '    only, so only when that drawing is the one processed)
+            If Not IsValid(DwgFil) AndAlso SrcLst.SelectedItems.Contains(Bricscad.ApplicationServices.Application.GetSystemVariable("DIMTXSTY").ToString) Then
                 Bricscad.ApplicationServices.Application.SetSystemVariable("DIMTXSTY", TarLst.Text)
                 Fndflg = True
             End If
@@ -281,20 +291,20 @@ Partial Public Class AnnStyleMerge
             If PurSty.Checked Then
                 ' Purge reduces SrcIds to the styles that nothing references, and only those are
                 ' erased.
+                Dim AllIds As New List(Of ObjectId)(SrcIds.Cast(Of ObjectId))
                 DatBas.Purge(SrcIds)
                 For Each TxtStyId As ObjectId In SrcIds
                     Dim TxtStyObj As TextStyleTableRecord = Trnsaction.GetObject(TxtStyId, OpenMode.ForWrite)
-                    ' Names erased here leave the selection, so whatever stays selected is
-                    ' reported as not purged. Later drawings in the same run see only the names
-                    ' still selected.
-                    SrcLst.SelectedItems.Remove(TxtStyObj.Name)
                     TxtStyObj.Erase()
                 Next
-                If SrcLst.SelectedItems.Count > 0 Then
-                    Dim StrMsg As String = "Unable to purge these styles:" & vbNewLine
-                    For Each Stl As String In SrcLst.SelectedItems
-                        StrMsg = StrMsg & vbNewLine & Stl
-                    Next
+                ' The sources of this drawing that Purge kept are reported as not purged. The
+                ' selection stays for later drawings in the run.
+                Dim StrLst As String = ""
+                For Each TxtStyId As ObjectId In AllIds
+                    If Not SrcIds.Contains(TxtStyId) Then StrLst = StrLst & vbNewLine & CType(Trnsaction.GetObject(TxtStyId, OpenMode.ForRead), TextStyleTableRecord).Name
+                Next
+                If StrLst <> "" Then
+                    Dim StrMsg As String = "Unable to purge these styles:" & vbNewLine & StrLst
                     MsgBox(StrMsg, MsgBoxStyle.Information, Text)
                 End If
                 Fndflg = True
@@ -317,6 +327,7 @@ Partial Public Class AnnStyleMerge
                 ' The drawing is saved to a .tmp beside it first. The original is deleted and
                 ' replaced only after SaveAs returns.
                 Dim SavNam As String = IO.Path.GetDirectoryName(DwgFil) & "\" & IO.Path.GetFileNameWithoutExtension(DwgFil) & ".tmp"
+                DatBas.CloseInput(True)
                 DatBas.SaveAs(SavNam, DwgVersion.Current)
                 IO.File.Delete(DwgFil)
                 IO.File.Move(SavNam, DwgFil)
