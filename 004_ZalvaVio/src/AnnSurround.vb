@@ -86,6 +86,7 @@ Public Class AnnSurround
                 For Each KeyVal As KeyValuePair(Of ObjectId, List(Of Point3d)) In BndDic
                     Dim MyEnt As Entity = Nothing
                     Dim MyPls As Polyline = Nothing
+                    PrcLst.Clear()
                     ' Exactly one type must be checked. The code after this chain uses MyEnt
                     ' without a null test.
                     If BasRec.Checked Then
@@ -142,6 +143,10 @@ Public Class AnnSurround
                         AcTrn.AddNewlyCreatedDBObject(MyPls, True)
                         MyEnt = MyPls
                     End If
+
+                    If Not MyEnt.IsWriteEnabled Then MyEnt.UpgradeOpen()
+                    MyEnt.ColorIndex = SupExtColor.String2Index(ColTxt.Text)
+                    If LayLst.Text <> "" Then MyEnt.Layer = LayLst.Text
 
                     'Add interior fill to MyEnt
                     Dim MyHip As Entity = Nothing

@@ -115,6 +115,9 @@ Public Class AnnSurround
                         Trans.AddNewlyCreatedDBObject(Pl1, True)
                         Plin = Pl1
                     End If
+                    If Not Plin.IsWriteEnabled Then Plin.UpgradeOpen()
+                    Plin.ColorIndex = SupExtColor.String2Index(ColTxt.Text)
+                    If LayLst.Text <> "" Then Plin.Layer = LayLst.Text
                     If IntTog.Checked Then
                         If IntWip.Checked Then
                             Dim JobWip As New Wipeout
