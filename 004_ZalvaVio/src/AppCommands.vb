@@ -190,6 +190,7 @@ Public Class AppCommands
             ' into the source. Graphics.FromImage throws for indexed-colour images such as palette
             ' PNGs, so drawing onto the source would fail for those.
             Dim TheDstBmp As New System.Drawing.Bitmap(TheSrcBmp.Width, TheSrcBmp.Height)
+            Dim TheOldBmp As System.Drawing.Bitmap = TheDstBmp
             Using TheGfx As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(TheDstBmp)
               Dim imgAttrs As New System.Drawing.Imaging.ImageAttributes()
               imgAttrs.SetColorMatrix(MtxFlt)
@@ -198,7 +199,9 @@ Public Class AppCommands
               TheGfx.DrawImage(TheSrcBmp, New System.Drawing.Rectangle(0, 0, TheSrcBmp.Width, TheSrcBmp.Height),
                                0, 0, TheSrcBmp.Width, TheSrcBmp.Height, GraphicsUnit.Pixel, imgAttrs)
               TheDstBmp = TheDstBmp.Clone()
+              imgAttrs.Dispose()
             End Using
+            TheOldBmp.Dispose()
             TheSrcBmp.Dispose()
             ' This bitmap was created in memory and has no file format of its own. Save without a
             ' format therefore writes PNG, which matches the file it replaces.
@@ -815,7 +818,7 @@ Public Class AppCommands
           ' hyphen selects the command-line form of Insert. The string supplies the file, the
           ' Scale option and its value, and leaves the insertion point for the user to pick. In
           ' model space it reads "_-Insert", the path, "_S", "1.0".
-          Dim TheCmd As String = "_-Insert" & vbCr & TheFil & vbCr & "_S" & vbCr & TheStrScl & vbCr
+          Dim TheCmd As String = "_-Insert" & vbCr & """" & TheFil & """" & vbCr & "_S" & vbCr & TheStrScl & vbCr
           ' Brings the host window, found by its caption, to the front before the queued Insert
           ' starts prompting.
           Microsoft.VisualBasic.AppActivate(SupExtEditor.Caption(SupExtEditor.ActEdt))
@@ -884,7 +887,7 @@ Public Class AppCommands
     ' On the command line a space ends input like Enter, so "_S 1.0" gives the Scale option and
     ' then 1.0 at its prompt. Unlike BlkInsPts, this block is always inserted at scale 1.0 in
     ' either space.
-    Dim TheCmd As String = "_-Insert" & vbCr & TheFil & vbCr & "_S 1.0" & vbCr
+    Dim TheCmd As String = "_-Insert" & vbCr & """" & TheFil & """" & vbCr & "_S 1.0" & vbCr
     Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager.MdiActiveDocument.SendStringToExecute(TheCmd, False, True, True)
   End Sub
   <CommandMethod("BlkSumRep")> Public Shared Sub BlkSumRep()

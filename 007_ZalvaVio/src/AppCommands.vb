@@ -157,6 +157,7 @@ Public Class AppCommands
                     For Each fil As String In Directory.GetFiles(TmpDir, "*.png")
                         Dim OrgImg As Bitmap = DirectCast(Drawing.Image.FromFile(fil), Bitmap)
                         Dim NewBtm As New Bitmap(OrgImg.Width, OrgImg.Height)
+                        Dim OldBtm As Bitmap = NewBtm
                         Using ToGrp As Graphics = Graphics.FromImage(NewBtm)
                             Dim Attr As New ImageAttributes()
                             Attr.SetColorMatrix(CMtx)
@@ -164,7 +165,9 @@ Public Class AppCommands
                             ' pixel on the way.
                             ToGrp.DrawImage(OrgImg, New Rectangle(0, 0, OrgImg.Width, OrgImg.Height), 0, 0, OrgImg.Width, OrgImg.Height, GraphicsUnit.Pixel, Attr)
                             NewBtm = DirectCast(NewBtm.Clone(), Bitmap)
+                            Attr.Dispose()
                         End Using
+                        OldBtm.Dispose()
                         ' FromFile keeps the source file locked until the image is disposed, so
                         ' OrgImg must be disposed before Save writes to the same path.
                         OrgImg.Dispose()
@@ -776,7 +779,7 @@ Public Class AppCommands
                 Dim BlkPth As String = My.Application.Info.DirectoryPath + "\Data\" + DiaRes + ".dwg"
                 ' Each vbCr answers one prompt: command, file, scale option, scale value.
                 ' Insertion point and rotation are left for the user to enter.
-                Dim CmdStr As String = "_-Insert" + vbCr + BlkPth + vbCr + "_S" + vbCr + SFac + vbCr
+                Dim CmdStr As String = "_-Insert" + vbCr + """" + BlkPth + """" + vbCr + "_S" + vbCr + SFac + vbCr
                 ' Focus goes back to the main window before queueing, so the Insert prompts appear
                 ' in the drawing.
                 AppActivate(Caption(ActEdt))
@@ -859,7 +862,7 @@ Public Class AppCommands
         Dim BlkPth As String = My.Application.Info.DirectoryPath + "\Data\InfoBlok.dwg"
         ' Inside "_S 1.0" the space acts as Enter, so the option and its value go in together. The
         ' scale is always 1.0, whichever space is current.
-        Dim CmdStr As String = "_-Insert" + vbCr + BlkPth + vbCr + "_S 1.0" + vbCr
+        Dim CmdStr As String = "_-Insert" + vbCr + """" + BlkPth + """" + vbCr + "_S 1.0" + vbCr
         Dim DbDoc As Document = Application.DocumentManager.MdiActiveDocument
         DbDoc.SendStringToExecute(CmdStr, False, True, True)
     End Sub

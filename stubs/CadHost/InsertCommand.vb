@@ -1,7 +1,8 @@
 ' Stand-in's own host machinery (namespace CadHost): the host's -INSERT command, which the plug-in sends
 ' to the command line ("_-Insert <file> _S <scale>", BlkStpIns and BlkInsPts). As on the host's command
 ' line, the text typed ahead answers its prompts first (the words after the command, then the lines
-' queued after it; a space ends an answer as Enter does), then the user's lines on standard input.
+' queued after it; a space ends an answer as Enter does, but not inside double quotes, which are
+' dropped), then the user's lines on standard input.
 Imports System.Globalization
 Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
@@ -14,8 +15,8 @@ Namespace CadHost
     ''' <summary>The next answer typed ahead, echoed after its prompt; Nothing when none is left.</summary>
     Private Shared Function TypedAhead(doc As Document, words As Queue(Of String), prompt As String) As String
       If words.Count = 0 AndAlso _queue.Count > 0 Then
-        For Each w As String In _queue.Dequeue.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-          words.Enqueue(w)
+        For Each w As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(_queue.Dequeue, """[^""]*""|[^ ]+")
+          words.Enqueue(w.Value.Trim(""""c))
         Next
       End If
       If words.Count = 0 Then Return Nothing

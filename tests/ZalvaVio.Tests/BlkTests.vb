@@ -359,7 +359,7 @@ Public Class BlkTests
   Public Sub StampInsertsTheInfoBlock()
     Dim Dwg As New Drawing
     Dim BlkPth As String = Drawing.PlgDir + "\Data\InfoBlok.dwg"
-    Drawing.Queued(Sub() Dwg.Doc.SendStringToExecute("_-Insert" + vbCr + BlkPth + vbCr + "_S 1.0" + vbCr, False, True, True), "5,5" & vbLf & "90" & vbLf)
+    Drawing.Queued(Sub() Dwg.Doc.SendStringToExecute("_-Insert" + vbCr + """" + BlkPth + """" + vbCr + "_S 1.0" + vbCr, False, True, True), "5,5" & vbLf & "90" & vbLf)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Ref As BlockReference = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of BlockReference).Single
