@@ -80,9 +80,9 @@ Partial Public Class AppSettings
         AppDefault.LayLitObj = LayLit.Checked
 
         RegPutValue("ZalvaVio", "AppGenSet", "ReaCmdLay", IIf(CmdTog.Checked, "1", "0"))
-        ' The command-layer file is rewritten only when a row besides the bottom one exists. After
-        ' CmdClr, the existing file is left as it was rather than emptied.
-        If CmdGrd.RowCount > 1 Then
+        ' The command-layer file is rewritten when the grid holds rows besides the bottom one, or
+        ' when it exists. After CmdClr, the existing file is emptied.
+        If CmdGrd.RowCount > 1 OrElse System.IO.File.Exists(My.Application.Info.DirectoryPath & "\Data\CmdLayer.dat") Then
             Dim BufPth As String = My.Application.Info.DirectoryPath & "\Data\CmdLayer.dat"
             ' Encoding.Default is the system ANSI code page. "¦" is outside ASCII, so whatever
             ' reads this file must use the same encoding.
@@ -114,9 +114,8 @@ Partial Public Class AppSettings
         RegPutValue("ZalvaVio", "AppGenSet", "ReaSavDwg", ReaSavDwg.Checked)
 
         ' Values from 5 to 500 inclusive are stored exactly as typed, so "12.5" passes. Outside
-        ' that range the previous registry value stays. Non-numeric or empty text makes CSng
-        ' throw, which skips every save below and leaves the dialog open.
-        If CSng(ReaSavCnt.Text) < 5 Or CSng(ReaSavCnt.Text) > 500 Then MsgBox("Invalid Command Count, Entry Ignored!") Else RegPutValue("ZalvaVio", "AppGenSet", "ReaSavCnt", ReaSavCnt.Text)
+        ' that range, or for non-numeric or empty text, the previous registry value stays.
+        If Not IsNumeric(ReaSavCnt.Text) OrElse CSng(ReaSavCnt.Text) < 5 OrElse CSng(ReaSavCnt.Text) > 500 Then MsgBox("Invalid Command Count, Entry Ignored!") Else RegPutValue("ZalvaVio", "AppGenSet", "ReaSavCnt", ReaSavCnt.Text)
         RegPutValue("ZalvaVio", "AppGenSet", "LodVar", IIf(LodVar.Checked, "1", "0"))
         ' The variable file is rewritten only when VarChg is set, so an untouched grid leaves the
         ' file as it is.
@@ -169,6 +168,7 @@ Partial Public Class AppSettings
     Private Sub HovPst_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HovPst.Click
         ' The field token is pasted through the clipboard, replacing whatever the user had copied.
         ' It is inserted at the caret, over any selected text.
+        If HovFld.Text.Length = 0 Then Exit Sub
         Clipboard.SetText(HovFld.Text)
         HovEdt.Paste()
         HovEdt.Focus()

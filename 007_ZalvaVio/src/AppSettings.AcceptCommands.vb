@@ -114,9 +114,9 @@ Partial Public Class AppSettings
 
         'Command handler Setings
         GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaCmdLay", IIf(CmdTog.Checked, "1", "0"))                     'Command handler Active flag
-        ' With only the new-entry row present there is nothing to write, and any existing
-        ' CmdLayer.dat is left as it was.
-        If CmdGrd.RowCount > 1 Then
+        ' With only the new-entry row present and no CmdLayer.dat there is nothing to write; an
+        ' existing CmdLayer.dat is then emptied.
+        If CmdGrd.RowCount > 1 OrElse File.Exists(My.Application.Info.DirectoryPath + "\Data\" + "CmdLayer.dat") Then
             Dim CmdPath As String = My.Application.Info.DirectoryPath + "\Data\" + "CmdLayer.dat"
             ' False overwrites the whole file. Encoding.Default is the system ANSI code page, so
             ' the broken-bar separator is stored as a single byte in that page.
@@ -148,8 +148,8 @@ Partial Public Class AppSettings
         GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaZomExt", ReaZomExt.Checked)                               'Reactor Save Zoom Extents
         GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaSavDwg", ReaSavDwg.Checked)                               'Reactor Save Drawing
         ' Counts from 5 to 500 are accepted. Values such as 4 or 501 show the message and keep the
-        ' previously stored count. CSng throws on text that is not a number.
-        If CSng(ReaSavCnt.Text) < 5 Or CSng(ReaSavCnt.Text) > 500 Then
+        ' previously stored count, as does text that is not a number.
+        If Not IsNumeric(ReaSavCnt.Text) OrElse CSng(ReaSavCnt.Text) < 5 OrElse CSng(ReaSavCnt.Text) > 500 Then
             MsgBox("Invalid Command Count, Entry Ignored!")
         Else
             GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaSavCnt", ReaSavCnt.Text)                              'Reactor Save Count
@@ -214,8 +214,9 @@ Partial Public Class AppSettings
     End Sub
 
     Private Sub HovPst_Click(sender As Object, e As EventArgs)
-        ' Clipboard.SetText throws on empty text, so a field must be selected first. The previous
-        ' clipboard contents are replaced.
+        ' Clipboard.SetText throws on empty text, so nothing is pasted until a field is selected.
+        ' The previous clipboard contents are replaced.
+        If HovFld.Text.Length = 0 Then Exit Sub
         Clipboard.SetText(HovFld.Text)
         ' The pasted text goes into the edit box at the caret, or replaces the current selection
         ' there.
