@@ -221,6 +221,7 @@ Partial Public Class AppSettings
         Dim VarVal As String
         VarVal = ""
         VarNam = CStr(VarGrd.Item(0, VarGrd.CurrentRow.Index).Value)
+        If String.IsNullOrEmpty(VarNam) Then Exit Sub
         ' The name is taken from column 0 of the current row, not from the cell being edited.
         SysVal = Autodesk.AutoCAD.ApplicationServices.Application.GetSystemVariable(VarNam)
         VarTyp = VarType(SysVal)
@@ -231,6 +232,12 @@ Partial Public Class AppSettings
         ElseIf VarTyp = (VariantType.Array Or VariantType.Double) Then
             VarVal = GenFormat.FormatSig(CDbl(SysVal(0)), 16) & "," & GenFormat.FormatSig(CDbl(SysVal(1)), 16)
             If UBound(CType(SysVal, System.Array), 1) = 2 Then VarVal = VarVal & "," & GenFormat.FormatSig(CDbl(SysVal(2)), 16)
+        ElseIf TypeOf SysVal Is Autodesk.AutoCAD.Geometry.Point3d Then
+            Dim Pt3 As Autodesk.AutoCAD.Geometry.Point3d = DirectCast(SysVal, Autodesk.AutoCAD.Geometry.Point3d)
+            VarVal = GenFormat.FormatSig(Pt3.X, 16) & "," & GenFormat.FormatSig(Pt3.Y, 16) & "," & GenFormat.FormatSig(Pt3.Z, 16)
+        ElseIf TypeOf SysVal Is Autodesk.AutoCAD.Geometry.Point2d Then
+            Dim Pt2 As Autodesk.AutoCAD.Geometry.Point2d = DirectCast(SysVal, Autodesk.AutoCAD.Geometry.Point2d)
+            VarVal = GenFormat.FormatSig(Pt2.X, 16) & "," & GenFormat.FormatSig(Pt2.Y, 16)
         Else
             ' After this message the value cell is still overwritten, with an empty string.
             MsgBox("Unrecognized Variable Type - Contact AlreMex!", MsgBoxStyle.Exclamation)

@@ -218,6 +218,7 @@ Partial Public Class AppSettings
       VarGrd.EndEdit()
       Dim VarVal As String = ""
       ' The first column of the current row is taken as the system variable name.
+      If String.IsNullOrEmpty(CStr(VarGrd.Item(0, VarGrd.CurrentRow.Index).Value)) Then Exit Sub
       Dim SysVar As Object = Application.GetSystemVariable(CStr(VarGrd.Item(0, VarGrd.CurrentRow.Index).Value))
       Select Case VarType(SysVar)
         Case VariantType.Double : VarVal = FormatSig(CDbl(SysVar), 16)
@@ -229,7 +230,14 @@ Partial Public Class AppSettings
           ' UBound of 2 means three elements, so a Z value is appended. A 2D point gives just
           ' "x,y".
           If UBound(SysVar) = 2 Then VarVal &= "," & FormatSig(CDbl(SysVar(2)), 16)
-        Case Else : MsgBox("Unrecognized Variable Type - Contact AlreMex!", MsgBoxStyle.Exclamation)
+        Case Else
+          If TypeOf SysVar Is Point3d Then
+            VarVal = FormatSig(SysVar.X, 16) & "," & FormatSig(SysVar.Y, 16) & "," & FormatSig(SysVar.Z, 16)
+          ElseIf TypeOf SysVar Is Point2d Then
+            VarVal = FormatSig(SysVar.X, 16) & "," & FormatSig(SysVar.Y, 16)
+          Else
+            MsgBox("Unrecognized Variable Type - Contact AlreMex!", MsgBoxStyle.Exclamation)
+          End If
       End Select
       ' The value is always written to column 1 of the current row. An unrecognized type leaves it
       ' as an empty string.
