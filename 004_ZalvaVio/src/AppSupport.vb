@@ -96,7 +96,7 @@ Public Module AppSupport
                                                                  & "A: <Area>" & vbCrLf _
                                                                  & "B: <MinElv>" & vbCrLf _
                                                                  & "T: <MaxElv>")
-  Public HovMln As String = RegGetValue(AppKey, "Hover", "MtxStr", "T: <ObjType>" & vbCrLf _
+  Public HovMln As String = RegGetValue(AppKey, "Hover", "MlnStr", "T: <ObjType>" & vbCrLf _
                                                                  & "V: <NumVertices>")
   Public HovPl3 As String = RegGetValue(AppKey, "Hover", "Pl3Str", "T: <ObjType>" & vbCrLf _
                                                                  & "A: <Area>" & vbCrLf _
@@ -194,7 +194,10 @@ Public Module AppSupport
             SelectItem &= Itm
           Next
         End If
+        Ads.Dispose()
         Ads = Nothing
+      Else
+        Ads.Dispose()
       End If
     End With
   End Function
@@ -233,7 +236,10 @@ Public Module AppSupport
             SelectItem &= Itm
           Next
         End If
+        Ads.Dispose()
         Ads = Nothing
+      Else
+        Ads.Dispose()
       End If
     End With
   End Function

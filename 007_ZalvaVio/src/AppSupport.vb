@@ -61,7 +61,7 @@ Public Module AppSupport
     Public HovLwp As String = RegGetValue(AppKey, "Hover", "LwpStr", "T: <ObjType>" &
         vbNewLine & "V: <NumVertices>" & vbNewLine & "A: <Area>" & vbNewLine & "L: <Length2D>")
     '---------------------------------------------------------------------
-    Public HovMln As String = RegGetValue(AppKey, "Hover", "MtxStr", "T: <ObjType>" &
+    Public HovMln As String = RegGetValue(AppKey, "Hover", "MlnStr", "T: <ObjType>" &
         vbNewLine & "V: <NumVertices>")
     '---------------------------------------------------------------------
     Public HovMtx As String = RegGetValue(AppKey, "Hover", "MtxStr", "T: <ObjType>" &
@@ -148,6 +148,7 @@ Public Module AppSupport
                 ' affect the rest of the block.
                 ObjDia = Nothing
             End If
+            .Dispose()
         End With
         Return RetStr
     End Function
@@ -182,6 +183,7 @@ Public Module AppSupport
                 End If
                 ObjDia = Nothing
             End If
+            .Dispose()
         End With
         Return RetStr
     End Function
