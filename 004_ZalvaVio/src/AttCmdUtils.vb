@@ -117,7 +117,7 @@ Public Module AttCmdUtils
                                         ' handled in selection order, so where two inserts share a
                                         ' nearest text, the earlier one claims it.
                                         If Not fobCur.Contains(fobAln) Then
-                                            Dim entAln As ADB.Entity = fobAln.GetObject(ADB.OpenMode.ForWrite)
+                                            Dim entAln As ADB.Entity = fobAln.GetObject(ADB.OpenMode.ForRead)
                                             Dim PntAlc As New ACG.Point3d
                                             Dim strAln As String = ""
                                             If TypeOf entAln Is ADB.DBText Then
@@ -246,7 +246,8 @@ Public Module AttCmdUtils
 
             If perSat.Status = ACE.PromptStatus.OK Then
                 Using trnMov As ADB.Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
-                    fatAref = perSat.ObjectId.GetObject(ADB.OpenMode.ForWrite)
+                    fatAref = TryCast(perSat.ObjectId.GetObject(ADB.OpenMode.ForWrite), ADB.AttributeReference)
+                    If fatAref Is Nothing Then Exit Sub
                     ' A temporary DBText copies the attribute's position, height, text and style,
                     ' so the dragged text looks like the attribute.
                     dbtDct = New ADB.DBText()
@@ -297,7 +298,7 @@ Public Module AttCmdUtils
                         Dim entAtt As ADB.Entity = perAms.ObjectId.GetObject(ADB.OpenMode.ForRead)
 
                         ' Picks that are not attributes are skipped without a message.
-                        If TypeOf entAtt Is ADB.AttributeReference Then
+                        If TypeOf entAtt Is ADB.AttributeReference AndAlso Not lstAtt.Contains(perAms.ObjectId) Then
                             lstAtt.Add(perAms.ObjectId)
                         End If
                     ElseIf perAms.Status = ACE.PromptStatus.Cancel Then
@@ -358,7 +359,7 @@ Public Module AttCmdUtils
     Public Sub AttrQuick()
         SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         Dim lbrEnd As Boolean = False
-        ' Only Enter ends the loop; a cancelled or empty pick prompts again.
+        ' Enter or Esc ends the loop.
         Do While lbrEnd = False
             Dim pnoOne As New ACE.PromptNestedEntityOptions(vbCrLf & "DS> Select Attribute:")
             pnoOne.AllowNone = True
@@ -383,7 +384,7 @@ Public Module AttCmdUtils
                     End If
                     trnQat.Commit()
                 End Using
-            ElseIf perSat.Status = ACE.PromptStatus.None Then
+            ElseIf perSat.Status = ACE.PromptStatus.None OrElse perSat.Status = ACE.PromptStatus.Cancel OrElse perSat.Status = ACE.PromptStatus.Error Then
                 lbrEnd = True
             End If
         Loop

@@ -66,7 +66,7 @@ Public Module AttCmdUtils
                     ' Acqs makes each text fill at most one insert, so when two inserts compete
                     ' for the same text, the one earlier in the selection gets it.
                     If Not Acqs.Contains(AnnoID) Then
-                      Dim AnnoEnt As Entity = AnnoID.GetObject(OpenMode.ForWrite)
+                      Dim AnnoEnt As Entity = AnnoID.GetObject(OpenMode.ForRead)
                       Dim Pt As New Point3d
                       Dim AnnoStr As String = ""
                       If TypeOf AnnoEnt Is DBText Then
@@ -168,7 +168,8 @@ Public Module AttCmdUtils
       If PER.Status = PromptStatus.OK Then
         Using T As Transaction = ActDbs.TransactionManager.StartTransaction
           Dim AttID As ObjectId = PER.ObjectId
-          Dim AttRef As AttributeReference = AttID.GetObject(OpenMode.ForWrite)
+          Dim AttRef As AttributeReference = TryCast(AttID.GetObject(OpenMode.ForWrite), AttributeReference)
+          If AttRef Is Nothing Then Exit Sub
           ' A temporary text copy stands in for the attribute during the drag and is erased
           ' afterwards.
           Dim AttText As New DBText
@@ -207,7 +208,7 @@ Public Module AttCmdUtils
             Dim AttID As ObjectId = PER.ObjectId
             Dim Ent As Entity = AttID.GetObject(OpenMode.ForRead)
             ' Picks that are not attributes are ignored without a message.
-            If TypeOf Ent Is AttributeReference Then
+            If TypeOf Ent Is AttributeReference AndAlso Not AttRefs.Contains(PER.ObjectId) Then
               AttRefs.Add(PER.ObjectId)
             End If
           ElseIf PER.Status = PromptStatus.Cancel Then
