@@ -35,12 +35,12 @@ Public Class AttPopulate
               For rec As Int32 = 1 To RecCnt
                 ' Only the first row whose key equals the uppercased attribute value is applied;
                 ' later rows with the same key are ignored.
-                If ValArr(rec, KeyFld) = LkuVal.ToUpper Then
+                If UCase(ValArr(rec, KeyFld)) = LkuVal.ToUpper Then
                   For fld As Int16 = 0 To FldCnt
                     ' Only columns whose header names a tag on this insert are copied; other
                     ' columns are skipped.
-                    If AttDic.ContainsKey(ValArr(0, fld)) Then
-                      AttDic(ValArr(0, fld)) = ValArr(rec, fld)
+                    If AttDic.ContainsKey(ValArr(0, fld).ToUpper) Then
+                      AttDic(ValArr(0, fld).ToUpper) = ValArr(rec, fld)
                     End If
                   Next
                   InsertUpdateX(Ho, Nothing, AttDic, True)
@@ -101,6 +101,8 @@ Public Class AttPopulate
         ntt(2) = 66 : dxv(2) = CStr(1)
       Else
         MsgBox("With filtering enabled, block name cannot be blank. ", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, Me.Text)
+        Me.Show()
+        Exit Sub
       End If
     Else
       ReDim ntt(1), dxv(1)

@@ -45,13 +45,12 @@ Public Class AttPopulate
             If GenOther.InsertGetX(LngVar, InsDat, AttDic) AndAlso InsDat.HasAtt AndAlso AttDic.ContainsKey(AttLst.Text) Then
                 Dim InsVal As String = AttDic.Item(AttLst.Text).ToUpper
                 For NRowIdx = 1 To NumRow
-                    ' The data cell must equal the uppercased attribute value exactly, so only
-                    ' cells stored in upper case can match.
-                    If Not NAXrfVal(NRowIdx, XrfCol) = InsVal.ToUpper Then Continue For
+                    ' The data cell is matched to the attribute value in any case.
+                    If Not UCase(NAXrfVal(NRowIdx, XrfCol)) = InsVal.ToUpper Then Continue For
                     For NColIdx As Short = 0 To NumCol
                         ' Header names are used as attribute tags, and only tags already on the
                         ' insert are changed, including the key tag itself.
-                        If AttDic.ContainsKey(NAXrfVal(0, NColIdx)) Then AttDic.Item(NAXrfVal(0, NColIdx)) = NAXrfVal(NRowIdx, NColIdx)
+                        If AttDic.ContainsKey(NAXrfVal(0, NColIdx).ToUpper) Then AttDic.Item(NAXrfVal(0, NColIdx).ToUpper) = NAXrfVal(NRowIdx, NColIdx)
                     Next
                     Call GenOther.InsertUpdateX(LngVar, Nothing, AttDic, True)
                     ' Only the first matching row is applied to each insert.
@@ -114,6 +113,7 @@ Public Class AttPopulate
                 FilBlk(2) = 66 : FilVal(2) = 1
             Else
                 MsgBox("With filtering enabled, block name cannot be blank. ", MsgBoxStyle.Exclamation, Text)
+                Me.Show() : Exit Sub
             End If
         Else
             ReDim FilBlk(1) : ReDim FilVal(1)
