@@ -88,7 +88,7 @@ Public Module BlkCmdUtils
             Dim BBlkRec As BlockTableRecord = BTx.GetObject(BInsert.BlockTableRecord, OpenMode.ForWrite, False)
             For Each BObjId As ObjectId In BBlkRec
                 Dim BEnt As Entity = BTx.GetObject(BObjId, OpenMode.ForWrite, False, True)
-                Dim BTrnVec As New Vector3d(FXDel, FYDel, FZDel)
+                Dim BTrnVec As Vector3d = New Vector3d(FXDel, FYDel, FZDel).TransformBy(BInsert.BlockTransform.Inverse())
                 Dim BMtx As Matrix3d = Matrix3d.Displacement(BTrnVec)
                 BEnt.TransformBy(BEnt.Ecs.PostMultiplyBy(BMtx))
             Next
@@ -108,7 +108,7 @@ Public Module BlkCmdUtils
                         If TypeOf BEnt2 Is BlockReference Then
                             Dim BRef As BlockReference = BEnt2
                             If BRef.BlockTableRecord = BInsert.BlockTableRecord Then
-                                Dim BTrnVec As New Vector3d(FXTrn, FYTrn, FZTrn)
+                                Dim BTrnVec As Vector3d = New Vector3d(FXTrn, FYTrn, FZTrn).TransformBy(BInsert.BlockTransform.Inverse()).TransformBy(BRef.BlockTransform)
                                 Dim BMtx As Matrix3d = Matrix3d.Displacement(BTrnVec)
                                 BRef.TransformBy(BRef.Ecs.PostMultiplyBy(BMtx))
                             End If
@@ -117,6 +117,7 @@ Public Module BlkCmdUtils
                 Next
                 EchoString(ActEdt, "DS> Updating Inserts Across Layouts ... Done.", True)
             End If
+            Dim BBlkNam As String = BBlkRec.Name
             BTx.Commit()
             ActEdt.Regen()
             ' ATTSYNC is sent so attribute references line up with the shifted definition, with
@@ -125,7 +126,7 @@ Public Module BlkCmdUtils
             Using FRb As AcDb.ResultBuffer = New AcDb.ResultBuffer
                 FRb.Add(New TypedValue(CInt(5005), "_ATTSYNC"))
                 FRb.Add(New TypedValue(CInt(5005), "_N"))
-                FRb.Add(New TypedValue(CInt(5005), BBlkRec.Name))
+                FRb.Add(New TypedValue(CInt(5005), BBlkNam))
                 RunCommand(FRb)
             End Using
             Application.SetSystemVariable("CMDECHO", 1)
@@ -397,9 +398,9 @@ Public Module BlkCmdUtils
                 Next
                 Dim FName As String = InputBox("Enter the new unique block name to use.", "Block Name", FNewNam)
                 If GenStrings.IsValid(FName) Then
-                    FBlkRef.ConvertToStaticBlock()
                     Dim FBlkTbl As BlockTable = FDb.BlockTableId.GetObject(OpenMode.ForWrite)
                     If Not FBlkTbl.Has(FName) Then
+                        FBlkRef.ConvertToStaticBlock()
                         Using FBlkTblRec = New BlockTableRecord
                             FBlkTblRec.Name = FName
                             FBlkTbl.Add(FBlkTblRec)

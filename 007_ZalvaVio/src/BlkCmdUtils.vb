@@ -94,7 +94,7 @@ Public Module BlkCmdUtils
                 ' openErased is True, so erased entries are moved as well.
                 For Each ObjId As ObjectId In BtrCxt
                     Dim Entt As Entity = AcTrans.GetObject(ObjId, OpenMode.ForWrite, False, True)
-                    Dim MoveMat As Matrix3d = Matrix3d.Displacement(New Vector3d(DeltaX, DeltaY, DeltaZ))
+                    Dim MoveMat As Matrix3d = Matrix3d.Displacement(New Vector3d(DeltaX, DeltaY, DeltaZ).TransformBy(AttRef.BlockTransform.Inverse()))
                     Entt.TransformBy(Entt.Ecs.PostMultiplyBy(MoveMat))
                 Next
                 ' Only "Yes" moves the references back; with "No" the definition moves but the
@@ -112,7 +112,7 @@ Public Module BlkCmdUtils
                                 If TypeOf WipEnt Is BlockReference Then
                                     Dim WipBref As BlockReference = CType(WipEnt, BlockReference)
                                     If WipBref.BlockTableRecord = AttRef.BlockTableRecord Then
-                                        Dim MoveMat As Matrix3d = Matrix3d.Displacement(New Vector3d(XPos, YPos, ZPos))
+                                        Dim MoveMat As Matrix3d = Matrix3d.Displacement(New Vector3d(XPos, YPos, ZPos).TransformBy(AttRef.BlockTransform.Inverse()).TransformBy(WipBref.BlockTransform))
                                         WipBref.TransformBy(WipBref.Ecs.PostMultiplyBy(MoveMat))
                                     End If
                                 End If
@@ -123,6 +123,7 @@ Public Module BlkCmdUtils
                 End If
                 ' The commit must come before ATTSYNC, because the command runs against the
                 ' committed database and must see the moved attribute definitions.
+                Dim BtrNam As String = BtrCxt.Name
                 AcTrans.Commit()
                 ActEdt.Regen()
                 ' CMDECHO is turned off so the ATTSYNC call stays quiet, and afterwards it is set
@@ -131,7 +132,7 @@ Public Module BlkCmdUtils
                 Using CmdArgs As New ResultBuffer()
                     CmdArgs.Add(New TypedValue(LispDataType.Text, "_ATTSYNC"))
                     CmdArgs.Add(New TypedValue(LispDataType.Text, "_N"))
-                    CmdArgs.Add(New TypedValue(LispDataType.Text, BtrCxt.Name))
+                    CmdArgs.Add(New TypedValue(LispDataType.Text, BtrNam))
                     RunCommand(CmdArgs)
                 End Using
                 Bricscad.ApplicationServices.Application.SetSystemVariable("CMDECHO", 1)
@@ -395,11 +396,10 @@ Public Module BlkCmdUtils
                     Next
                     Dim NewName As String = InputBox("Enter the new unique block name to use.", "Block Name", BklName)
                     If IsValid(NewName) Then
-                        ' Conversion happens before the name check, so a name that already exists
-                        ' still leaves the insert converted, and that change is committed.
-                        BasePref.ConvertToStaticBlock()
                         Dim BlkTbl As BlockTable = BaseDwg.BlockTableId.GetObject(OpenMode.ForWrite)
                         If Not BlkTbl.Has(NewName) Then
+                            ' A name that already exists leaves the insert dynamic.
+                            BasePref.ConvertToStaticBlock()
                             Using NewBtr As New BlockTableRecord
                                 NewBtr.Name = NewName
                                 BlkTbl.Add(NewBtr)
