@@ -86,6 +86,9 @@ Public Class BlkDataExport
 				Case ".DBF" : GenDataTable.SaveDBF(dt, FilNam.Text)
 				Case ".XML" : GenDataTable.SaveXML(dt, FilNam.Text)
 				Case ".XLSX" : GenDataTable.SaveXLSx(dt, FilNam.Text)
+				Case Else
+					MsgBox("Unsupported Output File Format", MsgBoxStyle.Exclamation, Me.Text)
+					Return
 			End Select
 
 			Me.Close()

@@ -78,7 +78,7 @@ Public Class BlkDataExport
       GenDataTable.CsvHdr = OutHed.Checked
       GenDataTable.CsvQuo = UseQuo.Checked
       ' The extension is uppercased before matching, so ".csv" and ".CSV" both match. Any other
-      ' extension writes no file but still closes the form.
+      ' extension writes no file and keeps the form open.
       Select Case Path.GetExtension(FilNam.Text.ToUpper)
         Case ".CSV"
           GenDataTable.SaveCSV(Dt, FilNam.Text)
@@ -88,6 +88,9 @@ Public Class BlkDataExport
           GenDataTable.SaveXML(Dt, FilNam.Text)
         Case ".XLSX"
           GenDataTable.SaveXLSx(Dt, FilNam.Text)
+        Case Else
+          MsgBox("Unsupported Output File Format", MsgBoxStyle.Exclamation, Me.Text)
+          Exit Sub
       End Select
       Me.Close()
     Else
