@@ -90,6 +90,8 @@ Partial Public Class BlkLegend
                                             ' "Door|Open" and "Door|Closed" are counted
                                             ' separately.
                                             BlkNam = BlkTrc0.Name & "|" & BlkVlu.Value.ToString
+                                            ' The state rows replace the unplaced base-name row.
+                                            If BlkLst.ContainsKey(BlkTrc0.Name) AndAlso BlkLst.Item(BlkTrc0.Name) = 0 Then BlkLst.Remove(BlkTrc0.Name)
                                         End If
                                     Next
                                 End If

@@ -96,6 +96,8 @@ Public Class BlkLegend
                                             ' counted under "Door|Open". The row code splits this
                                             ' key on "|".
                                             ObjKey = DynBtr.Name & "|" & DynPrp.Value.ToString
+                                            ' The state rows replace the unplaced base-name row.
+                                            If BlkCntDic.ContainsKey(DynBtr.Name) AndAlso BlkCntDic.Item(DynBtr.Name) = 0 Then BlkCntDic.Remove(DynBtr.Name)
                                         End If
                                     Next
                                 End If
