@@ -44,16 +44,18 @@ Module BlockRedefine
               ' Tags are matched without regard to case.
               Dim PreWidDic As New Dictionary(Of String, Double)(StringComparer.OrdinalIgnoreCase)
               Dim PrePosDic As New Dictionary(Of String, Point3d)(StringComparer.OrdinalIgnoreCase)
+              Dim PreMtxDic As New Dictionary(Of String, Boolean)(StringComparer.OrdinalIgnoreCase)
               For Each AttId As ObjectId In BlkRef.AttributeCollection
                 Dim AttRef As AttributeReference = AttId.GetObject(OpenMode.ForWrite, False, True)
+                PreMtxDic(AttRef.Tag) = AttRef.IsMTextAttribute
                 If AttRef.IsMTextAttribute Then
                   Dim MTxt As MText = AttRef.MTextAttribute
                   ' MText attributes keep only their width; no position is recorded, so PrePos
                   ' never moves them.
-                  PreWidDic.Add(AttRef.Tag, MTxt.Width)
+                  PreWidDic(AttRef.Tag) = MTxt.Width
                 Else
-                  PreWidDic.Add(AttRef.Tag, AttRef.WidthFactor)
-                  PrePosDic.Add(AttRef.Tag, AttRef.Position)
+                  PreWidDic(AttRef.Tag) = AttRef.WidthFactor
+                  PrePosDic(AttRef.Tag) = AttRef.Position
                 End If
                 ' Each old attribute is erased only after its value, width and position are
                 ' captured, so the rebuild can restore them.
@@ -80,7 +82,7 @@ Module BlockRedefine
                         AttRef.AdjustAlignment(DatBas)
                         HostApplicationServices.WorkingDatabase = CurDat
                       End If
-                      If PreWid AndAlso PreWidDic.ContainsKey(AttRef.Tag) Then
+                      If PreWid AndAlso PreWidDic.ContainsKey(AttRef.Tag) AndAlso PreMtxDic(AttRef.Tag) = AttRef.IsMTextAttribute Then
                         If AttRef.IsMTextAttribute Then
                           Dim MTxt As MText = AttRef.MTextAttribute
                           MTxt.Width = PreWidDic(AttRef.Tag)

@@ -55,16 +55,18 @@ Module BlockRedefine
             If blkref.AttributeCollection.Count <= 0 Then Continue For
             Dim sizes As Dictionary(Of String, Double) = New Dictionary(Of String, Double)(StringComparer.OrdinalIgnoreCase)
             Dim postn As Dictionary(Of String, Point3d) = New Dictionary(Of String, Point3d)(StringComparer.OrdinalIgnoreCase)
+            Dim mtxts As Dictionary(Of String, Boolean) = New Dictionary(Of String, Boolean)(StringComparer.OrdinalIgnoreCase)
             For Each attId As ObjectId In blkref.AttributeCollection
                 Dim attRef As AttributeReference = attId.GetObject(OpenMode.ForWrite)
+                mtxts(attRef.Tag) = attRef.IsMTextAttribute
                 ' MText attributes keep their box width but no position, so PrePos never moves
                 ' them.
                 If attRef.IsMTextAttribute Then
                     Dim mtxt = attRef.MTextAttribute
-                    sizes.Add(attRef.Tag, mtxt.Width)
+                    sizes(attRef.Tag) = mtxt.Width
                 Else
-                    sizes.Add(attRef.Tag, attRef.WidthFactor)
-                    postn.Add(attRef.Tag, attRef.Position)
+                    sizes(attRef.Tag) = attRef.WidthFactor
+                    postn(attRef.Tag) = attRef.Position
                 End If
                 attRef.Erase()
             Next
@@ -92,7 +94,7 @@ Module BlockRedefine
                             attRef.TextString = dict(attRef.Tag.ToUpper)
                             attRef.AdjustAlignment(DatBas)
                         End If
-                        If PreWid AndAlso sizes.ContainsKey(attRef.Tag) Then
+                        If PreWid AndAlso sizes.ContainsKey(attRef.Tag) AndAlso mtxts(attRef.Tag) = attRef.IsMTextAttribute Then
                             If attRef.IsMTextAttribute Then
                                 Dim mtxt = attRef.MTextAttribute
                                 mtxt.Width = sizes(attRef.Tag)
