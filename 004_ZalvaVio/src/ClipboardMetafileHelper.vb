@@ -30,9 +30,10 @@ Public Class ClipboardMetafileHelper
                     If EmptyClipboard Then
                         Dim hRes = SetClipboardData(CF_ENHMETAFILE, hEMF2)
                         bResult = hRes.Equals(hEMF2)
-                        CloseClipboard()
                     End If
+                    CloseClipboard()
                 End If
+                If Not bResult Then DeleteEnhMetaFile(hEMF2)
             End If
             ' The handle from GetHenhmetafile is released whether or not the clipboard step
             ' succeeded.
@@ -47,19 +48,21 @@ Public Class ClipboardMetafileHelper
     ''' </summary>
     Public Shared Function GetEnhMetafileFromClipboard(ByVal hWnd As IntPtr) As Image
         OpenClipboard(hWnd)
-        Dim hEMF As IntPtr = GetClipboardData(CF_ENHMETAFILE)
+        Dim hEMF As IntPtr = CopyEnhMetaFile(GetClipboardData(CF_ENHMETAFILE), IntPtr.Zero)
         CloseClipboard()
         If hEMF <> IntPtr.Zero Then
             Dim mf As New Imaging.Metafile(hEMF, True)
             Dim target As New Bitmap(mf.Width, mf.Height)
             Dim g = Graphics.FromImage(target)
-            g.FillRectangle(Brushes.White, 0, 0, 1000, 1000) ' Whiteout the background
+            g.FillRectangle(Brushes.White, 0, 0, target.Width, target.Height) ' Whiteout the background
             Dim srcRect As RectangleF
             Dim srcUnit As GraphicsUnit = GraphicsUnit.Millimeter
             ' The source rectangle is the metafile's full bounds in millimetres, so the whole
             ' picture is scaled into the bitmap.
             srcRect = mf.GetBounds(srcUnit)
             g.DrawImage(mf, New Rectangle(0, 0, mf.Width, mf.Height), srcRect, srcUnit)
+            g.Dispose()
+            mf.Dispose()
             Return target
         End If
         Return Nothing
@@ -74,7 +77,7 @@ Public Class ClipboardMetafileHelper
         ' Once the clipboard is opened, it is closed on every path.
         If OpenClipboard(GetActiveWindow) Then
             If IsClipboardFormatAvailable(CF_ENHMETAFILE) Then
-                Dim hEMF As IntPtr = GetClipboardData(CF_ENHMETAFILE)
+                Dim hEMF As IntPtr = CopyEnhMetaFile(GetClipboardData(CF_ENHMETAFILE), IntPtr.Zero)
                 If Not hEMF.Equals(New IntPtr(0)) Then
                     Dim hEMF2 = CopyEnhMetaFileToFile(hEMF, FilNam)
                     If Not hEMF2.Equals(New IntPtr(0)) Then
@@ -93,7 +96,7 @@ Public Class ClipboardMetafileHelper
         Dim bRet = False
         If OpenClipboard(GetActiveWindow) Then
             If IsClipboardFormatAvailable(CF_ENHMETAFILE) Then
-                Dim hEMF As IntPtr = GetClipboardData(CF_ENHMETAFILE)
+                Dim hEMF As IntPtr = CopyEnhMetaFile(GetClipboardData(CF_ENHMETAFILE), IntPtr.Zero)
                 If hEMF <> IntPtr.Zero Then
                     Using metafileBrandNew = New System.Drawing.Imaging.Metafile(hEMF, True)
                         Dim win32Handle As IntPtr = metafileBrandNew.GetHenhmetafile()
@@ -204,7 +207,7 @@ Public Class ClipboardMetafileHelper
     End Function
 
     Private Declare Function GetActiveWindow Lib "user32" () As IntPtr
-    Private Declare Function IsClipboardFormatAvailable Lib "user32" (ByVal wFormat As Long) As Long
+    Private Declare Function IsClipboardFormatAvailable Lib "user32" (ByVal wFormat As UInteger) As Boolean
 
     Private Const CF_METAFILEPICT As UInteger = 3
     Private Const CF_ENHMETAFILE As UInteger = 14
