@@ -572,6 +572,8 @@ Public Module DrawCmdUtils
         ' The stored choice is used as the default only while it is still within the current list
         ' length.
         prmTyp.DefaultValue = IIf(keyOpt <= keyDic.Count, keyOpt, 1)
+        prmTyp.LowerLimit = 0
+        prmTyp.UpperLimit = keyDic.Count
         Dim resInt As PromptIntegerResult = SupExtEditor.ActEdt.GetInteger(prmTyp)
         If resInt.Status = PromptStatus.OK Then
             Dim keyFld As String, keyTag As String, keyLbl As String, sLbl As String
@@ -624,7 +626,7 @@ Public Module DrawCmdUtils
                 End While
             End If
             '
-            Call GenRegistry.RegPutValue("ZalvaVio", SUBKEY, "KeyInd", curCnt)
+            Call GenRegistry.RegPutValue("ZalvaVio", SUBKEY, "KeyInd", resInt.Value)
             ' All templates are written back, including the seeded Area and Length entries and any
             ' edit made above.
             For Each keyKvp As KeyValuePair(Of String, String) In keyDic
@@ -864,6 +866,7 @@ Public Module DrawCmdUtils
                                     Dim btr As BlockTableRecord = ModelSpace(SupExtDatabase.ActDbs, OpenMode.ForWrite)
                                     For Each pccId As ObjectId In pccSet
                                         Dim newEnt As Entity = DirectCast(pccId.GetObject(OpenMode.ForWrite), Entity)
+                                        If Not TypeOf newEnt Is Curve Then Continue For
                                         Dim curVps As List(Of Vertex3d) = GetData(newEnt)
                                         allPpl = New SortedDictionary(Of Double, Vertex3d)
                                         curEnt = DirectCast(newEnt, Curve)
@@ -908,24 +911,23 @@ Public Module DrawCmdUtils
                                                                     allPpl.Add(rngBgn, vtxBgn)
                                                                     vtxMid = rngIni.HalfWayTo(rngFin)
                                                                     vtxMid = PntPolar(vtxMid, brnCrs + bgnAng, rngGap * 0.5, Double.MinValue)
-                                                                    ' Keys here grow by the real leg lengths to and from
-                                                                    ' the peak, so the peak sorts between the two gap
-                                                                    ' ends.
-                                                                    pntCrs += rngIni.DistanceTo(vtxMid)
+                                                                    ' Keys stay inside the gap, so the peak sorts between
+                                                                    ' the two gap ends.
+                                                                    pntCrs += rngGap * 0.5
                                                                     allPpl.Add(pntCrs, New Vertex3d(vtxMid))
-                                                                    pntCrs += vtxMid.DistanceTo(rngFin)
+                                                                    pntCrs += rngGap * 0.5
                                                                     vtxEnd = New Vertex3d(rngFin, 0)
                                                                     allPpl.Add(pntCrs, vtxEnd)
                                                                 Case "Boxed"
                                                                     vtxBgn = New Vertex3d(rngIni, 0)
                                                                     allPpl.Add(rngBgn, vtxBgn)
-                                                                    pntCrs += rngGap * 0.5
+                                                                    pntCrs += rngGap * 0.25
                                                                     vtxMid = PntPolar(rngIni, brnCrs + bgnAng, rngGap * 0.5, Double.MinValue)
                                                                     allPpl.Add(pntCrs, New Vertex3d(vtxMid))
-                                                                    pntCrs += rngGap
+                                                                    pntCrs += rngGap * 0.5
                                                                     vtxMid = PntPolar(rngFin, brnCrs + bgnAng, rngGap * 0.5, Double.MinValue)
                                                                     allPpl.Add(pntCrs, New Vertex3d(vtxMid))
-                                                                    pntCrs += rngGap * 0.5
+                                                                    pntCrs += rngGap * 0.25
                                                                     vtxEnd = New Vertex3d(rngFin, 0)
                                                                     allPpl.Add(pntCrs, vtxEnd)
                                                                 Case "None"
@@ -1142,6 +1144,7 @@ Public Module DrawCmdUtils
             wIdtPrm.AllowNegative = False
             wIdtPrm.AllowNone = True
             wIdtPrm.DefaultValue = CDbl(GenRegistry.RegGetValue("ZalvaVio", subKey, "WidRes", 0.1))
+            wIdtPrm.UseDefaultValue = True
             Dim wIdtRes As PromptDoubleResult = SupExtEditor.ActEdt.GetDouble(wIdtPrm)
             If wIdtRes.Status = PromptStatus.OK Then
                 Dim filDis As Double = 0.0
@@ -1318,7 +1321,9 @@ Public Module DrawCmdUtils
                                 Dim angRes As PromptDoubleResult = SupExtEditor.ActEdt.GetAngle(angPnt)
                                 ' The picked angle is converted to the clockwise-from-north
                                 ' azimuth used by the other keywords.
-                                curAzi = DotNetSupp.GenMath.Math2Azimuth(angRes.Value)
+                                If angRes.Status = PromptStatus.OK Then
+                                    curAzi = DotNetSupp.GenMath.Math2Azimuth(angRes.Value)
+                                End If
                             Case "CLOSE"
                                 endFlg = True
                                 bolRes = 1

@@ -604,6 +604,8 @@ Public Module DrawCmdUtils
     Dim optInt As New PromptIntegerOptions(vbCrLf & "DS> Process Field: ")
     ' A saved index beyond the list size falls back to 1.
     optInt.DefaultValue = IIf(keyInd <= oDicLst.Count, keyInd, 1)
+    optInt.LowerLimit = 0
+    optInt.UpperLimit = oDicLst.Count
     Dim resInt As PromptIntegerResult = ActEdt.GetInteger(optInt)
     If resInt.Status <> PromptStatus.OK Then Exit Sub
     '
@@ -655,7 +657,7 @@ Public Module DrawCmdUtils
       End While
     End If
     '
-    GenRegistry.RegPutValue("ZalvaVio", sKeyNam, "KeyInd", keyCtr)
+    GenRegistry.RegPutValue("ZalvaVio", sKeyNam, "KeyInd", resInt.Value)
     '
     For Each kvp As KeyValuePair(Of String, String) In oDicLst
       GenRegistry.RegPutValue("ZalvaVio", sLstNam, kvp.Key, kvp.Value)
@@ -887,6 +889,7 @@ Public Module DrawCmdUtils
               Dim bTbRec As BlockTableRecord = SupExtDatabase.ModelSpace(ActDbs, OpenMode.ForWrite)
               For Each jmpId As ObjectId In jmpLst
                 Dim jmpEnt As Entity = CType(jmpId.GetObject(OpenMode.ForWrite), Entity)
+                If Not TypeOf jmpEnt Is Curve Then Continue For
                 ' Step 1. Get list of vertices
                 Dim vLst As List(Of Vertex3d) = GenFigures.GetData(jmpEnt)
                 ' Vertices are keyed by their distance along the flattened curve, so jump vertices
@@ -930,30 +933,31 @@ Public Module DrawCmdUtils
                           Dim vDstRun As Double = vDstBeg
                           Select Case sStyTyp
                             ' Angled: the apex is the midpoint of the gap, offset sideways by half
-                            ' the gap. Keys run along the bent path. Example: gap 2 starting at 9
-                            ' gives legs of about 1.414, so the keys are 9, 10.414 and 11.828.
+                            ' the gap. Keys stay inside the gap. Example: gap 2 starting at 9 gives
+                            ' the keys 9, 10 and 11.
                             Case "Angled"
                               Dim v2 As New Vertex3d(vPntBeg, 0)
                               vSor.Add(vDstBeg, v2)
                               Dim vPntRef As Point3d = SupExtPoint3d.HalfWayTo(vPntBeg, vPntEnd)
                               vPntRef = SupExtMath.PntPolar(vPntRef, razBtw + razAng, dGapDis * 0.5, Double.MinValue)
-                              vDstRun += vPntBeg.DistanceTo(vPntRef)
+                              vDstRun += (dGapDis * 0.5)
                               vSor.Add(vDstRun, New Vertex3d(vPntRef))
-                              vDstRun += vPntRef.DistanceTo(vPntEnd)
+                              vDstRun += (dGapDis * 0.5)
                               Dim v3 As New Vertex3d(vPntEnd, 0)
                               vSor.Add(vDstRun, v3)
-                            ' Boxed: up half a gap, across one gap, then down half a gap. Example:
-                            ' gap 2 starting at 9 gives keys 9, 10, 12 and 13.
+                            ' Boxed: up half a gap, across one gap, then down half a gap. Keys stay
+                            ' inside the gap. Example: gap 2 starting at 9 gives keys 9, 9.5, 10.5
+                            ' and 11.
                             Case "Boxed"
                               Dim v1 As New Vertex3d(vPntBeg, 0)
                               vSor.Add(vDstBeg, v1)
-                              vDstRun += (dGapDis * 0.5)
+                              vDstRun += (dGapDis * 0.25)
                               Dim vPntRef As Point3d = SupExtMath.PntPolar(vPntBeg, razBtw + razAng, dGapDis * 0.5, Double.MinValue)
                               vSor.Add(vDstRun, New Vertex3d(vPntRef))
-                              vDstRun += dGapDis
+                              vDstRun += (dGapDis * 0.5)
                               vPntRef = SupExtMath.PntPolar(vPntEnd, razBtw + razAng, dGapDis * 0.5, Double.MinValue)
                               vSor.Add(vDstRun, New Vertex3d(vPntRef))
-                              vDstRun += (dGapDis * 0.5)
+                              vDstRun += (dGapDis * 0.25)
                               Dim v2 As New Vertex3d(vPntEnd, 0)
                               vSor.Add(vDstRun, v2)
                             ' None: the vertex of type -1 at the crossing is a break marker rather
@@ -1174,6 +1178,7 @@ Public Module DrawCmdUtils
     optWid.AllowNegative = False
     optWid.AllowNone = True
     optWid.DefaultValue = CDbl(GenRegistry.RegGetValue("ZalvaVio", sKeyNam, "WidRes", 0.1))
+    optWid.UseDefaultValue = True
 
     Dim resWid As PromptDoubleResult = ActEdt.GetDouble(optWid)
     If resWid.Status <> PromptStatus.OK Then Exit Sub
@@ -1351,7 +1356,7 @@ Public Module DrawCmdUtils
               Dim resAng As PromptDoubleResult = ActEdt.GetAngle(optAng)
               ' The picked math angle is converted to an azimuth so it matches the keyword
               ' directions.
-              trvAng = DotNetSupp.GenMath.Math2Azimuth(resAng.Value)
+              If resAng.Status = PromptStatus.OK Then trvAng = DotNetSupp.GenMath.Math2Azimuth(resAng.Value)
             Case "CLOSE" : trvEnd = True : trvRes = 1
             ' Angles are azimuths in degrees: North 0, East 90, South 180 and West 270. Left and
             ' Right turn 90 degrees from the current direction.
