@@ -37,6 +37,8 @@ Public Class DrawGridGen
         ' Snap mode is saved here and put back after the prompts, so the forced snap applies only
         ' while picking.
         Dim IniSnp As Short = CShort(Autodesk.AutoCAD.ApplicationServices.Application.GetSystemVariable("SNAPMODE"))
+        Dim IniUnt As Object = Autodesk.AutoCAD.ApplicationServices.Application.GetSystemVariable("SNAPUNIT")
+        Try
         Autodesk.AutoCAD.ApplicationServices.Application.SetSystemVariable("SNAPMODE", CShort(1))
         ' The snap spacing comes from the two interval boxes, so picked corners land on interval
         ' multiples.
@@ -50,8 +52,11 @@ Public Class DrawGridGen
                 HghEas.Text = CStr(Math.Max(PtLow.X, PtUpr.X)) : HghNor.Text = CStr(Math.Max(PtLow.Y, PtUpr.Y))
             End If
         End If
+        Finally
+        Autodesk.AutoCAD.ApplicationServices.Application.SetSystemVariable("SNAPUNIT", IniUnt)
         Autodesk.AutoCAD.ApplicationServices.Application.SetSystemVariable("SNAPMODE", IniSnp)
         SupExtEditor.FormShow(SupExtEditor.ActEdt, Me, False)
+        End Try
     End Sub
     ' Internal macros
     Private Sub HorDrw_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles HorDrw.CheckedChanged

@@ -218,6 +218,8 @@ Public Class DrawGridGen
         ' The current snap mode is saved first, because snap is forced on with the grid intervals
         ' as the snap unit.
         Snap = CShort(Bricscad.ApplicationServices.Application.GetSystemVariable("SNAPMODE"))
+        Dim SnpUnt As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("SNAPUNIT")
+        Try
         Bricscad.ApplicationServices.Application.SetSystemVariable("SNAPMODE", CShort(1))
         Bricscad.ApplicationServices.Application.SetSystemVariable("SNAPUNIT", New Teigha.Geometry.Point2d(CDbl(HorInt.Text), CDbl(VerInt.Text)))
 
@@ -233,9 +235,12 @@ Public Class DrawGridGen
                 HghNor.Text = Math.Max(PntMid.Y, PntOpp.Y)
             End If
         End If
-        ' Snap mode is restored whether the picks succeed or are cancelled.
+        Finally
+        ' Snap mode and spacing are restored whether the picks succeed, are cancelled or fail.
+        Bricscad.ApplicationServices.Application.SetSystemVariable("SNAPUNIT", SnpUnt)
         Bricscad.ApplicationServices.Application.SetSystemVariable("SNAPMODE", Snap)
         SupExtEditor.FormShow(SupExtEditor.ActEdt, Me, False)
+        End Try
     End Sub
 
     Private Sub HorDrw_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles HorDrw.CheckedChanged
