@@ -198,8 +198,8 @@ Public Module DwgCmdUtils
       If GenStrings.IsValid(TypStr) Then
         
         Dim VerStr As String = ""
-        Dim DwgVrLst As String = "R14 2000 2004 2007 2010" 'AutoCAD versions that can be exported to DWG
-        Dim DxfVrLst As String = "R12 2000 2004 2007 2010" 'AutoCAD versions that can be exported to DXF
+        Dim DwgVrLst As String = "R14 2000 2004 2007" 'AutoCAD versions that can be exported to DWG
+        Dim DxfVrLst As String = "R12 2000 2004 2007" 'AutoCAD versions that can be exported to DXF
         
         ' The DWG and DXF version lists are extended only when VersionNum is at least 19, and
         ' again at 22.
@@ -289,12 +289,12 @@ Public Module DwgCmdUtils
             'Backup existing old drawings (if any - export all)
             'See only if drawings of the name form map exist, if so rename them at this point
             If File.Exists(MyNewFil) Then 'convert would replace an existing drawing
-              ' The .bak sits beside the source and takes the source's base name: C:\a\plan.dxf
-              ' becomes C:\a\plan.bak. The old one is deleted first because File.Copy will not
-              ' overwrite.
+              ' The .bak sits beside the existing target, which shares the source's base name:
+              ' C:\a\plan.dwg becomes C:\a\plan.bak. The old one is deleted first because File.Copy
+              ' will not overwrite.
               Dim NewNam As String = Path.GetDirectoryName(FulPat) & "\" & Path.GetFileNameWithoutExtension(FulPat) & ".bak" 'new extension
               File.Delete(NewNam) 'if file already exists, delete it in prepartion for rename
-              File.Copy(FulPat, NewNam) 'copy the existing drawing to new name
+              File.Copy(MyNewFil, NewNam) 'copy the existing drawing to new name
             End If
             
             'Export the drawing to new format and relocate copy to orignal drawing location
@@ -337,7 +337,7 @@ Public Module DwgCmdUtils
                     AcaApp.ActiveDocument.SaveAs(MyNewFil, 36) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2007_dwg
                     
                   Case "2010"
-                    AcaApp.ActiveDocument.SaveAs(MyNewFil, 72) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2010_dwg
+                    AcaApp.ActiveDocument.SaveAs(MyNewFil, 48) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2010_dwg
                     
                   Case "2013"
                     AcaApp.ActiveDocument.SaveAs(MyNewFil, 60) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2013_dwg
@@ -368,7 +368,7 @@ Public Module DwgCmdUtils
                     AcaApp.ActiveDocument.SaveAs(MyNewFil, 37) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2007_dxf
                     
                   Case "2010"
-                    AcaApp.ActiveDocument.SaveAs(MyNewFil, 73) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2010_dxf
+                    AcaApp.ActiveDocument.SaveAs(MyNewFil, 49) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2010_dxf
                     
                   Case "2013"
                     AcaApp.ActiveDocument.SaveAs(MyNewFil, 61) 'Autodesk.AutoCAD.Interop.Common.AcSaveAsType.acR2013_dxf

@@ -255,8 +255,8 @@ Public Module DwgCmdUtils
 
             If IsValid(Typ) Then
                 Dim NewVer As String = ""
-                Dim DwgStr As String = "R14 2000 2004 2007 2010"
-                Dim DxfStr As String = "R12 2000 2004 2007 2010"
+                Dim DwgStr As String = "R14 2000 2004 2007"
+                Dim DxfStr As String = "R12 2000 2004 2007"
                 ' Later host versions add target versions to the lists; the checks only ever add,
                 ' never remove.
                 If VersionNum(ActEdt) >= 19 Then
@@ -323,13 +323,12 @@ Public Module DwgCmdUtils
                             DoEvents()
                         End If
 
-                        ' The source, not the existing target, is copied to a .bak beside it. In
-                        ' the DWG-to-DWG case, where target and source are one file, this keeps
-                        ' the original before SaveAs replaces it.
+                        ' The existing target is copied to a .bak beside it before SaveAs
+                        ' replaces it. In the DWG-to-DWG case target and source are one file.
                         If IO.File.Exists(NewFil) Then
                             Dim BakNam As String = System.IO.Path.GetDirectoryName(filenam) & "\" & System.IO.Path.GetFileNameWithoutExtension(filenam) & ".bak"
                             System.IO.File.Delete(BakNam)
-                            System.IO.File.Copy(filenam, BakNam)
+                            System.IO.File.Copy(NewFil, BakNam)
                         End If
 
                         Select Case Typ
@@ -365,7 +364,7 @@ Public Module DwgCmdUtils
                                     Case "2007"
                                         app.ActiveDocument.SaveAs(NewFil, 36)
                                     Case "2010"
-                                        app.ActiveDocument.SaveAs(NewFil, 72)
+                                        app.ActiveDocument.SaveAs(NewFil, 48)
                                     Case "2013"
                                         app.ActiveDocument.SaveAs(NewFil, 60)
                                     Case "2018"
@@ -387,7 +386,7 @@ Public Module DwgCmdUtils
                                     Case "2007"
                                         app.ActiveDocument.SaveAs(NewFil, 37)
                                     Case "2010"
-                                        app.ActiveDocument.SaveAs(NewFil, 73)
+                                        app.ActiveDocument.SaveAs(NewFil, 49)
                                     Case "2013"
                                         app.ActiveDocument.SaveAs(NewFil, 61)
                                     Case "2018"
