@@ -10,6 +10,7 @@ Public Class DwgImpUCS
     Private DatBas As Database
     Private Sub Accept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Accept.Click
         ' This transaction is on the source database, and records are only opened for read.
+        If DatBas Is Nothing Then Exit Sub
         Using PacTrns As Transaction = DatBas.TransactionManager.StartTransaction
 
         Dim SrcUcst As UcsTable = DatBas.UcsTableId.GetObject(OpenMode.ForRead)
@@ -24,7 +25,7 @@ Public Class DwgImpUCS
         Dim DatBse As Database = Application.DocumentManager.MdiActiveDocument.Database
         ' Copies the chosen records into the active drawing's UCS table. Replace overwrites any
         ' record there with the same name instead of skipping it. The ID map is not kept.
-        DatBse.WblockCloneObjects(IdsFnd, DatBse.UcsTableId, New Autodesk.AutoCAD.DatabaseServices.IdMapping(), _
+        DatBas.WblockCloneObjects(IdsFnd, DatBse.UcsTableId, New Autodesk.AutoCAD.DatabaseServices.IdMapping(), _
         DuplicateRecordCloning.Replace, False)
         PacTrns.Commit()
         End Using
@@ -50,6 +51,9 @@ Public Class DwgImpUCS
                 PrcFil.Text = PrtDlg.FileName()
                 ' This side database belongs to the form and has no document. It stays open so the
                 ' list and Accept can read from it, and FormClosing disposes it.
+                If DatBas IsNot Nothing Then
+                    DatBas.Dispose()
+                End If
                 DatBas = New Database(False, False)
                 ' FileShare.ReadWrite lets the file be read even while another process has it
                 ' open.

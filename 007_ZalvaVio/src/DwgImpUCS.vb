@@ -36,7 +36,7 @@ Public Class DwgImpUCS
             Dim SnyDwg As Database = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Database
             ' Ids come from the source file and land in the open drawing's UCS table. Replace
             ' overwrites any UCS there with the same name.
-            SnyDwg.WblockCloneObjects(TblRcdIds, SnyDwg.UcsTableId, IdMap, Teigha.DatabaseServices.DuplicateRecordCloning.Replace, False)
+            DatBas.WblockCloneObjects(TblRcdIds, SnyDwg.UcsTableId, IdMap, Teigha.DatabaseServices.DuplicateRecordCloning.Replace, False)
             Trans.Commit()
         End Using
         Me.Close()
@@ -62,6 +62,7 @@ Public Class DwgImpUCS
                 PrcFil.Text = FilDia.FileName
                 ' An empty database without defaults; ReadDwgFile fills it. FileShare.ReadWrite
                 ' lets a drawing still open elsewhere be read.
+                If DatBas IsNot Nothing Then DatBas.Dispose()
                 DatBas = New Database(False, False)
                 DatBas.ReadDwgFile(FilDia.FileName, System.IO.FileShare.ReadWrite, False, Nothing)
                 Using Trans As Teigha.DatabaseServices.Transaction = DatBas.TransactionManager.StartTransaction
