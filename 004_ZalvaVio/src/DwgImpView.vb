@@ -13,6 +13,7 @@ Public Class DwgImpView
     '
     Private Sub Accept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Accept.Click
         '
+        If DatBas Is Nothing Then Exit Sub
         Using Trans As Transaction = DatBas.TransactionManager.StartTransaction
             '
             ' Set up lists
@@ -35,11 +36,11 @@ Public Class DwgImpView
                     ' Views with no layout get no pair but are still cloned below.
                     If RecVue.Layout.IsValid Then
                         Dim LayOrg As Layout = Trans.GetObject(RecVue.Layout, OpenMode.ForRead)
-                        Using TblBlk As BlockTable = DatCrt.BlockTableId.GetObject(OpenMode.ForRead)
+                        Using TrnCrt As Transaction = DatCrt.TransactionManager.StartTransaction, TblBlk As BlockTable = TrnCrt.GetObject(DatCrt.BlockTableId, OpenMode.ForRead)
                             For Each BlkId As ObjectId In TblBlk
-                                Dim BlkRec As BlockTableRecord = Trans.GetObject(BlkId, OpenMode.ForRead)
+                                Dim BlkRec As BlockTableRecord = TrnCrt.GetObject(BlkId, OpenMode.ForRead)
                                 If BlkRec.IsLayout Then
-                                    Dim LayDst As Layout = Trans.GetObject(BlkRec.LayoutId, OpenMode.ForRead)
+                                    Dim LayDst As Layout = TrnCrt.GetObject(BlkRec.LayoutId, OpenMode.ForRead)
                                     ' Layout names are compared without regard to case. The list
                                     ' in FilSel_Click uses an exact, case-sensitive Contains.
                                     If LayDst.LayoutName.ToUpper = LayOrg.LayoutName.ToUpper Then
@@ -60,7 +61,7 @@ Public Class DwgImpView
             '
             ' Import views and layouts into target database
             '
-            DatCrt.WblockCloneObjects(VueIds, DatCrt.ViewTableId, LayIdMap, DuplicateRecordCloning.Replace, False)
+            DatBas.WblockCloneObjects(VueIds, DatCrt.ViewTableId, LayIdMap, DuplicateRecordCloning.Replace, False)
             '
             Trans.Commit()
             '
@@ -94,6 +95,7 @@ Public Class DwgImpView
                     Trans.Commit()
                 End Using
                 ' The database starts empty with no default drawing, and ReadDwgFile fills it.
+                If DatBas IsNot Nothing Then DatBas.Dispose()
                 DatBas = New Database(False, False)
                 ' FileShare.ReadWrite lets a drawing that is open elsewhere still be read.
                 DatBas.ReadDwgFile(FilDlg.FileName, FileShare.ReadWrite, False, Nothing)

@@ -25,11 +25,11 @@ Public Class DwgImpView
                     ' A view with no layout is still cloned, but it adds no mapping entry.
                     If VueRcd.Layout.IsValid Then
                         Dim MsrLay As Layout = Trn.GetObject(VueRcd.Layout, OpenMode.ForRead)
-                        Using BlkTbl As BlockTable = ActDbs.BlockTableId.GetObject(OpenMode.ForRead)
+                        Using TrnAct As Transaction = ActDbs.TransactionManager.StartTransaction, BlkTbl As BlockTable = TrnAct.GetObject(ActDbs.BlockTableId, OpenMode.ForRead)
                             For Each Id As ObjectId In BlkTbl
-                                Dim BlkTfr As BlockTableRecord = Trn.GetObject(Id, OpenMode.ForRead)
+                                Dim BlkTfr As BlockTableRecord = TrnAct.GetObject(Id, OpenMode.ForRead)
                                 If BlkTfr.IsLayout Then
-                                    Dim ClhLay As Layout = Trn.GetObject(BlkTfr.LayoutId, OpenMode.ForRead)
+                                    Dim ClhLay As Layout = TrnAct.GetObject(BlkTfr.LayoutId, OpenMode.ForRead)
                                     ' Layout names are matched ignoring case.
                                     If ClhLay.LayoutName.ToUpper = MsrLay.LayoutName.ToUpper Then
                                         AdrTbl.Add(New IdPair(MsrLay.Id,
@@ -45,7 +45,7 @@ Public Class DwgImpView
             ' The mapping pre-pairs each source layout with the same-named layout here, so cloned
             ' views point at existing layouts instead of copying them. Replace overwrites any view
             ' of the same name in the current drawing.
-            ActDbs.WblockCloneObjects(VueCol, ActDbs.ViewTableId, AdrTbl, DuplicateRecordCloning.Replace, False)
+            DatBas.WblockCloneObjects(VueCol, ActDbs.ViewTableId, AdrTbl, DuplicateRecordCloning.Replace, False)
             Trn.Commit()
         End Using
         Close()
@@ -78,6 +78,7 @@ Public Class DwgImpView
 
                 ' The side database stays open after loading because selection and OK both read
                 ' views from it. It is disposed when the form closes.
+                If DatBas IsNot Nothing Then DatBas.Dispose()
                 DatBas = New Database(False, False)
                 ' FileShare.ReadWrite lets a drawing be read while it is open elsewhere.
                 DatBas.ReadDwgFile(FilDlg.FileName, FileShare.ReadWrite, False, Nothing)
