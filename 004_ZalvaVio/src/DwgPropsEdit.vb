@@ -25,6 +25,10 @@ Public Class DwgPropsEdit
     ''' writes its entries back in enumeration order.
     ''' </summary>
     Private CusDic As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    ''' <summary>
+    ''' Row Tags of the grid snapshot, by name.
+    ''' </summary>
+    Private TagDic As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
     Private Sub DirTre_PathSelected(sender As Object, e As EventArgs) Handles DirTre.PathSelected
         If Not IsInit Then
@@ -53,6 +57,7 @@ Public Class DwgPropsEdit
             FilLst.Enabled = False
             Call ValuesClear()
             Dim FulNam As String = DirTre.Path & "\" & FilLst.Text
+            Dim CanSav As Boolean = False
             If File.Exists(FulNam) Then
                 Me.Cursor = Cursors.WaitCursor
                 FilNam.Text = FilLst.Text
@@ -76,6 +81,7 @@ Public Class DwgPropsEdit
                 End If
                 StaLab.Text = " " & StaMsg
                 If DotNetSupp.GenStrings.IsInvalid(StaMsg) Then
+                    CanSav = True
                     ' An empty database with no document, filled by ReadDwgFile; the file is not
                     ' opened in the editor.
                     Using acDat As New Database(False, True)
@@ -116,7 +122,7 @@ Public Class DwgPropsEdit
             ' Snapshots the loaded values into the Tags and CusDic so Cancel can bring them back.
             Call ValuesEnable(True) : Call ValuesBackup(True)
             FilLst.Enabled = True
-            MasSav.Enabled = True
+            MasSav.Enabled = CanSav
         End If
     End Sub
 
@@ -189,7 +195,7 @@ Public Class DwgPropsEdit
                     Dim PrpVal As String = CStr(CusGrd.Item(1, X).Value)
                     ' When names repeat, the first row wins and later rows with that name are
                     ' dropped from the file.
-                    If Not DCTMod.Contains(PrpNam) Then
+                    If Not String.IsNullOrEmpty(PrpNam) AndAlso Not DCTMod.Contains(PrpNam) Then
                         DCTMod.Add(PrpNam, PrpVal)
                     End If
                 Next
@@ -203,7 +209,7 @@ Public Class DwgPropsEdit
                     Dim ColDic As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                     For X As Integer = 0 To CusGrd.RowCount - 2
                         Dim OldKey As String = CStr(CusGrd.Rows(X).Tag)
-                        If ColLst.Contains(OldKey) Then
+                        If OldKey IsNot Nothing AndAlso ColLst.Contains(OldKey) Then
                             ColDic.Add(OldKey, CStr(CusGrd.Item(0, X).Value))
                         End If
                     Next
@@ -229,11 +235,10 @@ Public Class DwgPropsEdit
                                         For Each itmEnt As KeyValuePair(Of String, String) In ColDic
                                             ' Only field codes holding "CUSTOMDP.<old name>>", in
                                             ' any case, are touched, e.g. "CustomDP.Client>" when
-                                            ' Client becomes Owner; the replace then swaps every
-                                            ' case-sensitive occurrence of the old name in the
-                                            ' code.
+                                            ' Client becomes Owner; the replace then swaps each
+                                            ' such reference, in any case, for the new name.
                                             If FldCod.ToUpper.Contains("CUSTOMDP." & itmEnt.Key.ToUpper & ">") Then
-                                                FldCod = Replace(FldCod, itmEnt.Key, itmEnt.Value, 1, -1, CompareMethod.Binary)
+                                                FldCod = Replace(FldCod, "CustomDP." & itmEnt.Key & ">", "CustomDP." & itmEnt.Value & ">", 1, -1, CompareMethod.Text)
                                                 RecOri = True
                                             End If
                                         Next
@@ -252,7 +257,7 @@ Public Class DwgPropsEdit
                                     Dim FldCod As String = fldRec.GetFieldCode(FieldCodeFlags.FieldCode)
                                     For Each itmEnt As KeyValuePair(Of String, String) In ColDic
                                         If FldCod.ToUpper.Contains("CUSTOMDP." & itmEnt.Key.ToUpper & ">") Then
-                                            FldCod = Replace(FldCod, itmEnt.Key, itmEnt.Value, 1, -1, CompareMethod.Binary)
+                                            FldCod = Replace(FldCod, "CustomDP." & itmEnt.Key & ">", "CustomDP." & itmEnt.Value & ">", 1, -1, CompareMethod.Text)
                                             RecOri = True
                                         End If
                                     Next
@@ -327,7 +332,7 @@ Public Class DwgPropsEdit
             For Each CutRow As Integer In CycleRows()
                 ' The match is case-sensitive, and the current row is checked first, so a match in
                 ' it stops the search there.
-                If CusGrd.Item(CutCol, CutRow).Value.ToString.Contains(FndTxt.Text) Then
+                If Convert.ToString(CusGrd.Item(CutCol, CutRow).Value).Contains(FndTxt.Text) Then
                     CusGrd.CurrentCell = CusGrd.Item(CutCol, CutRow) : Exit Sub
                 End If
             Next
@@ -338,7 +343,7 @@ Public Class DwgPropsEdit
         If IsValid(FndTxt.Text) AndAlso IsValid(RepTxt.Text) Then
             Dim CutCol As Integer = IIf(TbrCol.Text = "F", 0, 1)
             For X As Integer = 0 To CusGrd.RowCount - 2
-                If CusGrd.Item(CutCol, X).Value.ToString.Contains(FndTxt.Text) Then
+                If Convert.ToString(CusGrd.Item(CutCol, X).Value).Contains(FndTxt.Text) Then
                     ' Replaces every case-sensitive occurrence in the chosen column of every data
                     ' row.
                     CusGrd.Item(CutCol, X).Value = CusGrd.Item(CutCol, X).Value.ToString.Replace(FndTxt.Text, RepTxt.Text)
@@ -377,13 +382,15 @@ Public Class DwgPropsEdit
                     ' The value lookup and the removal both depend on the If; matched names leave
                     ' CusDic so they are not added twice.
                     Dim Y As String = "" : If CusDic.ContainsKey(X) Then Y = CusDic(X) : CusDic.Remove(X)
-                    CusGrd.Rows.Add(X, Y)
+                    Dim Z As Integer = CusGrd.Rows.Add(X, Y)
+                    If TagDic.ContainsKey(X) Then CusGrd.Rows(Z).Tag = TagDic(X) : TagDic.Remove(X)
                 Next
                 ' Properties not named in the template are kept and appended after the template
                 ' rows.
                 If CusDic.Count > 0 Then
                     For Each X As KeyValuePair(Of String, String) In CusDic
-                        CusGrd.Rows.Add(X.Key, X.Value)
+                        Dim Z As Integer = CusGrd.Rows.Add(X.Key, X.Value)
+                        If TagDic.ContainsKey(X.Key) Then CusGrd.Rows(Z).Tag = TagDic(X.Key)
                     Next
                 End If
                 CusDic.Clear()
@@ -443,9 +450,8 @@ Public Class DwgPropsEdit
         If KeyWrd = "Reverse" Then TmpVal.Reverse() Else If KeyWrd = "Sort" Then TmpVal.Sort()
         CusDic.Clear()
         For Each ItmVal As String In TmpVal : CusDic.Add(ItmVal, TmpDic(ItmVal)) : Next
-        ' ValuesRestore is called with its default, so the summary fields are also reset from
-        ' their Tags.
-        Call ValuesRestore() : WasChg = True
+        ' ValuesRestore is called with IncPri False, so the summary fields keep their current text.
+        Call ValuesRestore(False) : WasChg = True
     End Sub
 
     Private Function CycleRows() As List(Of Integer)
@@ -463,6 +469,7 @@ Public Class DwgPropsEdit
     ''' </summary>
     Private Sub ValuesBackup(Optional IncPri As Boolean = True)
         CusDic.Clear()
+        TagDic.Clear()
         If IncPri Then
             SumTit.Tag = SumTit.Text
             SumSub.Tag = SumSub.Text
@@ -476,7 +483,10 @@ Public Class DwgPropsEdit
         For X As Integer = 0 To CusGrd.RowCount - 2
             Dim strNam As String = CStr(CusGrd.Item(0, X).Value)
             Dim strVal As String = CStr(CusGrd.Item(1, X).Value)
-            CusDic.Add(strNam, strVal)
+            If strNam IsNot Nothing AndAlso Not CusDic.ContainsKey(strNam) Then
+                CusDic.Add(strNam, strVal)
+                TagDic.Add(strNam, CusGrd.Rows(X).Tag)
+            End If
         Next
     End Sub
 
@@ -499,7 +509,8 @@ Public Class DwgPropsEdit
         End If
         CusGrd.Rows.Clear()
         For Each X As KeyValuePair(Of String, String) In CusDic
-            CusGrd.Rows.Add(X.Key, X.Value)
+            Dim Y As Integer = CusGrd.Rows.Add(X.Key, X.Value)
+            If TagDic.ContainsKey(X.Key) Then CusGrd.Rows(Y).Tag = TagDic(X.Key)
         Next
     End Sub
 

@@ -25,10 +25,14 @@ Public Class DwgPropsEdit
   Private ColLst As New List(Of String)
   Private ObjKey As String = "DwgPrpEdt"
   ''' <summary>
-  ''' Names are compared ignoring case, so two names that differ only in case make the Add in
-  ''' ValuesBackup throw.
+  ''' Names are compared ignoring case; ValuesBackup keeps the first of two names that differ only
+  ''' in case.
   ''' </summary>
   Private CusDic As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+  ''' <summary>
+  ''' Row Tags of the grid snapshot, by name.
+  ''' </summary>
+  Private TagDic As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
   Private Sub DirTre_PathSelected(ByVal sender As Object, ByVal e As EventArgs) Handles DirTre.PathSelected
 
@@ -123,7 +127,7 @@ Public Class DwgPropsEdit
       ' Values are backed up only after the controls are filled, so Cancel restores what was read
       ' from the file.
       ValuesEnable(True) : ValuesBackup() : FilLst.Enabled = True
-      MasSav.Enabled = True
+      MasSav.Enabled = IO.File.Exists(DwgPth) AndAlso IsInvalid(ChkMsg)
     End If
 
   End Sub
@@ -182,7 +186,7 @@ Public Class DwgPropsEdit
         For CurCtr As Integer = 0 To CusGrd.RowCount - 2
           Dim CurNam As String = CusGrd.Item(0, CurCtr).Value
           Dim CurVal As String = CusGrd.Item(1, CurCtr).Value
-          If Not (SumMap.Contains(CurNam)) Then : SumMap.Add(CurNam, CurVal) : End If
+          If Not String.IsNullOrEmpty(CurNam) AndAlso Not (SumMap.Contains(CurNam)) Then : SumMap.Add(CurNam, CurVal) : End If
         Next
 
         'If Field Cell Changed ... Update Field References
@@ -193,7 +197,7 @@ Public Class DwgPropsEdit
           Dim ColDic As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
           For CurCtr As Integer = 0 To CusGrd.RowCount - 2
             Dim CurKey As String = CusGrd.Rows(CurCtr).Tag
-            If (ColLst.Contains(CurKey)) Then : ColDic.Add(CurKey, CusGrd.Item(0, CurCtr).Value) : End If
+            If (CurKey IsNot Nothing AndAlso ColLst.Contains(CurKey)) Then : ColDic.Add(CurKey, CusGrd.Item(0, CurCtr).Value) : End If
           Next
 
           Dim bt As BlockTable = DirectCast(db.BlockTableId.GetObject(OpenMode.ForRead), BlockTable)
@@ -219,10 +223,10 @@ Public Class DwgPropsEdit
                     Dim RepCod As String = FldCod.GetFieldCode(FieldCodeFlags.AddMarkers)
 
                     For Each ColKey As KeyValuePair(Of String, String) In ColDic
-                      ' The match needs "CUSTOMDP.<name>>" in any case. Replace then swaps every
-                      ' case-sensitive occurrence of the old name anywhere in the code.
+                      ' The match needs "CUSTOMDP.<name>>" in any case. Replace then swaps each
+                      ' such reference, in any case, for the new name.
                       If (RepCod.ToUpper.Contains("CUSTOMDP." & ColKey.Key.ToUpper & ">")) Then
-                        RepCod = Replace(RepCod, ColKey.Key, ColKey.Value) : FldUpd = True
+                        RepCod = Replace(RepCod, "CustomDP." & ColKey.Key & ">", "CustomDP." & ColKey.Value & ">", 1, -1, CompareMethod.Text) : FldUpd = True
                       End If
                     Next
                     If (FldUpd) Then : FldCod.SetFieldCode(RepCod) : End If
@@ -240,7 +244,7 @@ Public Class DwgPropsEdit
 
                   For Each ColKey As KeyValuePair(Of String, String) In ColDic
                     If (RepCod.ToUpper.Contains("CUSTOMDP." & ColKey.Key.ToUpper & ">")) Then
-                      RepCod = Replace(RepCod, ColKey.Key, ColKey.Value) : FldUpd = True
+                      RepCod = Replace(RepCod, "CustomDP." & ColKey.Key & ">", "CustomDP." & ColKey.Value & ">", 1, -1, CompareMethod.Text) : FldUpd = True
                     End If
                   Next
                   If (FldUpd) Then : FldCod.SetFieldCode(RepCod) : End If
@@ -300,7 +304,7 @@ Public Class DwgPropsEdit
       Dim FndCol As Integer = IIf(TbrCol.Text = "F", 0, 1)
       For Each FndRow As Integer In CycleRows()
         ' Contains is case-sensitive.
-        If (CusGrd.Item(FndCol, FndRow).Value.ToString.Contains(FndTxt.Text)) Then : CusGrd.CurrentCell = CusGrd.Item(FndCol, FndRow) : Exit Sub : End If
+        If (System.Convert.ToString(CusGrd.Item(FndCol, FndRow).Value).Contains(FndTxt.Text)) Then : CusGrd.CurrentCell = CusGrd.Item(FndCol, FndRow) : Exit Sub : End If
       Next
     End If
   End Sub
@@ -309,7 +313,7 @@ Public Class DwgPropsEdit
     If (IsValid(FndTxt.Text)) AndAlso (IsValid(RepTxt.Text)) Then
       Dim RepCol As Integer = IIf(TbrCol.Text = "F", 0, 1)
       For RepRow As Integer = 0 To CusGrd.RowCount - 2
-        If (CusGrd.Item(RepCol, RepRow).Value.ToString.Contains(FndTxt.Text)) Then
+        If (System.Convert.ToString(CusGrd.Item(RepCol, RepRow).Value).Contains(FndTxt.Text)) Then
           ' Every occurrence inside the cell is replaced, not only the first.
           CusGrd.Item(RepCol, RepRow).Value = CusGrd.Item(RepCol, RepRow).Value.ToString.Replace(FndTxt.Text, RepTxt.Text)
         End If
@@ -346,9 +350,10 @@ Public Class DwgPropsEdit
           ' not in the template are appended after them. E.g. grid A=1, B=2 with template B, C
           ' gives B=2, C="", A=1.
           Dim CurVal As String = "" : If (CusDic.ContainsKey(CurStr)) Then : CurVal = CusDic.Item(CurStr) : CusDic.Remove(CurStr) : End If
-          CusGrd.Rows.Add(CurStr, CurVal)
+          Dim CurRow As Integer = CusGrd.Rows.Add(CurStr, CurVal)
+          If (TagDic.ContainsKey(CurStr)) Then : CusGrd.Rows(CurRow).Tag = TagDic.Item(CurStr) : TagDic.Remove(CurStr) : End If
         Next
-        If (CusDic.Count > 0) Then : For Each CusKey As KeyValuePair(Of String, String) In CusDic : CusGrd.Rows.Add(CusKey.Key, CusKey.Value) : Next : End If
+        If (CusDic.Count > 0) Then : For Each CusKey As KeyValuePair(Of String, String) In CusDic : CusGrd.Rows(CusGrd.Rows.Add(CusKey.Key, CusKey.Value)).Tag = If(TagDic.ContainsKey(CusKey.Key), TagDic.Item(CusKey.Key), Nothing) : Next : End If
         ' CusDic no longer holds a backup after this.
         CusDic.Clear()
       End If
@@ -391,8 +396,8 @@ Public Class DwgPropsEdit
   End Sub
 
   ''' <summary>
-  ''' Reorders the custom rows by name through CusDic. ValuesRestore then reloads the grid and also
-  ''' resets the summary boxes to their backed-up text.
+  ''' Reorders the custom rows by name through CusDic. ValuesRestore then reloads the grid and
+  ''' leaves the summary boxes as they are.
   ''' </summary>
   Private Sub CusGrdArrange(ByVal KeyWrd As String)
 
@@ -414,7 +419,7 @@ Public Class DwgPropsEdit
       CusDic.Add(CusNam, LstDic.Item(CusNam))
     Next
 
-    ValuesRestore() : WasChg = True
+    ValuesRestore(False) : WasChg = True
 
   End Sub
 
@@ -430,7 +435,7 @@ Public Class DwgPropsEdit
   ''' Summary backups are kept in each text box's Tag. IncPri False saves only the grid rows.
   ''' </summary>
   Private Sub ValuesBackup(Optional ByVal IncPri As Boolean = True)
-    CusDic.Clear()
+    CusDic.Clear() : TagDic.Clear()
     If (IncPri) Then
       SumTit.Tag = SumTit.Text : SumSub.Tag = SumSub.Text
       SumAut.Tag = SumAut.Text : SumKey.Tag = SumKey.Text
@@ -440,7 +445,7 @@ Public Class DwgPropsEdit
 
     For RowCtr As Integer = 0 To CusGrd.RowCount - 2
       Dim CelNam As String = CusGrd.Item(0, RowCtr).Value : Dim CelVal As String = CusGrd.Item(1, RowCtr).Value
-      CusDic.Add(CelNam, CelVal)
+      If (CelNam IsNot Nothing AndAlso Not CusDic.ContainsKey(CelNam)) Then : CusDic.Add(CelNam, CelVal) : TagDic.Add(CelNam, CusGrd.Rows(RowCtr).Tag) : End If
     Next
   End Sub
 
@@ -458,7 +463,7 @@ Public Class DwgPropsEdit
       SumTit.Text = SumTit.Tag : SumSub.Text = SumSub.Tag : SumAut.Text = SumAut.Tag : SumKey.Text = SumKey.Tag : SumCom.Text = SumCom.Tag : SumHyp.Text = SumHyp.Tag : SumLas.Text = SumLas.Tag : SumRev.Text = SumRev.Tag
     End If
 
-    CusGrd.Rows.Clear() : For Each CusEnt As KeyValuePair(Of String, String) In CusDic : CusGrd.Rows.Add(CusEnt.Key, CusEnt.Value) : Next
+    CusGrd.Rows.Clear() : For Each CusEnt As KeyValuePair(Of String, String) In CusDic : CusGrd.Rows(CusGrd.Rows.Add(CusEnt.Key, CusEnt.Value)).Tag = If(TagDic.ContainsKey(CusEnt.Key), TagDic.Item(CusEnt.Key), Nothing) : Next
   End Sub
 
 End Class
