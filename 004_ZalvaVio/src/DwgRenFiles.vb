@@ -68,7 +68,7 @@ Public Class DwgRenFiles
                         NewNam = ""
                         ' This is a side database with no default drawing and no document, so the
                         ' file is read without opening it in the editor.
-                        Dim AppDwg As New Database(False, True)
+                        Using AppDwg As New Database(False, True)
                         AppDwg.ReadDwgFile(FnmTxt,
                                            IO.FileShare.ReadWrite,
                                            False, Nothing)
@@ -143,7 +143,7 @@ Public Class DwgRenFiles
                         End Using
                         ' The side database is disposed before the copy or move below, so the
                         ' drawing file it read is released first.
-                        AppDwg.Dispose()
+                        End Using
                         ' When no attribute value or template text was found, the file gets no
                         ' report row and an empty status.
                         If IsValid(NewNam) Then
@@ -157,14 +157,18 @@ Public Class DwgRenFiles
                                 End If
                             ElseIf TarRen.Checked Then
                                 Dim TarPth As String = IO.Path.GetDirectoryName(FnmTxt) & "\" & NewNam & ".dwg"
-                                If IsInsideFolder(IO.Path.GetDirectoryName(FnmTxt), TarPth) Then
-                                    ' File.Move throws if a file with the new name already exists,
-                                    ' whereas the copy above overwrites.
-                                    System.IO.File.Move(FnmTxt, TarPth)
-                                    Rpt.Rows.Add(FnmTxt, "Renamed To", TarPth)
-                                Else
-                                    ErrTxt = "Skipped, Target Outside Folder!"
-                                End If
+                                Try
+                                    If IsInsideFolder(IO.Path.GetDirectoryName(FnmTxt), TarPth) Then
+                                        ' File.Move throws if a file with the new name already exists,
+                                        ' whereas the copy above overwrites.
+                                        System.IO.File.Move(FnmTxt, TarPth)
+                                        Rpt.Rows.Add(FnmTxt, "Renamed To", TarPth)
+                                    Else
+                                        ErrTxt = "Skipped, Target Outside Folder!"
+                                    End If
+                                Catch ex As Exception
+                                    ErrTxt = "Skipped, " & ex.Message
+                                End Try
                             End If
                         End If
                     End If
@@ -179,9 +183,9 @@ Public Class DwgRenFiles
         Else
             MsgBox(ErrMsg, MsgBoxStyle.Exclamation, Text)
         End If
-        ' This runs on both paths, so a failed validation also closes the dialog after its
+        ' This runs only after processing, so a failed validation leaves the dialog open after its
         ' message.
-        Close()
+        If IsInvalid(ErrMsg) Then Close()
     End Sub
 
     Private Sub BlkLst_SelectedIndexChanged(sender As Object, e As EventArgs) Handles BlkLst.SelectedIndexChanged
@@ -219,6 +223,7 @@ Public Class DwgRenFiles
         RegPutValue("ZalvaVio", ObjKey, "TarRen", TarRen.Checked)
         RegPutValue("ZalvaVio", ObjKey, "TarCpy", TarCpy.Checked)
         RegPutValue("ZalvaVio", ObjKey, "FolNam", FolNam.Text)
+        RegPutValue("ZalvaVio", ObjKey, "PrpTxt", PrpTxt.Text)
     End Sub
 
     Private Sub MainForm_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
@@ -269,12 +274,12 @@ Public Class DwgRenFiles
                 FnmTxt = DwgLst.PrcLst.Rows(Idx).Cells(0).Value
                 If Not System.IO.File.Exists(FnmTxt) Then
                     ErrTxt = "Skipped, Drawing File Missing!"
-                ElseIf IO.File.Exists(Replace(FnmTxt.ToLower, "dwg", "dwl")) Then
+                ElseIf IO.File.Exists(IO.Path.ChangeExtension(FnmTxt, "dwl")) Then
                     ErrTxt = "Skipped, Drawing Lock Found!"
                 ElseIf DwgVersInt(FnmTxt) > DwgVersMax() Then
                     ErrTxt = "Skipped, Drawing Version Higher!"
                 End If
-                FilLen = FileLen(FnmTxt)
+                If ErrTxt.Length = 0 Then FilLen = FileLen(FnmTxt)
                 Dim FilKbt As Long = FilLen
                 If ErrTxt.Length = 0 Then
                     Dim AppDwg As New Database(False, True)
@@ -312,9 +317,9 @@ Public Class DwgRenFiles
                         Dim CstPrps As IDictionary = DwgBld.CustomPropertyTable
                         For Each item As DictionaryEntry In CstPrps
                             Dim Prp As String = "[" & item.Key & "]"
-                            ' Custom property names are listed upper-cased and only once each.
-                            If Not PrpLst.Items.Contains(Prp.ToUpper) Then
-                                PrpLst.Items.Add(Prp.ToUpper)
+                            ' Custom property names are listed as named in the drawing and only once each.
+                            If Not PrpLst.Items.Contains(Prp) Then
+                                PrpLst.Items.Add(Prp)
                             End If
                         Next
                     End Using

@@ -81,7 +81,7 @@ Public Class DwgRenFiles
 
                         ' No default objects and no document; the drawing is read without opening
                         ' it in the editor.
-                        Dim TgtDwg As New Database(False, True)
+                        Using TgtDwg As New Database(False, True)
 
                         TgtDwg.ReadDwgFile(OldNam, System.IO.FileShare.ReadWrite, False, Nothing)
 
@@ -147,7 +147,7 @@ Public Class DwgRenFiles
 
                         ' Disposed before the copy or move so that the database no longer holds
                         ' the drawing file open.
-                        TgtDwg.Dispose()
+                        End Using
 
                         ' An empty name leaves FilMsg empty, so the file gets no report row and a
                         ' blank status.
@@ -162,12 +162,16 @@ Public Class DwgRenFiles
                                     FilMsg = "Skipped, Target Name Outside Folder!"
                                 End If
                             ElseIf TarRen.Checked Then
+                                Try
                                 If InFolder(IO.Path.GetDirectoryName(OldNam), IO.Path.GetDirectoryName(OldNam) & "\" & NewNam & ".dwg") Then
                                     System.IO.File.Move(OldNam, IO.Path.GetDirectoryName(OldNam) & "\" & NewNam & ".dwg")
                                     Dgv.Rows.Add(New Object() {OldNam, "Renamed To", IO.Path.GetDirectoryName(OldNam) & "\" & NewNam & ".dwg"})
                                 Else
                                     FilMsg = "Skipped, Target Name Outside Folder!"
                                 End If
+                                Catch ex As System.Exception
+                                    FilMsg = "Skipped, " & ex.Message
+                                End Try
                             End If
                         End If
 
@@ -191,9 +195,8 @@ Public Class DwgRenFiles
             MsgBox(FrmMsg, 48, Me.Text)
         End If
 
-        ' The dialog closes after a run and also after a validation message, so a failed check
-        ' ends the command.
-        Me.Close()
+        ' The dialog closes only after a run, so a failed check leaves it open for a correction.
+        If IsInvalid(FrmMsg) Then Me.Close()
 
     End Sub
 
@@ -318,9 +321,8 @@ Public Class DwgRenFiles
                         End Using
                         For Each Prop As System.Collections.DictionaryEntry In New DatabaseSummaryInfoBuilder(TarDwg.SummaryInfo).CustomPropertyTable
                             Dim PrpStr As String = "[" & Prop.Key & "]"
-                            ' Custom names are stored uppercased. The designer entries are mixed
-                            ' case, so a custom Author adds a separate [AUTHOR].
-                            If Not PrpLst.Items.Contains(PrpStr.ToUpper) Then PrpLst.Items.Add(PrpStr.ToUpper)
+                            ' Custom names are listed as named in the drawing and only once each.
+                            If Not PrpLst.Items.Contains(PrpStr) Then PrpLst.Items.Add(PrpStr)
                         Next
                     End Using
                     TarDwg.Dispose()
