@@ -78,6 +78,7 @@ Public Class DwgRenLayouts
                         ' without being opened in the editor.
                         Dim acCurDat As Database = New Database(False, True)
 
+                        Try
                         ' Taken before the save so PreDat can put the original write time back
                         ' afterwards.
                         Dim datFil As DateTime = Directory.GetLastWriteTime(dwgFile)
@@ -239,7 +240,7 @@ Public Class DwgRenLayouts
                                 Dim gydFile As String = Path.GetDirectoryName(dwgFile) & "\" &
                                                         Path.GetFileNameWithoutExtension(dwgFile) & ".tmp"
                                 ' Maps the Save As text to a file format. Any text not listed
-                                ' here, "Current" included, saves as AC1024.
+                                ' here, "Current" included, saves in the current format.
                                 Select Case Me.DwgVer.Text
                                     Case "2000"
                                         acCurDat.SaveAs(gydFile,
@@ -267,7 +268,7 @@ Public Class DwgRenLayouts
 
                                     Case Else
                                         acCurDat.SaveAs(gydFile,
-                                                        DwgVersion.AC1024)
+                                                        DwgVersion.Current)
 
                                 End Select
 
@@ -303,7 +304,12 @@ Public Class DwgRenLayouts
 
                         End Using
 
+                        Catch readEx As Exception
+                            procStat = "Skipped, Drawing Not Processed!"
+                            Me.DwgLst.PrcLst.Rows(i).Cells(3).Value = procStat
+                        Finally
                         acCurDat.Dispose()
+                        End Try
 
                     End If
 
@@ -423,8 +429,7 @@ Public Class DwgRenLayouts
                 If Not File.Exists(dwgFile) Then
                     procStat = "Skipped, Drawing File Missing!"
 
-                ElseIf File.Exists(Replace(dwgFile.ToLower,
-                                           "dwg", "dwl")) Then
+                ElseIf File.Exists(Path.ChangeExtension(dwgFile, "dwl")) Then
                     procStat = "Skipped, Drawing Lock Found!"
 
                 ElseIf DwgVersInt(dwgFile) > DwgVersMax() Then
@@ -438,6 +443,7 @@ Public Class DwgRenLayouts
                 If procStat.Length = 0 Then
                     Dim acCurDat As Database = New Database(False, True)
 
+                    Try
                     acCurDat.ReadDwgFile(dwgFile, FileShare.ReadWrite, False, Nothing)
 
                     Using acTrx As Transaction =
@@ -484,7 +490,11 @@ Public Class DwgRenLayouts
 
                     End Using
 
+                    Catch readEx As Exception
+                        procStat = "Skipped, Drawing Read Failed!"
+                    Finally
                     acCurDat.Dispose()
+                    End Try
 
                 End If
 

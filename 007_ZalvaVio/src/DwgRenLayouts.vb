@@ -45,6 +45,7 @@ Public Class DwgRenLayouts
           If ChgMsg.Length = 0 Then
             Dim WkgDwg As Boolean = False
             Dim WkgDwgDB As New Teigha.DatabaseServices.Database(False, True)
+            Try
             '
             Dim LastWriteTime As Date = IO.Directory.GetLastWriteTime(CurNam)
             Dim LogFile As String = IO.Path.ChangeExtension(CurNam, ".log")
@@ -156,7 +157,12 @@ Public Class DwgRenLayouts
               DwgLst.PrcLst.Rows(I_Ndx).Cells(3).Value = ChgMsg
               Tx.Commit()
             End Using 'Tx
+            Catch ex As System.Exception
+              ChgMsg = "Skipped, Drawing Not Processed!"
+              DwgLst.PrcLst.Rows(I_Ndx).Cells(3).Value = ChgMsg
+            Finally
             WkgDwgDB.Dispose()
+            End Try
           End If
         Next
         Me.Close()
@@ -245,6 +251,7 @@ Public Class DwgRenLayouts
         Dim InpLen As Long = If(IO.File.Exists(CurNam), FileLen(CurNam), 0)
         If ChgMsg.Length = 0 Then
           Dim AccDwgDB As New Teigha.DatabaseServices.Database(False, True)
+          Try
           AccDwgDB.ReadDwgFile(CurNam, IO.FileShare.ReadWrite, False, Nothing)
           Using Tx As Teigha.DatabaseServices.Transaction = AccDwgDB.TransactionManager.StartTransaction
             Using BlkTbl As Teigha.DatabaseServices.BlockTable = AccDwgDB.BlockTableId.GetObject(Teigha.DatabaseServices.OpenMode.ForRead)
@@ -257,7 +264,11 @@ Public Class DwgRenLayouts
               Next
             End Using 'BlkTbl
           End Using 'Tx
+          Catch ex As System.Exception
+            ChgMsg = "Skipped, Drawing Read Failed!"
+          Finally
           AccDwgDB.Dispose()
+          End Try
         End If 'ChgMsg.Length = 0
         ' Only skip reasons are written; a successful scan leaves the status cell unchanged.
         If GenStrings.IsValid(ChgMsg) Then DwgLst.PrcLst.Rows(I_Ndx).Cells(3).Value = ChgMsg
