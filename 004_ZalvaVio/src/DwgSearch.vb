@@ -235,7 +235,7 @@ Public Class DwgSearch
             For p As Integer = 0 To PrcGrd.Rows.Count - 1
                 ErrSta = ""
 
-                If PrcAct = False Then Exit Sub
+                If PrcAct = False Then Exit For
 
                 ' Selecting and scrolling to the row shows progress. DoEvents also lets a Stop
                 ' click run before the file is opened.
@@ -249,7 +249,7 @@ Public Class DwgSearch
                 ' with any status is not opened.
                 If File.Exists(DwgFil) = False Then
                     ErrSta = "Skipped, Drawing File Missing!"
-                ElseIf File.Exists(Replace(DwgFil.ToLower, "dwg", "dwl")) Then
+                ElseIf File.Exists(Path.ChangeExtension(DwgFil, "dwl")) Then
                     ErrSta = "Skipped, Drawing Lock Found!"
                 ElseIf (File.GetAttributes(DwgFil) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
                     ErrSta = "Skipped, Drawing is Read Only!"
@@ -262,10 +262,11 @@ Public Class DwgSearch
 
                 'process drawing
                 If ErrSta.Length = 0 Then
-                    If PrcAct = False Then Exit Sub
+                    If PrcAct = False Then Exit For
                     TopFrm.Text = "Processing (" & DwgFil & ")"
                     ' Side database with no default drawing content and no document attached. It
                     ' is disposed when the Using block ends, whether or not a match was found.
+                    Try
                     Using db As New Database(False, False)
                         db.ReadDwgFile(DwgFil, IO.FileShare.ReadWrite, False, Nothing)
                         ' The transaction is never committed and objects are opened only for read,
@@ -366,6 +367,7 @@ Public Class DwgSearch
 
                                             'element by link (creates mtext)
                                         ElseIf objtyp = "Leader" Then
+                                            If SrcLea.Checked Then
                                             Dim ldr As Leader = CType(obj, Leader)
                                             ' A leader whose annotation cannot be opened as MText
                                             ' is skipped without setting any status.
@@ -375,6 +377,7 @@ Public Class DwgSearch
                                             Catch ex As Exception ' ldr.Annotation blank
 
                                             End Try
+                                            End If
 
                                         ElseIf objtyp = "MLeader" Then
                                             If SrcMle.Checked Then
@@ -391,7 +394,7 @@ Public Class DwgSearch
                                                                 ' outside the database, so Using disposes it here.
                                                                 Using ocr As AttributeReference = mld.GetBlockAttribute(ocid)
                                                                     SearchCheckWord(ocr.TextString)
-                                                                    Exit For
+                                                                    If SearchFound Then Exit For
                                                                 End Using
                                                             End If
                                                         Next
@@ -441,7 +444,7 @@ Public Class DwgSearch
 
                             ' Checked again here because the entity scan can run for a long time
                             ' on a large drawing.
-                            If PrcAct = False Then Exit Sub
+                            If PrcAct = False Then Exit For
 
                             'test for app and other table names
                             'search application name
@@ -642,7 +645,7 @@ Public Class DwgSearch
                                 ' Each custom property is checked as one string of the form
                                 ' "Key=Value". For example "Sheet=3" matches the pattern
                                 ' "SHEET=*".
-                                If SearchFound = False Then
+                                If SearchFound = False And SrcCus.Checked Then
                                     Dim hsh As IDictionary = dsi.CustomPropertyTable 'hash table of custom properties
                                     For Each entry As DictionaryEntry In hsh
                                         SearchCheckWord(entry.Key & "=" & entry.Value)
@@ -658,6 +661,9 @@ Public Class DwgSearch
 
                         End Using
                     End Using
+                    Catch ex As System.Exception
+                        ErrSta = "Skipped, Drawing Could Not Be Read!"
+                    End Try
                 End If
                 ' An empty status means the drawing was searched and no match was found.
                 PrcGrd.Rows(p).Cells(1).Value = ErrSta
@@ -892,7 +898,7 @@ Public Class DwgSearch
                 Else
                     If HolOnl.Checked = False Then
                         ' Substring test. For example "PUMP" is found in "MAIN PUMP 3".
-                        If InStr(ChkStr, SrcWrd) Then SearchWords(SrcInx).Fnd = True
+                        If InStr(ChkStr, SrcWrd) > 0 AndAlso (SrcWrd.Length > 0 OrElse SrcAll.Checked) Then SearchWords(SrcInx).Fnd = True
                     Else
                         ' Whole Words Only compares the entire checked string. For example "PUMP"
                         ' matches the text "PUMP" but not "MAIN PUMP".

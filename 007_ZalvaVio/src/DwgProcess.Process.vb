@@ -77,7 +77,7 @@ Partial Public Class DwgProcess
                 ' skipped drawing is never opened.
                 If Not IO.File.Exists(DwgFil) Then
                     DwgSts = "Skipped, Drawing File Missing!"
-                ElseIf IO.File.Exists(Replace(DwgFil.ToLower, "dwg", "dwl")) Then
+                ElseIf IO.File.Exists(IO.Path.ChangeExtension(DwgFil, "dwl")) Then
                     DwgSts = "Skipped, Drawing Lock Found!"
                 ElseIf (IO.File.GetAttributes(DwgFil) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly Then
                     DwgSts = "Skipped, Drawing is Read Only!"

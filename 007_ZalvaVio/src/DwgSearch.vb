@@ -172,14 +172,14 @@ Public Class DwgSearch
             For PrcIdx As Integer = 0 To PrcGrd.Rows.Count - 1 'Handle each file in list
                 ' PrcAct is cleared by a Stop click that runs during one of the DoEvents calls. It
                 ' is checked before each file and again after the entity scan.
-                DwgTxt = "" : If Not PrcAct Then Exit Sub
+                DwgTxt = "" : If Not PrcAct Then Exit For
                 ' Selecting and scrolling to the row shows progress, and DoEvents repaints and
                 ' lets a Stop click through.
                 PrcGrd.Rows(PrcIdx).Selected = True : PrcGrd.FirstDisplayedScrollingRowIndex = PrcIdx : GenSystem.DoEvents()
                 DwgFil = PrcGrd.Rows(PrcIdx).Cells(0).Value
                 If Not File.Exists(DwgFil) Then
                     DwgTxt = "Skipped, Drawing File Missing!"
-                ElseIf File.Exists(Replace(DwgFil.ToLower, "dwg", "dwl", 1, -1, CompareMethod.Binary)) Then
+                ElseIf File.Exists(Path.ChangeExtension(DwgFil, "dwl")) Then
                     DwgTxt = "Skipped, Drawing Lock Found!"
                 ElseIf (System.IO.File.GetAttributes(DwgFil) And System.IO.FileAttributes.ReadOnly) = System.IO.FileAttributes.ReadOnly Then
                     DwgTxt = "Skipped, Drawing is Read Only!"
@@ -189,9 +189,10 @@ Public Class DwgSearch
                 ' An empty DwgTxt means every skip check passed. A drawing read without a match
                 ' also keeps it empty, so its Results cell is left blank.
                 If DwgTxt.Length = 0 Then 'Ready to go!
-                    If Not PrcAct Then Exit Sub Else TopFrm.Text = "Processing (" & DwgFil & ")"
+                    If Not PrcAct Then Exit For Else TopFrm.Text = "Processing (" & DwgFil & ")"
                     ' The drawing is read into a side database with no document window. Both Using
                     ' blocks dispose of it before the next file.
+                    Try
                     Using DwgDat As New Database(False, False)
                         DwgDat.ReadDwgFile(DwgFil, IO.FileShare.ReadWrite, False, Nothing)
                         Using Trx As Transaction = DwgDat.TransactionManager.StartTransaction
@@ -291,10 +292,9 @@ Public Class DwgSearch
                                                                     Using ArfRef As AttributeReference = MldEnt.GetBlockAttribute(ArfDef)
                                                                         SearchCheckWord(ArfRef.TextString)
                                                                     End Using
-                                                                    ' Only the first attribute definition in the content
-                                                                    ' block is checked, because Exit For leaves after
-                                                                    ' it.
-                                                                    Exit For
+                                                                    ' The search leaves the content block at the first
+                                                                    ' attribute that matches.
+                                                                    If SearchFound Then Exit For
                                                                 End If
                                                             Next ArfDef
                                                         End If
@@ -334,7 +334,7 @@ Public Class DwgSearch
                             Next ObjId
                             ' A stop during the entity scan skips the table and property searches
                             ' and leaves this file's Results cell unset.
-                            If Not PrcAct Then Exit Sub
+                            If Not PrcAct Then Exit For
                             ' Each table and property search runs only while nothing has matched,
                             ' so one hit ends the work for this drawing.
                             If Not SearchFound Then 'Search for Text in Various Tables ---------------------------------------------
@@ -521,6 +521,9 @@ Public Class DwgSearch
                             End If
                         End Using
                     End Using
+                    Catch ex As System.Exception
+                        DwgTxt = "Skipped, Drawing Could Not Be Read!"
+                    End Try
                 End If
                 PrcGrd.Rows(PrcIdx).Cells(1).Value = DwgTxt
                 ProgressBump(ActEdt)
@@ -746,9 +749,9 @@ Public Class DwgSearch
                 Else
                     If Not HolOnl.Checked Then
                         ' InStr returns a 1-based position, so a hit at the first character gives
-                        ' 1 and only 0 means absent. An empty search word, as from "a,,b", gives 1
-                        ' and counts as found for any non-empty text.
-                        If InStr(ChkStr, CmpStr) <> 0 Then SearchWords(SrcIdx).Fnd = True
+                        ' 1 and only 0 means absent. An empty search word, as from "a,,b", gives 1;
+                        ' it counts as found only for All Words, so Any Word needs a real word.
+                        If InStr(ChkStr, CmpStr) <> 0 AndAlso (CmpStr.Length > 0 OrElse SrcAll.Checked) Then SearchWords(SrcIdx).Fnd = True
                     Else
                         ' Whole Words Only means the entire checked string must equal the word, so
                         ' "BOLT" does not match "BOLT M8".
