@@ -171,7 +171,7 @@ Public Module FldCmdUtils
                                 expr += objCom & AsString(ids(ix)) & strEnd
                                 expr &= IIf(ix < ids.Count - 1, sep, "")
                             Next
-                            RegPutValue("ZalvaVio", regAddIn, "PriOpt", promptRes.StringResult)
+                            RegPutValue("ZalvaVio", regAddIn, "MidOpt", sep)
                         End If
 
                     End If
@@ -407,7 +407,7 @@ Public Module FldCmdUtils
                     ' carry their own type names, so they reach Case Else rather than a named
                     ' case.
                     Select Case ent.GetType.Name
-                        Case "BlockReference" '     ********************** INSERT **********************
+                        Case "BlockReference", "MInsertBlock" '     ********************** INSERT **********************
                             Dim blkRef As BlockReference = ent
                             Dim attCol As AttributeCollection = blkRef.AttributeCollection
                             ' The fields sit on the attribute references, not on the block
