@@ -62,14 +62,14 @@ Public Class ImgAttach
                 RasImg.SetDatabaseDefaults(ActDbs)
                 RasImg.ImageDefId = RasImgDef.ObjectId
 
+                RasImgDef = AcdTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForRead)
+
+                ' Pixel count divided by pixels per inch gives inches, e.g. 1000 px at 0.254
+                ' mm/px is 100 px/in, so 10 units before scaling.
+                xSclVal = RasImgDef.Size.X / (25.4 / RasImgDef.ResolutionMMPerPixel.X)
+                ySclVal = RasImgDef.Size.Y / (25.4 / RasImgDef.ResolutionMMPerPixel.Y)
+
                 If SclVal > 0 Then
-                    RasImgDef = AcdTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForRead)
-
-                    ' Pixel count divided by pixels per inch gives inches, e.g. 1000 px at 0.254
-                    ' mm/px is 100 px/in, so 10 units before scaling.
-                    xSclVal = RasImgDef.Size.X / (25.4 / RasImgDef.ResolutionMMPerPixel.X)
-                    ySclVal = RasImgDef.Size.Y / (25.4 / RasImgDef.ResolutionMMPerPixel.Y)
-
                     xSclVal = xSclVal * SclVal
                     ySclVal = ySclVal * SclVal
 
@@ -193,9 +193,11 @@ Public Class ImgAttach
 
                     Dim TmpGfx As Graphics = Graphics.FromImage(NewBmp)
                     TmpGfx.DrawImage(BmpTmp, 0, 0)
+                    TmpGfx.Dispose()
 
                     BmpTmp.Dispose()
 
+                    If PreImg.Image IsNot Nothing Then PreImg.Image.Dispose()
                     PreImg.Image = NewBmp
                     PreImg.Visible = True
 

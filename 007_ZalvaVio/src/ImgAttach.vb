@@ -41,8 +41,8 @@ Public Class ImgAttach
                 RasImg.SetDatabaseDefaults(SupExtDatabase.ActDbs)
                 RasImg.ImageDefId = RasImgDef.ObjectId
 
-                ' When the scale is zero or negative, width and height stay 0, so both orientation
-                ' vectors below are zero length.
+                ' When the scale is zero or negative, the picture keeps its own size.
+                If Scale <= 0 Then Scale = 1
                 If Scale > 0 Then
 
                     'Image Dimensions (pixel size to mm * scale factor)
@@ -148,9 +148,11 @@ Public Class ImgAttach
 
                         Dim NewGrph As Graphics = Graphics.FromImage(OutBmp)
                         NewGrph.DrawImage(TmpBmp, 0, 0)
+                        NewGrph.Dispose()
 
                         'Preview
                         TmpBmp.Dispose()
+                        If PreImg.Image IsNot Nothing Then PreImg.Image.Dispose()
                         PreImg.Image = OutBmp
                         PreImg.Visible = True
 
