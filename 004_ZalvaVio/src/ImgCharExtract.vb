@@ -356,6 +356,10 @@ Partial Public Class ImgCharExtract
                             ImgLst.Add(ImgChr)
                             StrPos = StrEnd + 6
 
+                        Else
+
+                            Exit While
+
                         End If
 
                     End While
@@ -466,8 +470,10 @@ Partial Public Class ImgCharExtract
 
     Private Sub SplGrd_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SplGrd.SelectionChanged
 
-        If PrcAct = False Then
+        If PrcAct = False AndAlso SplGrd.CurrentCell IsNot Nothing Then
+            PrcAct = True
             SplTxt.Text = CStr(SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value)
+            PrcAct = False
         End If
 
     End Sub
@@ -490,8 +496,10 @@ Partial Public Class ImgCharExtract
 
     Private Sub SplTxt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SplTxt.TextChanged
 
-        SplGrd.Item(0, SplGrd.CurrentCell.RowIndex).Value = True
-        SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value = SplTxt.Text
+        If PrcAct = False AndAlso SplGrd.CurrentCell IsNot Nothing Then
+            SplGrd.Item(0, SplGrd.CurrentCell.RowIndex).Value = True
+            SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value = SplTxt.Text
+        End If
 
     End Sub
 

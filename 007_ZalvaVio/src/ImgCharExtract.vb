@@ -225,6 +225,8 @@ Public Class ImgCharExtract
                             RstPnt.RotAng = 0
                             RstLst.Add(RstPnt)
                             LayPos = TxtEnd + 6
+                        Else
+                            Exit While
                         End If
                     End While
                     If RstLst.Count > 0 Then
@@ -318,7 +320,11 @@ Public Class ImgCharExtract
     End Sub
 
     Private Sub SplGrd_SelectionChanged(sender As Object, e As EventArgs) Handles SplGrd.SelectionChanged
-        If PrcAct = False Then SplTxt.Text = SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value
+        If PrcAct = False AndAlso SplGrd.CurrentCell IsNot Nothing Then
+            PrcAct = True
+            SplTxt.Text = SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value
+            PrcAct = False
+        End If
     End Sub
 
     Private Sub SplTxt_MouseClick(sender As Object, e As MouseEventArgs) Handles SplTxt.MouseClick
@@ -334,6 +340,7 @@ Public Class ImgCharExtract
     End Sub
 
     Private Sub SplTxt_TextChanged(sender As Object, e As EventArgs) Handles SplTxt.TextChanged
+        If PrcAct OrElse SplGrd.CurrentCell Is Nothing Then Exit Sub
         SplGrd.Item(0, SplGrd.CurrentCell.RowIndex).Value = True
         SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value = SplTxt.Text
     End Sub
