@@ -574,7 +574,7 @@ Public Module ImgCmdUtils
                                     'REMOVE ALL TRANSPARENT
                                     For TmpRow As Integer = 0 To ImgHgt - 1
                                         For TmpCol As Integer = 0 To ImgWid - 1
-                                            If StrLkb.GetPixel(TmpCol, TmpRow) = Color.Transparent Then StrLkb.SetPixel(TmpCol, TmpRow, Color.White)
+                                            If StrLkb.GetPixel(TmpCol, TmpRow).A = 0 Then StrLkb.SetPixel(TmpCol, TmpRow, Color.White)
                                         Next
                                     Next
 
@@ -1718,6 +1718,8 @@ Public Module ImgCmdUtils
 
                 End Select
 
+                If SecOpt = "" Then Exit Sub
+
                 Using ActTrn As Transaction = ActDbs.TransactionManager.StartTransaction()
 
                     'INIT
@@ -1896,6 +1898,7 @@ Public Module ImgCmdUtils
 
                 'IMAGE DICTIONARY
                 Dim DicOid As ObjectId = RasterImageDef.GetImageDictionary(ActDbs)
+                If DicOid.IsNull Then Exit Sub
                 Dim DbsD As DBDictionary = DicOid.GetObject(OpenMode.ForRead)
 
                 'PROCESS
@@ -2266,6 +2269,7 @@ Public Module ImgCmdUtils
                                 End Using
 
                             Catch Excep As Autodesk.AutoCAD.Runtime.Exception
+                                EchoString(ActEdt, "DS> [" & Path.GetFileNameWithoutExtension(LocStr) & "] " & Excep.Message, True)
                             End Try
                         Else
                             EchoString(ActEdt, "DS> [" & Path.GetFileNameWithoutExtension(LocStr) & "] World File Not Found !!!", True)
@@ -2322,6 +2326,7 @@ Public Module ImgCmdUtils
 
                     'NEW DATABASE AND TRANSACTION
                     Dim MdsDbs As Database = New Database(True, False)
+                    Try
                     Using ActTrn As Transaction = MdsDbs.TransactionManager.StartTransaction()
                         Dim CurKey As String = UCase(Path.GetFileNameWithoutExtension(LocStr))
 
@@ -2401,9 +2406,11 @@ Public Module ImgCmdUtils
                     'COMPLETE DRAWING
                     GenDrawObjs.DbZoomExtents(MdsDbs)
                     MdsDbs.SaveAs(DwgNam, DwgVersion.AC1024)
+                    Finally
                     ' The side database belongs to this loop only and is disposed as soon as it is
                     ' saved.
                     MdsDbs.Dispose()
+                    End Try
 
                 End If
             Next

@@ -1875,6 +1875,7 @@ Partial Public Module ImgCmdUtils
               InsCnt += 1
             End Using
           Catch Ex As Teigha.Runtime.Exception
+            EchoString(ActEdt, "DS> [" & Path.GetFileNameWithoutExtension(ImgFil) & "] " & Ex.Message, True)
             Continue For
           End Try
         Else
