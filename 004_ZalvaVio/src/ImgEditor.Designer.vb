@@ -291,7 +291,7 @@ Partial Class ImgEditor
         '
         Me.ImgSav.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.ImgSav.Enabled = False
-        Me.ImgSav.Image = Global.ZalvaVio.My.Resources.Resources.UNDO_DK
+        Me.ImgSav.Image = Global.ZalvaVio.My.Resources.Resources.SAVE_DK
         Me.ImgSav.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.ImgSav.Name = "ImgSav"
         Me.ImgSav.Size = New System.Drawing.Size(23, 22)
