@@ -154,7 +154,10 @@ Public Class ImgEditor
                     ' FileShare.ReadWrite lets the file open even while another process keeps it
                     ' open for writing.
                     Using FS As New FileStream(FilNam, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                        PicBox.Image = Image.FromStream(FS)
+                        Dim MS As New MemoryStream()
+                        FS.CopyTo(MS)
+                        MS.Position = 0
+                        PicBox.Image = Image.FromStream(MS)
                         FS.Close()
                     End Using
                     Call ShowImgInfo()
@@ -162,7 +165,7 @@ Public Class ImgEditor
                     Me.Cursor = Cursors.Default
                     DoEvents()
                     ' Loading a new file starts a fresh undo history.
-                    BakCol.Clear()
+                    Call ClearBackups()
                     ImgSav.Enabled = True
                 End If
             End With
@@ -188,7 +191,10 @@ Public Class ImgEditor
                     Me.Cursor = Cursors.WaitCursor
                     DoEvents()
                     Using FS As New FileStream(FilNam, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                        PicBox.Image = Image.FromStream(FS)
+                        Dim MS As New MemoryStream()
+                        FS.CopyTo(MS)
+                        MS.Position = 0
+                        PicBox.Image = Image.FromStream(MS)
                         FS.Close()
                     End Using
                     Call ShowImgInfo()
@@ -356,7 +362,7 @@ Public Class ImgEditor
 
     Private Sub MnuScl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuScl.Click
 
-        Dim ACD As New ImgEditorScale
+        Using ACD As New ImgEditorScale
         ACD.OrgWid.Text = PicBox.Image.Width.ToString
         ACD.OrgHgt.Text = PicBox.Image.Height.ToString
         ACD.ShowDialog()
@@ -368,6 +374,7 @@ Public Class ImgEditor
             End Using
             Call ShowImgInfo()
         End If
+        End Using
 
     End Sub
 
@@ -381,7 +388,7 @@ Public Class ImgEditor
                 ColTol = RegGetValue("ZalvaVio", ObjKey, "ColTol", "0")
                 Dim LolKey As String = InputBox("Color Tolerance Value (0-255)", "Make Transparent", ColTol)
                 ' An empty entry cancels without pushing an undo copy or saving a tolerance.
-                If IsValid(LolKey) Then
+                If IsValid(LolKey) AndAlso IsNumeric(LolKey) Then
                     BakCol.Add(New Bitmap(PicBox.Image))
                     Dim TolVal As Integer = LolKey
                     RegPutValue("ZalvaVio", ObjKey, "ColTol", LolKey)
@@ -575,7 +582,9 @@ Public Class ImgEditor
 
         If BakCol.Count > 0 Then
             ' Clone the top copy before disposing it, because the disposed bitmap cannot be shown.
+            Dim OldImg As Image = PicBox.Image
             PicBox.Image = BakCol.Item(BakCol.Count - 1).Clone
+            If OldImg IsNot Nothing Then OldImg.Dispose()
             BakCol.Item(BakCol.Count - 1).Dispose()
             BakCol.RemoveAt(BakCol.Count - 1)
         Else
