@@ -94,6 +94,7 @@ Public Class ImgEditorObj
                 End Select
                 ' The pen is rebuilt for every entity because DrawObject reads _GraPen and _PenCol
                 ' directly.
+                If _GraPen IsNot Nothing Then _GraPen.Dispose()
                 _GraPen = New Pen(_PenCol, _PenWid)
 
                 ' Matching uses the exact runtime type name, so derived types fall into Case Else.
@@ -331,6 +332,7 @@ Public Class ImgEditorObj
                         Me._GraSys.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
                         Me._GraSys.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
                         Me._GraSys.DrawImage(imgSrc, DetRec, SrcRec, GraphicsUnit.Pixel)
+                        imgSrc.Dispose()
 
                     End If
 
@@ -413,6 +415,7 @@ Public Class ImgEditorObj
                         ' This Font constructor takes the size in points, so the drawn pixel
                         ' height depends on the bitmap's resolution.
                         Dim drwFont As New Font(sName, FntHgt, sStyle)
+                        Dim drwBrush As New SolidBrush(Me._PenCol)
                         ' This fixed 7 pixel shift up and left ignores text size and rotation.
                         PxlOrg = New Point(PxlOrg.X - 7, PxlOrg.Y - 7)
 
@@ -430,14 +433,17 @@ Public Class ImgEditorObj
                             ' is unrotated.
                             Me._GraSys.TranslateTransform(GenInteger.ToSingle(PxlOrg.X), GenInteger.ToSingle(PxlOrg.Y))
                             Me._GraSys.RotateTransform(GenDouble.ToSingle(SndAng))
-                            Me._GraSys.DrawString(TxtEnt.TextString, drwFont, New SolidBrush(Me._PenCol), New PointF())
+                            Me._GraSys.DrawString(TxtEnt.TextString, drwFont, drwBrush, New PointF())
                             Me._GraSys.ResetTransform()
 
                         Else
 
-                            Me._GraSys.DrawString(TxtEnt.TextString, drwFont, New SolidBrush(Me._PenCol), PxlOrg)
+                            Me._GraSys.DrawString(TxtEnt.TextString, drwFont, drwBrush, PxlOrg)
 
                         End If
+
+                        drwBrush.Dispose()
+                        drwFont.Dispose()
 
                     End Using
 
@@ -455,7 +461,9 @@ Public Class ImgEditorObj
 
             Next
         ElseIf PlgLst.Count > 0 Then
-            Me._GraSys.FillPolygon(New SolidBrush(Me._PenCol), PlgLst.ToArray)
+            Using FilBrs As New SolidBrush(Me._PenCol)
+                Me._GraSys.FillPolygon(FilBrs, PlgLst.ToArray)
+            End Using
         End If
 
     End Sub

@@ -31,7 +31,7 @@ Public Class ImgEditorObj : Implements IDisposable
   Public Sub New(ByVal RefOid As ObjectId)
     _ImgRef = RefOid.GetObject(OpenMode.ForRead)
     _ImgDef = _ImgRef.ImageDefId.GetObject(OpenMode.ForRead)
-    Dim FilNam As String = _ImgDef.SourceFileName
+    Dim FilNam As String = _ImgDef.ActiveFileName
     ' Only the listed extensions are edited. For any other file _ValImg stays False, and drawing
     ' and Save do nothing.
     If ValFilTyp.Contains(IO.Path.GetExtension(FilNam.ToUpper)) Then
@@ -131,6 +131,7 @@ Public Class ImgEditorObj : Implements IDisposable
             End If
         End Select
         ' This overwrites the colour and width that PenColor and PenWidth report.
+        If _GraPen IsNot Nothing Then _GraPen.Dispose()
         _GraPen = New Pen(_PenCol, _PenWid)
         ' Types are matched by name, so a type not named here goes to the explode branch.
         Select Case WrkEnt.GetType.Name
@@ -248,6 +249,7 @@ Public Class ImgEditorObj : Implements IDisposable
             _GraSys.InterpolationMode = InterpolationMode.HighQualityBicubic
             _GraSys.CompositingQuality = CompositingQuality.HighQuality
             _GraSys.DrawImage(ImgNew, ImgDst, ImgSrc, GraphicsUnit.Pixel)
+            ImgNew.Dispose()
           End If
         End Using
       Case "Solid"
@@ -296,21 +298,24 @@ Public Class ImgEditorObj : Implements IDisposable
               FntSty = FontStyle.Bold Or FontStyle.Italic
             End If
             Dim FntObj As New Font(StrFam, SngSiz, FntSty)
+            Dim FntBrs As New SolidBrush(_PenCol)
             ' The nudge is a fixed 7 pixels up and left, whatever the image scale.
             PtAs1 = New Point(PtAs1.X - 7, PtAs1.Y - 7)    '--Nudge
             Dim SngAzi# = SupExtMath.Azimuth(PrmLst(1), PrmLst(2))
             ' An azimuth of 90 needs no rotation, and 90 + 270 = 360 would give the same result.
             ' An azimuth of 0 rotates by 270.
             If GenDouble.FuzzEqual(SngAzi, 90, 0.00000001) Then
-              _GraSys.DrawString(NewTxt.TextString, FntObj, New SolidBrush(_PenCol), PtAs1)
+              _GraSys.DrawString(NewTxt.TextString, FntObj, FntBrs, PtAs1)
             Else
               Dim SngRot# = SngAzi + 270
               _GraSys.TranslateTransform(GenInteger.ToSingle(PtAs1.X), GenInteger.ToSingle(PtAs1.Y))
               _GraSys.RotateTransform(GenDouble.ToSingle(SngRot))
-              _GraSys.DrawString(NewTxt.TextString, FntObj, New SolidBrush(_PenCol), New PointF())
+              _GraSys.DrawString(NewTxt.TextString, FntObj, FntBrs, New PointF())
               ' This drops any transform, so later drawing is not rotated.
               _GraSys.ResetTransform()
             End If
+            FntBrs.Dispose()
+            FntObj.Dispose()
           End Using
         End Using
       Case Else
@@ -322,7 +327,9 @@ Public Class ImgEditorObj : Implements IDisposable
         _GraSys.DrawLine(_GraPen, WrkPts(Idx + 0), WrkPts(Idx + 1))
       Next
     ElseIf SolPts.Count > 0 Then
-      _GraSys.FillPolygon(New SolidBrush(_PenCol), SolPts.ToArray)
+      Using FilBrs As New SolidBrush(_PenCol)
+        _GraSys.FillPolygon(FilBrs, SolPts.ToArray)
+      End Using
     End If
   End Sub
   ''' <summary>
