@@ -6,6 +6,7 @@ Public Class ImgFax
     Private FaxFil As String
     Private IsInit As Boolean
     Private ObjKey As String = "ImgFaxIns"
+    Private FrmTxt As String
 
     Private Sub FilLod_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FilLod.Click
         Dim bitMAP As Bitmap
@@ -19,7 +20,8 @@ Public Class ImgFax
         If NewOpn.ShowDialog() = Windows.Forms.DialogResult.OK Then
             PagLst.Items.Clear()
             FaxFil = NewOpn.FileName
-            ImgFrm.Text &= " [" & FaxFil & "]"
+            If FrmTxt Is Nothing Then FrmTxt = ImgFrm.Text
+            ImgFrm.Text = FrmTxt & " [" & FaxFil & "]"
             bitMAP = New Bitmap(FaxFil)
             Try
                 frameDimensions = New FrameDimension(bitMAP.FrameDimensionsList(0))
@@ -114,9 +116,9 @@ Public Class ImgFax
                 Next
             Finally
                 If bitMAP IsNot Nothing Then bitMAP.Dispose()
+                ProgressStop(ActEdt)
+                Me.Cursor = Cursors.Default
             End Try
-            ProgressStop(ActEdt)
-            Me.Cursor = Cursors.Default
             EchoString(ActEdt, "DS> Fax pages inserted, zoom extents may be necessary.", True)
         End If
     End Sub

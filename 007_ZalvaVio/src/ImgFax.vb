@@ -69,6 +69,7 @@ Public Class ImgFax
             Dim ImgFil As String = IO.Path.Combine(IO.Path.GetDirectoryName(FaxFil), _
             IO.Path.GetFileNameWithoutExtension(FaxFil))
             SupExtEditor.ProgressInit(SupExtEditor.ActEdt(), "Processing", PagLst.Items.Count)
+            Try
             Using FaxBit As New Bitmap(FaxFil)
                 Dim ImgVal As New GenTypeDef.DsImageX
                 ImgVal.InsPnt.X = CDbl(InsHor.Text)
@@ -103,8 +104,10 @@ Public Class ImgFax
                     SupExtEditor.ProgressBump(SupExtEditor.ActEdt())                                'Bump the progress bar
                 Next FaxItr
             End Using
+            Finally
             SupExtEditor.ProgressStop(SupExtEditor.ActEdt())                                        'Turn off the progress bar
             Me.Cursor = Cursors.Default
+            End Try
             SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Fax pages inserted, zoom extents may be necessary.", True)
         End If
     End Sub
