@@ -167,8 +167,20 @@ Public Class ImgPdfImport
 		If dn.GenStrings.IsValid(FilNam.Text) Then  'checks if valid not empty
 			If IO.File.Exists(FilNam.Text) Then
 				' Clear the grid and the dictionary together so every row keeps a matching bitmap.
+				Dim oldThb As New List(Of draw.Image)
+				For Each oldRow As form.DataGridViewRow In WrkGrd.Rows
+					If TypeOf oldRow.Cells(1).Value Is draw.Image Then
+						oldThb.Add(CType(oldRow.Cells(1).Value, draw.Image))
+					End If
+				Next
+				For Each oldBmp As draw.Bitmap In ImgDic.Values
+					oldBmp.Dispose()
+				Next
 				ImgDic.Clear()
 				WrkGrd.Rows.Clear()
+				For Each oldImg As draw.Image In oldThb
+					oldImg.Dispose()
+				Next
 				' The PNG for the chosen image is written to the folder of the PDF.
 				OutPth = IO.Path.GetDirectoryName(Me.FilNam.Text)
 				EchoString(ActEdt, "DS> Extracting Embedded Images ... ", False)
@@ -203,6 +215,8 @@ Public Class ImgPdfImport
 									imgSrc.Tag.ToString.Replace("\", "").Replace("/", "")
 								imgRec = WrkGrd.Rows.Add(pagNum, imgThb, imgName, sizTxt)
 								ImgDic.Add(imgName, imgSrc)
+							Else
+								imgSrc.Dispose()
 							End If
 						Next
 					Next

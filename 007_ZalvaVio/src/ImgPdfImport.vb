@@ -133,8 +133,11 @@ Public Class ImgPdfImport
         If Not (DotNetSupp.GenStrings.IsValid(FilNam.Text) AndAlso System.IO.File.Exists(FilNam.Text)) Then Exit Sub
 
         ' Both are cleared together so every grid name has its bitmap.
+        Dim OldThu As List(Of Image) = WrkGrd.Rows.Cast(Of DataGridViewRow).Select(Function(Row) TryCast(Row.Cells(1).Value, Image)).Where(Function(Img) Img IsNot Nothing).ToList
+        For Each OldBmp As Bitmap In ImgDic.Values : OldBmp.Dispose() : Next
         ImgDic.Clear()
         WrkGrd.Rows.Clear()
+        OldThu.ForEach(Sub(Img) Img.Dispose())
 
         OutPth = System.IO.Path.GetDirectoryName(FilNam.Text)
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Extracting Embedded Images ... ", False)
@@ -155,7 +158,7 @@ Public Class ImgPdfImport
                 For Each ImgGrp As Bitmap In ColAll
                     ' The minimum is an area in pixels: with 256, 16x16 passes and 15x17 (255) is
                     ' skipped.
-                    If (ImgGrp.Width * ImgGrp.Height) < DotNetSupp.GenStrings.ToInteger(MinSiz.Text) Then Continue For
+                    If (ImgGrp.Width * ImgGrp.Height) < DotNetSupp.GenStrings.ToInteger(MinSiz.Text) Then ImgGrp.Dispose() : Continue For
 
                     ' The larger ratio makes the thumbnail fit the preview square and keep its
                     ' aspect: 400x200 with preview 100 gives scale 4 and 100x50.
