@@ -240,7 +240,13 @@ Public Class ImgProcessor
 
         'PROCESS IMAGES
 
+        PrcClr.Enabled = False
+        Try
         ProcessData()
+        Finally
+        Me.Cursor = Cursors.Default
+        PrcClr.Enabled = True
+        StartStop.Enabled = True
 
         'SET START
 
@@ -249,6 +255,7 @@ Public Class ImgProcessor
         'SET IDLE
 
         PrcAct = False
+        End Try
 
       Else
         ' Reached only when no scale, rotate, convert, gray or negative option is set.
@@ -260,6 +267,7 @@ Public Class ImgProcessor
       'SET IDLE
 
       PrcAct = False
+      StartStop.Enabled = False
 
       'SET START
 
@@ -376,9 +384,13 @@ Public Class ImgProcessor
 
       Dim objOld As FileStream = New FileStream(PrcLst.Items(ndxFil).ToString, FileMode.Open, _
                                                 FileAccess.Read, FileShare.ReadWrite)
-      Dim objImg As Drawing.Bitmap = System.Drawing.Bitmap.FromStream(objOld)
-      objOld.Close()
-      objOld.Dispose()
+      Dim objImg As Drawing.Bitmap
+      Try
+        objImg = System.Drawing.Bitmap.FromStream(objOld)
+      Catch
+        objOld.Dispose()
+        Throw
+      End Try
       ' newImg starts as a copy so it is still usable after objImg is disposed when no rescale
       ' happens.
       Dim newImg As Drawing.Bitmap = objImg.Clone
@@ -420,6 +432,7 @@ Public Class ImgProcessor
 
           'NEW SHAPE
 
+          newImg.Dispose()
           newImg = New Drawing.Bitmap(tmpWid, tmpHgt)
 
           Dim g As System.Drawing.Graphics = Graphics.FromImage(newImg)
@@ -450,6 +463,7 @@ Public Class ImgProcessor
       'FREE
 
       objImg.Dispose()
+      objOld.Dispose()
 
       'CHECK TILT
 
@@ -472,7 +486,7 @@ Public Class ImgProcessor
 
         If Not mAng = 0 Then
 
-          newBmp = Nothing
+          newBmp = New Bitmap(newImg.Width, newImg.Height)
 
           rotPnt = New Point(newImg.Width / 2, newImg.Height / 2)
 
@@ -485,6 +499,8 @@ Public Class ImgProcessor
           gr = Graphics.FromImage(newBmp)
           gr.DrawImage(newImg, deskewedImageCorners)
           gr.Dispose()
+          newImg.Dispose()
+          newImg = newBmp
 
         End If
 

@@ -138,14 +138,21 @@ Public Class ImgProcessor
             If SclApp.Checked = True Or RotApp.Checked = True Or ConApp.Checked = True Or ColGra.Checked = True Or ColInv.Checked = True Then
                 StartStop.Text = "Stop"
                 PrcAct = True
+                PrcClr.Enabled = False
+                Try
                 ProcessData()
+                Finally
+                PrcClr.Enabled = True
+                StartStop.Enabled = True
                 StartStop.Text = "Start"
                 PrcAct = False
+                End Try
             Else
                 MsgBox("Nothing To Do!", MsgBoxStyle.Exclamation, Text)
             End If
         Else
             PrcAct = False
+            StartStop.Enabled = False
             StartStop.Text = "Start"
         End If
     End Sub
@@ -236,8 +243,6 @@ Public Class ImgProcessor
                     ' load the source file to a bitmap object
                     Dim fs As New FileStream(Fle, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                     ActImg = Bitmap.FromStream(fs)
-                    fs.Close()
-                    fs.Dispose()
 
                     ' The clone keeps an image to save when no scaling happens, because ActImg is
                     ' disposed before the rotate and colour steps.
@@ -257,6 +262,7 @@ Public Class ImgProcessor
                         ' the unaltered clone.
                         If NewWid <> ActImg.Width Or NewHgt <> ActImg.Height Then
                             ' create a new bitmap at the desired size
+                            NewImg.Dispose()
                             NewImg = New Bitmap(NewWid, NewHgt)
 
                             ' create a drawing area within that bitmap and draw the
@@ -280,13 +286,14 @@ Public Class ImgProcessor
                         End If
                     End If
                     ActImg.Dispose()
+                    fs.Dispose()
 
                     If RotApp.Checked Then
                         ' Math.Sin and Math.Cos take radians, so the entered value is treated as
                         ' radians: 90 degrees is about 1.5708.
                         Ang = RotVal.Text
                         If Ang <> 0 Then
-                            NewBmp = Nothing
+                            NewBmp = New Bitmap(NewImg.Width, NewImg.Height)
                             ' find 3 points of reference for the rotated image
                             TPnt = New Point(NewImg.Width / 2, NewImg.Height / 2)
                             LPnt = RotatePoint(New Point(-NewImg.Width / 2, NewImg.Height / 2), Ang)
@@ -301,6 +308,8 @@ Public Class ImgProcessor
                             NewGfx.DrawImage(NewImg, Dst)
 
                             NewGfx.Dispose()
+                            NewImg.Dispose()
+                            NewImg = NewBmp
                         End If
                     End If
 
