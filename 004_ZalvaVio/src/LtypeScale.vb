@@ -7,6 +7,7 @@ Public Class LtypeScale
     ''' unchanged.
     ''' </summary>
     Private Sub DoProcess(ByVal Direction As Short)
+        If (Direction = 1 OrElse Direction = -1) AndAlso Not IsNumeric(TxtInc.Text) Then Exit Sub
         If Direction = 1 Then
             UseScl = UseScl + TxtInc.Text
         ElseIf Direction = -1 Then
@@ -42,6 +43,7 @@ Public Class LtypeScale
     End Sub
 
     Private Sub Process_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Process.Click
+        If Not IsNumeric(TxtScl.Text) Then Exit Sub
         UseScl = CDbl(TxtScl.Text)
         Call DoProcess(0)
     End Sub

@@ -6,8 +6,9 @@ Public Class LtypeScale
     Private ObjKey As String = "GenLtpScl"
     Private Sub DoProcess(ByVal Direction As Short)
         'upd 8-Aug-2017
+        ' An increment that is not numeric leaves the scale as it is.
+        If (Direction = 1 OrElse Direction = -1) AndAlso Not IsNumeric(TxtInc.Text) Then Exit Sub
         If Direction = 1 Then
-            ' CDbl throws when the increment text is not numeric.
             UseScl = UseScl + CDbl(TxtInc.Text)
         ElseIf Direction = -1 Then
             UseScl = UseScl - CDbl(TxtInc.Text)
@@ -37,6 +38,7 @@ Public Class LtypeScale
         TxtScl.Text = Format(UseScl, "0.00")
     End Sub
     Private Sub Process_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Process.Click
+        If Not IsNumeric(TxtScl.Text) Then Exit Sub
         UseScl = CDbl(TxtScl.Text)
         ' Zero applies the typed value without stepping.
         DoProcess(0)
