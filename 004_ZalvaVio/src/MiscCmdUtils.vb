@@ -718,7 +718,7 @@ Module MiscCmdUtils
                         Dim arPts As List(Of Point3d) = SupExtCurve.Points(oLin)
 
                         ' Assign Type
-                        Dim bClo As Boolean = SupExtEntity.IsClosed(sEnt)
+                        Dim bClo As Boolean = SupExtEntity.IsClosed(oLin)
                         Dim sPtr As String = IIf(bClo, "<polygon", "<polyline")
                         sPtr &= " points='"
                         For iPtr As Integer = 0 To arPts.Count - 1
@@ -753,8 +753,8 @@ Module MiscCmdUtils
                       Dim sStr As String = "<ellipse "
                       sStr &= "cx='" & SupExtExtents3d.RelativeX(oMex, oElp.Center, False).ToString("F3") & "' "
                       sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oElp.Center, True).ToString("F3") & "' "
-                      sStr &= "rx='" & oElp.MinorRadius.ToString("F3") & "' "
-                      sStr &= "ry='" & oElp.MajorRadius.ToString("F3") & "' "
+                      sStr &= "rx='" & oElp.MajorRadius.ToString("F3") & "' "
+                      sStr &= "ry='" & oElp.MinorRadius.ToString("F3") & "' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       sRdr.WriteLine(StrDup(2, " ") & sStr.Replace("'", Chr(34)))
 
@@ -790,7 +790,7 @@ Module MiscCmdUtils
                         Dim arPts As List(Of Point3d) = SupExtCurve.Points(oLin)
 
                         ' Assign Type
-                        Dim bClo As Boolean = SupExtEntity.IsClosed(sEnt)
+                        Dim bClo As Boolean = SupExtEntity.IsClosed(oLin)
                         Dim sPtr As String = IIf(bClo, "<polygon", "<polyline")
                         sPtr &= " points='"
                         For iPtr As Integer = 0 To arPts.Count - 1
@@ -828,7 +828,7 @@ Module MiscCmdUtils
                       If Vertex3dList.HasBulges(arVrt) Then
 
                         ' Close The Figure
-                        arVrt.Add(arVrt.Item(0))
+                        If oPly.Closed Then arVrt.Add(arVrt.Item(0))
 
                         ' Define This Path
                         Dim sStr As String = "<path d='"
@@ -872,7 +872,7 @@ Module MiscCmdUtils
                             ' Define Arc To Path
                             sStr &= "A " & dRad.ToString("F3") & " " & dRad.ToString("F3") & " "
                             ' A positive bulge writes sweep flag 0, and any other value writes 1.
-                            sStr &= "0 0 " & IIf(avVrt.Bulge > 0, "0 ", "1 ")
+                            sStr &= "0 0 " & IIf(dBlg > 0, "0 ", "1 ")
                             sStr &= SupExtExtents3d.RelativeX(oMex, avVrt.Point, False).ToString("F3") & " "
                             sStr &= SupExtExtents3d.RelativeY(oMex, avVrt.Point, True).ToString("F3")
 

@@ -398,8 +398,8 @@ X99:
                                 CrvStr = "<ellipse "
                                 CrvStr &= "cx='" & SupExtExtents3d.RelativeX(SelExt, CurEll.Center, False).ToString("F3") & "' "
                                 CrvStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, CurEll.Center, True).ToString("F3") & "' "
-                                CrvStr &= "rx='" & CurEll.MinorRadius.ToString("F3") & "' "
-                                CrvStr &= "ry='" & CurEll.MajorRadius.ToString("F3") & "' "
+                                CrvStr &= "rx='" & CurEll.MajorRadius.ToString("F3") & "' "
+                                CrvStr &= "ry='" & CurEll.MinorRadius.ToString("F3") & "' "
                                 CrvStr &= "stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & CrvStr.Replace("'", """"))
                             Case "Line"
@@ -418,7 +418,7 @@ X99:
                                 SvgWrt.WriteLine(StrDup(2, " ") & "<g id=""" & GenDateTime.DateTimeKey(Nothing) & """>")
                                 For Each SubPln In TxtPls
                                     SubPts = SupExtCurve.Points(SubPln)
-                                    PlyStr = CStr(IIf(SupExtEntity.IsClosed(CurEnt), "<polygon", "<polyline"))
+                                    PlyStr = CStr(IIf(SupExtEntity.IsClosed(SubPln), "<polygon", "<polyline"))
                                     PlyStr &= " points='"
                                     For I = 0 To SubPts.Count - 1 : CurPnt = SubPts(I)
                                         PlyStr &= CStr(IIf(I > 0 And I < SubPts.Count, " ", ""))
@@ -441,9 +441,9 @@ X99:
                                 CurPln = CType(CurEnt, Polyline)
                                 VtxLst = GenFigures.GetData(CurEnt)
                                 If Vertex3dList.HasBulges(VtxLst) Then
-                                    ' Repeating the first vertex makes the loop emit a segment
-                                    ' back to the start; Z is added only for closed polylines.
-                                    VtxLst.Add(VtxLst(0))
+                                    ' For a closed polyline, repeating the first vertex makes the
+                                    ' loop emit the segment back to the start, and Z is added.
+                                    If CurPln.Closed Then VtxLst.Add(VtxLst(0))
                                     PrvBlg = 0 : PthStr = "<path d='"
                                     ' Stroke width is a tenth of the scaled constant width, with a
                                     ' minimum of 1. Width 50 at scale 1 gives 5, and width 0 gives
@@ -465,7 +465,7 @@ X99:
                                             ' 1 on a chord of 10 gives r 5, a half circle.
                                             ArcRad = Math.Abs(SupExtPoint3d.DistanceTo(VtxLst(I - 1).Point, VtxLst(I).Point, False) / 2 / Math.Sin(Math.Atan(Math.Abs(PrvBlg)) * 2))
                                             PthStr &= "A " & ArcRad.ToString("F3") & " " & ArcRad.ToString("F3") & " "
-                                            PthStr &= "0 0 " & CStr(IIf(CurVtx.Bulge > 0, "0 ", "1 "))
+                                            PthStr &= "0 0 " & CStr(IIf(PrvBlg > 0, "0 ", "1 "))
                                             PthStr &= SupExtExtents3d.RelativeX(SelExt, CurVtx.Point, False).ToString("F3") & " "
                                             PthStr &= SupExtExtents3d.RelativeY(SelExt, CurVtx.Point, True).ToString("F3")
                                         End If
