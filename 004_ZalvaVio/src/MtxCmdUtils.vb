@@ -58,7 +58,7 @@ Public Module MtxCmdUtils
                 SavTxt.Title = "Select Text File"
                 If SavTxt.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' Add Info to The Drawing
-                    File.WriteAllText(SavTxt.FileName, TexStr)
+                    File.WriteAllText(SavTxt.FileName, TexStr, System.Text.Encoding.UTF8)
                     Dim TypCds(1) As Short : Dim TypVals(1) As Object
                     TypCds(0) = 1001 : TypVals(0) = ExtApp
                     TypCds(1) = 1000 : TypVals(1) = SavTxt.FileName
@@ -257,6 +257,8 @@ Public Module MtxCmdUtils
         ' Select Text Object
         Dim ObjRes As Autodesk.AutoCAD.EditorInput.PromptEntityResult
         Dim ObjOpt As New Autodesk.AutoCAD.EditorInput.PromptEntityOptions(vbLf & "DS> Pick Base Mtext Object:")
+        ObjOpt.SetRejectMessage(vbLf & "DS> Object must be Mtext.")
+        ObjOpt.AddAllowedClass(GetType(MText), True)
         Dim TypVals As New List(Of TypedValue)
         TypVals.Add(New TypedValue(Autodesk.AutoCAD.DatabaseServices.DxfCode.Start, "MText"))
         ObjRes = ActEdt.GetEntity(ObjOpt)
@@ -264,8 +266,8 @@ Public Module MtxCmdUtils
         Call RegPutValue("ZalvaVio", "MtxJoiLin", "SepChr", CType(StrRes.StringResult, String))
         Dim SepChr As String = ""
         Select Case StrRes.StringResult
-            Case "1-Return" : SepChr = "\\P"
-            Case "2-Returns" : SepChr = "\\P\\P"
+            Case "1-Return" : SepChr = "\P"
+            Case "2-Returns" : SepChr = "\P\P"
             Case "Space" : SepChr = " "
             ' "Nothing" falls through here and joins the texts with no separator.
             Case Else
@@ -462,8 +464,8 @@ Public Module MtxCmdUtils
                 Call RegPutValue("ZalvaVio", "AnnMtxMod", "DefWid", CType(WidRes.Value, Double))
                 Using ActTns As Transaction = ActDbs.TransactionManager.StartTransaction
                     For Each MtxObj As ObjectId In SelRes.Value.GetObjectIds
-                        ' This open has no locked-layer argument, unlike the other options.
-                        Dim MtxCur As MText = MtxObj.GetObject(OpenMode.ForWrite)
+                        ' The third argument opens notes on locked layers too, as in the other options.
+                        Dim MtxCur As MText = MtxObj.GetObject(OpenMode.ForWrite, False, True)
                         MtxCur.Width = CType(WidRes.Value, Double)
                     Next
                     ActTns.Commit()
