@@ -277,6 +277,7 @@ Partial Public Module ObjCmdUtils
         If PrsSel.Status <> PromptStatus.OK Then Exit Sub
 
         Dim ExtGrp As New Extents3d
+        Dim HasExt As Boolean = False
         Dim IdeOut As ObjectId = ObjectId.Null
         Dim PlyOut As Polyline
 
@@ -285,11 +286,16 @@ Partial Public Module ObjCmdUtils
             Dim BtrAct As BlockTableRecord = ModelSpace(ActDbs, OpenMode.ForWrite)
             Dim EntObj As Entity
             For Each IdeObj As ObjectId In PrsSel.Value.GetObjectIds
-                EntObj = IdeObj.GetObject(OpenMode.ForWrite)
+                EntObj = IdeObj.GetObject(OpenMode.ForRead)
                 ' Only objects owned by model space add to the extents. Objects from other spaces
                 ' are ignored.
                 If EntObj.OwnerId = BtrAct.ObjectId Then
-                    ExtGrp.AddExtents(EntObj.GeometricExtents)
+                    If HasExt Then
+                        ExtGrp.AddExtents(EntObj.GeometricExtents)
+                    Else
+                        ExtGrp = EntObj.GeometricExtents
+                        HasExt = True
+                    End If
                 End If
             Next
             ' The extents are enlarged so that the outline stands clear of the objects.

@@ -221,11 +221,17 @@ Partial Public Module ObjCmdUtils
 
         Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
             Dim vBtr As BlockTableRecord = ModelSpace(ActDbs, OpenMode.ForWrite)
+            Dim vFst As Boolean = True
             For Each vId As ObjectId In Result.Value.GetObjectIds
-                Dim vEnt As Entity = vId.GetObject(OpenMode.ForWrite)
-                ' Only objects owned by model space add to the extents.
+                Dim vEnt As Entity = vId.GetObject(OpenMode.ForRead)
+                ' Only objects owned by model space add to the extents; the first one starts them.
                 If vEnt.OwnerId = vBtr.ObjectId Then
-                    vExt.AddExtents(vEnt.GeometricExtents)
+                    If vFst Then
+                        vExt = vEnt.GeometricExtents
+                        vFst = False
+                    Else
+                        vExt.AddExtents(vEnt.GeometricExtents)
+                    End If
                 End If
             Next
             vExt = vExt.ExpandBy(1.1)
