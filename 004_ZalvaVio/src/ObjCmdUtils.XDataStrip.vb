@@ -36,11 +36,12 @@ Partial Public Module ObjCmdUtils
                 For Each objId As ObjectId In acSSPrompt.Value.GetObjectIds()
                     Dim ent As Entity = CType(acTrans.GetObject(objId, OpenMode.ForWrite, False), Entity)
                     ' Objects without extended data are skipped.
-                    If ent.XData Is Nothing Then
+                    Using xData As ResultBuffer = ent.XData
+                    If xData Is Nothing Then
                         Continue For
                     Else
                         Dim xDataToKeep As New List(Of String)
-                        For Each tv As TypedValue In ent.XData
+                        For Each tv As TypedValue In xData
                             ' Only group code 1001 entries name an application; the values after
                             ' each one belong to that application and are not collected.
                             If tv.TypeCode <> CInt(DxfCode.ExtendedDataRegAppName) Then
@@ -53,9 +54,12 @@ Partial Public Module ObjCmdUtils
                             ' Assigning a buffer that holds only an application name removes that
                             ' application's extended data and leaves other applications' data
                             ' alone, so each collected name needs its own assignment.
-                            ent.XData = New ResultBuffer(New TypedValue() {New TypedValue(CInt(DxfCode.ExtendedDataRegAppName), str)})
+                            Using rb As New ResultBuffer(New TypedValue() {New TypedValue(CInt(DxfCode.ExtendedDataRegAppName), str)})
+                                ent.XData = rb
+                            End Using
                         Next
                     End If
+                    End Using
                 Next
                 ' All objects are saved together here; if anything throws earlier, leaving the
                 ' Using block abandons every change.

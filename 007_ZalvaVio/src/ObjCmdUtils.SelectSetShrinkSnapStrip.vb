@@ -449,10 +449,11 @@ Partial Public Module ObjCmdUtils
         Using vTrans As Transaction = ActDbs.TransactionManager.StartTransaction()
             For Each vId As ObjectId In vResult.Value.GetObjectIds
                 Dim vEnt As Entity = vTrans.GetObject(vId, OpenMode.ForWrite, False)
-                If vEnt.XData Is Nothing Then Continue For
+                Using vXd As ResultBuffer = vEnt.XData
+                If vXd Is Nothing Then Continue For
                 ' All application names are collected first, and the data is changed afterwards.
                 Dim vList As New List(Of String)
-                For Each vRb As TypedValue In vEnt.XData
+                For Each vRb As TypedValue In vXd
                     If vRb.TypeCode = DxfCode.ExtendedDataRegAppName Then
                         vList.Add(vRb.Value.ToString)
                     End If
@@ -460,8 +461,11 @@ Partial Public Module ObjCmdUtils
                 For Each vStg In vList
                     ' Assigning a buffer that holds only an application name removes that
                     ' application's data from the entity.
-                    vEnt.XData = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, vStg))
+                    Using vNew As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, vStg))
+                        vEnt.XData = vNew
+                    End Using
                 Next
+                End Using
             Next
             vTrans.Commit()
         End Using
