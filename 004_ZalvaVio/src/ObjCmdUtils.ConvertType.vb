@@ -525,9 +525,7 @@ Public Sub ConvertType()
 						
 					Case "Solid"
 						Dim faceSolid As Solid = SupExtBlockRec.AddSolid( blkrec, fcePoints )
-						blkrec.AppendEntity( faceSolid )
 						faceSolid.SetPropertiesFrom( faceFace )
-						trnsction.AddNewlyCreatedDBObject( faceSolid, True )
 						faceFace.SwapIdWith( faceSolid.ObjectId, True, True )
 					
 				End Select
@@ -697,6 +695,7 @@ Public Sub ConvertType()
 
 				Dim plnPoly As Polyline = CType(plnId.GetObject( OpenMode.ForWrite ), Polyline)
 				Dim plnPoints As List(Of Point3d) = SupExtEntity.Points( plnPoly, -1.0 )
+				Dim plnKept As Boolean = False
 
 				Select Case DestinationObjectResult.StringResult
 
@@ -779,6 +778,8 @@ Public Sub ConvertType()
 							Dim plnFace As Face = SupExtBlockRec.AddFace( blkrec, plnPoints(0), plnPoints(1), plnPoints(2), plnPoints(3) )
 							plnFace.SetPropertiesFrom( plnPoly )
 							plnPoly.SwapIdWith( plnFace.ObjectId, True, True )
+						Else
+							plnKept = True
 						End If
 						
 					'.
@@ -800,6 +801,8 @@ Public Sub ConvertType()
 							Dim plnSolidice As Solid = SupExtBlockRec.AddSolid( blkrec, plnPoints )
 							plnSolidice.SetPropertiesFrom( plnPoly )
 							plnPoly.SwapIdWith( plnSolidice.ObjectId, True, True )
+						Else
+							plnKept = True
 						End If						
 
 					'.
@@ -812,7 +815,7 @@ Public Sub ConvertType()
 					
 				End Select
 				
-				plnPoly.Erase()
+				If Not plnKept Then plnPoly.Erase()
 				SupExtEditor.ProgressBump( SupExtEditor.ActEdt )
 
 			Next
