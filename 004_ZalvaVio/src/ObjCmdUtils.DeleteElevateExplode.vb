@@ -32,7 +32,7 @@ Partial Public Module ObjCmdUtils
 			xObjIds_Old = New List(Of ObjectId)
 			xOldObjIds = New List(Of ObjectId)(xPmpRes.Value.GetObjectIds)
 
-			Dim xPropNms As List(Of String) = New List(Of String)(New String() {"Handle", "ObjectId"})
+			Dim xPropNms As List(Of String) = New List(Of String)(New String() {"Handle", "ObjectId", "UnmanagedObject"})
 
 			'Start the Transaction to get the objects
 			Using xTrans As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
@@ -79,23 +79,29 @@ Partial Public Module ObjCmdUtils
 										Dim xNewPrms As List(Of Reflection.PropertyInfo) = xObjPrms(xNewObjId)
 										Dim xOldPrms As List(Of Reflection.PropertyInfo) = xObjPrms(xOldObjId)
 
+										Dim xSame As Boolean = True
 										For i As Integer = 0 To xNewPrms.Count - 1
 
 											Dim xNewPrm As System.Reflection.PropertyInfo = xNewPrms(i)
 											Dim xOldPrm As System.Reflection.PropertyInfo = xOldPrms(i)
 
-											If xNewPrm.Equals(xOldPrm) Then
+											If (xNewPrm.PropertyType.IsPrimitive OrElse xNewPrm.PropertyType.IsEnum OrElse xNewPrm.PropertyType Is GetType(String)) AndAlso _
+												Not Object.Equals(xNewPrm.GetValue(xNewEnt, Nothing), xOldPrm.GetValue(xOldEnt, Nothing)) Then
 
-												' The first matching property entry marks the other
-												' object and ends the property check.
-												xObjIds_Del.Add(xOldObjId)
-												xIsOkay = False
+												' The first differing plain value (number, flag, enum, text) ends
+												' the property check and the other object is kept.
+												xSame = False
 
 												Exit For
 
 											End If
 
 										Next
+
+										If xSame Then
+											xObjIds_Del.Add(xOldObjId)
+											xIsOkay = False
+										End If
 
 									End If
 								End If
@@ -363,6 +369,7 @@ Partial Public Module ObjCmdUtils
 
 			'This is the temp file name and location
 			Dim xFleNme As String = String.Concat(Path.GetTempPath, "tempfile.wmf")
+			Dim xObjIdsDone As New List(Of ObjectId)
 			Using xTrans As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
 				For Each xObjId As ObjectId In xObjIds
 
@@ -385,11 +392,12 @@ Partial Public Module ObjCmdUtils
 
 						Dim xObjIdsN As List(Of ObjectId)
 						xObjIdsN = GenMetafile.ImportWMF(SupExtEditor.ActSpc, xFleNme)
+						If xObjIdsN.Count > 0 Then xObjIdsDone.Add(xObjId)
 
 						Dim xGexts As New Extents3d()
 						For Each xObjIdN As ObjectId In xObjIdsN
 							Dim xEntN As Entity = xObjIdN.GetObject(OpenMode.ForRead)
-							xGexts.AddExtents(xEntN.GeometricExtents)
+							If xObjIdN = xObjIdsN(0) Then xGexts = xEntN.GeometricExtents Else xGexts.AddExtents(xEntN.GeometricExtents)
 						Next
 
 						Dim xFctH As Double
@@ -399,6 +407,9 @@ Partial Public Module ObjCmdUtils
 						Dim xFctW As Double
 						xFctW = SupExtExtents3d.Width(xEnt.GeometricExtents) / _
 							SupExtExtents3d.Width(xGexts)
+
+						If Double.IsNaN(xFctH) Then xFctH = xFctW
+						If Double.IsNaN(xFctW) Then xFctW = xFctH
 
 						' The factor is the mean of the height and width ratios, e.g. source 10 x
 						' 20 against import 5 x 8 gives (2 + 2.5) / 2 = 2.25.
@@ -425,10 +436,12 @@ Partial Public Module ObjCmdUtils
 
 					End If
 
+					If TypeOf xEnt Is MText AndAlso Not xObjIdsDone.Contains(xObjId) Then CType(xEnt, MText).Contents = CType(xEnt, MText).Contents.Substring(9)
+
 				Next
-				' The sources are erased only after the loop, since each pass reads the extents
-				' and properties of its source.
-				SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, xObjIds)
+				' The replaced sources are erased only after the loop, since each pass reads the
+				' extents and properties of its source.
+				SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, xObjIdsDone)
 				xTrans.Commit()
 			End Using
 

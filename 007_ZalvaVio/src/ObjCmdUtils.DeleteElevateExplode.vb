@@ -20,9 +20,9 @@ Partial Public Module ObjCmdUtils
         Dim entsToErase As New List(Of ObjectId)
         Dim remainingEnts As New List(Of ObjectId)
         Dim allEntIds As New List(Of ObjectId)(selRes.Value.GetObjectIds)
-        ' Handle and ObjectId differ on every object, so they are kept out of the property
-        ' comparison.
-        Dim exclPropList As New List(Of String)({"Handle", "ObjectId"})
+        ' Handle, ObjectId and UnmanagedObject differ on every object, so they are kept out of
+        ' the property comparison.
+        Dim exclPropList As New List(Of String)({"Handle", "ObjectId", "UnmanagedObject"})
 
         Using trx As Transaction = ActDbs.TransactionManager.StartTransaction
             Dim masterPropCopyForEnts As New Dictionary(Of ObjectId,
@@ -47,15 +47,21 @@ Partial Public Module ObjCmdUtils
                                     'compare properties
                                     Dim lPropInfoList As Generic.List(Of Reflection.PropertyInfo) = masterPropCopyForEnts(lId)
                                     Dim cPropInfoList As Generic.List(Of Reflection.PropertyInfo) = masterPropCopyForEnts(cId)
+                                    Dim allSame As Boolean = True
                                     For ct As Integer = 0 To lPropInfoList.Count - 1
                                         Dim lPropInfo As Reflection.PropertyInfo = lPropInfoList(ct)
                                         Dim cPropInfo As Reflection.PropertyInfo = cPropInfoList(ct)
-                                        If lPropInfo.Equals(cPropInfo) Then
-                                            entsToErase.Add(cId)
-                                            exists = False
+                                        ' Plain values (numbers, flags, enums, text) are compared; one difference keeps the object.
+                                        If (lPropInfo.PropertyType.IsPrimitive OrElse lPropInfo.PropertyType.IsEnum OrElse lPropInfo.PropertyType Is GetType(String)) AndAlso
+                                            Not Equals(lPropInfo.GetValue(lEnt, Nothing), cPropInfo.GetValue(cEnt, Nothing)) Then
+                                            allSame = False
                                             Exit For
                                         End If
                                     Next
+                                    If allSame Then
+                                        entsToErase.Add(cId)
+                                        exists = False
+                                    End If
                                 End If
                             End If
                         End If
@@ -283,6 +289,7 @@ TheEnd:
         Dim ents As New List(Of ObjectId)(selRes.Value.GetObjectIds)
         ' Every selected object uses the same temp file, overwritten on each pass.
         Dim outFile As String = System.IO.Path.GetTempPath & "tempfile.wmf"
+        Dim doneEnts As New List(Of ObjectId)
         Using trx As Transaction = ActDbs.TransactionManager.StartTransaction
             For Each id As ObjectId In ents
                 ' Opened for write with forceOpenOnLockedLayer set, so objects on locked layers
@@ -290,14 +297,15 @@ TheEnd:
                 Dim ent As Entity = id.GetObject(OpenMode.ForWrite, False, True)
                 If TypeOf ent Is MText Then
                     Dim mTxt As MText = ent
-                    ' This prepends a width-factor code to the contents before export. The source
-                    ' is erased at the end, so the edit only reaches the drawing through the
-                    ' exported geometry.
+                    ' This prepends a width-factor code to the contents before export. A replaced
+                    ' source is erased at the end and a kept one gets its contents back, so the edit
+                    ' only reaches the drawing through the exported geometry.
                     mTxt.Contents = "\W1.001x;" & mTxt.Contents
                 End If
                 If GenMetafile.ExportWMF(SupExtObjectId.ToList(id), outFile, True) Then
                     Dim pos As Point3d = ent.GeometricExtents.UpperLeft
                     Dim newEnts As List(Of ObjectId) = GenMetafile.ImportWMF(ActSpc, outFile)
+                    If newEnts.Count > 0 Then doneEnts.Add(id)
                     '
                     ' Get the bounding box of the inserted
                     ' group:
@@ -311,6 +319,8 @@ TheEnd:
                     'get scale factor, reset & move
                     Dim scH As Double = ent.GeometricExtents.Height / newExtents.Height
                     Dim scW As Double = ent.GeometricExtents.Width / newExtents.Width
+                    If Double.IsNaN(scH) Then scH = scW
+                    If Double.IsNaN(scW) Then scW = scH
                     Dim scF As Double = GenDouble.MultiplyBy(GenDouble.Add(scH, scW), 0.5)
                     For Each newEnt As ObjectId In newEnts
                         Dim explodedEnt As Entity = CType(newEnt.GetObject(OpenMode.ForWrite),
@@ -324,10 +334,11 @@ TheEnd:
                         explodedEnt.TransformBy(Matrix3d.Displacement(New Vector3d(pos.X, pos.Y, 0)))
                     Next
                 End If
+                If TypeOf ent Is MText AndAlso Not doneEnts.Contains(id) Then CType(ent, MText).Contents = CType(ent, MText).Contents.Substring(9)
             Next
-            ' Sources are erased only after the loop, so each one's extents can still be read
+            ' Replaced sources are erased only after the loop, so each one's extents can still be read
             ' while its imports are fitted.
-            ActDbs.ObjectErase(ents)
+            ActDbs.ObjectErase(doneEnts)
             trx.Commit()
         End Using
 
