@@ -61,7 +61,7 @@ Partial Public Module ObjCmdUtils
                     If TypeOf objs Is Arc Then
                         ' arc
                         Dim objc As Arc = TryCast(objs, Arc)
-                        If Not objc.Normal.Equals(New Vector3d) Then
+                        If Not objc.Normal.Equals(Vector3d.ZAxis) Then
                             objc.UpgradeOpen()
                             If SupExtVector3d.IsInverted(objc.Normal) Then
                                 ' inverted and not flat
@@ -85,21 +85,24 @@ Partial Public Module ObjCmdUtils
                     ElseIf TypeOf objs Is BlockReference Then
                         ' block
                         Dim objf As BlockReference = TryCast(objs, BlockReference)
-                        If Not objf.Normal.Equals(New Vector3d) Then
+                        If Not objf.Normal.Equals(Vector3d.ZAxis) Then
                             objf.UpgradeOpen()
                             If SupExtVector3d.IsInverted(objf.Normal) Then
                                 ' inverted and not flat
                                 Dim pnt As Point3d = objf.Position
+                                Dim rot As Double = objf.Rotation
+                                Dim scl As Scale3d = objf.ScaleFactors
                                 objf.Normal = New Vector3d(0, 0, 1)
                                 objf.Position = pnt
-                                objf.Rotation += PI / 2
+                                objf.Rotation = -rot
+                                objf.ScaleFactors = New Scale3d(-scl.X, scl.Y, -scl.Z)
                             End If
                             ncnt += 1
                         End If
                     ElseIf TypeOf objs Is Circle Then
                         ' circle
                         Dim objc As Circle = TryCast(objs, Circle)
-                        If Not objc.Normal.Equals(New Vector3d) Then
+                        If Not objc.Normal.Equals(Vector3d.ZAxis) Then
                             objc.UpgradeOpen()
                             If SupExtVector3d.IsInverted(objc.Normal) Then
                                 ' inverted but flat
@@ -115,7 +118,7 @@ Partial Public Module ObjCmdUtils
                     ElseIf TypeOf objs Is Line Then
                         ' line
                         Dim objl As Line = TryCast(objs, Line)
-                        If Not objl.Normal.Equals(New Vector3d) Then
+                        If Not objl.Normal.Equals(Vector3d.ZAxis) Then
                             objl.UpgradeOpen()
                             If SupExtVector3d.IsInverted(objl.Normal) Then
                                 ' inverted but flat
@@ -125,8 +128,7 @@ Partial Public Module ObjCmdUtils
                                 objl.StartPoint = pt1
                                 objl.EndPoint = pt2
                             Else
-                                Dim arc As New CircularArc3d(objl.StartPoint, SupExtLine.MidPoint(objl), objl.EndPoint)
-                                pts = ExtCircularArc.Points(arc, 0.1)
+                                ' a straight line needs only its end points
                                 pts.Insert(0, objl.StartPoint)
                                 pts.Add(objl.EndPoint)
                             End If
@@ -136,7 +138,7 @@ Partial Public Module ObjCmdUtils
                     ElseIf TypeOf objs Is DBPoint Then
                         ' dbpoint
                         Dim objp As DBPoint = TryCast(objs, DBPoint)
-                        If Not objp.Normal.Equals(New Vector3d) Then
+                        If Not objp.Normal.Equals(Vector3d.ZAxis) Then
                             objp.UpgradeOpen()
                             If SupExtVector3d.IsInverted(objp.Normal) Then
                                 ' inverted but flat
@@ -149,7 +151,7 @@ Partial Public Module ObjCmdUtils
                     ElseIf TypeOf objs Is Polyline Then
                         ' Polyline
                         Dim objp As Polyline = TryCast(objs, Polyline)
-                        If Not objp.Normal.Equals(New Vector3d) Then
+                        If Not objp.Normal.Equals(Vector3d.ZAxis) Then
                             objp.UpgradeOpen()
                             ' Each vertex's 3D point and bulge are saved before the normal change
                             ' moves the polyline's coordinate system. They are then written back
@@ -158,6 +160,7 @@ Partial Public Module ObjCmdUtils
                             For j As Integer = 0 To objp.NumberOfVertices - 1
                                 vex.Add(New Vertex3d(objp.GetPoint3dAt(j), objp.GetBulgeAt(j)))
                             Next
+                            Dim blp As List(Of Point3d) = If(objp.HasBulges, SupExtEntity.Points(objp, -1), Nothing)
                             objp.Normal = New Vector3d(0, 0, 1)
                             For j As Integer = 0 To objp.NumberOfVertices - 1
                                 objp.SetPointAt(j, SupExtPoint3d.To2D(vex(j).Point))
@@ -171,7 +174,7 @@ Partial Public Module ObjCmdUtils
                                 ' Polylines with bulges are sampled along their curves. Straight
                                 ' ones reuse their vertices directly.
                                 If objp.HasBulges Then
-                                    pts = SupExtEntity.Points(objp, -1)
+                                    pts = blp
                                 Else
                                     pts = Vertex3dList.Points(vex)
                                 End If
@@ -182,15 +185,15 @@ Partial Public Module ObjCmdUtils
                     ElseIf TypeOf objs Is Polyline2d Then
                         ' polyline2d 
                         Dim objp As Polyline2d = TryCast(objs, Polyline2d)
-                        If Not objp.Normal.Equals(New Vector3d) Then
+                        If Not objp.Normal.Equals(Vector3d.ZAxis) Then
                             ' Erased vertex ids are skipped. Bulges and positions are added
                             ' together, so bls stays index-aligned with pts. Only this branch
                             ' fills bls.
                             For Each itm As ObjectId In objp
                                 If Not itm.IsErased Then
                                     Dim vrt2d As Vertex2d = DirectCast(itm.GetObject(OpenMode.ForRead), Vertex2d)
-                                    bls.Add(vrt2d.Bulge)
-                                    pts.Add(vrt2d.Position)
+                                    bls.Add(If(SupExtVector3d.IsInverted(objp.Normal), -vrt2d.Bulge, vrt2d.Bulge))
+                                    pts.Add(objp.VertexPosition(vrt2d))
                                 End If
                             Next
                             isCl = objp.Closed
@@ -199,7 +202,7 @@ Partial Public Module ObjCmdUtils
                     ElseIf TypeOf objs Is Solid Then
                         ' solid
                         Dim objd2 As Solid = TryCast(objs, Solid)
-                        If Not objd2.Normal.Equals(New Vector3d) Then
+                        If Not objd2.Normal.Equals(Vector3d.ZAxis) Then
                             objd2.UpgradeOpen()
                             If SupExtVector3d.IsInverted(objd2.Normal) Then
                                 ' save points
@@ -217,7 +220,7 @@ Partial Public Module ObjCmdUtils
                     ElseIf TypeOf objs Is DBText Then
                         ' text
                         Dim objt As DBText = TryCast(objs, DBText)
-                        If Not objt.Normal.Equals(New Vector3d) Then
+                        If Not objt.Normal.Equals(Vector3d.ZAxis) Then
                             objt.UpgradeOpen()
 
                             If SupExtVector3d.IsInverted(objt.Normal) Then
