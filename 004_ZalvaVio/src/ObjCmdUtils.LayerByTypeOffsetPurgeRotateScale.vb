@@ -346,9 +346,9 @@ Partial Public Module ObjCmdUtils
           Case "AcDbText"
 
             Using TObj As DBText = ID.GetObject(OpenMode.ForWrite)
-              ' For text, Relative sets Rotation to the current value minus RelA. This is the
-              ' opposite sign to blocks.
-              TRot = IIf(AhZV = "R", TObj.Rotation - RelA, AbsA)
+              ' For text, Relative sets Rotation to the current value plus RelA. This is the
+              ' same sign as blocks.
+              TRot = IIf(AhZV = "R", TObj.Rotation + RelA, AbsA)
               TObj.Rotation = TRot
             End Using
 
@@ -357,7 +357,7 @@ Partial Public Module ObjCmdUtils
             Using MlOb As MLeader = ID.GetObject(OpenMode.ForWrite)
               Using MTxt As MText = MlOb.MText
 
-                TRot = IIf(AhZV = "R", MTxt.Rotation - RelA, AbsA)
+                TRot = IIf(AhZV = "R", MTxt.Rotation + RelA, AbsA)
                 MTxt.Rotation = TRot
                 ' The rotation only reaches the leader once the edited MText is assigned back to
                 ' it.
@@ -369,7 +369,7 @@ Partial Public Module ObjCmdUtils
           Case "AcDbMText"
 
             Using TObj As MText = ID.GetObject(OpenMode.ForWrite)
-              TRot = IIf(AhZV = "R", TObj.Rotation - RelA, AbsA)
+              TRot = IIf(AhZV = "R", TObj.Rotation + RelA, AbsA)
               TObj.Rotation = TRot
             End Using
 
@@ -380,7 +380,7 @@ Partial Public Module ObjCmdUtils
             If ID.ObjectClass.Name.EndsWith("Dimension") = True Then
 
               Using DObj As Dimension = ID.GetObject(OpenMode.ForWrite)
-                TRot = IIf(AhZV = "R", DObj.TextRotation - RelA, AbsA)
+                TRot = IIf(AhZV = "R", DObj.TextRotation + RelA, AbsA)
                 DObj.TextRotation = TRot
               End Using
 
