@@ -46,9 +46,15 @@ Partial Public Module ObjCmdUtils
                 Using myT As Transaction = ActDbs.TransactionManager.StartTransaction
                   ' The first pass builds the combined extents of the whole selection. Every
                   ' object is then aligned to that box, not to one chosen object.
+                  Dim TotFst As Boolean = True
                   For Each TotId As ObjectId In sel.Value.GetObjectIds
                     Dim TotEnt As Entity = DirectCast(TotId.GetObject(OpenMode.ForRead), Entity)
-                    TotExt.AddExtents(TotEnt.GeometricExtents)
+                    If TotFst Then
+                      TotExt = TotEnt.GeometricExtents
+                      TotFst = False
+                    Else
+                      TotExt.AddExtents(TotEnt.GeometricExtents)
+                    End If
                   Next
                   For Each itmId As ObjectId In sel.Value.GetObjectIds
                     Dim aliDltX As Double = 0
@@ -114,30 +120,37 @@ Partial Public Module ObjCmdUtils
             If sel.Status = PromptStatus.OK Then
               Dim TotExt As New Extents3d
               Using myT As Transaction = ActDbs.TransactionManager.StartTransaction
+                Dim TotFst As Boolean = True
                 For Each TotId As ObjectId In sel.Value.GetObjectIds
                   Dim TotEnt As Entity = CType(TotId.GetObject(OpenMode.ForRead), Entity)
-                  TotExt.AddExtents(TotEnt.GeometricExtents)
+                  If TotFst Then
+                    TotExt = TotEnt.GeometricExtents
+                    TotFst = False
+                  Else
+                    TotExt.AddExtents(TotEnt.GeometricExtents)
+                  End If
                 Next
                 ' The key is the distance from the top of the combined box down to each object's
                 ' top edge. Sorting by it visits objects from the highest to the lowest.
                 Dim TotUpr As Point3d = TotExt.UpperLeft
-                Dim itmItv As New SortedDictionary(Of Double, ObjectId)
+                Dim itmItv As New List(Of KeyValuePair(Of Double, ObjectId))
                 For Each itmId As ObjectId In sel.Value.GetObjectIds
                   Dim itmEnt As Entity = CType(itmId.GetObject(OpenMode.ForRead), Entity)
                   Dim itmDlt As Double = TotUpr.Y - itmEnt.GeometricExtents.UpperLeft.Y
-                  ' Keys must be unique. Two objects whose tops share a Y value make Add throw,
-                  ' and the transaction is then disposed without a commit.
-                  itmItv.Add(itmDlt, itmId)
+                  ' Keys need not be unique. Two objects whose tops share a Y value are both kept
+                  ' and stacked one below the other.
+                  itmItv.Add(New KeyValuePair(Of Double, ObjectId)(itmDlt, itmId))
                 Next
+                itmItv.Sort(Function(a, b) a.Key.CompareTo(b.Key))
                 Dim iTotHgt As Double = 0
                 Dim ilmDlt As Double
                 For Each pitm As KeyValuePair(Of Double, ObjectId) In itmItv
                   Dim itmEnt As Entity = CType(pitm.Value.GetObject(OpenMode.ForWrite), Entity)
-                  ' An object at key 0 already touches the top and stays put. Each later object
+                  ' An object already at its place stays put. Each other object
                   ' moves so that its top lands iTotHgt below the combined top. For example, with
                   ' the top at 10, an object top at 4 (key 6) and one earlier object of height 3
                   ' with gap 1, iTotHgt is 4 and the object moves up by 2.
-                  If pitm.Key > 0 Then
+                  If pitm.Key <> iTotHgt Then
                     ilmDlt = pitm.Key - iTotHgt
                     Dim imovSlc As New Vector3d(0, ilmDlt, 0)
                     Dim imovVtr As Matrix3d = Matrix3d.Displacement(imovSlc)
@@ -246,8 +259,8 @@ Partial Public Module ObjCmdUtils
             Dim segLen As Double = crvLen / prpt.Value
             ' This produces n-1 interior points, with none at either end. For example, a length of
             ' 100 with 4 segments gives breaks at 25, 50 and 75.
-            For lenDis As Double = segLen To crvLen - segLen Step segLen
-              brkPnts.Add(brkCrv.GetPointAtDist(lenDis))
+            For segIdx As Integer = 1 To prpt.Value - 1
+              brkPnts.Add(brkCrv.GetPointAtDist(segIdx * segLen))
             Next
             Dim newBrk As List(Of ObjectId) = SupExtEntity.Break(breakEnt, brkPnts, False)
             If newBrk.Count > 0 Then

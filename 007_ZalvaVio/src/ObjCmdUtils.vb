@@ -78,12 +78,19 @@ Partial Public Module ObjCmdUtils
                                     Dim Extents As New Extents3d
                                     ' get the active transaction
                                     Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
+                                        ' the first object starts the extents, which are not at the origin
+                                        Dim ExtFst As Boolean = True
                                         ' for each entity in selection set
                                         For Each ObjId As ObjectId In PmtSelRes.Value.GetObjectIds
                                             ' Objects are only read here. The second pass opens
                                             ' each one for write in the same transaction.
                                             Dim AcEntity As Entity = ObjId.GetObject(OpenMode.ForRead)
-                                            Extents.AddExtents(AcEntity.GeometricExtents)
+                                            If ExtFst Then
+                                                Extents = AcEntity.GeometricExtents
+                                                ExtFst = False
+                                            Else
+                                                Extents.AddExtents(AcEntity.GeometricExtents)
+                                            End If
                                         Next
                                         ' Process objects
                                         For Each EntId As ObjectId In PmtSelRes.Value.GetObjectIds
@@ -188,13 +195,20 @@ Partial Public Module ObjCmdUtils
                                 Dim Extents As New Extents3d
                                 ' get the active transaction
                                 Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
+                                    ' the first object starts the extents, which are not at the origin
+                                    Dim ExtFst As Boolean = True
                                     ' for each entity in selection set
                                     For Each ObjId As ObjectId In PmtSelRes.Value.GetObjectIds
                                         ' Get the entity for read
                                         Dim AcEntity As Entity = ObjId.GetObject(OpenMode.ForRead)
                                         ' All selected extents are merged, so TopLeft below refers
                                         ' to the whole selection.
-                                        Extents.AddExtents(AcEntity.GeometricExtents)
+                                        If ExtFst Then
+                                            Extents = AcEntity.GeometricExtents
+                                            ExtFst = False
+                                        Else
+                                            Extents.AddExtents(AcEntity.GeometricExtents)
+                                        End If
                                     Next
                                     ' get top left extent point
                                     Dim TopLeft As Point3d = Extents.UpperLeft
