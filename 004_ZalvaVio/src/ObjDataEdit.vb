@@ -30,7 +30,7 @@ Public Class ObjDataEdit
     End Sub
 
     Private Sub DocCreated(sender As Object, e As DocumentCollectionEventArgs)
-        AddDocEvents()
+        AddHandler e.Document.ImpliedSelectionChanged, AddressOf RecChanged
     End Sub
 
     Private Sub DatLod_Click(sender As System.Object, e As System.EventArgs) Handles DatLod.Click
@@ -63,6 +63,7 @@ Public Class ObjDataEdit
 
     Private Sub DatSav_Click(sender As System.Object, e As System.EventArgs) Handles DatSav.Click
         If IsValid(CurFil) Then
+            CheckSaveData(CurFil)
         Else
             Using FilDlg As New SaveFileDialog
                 FilDlg.Filter = "OpenXML Spreadsheets (*.xlsx)|*.xlsx"
@@ -112,6 +113,9 @@ Public Class ObjDataEdit
         RegPutValue("ZalvaVio", ObjKey, "PlnLen", PlnLen.Checked)
         RegPutValue("ZalvaVio", ObjKey, "TxtCon", TxtCon.Checked)
         RemoveHandler DocumentManager.DocumentCreated, AddressOf DocCreated
+        For Each Doc As Document In DocumentManager
+            RemoveHandler Doc.ImpliedSelectionChanged, AddressOf RecChanged
+        Next
     End Sub
 
     Private Sub MainForm_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
@@ -135,6 +139,7 @@ Public Class ObjDataEdit
     End Sub
 
     Private Sub DatExp_Click(sender As System.Object, e As System.EventArgs) Handles DatExp.Click
+        If ActDatSet Is Nothing Then DatNew_Click(sender, e)
         ' The panel is disabled while the editor prompts, and AppActivate moves focus to the
         ' drawing window so objects can be picked.
         Enabled = False
@@ -264,7 +269,7 @@ Public Class ObjDataEdit
                                         ' the first one wins.
                                         Dim AttDic As New Dictionary(Of String, String)
                                         For Each DatCol As DataColumn In ActDatSet.Tables(TabNam).Columns
-                                            If Not AttDic.ContainsKey(DatCol.ColumnName.ToUpper) Then
+                                            If Not AttDic.ContainsKey(DatCol.ColumnName.ToUpper) AndAlso Not IsDBNull(DatRow(DatCol.ColumnName)) Then
                                                 AttDic(DatCol.ColumnName.ToUpper) = CStr(DatRow(DatCol.ColumnName))
                                             End If
                                         Next
@@ -281,7 +286,9 @@ Public Class ObjDataEdit
                                     Dim Mtexed As MText = ObjEnt
                                     If MtxCon.Checked Then
                                         If ActDatSet.Tables(TabNam).Columns.Contains("TEXT") Then
-                                            Mtexed.Contents = CStr(DatRow("TEXT"))
+                                            If CStr(DatRow("TEXT")) <> Mtexed.Text Then
+                                                Mtexed.Contents = CStr(DatRow("TEXT"))
+                                            End If
                                         End If
                                     End If
                                 ElseIf TypeOf ObjEnt Is Polyline Then
@@ -317,8 +324,8 @@ Public Class ObjDataEdit
         ShowHelp(ActEdt, ObjKey)
     End Sub
 
-    Private Sub TxtCon_TabIndexChanged(sender As Object, e As System.EventArgs) Handles TxtCon.TabIndexChanged
-        If TabCon.SelectedIndex = 1 Then
+    Private Sub TxtCon_TabIndexChanged(sender As Object, e As System.EventArgs) Handles TabCon.SelectedIndexChanged
+        If TabCon.SelectedIndex = 1 AndAlso ActDatSet IsNot Nothing Then
             FillDropDowns()
             ShtSel.SelectedIndex = -1
             ShtGrd.DataSource = Nothing
@@ -376,11 +383,11 @@ Public Class ObjDataEdit
                                     ' No cell starts out current, so RecDel does nothing until the
                                     ' user picks a row.
                                     RecGrd.CurrentCell = Nothing
+                                    ' RecLab holds the table name. RecAdd, RecDel and RecSav use it as
+                                    ' the key into ActDatSet.Tables.
+                                    RecLab.Text = TabNam
+                                    RecButtons(True)
                                 End If
-                                ' RecLab holds the table name. RecAdd, RecDel and RecSav use it as
-                                ' the key into ActDatSet.Tables.
-                                RecLab.Text = TabNam
-                                RecButtons(True)
                             End If
                         End Using
                         OidTra.Commit()
@@ -580,8 +587,11 @@ Public Class ObjDataEdit
         Using Tra As Transaction = ActDbs.TransactionManager.StartTransaction
             Using Loc As DocumentLock = ActDoc.LockDocument
                 If IsValid(LstSho) Then
-                    Dim LstEnt As Entity = ObjMix2Oid(LstSho).GetObject(OpenMode.ForRead)
-                    LstEnt.Unhighlight()
+                    Dim LstOid As ObjectId = ObjMix2Oid(LstSho)
+                    If Not LstOid.IsNull AndAlso Not LstOid.IsErased Then
+                        Dim LstEnt As Entity = LstOid.GetObject(OpenMode.ForRead)
+                        LstEnt.Unhighlight()
+                    End If
                 End If
                 Dim ActOid As ObjectId = ObjMix2Oid(HndStr)
                 Dim ActEnt As Entity = ActOid.GetObject(OpenMode.ForRead)

@@ -12,7 +12,7 @@ Public Class ObjDataEdit
         AddHandler Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.ImpliedSelectionChanged, AddressOf RecChanged
     End Sub
     Private Sub DocCreated(sender As Object, e As DocumentCollectionEventArgs)
-        AddDocEvents()
+        AddHandler e.Document.ImpliedSelectionChanged, AddressOf RecChanged
     End Sub
     '/// used in form
     Private CurFil As String = ""
@@ -103,6 +103,9 @@ Public Class ObjDataEdit
         GenRegistry.RegPutValue("ZalvaVio", ObjKey, "TxtCon", TxtCon.Checked)
         '/// no longer need doc events so stop capturing and disposing
         RemoveHandler Bricscad.ApplicationServices.Application.DocumentManager.DocumentCreated, AddressOf DocCreated
+        For Each Doc As Document In Bricscad.ApplicationServices.Application.DocumentManager
+            RemoveHandler Doc.ImpliedSelectionChanged, AddressOf RecChanged
+        Next
     End Sub
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         '/// if using dark theme in bricscad
@@ -126,6 +129,7 @@ Public Class ObjDataEdit
     End Sub
     '/// ribbon
     Private Sub DatExp_Click(sender As Object, e As EventArgs) Handles DatExp.Click
+        If ActDatSet Is Nothing Then DatNew_Click(sender, e)
         '/// export handle data to linc data
         '/// basic isValid fields to record
         Dim FltRes As List(Of TypedValue) = New List(Of TypedValue)
@@ -263,7 +267,7 @@ Public Class ObjDataEdit
                                             ' Keys are upper-cased, so columns that differ only in
                                             ' case collapse to the first one met. Every column,
                                             ' HANDLE included, is passed on.
-                                            If HasRow.ContainsKey(DatCol.ColumnName.ToUpper) = False Then HasRow(DatCol.ColumnName.ToUpper) = CStr(DatRow(DatCol.ColumnName))
+                                            If HasRow.ContainsKey(DatCol.ColumnName.ToUpper) = False AndAlso IsDBNull(DatRow(DatCol.ColumnName)) = False Then HasRow(DatCol.ColumnName.ToUpper) = CStr(DatRow(DatCol.ColumnName))
                                         Next
                                         SupExtBlockRef.SetAttributes(BrfEnt, HasRow)
                                     End If
@@ -278,7 +282,7 @@ Public Class ObjDataEdit
                                     Dim MctEnt As MText = SelEnt
                                     If MtxCon.Checked = True Then
                                         If ActDatSet.Tables(DatTbl).Columns.Contains("TEXT") Then
-                                            MctEnt.Contents = DatRow("TEXT")
+                                            If CStr(DatRow("TEXT")) <> MctEnt.Text Then MctEnt.Contents = DatRow("TEXT")
                                         End If
                                     End If
                                 ElseIf TypeOf SelEnt Is Polyline Then
@@ -312,8 +316,8 @@ Public Class ObjDataEdit
         SupExtEditor.ShowHelp(SupExtEditor.ActEdt, ObjKey)
     End Sub
     '/// tab control
-    Private Sub TxtCon_TabIndexChanged(sender As Object, e As EventArgs) Handles TxtCon.TabIndexChanged
-        If TabCon.SelectedIndex = 1 Then
+    Private Sub TxtCon_TabIndexChanged(sender As Object, e As EventArgs) Handles TabCon.SelectedIndexChanged
+        If TabCon.SelectedIndex = 1 AndAlso ActDatSet IsNot Nothing Then
             FillDropDowns()
             ShtSel.SelectedIndex = -1
             ShtGrd.DataSource = Nothing
@@ -376,12 +380,12 @@ Public Class ObjDataEdit
                                     Next
                                     ' Leaves no cell selected after filling the grid.
                                     RecGrd.CurrentCell = Nothing
+                                    ' RecLab.Text also serves as the key of the active table for
+                                    ' RecAdd, RecDel and RecSav. It is set only when a row matched
+                                    ' the handle.
+                                    RecLab.Text = DatTbl
+                                    RecButtons(True)
                                 End If
-                                ' RecLab.Text also serves as the key of the active table for
-                                ' RecAdd, RecDel and RecSav. It is set whenever the table exists,
-                                ' even if no row matched the handle.
-                                RecLab.Text = DatTbl
-                                RecButtons(True)
                             End If
                         End Using
                         ActTrn.Commit()
@@ -586,8 +590,11 @@ Public Class ObjDataEdit
                 If GenStrings.IsValid(LstSho) Then
                     ' The previous object is unhighlighted first, so at most one object stays
                     ' highlighted. Highlighting changes only the display, not the drawing.
-                    Dim LstEnt As Entity = SupExtObjectId.ObjMix2Oid(LstSho).GetObject(OpenMode.ForRead)
-                    LstEnt.Unhighlight()
+                    Dim LstOid As ObjectId = SupExtObjectId.ObjMix2Oid(LstSho)
+                    If Not LstOid.IsNull AndAlso Not LstOid.IsErased Then
+                        Dim LstEnt As Entity = LstOid.GetObject(OpenMode.ForRead)
+                        LstEnt.Unhighlight()
+                    End If
                 End If
                 '/// get actual
                 Dim InsNod As ObjectId = SupExtObjectId.ObjMix2Oid(HndStr)
