@@ -35,7 +35,7 @@ Public Class ObjPropGrid
         End If
 
         ' The stored text defaults to "C" when nothing is saved.
-        ColHid.Text = GenRegistry.RegGetValue("ZalvaVio", "Hover", "ObjRng", "C")
+        ColHid.Text = GenRegistry.RegGetValue("ZalvaVio", ObjKey, "ObjRng", "C")
         If SupExtEditor.DarkTheme(SupExtEditor.ActEdt) Then
             GenForms.SetDark(Me, AppSupport.AppUseBlu)
             NulCol = Color.FromArgb(160, 160, 160)
@@ -145,7 +145,7 @@ Public Class ObjPropGrid
                 For Lpl = 0 To LplCnt - 1
                     Row = SelCells(Lpl).RowIndex
                     Col = SelCells(Lpl).ColumnIndex
-                    Cell = WrkGrd(Col, Row).Value
+                    Cell = If(WrkGrd(Col, Row).Value Is Nothing, "", WrkGrd(Col, Row).Value.ToString)
                     ' Matches the whole cell value, ignoring case. Matching cells stay selected
                     ' and the rest are deselected.
                     If ValOne.Text.ToUpper.Equals(Cell.ToUpper) Then
@@ -435,6 +435,7 @@ Public Class ObjPropGrid
         ' Finds the handle by column name, so it works whatever the display order.
         Dim Hnd As String = WrkGrd(HndStr, WrkGrd.CurrentCell.RowIndex).Value
         Dim Oid As ObjectId = SupExtObjectId.ObjMix2Oid(Hnd)
+        Using Trans As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
         Dim Ent As Entity = Oid.GetObject(OpenMode.ForRead)
         Dim Bbx As Extents3d = Ent.GeometricExtents
 
@@ -448,6 +449,8 @@ Public Class ObjPropGrid
         Dim PmtRes As PromptResult = SupExtEditor.ActEdt.GetString(PmtOpt)
 
         Ent.Unhighlight()
+        Trans.Commit()
+        End Using
         SupExtEditor.FormShow(SupExtEditor.ActEdt, Me, False)
     End Sub
 End Class

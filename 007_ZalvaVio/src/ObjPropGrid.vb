@@ -100,7 +100,7 @@ Public Class ObjPropGrid
                 For Cel As Integer = 0 To CelCnt - 1
                     Dim Row As Integer = SelCel(Cel).RowIndex
                     Dim Col As Integer = SelCel(Cel).ColumnIndex
-                    Dim CelStr As String = CStr(WrkGrd.Item(Col, Row).Value)
+                    Dim CelStr As String = If(WrkGrd.Item(Col, Row).Value Is Nothing, "", WrkGrd.Item(Col, Row).Value.ToString)
                     If ValOne.Text.ToUpper.Equals(CelStr.ToUpper) Then
                         WrkGrd.Item(Col, Row).Selected = True
                         ' A row goes in once per matching cell, so the same key can appear more
@@ -211,7 +211,7 @@ Public Class ObjPropGrid
         If Not Debugger.IsAttached Then
             Text = "ZalvaVio " & Text
         End If
-        ColHid.Text = CStr(GenRegistry.RegGetValue("ZalvaVio", "Hover", "ObjRng", "C"))
+        ColHid.Text = CStr(GenRegistry.RegGetValue("ZalvaVio", ObjKey, "ObjRng", "C"))
 
         If DarkTheme(ActEdt) Then
             GenForms.SetDark(Me, AppUseBlu)
@@ -456,6 +456,7 @@ Public Class ObjPropGrid
     Private Sub TbrZom_Click(sender As Object, e As EventArgs) Handles TbrZom.Click
 
         If WrkGrd.CurrentCell IsNot Nothing Then        ' Not a Blank Row
+            Using Trn As Transaction = ActDbs.TransactionManager.StartTransaction
             ' The object is found through the column named by HndStr, not through column 0.
             Dim Ent As Entity = DirectCast(ObjMix2Oid(CStr(WrkGrd.Item(HndStr, WrkGrd.CurrentCell.RowIndex).Value)).GetObject(OpenMode.ForRead), Entity)
             With Ent.GeometricExtents
@@ -469,6 +470,8 @@ Public Class ObjPropGrid
                 Ent.Unhighlight()
                 FormShow(ActEdt, Me, False)
             End With
+            Trn.Commit()
+            End Using
         End If
 
     End Sub
