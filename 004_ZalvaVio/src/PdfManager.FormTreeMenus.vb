@@ -93,6 +93,7 @@ Partial Public Class PdfManager
             Dim FilNam As String = Path.GetTempPath() & "tesseract.zip"
             Dim OrgTim As DateTime
 
+            Try
             File.Delete(FilNam)
 
             OrgTim = Now
@@ -118,6 +119,9 @@ Partial Public Class PdfManager
                 WebLod.Enabled = False
                 ImgOcr.Enabled = True
             End If
+            Catch ex As System.Exception
+                MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Download OCR Support")
+            End Try
         End If
     End Sub
 
@@ -149,6 +153,7 @@ Partial Public Class PdfManager
                 Process.Enabled = True
             Catch ex As System.Exception
                 MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
+                PagLst.Items.Clear()
             Finally
                 ZomPer.Text = CInt(VueWin.Zoom)
             End Try
@@ -159,7 +164,7 @@ Partial Public Class PdfManager
             Me.Cursor = Cursors.Default
             DoEvents()
 
-            Process.Enabled = True
+            Process.Enabled = PagLst.Items.Count > 0
         End If
     End Sub
 

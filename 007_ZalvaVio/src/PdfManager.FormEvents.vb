@@ -142,6 +142,7 @@ Partial Public Class PdfManager
       Dim dlPth As String
       dlUrl = "http://downloads.example/patches/zalvavio/tesseract.zip"
       dlPth = IO.Path.GetTempPath & "tesseract.zip"
+      Try
       IO.File.Delete(dlPth)
       Dim strStp As String
       Dim dtmNow As Date
@@ -164,6 +165,9 @@ Partial Public Class PdfManager
         WebLod.Enabled = False
         ImgOcr.Enabled = True
       End If
+      Catch ex As Exception
+        MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Download OCR Support")
+      End Try
     End If
   End Sub
 
@@ -189,12 +193,13 @@ Partial Public Class PdfManager
         Process.Enabled = True
       Catch ex As Exception
         MsgBox(ex.ToString)
+        PagLst.Items.Clear()
       Finally
         ZomPer.Text = CInt(VueWin.Zoom)
       End Try
       VueWin.Cursor = Cursors.Default : DoEvents()
       Cursor = Cursors.Default : DoEvents()
-      Process.Enabled = True
+      Process.Enabled = PagLst.Items.Count > 0
     End If
   End Sub
 
