@@ -137,6 +137,7 @@ Partial Public Class PdfManager
                     Dim AccDir As String = ActNod.Tag
                     Dim AccFil As String = AccDir & "\" & AccNam & ".pdf"
                     Dim PdfInp As PDFFile.PDFFile = PDFFile.PDFFile.FromFile(AccFil)
+                    Try
                     For Each AccNod As TreeNode In ActNod.Nodes
                         If AccNod.ImageKey = "PagAdd" Then
                             ' The selection is consumed: every page taken is reset to PagStd, so a
@@ -149,7 +150,9 @@ Partial Public Class PdfManager
                             DoEvents()
                         End If
                     Next
+                    Finally
                     PdfInp.Dispose()
+                    End Try
                 End If
                 FilCnt += 1
                 ' Progress counts every document, including ones with no page nodes.
@@ -258,6 +261,7 @@ Partial Public Class PdfManager
         Dim AccDir As String = PdfNod.Tag
         Dim AccFil As String = AccDir & "\" & AccNam & ".pdf"
         Dim PdfInp As O2S.Components.PDFRender4NET.PDFFile = O2S.Components.PDFRender4NET.PDFFile.Open(AccFil)
+        Try
         PdfInp.SerialNumber = My.Resources.PdfNetSer
         For Each AccNod As TreeNode In PdfNod.Nodes
             If AccNod.ImageKey = "PagAdd" Then
@@ -276,7 +280,9 @@ Partial Public Class PdfManager
             FilCnt += 1
             ProBar.Value = FilCnt / PdfNod.Nodes.Count * 100
         Next
+        Finally
         If PdfInp IsNot Nothing Then PdfInp.Dispose()
+        End Try
         Cursor = Cursors.Default : DoEvents()
     End Sub
 

@@ -73,6 +73,7 @@ Partial Public Class PdfManager
                             ' Each file node keeps its folder in Tag and its name without the
                             ' extension in Name. The path is rebuilt from both.
                             Dim PdfSrc As O2S.Components.PDF4NET.PDFFile.PDFFile = O2S.Components.PDF4NET.PDFFile.PDFFile.FromFile(CStr(dir.Tag) & "\" & FilNam & ".pdf")
+                            Try
                             For Each PagNod As TreeNode In dir.Nodes
                                 ' The page icon key doubles as selection state: "PagAdd" marks a
                                 ' page chosen for processing, "PagCog" marks it while it is being
@@ -87,7 +88,9 @@ Partial Public Class PdfManager
                                     GenSystem.DoEvents()
                                 End If
                             Next
+                            Finally
                             PdfSrc.Dispose()
+                            End Try
                         End If
                         k += 1S : ProBar.Value = k / TopNod.Nodes.Count * 100
                     Next
@@ -199,6 +202,7 @@ Partial Public Class PdfManager
         Dim FilNam As String = PdfNod.Name
         Dim FilDir As String = PdfNod.Tag
         Dim PdfSrc As O2S.Components.PDFRender4NET.PDFFile = O2S.Components.PDFRender4NET.PDFFile.Open(FilDir & "\" & FilNam & ".pdf")
+        Try
         PdfSrc.SerialNumber = My.Resources.PdfNetSer
         For Each PagNod As TreeNode In PdfNod.Nodes
             If PagNod.ImageKey = "PagAdd" Then
@@ -215,7 +219,9 @@ Partial Public Class PdfManager
             End If
             k += 1S : ProBar.Value = k / PdfNod.Nodes.Count * 100
         Next
+        Finally
         If PdfSrc IsNot Nothing Then PdfSrc.Dispose()
+        End Try
         Cursor = Cursors.Default : GenSystem.DoEvents()
     End Sub
     Private Sub ExtractImg(ByVal PdfNod As TreeNode)
