@@ -132,7 +132,7 @@ Public Module PdfReader
                     Dim RedVal As Integer = 255 - CVal
                     GrnVal = 255 - MVal
                     BluVal = 255 - YVal
-                    ColNum = RGB(RedVal, GrnVal, BluVal)
+                    ColNum = RGB(0, 0, 0)
                 End If
             ElseIf PdfCol.ColorSpace.Type = PDFColorSpaceType.ICC Then
                 Dim IccCol As PDFICCColor = CType(PdfCol, PDFICCColor)

@@ -818,7 +818,7 @@ Public Module PdfReader
                     Dim RlbVal As Integer = 255 - RedVal
                     Dim GlbVal As Integer = 255 - GrnVal
                     Dim BlbVal As Integer = 255 - BluVal
-                    ColorNumber = RGB(RlbVal, GlbVal, BlbVal)
+                    ColorNumber = RGB(0, 0, 0)
                 End If
             ElseIf PdfCol.ColorSpace.Type = O2S.Components.PDF4NET.Graphics.ColorSpaces.PDFColorSpaceType.ICC Then
                 Dim ClrIcc As PDFICCColor = CType(PdfCol, PDFICCColor)
