@@ -171,7 +171,7 @@ Module SolCmdUtils
 
         ' The erase runs inside the same transaction. If anything throws before Commit, the
         ' sources stay as they were.
-        If DoDel Then SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, ObjIDLst)
+        If DoDel Then SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, SldLst)
 
         'commit transaction
         ActTrn.Commit()
@@ -304,11 +304,13 @@ Module SolCmdUtils
                       DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", sCmdNam, "EllRot", PrmRsd.Value)
 
                       'instantiate
-                      Dim majVctA = New Vector3d(PrmRsb.Value, PrmRsc.Value, 0)
-                      Dim Radius = PrmRsb.Value / PrmRsc.Value
+                      Dim nrmVct = ptNxt.GetVectorTo(ptEnd).GetNormal()
+                      Dim majVctA = nrmVct.GetPerpendicularVector().GetNormal().MultiplyBy(0.5 * Math.Max(PrmRsb.Value, PrmRsc.Value))
+                      If PrmRsc.Value > PrmRsb.Value Then majVctA = nrmVct.CrossProduct(majVctA)
+                      Dim Radius = Math.Min(PrmRsb.Value, PrmRsc.Value) / Math.Max(PrmRsb.Value, PrmRsc.Value)
 
                       'create
-                      Dim EllObj As New Ellipse(New Point3d, ptNxt.GetVectorTo(ptEnd), majVctA, Radius, 0, 2 * Math.PI)
+                      Dim EllObj As New Ellipse(New Point3d, nrmVct, majVctA, Radius, 0, 2 * Math.PI)
                       'modify
                       If Not PrmRsd.Value.Equals(0) Then EllObj.TransformBy(
                         Matrix3d.Rotation(DotNetSupp.GenDouble.ToRadians(PrmRsd.Value), EllObj.Normal, New Point3d))
@@ -357,8 +359,8 @@ Module SolCmdUtils
                       'create
                       Dim PlnObj As New Polyline(PrmRsb.Value)
                       ' The step is 360 divided by the side count. With 4 sides the angles are 0,
-                      ' 90, 180, 270 and 360, and the last lands on the first point.
-                      For Ang As Double = 0 To 360 Step fInc
+                      ' 90, 180 and 270; the loop stops short of 360, which would repeat the first point.
+                      For Ang As Double = 0 To 360 - fInc / 2 Step fInc
 
                         ' Every vertex is half the entered diameter from the origin, so that
                         ' diameter runs through opposite corners.
@@ -445,10 +447,10 @@ Module SolCmdUtils
 
               ' A failed sweep is reported and skipped, and the remaining paths are still
               ' processed and committed.
+              Dim XtdSol As New Solid3d
               Try
 
                 'extrude solid 
-                Dim XtdSol As New Solid3d
                 ' Each collection holds a single closed curve, so the first region is the profile.
                 ' Taper is 0.
                 XtdSol.ExtrudeAlongPath(CType(DboRgn(0), Region), Curv, 0)
@@ -459,12 +461,18 @@ Module SolCmdUtils
 
               Catch ex As Exception
 
+                If XtdSol.ObjectId.IsNull Then XtdSol.Dispose()
                 ' The id in the message tells the user which path failed.
                 SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Error Processing [" & SupExtObjectId.AsString(ObjIDB) & "]", True)
 
               End Try
 
             End Using 'DboRgn
+
+            'release the profile curves
+            For Each PrfObj As DBObject In DBOColn
+              PrfObj.Dispose()
+            Next
 
           Next
 
@@ -544,6 +552,7 @@ Module SolCmdUtils
       ActSpc.AppendEntity(NewSld)
       SupExtEditor.ActTrn.AddNewlyCreatedDBObject(NewSld, True)
       newId = NewSld.ObjectId
+      NewMsh.Dispose()
     Catch ex As Exception
 
       'fall to mesh (it had to be done that way...)
@@ -554,6 +563,8 @@ Module SolCmdUtils
       newId = NewMsh.ObjectId
 
     End Try
+
+    Return newId
 
   End Function
 

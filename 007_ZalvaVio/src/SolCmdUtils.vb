@@ -275,13 +275,14 @@ Module SolCmdUtils
                 ' Only the first region built from the profile is extruded. Disposing the
                 ' collection happens when the Using block ends.
                 Using dbsRgn As DBObjectCollection = Region.CreateFromCurves(dbsColl)
+                    Dim dbSol = New Teigha.DatabaseServices.Solid3d
                     Try
-                        Dim dbSol = New Teigha.DatabaseServices.Solid3d
                         ' A taper of 0 keeps the cross-section constant along the path.
                         dbSol.ExtrudeAlongPath(dbsRgn.Item(0), dbCrv, 0)
                         SupExtEditor.ActSpc.AppendEntity(dbSol)
                         SupExtEditor.ActTrn.AddNewlyCreatedDBObject(dbSol, True)
                     Catch ex As System.Exception
+                        If dbSol.ObjectId.IsNull Then dbSol.Dispose()
                         ' A failed path is reported by its id, and the loop goes on to the next
                         ' one.
                         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Error Processing " & "[" & SupExtObjectId.AsString(dbpId) & "]", True)
@@ -338,12 +339,12 @@ Module SolCmdUtils
             Dim tstSld As Teigha.DatabaseServices.Solid3d = subd.ConvertToSolid(False, True)
             bltRec.AppendEntity(tstSld)
             SupExtEditor.ActTrn.AddNewlyCreatedDBObject(tstSld, True)
-            Dim newObj = tstSld.ObjectId
+            retId = tstSld.ObjectId
             subd.Dispose()
         Catch ex As System.Exception
             bltRec.AppendEntity(subd)
             SupExtEditor.ActTrn.AddNewlyCreatedDBObject(subd, True)
-            Dim newObj = subd.ObjectId
+            retId = subd.ObjectId
         End Try
 
         Return retId
