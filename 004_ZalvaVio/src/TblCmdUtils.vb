@@ -77,6 +77,7 @@ Public Module TblCmdUtils
 
       ' Without the blank new-row entry, RowCount below counts only imported data.
       Dgv.AllowUserToAddRows = False
+      Dgv.BindingContext = New BindingContext()
       Dgv.ColumnHeadersVisible = False
 
       Select Case ImpOpt
@@ -93,10 +94,10 @@ Public Module TblCmdUtils
 
           Using Ofd As New OpenFileDialog
 
-            Ofd.Filter = "All Supported Formats|*.csv;*.rtf;*.txt|" & _
+            Ofd.Filter = "All Supported Formats|*.csv;*.dbf;*.xlsx|" & _
                          "Comma Separated Ascii (*.csv)|*.csv|" & _
-                         "dBase III Database Format (*.dbf)|*dbf|" & _
-                         "Extensible Markup Language (*.xml)|*.xml"
+                         "dBase III Database Format (*.dbf)|*.dbf|" & _
+                         "Excel Workbook (*.xlsx)|*.xlsx"
             Ofd.Title = "Open Document"
 
             If Ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -256,9 +257,9 @@ Public Module TblCmdUtils
       Dim R2 As Integer = Tbl2.Rows.Count
       Dim C2 As Integer = Tbl2.Columns.Count
 
-      ' Only tables with equal column counts are joined; otherwise nothing is committed and
-      ' Dispose in Finally aborts the transaction.
-      If C1.Equals(C2) Then
+      ' Only two different tables with equal column counts are joined; otherwise nothing is
+      ' committed and Dispose in Finally aborts the transaction.
+      If C1.Equals(C2) AndAlso Not TblId1.Equals(TblId2) Then
 
         ' Appends R2 rows after the last row, each as tall as that last row; with R1 = 5 and R2 =
         ' 3 the new rows are 5 to 7.

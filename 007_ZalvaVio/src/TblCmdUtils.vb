@@ -55,8 +55,8 @@ Public Module TblCmdUtils
                     FillFromExcel(DtGrd)
                 Case TblPrcFmt.File
                     Using OpenDt As New OpenFileDialog With {.Filter = "All Supported Formats|*.csv;" _
-                            + "*.rtf;*.txt|Comma Separated Ascii (*.csv)|*.csv|dBase III Database Format (" _
-                            + "*.dbf)|*dbf|Extensible Markup Language (*.xml)|*.xml", .Title = "Open Document"}
+                            + "*.dbf;*.xlsx|Comma Separated Ascii (*.csv)|*.csv|dBase III Database Format (" _
+                            + "*.dbf)|*.dbf|Excel Workbook (*.xlsx)|*.xlsx", .Title = "Open Document"}
                         If OpenDt.ShowDialog = DialogResult.OK Then
                             Select Case System.IO.Path.GetExtension(OpenDt.FileName).ToUpper
                                 Case ".CSV"
@@ -151,9 +151,9 @@ Public Module TblCmdUtils
                     Dim p2Table As Table = tr.GetObject(SecTable, OpenMode.ForWrite)
                     Dim p2Rows As Integer = p2Table.Rows.Count
                     Dim p2Cols As Integer = p2Table.Columns.Count
-                    ' Tables are joined only when their column counts match. Otherwise the
-                    ' transaction ends without Commit, so neither table changes.
-                    If p1Cols = p2Cols Then
+                    ' Two different tables are joined only when their column counts match.
+                    ' Otherwise the transaction ends without Commit, so neither table changes.
+                    If p1Cols = p2Cols AndAlso Not PriTable.Equals(SecTable) Then
                         ' Adds as many rows as the secondary table has, after the last primary
                         ' row, each as tall as that last row. RowHeight(p1Rows - 1) needs the
                         ' primary table to have at least one row.
