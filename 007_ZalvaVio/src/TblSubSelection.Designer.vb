@@ -473,7 +473,7 @@ Partial Class TblSubSelection
         Me.FacLyo.Controls.Add(Me.FacOpt, 1, 0)
         Me.FacLyo.Controls.Add(Me.Label3, 0, 1)
         Me.FacLyo.Controls.Add(Me.Label2, 0, 0)
-        Me.FacLyo.Controls.Add(Me.FacDec, 0, 2)
+        Me.FacLyo.Controls.Add(Me.FacDec, 1, 2)
         Me.FacLyo.Controls.Add(Me.Label1, 0, 2)
         Me.FacLyo.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FacLyo.Location = New System.Drawing.Point(3, 204)
