@@ -61,8 +61,8 @@ Partial Public Class XrefExtract
 												' even if it lies outside the shape.
 												If Inc AndAlso BndAct Then Inc = SupExtExtents3d.Overlaps(BndExt, Ent.GeometricExtents, True)
 												If Inc Then
-													If GenStrings.IsValid(ElvMin.Text) Then If BndExt.MinPoint.Z < GenStrings.ToDouble(ElvMin.Text) Then Inc = False
-													If GenStrings.IsValid(ElvMax.Text) Then If BndExt.MaxPoint.Z > GenStrings.ToDouble(ElvMax.Text) Then Inc = False
+													If GenStrings.IsValid(ElvMin.Text) Then If Ent.GeometricExtents.MinPoint.Z < GenStrings.ToDouble(ElvMin.Text) Then Inc = False
+													If GenStrings.IsValid(ElvMax.Text) Then If Ent.GeometricExtents.MaxPoint.Z > GenStrings.ToDouble(ElvMax.Text) Then Inc = False
 												End If
 												If Inc Then BkcObjs.Add(ObjId)
 											End If

@@ -68,12 +68,12 @@ Public Class XrefExtract
                                             End If
                                             If ObjFnd Then
                                                 If GenStrings.IsValid(ElvMin.Text) Then
-                                                    If BndExt.MinPoint.Z < GenStrings.ToDouble(ElvMin.Text) Then
+                                                    If Entity.GeometricExtents.MinPoint.Z < GenStrings.ToDouble(ElvMin.Text) Then
                                                         ObjFnd = False
                                                     End If
                                                 End If
                                                 If GenStrings.IsValid(ElvMax.Text) Then
-                                                    If BndExt.MaxPoint.Z > GenStrings.ToDouble(ElvMax.Text) Then
+                                                    If Entity.GeometricExtents.MaxPoint.Z > GenStrings.ToDouble(ElvMax.Text) Then
                                                         ObjFnd = False
                                                     End If
                                                 End If
