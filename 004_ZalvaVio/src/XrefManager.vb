@@ -249,7 +249,7 @@ Public Class XrefManager
                             ' whose IsValid is False, so only xref rows open a record.
                             Dim DwgBid As ObjectId = TrvNod.Tag
                             If DwgBid.IsValid Then
-                                Dim DwgTrn As Transaction = DatBas.TransactionManager.StartTransaction
+                                Dim DwgTrn As Transaction = DwgBid.Database.TransactionManager.StartTransaction
                                 Using DwgTrn
                                     Dim DwgBtr As BlockTableRecord = DwgBid.GetObject(OpenMode.ForRead)
                                     Using DwgBtr
@@ -353,9 +353,9 @@ Public Class XrefManager
                         Dim FndNde As TreeNode() = XrfTre.Nodes.Find(TopPth, True)
                         If FndNde.Length > 0 Then
                             FndNod = FndNde(0)
-                            ' The child count is read before the new child is added, so icon 3 is
-                            ' set only when a node gains a further child.
-                            If FndNod.Nodes.Count > 0 Then
+                            ' Any xref node that gains a child gets icon 3; drawing nodes keep
+                            ' their own icon.
+                            If FndNod.Level > 1 Then
                                 FndNod.ImageIndex = 3
                                 FndNod.SelectedImageIndex = 3
                             End If

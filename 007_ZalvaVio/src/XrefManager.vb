@@ -343,7 +343,7 @@ Public Class XrefManager
 
                             If BlkIde.IsValid Then
 
-                                Using DatBas.TransactionManager.StartTransaction
+                                Using BlkIde.Database.TransactionManager.StartTransaction
 
                                     Using BlkRec As BlockTableRecord = BlkIde.GetObject(OpenMode.ForRead)
 
@@ -483,7 +483,7 @@ Public Class XrefManager
 
                             NodPar = PatNod(0)
 
-                            If NodPar.Nodes.Count > 0 Then
+                            If NodPar.Level > 1 Then
 
                                 NodPar.ImageIndex = 3
                                 NodPar.SelectedImageIndex = 3
