@@ -177,7 +177,7 @@ Public Module ObjCmdUtils
                     Case "Ellipse"
                         Dim Elps As Ellipse = CType(Entity, Ellipse)
                         Elps.Center = SupExtPoint3d.ScaleBy(Elps.Center, PtrPtr.Value, SclFct)
-                        Elps.RadiusRatio = Elps.RadiusRatio * SupExtScale3d.Average2d(SclFct)
+                        Elps.TransformBy(Matrix3d.Scaling(SupExtScale3d.Average2d(SclFct), Elps.Center))
                     Case "Face"
                         Dim Face As Face = CType(Entity, Face)
                         ' A face always has four corners, indices 0 to 3, and each corner is
@@ -250,9 +250,9 @@ Public Module ObjCmdUtils
                             ' dropped here. Height is handled through Elevation below.
                             PLine.SetPointAt(I, SupExtPoint3d.To2D(NewPoint))
                         Next I
-                        ' Elevation is scaled by the Z factor alone, measured from Z=0 and not
-                        ' from the base point: an elevation of 10 with a Z factor of 2 becomes 20.
-                        PLine.Elevation *= PdrSclZ.Value
+                        ' Elevation is scaled by the Z factor, measured from the Z of the base
+                        ' point: an elevation of 10 with a Z factor of 2 and base Z of 0 becomes 20.
+                        PLine.Elevation = PtrPtr.Value.Z + (PLine.Elevation - PtrPtr.Value.Z) * PdrSclZ.Value
                     Case "Polyline2d"
                         Dim PLine As Polyline2d = CType(Entity, Polyline2d)
                         For Each ObjId As ObjectId In PLine
@@ -262,7 +262,7 @@ Public Module ObjCmdUtils
                             Dim PLineEnt As Vertex2d = CType(Transact.GetObject(ObjId, OpenMode.ForWrite), Vertex2d)
                             PLineEnt.Position = SupExtPoint3d.ScaleBy(PLineEnt.Position, PtrPtr.Value, SclFct)
                         Next
-                        PLine.Elevation *= PdrSclZ.Value
+                        PLine.Elevation = PtrPtr.Value.Z + (PLine.Elevation - PtrPtr.Value.Z) * PdrSclZ.Value
                     Case "Polyline3d"
                         Dim PLine As Polyline3d = CType(Entity, Polyline3d)
                         For Each ObjId As ObjectId In PLine

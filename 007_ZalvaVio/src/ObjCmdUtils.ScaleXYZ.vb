@@ -177,10 +177,8 @@ Partial Public Module ObjCmdUtils
                             ' instead.
                             KPolyline.SetPointAt(IV, SupExtPoint3d.To2D(VertPoint))
                         Next
-                        ' Elevation is scaled about zero, not about the base point's Z. For
-                        ' example, elevation 10 with a Z factor of 2 becomes 20, whatever base
-                        ' point was picked.
-                        KPolyline.Elevation *= NdElev.Value
+                        ' Elevation is scaled about the base point's Z, as every other point is.
+                        KPolyline.Elevation = InsertionPickPoint.Value.Z + (KPolyline.Elevation - InsertionPickPoint.Value.Z) * NdElev.Value
                     Case "Polyline2d"
                         Dim KPolyline2d As Polyline2d = CType(Ent, Polyline2d)
                         ' Vertices are separate database objects and must each be opened for write
@@ -189,8 +187,8 @@ Partial Public Module ObjCmdUtils
                             Dim KVertex As Vertex2d = CType(Trans.GetObject(ObjV, OpenMode.ForWrite), Vertex2d)
                             KVertex.Position = SupExtPoint3d.ScaleBy(KVertex.Position, InsertionPickPoint.Value, ScalXYZ)
                         Next
-                        ' This scales elevation about zero, like the lightweight polyline above.
-                        KPolyline2d.Elevation *= NdElev.Value
+                        ' This scales elevation about the base point's Z, like the lightweight polyline above.
+                        KPolyline2d.Elevation = InsertionPickPoint.Value.Z + (KPolyline2d.Elevation - InsertionPickPoint.Value.Z) * NdElev.Value
                     Case "Polyline3d"
                         Dim KPolyline3d As Polyline3d = CType(Ent, Polyline3d)
                         ' There is no elevation here; Z changes only through each vertex position.
