@@ -99,7 +99,7 @@ Partial Public Module FldCmdUtils
                     ' switch, so the result is text, not a number.
                     Fields += FldHed01 & AsString(ObjectIDs.Item(IdxObj)) & FldHed02 : Fields += IIf(IdxObj < ObjectIDs.Count - 1, Separator, "")
                 Next IdxObj
-                GenRegistry.RegPutValue("ZalvaVio", ThisSub, "PriOpt", MthOpt.StringResult)
+                GenRegistry.RegPutValue("ZalvaVio", ThisSub, "MidOpt", Separator)
         End Select
 
         ' Nothing is created or edited unless a field code was built.
@@ -199,7 +199,7 @@ Partial Public Module FldCmdUtils
                 ' converted.
                 Dim EdtObj As Entity = Transact.GetObject(ObjectId, OpenMode.ForWrite, False, True)
                 Select Case EdtObj.GetType.Name
-                    Case "BlockReference"
+                    Case "BlockReference", "MInsertBlock"
                         Dim ElbInsert As BlockReference = EdtObj
                         Dim AttCollect As AttributeCollection = ElbInsert.AttributeCollection
                         For Each AttribId As ObjectId In AttCollect
