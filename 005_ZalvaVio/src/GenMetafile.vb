@@ -40,6 +40,7 @@ Public Module GenMetafile
             ' FIELDDISPLAY 0 drops the field background shading and PICKSTYLE 0 stops group
             ' selection, so only the listed objects are exported as drawn. Both values are
             ' restored afterwards.
+            Try
             Core.Application.SetSystemVariable("FIELDDISPLAY", 0)
             Core.Application.SetSystemVariable("PICKSTYLE", 0)
 
@@ -71,12 +72,14 @@ Public Module GenMetafile
             ' Two escapes cancel any pending prompt and clear the selection.
             SendCommand(ActEdt, ChrW(27) & ChrW(27), False, True, True)
 
+            Finally
             Core.Application.SetSystemVariable("FIELDDISPLAY", FldDsp)
             Core.Application.SetSystemVariable("PICKSTYLE", FilDsp)
 
             ' The view is only restored when it was changed, but it is disposed either way.
             If ZomObj Then Edt.SetCurrentView(ViwOld)
             ViwOld.Dispose()
+            End Try
 
             Return File.Exists(WmfFil)
 
@@ -223,9 +226,13 @@ Public Module GenMetafile
 
     Private Function WmfExtract(FilNam As String) As List(Of String)
         WmfLst.Clear()
-        ' Module state survives between calls, so the list and extents are reset on every
-        ' extraction.
+        ' Module state survives between calls, so the list, extents, font, colour and position
+        ' are reset on every extraction.
         WmfExt = New Extents3d
+        If WmfFnt IsNot Nothing Then WmfFnt.Dispose()
+        WmfFnt = Nothing
+        WmfCol = Nothing
+        WmfPos = Nothing
 
         ' Files of 128 bytes or less are not enumerated and yield only the header.
         If IO.File.Exists(FilNam) AndAlso FileLen(FilNam) > 128 Then
@@ -313,7 +320,8 @@ Public Module GenMetafile
                     ffs = FontStyle.Bold
                     If WeB Then ffs = FontStyle.Bold Or FontStyle.Italic
                 End If
-                WmfFnt = New Font(FNam, Eat, ffs)
+                If WmfFnt IsNot Nothing Then WmfFnt.Dispose()
+                WmfFnt = New Font(FNam, If(Eat = 0, SystemFonts.DefaultFont.Size, Eat), ffs)
             Case Imaging.EmfPlusRecordType.WmfCreatePenIndirect
                 ' Pen width is the x of the width point at offset 2, less one. For example, width
                 ' 3 gives 2.

@@ -34,8 +34,9 @@ Public Module GenMetafile
       Dim FldDis As Integer = Application.GetSystemVariable("FIELDDISPLAY")
       Dim PckSty As Integer = Application.GetSystemVariable("PICKSTYLE")
       Dim Trans As Transaction = ActDbs.TransactionManager.TopTransaction
-      ' Both variables are saved above and restored after the export. PICKSTYLE 0 keeps groups
-      ' from widening the implied selection.
+      ' Both variables are saved above and restored after the export, even when it fails.
+      ' PICKSTYLE 0 keeps groups from widening the implied selection.
+      Try
       Application.SetSystemVariable("FIELDDISPLAY", 0)
       Application.SetSystemVariable("PICKSTYLE", 0)
       If ZomObj Then
@@ -59,11 +60,13 @@ Public Module GenMetafile
       SelSet = Nothing
       ' The two Escape characters clear the selection left by the export.
       SendCommand(ActEdt, Chr(27) & Chr(27), False, True, True)
+      Finally
       Application.SetSystemVariable("FIELDDISPLAY", FldDis)
       Application.SetSystemVariable("PICKSTYLE", PckSty)
       ' The saved view is restored only when it was changed by zooming.
       If ZomObj Then Edt.SetCurrentView(CurVew)
       CurVew.Dispose()
+      End Try
       Return IO.File.Exists(WmfFil)
    End Function
    Public Function ImportWMF(BlkDef As BlockTableRecord,
@@ -179,10 +182,14 @@ Public Module GenMetafile
       Return Oid
    End Function
    Private Function WmfExtract(FilNam As String) As List(Of String)
-      ' Only the list and extents are reset. Pen, font, colour and alignment carry over from any
-      ' earlier call.
+      ' The list, extents, font, colour and position are reset. Pen and alignment carry over from
+      ' any earlier call.
       WmfLst.Clear()
       WmfExt = New Extents3d
+      If WmfFnt IsNot Nothing Then WmfFnt.Dispose()
+      WmfFnt = Nothing
+      WmfCol = 0
+      WmfPos = Nothing
       ' Files of 128 bytes or less are not enumerated. The result is then just the header line.
       If IO.File.Exists(FilNam) AndAlso FileLen(FilNam) > 128 Then
          Using Mtf As New Imaging.Metafile(FilNam)
@@ -243,7 +250,8 @@ Public Module GenMetafile
                WmfSty = FontStyle.Bold
                If WmfItc Then WmfSty = WmfSty Or FontStyle.Italic
             End If
-            WmfFnt = New Drawing.Font(WmfNam, WmfHgt, WmfSty)
+            If WmfFnt IsNot Nothing Then WmfFnt.Dispose()
+            WmfFnt = New Drawing.Font(WmfNam, If(WmfHgt = 0, SystemFonts.DefaultFont.Size, WmfHgt), WmfSty)
          Case System.Drawing.Imaging.EmfPlusRecordType.WmfCreatePenIndirect
             ' This is the low byte of the pen width minus one, so a width of 1 gives 0.
             WmfWid = Bts(2) - 1
