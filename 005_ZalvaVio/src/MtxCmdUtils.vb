@@ -497,7 +497,7 @@ Public Module MtxCmdUtils
 
                         ' Let's create a commandline text editor
                         Dim ed As TextEditor = TextEditor.CreateTextEditor(
-                                                DirectCast(objId.GetObject(OpenMode.ForRead), MText))
+                                                DirectCast(objId.GetObject(OpenMode.ForWrite, False, True), MText))
 
                         If ed IsNot Nothing Then
                             ' SelectAll makes the change cover the whole text rather than one run.
@@ -543,7 +543,7 @@ Public Module MtxCmdUtils
 
                         ' Let's create a commandline text editor
                         Dim ed As TextEditor = TextEditor.CreateTextEditor(
-                                                DirectCast(objId.GetObject(OpenMode.ForRead), MText))
+                                                DirectCast(objId.GetObject(OpenMode.ForWrite, False, True), MText))
 
                         If ed IsNot Nothing Then
                             ed.SelectAll()
@@ -609,7 +609,7 @@ Public Module MtxCmdUtils
 
                         ' Let's create a commandline text editor
                         Dim ed As TextEditor = TextEditor.CreateTextEditor(
-                                                DirectCast(objId.GetObject(OpenMode.ForRead), MText))
+                                                DirectCast(objId.GetObject(OpenMode.ForWrite, False, True), MText))
 
                         If ed IsNot Nothing Then
                             ed.SelectAll()
@@ -694,6 +694,8 @@ Public Module MtxCmdUtils
 
         Dim tvl As New List(Of TypedValue)()
         tvl.Add(New TypedValue(CInt(DxfCode.Start), "MText")) ' Text'MText vice MLINE,LINE,LWPOLYLINE,ARC,CIRCLE
+        opts.SetRejectMessage("" & vbLf & "DS> Object must be MText.")
+        opts.AddAllowedClass(GetType(MText), True)
 
         Dim ent As PromptEntityResult = SupExtEditor.ActEdt.GetEntity(opts)
 
