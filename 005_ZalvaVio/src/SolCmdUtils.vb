@@ -113,6 +113,7 @@ Public Sub ExtrudePath()
                 Using tr As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
 
                     For Each Id As ObjectId In psrPth.Value.GetObjectIds
+                        Crvs.Clear()
 
                         Dim ObjSrc As Curve = Id.GetObject(OpenMode.ForRead)
                         ' For a polyline, parameter 0 is the first vertex and parameter 1 the
@@ -172,11 +173,12 @@ Public Sub ExtrudePath()
                                 DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", RegKey, "EllRot", pdrEllRot.Value)
 
                                 '//Create Ellipse
-                                Dim VecMjr As New Vector3d(pdrEllWid.Value, pdrEllHgt.Value, 0.0)
-                                ' The radius ratio is width over height, so width 2 and height 4
-                                ' give 0.5.
-                                Dim EllRat As Double = pdrEllWid.Value / pdrEllHgt.Value
-                                Dim Shp As New Ellipse(New Point3d(0.0, 0.0, 0.0), pt1.GetVectorTo(pt2), VecMjr, EllRat, 0.0, (2 * Math.PI))
+                                Dim VecWid As Vector3d = pt1.GetVectorTo(pt2).GetPerpendicularVector().GetNormal()
+                                Dim VecMjr As Vector3d = If(pdrEllWid.Value >= pdrEllHgt.Value, VecWid.MultiplyBy(pdrEllWid.Value * 0.5), pt1.GetVectorTo(pt2).GetNormal().CrossProduct(VecWid).MultiplyBy(pdrEllHgt.Value * 0.5))
+                                ' The radius ratio is the smaller size over the larger, so width 2
+                                ' and height 4 give 0.5.
+                                Dim EllRat As Double = Math.Min(pdrEllWid.Value, pdrEllHgt.Value) / Math.Max(pdrEllWid.Value, pdrEllHgt.Value)
+                                Dim Shp As New Ellipse(New Point3d(0.0, 0.0, 0.0), pt1.GetVectorTo(pt2).GetNormal(), VecMjr, EllRat, 0.0, (2 * Math.PI))
                                 ' The angle is entered in degrees, and the rotation is about the
                                 ' profile normal through the origin. It is skipped when exactly
                                 ' zero.
@@ -219,7 +221,7 @@ Public Sub ExtrudePath()
                                 '//Make base circle.
                                 Dim PolArcBse As New Polyline(pirPolSid.Value)
 
-                                For CurDeg As Double = 0 To 360 Step vDeg
+                                For CurDeg As Double = 0 To 360 - (vDeg * 0.5) Step vDeg
                                     Dim CurVrxPolar As Point3d = SupExtPoint3d.PointPolar(New Point3d(0.0, 0.0, 0.0), CurDeg, (pdrPolDia.Value * 0.5))
                                     PolArcBse.AddVertexAt(VtxIdx, SupExtPoint3d.To2D(CurVrxPolar), 0.0, 0.0, 0.0)
                                     VtxIdx += 1
@@ -398,6 +400,7 @@ Public Sub ExtrudePath()
             SupExtEditor.ActTrn.AddNewlyCreatedDBObject(Sol, True)
 
             NewId = Sol.ObjectId
+            SubDMesh.Dispose()
 
         Catch Ex As Exception
             ' The mesh is kept as the result so the hull is not lost when it cannot be closed into
