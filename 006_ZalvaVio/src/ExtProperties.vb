@@ -228,6 +228,7 @@ Public Module ExtProperties
         ' Reselects only objects with at least one change. With none, the selection is not
         ' touched.
         If OidLst.Count > 0 Then SupExtEditor.SetSelection(SupExtEditor.ActEdt(), OidLst)
+        Prpt = ChgCnt > 0
         Return Prpt
     End Function
     Private Function PropertyDetails(OidVal As ObjectId) As Dictionary(Of String, Object)
