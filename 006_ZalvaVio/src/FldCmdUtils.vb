@@ -190,7 +190,7 @@ Public Module FldCmdUtils
                     Fld = Fld & IIf(I < Oil.Count - 1, MidTxt, "")
                 Next
 
-                DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", RegPriVar, "PriOpt", Res.StringResult)
+                DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", RegPriVar, "MidOpt", MidTxt)
 
 #End Region
 
