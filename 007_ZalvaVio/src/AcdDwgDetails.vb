@@ -14,7 +14,9 @@ Public Class AcdDwgDetails
       ' Copy into a bitmap the form owns, so the source can be disposed at once while the preview
       ' keeps its pixels.
       BmpImg = New Bitmap(DwgBmp.Width, DwgBmp.Height)
-      Graphics.FromImage(BmpImg).DrawImage(DwgBmp, 0, 0)
+      Using BmpGrp As Graphics = Graphics.FromImage(BmpImg)
+        BmpGrp.DrawImage(DwgBmp, 0, 0)
+      End Using
       DwgBmp.Dispose()
       PreImg.Image = BmpImg
     Else
@@ -48,7 +50,7 @@ Public Class AcdDwgDetails
 
       If DwgPrp.Custom.Length > 0 Then
         For IdxCtr = 0 To DwgPrp.Custom.Length - 1
-          PrpDat = DwgPrp.Custom(IdxCtr).Split("=")
+          PrpDat = DwgPrp.Custom(IdxCtr).Split(New Char() {"="c}, 2)
           PrcGrd.Rows.Add(PrpDat(0), PrpDat(1))
         Next
       End If
