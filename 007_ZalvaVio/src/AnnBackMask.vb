@@ -123,6 +123,7 @@ Public Class AnnBackMask
                             Dim Leader_Ent As MLeader = CType(MyEnt, MLeader)
                             With Leader_Ent
                                 Dim myTemp As MText = Leader_Ent.MText
+                                If myTemp IsNot Nothing Then
                                 If BakMsk.Checked = True Then
                                     myTemp.BackgroundFill = True
                                     myTemp.BackgroundFillColor = NewCol
@@ -133,6 +134,7 @@ Public Class AnnBackMask
                                 End If
                                 ' The edited MText is assigned back to the leader.
                                 Leader_Ent.MText = myTemp
+                                End If
                             End With
                         End If
                         ProgressBump(ActEdt)
@@ -305,10 +307,10 @@ Public Class AnnBackMask
 
     Private Sub UseBak_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UseBak.CheckedChanged
         If Not IsInit Then
-            BakCol.Enabled = Not UseBak.Checked
-            BakSwt.Enabled = Not UseBak.Checked
-            BakSel.Enabled = Not UseBak.Checked
-            BakSwt.BackColor = CType(IIf(UseBak.Checked = False, BakSwt.Tag, Me.BackColor), System.Drawing.Color)
+            BakCol.Enabled = BakMsk.Checked AndAlso Not UseBak.Checked
+            BakSwt.Enabled = BakMsk.Checked AndAlso Not UseBak.Checked
+            BakSel.Enabled = BakMsk.Checked AndAlso Not UseBak.Checked
+            BakSwt.BackColor = CType(IIf(BakMsk.Checked AndAlso UseBak.Checked = False, BakSwt.Tag, Me.BackColor), System.Drawing.Color)
         End If
     End Sub
 
