@@ -395,8 +395,8 @@ Public Module AnnCmdUtils
                 Dim strTxt As String = stg.ToString(0, stg.Length - 2)
                 My.Computer.Clipboard.SetText(strTxt)
             End If
-            ' This figure is textList.Count, which holds two entries per copied object.
-            EchoString(ActEdt, "DS> (" & textList.Count.ToString & ") Annotation Objects Copied to Clipboard", True)
+            ' textList holds two entries per copied object, so the figure is half its count.
+            EchoString(ActEdt, "DS> (" & (textList.Count \ 2).ToString & ") Annotation Objects Copied to Clipboard", True)
         End If
     End Sub
 
@@ -406,6 +406,7 @@ Public Module AnnCmdUtils
             ' Every LF is removed and the text is split on CR. CRLF and CR breaks therefore both
             ' separate lines, while LF-only text collapses into one line.
             Dim tmpStr As String = My.Computer.Clipboard.GetText.Replace(vbLf, "")
+            If tmpStr.EndsWith(vbCr) Then tmpStr = tmpStr.Substring(0, tmpStr.Length - 1)
             Dim textList As New List(Of String)(tmpStr.Split(New Char() {vbCr}))
             Dim intHand As Integer = 0
             Dim valStr As String = ""
@@ -463,9 +464,9 @@ Public Module AnnCmdUtils
                             Dim numRows As Integer = tblObj.Rows.Count
                             Dim numCols As Integer = tblObj.Columns.Count
                             ' Row and column counts come from the table, not the text. The pasted
-                            ' text must hold at least that many CR-separated rows, each with that
+                            ' text must hold at least that many CRLF-separated rows, each with that
                             ' many "|"-separated cells, or indexing throws.
-                            Dim tblrows As New List(Of String)(objText.Split(New Char() {vbCr}))
+                            Dim tblrows As New List(Of String)(objText.Split(New String() {vbCrLf}, StringSplitOptions.None))
                             For row As Integer = 0 To numRows - 1
                                 Dim tblrow As String = tblrows(row).Replace(" | ", "|")
                                 Dim tblcols As New List(Of String)(tblrow.Split(New Char() {"|"c}))
@@ -481,6 +482,7 @@ Public Module AnnCmdUtils
                             Else
                                 Using mtxObj As MText = CallByName(objEnt, "MText", CallType.Get)
                                     mtxObj.Contents = objText
+                                    CallByName(objEnt, "MText", CallType.Set, mtxObj)
                                 End Using
                             End If
                         End If
@@ -569,6 +571,8 @@ Public Module AnnCmdUtils
                             dupObj.Erase()
                             doneIncr = True
                         End If
+                    Else
+                        doneIncr = True
                     End If
                     MyTrans.Commit()
                 End Using
@@ -600,7 +604,9 @@ Public Module AnnCmdUtils
                         Dim strList As New List(Of String)(strOrig.Split(New Char() {" "c}))
                         For i = 0 To strList.Count - 1
                             Dim strItem As String = strList(i)
-                            If IsNumeric(strItem) Then
+                            If IsNumeric(strItem) OrElse
+                                (selItems.Value = 4 AndAlso IsDistance(strItem, Bricscad.Runtime.DistanceUnitFormat.Fractional)) OrElse
+                                (selItems.Value > 4 AndAlso IsDistance(strItem, Bricscad.Runtime.DistanceUnitFormat.Architectural)) Then
                                 Dim strConv As String = strItem
                                 Select Case selItems.Value
                                     Case 1 'Decimal to Fractional
@@ -864,14 +870,18 @@ Public Module AnnCmdUtils
                                         attRef.TransformBy(Matrix3d.Rotation(prdResult.Value, New Vector3d(0, 0, 1), attRef.Position))
                                     Next
                                 End If
-                            Case "AcDbDimension"
+                            Case "AcDbDimension", "AcDbRotatedDimension", "AcDbAlignedDimension", "AcDb2LineAngularDimension",
+                                 "AcDb3PointAngularDimension", "AcDbArcDimension", "AcDbDiametricDimension", "AcDbRadialDimension",
+                                 "AcDbRadialDimensionLarge", "AcDbOrdinateDimension"
                                 Dim curDim As Dimension = objId.GetObject(OpenMode.ForWrite)
                                 Dim curMTx As MText = SupExtDimension.Mtext(curDim)
                                 curMTx.TransformBy(Matrix3d.Rotation(prdResult.Value, New Vector3d(0, 0, 1), curMTx.Location))
-                            Case "AcDbMleader"
+                                curDim.TextRotation = curMTx.Rotation
+                            Case "AcDbMLeader"
                                 Dim curLdr As MLeader = objId.GetObject(OpenMode.ForWrite)
                                 Dim curMTx As MText = curLdr.MText
                                 curMTx.TransformBy(Matrix3d.Rotation(prdResult.Value, New Vector3d(0, 0, 1), curMTx.Location))
+                                curLdr.MText = curMTx
                             Case "AcDbMText"
                                 Dim curMTx As MText = objId.GetObject(OpenMode.ForWrite)
                                 curMTx.TransformBy(Matrix3d.Rotation(prdResult.Value, New Vector3d(0, 0, 1), curMTx.Location))
@@ -971,10 +981,10 @@ Public Module AnnCmdUtils
                             dimMtx = objObj
                         End If
                         dimMtx.UpgradeOpen()
-                        ' The defined box is set to the measured extents of the text, so it fits
-                        ' the content.
-                        dimMtx.Width = dimMtx.ActualWidth
-                        dimMtx.Height = dimMtx.ActualHeight
+                        ' The defined box is set to the measured extents of the text times the
+                        ' scale factor, so it fits the content.
+                        dimMtx.Width = dimMtx.ActualWidth * prdResult.Value
+                        dimMtx.Height = dimMtx.ActualHeight * prdResult.Value
                     Next
                     myTrans.Commit()
                 End Using
@@ -1123,6 +1133,14 @@ Public Module AnnCmdUtils
         Dim peo As New Bricscad.EditorInput.PromptEntityOptions(vbLf & "DS> Pick Annotation to Edit:")
         Dim filtList As New List(Of TypedValue)
         filtList.Add(New TypedValue(DxfCode.Start, "ATTDEF,DIMENSION,INSERT,LEADER,MULTILEADER,MTEXT,TEXT,TOLERANCE"))
+        peo.SetRejectMessage(vbLf & "Select only supported annotation objects !!!")
+        peo.AddAllowedClass(GetType(DBText), False)
+        peo.AddAllowedClass(GetType(Dimension), False)
+        peo.AddAllowedClass(GetType(BlockReference), True)
+        peo.AddAllowedClass(GetType(Leader), True)
+        peo.AddAllowedClass(GetType(MLeader), True)
+        peo.AddAllowedClass(GetType(MText), True)
+        peo.AddAllowedClass(GetType(FeatureControlFrame), True)
         Dim per As Bricscad.EditorInput.PromptEntityResult = ActEdt.GetEntity(peo)
         If per.Status = Bricscad.EditorInput.PromptStatus.OK Then
             Using AppTrans As Transaction = ActDbs.TransactionManager.StartTransaction
@@ -1259,6 +1277,16 @@ Public Module AnnCmdUtils
             End If
         End If
         Return selectList
+    End Function
+
+    Private Function IsDistance(strItem As String, unitFmt As Bricscad.Runtime.DistanceUnitFormat) As Boolean
+        If strItem.IndexOfAny("0123456789".ToCharArray) < 0 Then Return False
+        Try
+            Bricscad.Runtime.Converter.StringToDistance(strItem, unitFmt)
+            Return True
+        Catch ex As System.Exception
+            Return False
+        End Try
     End Function
 
 End Module
