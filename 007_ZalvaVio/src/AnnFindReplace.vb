@@ -46,8 +46,8 @@ Public Class AnnFindReplace
                 ' The grid's last row is the empty new-entry row, so it stops at RowCount - 2. A
                 ' grid with only that row gives an empty pattern list.
                 For Row As Integer = 0 To MulGrd.RowCount - 2
-                    FnRStr.PatStr = CStr(MulGrd.Item(0, Row).Value)
-                    FnRStr.RepStr = CStr(MulGrd.Item(1, Row).Value)
+                    FnRStr.PatStr = If(CStr(MulGrd.Item(0, Row).Value), "")
+                    FnRStr.RepStr = If(CStr(MulGrd.Item(1, Row).Value), "")
                     FnRCol.Add(FnRStr)
                 Next
             End If
@@ -129,6 +129,7 @@ Public Class AnnFindReplace
                         ElseIf TypeOf DBObjTst Is MLeader Then
                             Dim MLdr As MLeader = DBObjTst
                             Dim MTx As MText = MLdr.MText
+                            If MTx IsNot Nothing Then
 
                             Dim OldStr As String = MTx.Contents
                             For Each FnRStr In FnRCol
@@ -139,6 +140,7 @@ Public Class AnnFindReplace
                             ' The extents come from the edited MText before it is assigned back to
                             ' the leader.
                             MLdr.MText = MTx
+                            End If
 
                             '=================================================
                         End If
@@ -374,9 +376,9 @@ Public Class AnnFindReplace
 
     Private Sub TesRep_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TesRep.Click
         Try
-            ' The test always ignores case, whatever Ignore Case shows. It uses only the Single
+            ' The test follows the Ignore Case setting. It uses only the Single
             ' tab fields.
-            TesRes.Text = Regex.Replace(TesSrc.Text, SngPat.Text, SngRep.Text, RegexOptions.IgnoreCase)
+            TesRes.Text = Regex.Replace(TesSrc.Text, SngPat.Text, SngRep.Text, If(IgnCas.Checked, RegexOptions.IgnoreCase, RegexOptions.None))
         Catch ex As Exception
             ' A pattern that fails to parse shows this text instead of raising.
             TesRes.Text = "*** Error Parsing Replace ***"
