@@ -23,7 +23,7 @@ Public Class AnnGenNotes
             ' to get past the check above.
             If RtfGrd.SelectedRows.Count > 1 Then
                 Dim LinNum As Integer = 1
-                Dim MrgBox As New RichTextBox
+                Using MrgBox As New RichTextBox
                 ' Files are appended in the order of the SelectedRows collection, and the number
                 ' counts up once per row.
                 For Each CurRow As DataGridViewRow In RtfGrd.SelectedRows
@@ -49,6 +49,7 @@ Public Class AnnGenNotes
                     LinNum += 1
                 Next
                 TxtStr = IIf(UseSty.Checked, MrgBox.Rtf, MrgBox.Text)
+                End Using
             End If
 
             ' The dialog is hidden so points can be picked in the drawing. It is shown again after
@@ -287,6 +288,7 @@ Public Class AnnGenNotes
     Private Sub RtbChangeStyle(ByVal fs As FontStyle)
         ' Xor flips only the given style. For example, Bold|Italic Xor Bold gives Italic and keeps
         ' the rest.
+        If RtfBox.SelectionFont Is Nothing Then Exit Sub
         RtfBox.SelectionFont = New Font(RtfBox.SelectionFont.Name, RtfBox.SelectionFont.Size, RtfBox.SelectionFont.Style Xor fs)
     End Sub
 
