@@ -33,7 +33,7 @@ Public Class AnnIncrFill
             ' A non-numeric start is placed between prefix and suffix as typed, without
             ' formatting.
             If IsNumeric(lcTxt) Then
-                lcLab = PreTxt.Text & Val(lcTxt).ToString(lcFmt) & SufTxt.Text
+                lcLab = PreTxt.Text & CDbl(lcTxt).ToString(lcFmt) & SufTxt.Text
             Else
                 lcLab = PreTxt.Text & lcTxt & SufTxt.Text
             End If
@@ -60,7 +60,7 @@ Public Class AnnIncrFill
                 ' matches, so the label never advances.
                 If lnNum = ToInteger(RepTxt.Text) Then
                     ' The sum is stored back as text. For example, 1 + 0.5 becomes "1.5".
-                    lcTxt = CDbl(lcTxt) + ToSingle(IncTxt.Text)
+                    If IsNumeric(lcTxt) Then lcTxt = CDbl(lcTxt) + ToSingle(IncTxt.Text)
                     lnNum = 0
                 End If
 
