@@ -43,9 +43,9 @@ Public Class AnnKeyNotes
     '
 Private Sub BlkLst_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BlkLst.SelectedIndexChanged
     '
-    If CmdOpt.Text.Contains("Block") Then
+    If CmdOpt.Text.Contains("Block") = False Then
         '
-        CmdOpt.Text = "Mtext"
+        CmdOpt.Text = "Block"
         '
 
     End If
@@ -434,7 +434,7 @@ Private Sub DatImp_Click(ByVal sender As System.Object, ByVal e As System.EventA
                                         '
                                     End If
                                     '
-                                Else
+                                ElseIf CurRow IsNot Nothing Then
                                     '
                                     Dim DesStr As Object = CurRow("DESCRIPTION")
                                     ' Plain lines extend the description of the last code, joined
@@ -498,7 +498,7 @@ Private Sub DatGrp_SelectedIndexChanged(ByVal sender As System.Object, ByVal e A
             '
             For I = 0 To DatGrd.RowCount - 1
                 '
-                DatGrd.Rows(I).Visible = IIf(DatGrp.Text = DatGrd("GROUP", I).Value, True, False)
+                DatGrd.Rows(I).Visible = IIf(DatGrp.Text = System.Convert.ToString(DatGrd("GROUP", I).Value), True, False)
                 '
             Next
             '
@@ -720,6 +720,7 @@ Private Sub PrcCol_Click(ByVal sender As System.Object, ByVal e As System.EventA
         '
         For Each DtbRow As DataRow In WrkTbl.Rows
             '
+            If IsDBNull(DtbRow("CODE")) Then Continue For
             Dim WrkKey As String = DtbRow("CODE")
             Dim WrkDes As String = ""
             If IsDBNull(DtbRow("DESCRIPTION")) = False Then WrkDes = DtbRow("DESCRIPTION")
@@ -982,7 +983,11 @@ Private Sub PrcTbl_Click(ByVal sender As System.Object, ByVal e As System.EventA
             '
             For I = 0 To WrkGrd.RowCount - 1
                 '
-                Dim BlkNam As String = PrcGrd("PrcBlk", I).Value
+                Dim BlkNam As String = ""
+                Dim WrkKey As String = CStr(WrkGrd.Rows(I).Tag).Substring("KEYNOTE|".Length)
+                For J = 0 To PrcGrd.RowCount - 1
+                    If PrcGrd(1, J).Value = WrkKey Then BlkNam = PrcGrd("PrcBlk", J).Value
+                Next
                 If BlkNam.IsValid Then WrkGrd("SymCol", I).Value = "<<" & BlkNam & ">>"
                 '
             Next
