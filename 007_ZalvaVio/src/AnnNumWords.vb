@@ -35,7 +35,7 @@ Public Class AnnNumWords
                     If MtextGetX(Hnd, DsMText) Then
                         ' Only text whose whole content is numeric is rewritten. Mixed text is
                         ' left as it is.
-                        If IsNumeric(DsMText.Text) Then
+                        If IsNumeric(DsMText.Text) AndAlso Not NumberAsText(DsMText.Text).StartsWith("Error - ") Then
                             DsMText.Text = NumberAsText(DsMText.Text)
                             ' The case is applied after conversion, so it acts on the words.
                             DsMText.Text = ToCase(DsMText.Text, CasOvr)
@@ -44,7 +44,7 @@ Public Class AnnNumWords
                     End If
                 Case "DBText"
                     If TextGetX(Hnd, DsText) Then
-                        If IsNumeric(DsText.Text) Then
+                        If IsNumeric(DsText.Text) AndAlso Not NumberAsText(DsText.Text).StartsWith("Error - ") Then
                             DsText.Text = NumberAsText(DsText.Text)
                             DsText.Text = ToCase(DsText.Text, CasOvr)
                             ' Passing True writes only the text string, so position, height, layer
