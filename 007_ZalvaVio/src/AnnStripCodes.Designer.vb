@@ -261,7 +261,7 @@ Partial Class AnnStripCodes
         '
         'Help
         '
-        Me.Help.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Help.DialogResult = System.Windows.Forms.DialogResult.None
         Me.Help.Location = New System.Drawing.Point(193, 263)
         Me.Help.Name = "Help"
         Me.Help.Size = New System.Drawing.Size(66, 28)
