@@ -148,10 +148,12 @@ Public Class AnnSurround
                     SupExtBlockRec.MoveToTop(SupExtEditor.ActSpc, SupExtObjectId.ToList(Plin.ObjectId))
                     SupExtBlockRec.MoveToTop(SupExtEditor.ActSpc, SupExtObjectId.ToList(Oid))
                     Grp.Add(Plin.ObjectId)
+                Next
+                If Grp.Count > 0 Then
                     Grp.Add(Ent.ObjectId)
                     ' Grouping happens only when Bind Geometry is checked.
                     If GrpRes.Checked Then SupExtGroup.AddObjectIds(SupExtGroup.GroupAddAnon(""), Grp.ToArray)
-                Next
+                End If
                 SupExtEditor.ProgressBump(SupExtEditor.ActEdt)
             Next
             SupExtEditor.ProgressStop(SupExtEditor.ActEdt)
