@@ -132,4 +132,20 @@ Public Class ObjBreakConvertTests
     Assert.Equal(New Point3d(5, 5, 0), Mln.VertexAt(2))
     Assert.Equal(2.0, Mln.Scale)
   End Sub
+
+  ''' <summary>ObjCnvTyp: a 3D face becomes a solid on its corners; a polyline of three vertices, too few for a face, stays.</summary>
+  <Fact>
+  Public Sub ConvertTypeFaceToSolidKeepsShortPolyline()
+    Dim Dwg As New Drawing
+    Dim Fce As New Face(New Point3d(0, 0, 0), New Point3d(4, 0, 0), New Point3d(4, 3, 0), New Point3d(0, 3, 0), True, True, True, True)
+    Drawing.Add(Dwg, Fce)
+    Drawing.Feed("Face" & vbLf & "Solid" & vbLf & Fce.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Assert.Empty(Ents(Of Face)(Dwg))
+    Assert.Equal(New Point3d(4, 3, 0), Assert.Single(Ents(Of Solid)(Dwg)).GetPointAt(2))
+    Dim Pln As New Polyline
+    Pln.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Pln.AddVertexAt(1, New Point2d(5, 0), 0, 0, 0) : Pln.AddVertexAt(2, New Point2d(5, 5), 0, 0, 0)
+    Drawing.Add(Dwg, Pln)
+    Drawing.Feed("Polyline" & vbLf & "Face" & vbLf & Pln.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Assert.Single(Ents(Of Polyline)(Dwg))
+  End Sub
 End Class

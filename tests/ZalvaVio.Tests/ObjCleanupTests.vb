@@ -21,6 +21,15 @@ Public Class ObjCleanupTests
     Assert.False(Erased(Dwg, Dwg.LineId) OrElse Erased(Dwg, Dwg.CircleId) OrElse Erased(Dwg, Dwg.TextId))
   End Sub
 
+  ''' <summary>ObjDelDup: a line alike but red is no repeat and stays.</summary>
+  <Fact>
+  Public Sub DeleteDupsKeepsADifferentColour()
+    Dim Dwg As New Drawing
+    Dim RedId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 0, 0), New Point3d(10, 0, 5)) With {.ColorIndex = 1})
+    Assert.Contains("No Duplicate Objects Found", Drawing.Feed(Dwg.HandleList & " " & RedId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.DeleteDups))
+    Assert.False(Erased(Dwg, RedId))
+  End Sub
+
   ''' <summary>ObjDelNul: an empty text and a multiline text holding only \A1; go; the text "ABC" stays.</summary>
   <Fact>
   Public Sub DelNullTextErasesEmptyTexts()

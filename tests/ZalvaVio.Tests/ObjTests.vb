@@ -279,6 +279,22 @@ Public Class ObjMoreTests
     End Using
     Assert.Equal("ACAD", Dwg.Open(Of Entity)(TiltId).XData.AsArray(0).Value)
   End Sub
+
+  ''' <summary>ObjUcsFix: a tilted line and a tilted polyline with an arc become 3D polylines that keep their ends in place.</summary>
+  <Fact>
+  Public Sub FixExtrusionConvertsTiltedLineAndArcPolyline()
+    Dim Dwg As New Drawing
+    Dim LnId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 0, 0), New Point3d(10, 0, 5)) With {.Normal = Vector3d.XAxis})
+    Dim Pl As New Polyline With {.Normal = Vector3d.XAxis}
+    Pl.AddVertexAt(0, New Point2d(0, 0), 1, 0, 0) : Pl.AddVertexAt(1, New Point2d(2, 2), 0, 0, 0)
+    Dim PlId As ObjectId = Drawing.Add(Dwg, Pl)
+    Dim Out As String = Drawing.Feed(LnId.Handle.ToString & " " & PlId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.FixExtrusion)
+    Assert.Contains("Total of (2) Objects Processed, (2) Objects Converted to 3dPolylines.", Out)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(New Point3d(10, 0, 5), SupExtEntity.Points(Tr.GetObject(LnId, OpenMode.ForRead), 0).Last)
+      Assert.True(New Point3d(0, 2, 2).DistanceTo(SupExtEntity.Points(Tr.GetObject(PlId, OpenMode.ForRead), 0).Last) < 0.000001)
+    End Using
+  End Sub
 End Class
 
 Public Class ObjDialogTests
