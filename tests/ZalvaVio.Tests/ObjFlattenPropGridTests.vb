@@ -52,4 +52,31 @@ Public Class ObjFlattenPropGridTests
     End Using
     Assert.Equal(4.0, Dwg.Open(Of Line)(Dwg.LineId).StartPoint.Y)
   End Sub
+
+  ''' <summary>ObjModFlt: the UCS check only reads, so an object on a locked layer passes it and is flattened.</summary>
+  <Fact>
+  Public Sub FlattenChecksObjectsOnLockedLayers()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
+      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Entity).Layer = "LCK"
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.HandleList & vbLf & "Yes" & vbLf & "3" & vbLf, AddressOf ObjCmdUtils.Flatten)
+    Assert.Equal(3.0, Dwg.Open(Of Line)(Dwg.LineId).EndPoint.Z)
+  End Sub
+
+  ''' <summary>ObjPrpGrd: Zoom opens the current row's object and waits for Enter.</summary>
+  <Fact>
+  Public Sub PropertyGridZoomsToObject()
+    Dim Dwg As New Drawing
+    Using Frm As New ObjPropGrid
+      Frm.Show()
+      Drawing.Feed(Dwg.HandleList & vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "ObjSel").PerformClick())
+      Ctl(Of ToolStripComboBox)(Frm, "TblLst").SelectedItem = "AcDbLine"
+      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "WrkGrd")
+      Grd.CurrentCell = Grd.Item("Handle", 0)
+      Assert.Contains("Press ENTER to continue", Drawing.Feed(vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "TbrZom").PerformClick()))
+    End Using
+  End Sub
 End Class
