@@ -172,6 +172,23 @@ Public Class ObjTransformTests
     Ys.Sort()
     Assert.Equal({-1.0, 1.0}, Ys)
   End Sub
+
+  ''' <summary>ObjOfsTwo: a multiline in the selection is no curve and is passed over; the line is still offset.</summary>
+  <Fact>
+  Public Sub OffsetsDualPassesOverMultilines()
+    Dim Dwg As New Drawing
+    Dim Mln As New Mline
+    Dim MlnId As ObjectId = Drawing.Add(Dwg, Mln)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(MlnId, OpenMode.ForWrite), Mline).AppendSegment(New Point3d(0, 50, 0))
+      CType(Tr.GetObject(MlnId, OpenMode.ForWrite), Mline).AppendSegment(New Point3d(10, 50, 0))
+      Tr.Commit()
+    End Using
+    Drawing.Feed(MlnId.Handle.ToString & " " & Dwg.LineId.Handle.ToString & vbLf & "1" & vbLf & "Object" & vbLf, AddressOf ObjCmdUtils.OffsetsDual)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(6, CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
+    End Using
+  End Sub
 End Class
 
 Public Class ObjMoreTests
@@ -185,6 +202,18 @@ Public Class ObjMoreTests
     End Using
     Drawing.Feed("Horizontal" & vbLf & Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.RotateOptions)
     Assert.Equal(0.0, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 9)
+  End Sub
+
+  ''' <summary>ObjRotObj: Relative turns a text by the angle given, the same way as a block.</summary>
+  <Fact>
+  Public Sub RotateOptionsRelativeTurnsTextByAngle()
+    Dim Dwg As New Drawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).Rotation = 1.0
+      Tr.Commit()
+    End Using
+    Drawing.Feed("Relative" & vbLf & "30" & vbLf & Dwg.TextId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.RotateOptions)
+    Assert.Equal(1.0 + Math.PI / 6, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 9)
   End Sub
 
   ''' <summary>ObjOidCmd: Obtain prints the handle of the object picked.</summary>
@@ -376,6 +405,20 @@ Public Class ObjDialogTests
       Pal.Close()
     End Using
     IO.File.Delete(XlsFil)
+  End Sub
+
+  ''' <summary>ObjDatMgr: Export before any New starts the drawing's set itself.</summary>
+  <Fact>
+  Public Sub DataEditExportsWithoutNew()
+    Dim Dwg As New Drawing
+    Using Frm As New ObjDataEdit, Pal As New System.Windows.Forms.Form
+      Pal.Text = SupExtEditor.Caption(Dwg.Doc.Editor)
+      Pal.Controls.Add(Frm)
+      Pal.Show()
+      Drawing.Feed(Dwg.HandleList & vbLf, Sub() Click(Frm, "DatExp_Click"))
+      Assert.Equal(3, CType(Ctl(Frm, "ActDatSet"), DataSet).Tables.Count)
+      Pal.Close()
+    End Using
   End Sub
 
   ''' <summary>ObjPurExt: after Yes, the external reference (and its insert) and the image definitions are gone; No leaves them.</summary>
