@@ -25,6 +25,15 @@ Public Class ObjBreakConvertTests
     Assert.Equal(0.0, Dwg.Open(Of Line)(Dwg.LineId).StartPoint.X, 6)
   End Sub
 
+  ''' <summary>ObjAliStk: Stack keeps two objects whose tops are level and puts one below the other.</summary>
+  <Fact>
+  Public Sub AlignStackStacksObjectsWithLevelTops()
+    Dim Dwg As New Drawing
+    Dim Ids = {Drawing.Add(Dwg, New Circle(New Point3d(0, 0, 0), Vector3d.ZAxis, 2)), Drawing.Add(Dwg, New Circle(New Point3d(10, 0, 0), Vector3d.ZAxis, 2))}
+    Drawing.Feed("Gap" & vbLf & "1" & vbLf & "Stack" & vbLf & String.Join(" ", Ids.Select(Function(I) I.Handle.ToString)) & vbLf, AddressOf ObjCmdUtils.AlignStack)
+    Assert.Equal({-5.0, 0.0}, Ids.Select(Function(I) Math.Round(Dwg.Open(Of Circle)(I).Center.Y, 6)).OrderBy(Function(Y) Y))
+  End Sub
+
   ''' <summary>ObjBrkDiv: a line divided in 4 becomes 4 lines; a circle is broken at its breaks (a quarter round each) into arcs; a text is not linear.</summary>
   <Fact>
   Public Sub BreakDivideSplitsIntoEqualParts()
@@ -35,6 +44,10 @@ Public Class ObjBreakConvertTests
     Dim Lines = Ents(Of Line)(Dwg).Where(Function(L) L.StartPoint.Y = 20).ToList
     Assert.Equal(4, Lines.Count)
     Assert.All(Lines, Sub(L) Assert.Equal(2.5, Math.Abs(L.EndPoint.X - L.StartPoint.X), 6))
+    ' A line of 1 in 9: rounding of the steps loses no piece.
+    Dim OneId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 30, 0), New Point3d(1, 30, 0)))
+    Drawing.Feed(OneId.Handle.ToString & vbLf & "9" & vbLf, AddressOf ObjCmdUtils.BreakDivide)
+    Assert.Equal(9, Ents(Of Line)(Dwg).Where(Function(L) L.StartPoint.Y = 30).Count)
     Dim CirId As ObjectId = Drawing.Add(Dwg, New Circle(New Point3d(50, 50, 0), Vector3d.ZAxis, 10))
     Drawing.Feed(CirId.Handle.ToString & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.BreakDivide)
     Assert.True(CirId.IsErased)
@@ -62,6 +75,9 @@ Public Class ObjBreakConvertTests
     Drawing.Feed("Pick" & vbLf & Dwg.LineId.Handle.ToString & " 3,0,1.5" & vbLf, AddressOf ObjCmdUtils.BreakAtPoint)
     Dim Lens = Ents(Of Line)(Dwg).Select(Function(L) Math.Round(Math.Abs(L.EndPoint.X - L.StartPoint.X), 6)).OrderBy(Function(V) V).ToList
     Assert.Equal({3.0, 7.0}, Lens)
+    ' A text can't be broken: it stays.
+    Assert.Contains("Error Breaking Selected Object", Drawing.Feed("Pick" & vbLf & Dwg.TextId.Handle.ToString & " 20,0,0" & vbLf, AddressOf ObjCmdUtils.BreakAtPoint))
+    Assert.False(Dwg.TextId.IsErased)
   End Sub
 
   ''' <summary>ObjClnCir: each selected circle gets a wipeout of its shape; other objects are filtered out.</summary>
