@@ -276,6 +276,14 @@ Public Class AnnTests
     Assert.True(Dwg.TextId.IsErased)
   End Sub
 
+  ''' <summary>MtxJoiLin: a single-line text picked as the base is refused and the prompt asks again.</summary>
+  <Fact>
+  Public Sub JoinLinesRefusesTextAsBase()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed("Space" & vbLf & Dwg.TextId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf MtxCmdUtils.JoinLines)
+    Assert.Equal("two Words ABC", Dwg.TextOf(Dwg.MtextId))
+  End Sub
+
   ''' <summary>MtxMulFmt: the command says it is not supported here.</summary>
   <Fact>
   Public Sub MultiFormatRefuses()
