@@ -270,7 +270,26 @@ Public Class PathTests
     Assert.Equal(4, IdsOf(Of Face)(Dwg).Count)
   End Sub
 
-  ''' <summary>SolExtPth: a square profile 2 x 2, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end.</summary>
+  ''' <summary>SolExpTri: a solid that gives no faces stays in the drawing (DELOBJ erases only the solids turned into faces).</summary>
+  <Fact>
+  Public Sub ExplodeToFacesKeepsASolidWithoutFaces()
+    Dim Dwg As New PathDrawing
+    Dim SolId As ObjectId = Drawing.Add(Dwg, New Solid3d)
+    Drawing.Feed(SolId.Handle.ToString & vbLf, Sol("ExplodeToFaces"))
+    Assert.False(SolId.IsErased)
+  End Sub
+
+  ''' <summary>SolExtPth: the profile is as wide and high as entered: a 1 x 1 square, a 1 x 2 ellipse and a square of diameter 1 reach 0.5 to the side of the path's first segment.</summary>
+  <Fact>
+  Public Sub ExtrudePathSizesTheProfile()
+    Dim Dwg As New PathDrawing
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Rectangle" & vbLf & "1" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Ellipse" & vbLf & "1" & vbLf & "2" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Polygon" & vbLf & "4" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Assert.All(IdsOf(Of Solid3d)(Dwg), Sub(S) Assert.Equal(-0.5, Dwg.Open(Of Solid3d)(S).GeometricExtents.MinPoint.Y, 3))
+  End Sub
+
+  ''' <summary>SolExtPth: a square profile 1 x 1, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end.</summary>
   <Fact>
   Public Sub ExtrudePathSweepsTheProfile()
     Dim Dwg As New PathDrawing
