@@ -79,15 +79,15 @@ Public Class ObjCleanupTests
   ''' <summary>
   ''' ObjExpLow: the export goes through the host's automation object (COM: ActiveDocument.Export to
   ''' WMF), which is not to be had here, so the job stops there and the drawing keeps its objects
-  ''' (PICKSTYLE and FIELDDISPLAY stay at the export's 0; put back here).
+  ''' (PICKSTYLE and FIELDDISPLAY, set to 0 for the export, are put back).
   ''' </summary>
   <Fact>
   Public Sub ExplodeLowStopsAtTheHostsExport()
     Dim Dwg As New Drawing
     Dim Ex As Exception = Nothing
     Drawing.Feed(Dwg.HandleList & vbLf, Sub() Ex = Record.Exception(AddressOf ObjCmdUtils.ExplodeLow))
-    Bricscad.ApplicationServices.Application.SetSystemVariable("PICKSTYLE", 1)
-    Bricscad.ApplicationServices.Application.SetSystemVariable("FIELDDISPLAY", 1)
+    Assert.Equal(1, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("PICKSTYLE")))
+    Assert.Equal(1, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("FIELDDISPLAY")))
     Assert.IsType(Of MissingMemberException)(Ex)
     Assert.Contains("ActiveDocument", Ex.Message)
     Assert.False(Erased(Dwg, Dwg.LineId) OrElse Erased(Dwg, Dwg.CircleId) OrElse Erased(Dwg, Dwg.TextId))
