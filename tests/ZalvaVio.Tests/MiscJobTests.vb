@@ -34,6 +34,22 @@ Public Class MiscJobTests
     Assert.Equal(ObjectId.Null, T.Cells(0, 0).FieldId)
   End Sub
 
+  ''' <summary>AnnFldDel: a multiple insert picked first is taken as an insert, and the text's field still becomes plain text.</summary>
+  <Fact>
+  Public Sub StripAllTakesAMultipleInsert()
+    Dim Dwg As New Drawing
+    Dim MiId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As New BlockTableRecord With {.Name = "B"}
+      CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk)
+      MiId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New MInsertBlock(Point3d.Origin, Blk.ObjectId, 2, 2, 5, 5))
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).TextString = "%<\AcExpr 2*3>%"
+      Tr.Commit()
+    End Using
+    Drawing.Feed(MiId.Handle.ToString & " " & Dwg.TextId.Handle.ToString & vbLf, AddressOf FldCmdUtils.StripAll)
+    Assert.Equal("6", Dwg.Open(Of DBText)(Dwg.TextId).TextString)
+  End Sub
+
   ''' <summary>PthVtxTag: each vertex of the picked line gets an elevation tag; the end's tag picked takes a new elevation, which the line takes; on exit the tags go.</summary>
   <Fact>
   Public Sub TagEditSetsTheTaggedElevation()
