@@ -106,6 +106,24 @@ Public Class PathTests
     Assert.Equal(New Point3d(0, 0, 0), PointsOf(Dwg, Dwg.LineId)(0))
   End Sub
 
+  ''' <summary>PthSetClk: a closed counter-clockwise 3D polyline square turns clockwise with its four vertices (none repeated).</summary>
+  <Fact>
+  Public Sub SetClockwiseKeepsAClosed3dPolylinesVertices()
+    Dim Dwg As New PathDrawing
+    Dim Pl3 As New Polyline3d
+    Dim Id As ObjectId = Drawing.Add(Dwg, Pl3)
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Pl3 = Tr.GetObject(Id, OpenMode.ForWrite)
+      For Each P As Point3d In {New Point3d(0, 0, 1), New Point3d(10, 0, 1), New Point3d(10, 10, 1), New Point3d(0, 10, 1)}
+        Pl3.AppendVertex(New PolylineVertex3d(P))
+      Next
+      Pl3.Closed = True
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Id.Handle.ToString & vbLf & "clockWise" & vbLf, AddressOf PathCmdUtils.SetClkWise)
+    Assert.Equal(4, PointsOf(Dwg, Id).Count)
+  End Sub
+
   ''' <summary>PthInqSta: the table of the figures picked on the command line (the square's area, the lengths).</summary>
   <Fact>
   Public Sub StatsListsAreasAndLengths()
