@@ -173,7 +173,7 @@ Public Class AnnTests
     Assert.Equal(Math.PI / 2, Dwg.Open(Of MText)(Dwg.MtextId).Rotation, 6)
   End Sub
 
-  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text ("two Words", 9 letters at height 1).</summary>
+  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text ("two Words", 9 letters at height 1) times the factor (default 1.01).</summary>
   <Fact>
   Public Sub SetMinSizeFitsBox()
     Dim Dwg As New AnnDrawing
@@ -183,8 +183,8 @@ Public Class AnnTests
     End Using
     Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & vbLf, AddressOf AnnCmdUtils.SetMinSize)
     Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
-    Assert.Equal(9, Mt.Width, 6)
-    Assert.Equal(1, Mt.Height, 6)
+    Assert.Equal(9 * 1.01, Mt.Width, 6)
+    Assert.Equal(1 * 1.01, Mt.Height, 6)
   End Sub
 
   ''' <summary>AnnStyDis: an inline font code becomes a text style of that font (made once) and leaves the text.</summary>
@@ -410,7 +410,7 @@ Public Class AnnTests
   Public Sub HandleCopyPutsTextsOnClipboard()
     Dim Dwg As New AnnDrawing
     Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
-    Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
+    Assert.Contains("DS> (2) Annotation Objects Copied to Clipboard", Out)
     ' One entry a line, joined by CRLF (none after the last), as HandlePaste splits them.
     Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "ABC" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "two Words",
                  System.Windows.Forms.Clipboard.GetText)
