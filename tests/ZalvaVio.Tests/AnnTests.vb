@@ -85,6 +85,9 @@ Public Class AnnTests
     End Using
     Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "3" & vbLf, AddressOf AnnCmdUtils.NumericConv)
     Assert.Equal("1'-6"" FT", Dwg.TextOf(Dwg.TextId))
+    SetText(Dwg, Dwg.TextId, "1/2  IN")
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "4" & vbLf, AddressOf AnnCmdUtils.NumericConv)
+    Assert.Equal("0.5000  IN", Dwg.TextOf(Dwg.TextId))
   End Sub
 
   ''' <summary>The dialog's control of the name (the forms keep their controls Friend).</summary>
@@ -171,6 +174,9 @@ Public Class AnnTests
     Assert.Equal(Math.PI / 2, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 6)
     Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of DBText)(Dwg.TextId).Position)
     Assert.Equal(Math.PI / 2, Dwg.Open(Of MText)(Dwg.MtextId).Rotation, 6)
+    Dim DimId As ObjectId = Drawing.Add(Dwg, New AlignedDimension(New Point3d(0, 0, 0), New Point3d(5, 0, 0), New Point3d(0, 2, 0), "", ObjectId.Null))
+    Drawing.Feed(DimId.Handle.ToString & vbLf & "90" & vbLf, AddressOf AnnCmdUtils.RotateAtIns)
+    Assert.Equal(Math.PI / 2, Dwg.Open(Of AlignedDimension)(DimId).TextRotation, 6)
   End Sub
 
   ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text ("two Words", 9 letters at height 1) times the factor (default 1.01).</summary>
@@ -429,6 +435,12 @@ Public Class AnnTests
     Assert.Equal("NEW", Dwg.TextOf(Dwg.TextId))
     Assert.Equal("a\Pb", Dwg.TextOf(Dwg.MtextId))
     Assert.Contains("DS> (1) Errors Occurred During Paste !!!", Out)
+    Dim Ldr As New MLeader
+    Ldr.MText = New MText With {.Contents = "old"}
+    Dim LdrId As ObjectId = Drawing.Add(Dwg, Ldr)
+    System.Windows.Forms.Clipboard.SetText("*" & LdrId.Handle.Value & "*" & vbCrLf & "NEW")
+    Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
+    Assert.Equal("NEW", Dwg.Open(Of MLeader)(LdrId).MText.Contents)
   End Sub
 
   ''' <summary>AnnCpyClp: the picked texts go to the clipboard in pick order.</summary>
