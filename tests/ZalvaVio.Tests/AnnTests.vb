@@ -695,6 +695,8 @@ Public Class AnnTests
       Ts.SetTextStyle(OldId, RowType.DataRow)
       Tr.Commit()
     End Using
+    Dim Fils() As String = {"c", "a", "b"}.Select(Function(N) IO.Path.Combine(IO.Path.GetTempPath, "StyMrg" & N & ".dwg")).ToArray
+    Dwg.Doc.Database.SaveAs(Fils(1), DwgVersion.Current) : Dwg.Doc.Database.SaveAs(Fils(2), DwgVersion.Current)
     Using Frm As New AnnStyleMerge
       Frm.Show()
       Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
@@ -712,6 +714,26 @@ Public Class AnnTests
       Dim TsDic As DBDictionary = Tr.GetObject(Dwg.Doc.Database.TableStyleDictionaryId, OpenMode.ForRead)
       Assert.Equal(StdId, CType(Tr.GetObject(TsDic.GetAt("Standard"), OpenMode.ForRead), TableStyle).TextStyle(RowType.DataRow))
     End Using
+    ' Drawing files, the first without Old: Old is merged and purged in each of the others.
+    Dwg.Doc.Database.SaveAs(Fils(0), DwgVersion.Current)
+    Using Frm As New AnnStyleMerge
+      Frm.Show()
+      Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
+      Src.Items.Add("Old") : Src.SelectedItems.Add("Old")
+      Ctl(Frm, "TarLst").Text = "Standard"
+      CType(Ctl(Frm, "PrcMul"), System.Windows.Forms.RadioButton).Checked = True
+      CType(Ctl(Frm, "PurSty"), System.Windows.Forms.CheckBox).Checked = True
+      CType(Ctl(Frm, "FilLst"), System.Windows.Forms.ListBox).Items.AddRange(Fils)
+      Click(Frm, "Accept")
+    End Using
+    For Each Fil As String In Fils
+      Using Db As New Database(False, True)
+        Db.ReadDwgFile(Fil, IO.FileShare.ReadWrite, False, Nothing)
+        Using Tr As Transaction = Db.TransactionManager.StartTransaction
+          Assert.False(CType(Tr.GetObject(Db.TextStyleTableId, OpenMode.ForRead), TextStyleTable).Has("Old"))
+        End Using
+      End Using
+    Next
   End Sub
 
   ''' <summary>AnnFldCom: Total places a multiline text whose field adds up the picked texts; AnnFldUpd then updates it when they change, and evaluates an insert's attribute that holds a field of the text.</summary>
