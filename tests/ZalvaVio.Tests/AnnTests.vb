@@ -643,7 +643,7 @@ Public Class AnnTests
     Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
-  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed; an ellipse has its major axis along the text, out by the buffer, and the box's height to width as its ratio.</summary>
+  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed; an ellipse has its major axis along the text, out by the buffer, and the box's height to width as its ratio; frames take the colour set.</summary>
   <Fact>
   Public Sub SurroundFramesText()
     Dim Dwg As New AnnDrawing
@@ -655,6 +655,7 @@ Public Class AnnTests
         CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
         CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
         CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
+        Ctl(Frm, "ColTxt").Text = "Red"
         Click(Frm, "Accept")
       End Using
     Next
@@ -662,6 +663,7 @@ Public Class AnnTests
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Pl As Polyline = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
       Assert.True(Pl.Closed)
+      Assert.Equal(1, Pl.ColorIndex)
       Assert.Equal(4, Pl.NumberOfVertices)
       Assert.True(Pl.GeometricExtents.MinPoint.DistanceTo(TxtExt.MinPoint - New Vector3d(0.5, 0.5, 0)) < 0.000001)
       Assert.True(Pl.GeometricExtents.MaxPoint.DistanceTo(New Point3d(TxtExt.MaxPoint.X + 0.5, TxtExt.MaxPoint.Y + 0.5, 0)) < 0.000001)
