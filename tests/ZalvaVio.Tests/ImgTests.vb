@@ -412,6 +412,22 @@ Public Class ImgTests
     End Using
   End Sub
 
+  ''' <summary>ImgBatPrc: a rotation (the angle in radians) writes the turned picture back over its file.</summary>
+  <Fact>
+  Public Sub ProcessorDialogRotatesFiles()
+    Dim Dwg As New Drawing
+    Dim Fil As String = ImageFile("RRB", "RRW")
+    Dim Old As Byte() = File.ReadAllBytes(Fil)
+    Dim Frm As Object = Drawing.Dialog("ImgProcessor")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "PrcLst").Items.Add(Fil)
+    Drawing.Ctl(Frm, "RotApp").Checked = True
+    Drawing.Ctl(Frm, "RotVal").Text = "3.14159265"
+    Drawing.Feed("", Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
+    Frm.Dispose()
+    Assert.NotEqual(Old, File.ReadAllBytes(Fil))
+  End Sub
+
   ''' <summary>ImgLnkBro: the palette lists the drawing's image files, found or missing; a missing one is relinked to another file.</summary>
   <Fact>
   Public Sub BrowseListsAndRelinks()
@@ -544,6 +560,44 @@ Public Class ImgTests
     Dim Out As String = Drawing.Feed("", AddressOf ImgCmdUtils.PurgeByDefs)
     Assert.Contains("Total of (2) Referenced, (0) Orphaned Images Removed", Out)
     Assert.Equal({Keep}, ModelEntities(Of RasterImage)(Img.Key).Select(Function(r) r.ObjectId).ToArray)
+  End Sub
+
+  ''' <summary>ImgPurDef: an object on a locked layer does not stop the purge; with no images, ImgLodAll does nothing.</summary>
+  <Fact>
+  Public Sub PurgeByDefsPassesLockedLayers()
+    Dim Dwg As New Drawing
+    Drawing.Feed("", AddressOf ImgCmdUtils.ReloadAll)
+    Dim ImgId As ObjectId = AddImage(Dwg, ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite)
+      Dim Lr As New LayerTableRecord With {.Name = "Locked"}
+      Lt.Add(Lr) : Tr.AddNewlyCreatedDBObject(Lr, True)
+      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Entity).Layer = "Locked"
+      Lr.IsLocked = True
+      Tr.Commit()
+    End Using
+    Dim DefNam As String = Dwg.Open(Of RasterImage)(ImgId).Name
+    OnDialog("GenSelectCls", Sub(f)
+                               Drawing.Ctl(f, "LstBox").SelectedItems.Add(DefNam)
+                               f.DialogResult = System.Windows.Forms.DialogResult.OK
+                             End Sub)
+    Assert.Contains("Total of (1) Referenced", Drawing.Feed("", AddressOf ImgCmdUtils.PurgeByDefs))
+    Assert.Empty(ModelEntities(Of RasterImage)(Dwg))
+  End Sub
+
+  ''' <summary>ImgMulPrc: Esc at the second option leaves the pictures and their files as they are.</summary>
+  <Fact>
+  Public Sub ProcessorCancelledKeepsPictures()
+    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
+    Dim DefId As ObjectId = Img.Key.Open(Of RasterImage)(Img.Value(0)).ImageDefId
+    Dim DefFil As Func(Of String) = Function()
+                                      Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction
+                                        Return CType(Tr.GetObject(DefId, OpenMode.ForRead), RasterImageDef).ActiveFileName
+                                      End Using
+                                    End Function
+    Dim Fil As String = DefFil()
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "Color" & vbLf & "*cancel*" & vbLf, AddressOf ImgCmdUtils.Processor)
+    Assert.Equal(Fil, DefFil())
   End Sub
 
   ''' <summary>Runs the action; the message box it shows is read and closed. Returns the box's text ("" when none came).</summary>
