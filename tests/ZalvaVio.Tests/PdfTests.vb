@@ -358,6 +358,16 @@ Public Class PdfTests
     Assert.Equal({RGB(255, 0, 0), 0}, Objs.OfType(Of GenTypeDef.DsHatchX).Select(Function(H) H.Color))
   End Sub
 
+  ''' <summary>A fill in CMYK black (K 1) is read as black, kept here by BakSol as the background colour.</summary>
+  <Fact>
+  Public Sub CmykBlackFillIsBlack()
+    Dim Dwg As New Drawing
+    Dim PdfFil As String = MakePdf("cmyk", {"1 0 0 rg 100 100 50 50 re f 0 0 0 1 k 300 100 50 50 re f"})
+    Dim Objs As List(Of Object) = Nothing
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(BakSol:=True)))
+    Assert.Equal({RGB(255, 0, 0), 0}, Objs.OfType(Of GenTypeDef.DsHatchX).Select(Function(H) H.Color))
+  End Sub
+
   ''' <summary>Images of more than TotPix pixels are written beside the PDF, named by page and image, and read at the box the page shows them in.</summary>
   <Fact>
   Public Sub ImagesOverMinimumAreWrittenBesideFile()
