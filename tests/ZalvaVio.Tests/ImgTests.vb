@@ -352,6 +352,23 @@ Public Class ImgTests
     Assert.Equal(2, ModelEntities(Of RasterImage)(Dwg).Count)
   End Sub
 
+  ''' <summary>ImgAttFil with no scale given: the picture is placed at its own size (3 pixels at 96 dpi).</summary>
+  <Fact>
+  Public Sub AttachWithoutScaleKeepsOwnSize()
+    Dim Dwg As New Drawing
+    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-attach-" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
+    Drawing.PngFile(Path.Combine(Dir, "pic.png"), "RRB", "RRW")
+    Dim Frm As Object = Drawing.Dialog("ImgAttach")
+    Frm.Show()
+    Dim Tre As Object = Drawing.Ctl(Frm, "DirTre").TreVue, Nod As Object = Tre.Nodes.Add(Dir, Dir)
+    Nod.Tag = Dir : Tre.SelectedNode = Nod
+    CType(Drawing.Ctl(Frm, "LstVue").Items, System.Collections.IEnumerable).Cast(Of Object).Single().Selected = True
+    Drawing.Ctl(Frm, "SclFac").Text = ""
+    Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+    Frm.Dispose()
+    Assert.Equal(3 / 96, ModelEntities(Of RasterImage)(Dwg).Single.Width, 6)
+  End Sub
+
   ''' <summary>ImgSplMul: the picture is cut into row and column tiles saved beside it.</summary>
   <Fact>
   Public Sub SplitCutsPictureIntoTiles()
