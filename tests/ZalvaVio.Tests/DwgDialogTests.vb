@@ -200,6 +200,24 @@ Public Class DwgDialogTests
     End Using
     Assert.Equal({Hit}, AppSupport.OpnCol.ToArray)
   End Sub
+  ''' <summary>DwgSrcFil: a listed file that is no drawing is marked and the search goes on to the next.</summary>
+  <Fact>
+  Public Sub SrcFilSkipsUnreadableDrawing()
+    Dim Bad As String = Temp("bad.dwg")
+    File.WriteAllText(Bad, "not a drawing")
+    Dim Hit As String = SaveDrawing("hit.dwg", Sub(Db, Tr) AddText(Db, Tr, "ANCHOR BOLT M8"))
+    Dim Dwg As New Drawing
+    Using Frm As New DwgSearch
+      Fire(Frm, "MainForm_Load")
+      Fire(Frm, "Add2Grid", {Bad})
+      Fire(Frm, "Add2Grid", {Hit})
+      Fld(Of CheckBox)(Frm, "SrcTxt").Checked = True
+      Fld(Of TextBox)(Frm, "SrcStr").Text = "bolt"
+      Fire(Frm, "StartStop_Click")
+      Assert.Equal({Hit}, Fld(Of ListBox)(Frm, "SrcRes").Items.Cast(Of String).ToArray)
+      Assert.Equal("Start", Fld(Of Button)(Frm, "StartStop").Text)
+    End Using
+  End Sub
 
   ''' <summary>DwgImpVue: the selected view of the picked drawing, its values shown, is copied into the active drawing.</summary>
   <Fact>
@@ -208,21 +226,25 @@ Public Class DwgDialogTests
                                                   Dim Tbl As ViewTable = Tr.GetObject(Db.ViewTableId, OpenMode.ForWrite)
                                                   Tbl.Add(New ViewTableRecord With {.Name = "Plan", .CenterPoint = New Point2d(5, 6), .Height = 10, .Width = 20, .Target = New Point3d(1, 2, 3)})
                                                   Tbl.Add(New ViewTableRecord With {.Name = "Detail"})
+                                                  Tbl.Add(New ViewTableRecord With {.Name = "Sheet", .Layout = CType(Tr.GetObject(Db.LayoutDictionaryId, OpenMode.ForRead), DBDictionary).GetAt("Model")})
                                                 End Sub)
     Dim Dwg As New Drawing
     Using Frm As New DwgImpView
       SetFld(Frm, "DatBas", ReadSide(Src))
       Dim Lst As ListBox = Fld(Of ListBox)(Frm, "VueLst")
-      Lst.Items.AddRange({"Plan", "Detail"})
+      Lst.Items.AddRange({"Plan", "Detail", "Sheet"})
       Lst.SetSelected(0, True)
       Fire(Frm, "VueLst_SelectedIndexChanged")
       Assert.Equal("20", Fld(Of Control)(Frm, "VueWid").Text)
       Assert.Equal("3", Fld(Of Control)(Frm, "TarElv").Text)
+      ' A view of a layout goes with it.
+      Lst.SetSelected(2, True)
       Fire(Frm, "Accept_Click")
     End Using
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Tbl As ViewTable = Tr.GetObject(Dwg.Doc.Database.ViewTableId, OpenMode.ForRead)
       Assert.True(Tbl.Has("Plan"))
+      Assert.True(Tbl.Has("Sheet"))
       Assert.False(Tbl.Has("Detail"))
       Assert.Equal(20.0, CType(Tr.GetObject(Tbl("Plan"), OpenMode.ForRead), ViewTableRecord).Width)
     End Using
