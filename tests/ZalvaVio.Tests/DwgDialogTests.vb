@@ -327,6 +327,9 @@ Public Class DwgDialogTests
       Dim Tit As TextBox = Fld(Of TextBox)(Frm, "SumTit")
       Assert.Equal("Old Title", Tit.Text)
       Tit.Text = "New Title"
+      ' Sorting the custom rows keeps the summary as edited.
+      Fire(Frm, "TbrSrt_Click")
+      Assert.Equal("New Title", Tit.Text)
       Fire(Frm, "MasSav_Click")
     End Using
     Using Db As Database = ReadSide(Path.Combine(Dir, "b.dwg"))
