@@ -265,6 +265,9 @@ Public Class BlkTests
     Dim Out As String = Drawing.Feed(AttHandle(Dwg, Dwg.Ref1, "KEY") & vbLf & "B 1" & vbLf & Dwg.LineId.Handle.ToString & vbLf & vbLf, AddressOf AttCmdUtils.AttrQuick)
     Assert.Equal("B 1", Dwg.Atts(Dwg.Ref1)("KEY"))
     Assert.Contains("DS> Selected Object Not AttributeReference", Out)
+    ' Esc ends it too.
+    Drawing.Feed("*cancel*" & vbLf & AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & "C 2" & vbLf & vbLf, AddressOf AttCmdUtils.AttrQuick)
+    Assert.Equal("A2", Dwg.Atts(Dwg.Ref2)("KEY"))
   End Sub
 
   ''' <summary>BlkAttMov: in single mode the picked attribute moves alone by the drag; the keyword switches the mode.</summary>
@@ -277,7 +280,12 @@ Public Class BlkTests
     Assert.Equal(New Point3d(25, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
     Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
     Assert.Equal(3, Dwg.All(Of Entity)().Where(Function(e) Not TypeOf e Is BlockReference).Count)
+    ' A picked line is no attribute; nothing moves.
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf AttCmdUtils.AttrMove)
     Assert.Contains("DS> Move Mode Set to Multiple, Restart Command", Drawing.Feed("Multiple" & vbLf, AddressOf AttCmdUtils.AttrMove))
+    ' In multiple mode an attribute picked twice moves once.
+    Drawing.Feed(AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & vbLf & "30,7" & vbLf, AddressOf AttCmdUtils.AttrMove)
+    Assert.Equal(New Point3d(30, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
   End Sub
 
@@ -292,6 +300,9 @@ Public Class BlkTests
       Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
       Blk.AppendEntity(New AttributeDefinition(Point3d.Origin, "?", "NO", "No", ObjectId.Null))
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      ' A text on a locked layer, out of reach, is only read.
+      CType(Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
+      CType(Tr.GetObject(Ms.AppendEntity(New DBText With {.Position = New Point3d(90, 0, 0), .Height = 1, .TextString = "LOCKED"}), OpenMode.ForWrite), Entity).Layer = "LCK"
       R1 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(20.5, 0, 0), 1, 0, Nothing).ObjectId
       R2 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(50, 0, 0), 1, 0, Nothing).ObjectId
       Tr.Commit()
