@@ -395,6 +395,12 @@ Public Class BlkTests
     End Using
     Dim SrcFil As String = Path.Combine(Scratch(), "red.dwg")
     Src.Doc.Database.SaveAs(SrcFil, DwgVersion.Current)
+    ' A tag that repeats within one insert.
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Dup As New AttributeReference With {.Tag = "KEY", .TextString = "A1"}
+      CType(Tr.GetObject(Dwg.Ref1, OpenMode.ForWrite), BlockReference).AttributeCollection.AppendAttribute(Dup)
+      Tr.AddNewlyCreatedDBObject(Dup, True) : Tr.Commit()
+    End Using
     Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument = Dwg.Doc
     Dim Out As String = Drawing.Feed("", Sub()
                                            Using Frm As New BlkRedefine
@@ -413,6 +419,7 @@ Public Class BlkTests
       Dim Atts = SupExtBlockRef.GetAttributes(Tr.GetObject(Dwg.Ref2, OpenMode.ForRead))
       Assert.Equal("A2", Atts("KEY"))
       Assert.False(Atts.ContainsKey("DESC"))
+      Assert.Equal("A1", SupExtBlockRef.GetAttributes(Tr.GetObject(Dwg.Ref1, OpenMode.ForRead))("KEY"))
     End Using
   End Sub
 
