@@ -522,6 +522,8 @@ Public Class BlkTests
       Opt.SetSelected(Opt.Items.IndexOf("KEY"), True)
       Opt.SetSelected(Opt.Items.IndexOf(".INSPTX"), True)
       Ctl(Of Button)(Frm, "AddLst").PerformClick()
+      Ctl(Of TextBox)(Frm, "FilNam").Text = Path.ChangeExtension(CsvFil, ".txt")
+      Assert.Equal("Unsupported Output File Format", Drawing.MessageOf(Sub() Frm.Accept.PerformClick()))
       Ctl(Of TextBox)(Frm, "FilNam").Text = CsvFil
       Frm.Accept.PerformClick()
     End Using
