@@ -921,6 +921,9 @@ Public Class BlkTests
     Assert.Equal(New Point3d(0, 100, 0), NewRef.Position)
     Assert.Equal(900.0, NewRef.GeometricExtents.MaxPoint.X, 6)
     Assert.True(Dwg.Dyn(0).IsErased)
+    ' A name that exists leaves the insert as it was.
+    Drawing.AnswerWindows(Scratch(), {"DoorOpen"}, Sub() Drawing.Feed(Dwg.Dyn(1).Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynVisToStd))
+    Assert.True(Dwg.Open(Of BlockReference)(Dwg.Dyn(1)).IsDynamicBlock)
   End Sub
 
   ''' <summary>BlkDynSta: the picked dynamic inserts are made static, each keeping its own geometry.</summary>
