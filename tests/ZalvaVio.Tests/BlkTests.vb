@@ -592,7 +592,7 @@ Public Class BlkTests
     Dim Dwg As New BlkDrawing
     Dim CsvFil As String = Path.Combine(Scratch(), "pop.csv")
     File.WriteAllLines(CsvFil, {"KEY,DESC", "A2,second", "A1,first"})
-    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub()
+    Dim Populate As Action = Sub() Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub()
                                                                        Using Frm As New AttPopulate
                                                                          Frm.Show()
                                                                          Frm.SelObj.PerformClick()
@@ -602,8 +602,13 @@ Public Class BlkTests
                                                                          Frm.Accept.PerformClick()
                                                                        End Using
                                                                      End Sub)
+    Populate()
     Assert.Equal("first", Dwg.Atts(Dwg.Ref1)("DESC"))
     Assert.Equal("second", Dwg.Atts(Dwg.Ref2)("DESC"))
+    ' Keys and headers match in any case.
+    File.WriteAllLines(CsvFil, {"Key,Desc", "a1,third"})
+    Populate()
+    Assert.Equal("third", Dwg.Atts(Dwg.Ref1)("DESC"))
   End Sub
 
   ''' <summary>BlkRedQui: each block chosen is redefined from the drawing of its name found in the search path.</summary>
