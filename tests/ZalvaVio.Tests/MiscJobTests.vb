@@ -187,6 +187,13 @@ Public Class MiscJobTests
       Assert.Equal(10.0, Math.Sqrt((RefPts(PntIdx) - 12) ^ 2 + (RefPts(PntIdx + 1) - 12) ^ 2), 3)
     Next
     Assert.Equal(2.0, Dwg.Open(Of Circle)(Dwg.CircleId).Radius)
+    ' An open polyline whose second segment is a half circle (bulge 1, right of its chord) ends at its last vertex.
+    Dim Pln As New Polyline
+    Pln.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Pln.AddVertexAt(1, New Point2d(10, 0), 1, 0, 0) : Pln.AddVertexAt(2, New Point2d(10, 10), 0, 0, 0)
+    Dim PlnHnd As String = Drawing.Add(Dwg, Pln).Handle.ToString
+    File.Delete(FilNam)
+    Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(PlnHnd & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Assert.Contains("<path d=""M 0.000 10.000 L 10.000 10.000 A 5.000 5.000 0 0 0 10.000 0.000"" ", File.ReadAllText(FilNam))
   End Sub
 
 End Class
