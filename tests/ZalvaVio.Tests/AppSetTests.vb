@@ -85,6 +85,13 @@ Public Class AppSetTests
                      Assert.Equal(1, CInt(Reg("AppGenSet", "IsoMth")))
                      Assert.Equal("120", CStr(Reg("AppGenSet", "ReaSavCnt")))
                      Assert.Equal({"LINE¦Lines", "CIRCLE¦Circles"}, File.ReadAllLines(CmdFil, Text.Encoding.Default))
+                     ' Cleared, the command layers leave the file.
+                     Using Frm As New AppSettings
+                       Frm.Show()
+                       CType(Drawing.Ctl(Frm, "CmdClr"), ToolStripButton).PerformClick()
+                       Frm.Accept.PerformClick()
+                     End Using
+                     Assert.Empty(File.ReadAllLines(CmdFil, Text.Encoding.Default))
                    End Sub)
   End Sub
 
@@ -97,6 +104,11 @@ Public Class AppSetTests
                Using Frm As New AppSettings
                  Frm.Show()
                  Frm.ReaSavCnt.Text = "501"
+                 Assert.Equal("Invalid Command Count, Entry Ignored!", Drawing.MessageOf(AddressOf Frm.Accept.PerformClick))
+               End Using
+               Using Frm As New AppSettings
+                 Frm.Show()
+                 Frm.ReaSavCnt.Text = "abc"
                  Assert.Equal("Invalid Command Count, Entry Ignored!", Drawing.MessageOf(AddressOf Frm.Accept.PerformClick))
                End Using
                Assert.Equal("50", CStr(Reg("AppGenSet", "ReaSavCnt")))
