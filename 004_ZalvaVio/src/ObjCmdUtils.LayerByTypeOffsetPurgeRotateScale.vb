@@ -99,7 +99,8 @@ Partial Public Module ObjCmdUtils
 
       For Each ID As ObjectId In TRsl.Value.GetObjectIds
 
-        Dim CDBO As Curve = ID.GetObject(OpenMode.ForRead)
+        Dim CDBO As Curve = TryCast(ID.GetObject(OpenMode.ForRead), Curve)
+        If CDBO Is Nothing Then Continue For
 
         OIst.AddRange(SupExtCurve.Offsets(CDBO, "N", PDRs.Value, 0.0))      ' NOtMim .. NOL INtersect, No Not Minsize
         OIst.AddRange(SupExtCurve.Offsets(CDBO, "R", PDRs.Value, 0.0))      ' RemIM .. REM MIN, Remove In out Not Minsize
@@ -345,9 +346,9 @@ Partial Public Module ObjCmdUtils
           Case "AcDbText"
 
             Using TObj As DBText = ID.GetObject(OpenMode.ForWrite)
-              ' For text, Relative sets Rotation to the current value minus RelA. This is the
-              ' opposite sign to blocks.
-              TRot = IIf(AhZV = "R", TObj.Rotation - RelA, AbsA)
+              ' For text, Relative sets Rotation to the current value plus RelA. This is the
+              ' same sign as blocks.
+              TRot = IIf(AhZV = "R", TObj.Rotation + RelA, AbsA)
               TObj.Rotation = TRot
             End Using
 
@@ -356,7 +357,7 @@ Partial Public Module ObjCmdUtils
             Using MlOb As MLeader = ID.GetObject(OpenMode.ForWrite)
               Using MTxt As MText = MlOb.MText
 
-                TRot = IIf(AhZV = "R", MTxt.Rotation - RelA, AbsA)
+                TRot = IIf(AhZV = "R", MTxt.Rotation + RelA, AbsA)
                 MTxt.Rotation = TRot
                 ' The rotation only reaches the leader once the edited MText is assigned back to
                 ' it.
@@ -368,7 +369,7 @@ Partial Public Module ObjCmdUtils
           Case "AcDbMText"
 
             Using TObj As MText = ID.GetObject(OpenMode.ForWrite)
-              TRot = IIf(AhZV = "R", TObj.Rotation - RelA, AbsA)
+              TRot = IIf(AhZV = "R", TObj.Rotation + RelA, AbsA)
               TObj.Rotation = TRot
             End Using
 
@@ -379,7 +380,7 @@ Partial Public Module ObjCmdUtils
             If ID.ObjectClass.Name.EndsWith("Dimension") = True Then
 
               Using DObj As Dimension = ID.GetObject(OpenMode.ForWrite)
-                TRot = IIf(AhZV = "R", DObj.TextRotation - RelA, AbsA)
+                TRot = IIf(AhZV = "R", DObj.TextRotation + RelA, AbsA)
                 DObj.TextRotation = TRot
               End Using
 

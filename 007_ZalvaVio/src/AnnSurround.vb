@@ -115,6 +115,9 @@ Public Class AnnSurround
                         Trans.AddNewlyCreatedDBObject(Pl1, True)
                         Plin = Pl1
                     End If
+                    If Not Plin.IsWriteEnabled Then Plin.UpgradeOpen()
+                    Plin.ColorIndex = SupExtColor.String2Index(ColTxt.Text)
+                    If LayLst.Text <> "" Then Plin.Layer = LayLst.Text
                     If IntTog.Checked Then
                         If IntWip.Checked Then
                             Dim JobWip As New Wipeout
@@ -145,10 +148,12 @@ Public Class AnnSurround
                     SupExtBlockRec.MoveToTop(SupExtEditor.ActSpc, SupExtObjectId.ToList(Plin.ObjectId))
                     SupExtBlockRec.MoveToTop(SupExtEditor.ActSpc, SupExtObjectId.ToList(Oid))
                     Grp.Add(Plin.ObjectId)
+                Next
+                If Grp.Count > 0 Then
                     Grp.Add(Ent.ObjectId)
                     ' Grouping happens only when Bind Geometry is checked.
                     If GrpRes.Checked Then SupExtGroup.AddObjectIds(SupExtGroup.GroupAddAnon(""), Grp.ToArray)
-                Next
+                End If
                 SupExtEditor.ProgressBump(SupExtEditor.ActEdt)
             Next
             SupExtEditor.ProgressStop(SupExtEditor.ActEdt)

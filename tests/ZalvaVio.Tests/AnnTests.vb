@@ -85,6 +85,9 @@ Public Class AnnTests
     End Using
     Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "3" & vbLf, AddressOf AnnCmdUtils.NumericConv)
     Assert.Equal("1'-6"" FT", Dwg.TextOf(Dwg.TextId))
+    SetText(Dwg, Dwg.TextId, "1/2  IN")
+    Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & "4" & vbLf, AddressOf AnnCmdUtils.NumericConv)
+    Assert.Equal("0.5000  IN", Dwg.TextOf(Dwg.TextId))
   End Sub
 
   ''' <summary>The dialog's control of the name (the forms keep their controls Friend).</summary>
@@ -171,9 +174,12 @@ Public Class AnnTests
     Assert.Equal(Math.PI / 2, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 6)
     Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of DBText)(Dwg.TextId).Position)
     Assert.Equal(Math.PI / 2, Dwg.Open(Of MText)(Dwg.MtextId).Rotation, 6)
+    Dim DimId As ObjectId = Drawing.Add(Dwg, New AlignedDimension(New Point3d(0, 0, 0), New Point3d(5, 0, 0), New Point3d(0, 2, 0), "", ObjectId.Null))
+    Drawing.Feed(DimId.Handle.ToString & vbLf & "90" & vbLf, AddressOf AnnCmdUtils.RotateAtIns)
+    Assert.Equal(Math.PI / 2, Dwg.Open(Of AlignedDimension)(DimId).TextRotation, 6)
   End Sub
 
-  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text ("two Words", 9 letters at height 1).</summary>
+  ''' <summary>AnnMinSiz: a multiline text's box is set to the size of its text ("two Words", 9 letters at height 1) times the factor (default 1.01).</summary>
   <Fact>
   Public Sub SetMinSizeFitsBox()
     Dim Dwg As New AnnDrawing
@@ -183,8 +189,8 @@ Public Class AnnTests
     End Using
     Drawing.Feed(Dwg.MtextId.Handle.ToString & vbLf & vbLf, AddressOf AnnCmdUtils.SetMinSize)
     Dim Mt As MText = Dwg.Open(Of MText)(Dwg.MtextId)
-    Assert.Equal(9, Mt.Width, 6)
-    Assert.Equal(1, Mt.Height, 6)
+    Assert.Equal(9 * 1.01, Mt.Width, 6)
+    Assert.Equal(1 * 1.01, Mt.Height, 6)
   End Sub
 
   ''' <summary>AnnStyDis: an inline font code becomes a text style of that font (made once) and leaves the text.</summary>
@@ -274,6 +280,14 @@ Public Class AnnTests
     Assert.Contains("DS> Cannnot Use Base Mtext Object !!!", Out)
     Assert.Equal("two Words\PABC", Dwg.TextOf(Dwg.MtextId))
     Assert.True(Dwg.TextId.IsErased)
+  End Sub
+
+  ''' <summary>MtxJoiLin: a single-line text picked as the base is refused and the prompt asks again.</summary>
+  <Fact>
+  Public Sub JoinLinesRefusesTextAsBase()
+    Dim Dwg As New AnnDrawing
+    Drawing.Feed("Space" & vbLf & Dwg.TextId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf MtxCmdUtils.JoinLines)
+    Assert.Equal("two Words ABC", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
   ''' <summary>MtxMulFmt: the command says it is not supported here.</summary>
@@ -402,7 +416,7 @@ Public Class AnnTests
   Public Sub HandleCopyPutsTextsOnClipboard()
     Dim Dwg As New AnnDrawing
     Dim Out As String = Drawing.Feed("Normal" & vbLf & Dwg.Texts & vbLf, AddressOf AnnCmdUtils.HandleCopy)
-    Assert.Contains("DS> (4) Annotation Objects Copied to Clipboard", Out)
+    Assert.Contains("DS> (2) Annotation Objects Copied to Clipboard", Out)
     ' One entry a line, joined by CRLF (none after the last), as HandlePaste splits them.
     Assert.Equal("*" & Dwg.TextId.Handle.Value & "*" & vbCrLf & "ABC" & vbCrLf & "*" & Dwg.MtextId.Handle.Value & "*" & vbCrLf & "two Words",
                  System.Windows.Forms.Clipboard.GetText)
@@ -421,6 +435,12 @@ Public Class AnnTests
     Assert.Equal("NEW", Dwg.TextOf(Dwg.TextId))
     Assert.Equal("a\Pb", Dwg.TextOf(Dwg.MtextId))
     Assert.Contains("DS> (1) Errors Occurred During Paste !!!", Out)
+    Dim Ldr As New MLeader
+    Ldr.MText = New MText With {.Contents = "old"}
+    Dim LdrId As ObjectId = Drawing.Add(Dwg, Ldr)
+    System.Windows.Forms.Clipboard.SetText("*" & LdrId.Handle.Value & "*" & vbCrLf & "NEW")
+    Drawing.Feed("", AddressOf AnnCmdUtils.HandlePaste)
+    Assert.Equal("NEW", Dwg.Open(Of MLeader)(LdrId).MText.Contents)
   End Sub
 
   ''' <summary>AnnCpyClp: the picked texts go to the clipboard in pick order.</summary>
@@ -623,7 +643,7 @@ Public Class AnnTests
     Assert.Equal("two Words", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
-  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed; an ellipse has its major axis along the text, out by the buffer, and the box's height to width as its ratio.</summary>
+  ''' <summary>AnnSurAdd: a rectangle is drawn round the picked text, out by the buffer on every side, and closed; an ellipse has its major axis along the text, out by the buffer, and the box's height to width as its ratio; frames take the colour set.</summary>
   <Fact>
   Public Sub SurroundFramesText()
     Dim Dwg As New AnnDrawing
@@ -635,6 +655,7 @@ Public Class AnnTests
         CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
         CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
         CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
+        Ctl(Frm, "ColTxt").Text = "Red"
         Click(Frm, "Accept")
       End Using
     Next
@@ -642,6 +663,7 @@ Public Class AnnTests
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Pl As Polyline = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Single
       Assert.True(Pl.Closed)
+      Assert.Equal(1, Pl.ColorIndex)
       Assert.Equal(4, Pl.NumberOfVertices)
       Assert.True(Pl.GeometricExtents.MinPoint.DistanceTo(TxtExt.MinPoint - New Vector3d(0.5, 0.5, 0)) < 0.000001)
       Assert.True(Pl.GeometricExtents.MaxPoint.DistanceTo(New Point3d(TxtExt.MaxPoint.X + 0.5, TxtExt.MaxPoint.Y + 0.5, 0)) < 0.000001)
@@ -675,6 +697,8 @@ Public Class AnnTests
       Ts.SetTextStyle(OldId, RowType.DataRow)
       Tr.Commit()
     End Using
+    Dim Fils() As String = {"c", "a", "b"}.Select(Function(N) IO.Path.Combine(IO.Path.GetTempPath, "StyMrg" & N & ".dwg")).ToArray
+    Dwg.Doc.Database.SaveAs(Fils(1), DwgVersion.Current) : Dwg.Doc.Database.SaveAs(Fils(2), DwgVersion.Current)
     Using Frm As New AnnStyleMerge
       Frm.Show()
       Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
@@ -692,6 +716,26 @@ Public Class AnnTests
       Dim TsDic As DBDictionary = Tr.GetObject(Dwg.Doc.Database.TableStyleDictionaryId, OpenMode.ForRead)
       Assert.Equal(StdId, CType(Tr.GetObject(TsDic.GetAt("Standard"), OpenMode.ForRead), TableStyle).TextStyle(RowType.DataRow))
     End Using
+    ' Drawing files, the first without Old: Old is merged and purged in each of the others.
+    Dwg.Doc.Database.SaveAs(Fils(0), DwgVersion.Current)
+    Using Frm As New AnnStyleMerge
+      Frm.Show()
+      Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
+      Src.Items.Add("Old") : Src.SelectedItems.Add("Old")
+      Ctl(Frm, "TarLst").Text = "Standard"
+      CType(Ctl(Frm, "PrcMul"), System.Windows.Forms.RadioButton).Checked = True
+      CType(Ctl(Frm, "PurSty"), System.Windows.Forms.CheckBox).Checked = True
+      CType(Ctl(Frm, "FilLst"), System.Windows.Forms.ListBox).Items.AddRange(Fils)
+      Click(Frm, "Accept")
+    End Using
+    For Each Fil As String In Fils
+      Using Db As New Database(False, True)
+        Db.ReadDwgFile(Fil, IO.FileShare.ReadWrite, False, Nothing)
+        Using Tr As Transaction = Db.TransactionManager.StartTransaction
+          Assert.False(CType(Tr.GetObject(Db.TextStyleTableId, OpenMode.ForRead), TextStyleTable).Has("Old"))
+        End Using
+      End Using
+    Next
   End Sub
 
   ''' <summary>AnnFldCom: Total places a multiline text whose field adds up the picked texts; AnnFldUpd then updates it when they change, and evaluates an insert's attribute that holds a field of the text.</summary>

@@ -265,6 +265,9 @@ Public Class BlkTests
     Dim Out As String = Drawing.Feed(AttHandle(Dwg, Dwg.Ref1, "KEY") & vbLf & "B 1" & vbLf & Dwg.LineId.Handle.ToString & vbLf & vbLf, AddressOf AttCmdUtils.AttrQuick)
     Assert.Equal("B 1", Dwg.Atts(Dwg.Ref1)("KEY"))
     Assert.Contains("DS> Selected Object Not AttributeReference", Out)
+    ' Esc ends it too.
+    Drawing.Feed("*cancel*" & vbLf & AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & "C 2" & vbLf & vbLf, AddressOf AttCmdUtils.AttrQuick)
+    Assert.Equal("A2", Dwg.Atts(Dwg.Ref2)("KEY"))
   End Sub
 
   ''' <summary>BlkAttMov: in single mode the picked attribute moves alone by the drag; the keyword switches the mode.</summary>
@@ -277,7 +280,12 @@ Public Class BlkTests
     Assert.Equal(New Point3d(25, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
     Assert.Equal(New Point3d(20, 0, 0), Dwg.Open(Of BlockReference)(Dwg.Ref2).Position)
     Assert.Equal(3, Dwg.All(Of Entity)().Where(Function(e) Not TypeOf e Is BlockReference).Count)
+    ' A picked line is no attribute; nothing moves.
+    Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf AttCmdUtils.AttrMove)
     Assert.Contains("DS> Move Mode Set to Multiple, Restart Command", Drawing.Feed("Multiple" & vbLf, AddressOf AttCmdUtils.AttrMove))
+    ' In multiple mode an attribute picked twice moves once.
+    Drawing.Feed(AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & vbLf & "30,7" & vbLf, AddressOf AttCmdUtils.AttrMove)
+    Assert.Equal(New Point3d(30, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
   End Sub
 
@@ -292,6 +300,9 @@ Public Class BlkTests
       Bt.Add(Blk) : Tr.AddNewlyCreatedDBObject(Blk, True)
       Blk.AppendEntity(New AttributeDefinition(Point3d.Origin, "?", "NO", "No", ObjectId.Null))
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      ' A text on a locked layer, out of reach, is only read.
+      CType(Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
+      CType(Tr.GetObject(Ms.AppendEntity(New DBText With {.Position = New Point3d(90, 0, 0), .Height = 1, .TextString = "LOCKED"}), OpenMode.ForWrite), Entity).Layer = "LCK"
       R1 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(20.5, 0, 0), 1, 0, Nothing).ObjectId
       R2 = SupExtBlockRec.AddInsert(Ms, Blk, New Point3d(50, 0, 0), 1, 0, Nothing).ObjectId
       Tr.Commit()
@@ -359,7 +370,7 @@ Public Class BlkTests
   Public Sub StampInsertsTheInfoBlock()
     Dim Dwg As New Drawing
     Dim BlkPth As String = Drawing.PlgDir + "\Data\InfoBlok.dwg"
-    Drawing.Queued(Sub() Dwg.Doc.SendStringToExecute("_-Insert" + vbCr + BlkPth + vbCr + "_S 1.0" + vbCr, False, True, True), "5,5" & vbLf & "90" & vbLf)
+    Drawing.Queued(Sub() Dwg.Doc.SendStringToExecute("_-Insert" + vbCr + """" + BlkPth + """" + vbCr + "_S 1.0" + vbCr, False, True, True), "5,5" & vbLf & "90" & vbLf)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Dim Ref As BlockReference = Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of BlockReference).Single
@@ -384,6 +395,12 @@ Public Class BlkTests
     End Using
     Dim SrcFil As String = Path.Combine(Scratch(), "red.dwg")
     Src.Doc.Database.SaveAs(SrcFil, DwgVersion.Current)
+    ' A tag that repeats within one insert.
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Dup As New AttributeReference With {.Tag = "KEY", .TextString = "A1"}
+      CType(Tr.GetObject(Dwg.Ref1, OpenMode.ForWrite), BlockReference).AttributeCollection.AppendAttribute(Dup)
+      Tr.AddNewlyCreatedDBObject(Dup, True) : Tr.Commit()
+    End Using
     Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument = Dwg.Doc
     Dim Out As String = Drawing.Feed("", Sub()
                                            Using Frm As New BlkRedefine
@@ -402,6 +419,7 @@ Public Class BlkTests
       Dim Atts = SupExtBlockRef.GetAttributes(Tr.GetObject(Dwg.Ref2, OpenMode.ForRead))
       Assert.Equal("A2", Atts("KEY"))
       Assert.False(Atts.ContainsKey("DESC"))
+      Assert.Equal("A1", SupExtBlockRef.GetAttributes(Tr.GetObject(Dwg.Ref1, OpenMode.ForRead))("KEY"))
     End Using
   End Sub
 
@@ -504,6 +522,8 @@ Public Class BlkTests
       Opt.SetSelected(Opt.Items.IndexOf("KEY"), True)
       Opt.SetSelected(Opt.Items.IndexOf(".INSPTX"), True)
       Ctl(Of Button)(Frm, "AddLst").PerformClick()
+      Ctl(Of TextBox)(Frm, "FilNam").Text = Path.ChangeExtension(CsvFil, ".txt")
+      Assert.Equal("Unsupported Output File Format", Drawing.MessageOf(Sub() Frm.Accept.PerformClick()))
       Ctl(Of TextBox)(Frm, "FilNam").Text = CsvFil
       Frm.Accept.PerformClick()
     End Using
@@ -572,7 +592,7 @@ Public Class BlkTests
     Dim Dwg As New BlkDrawing
     Dim CsvFil As String = Path.Combine(Scratch(), "pop.csv")
     File.WriteAllLines(CsvFil, {"KEY,DESC", "A2,second", "A1,first"})
-    Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub()
+    Dim Populate As Action = Sub() Drawing.Feed(Dwg.Refs & " " & Dwg.LineId.Handle.ToString & vbLf, Sub()
                                                                        Using Frm As New AttPopulate
                                                                          Frm.Show()
                                                                          Frm.SelObj.PerformClick()
@@ -582,8 +602,13 @@ Public Class BlkTests
                                                                          Frm.Accept.PerformClick()
                                                                        End Using
                                                                      End Sub)
+    Populate()
     Assert.Equal("first", Dwg.Atts(Dwg.Ref1)("DESC"))
     Assert.Equal("second", Dwg.Atts(Dwg.Ref2)("DESC"))
+    ' Keys and headers match in any case.
+    File.WriteAllLines(CsvFil, {"Key,Desc", "a1,third"})
+    Populate()
+    Assert.Equal("third", Dwg.Atts(Dwg.Ref1)("DESC"))
   End Sub
 
   ''' <summary>BlkRedQui: each block chosen is redefined from the drawing of its name found in the search path.</summary>
@@ -901,6 +926,9 @@ Public Class BlkTests
     Assert.Equal(New Point3d(0, 100, 0), NewRef.Position)
     Assert.Equal(900.0, NewRef.GeometricExtents.MaxPoint.X, 6)
     Assert.True(Dwg.Dyn(0).IsErased)
+    ' A name that exists leaves the insert as it was.
+    Drawing.AnswerWindows(Scratch(), {"DoorOpen"}, Sub() Drawing.Feed(Dwg.Dyn(1).Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynVisToStd))
+    Assert.True(Dwg.Open(Of BlockReference)(Dwg.Dyn(1)).IsDynamicBlock)
   End Sub
 
   ''' <summary>BlkDynSta: the picked dynamic inserts are made static, each keeping its own geometry.</summary>

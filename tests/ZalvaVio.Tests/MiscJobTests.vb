@@ -34,6 +34,22 @@ Public Class MiscJobTests
     Assert.Equal(ObjectId.Null, T.Cells(0, 0).FieldId)
   End Sub
 
+  ''' <summary>AnnFldDel: a multiple insert picked first is taken as an insert, and the text's field still becomes plain text.</summary>
+  <Fact>
+  Public Sub StripAllTakesAMultipleInsert()
+    Dim Dwg As New Drawing
+    Dim MiId As ObjectId
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Blk As New BlockTableRecord With {.Name = "B"}
+      CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk)
+      MiId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New MInsertBlock(Point3d.Origin, Blk.ObjectId, 2, 2, 5, 5))
+      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).TextString = "%<\AcExpr 2*3>%"
+      Tr.Commit()
+    End Using
+    Drawing.Feed(MiId.Handle.ToString & " " & Dwg.TextId.Handle.ToString & vbLf, AddressOf FldCmdUtils.StripAll)
+    Assert.Equal("6", Dwg.Open(Of DBText)(Dwg.TextId).TextString)
+  End Sub
+
   ''' <summary>PthVtxTag: each vertex of the picked line gets an elevation tag; the end's tag picked takes a new elevation, which the line takes; on exit the tags go.</summary>
   <Fact>
   Public Sub TagEditSetsTheTaggedElevation()
@@ -171,6 +187,13 @@ Public Class MiscJobTests
       Assert.Equal(10.0, Math.Sqrt((RefPts(PntIdx) - 12) ^ 2 + (RefPts(PntIdx + 1) - 12) ^ 2), 3)
     Next
     Assert.Equal(2.0, Dwg.Open(Of Circle)(Dwg.CircleId).Radius)
+    ' An open polyline whose second segment is a half circle (bulge 1, right of its chord) ends at its last vertex.
+    Dim Pln As New Polyline
+    Pln.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Pln.AddVertexAt(1, New Point2d(10, 0), 1, 0, 0) : Pln.AddVertexAt(2, New Point2d(10, 10), 0, 0, 0)
+    Dim PlnHnd As String = Drawing.Add(Dwg, Pln).Handle.ToString
+    File.Delete(FilNam)
+    Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(PlnHnd & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Assert.Contains("<path d=""M 0.000 10.000 L 10.000 10.000 A 5.000 5.000 0 0 0 10.000 0.000"" ", File.ReadAllText(FilNam))
   End Sub
 
 End Class
