@@ -78,19 +78,13 @@ Partial Public Module ObjCmdUtils
                                     Dim Extents As New Extents3d
                                     ' get the active transaction
                                     Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
-                                        ' the first object starts the extents, which are not at the origin
-                                        Dim ExtFst As Boolean = True
                                         ' for each entity in selection set
                                         For Each ObjId As ObjectId In PmtSelRes.Value.GetObjectIds
                                             ' Objects are only read here. The second pass opens
                                             ' each one for write in the same transaction.
                                             Dim AcEntity As Entity = ObjId.GetObject(OpenMode.ForRead)
-                                            If ExtFst Then
-                                                Extents = AcEntity.GeometricExtents
-                                                ExtFst = False
-                                            Else
-                                                Extents.AddExtents(AcEntity.GeometricExtents)
-                                            End If
+                                            ' The first object starts the extents, which are not at the origin.
+                                            If ObjId = PmtSelRes.Value.GetObjectIds(0) Then Extents = AcEntity.GeometricExtents Else Extents.AddExtents(AcEntity.GeometricExtents)
                                         Next
                                         ' Process objects
                                         For Each EntId As ObjectId In PmtSelRes.Value.GetObjectIds
@@ -195,20 +189,14 @@ Partial Public Module ObjCmdUtils
                                 Dim Extents As New Extents3d
                                 ' get the active transaction
                                 Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
-                                    ' the first object starts the extents, which are not at the origin
-                                    Dim ExtFst As Boolean = True
                                     ' for each entity in selection set
                                     For Each ObjId As ObjectId In PmtSelRes.Value.GetObjectIds
                                         ' Get the entity for read
                                         Dim AcEntity As Entity = ObjId.GetObject(OpenMode.ForRead)
                                         ' All selected extents are merged, so TopLeft below refers
                                         ' to the whole selection.
-                                        If ExtFst Then
-                                            Extents = AcEntity.GeometricExtents
-                                            ExtFst = False
-                                        Else
-                                            Extents.AddExtents(AcEntity.GeometricExtents)
-                                        End If
+                                        ' The first object starts the extents, which are not at the origin.
+                                        If ObjId = PmtSelRes.Value.GetObjectIds(0) Then Extents = AcEntity.GeometricExtents Else Extents.AddExtents(AcEntity.GeometricExtents)
                                     Next
                                     ' get top left extent point
                                     Dim TopLeft As Point3d = Extents.UpperLeft
