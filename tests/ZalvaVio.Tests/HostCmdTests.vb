@@ -48,7 +48,7 @@ Public Class HostCmdTests
     Assert.All(Pts.Skip(1).Take(Pts.Count - 2), Sub(P) Assert.Equal(5, P.DistanceTo(New Point3d(15, 5, 0)), 6))
   End Sub
 
-  ''' <summary>ObjShrWrp: a square and a circle on its corner get one outline around both; the temporary rectangle and its trace go.</summary>
+  ''' <summary>ObjShrWrp: a square and a circle on its corner get one outline around both; the temporary rectangle and its trace go. A circle on a locked layer is only read, so it is wrapped too.</summary>
   <Fact>
   Public Sub ShrinkWrapOutlinesTheObjects()
     Dim Sqr As New Polyline
@@ -65,18 +65,12 @@ Public Class HostCmdTests
     ' The stand-in traces the circle as 64 chords.
     Assert.InRange(Wrp.Area, (1600 + 0.75 * Math.PI * 100) * 0.999, 1600 + 0.75 * Math.PI * 100)
     Assert.True(Wrp.GeometricExtents.MinPoint.DistanceTo(Point3d.Origin) < 0.000001 AndAlso Wrp.GeometricExtents.MaxPoint.DistanceTo(New Point3d(50, 50, 0)) < 0.000001)
-  End Sub
-
-  ''' <summary>ObjShrWrp: an object on a locked layer is only read, so it is wrapped too.</summary>
-  <Fact>
-  Public Sub ShrinkWrapReadsObjectsOnLockedLayers()
-    Dim Ids As List(Of ObjectId) = Draw(New Circle(New Point3d(40, 40, 0), Vector3d.ZAxis, 10))
-    Using Tr As Transaction = Ids(0).Database.TransactionManager.StartTransaction
-      CType(Tr.GetObject(Ids(0).Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
-      CType(Tr.GetObject(Ids(0), OpenMode.ForWrite), Entity).Layer = "LCK"
+    Using Tr As Transaction = Ids(1).Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Ids(1).Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
+      CType(Tr.GetObject(Ids(1), OpenMode.ForWrite), Entity).Layer = "LCK"
       Tr.Commit()
     End Using
-    Drawing.Feed(Ids(0).Handle.ToString & vbLf, AddressOf ObjCmdUtils.ShrinkWrap)
-    Assert.Equal(2, Entities().Count)
+    Drawing.Feed(Ids(1).Handle.ToString & vbLf, AddressOf ObjCmdUtils.ShrinkWrap)
+    Assert.Equal(4, Entities().Count)
   End Sub
 End Class

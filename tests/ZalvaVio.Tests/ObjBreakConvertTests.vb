@@ -15,7 +15,7 @@ Public Class ObjBreakConvertTests
     Return Lst
   End Function
 
-  ''' <summary>ObjAliStk: Left moves every left edge onto the combined left; both axes None is refused.</summary>
+  ''' <summary>ObjAliStk: Left moves every left edge onto the combined left; both axes None is refused; Stack keeps two circles with level tops and puts one below the other.</summary>
   <Fact>
   Public Sub AlignStackAlignsLeftEdges()
     Dim Dwg As New Drawing
@@ -23,15 +23,9 @@ Public Class ObjBreakConvertTests
     Drawing.Feed("Horz" & vbLf & "Left" & vbLf & "Align" & vbLf & Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.AlignStack)
     Assert.Equal(2.0, Dwg.Open(Of Circle)(Dwg.CircleId).Center.X, 6)
     Assert.Equal(0.0, Dwg.Open(Of Line)(Dwg.LineId).StartPoint.X, 6)
-  End Sub
-
-  ''' <summary>ObjAliStk: Stack keeps two objects whose tops are level and puts one below the other.</summary>
-  <Fact>
-  Public Sub AlignStackStacksObjectsWithLevelTops()
-    Dim Dwg As New Drawing
-    Dim Ids = {Drawing.Add(Dwg, New Circle(New Point3d(0, 0, 0), Vector3d.ZAxis, 2)), Drawing.Add(Dwg, New Circle(New Point3d(10, 0, 0), Vector3d.ZAxis, 2))}
+    Dim Ids = {Drawing.Add(Dwg, New Circle(New Point3d(0, 30, 0), Vector3d.ZAxis, 2)), Drawing.Add(Dwg, New Circle(New Point3d(10, 30, 0), Vector3d.ZAxis, 2))}
     Drawing.Feed("Gap" & vbLf & "1" & vbLf & "Stack" & vbLf & String.Join(" ", Ids.Select(Function(I) I.Handle.ToString)) & vbLf, AddressOf ObjCmdUtils.AlignStack)
-    Assert.Equal({-5.0, 0.0}, Ids.Select(Function(I) Math.Round(Dwg.Open(Of Circle)(I).Center.Y, 6)).OrderBy(Function(Y) Y))
+    Assert.Equal({25.0, 30.0}, Ids.Select(Function(I) Math.Round(Dwg.Open(Of Circle)(I).Center.Y, 6)).OrderBy(Function(Y) Y))
   End Sub
 
   ''' <summary>ObjBrkDiv: a line divided in 4 becomes 4 lines; a circle is broken at its breaks (a quarter round each) into arcs; a text is not linear.</summary>
@@ -112,7 +106,7 @@ Public Class ObjBreakConvertTests
     Assert.Single(Ents(Of Circle)(Dwg))
   End Sub
 
-  ''' <summary>ObjCnvTyp: a 3D face becomes (Extruded) the closed outline of its region, in the face's plane where it is tilted.</summary>
+  ''' <summary>ObjCnvTyp: a 3D face becomes (Extruded) the closed outline of its region, in the face's plane where it is tilted; (Solid) a solid on its corners.</summary>
   <Fact>
   Public Sub ConvertTypeFaceToExtruded()
     Dim Dwg As New Drawing
@@ -129,9 +123,14 @@ Public Class ObjBreakConvertTests
     Dim Out As Polyline = Ents(Of Polyline)(Dwg).Single(Function(P) P.ObjectId <> Pln.ObjectId)
     Dim Vts As List(Of Point3d) = Enumerable.Range(0, Out.NumberOfVertices).Select(Function(I) Out.GetPoint3dAt(I)).ToList
     Assert.All(Crn, Sub(C) Assert.Contains(Vts, Function(V) V.DistanceTo(C) < 0.000001))
+    Dim Sld As New Face(New Point3d(0, 0, 0), New Point3d(4, 0, 0), New Point3d(4, 3, 0), New Point3d(0, 3, 0), True, True, True, True)
+    Drawing.Add(Dwg, Sld)
+    Drawing.Feed("Face" & vbLf & "Solid" & vbLf & Sld.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Assert.Empty(Ents(Of Face)(Dwg))
+    Assert.Equal(New Point3d(4, 3, 0), Assert.Single(Ents(Of Solid)(Dwg)).GetPointAt(2))
   End Sub
 
-  ''' <summary>ObjCnvTyp: a polyline becomes a multiline through its vertices, its width as the scale.</summary>
+  ''' <summary>ObjCnvTyp: a polyline becomes a multiline through its vertices, its width as the scale; one of three vertices, too few for a face, stays.</summary>
   <Fact>
   Public Sub ConvertTypePolylineToMline()
     Dim Dwg As New Drawing
@@ -147,21 +146,10 @@ Public Class ObjBreakConvertTests
     Assert.Equal(3, Mln.NumberOfVertices)
     Assert.Equal(New Point3d(5, 5, 0), Mln.VertexAt(2))
     Assert.Equal(2.0, Mln.Scale)
-  End Sub
-
-  ''' <summary>ObjCnvTyp: a 3D face becomes a solid on its corners; a polyline of three vertices, too few for a face, stays.</summary>
-  <Fact>
-  Public Sub ConvertTypeFaceToSolidKeepsShortPolyline()
-    Dim Dwg As New Drawing
-    Dim Fce As New Face(New Point3d(0, 0, 0), New Point3d(4, 0, 0), New Point3d(4, 3, 0), New Point3d(0, 3, 0), True, True, True, True)
-    Drawing.Add(Dwg, Fce)
-    Drawing.Feed("Face" & vbLf & "Solid" & vbLf & Fce.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
-    Assert.Empty(Ents(Of Face)(Dwg))
-    Assert.Equal(New Point3d(4, 3, 0), Assert.Single(Ents(Of Solid)(Dwg)).GetPointAt(2))
-    Dim Pln As New Polyline
-    Pln.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Pln.AddVertexAt(1, New Point2d(5, 0), 0, 0, 0) : Pln.AddVertexAt(2, New Point2d(5, 5), 0, 0, 0)
-    Drawing.Add(Dwg, Pln)
-    Drawing.Feed("Polyline" & vbLf & "Face" & vbLf & Pln.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Dim Sht As New Polyline
+    Sht.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Sht.AddVertexAt(1, New Point2d(5, 0), 0, 0, 0) : Sht.AddVertexAt(2, New Point2d(5, 5), 0, 0, 0)
+    Drawing.Add(Dwg, Sht)
+    Drawing.Feed("Polyline" & vbLf & "Face" & vbLf & Sht.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
     Assert.Single(Ents(Of Polyline)(Dwg))
   End Sub
 End Class

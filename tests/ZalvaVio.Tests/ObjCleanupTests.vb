@@ -10,7 +10,7 @@ Public Class ObjCleanupTests
     End Using
   End Function
 
-  ''' <summary>ObjDelDup: of two lines alike the later is erased; a drawing without repeats keeps all.</summary>
+  ''' <summary>ObjDelDup: of two lines alike the later is erased; a drawing without repeats keeps all; a line alike but red is no repeat and stays.</summary>
   <Fact>
   Public Sub DeleteDupsErasesTheRepeat()
     Dim Dwg As New Drawing
@@ -19,12 +19,6 @@ Public Class ObjCleanupTests
     Assert.Contains("Total of (1) Duplicate Found", Drawing.Feed(Dwg.HandleList & " " & CpyId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.DeleteDups))
     Assert.True(Erased(Dwg, CpyId))
     Assert.False(Erased(Dwg, Dwg.LineId) OrElse Erased(Dwg, Dwg.CircleId) OrElse Erased(Dwg, Dwg.TextId))
-  End Sub
-
-  ''' <summary>ObjDelDup: a line alike but red is no repeat and stays.</summary>
-  <Fact>
-  Public Sub DeleteDupsKeepsADifferentColour()
-    Dim Dwg As New Drawing
     Dim RedId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 0, 0), New Point3d(10, 0, 5)) With {.ColorIndex = 1})
     Assert.Contains("No Duplicate Objects Found", Drawing.Feed(Dwg.HandleList & " " & RedId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.DeleteDups))
     Assert.False(Erased(Dwg, RedId))

@@ -10,7 +10,7 @@ Public Class ObjFlattenPropGridTests
     Return CType(Frm.GetType.GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Frm), T)
   End Function
 
-  ''' <summary>ObjModFlt: with the UCS check, the tilted circle leaves the set; the rest (a dimension and a mesh too) go to elevation 3.</summary>
+  ''' <summary>ObjModFlt: with the UCS check, the tilted circle leaves the set; the rest (a dimension and a mesh too) go to elevation 3. The check only reads, so a line on a locked layer passes it and is flattened.</summary>
   <Fact>
   Public Sub FlattenSetsElevationAndDropsTiltedObjects()
     Dim Dwg As New Drawing
@@ -30,9 +30,16 @@ Public Class ObjFlattenPropGridTests
     Dim Rdm As RotatedDimension = Dwg.Open(Of RotatedDimension)(DimId)
     Assert.Equal(3.0, Rdm.XLine2Point.Z) : Assert.Equal(3.0, Rdm.Elevation)
     Assert.All(Dwg.Open(Of SubDMesh)(MshId).Vertices.Cast(Of Point3d), Sub(P) Assert.Equal(3.0, P.Z))
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
+      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Entity).Layer = "LCK"
+      Tr.Commit()
+    End Using
+    Drawing.Feed(Dwg.HandleList & vbLf & "Yes" & vbLf & "5" & vbLf, AddressOf ObjCmdUtils.Flatten)
+    Assert.Equal(5.0, Dwg.Open(Of Line)(Dwg.LineId).EndPoint.Z)
   End Sub
 
-  ''' <summary>ObjPrpGrd: the picked objects' properties fill one table per class; an edited cell reaches the entity on Accept.</summary>
+  ''' <summary>ObjPrpGrd: the picked objects' properties fill one table per class; Zoom opens the current row's object and waits for Enter; an edited cell reaches the entity on Accept.</summary>
   <Fact>
   Public Sub PropertyGridListsAndAppliesProperties()
     Dim Dwg As New Drawing
@@ -45,38 +52,13 @@ Public Class ObjFlattenPropGridTests
       Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "WrkGrd")
       Assert.Equal(Dwg.LineId.Handle.ToString, Grd.Item("Handle", 0).Value)
       Assert.Equal(Math.Sqrt(125), CDbl(Grd.Item("Length", 0).Value), 6)
+      Grd.CurrentCell = Grd.Item("Handle", 0)
+      Assert.Contains("Press ENTER to continue", Drawing.Feed(vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "TbrZom").PerformClick()))
       Grd.CurrentCell = Grd.Item("StartPoint.Y", 0)
       Grd.CurrentCell.Value = 4.0
       Dim Out As String = Drawing.Feed("", Sub() Ctl(Of ToolStripButton)(Frm, "Accept").PerformClick())
       Assert.Contains("(3) Valid Handles (1) Changes", Out)
     End Using
     Assert.Equal(4.0, Dwg.Open(Of Line)(Dwg.LineId).StartPoint.Y)
-  End Sub
-
-  ''' <summary>ObjModFlt: the UCS check only reads, so an object on a locked layer passes it and is flattened.</summary>
-  <Fact>
-  Public Sub FlattenChecksObjectsOnLockedLayers()
-    Dim Dwg As New Drawing
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      CType(Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
-      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Entity).Layer = "LCK"
-      Tr.Commit()
-    End Using
-    Drawing.Feed(Dwg.HandleList & vbLf & "Yes" & vbLf & "3" & vbLf, AddressOf ObjCmdUtils.Flatten)
-    Assert.Equal(3.0, Dwg.Open(Of Line)(Dwg.LineId).EndPoint.Z)
-  End Sub
-
-  ''' <summary>ObjPrpGrd: Zoom opens the current row's object and waits for Enter.</summary>
-  <Fact>
-  Public Sub PropertyGridZoomsToObject()
-    Dim Dwg As New Drawing
-    Using Frm As New ObjPropGrid
-      Frm.Show()
-      Drawing.Feed(Dwg.HandleList & vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "ObjSel").PerformClick())
-      Ctl(Of ToolStripComboBox)(Frm, "TblLst").SelectedItem = "AcDbLine"
-      Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "WrkGrd")
-      Grd.CurrentCell = Grd.Item("Handle", 0)
-      Assert.Contains("Press ENTER to continue", Drawing.Feed(vbLf, Sub() Ctl(Of ToolStripButton)(Frm, "TbrZom").PerformClick()))
-    End Using
   End Sub
 End Class

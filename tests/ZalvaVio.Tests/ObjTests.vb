@@ -150,7 +150,7 @@ Public Class ObjTransformTests
     Near(New Point3d(-5, 0, -2.5), Dwg.Open(Of Line)(Dwg.LineId).StartPoint)
   End Sub
 
-  ''' <summary>ObjOfsTwo: a line gets an offset on each side (a 3D polyline), on the current layer; the circle is filtered out.</summary>
+  ''' <summary>ObjOfsTwo: a line gets an offset on each side (a 3D polyline), on the current layer; the circle is filtered out; a multiline is no curve and is passed over.</summary>
   <Fact>
   Public Sub OffsetsDualOffsetsBothSides()
     Dim Dwg As New Drawing
@@ -171,28 +171,21 @@ Public Class ObjTransformTests
     End Using
     Ys.Sort()
     Assert.Equal({-1.0, 1.0}, Ys)
-  End Sub
-
-  ''' <summary>ObjOfsTwo: a multiline in the selection is no curve and is passed over; the line is still offset.</summary>
-  <Fact>
-  Public Sub OffsetsDualPassesOverMultilines()
-    Dim Dwg As New Drawing
-    Dim Mln As New Mline
-    Dim MlnId As ObjectId = Drawing.Add(Dwg, Mln)
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+    Dim MlnId As ObjectId = Drawing.Add(Dwg, New Mline)
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
       CType(Tr.GetObject(MlnId, OpenMode.ForWrite), Mline).AppendSegment(New Point3d(0, 50, 0))
       CType(Tr.GetObject(MlnId, OpenMode.ForWrite), Mline).AppendSegment(New Point3d(10, 50, 0))
       Tr.Commit()
     End Using
-    Drawing.Feed(MlnId.Handle.ToString & " " & Dwg.LineId.Handle.ToString & vbLf & "1" & vbLf & "Object" & vbLf, AddressOf ObjCmdUtils.OffsetsDual)
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Assert.Equal(6, CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
+    Drawing.Feed(MlnId.Handle.ToString & " " & Dwg.LineId.Handle.ToString & vbLf & "1" & vbLf & "Current" & vbLf, AddressOf ObjCmdUtils.OffsetsDual)
+    Using Tr As Transaction = Db.TransactionManager.StartTransaction
+      Assert.Equal(8, CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
     End Using
   End Sub
 End Class
 
 Public Class ObjMoreTests
-  ''' <summary>ObjRotObj: Horizontal levels the text; objects outside the filter (line, circle) are not taken.</summary>
+  ''' <summary>ObjRotObj: Horizontal levels the text; objects outside the filter (line, circle) are not taken; Relative turns the text by the angle given, the same way as a block.</summary>
   <Fact>
   Public Sub RotateOptionsLevelsText()
     Dim Dwg As New Drawing
@@ -202,18 +195,8 @@ Public Class ObjMoreTests
     End Using
     Drawing.Feed("Horizontal" & vbLf & Dwg.HandleList & vbLf, AddressOf ObjCmdUtils.RotateOptions)
     Assert.Equal(0.0, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 9)
-  End Sub
-
-  ''' <summary>ObjRotObj: Relative turns a text by the angle given, the same way as a block.</summary>
-  <Fact>
-  Public Sub RotateOptionsRelativeTurnsTextByAngle()
-    Dim Dwg As New Drawing
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      CType(Tr.GetObject(Dwg.TextId, OpenMode.ForWrite), DBText).Rotation = 1.0
-      Tr.Commit()
-    End Using
     Drawing.Feed("Relative" & vbLf & "30" & vbLf & Dwg.TextId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.RotateOptions)
-    Assert.Equal(1.0 + Math.PI / 6, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 9)
+    Assert.Equal(Math.PI / 6, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 9)
   End Sub
 
   ''' <summary>ObjOidCmd: Obtain prints the handle of the object picked.</summary>
@@ -273,7 +256,7 @@ Public Class ObjMoreTests
     Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
   End Sub
 
-  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a closed 3D polyline through its start under its own id, with its xdata.</summary>
+  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a closed 3D polyline through its start under its own id, with its xdata; a tilted line and a tilted polyline with an arc become 3D polylines that keep their ends in place.</summary>
   <Fact>
   Public Sub FixExtrusionFlipsAndConverts()
     Dim Dwg As New Drawing
@@ -307,21 +290,15 @@ Public Class ObjMoreTests
       Assert.Equal(Pts(0).DistanceTo(Pts(1)), Pts(Pts.Count - 1).DistanceTo(Pts(0)), 9)
     End Using
     Assert.Equal("ACAD", Dwg.Open(Of Entity)(TiltId).XData.AsArray(0).Value)
-  End Sub
-
-  ''' <summary>ObjUcsFix: a tilted line and a tilted polyline with an arc become 3D polylines that keep their ends in place.</summary>
-  <Fact>
-  Public Sub FixExtrusionConvertsTiltedLineAndArcPolyline()
-    Dim Dwg As New Drawing
     Dim LnId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 0, 0), New Point3d(10, 0, 5)) With {.Normal = Vector3d.XAxis})
-    Dim Pl As New Polyline With {.Normal = Vector3d.XAxis}
-    Pl.AddVertexAt(0, New Point2d(0, 0), 1, 0, 0) : Pl.AddVertexAt(1, New Point2d(2, 2), 0, 0, 0)
-    Dim PlId As ObjectId = Drawing.Add(Dwg, Pl)
-    Dim Out As String = Drawing.Feed(LnId.Handle.ToString & " " & PlId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.FixExtrusion)
+    Dim Pl2 As New Polyline With {.Normal = Vector3d.XAxis}
+    Pl2.AddVertexAt(0, New Point2d(0, 0), 1, 0, 0) : Pl2.AddVertexAt(1, New Point2d(2, 2), 0, 0, 0)
+    Dim Pl2Id As ObjectId = Drawing.Add(Dwg, Pl2)
+    Out = Drawing.Feed(LnId.Handle.ToString & " " & Pl2Id.Handle.ToString & vbLf, AddressOf ObjCmdUtils.FixExtrusion)
     Assert.Contains("Total of (2) Objects Processed, (2) Objects Converted to 3dPolylines.", Out)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Assert.Equal(New Point3d(10, 0, 5), SupExtEntity.Points(Tr.GetObject(LnId, OpenMode.ForRead), 0).Last)
-      Assert.True(New Point3d(0, 2, 2).DistanceTo(SupExtEntity.Points(Tr.GetObject(PlId, OpenMode.ForRead), 0).Last) < 0.000001)
+      Assert.True(New Point3d(0, 2, 2).DistanceTo(SupExtEntity.Points(Tr.GetObject(Pl2Id, OpenMode.ForRead), 0).Last) < 0.000001)
     End Using
   End Sub
 End Class
@@ -381,7 +358,7 @@ Public Class ObjDialogTests
     Assert.True(New Point3d(20, 0, 0).DistanceTo(Dwg.Open(Of DBText)(Dwg.TextId).Position) < 0.000001)
   End Sub
 
-  ''' <summary>ObjDatMgr: New + Export link the objects picked into one table per type; the set goes to a spreadsheet and back.</summary>
+  ''' <summary>ObjDatMgr: New + Export link the objects picked into one table per type; the set goes to a spreadsheet and back; Export before any New starts the set itself.</summary>
   <Fact>
   Public Sub DataEditExportsSavesAndLoads()
     Dim Dwg As New Drawing
@@ -402,23 +379,14 @@ Public Class ObjDialogTests
       DatSet = Ctl(Frm, "ActDatSet")
       Assert.Equal("ABC", DatSet.Tables("DBText").Rows(0)("TEXT"))
       Assert.Equal(3, Ctl(Frm, "ShtSel").Items.Count)
+      Using Frm2 As New ObjDataEdit
+        Pal.Controls.Add(Frm2)
+        Drawing.Feed(Dwg.HandleList & vbLf, Sub() Click(Frm2, "DatExp_Click"))
+        Assert.Equal(3, CType(Ctl(Frm2, "ActDatSet"), DataSet).Tables.Count)
+      End Using
       Pal.Close()
     End Using
     IO.File.Delete(XlsFil)
-  End Sub
-
-  ''' <summary>ObjDatMgr: Export before any New starts the drawing's set itself.</summary>
-  <Fact>
-  Public Sub DataEditExportsWithoutNew()
-    Dim Dwg As New Drawing
-    Using Frm As New ObjDataEdit, Pal As New System.Windows.Forms.Form
-      Pal.Text = SupExtEditor.Caption(Dwg.Doc.Editor)
-      Pal.Controls.Add(Frm)
-      Pal.Show()
-      Drawing.Feed(Dwg.HandleList & vbLf, Sub() Click(Frm, "DatExp_Click"))
-      Assert.Equal(3, CType(Ctl(Frm, "ActDatSet"), DataSet).Tables.Count)
-      Pal.Close()
-    End Using
   End Sub
 
   ''' <summary>ObjPurExt: after Yes, the external reference (and its insert) and the image definitions are gone; No leaves them.</summary>

@@ -7,7 +7,7 @@ Public Class ScaleXYZTests
     Assert.True(Expected.DistanceTo(Actual) < 0.000001, "expected " & Expected.ToString & " got " & Actual.ToString)
   End Sub
 
-  ''' <summary>Each object is scaled about the base point by X, Y and Z; the factors become the next defaults.</summary>
+  ''' <summary>Each object is scaled about the base point by X, Y and Z; the factors become the next defaults; an ellipse grows by the mean X/Y factor and keeps its shape, a polyline's elevation scales about the base point's Z.</summary>
   <Fact>
   Public Sub ScalesEachObjectAboutBaseAndKeepsFactors()
     Dim Dwg As New Drawing
@@ -24,20 +24,13 @@ Public Class ScaleXYZTests
     ' Enter takes the factors of the last run: the line's start point moves again by 2, 3, 4.
     Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & "1,1,0" & vbLf & vbLf & vbLf & vbLf, AddressOf ObjCmdUtils.ScaleXYZ)
     Near(New Point3d(-3, -8, 0), Dwg.Open(Of Line)(Dwg.LineId).StartPoint)
-  End Sub
-
-  ''' <summary>An ellipse grows by the mean X/Y factor and keeps its shape; a polyline's elevation scales about the base point's Z.</summary>
-  <Fact>
-  Public Sub ScalesEllipseSizeAndPolylineElevationAboutBase()
-    Dim Dwg As New Drawing
     Dim ElpId As ObjectId = Drawing.Add(Dwg, New Ellipse(New Point3d(0, 30, 0), Vector3d.ZAxis, New Vector3d(2, 0, 0), 0.5, 0, 2 * Math.PI))
     Dim Pln As New Polyline With {.Elevation = 10}
     Pln.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Pln.AddVertexAt(1, New Point2d(5, 0), 0, 0, 0)
     Dim PlnId As ObjectId = Drawing.Add(Dwg, Pln)
     Drawing.Feed(ElpId.Handle.ToString & " " & PlnId.Handle.ToString & vbLf & "0,0,5" & vbLf & "2" & vbLf & "3" & vbLf & "4" & vbLf, AddressOf ObjCmdUtils.ScaleXYZ)
-    Dim Elp As Ellipse = Dwg.Open(Of Ellipse)(ElpId)
-    Assert.Equal(5.0, Elp.MajorAxis.Length, 6)
-    Assert.Equal(0.5, Elp.RadiusRatio, 6)
+    Assert.Equal(5.0, Dwg.Open(Of Ellipse)(ElpId).MajorAxis.Length, 6)
+    Assert.Equal(0.5, Dwg.Open(Of Ellipse)(ElpId).RadiusRatio, 6)
     Assert.Equal(25.0, Dwg.Open(Of Polyline)(PlnId).Elevation, 6)
   End Sub
 
