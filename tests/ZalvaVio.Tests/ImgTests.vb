@@ -97,7 +97,7 @@ Public Class ImgTests
     Assert.Contains("32bpp", Out)
   End Sub
 
-  ''' <summary>ImgLodAll: every definition reads its file again, so a file changed on disk shows its new size.</summary>
+  ''' <summary>ImgLodAll: every definition reads its file again, so a file changed on disk shows its new size; with no images, it does nothing.</summary>
   <Fact>
   Public Sub ReloadAllRereadsFiles()
     Dim Fil As String = ImageFile("RB", "RW")
@@ -107,6 +107,8 @@ Public Class ImgTests
     Dim Ref As RasterImage = Img.Key.Open(Of RasterImage)(Img.Value(0))
     Assert.Equal(5, Ref.ImageWidth)
     Assert.Equal(1, Ref.ImageHeight)
+    Dim Empty As New Drawing
+    Drawing.Feed("", AddressOf ImgCmdUtils.ReloadAll)
   End Sub
 
   ''' <summary>The colour of a pixel of the image's file now.</summary>
@@ -299,7 +301,7 @@ Public Class ImgTests
     Assert.Equal(-16776961, PixelOf(Img.Key, Left.ObjectId, 4, 1))
   End Sub
 
-  ''' <summary>ImgMulPrc: the chosen filter runs over each selected image's picture, saved to a new file of its definition.</summary>
+  ''' <summary>ImgMulPrc: the chosen filter runs over each selected image's picture, saved to a new file of its definition; Esc at the second option leaves the files as they are.</summary>
   <Fact>
   Public Sub ProcessorFiltersPictures()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
@@ -307,6 +309,15 @@ Public Class ImgTests
     Drawing.Feed(HandleText(Img.Value) & vbLf & "Color" & vbLf & "Negative" & vbLf, AddressOf ImgCmdUtils.Processor)
     Assert.Equal(-16711681, PixelOf(Img.Key, Img.Value(1), 0, 0))
     Assert.Equal(-16777216, PixelOf(Img.Key, Img.Value(1), 2, 1))
+    Dim DefId As ObjectId = Img.Key.Open(Of RasterImage)(Img.Value(0)).ImageDefId
+    Dim DefFil As Func(Of String) = Function()
+                                      Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction
+                                        Return CType(Tr.GetObject(DefId, OpenMode.ForRead), RasterImageDef).ActiveFileName
+                                      End Using
+                                    End Function
+    Dim Fil As String = DefFil()
+    Drawing.Feed(HandleText(Img.Value) & vbLf & "Color" & vbLf & "*cancel*" & vbLf, AddressOf ImgCmdUtils.Processor)
+    Assert.Equal(Fil, DefFil())
   End Sub
 
   ''' <summary>ImgAppEdt: with no editor registered for the picture's type, the command says so.</summary>
@@ -323,7 +334,7 @@ Public Class ImgTests
     Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
   End Sub
 
-  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units), a JPEG that gives none at 96 dpi.</summary>
+  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units), a JPEG that gives none at 96 dpi; with no scale given, at its own size (3 / 96).</summary>
   <Fact>
   Public Sub AttachPlacesPicture()
     Dim Dwg As New Drawing
@@ -332,17 +343,18 @@ Public Class ImgTests
     Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), 3, 2)
     Bmp.Save(Path.Combine(Dir, "pic.jpg"), Type.GetType("System.Drawing.Imaging.ImageFormat" & Drw).GetProperty("Jpeg").GetValue(Nothing)) ' Mono writes no resolution in it
     Bmp.Dispose()
-    For Each Fil As String In {"pic.png", "pic.jpg"}
-      Dim Frm As Object = Drawing.Dialog("ImgAttach")
-      Frm.Show()
-      Dim Tre As Object = Drawing.Ctl(Frm, "DirTre").TreVue, Nod As Object = Tre.Nodes.Add(Dir, Dir)
-      Nod.Tag = Dir : Tre.SelectedNode = Nod
-      CType(Drawing.Ctl(Frm, "LstVue").Items, System.Collections.IEnumerable).Cast(Of Object).Single(Function(I) I.Text = Fil).Selected = True
-      Drawing.Ctl(Frm, "InsHor").Text = "5" : Drawing.Ctl(Frm, "InsVer").Text = "7"
-      Drawing.Ctl(Frm, "RotAng").Text = "90" : Drawing.Ctl(Frm, "SclFac").Text = "96"
-      Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
-      Frm.Dispose()
-    Next
+    Dim Attach = Sub(Fil As String, Scl As String)
+                   Dim Frm As Object = Drawing.Dialog("ImgAttach")
+                   Frm.Show()
+                   Dim Tre As Object = Drawing.Ctl(Frm, "DirTre").TreVue, Nod As Object = Tre.Nodes.Add(Dir, Dir)
+                   Nod.Tag = Dir : Tre.SelectedNode = Nod
+                   CType(Drawing.Ctl(Frm, "LstVue").Items, System.Collections.IEnumerable).Cast(Of Object).Single(Function(I) I.Text = Fil).Selected = True
+                   Drawing.Ctl(Frm, "InsHor").Text = "5" : Drawing.Ctl(Frm, "InsVer").Text = "7"
+                   Drawing.Ctl(Frm, "RotAng").Text = "90" : Drawing.Ctl(Frm, "SclFac").Text = Scl
+                   Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
+                   Frm.Dispose()
+                 End Sub
+    Attach("pic.png", "96") : Attach("pic.jpg", "96")
     For Each Ref As RasterImage In ModelEntities(Of RasterImage)(Dwg)
       Near(New Point3d(5, 7, 0), Ref.Origin)
       Assert.Equal(0.0, Ref.U.X, 6)
@@ -350,23 +362,8 @@ Public Class ImgTests
       Assert.Equal(3.0, Ref.Width, 6)
     Next
     Assert.Equal(2, ModelEntities(Of RasterImage)(Dwg).Count)
-  End Sub
-
-  ''' <summary>ImgAttFil with no scale given: the picture is placed at its own size (3 pixels at 96 dpi).</summary>
-  <Fact>
-  Public Sub AttachWithoutScaleKeepsOwnSize()
-    Dim Dwg As New Drawing
-    Dim Dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, "zalvavio-tests-attach-" & Guid.NewGuid.ToString("N").Substring(0, 8))).FullName
-    Drawing.PngFile(Path.Combine(Dir, "pic.png"), "RRB", "RRW")
-    Dim Frm As Object = Drawing.Dialog("ImgAttach")
-    Frm.Show()
-    Dim Tre As Object = Drawing.Ctl(Frm, "DirTre").TreVue, Nod As Object = Tre.Nodes.Add(Dir, Dir)
-    Nod.Tag = Dir : Tre.SelectedNode = Nod
-    CType(Drawing.Ctl(Frm, "LstVue").Items, System.Collections.IEnumerable).Cast(Of Object).Single().Selected = True
-    Drawing.Ctl(Frm, "SclFac").Text = ""
-    Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)
-    Frm.Dispose()
-    Assert.Equal(3 / 96, ModelEntities(Of RasterImage)(Dwg).Single.Width, 6)
+    Attach("pic.png", "")
+    Assert.Equal(3 / 96, ModelEntities(Of RasterImage)(Dwg).Last.Width, 6)
   End Sub
 
   ''' <summary>ImgSplMul: the picture is cut into row and column tiles saved beside it.</summary>
@@ -411,7 +408,7 @@ Public Class ImgTests
     Frm.Dispose()
   End Sub
 
-  ''' <summary>ImgBatPrc: each listed picture is processed (here inverted) and written back over its file.</summary>
+  ''' <summary>ImgBatPrc: each listed picture is processed (here inverted, then turned by an angle in radians) and written back over its file.</summary>
   <Fact>
   Public Sub ProcessorDialogInvertsFiles()
     Dim Dwg As New Drawing
@@ -427,19 +424,11 @@ Public Class ImgTests
       Assert.Equal(-16711681, CInt(Bmp.GetPixel(0, 0).ToArgb))
       Bmp.Dispose()
     End Using
-  End Sub
-
-  ''' <summary>ImgBatPrc: a rotation (the angle in radians) writes the turned picture back over its file.</summary>
-  <Fact>
-  Public Sub ProcessorDialogRotatesFiles()
-    Dim Dwg As New Drawing
-    Dim Fil As String = ImageFile("RRB", "RRW")
     Dim Old As Byte() = File.ReadAllBytes(Fil)
-    Dim Frm As Object = Drawing.Dialog("ImgProcessor")
+    Frm = Drawing.Dialog("ImgProcessor")
     Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
     Drawing.Ctl(Frm, "PrcLst").Items.Add(Fil)
-    Drawing.Ctl(Frm, "RotApp").Checked = True
-    Drawing.Ctl(Frm, "RotVal").Text = "3.14159265"
+    Drawing.Ctl(Frm, "RotApp").Checked = True : Drawing.Ctl(Frm, "RotVal").Text = "3.14159265"
     Drawing.Feed("", Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Assert.NotEqual(Old, File.ReadAllBytes(Fil))
@@ -564,7 +553,7 @@ Public Class ImgTests
     AddHandler System.Windows.Forms.Application.Idle, Hnd
   End Sub
 
-  ''' <summary>ImgPurDef: the chosen definitions go, with every image that shows them.</summary>
+  ''' <summary>ImgPurDef: the chosen definitions go, with every image that shows them; an object on a locked layer does not stop the purge.</summary>
   <Fact>
   Public Sub PurgeByDefsRemovesChosenDefinitions()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
@@ -577,44 +566,19 @@ Public Class ImgTests
     Dim Out As String = Drawing.Feed("", AddressOf ImgCmdUtils.PurgeByDefs)
     Assert.Contains("Total of (2) Referenced, (0) Orphaned Images Removed", Out)
     Assert.Equal({Keep}, ModelEntities(Of RasterImage)(Img.Key).Select(Function(r) r.ObjectId).ToArray)
-  End Sub
-
-  ''' <summary>ImgPurDef: an object on a locked layer does not stop the purge; with no images, ImgLodAll does nothing.</summary>
-  <Fact>
-  Public Sub PurgeByDefsPassesLockedLayers()
-    Dim Dwg As New Drawing
-    Drawing.Feed("", AddressOf ImgCmdUtils.ReloadAll)
-    Dim ImgId As ObjectId = AddImage(Dwg, ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Lt As LayerTable = Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite)
+    Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction
       Dim Lr As New LayerTableRecord With {.Name = "Locked"}
-      Lt.Add(Lr) : Tr.AddNewlyCreatedDBObject(Lr, True)
-      CType(Tr.GetObject(Dwg.LineId, OpenMode.ForWrite), Entity).Layer = "Locked"
-      Lr.IsLocked = True
+      CType(Tr.GetObject(Img.Key.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(Lr) : Tr.AddNewlyCreatedDBObject(Lr, True)
+      CType(Tr.GetObject(Img.Key.LineId, OpenMode.ForWrite), Entity).Layer = "Locked" : Lr.IsLocked = True
       Tr.Commit()
     End Using
-    Dim DefNam As String = Dwg.Open(Of RasterImage)(ImgId).Name
+    DefNam = Img.Key.Open(Of RasterImage)(Keep).Name
     OnDialog("GenSelectCls", Sub(f)
                                Drawing.Ctl(f, "LstBox").SelectedItems.Add(DefNam)
                                f.DialogResult = System.Windows.Forms.DialogResult.OK
                              End Sub)
     Assert.Contains("Total of (1) Referenced", Drawing.Feed("", AddressOf ImgCmdUtils.PurgeByDefs))
-    Assert.Empty(ModelEntities(Of RasterImage)(Dwg))
-  End Sub
-
-  ''' <summary>ImgMulPrc: Esc at the second option leaves the pictures and their files as they are.</summary>
-  <Fact>
-  Public Sub ProcessorCancelledKeepsPictures()
-    Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
-    Dim DefId As ObjectId = Img.Key.Open(Of RasterImage)(Img.Value(0)).ImageDefId
-    Dim DefFil As Func(Of String) = Function()
-                                      Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction
-                                        Return CType(Tr.GetObject(DefId, OpenMode.ForRead), RasterImageDef).ActiveFileName
-                                      End Using
-                                    End Function
-    Dim Fil As String = DefFil()
-    Drawing.Feed(HandleText(Img.Value) & vbLf & "Color" & vbLf & "*cancel*" & vbLf, AddressOf ImgCmdUtils.Processor)
-    Assert.Equal(Fil, DefFil())
+    Assert.Empty(ModelEntities(Of RasterImage)(Img.Key))
   End Sub
 
   ''' <summary>Runs the action; the message box it shows is read and closed. Returns the box's text ("" when none came).</summary>

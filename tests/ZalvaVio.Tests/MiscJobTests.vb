@@ -5,7 +5,7 @@ Imports ZalvaVio
 ''' <summary>Jobs of several areas (fields, path vertex tags, table export, drawing sets and lock files, point import, SVG export), each run as AppCommands runs it, behind the licence gate.</summary>
 Public Class MiscJobTests
 
-  ''' <summary>AnnFldDel: the fields of the picked text, multiline text and table cell become their values as plain text.</summary>
+  ''' <summary>AnnFldDel: the fields of the picked text, multiline text and table cell become their values as plain text; a multiple insert picked first is taken as an insert.</summary>
   <Fact>
   Public Sub StripAllMakesFieldsPlainText()
     Dim Dwg As New Drawing
@@ -32,12 +32,6 @@ Public Class MiscJobTests
     Dim T As Table = Dwg.Open(Of Table)(TblId)
     Assert.Equal("3", T.Cells(0, 0).TextString)
     Assert.Equal(ObjectId.Null, T.Cells(0, 0).FieldId)
-  End Sub
-
-  ''' <summary>AnnFldDel: a multiple insert picked first is taken as an insert, and the text's field still becomes plain text.</summary>
-  <Fact>
-  Public Sub StripAllTakesAMultipleInsert()
-    Dim Dwg As New Drawing
     Dim MiId As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Blk As New BlockTableRecord With {.Name = "B"}

@@ -94,7 +94,7 @@ Public Class PathTests
     End Using
   End Function
 
-  ''' <summary>PthSetClk: the counter-clockwise square turns clockwise keeping its start, the 3D polyline (counter-clockwise) is reversed, the line (west to east, no area) stays.</summary>
+  ''' <summary>PthSetClk: the counter-clockwise square turns clockwise keeping its start, the 3D polyline (counter-clockwise) is reversed, the line (west to east, no area) stays; closed, the 3D polyline turns counter-clockwise with its three vertices (none repeated).</summary>
   <Fact>
   Public Sub SetClockwiseReversesWhatRunsTheOtherWay()
     Dim Dwg As New PathDrawing
@@ -104,24 +104,12 @@ Public Class PathTests
     ' A 3D polyline is read at its vertices' parameters moved 1e-8 inside its ends (SupGenFigures.GetData).
     Assert.True(PointsOf(Dwg, Dwg.Pl3Id)(0).DistanceTo(New Point3d(50, 30, 2)) < 0.000001)
     Assert.Equal(New Point3d(0, 0, 0), PointsOf(Dwg, Dwg.LineId)(0))
-  End Sub
-
-  ''' <summary>PthSetClk: a closed counter-clockwise 3D polyline square turns clockwise with its four vertices (none repeated).</summary>
-  <Fact>
-  Public Sub SetClockwiseKeepsAClosed3dPolylinesVertices()
-    Dim Dwg As New PathDrawing
-    Dim Pl3 As New Polyline3d
-    Dim Id As ObjectId = Drawing.Add(Dwg, Pl3)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Pl3 = Tr.GetObject(Id, OpenMode.ForWrite)
-      For Each P As Point3d In {New Point3d(0, 0, 1), New Point3d(10, 0, 1), New Point3d(10, 10, 1), New Point3d(0, 10, 1)}
-        Pl3.AppendVertex(New PolylineVertex3d(P))
-      Next
-      Pl3.Closed = True
+      CType(Tr.GetObject(Dwg.Pl3Id, OpenMode.ForWrite), Polyline3d).Closed = True
       Tr.Commit()
     End Using
-    Drawing.Feed(Id.Handle.ToString & vbLf & "clockWise" & vbLf, AddressOf PathCmdUtils.SetClkWise)
-    Assert.Equal(4, PointsOf(Dwg, Id).Count)
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Counterclockwise" & vbLf, AddressOf PathCmdUtils.SetClkWise)
+    Assert.Equal(3, PointsOf(Dwg, Dwg.Pl3Id).Count)
   End Sub
 
   ''' <summary>PthInqSta: the table of the figures picked on the command line (the square's area, the lengths).</summary>
@@ -269,7 +257,7 @@ Public Class PathTests
     End Using
   End Function
 
-  ''' <summary>SolConHul then SolExpFac: the hull of a tetrahedron's corners and a point inside is a solid of four faces; exploded, it gives four 3D faces.</summary>
+  ''' <summary>SolConHul then SolExpFac: the hull of a tetrahedron's corners and a point inside is a solid of four faces; exploded, it gives four 3D faces; an empty solid picked with it gives none and stays (DELOBJ erases only the solids turned into faces).</summary>
   <Fact>
   Public Sub ConvexHullMakesASolidThatExplodesToFaces()
     Dim Dwg As New PathDrawing
@@ -284,30 +272,13 @@ Public Class PathTests
     Drawing.Feed(String.Join(" ", PntIds.Select(Function(I) I.Handle.ToString)) & vbLf, Sol("ConvexHull"))
     Dim SolId As ObjectId = IdsOf(Of Solid3d)(Dwg).Single
     Assert.Equal(4, SupExt.SupExtSolid3d.ToTriangles(Dwg.Open(Of Solid3d)(SolId)).Count)
-    Drawing.Feed(SolId.Handle.ToString & vbLf, Sol("ExplodeToFaces"))
+    Dim EmpId As ObjectId = Drawing.Add(Dwg, New Solid3d)
+    Drawing.Feed(SolId.Handle.ToString & " " & EmpId.Handle.ToString & vbLf, Sol("ExplodeToFaces"))
     Assert.Equal(4, IdsOf(Of Face)(Dwg).Count)
+    Assert.False(EmpId.IsErased)
   End Sub
 
-  ''' <summary>SolExpTri: a solid that gives no faces stays in the drawing (DELOBJ erases only the solids turned into faces).</summary>
-  <Fact>
-  Public Sub ExplodeToFacesKeepsASolidWithoutFaces()
-    Dim Dwg As New PathDrawing
-    Dim SolId As ObjectId = Drawing.Add(Dwg, New Solid3d)
-    Drawing.Feed(SolId.Handle.ToString & vbLf, Sol("ExplodeToFaces"))
-    Assert.False(SolId.IsErased)
-  End Sub
-
-  ''' <summary>SolExtPth: the profile is as wide and high as entered: a 1 x 1 square, a 1 x 2 ellipse and a square of diameter 1 reach 0.5 to the side of the path's first segment.</summary>
-  <Fact>
-  Public Sub ExtrudePathSizesTheProfile()
-    Dim Dwg As New PathDrawing
-    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Rectangle" & vbLf & "1" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
-    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Ellipse" & vbLf & "1" & vbLf & "2" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
-    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Polygon" & vbLf & "4" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
-    Assert.All(IdsOf(Of Solid3d)(Dwg), Sub(S) Assert.Equal(-0.5, Dwg.Open(Of Solid3d)(S).GeometricExtents.MinPoint.Y, 3))
-  End Sub
-
-  ''' <summary>SolExtPth: a square profile 1 x 1, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end.</summary>
+  ''' <summary>SolExtPth: a square profile 1 x 1, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end; the square and the 1 x 2 ellipse reach 0.5 to the side of the path's first segment, as does a square (polygon) of diameter 1.</summary>
   <Fact>
   Public Sub ExtrudePathSweepsTheProfile()
     Dim Dwg As New PathDrawing
@@ -317,6 +288,9 @@ Public Class PathTests
     Dim Sols As List(Of ObjectId) = IdsOf(Of Solid3d)(Dwg)
     Assert.Equal(3, Sols.Count)
     Assert.All(Sols, Sub(S) Assert.True(Dwg.Open(Of Solid3d)(S).GeometricExtents.MaxPoint.Y >= 30, Out))
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Polygon" & vbLf & "4" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Sols = IdsOf(Of Solid3d)(Dwg)
+    Assert.All({Sols(0), Sols(1), Sols(3)}, Sub(S) Assert.Equal(-0.5, Dwg.Open(Of Solid3d)(S).GeometricExtents.MinPoint.Y, 3))
   End Sub
 
   ''' <summary>PthElvOpt: Raise lifts the line's and the 3D polyline's vertices by the value.</summary>

@@ -343,7 +343,7 @@ Public Class PdfTests
     Assert.Equal(Math.PI, DrwArc.EndAngle, 3)
   End Sub
 
-  ''' <summary>A filled path is read as a solid hatch in its colour; a fill in the drawing's background colour only with BakSol.</summary>
+  ''' <summary>A filled path is read as a solid hatch in its colour; a fill in the drawing's background colour only with BakSol; a fill in CMYK black (K 1) is black.</summary>
   <Fact>
   Public Sub FillsInBackgroundColourNeedBakSol()
     Dim Dwg As New Drawing
@@ -356,14 +356,7 @@ Public Class PdfTests
     Assert.Equal(5, Hat.PtsOut(0).Count)
     Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(BakSol:=True)))
     Assert.Equal({RGB(255, 0, 0), 0}, Objs.OfType(Of GenTypeDef.DsHatchX).Select(Function(H) H.Color))
-  End Sub
-
-  ''' <summary>A fill in CMYK black (K 1) is read as black, kept here by BakSol as the background colour.</summary>
-  <Fact>
-  Public Sub CmykBlackFillIsBlack()
-    Dim Dwg As New Drawing
-    Dim PdfFil As String = MakePdf("cmyk", {"1 0 0 rg 100 100 50 50 re f 0 0 0 1 k 300 100 50 50 re f"})
-    Dim Objs As List(Of Object) = Nothing
+    PdfFil = MakePdf("cmyk", {"1 0 0 rg 100 100 50 50 re f 0 0 0 1 k 300 100 50 50 re f"})
     Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Specs(BakSol:=True)))
     Assert.Equal({RGB(255, 0, 0), 0}, Objs.OfType(Of GenTypeDef.DsHatchX).Select(Function(H) H.Color))
   End Sub
