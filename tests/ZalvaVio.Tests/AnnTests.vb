@@ -272,7 +272,7 @@ Public Class AnnTests
     Assert.Contains("DS> Nothing To Do !!!", Out)
   End Sub
 
-  ''' <summary>MtxJoiLin: picked texts join the base multiline text and are erased; the base itself is refused.</summary>
+  ''' <summary>MtxJoiLin: picked texts join the base multiline text and are erased; the base itself is refused, and so is a single-line text as the base (the prompt asks again).</summary>
   <Fact>
   Public Sub JoinLinesAppendsTexts()
     Dim Dwg As New AnnDrawing
@@ -280,14 +280,9 @@ Public Class AnnTests
     Assert.Contains("DS> Cannnot Use Base Mtext Object !!!", Out)
     Assert.Equal("two Words\PABC", Dwg.TextOf(Dwg.MtextId))
     Assert.True(Dwg.TextId.IsErased)
-  End Sub
-
-  ''' <summary>MtxJoiLin: a single-line text picked as the base is refused and the prompt asks again.</summary>
-  <Fact>
-  Public Sub JoinLinesRefusesTextAsBase()
-    Dim Dwg As New AnnDrawing
-    Drawing.Feed("Space" & vbLf & Dwg.TextId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & Dwg.TextId.Handle.ToString & vbLf & vbLf, AddressOf MtxCmdUtils.JoinLines)
-    Assert.Equal("two Words ABC", Dwg.TextOf(Dwg.MtextId))
+    Dim TxtId As ObjectId = Drawing.Add(Dwg, New DBText With {.Height = 1, .TextString = "DEF"})
+    Drawing.Feed("Space" & vbLf & TxtId.Handle.ToString & vbLf & Dwg.MtextId.Handle.ToString & vbLf & TxtId.Handle.ToString & vbLf & vbLf, AddressOf MtxCmdUtils.JoinLines)
+    Assert.Equal("two Words\PABC DEF", Dwg.TextOf(Dwg.MtextId))
   End Sub
 
   ''' <summary>MtxMulFmt: the command says it is not supported here.</summary>

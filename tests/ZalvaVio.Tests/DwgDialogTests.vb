@@ -176,7 +176,7 @@ Public Class DwgDialogTests
     End Using
   End Sub
 
-  ''' <summary>DwgSrcFil: only the drawing whose text holds the word is found; the selected result is queued to open on exit.</summary>
+  ''' <summary>DwgSrcFil: only the drawing whose text holds the word is found; the selected result is queued to open on exit; a listed file that is no drawing is passed over and the search goes on to the next.</summary>
   <Fact>
   Public Sub SrcFilFindsDrawingWithWord()
     Dim Hit As String = SaveDrawing("hit.dwg", Sub(Db, Tr) AddText(Db, Tr, "ANCHOR BOLT M8"))
@@ -199,14 +199,8 @@ Public Class DwgDialogTests
       Fire(Frm, "Cancel_Click")
     End Using
     Assert.Equal({Hit}, AppSupport.OpnCol.ToArray)
-  End Sub
-  ''' <summary>DwgSrcFil: a listed file that is no drawing is marked and the search goes on to the next.</summary>
-  <Fact>
-  Public Sub SrcFilSkipsUnreadableDrawing()
     Dim Bad As String = Temp("bad.dwg")
     File.WriteAllText(Bad, "not a drawing")
-    Dim Hit As String = SaveDrawing("hit.dwg", Sub(Db, Tr) AddText(Db, Tr, "ANCHOR BOLT M8"))
-    Dim Dwg As New Drawing
     Using Frm As New DwgSearch
       Fire(Frm, "MainForm_Load")
       Fire(Frm, "Add2Grid", {Bad})

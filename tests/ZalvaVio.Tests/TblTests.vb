@@ -411,7 +411,7 @@ Public Class TblTests
     Assert.Equal("Grid|/N|B/Bolt|D", Dwg.Cells(Dwg.All(Of Table).Last))
   End Sub
 
-  ''' <summary>TblSubSel: the palette's chosen process (upper case) changes only the sub-selected cells of the preselected table.</summary>
+  ''' <summary>TblSubSel: the palette's chosen process (upper case) changes only the sub-selected cells of the preselected table; Format Units converts the cells that hold a distance and a cell of other text keeps it.</summary>
   <Fact>
   Public Sub SubSelectionChangesSelectedCells()
     Dim Dwg As New TblDrawing
@@ -432,29 +432,19 @@ Public Class TblTests
       Pal.Dispose()
     End Try
     Assert.Equal("Parts|/Name|Qty/NUT|3/BOLT|12/Axle|7", Dwg.Cells(Dwg.TableId))
-  End Sub
-
-  ''' <summary>TblSubSel: Format Units converts the sub-selected cells that hold a distance; a cell of other text keeps it.</summary>
-  <Fact>
-  Public Sub SubSelectionFormatsUnitsKeepsText()
-    Dim Dwg As New TblDrawing
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Tbl As Table = Tr.GetObject(Dwg.TableId, OpenMode.ForWrite)
       Tbl.SubSelection = CellRange.Create(Tbl, 1, 1, 3, 1)
       Tr.Commit()
     End Using
-    Dwg.Doc.Editor.SetImpliedSelection({Dwg.TableId})
-    Dim Pal As Object = NewForm("TblSubSelection")
-    Try
-      Raise(Pal, "MainForm_Load")
-      Ctl(Pal, "CmdLst").SelectedIndex = 6
-      Ctl(Pal, "Uni004").Checked = True
-      Ctl(Pal, "UniPrc").Text = "2"
-      Raise(Pal, "AppPrc_Click")
-    Finally
-      Pal.Dispose()
-    End Try
-    Assert.Equal("Parts|/Name|Qty/Nut|3.00/Bolt|12.00/Axle|7", Dwg.Cells(Dwg.TableId))
+    Pal = NewForm("TblSubSelection")
+    Raise(Pal, "MainForm_Load")
+    Ctl(Pal, "CmdLst").SelectedIndex = 6
+    Ctl(Pal, "Uni004").Checked = True
+    Ctl(Pal, "UniPrc").Text = "2"
+    Raise(Pal, "AppPrc_Click")
+    Pal.Dispose()
+    Assert.Equal("Parts|/Name|Qty/NUT|3.00/BOLT|12.00/Axle|7", Dwg.Cells(Dwg.TableId))
   End Sub
 
   Private Shared ReadOnly Clp As Type = Type.GetType("System.Windows.Forms.Clipboard, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
