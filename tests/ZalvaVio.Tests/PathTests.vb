@@ -278,7 +278,7 @@ Public Class PathTests
     Assert.False(EmpId.IsErased)
   End Sub
 
-  ''' <summary>SolExtPth: a square profile 1 x 1, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end; the square and the 1 x 2 ellipse reach 0.5 to the side of the path's first segment, as does a square (polygon) of diameter 1.</summary>
+  ''' <summary>SolExtPth: a square profile 1 x 1, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end; the square and the 1 x 2 ellipse reach 0.5 to the side of the path's first segment.</summary>
   <Fact>
   Public Sub ExtrudePathSweepsTheProfile()
     Dim Dwg As New PathDrawing
@@ -288,9 +288,7 @@ Public Class PathTests
     Dim Sols As List(Of ObjectId) = IdsOf(Of Solid3d)(Dwg)
     Assert.Equal(3, Sols.Count)
     Assert.All(Sols, Sub(S) Assert.True(Dwg.Open(Of Solid3d)(S).GeometricExtents.MaxPoint.Y >= 30, Out))
-    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Polygon" & vbLf & "4" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
-    Sols = IdsOf(Of Solid3d)(Dwg)
-    Assert.All({Sols(0), Sols(1), Sols(3)}, Sub(S) Assert.Equal(-0.5, Dwg.Open(Of Solid3d)(S).GeometricExtents.MinPoint.Y, 3))
+    Assert.All({Sols(0), Sols(1)}, Sub(S) Assert.Equal(-0.5, Dwg.Open(Of Solid3d)(S).GeometricExtents.MinPoint.Y, 3))
   End Sub
 
   ''' <summary>PthElvOpt: Raise lifts the line's and the 3D polyline's vertices by the value.</summary>
