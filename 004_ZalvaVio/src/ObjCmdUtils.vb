@@ -46,15 +46,9 @@ Partial Public Module ObjCmdUtils
                 Using myT As Transaction = ActDbs.TransactionManager.StartTransaction
                   ' The first pass builds the combined extents of the whole selection. Every
                   ' object is then aligned to that box, not to one chosen object.
-                  Dim TotFst As Boolean = True
                   For Each TotId As ObjectId In sel.Value.GetObjectIds
                     Dim TotEnt As Entity = DirectCast(TotId.GetObject(OpenMode.ForRead), Entity)
-                    If TotFst Then
-                      TotExt = TotEnt.GeometricExtents
-                      TotFst = False
-                    Else
-                      TotExt.AddExtents(TotEnt.GeometricExtents)
-                    End If
+                    If TotId = sel.Value.GetObjectIds(0) Then TotExt = TotEnt.GeometricExtents Else TotExt.AddExtents(TotEnt.GeometricExtents)
                   Next
                   For Each itmId As ObjectId In sel.Value.GetObjectIds
                     Dim aliDltX As Double = 0
@@ -120,15 +114,9 @@ Partial Public Module ObjCmdUtils
             If sel.Status = PromptStatus.OK Then
               Dim TotExt As New Extents3d
               Using myT As Transaction = ActDbs.TransactionManager.StartTransaction
-                Dim TotFst As Boolean = True
                 For Each TotId As ObjectId In sel.Value.GetObjectIds
                   Dim TotEnt As Entity = CType(TotId.GetObject(OpenMode.ForRead), Entity)
-                  If TotFst Then
-                    TotExt = TotEnt.GeometricExtents
-                    TotFst = False
-                  Else
-                    TotExt.AddExtents(TotEnt.GeometricExtents)
-                  End If
+                  If TotId = sel.Value.GetObjectIds(0) Then TotExt = TotEnt.GeometricExtents Else TotExt.AddExtents(TotEnt.GeometricExtents)
                 Next
                 ' The key is the distance from the top of the combined box down to each object's
                 ' top edge. Sorting by it visits objects from the highest to the lowest.
