@@ -133,11 +133,15 @@ Namespace Teigha.DatabaseServices
       Dim w As Double = If(_MText Is Nothing, 0, _MText.Width)
       _MText = New MText With {.Location = Position, .TextHeight = Height, .Rotation = Rotation, .Contents = TextString, .Width = w}
     End Sub
-    Public ReadOnly Property MTextAttributeDefinition As MText
+    ''' <summary>A copy of the multiline text, as the host gives; a change is kept only when set back.</summary>
+    Public Property MTextAttributeDefinition As MText
       Get
         If _MText Is Nothing Then _MText = New MText With {.Location = Position, .TextHeight = Height, .Rotation = Rotation, .Contents = TextString}
-        Return _MText
+        Return CType(_MText.Clone, MText)
       End Get
+      Set(value As MText)
+        _MText = value
+      End Set
     End Property
   End Class
 
