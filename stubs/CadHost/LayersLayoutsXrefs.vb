@@ -114,6 +114,10 @@ Namespace Teigha.DatabaseServices
     Friend Sub New(rec As BlockTableRecord, db As Database)
       Name = rec.Name : BlockTableRecordId = rec.ObjectId : XrefStatus = rec.XrefStatus : Database = db
     End Sub
+    ''' <summary>The host drawing's own node (node 0).</summary>
+    Friend Sub New(db As Database)
+      Name = IO.Path.GetFileNameWithoutExtension(db.Filename) : XrefStatus = XrefStatus.NotAnXref : Database = db
+    End Sub
   End Class
 
   ''' <summary>The xrefs of a drawing, as nodes.</summary>
@@ -143,9 +147,10 @@ Namespace Teigha.DatabaseServices
       If Not IO.Path.IsPathRooted(fil) AndAlso Filename <> "" Then fil = IO.Path.Combine(IO.Path.GetDirectoryName(Filename), fil.Replace("\"c, IO.Path.DirectorySeparatorChar))
       Return fil
     End Function
-    ''' <summary>The drawing's xrefs; a resolved one carries its drawing read from its file.</summary>
+    ''' <summary>The drawing itself (node 0, as the host's graph has it) and its xrefs; a resolved one carries its drawing read from its file.</summary>
     Public Function GetHostDwgXrefGraph(includeGhosts As Boolean) As XrefGraph
       Dim g As New XrefGraph
+      g.Nodes.Add(New XrefGraphNode(Me))
       For Each recId As ObjectId In CType(RawObject(BlockTableId), BlockTable)
         Dim rec As BlockTableRecord = CType(RawObject(recId), BlockTableRecord)
         If rec.XrefStatus = XrefStatus.NotAnXref Then Continue For
