@@ -31,6 +31,11 @@ Namespace Teigha.Geometry
       If l = 0 Then Return 0
       Return Math.Acos(Math.Max(-1.0, Math.Min(1.0, DotProduct(vector) / l)))
     End Function
+    ''' <summary>The angle from this vector to the given one, counter-clockwise about the reference vector, 0 to 2 pi.</summary>
+    Public Function GetAngleTo(vector As Vector3d, referenceVector As Vector3d) As Double
+      Dim a As Double = GetAngleTo(vector)
+      Return If(CrossProduct(vector).DotProduct(referenceVector) < 0, 2 * Math.PI - a, a)
+    End Function
     Public Function IsZeroLength() As Boolean
       Return Length <= Tolerance.Global.EqualVector
     End Function
