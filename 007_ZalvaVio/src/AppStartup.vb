@@ -93,6 +93,7 @@ Public Class AppStartup
           "*** ZalvaVio Autoloading Registration Updated ***" & vbCrLf)
       End If
     End If
+    KeyTpc.Close()
     'Check for menu in place before searching.
     'Attempting to load menu with same name twice errors.
     Dim TpcMnu As String = My.Application.Info.ProductName
@@ -184,6 +185,11 @@ Public Class AppStartup
       HovEna = True
       RunCnt += 1
     End If
+    'Lisp file loading
+    DwgLsp = CBool(RegGetValue("ZalvaVio", "AppGenSet", "DwgLsp", False))
+    'Platform specific variable loading
+    LodVar = CBool(RegGetValue("ZalvaVio", "AppGenSet", "LodVar", False))
+    If DwgLsp Or LodVar Then RunCnt += 1
     If RunCnt > 0 Then
       DocCol = Application.DocumentManager
       AddHandler DocCol.DocumentToBeDestroyed, AddressOf DocDestroyed
@@ -191,13 +197,10 @@ Public Class AppStartup
       AddHandler DocCol.DocumentCreated, AddressOf DocCreated
       For Each Doc As Document In DocCol
         DocAddEvents(Doc)
+        If SavDwg AndAlso Not SavCol.ContainsKey(Doc.Database.FingerprintGuid) Then SavCol.Add(Doc.Database.FingerprintGuid, CLng(0))
       Next
       DocActivated(Nothing, Nothing)
     End If
-    'Lisp file loading
-    DwgLsp = CBool(RegGetValue("ZalvaVio", "AppGenSet", "DwgLsp", True))
-    'Platform specific variable loading
-    LodVar = CBool(RegGetValue("ZalvaVio", "AppGenSet", "LodVar", False))
     EchoString(ActEdt, "DS> AlreMex ZalvaVio " & My.Application.Info.Version.Major.ToString _
       & "." & My.Application.Info.Version.Minor.ToString & " (" & BitDepth(ActEdt).ToString _
       & "bit) for " & ProductName(ActEdt) & " Loaded.", True)
@@ -417,7 +420,7 @@ Public Class AppStartup
           Using StrRdr As New StreamReader(VsfFil, Encoding.Default) 'Read file and output to memory
             While StrRdr.Peek >= 0
               Dim Holder() As String = StrRdr.ReadLine.Split("¦")
-              Application.SetSystemVariable(Holder(0), Holder(1))
+              Application.SetSystemVariable(Holder(0), System.Convert.ChangeType(Holder(1), Application.GetSystemVariable(Holder(0)).GetType))
             End While
             StrRdr.Close()
           End Using
@@ -486,8 +489,8 @@ Public Class AppStartup
                   FmtTxt = FmtTxt.Replace("<EndX>", TstEnt.EndPoint.X.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<EndY>", TstEnt.EndPoint.Y.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<EndZ>", TstEnt.EndPoint.Z.ToString(DimFmt))
-                  FmtTxt = FmtTxt.Replace("<StartAngle>", FmtDmsAng(TstEnt.StartAngle, 0))
-                  FmtTxt = FmtTxt.Replace("<EndAngle>", FmtDmsAng(TstEnt.EndAngle, 0))
+                  FmtTxt = FmtTxt.Replace("<StartAngle>", FmtDmsAng(Rad2Deg(TstEnt.StartAngle), 0))
+                  FmtTxt = FmtTxt.Replace("<EndAngle>", FmtDmsAng(Rad2Deg(TstEnt.EndAngle), 0))
                   FmtTxt = FmtTxt.Replace("<Radius>", TstEnt.Radius.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<Diameter>", Format(TstEnt.Radius * 2, DimFmt))
                   FmtTxt = FmtTxt.Replace("<TotalAngle>", FmtDmsAng(Rad2Deg(TstEnt.TotalAngle), 0))
@@ -571,7 +574,7 @@ Public Class AppStartup
                   FmtTxt = FmtTxt.Replace("<Area>", TstEnt.Area.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<Closed>", TstEnt.Closed.ToString)
                   FmtTxt = FmtTxt.Replace("<Elevation>", TstEnt.Elevation.ToString(DimFmt))
-                  FmtTxt = FmtTxt.Replace("<Length2D>", Format(TstEnt.GetDistanceAtParameter(TstEnt.EndParam).ToString, DimFmt))
+                  FmtTxt = FmtTxt.Replace("<Length2D>", Format(TstEnt.GetDistanceAtParameter(TstEnt.EndParam), DimFmt))
                   FmtTxt = FmtTxt.Replace("<IsPlanar>", TstEnt.IsPlanar.ToString)
                   FmtTxt = FmtTxt.Replace("<Thickness>", TstEnt.Thickness.ToString(DimFmt))
                 Case "Polyline3d"
@@ -579,7 +582,7 @@ Public Class AppStartup
                   FmtTxt = FmtTxt.Replace("<Area>", TstEnt.Area.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<Closed>", TstEnt.Closed.ToString)
                   FmtTxt = FmtTxt.Replace("<IsPlanar>", TstEnt.IsPlanar.ToString)
-                  FmtTxt = FmtTxt.Replace("<Length2D>", Format(TstEnt.GetDistanceAtParameter(TstEnt.EndParam).ToString, DimFmt))
+                  FmtTxt = FmtTxt.Replace("<Length2D>", Format(TstEnt.GetDistanceAtParameter(TstEnt.EndParam), DimFmt))
                   FmtTxt = FmtTxt.Replace("<MinElv>", TstEnt.GeometricExtents.MinPoint.Z.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<MaxElv>", TstEnt.GeometricExtents.MaxPoint.Z.ToString(DimFmt))
                 Case "RasterImage"
@@ -614,7 +617,7 @@ Public Class AppStartup
                   FmtTxt = FmtTxt.Replace("<IsPeriodic>", TstEnt.IsPeriodic.ToString)
                   FmtTxt = FmtTxt.Replace("<IsPlanar>", TstEnt.IsPlanar.ToString)
                   FmtTxt = FmtTxt.Replace("<IsRational>", TstEnt.IsRational.ToString)
-                  FmtTxt = FmtTxt.Replace("<Length2D>", Format(TstEnt.GetDistanceAtParameter(TstEnt.EndParam).ToString, DimFmt))
+                  FmtTxt = FmtTxt.Replace("<Length2D>", Format(TstEnt.GetDistanceAtParameter(TstEnt.EndParam), DimFmt))
                   FmtTxt = FmtTxt.Replace("<MinElv>", TstEnt.GeometricExtents.MinPoint.Z.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<MaxElv>", TstEnt.GeometricExtents.MaxPoint.Z.ToString(DimFmt))
                   FmtTxt = FmtTxt.Replace("<NumControlPts>", TstEnt.NumControlPoints.ToString)
