@@ -106,6 +106,9 @@ Public Class AttEvaluation
     Call DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", ObjKey, "TogByb", TogByb.Checked)
     Call DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", ObjKey, "NumDec", NumDec.Text)
     RemoveHandler Application.DocumentManager.DocumentCreated, AddressOf DocCreated
+    For Each Doc As Document In Application.DocumentManager
+      RemoveHandler Doc.ImpliedSelectionChanged, AddressOf SelChanged
+    Next
   End Sub
   Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles Me.Load
     If SupExtEditor.DarkTheme(SupExtEditor.ActEdt) Then
@@ -117,11 +120,10 @@ Public Class AttEvaluation
     TogMin.Checked = CBool(DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "TogMin", True))
     TogSum.Checked = CBool(DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "TogSum", True))
     TogByb.Checked = CBool(DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "TogByb", True))
+    NumDec.Text = 2
     NumDec.Text = DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "NumDec", NumDec.Text)
     '
     AddHandler Application.DocumentManager.DocumentCreated, AddressOf DocCreated
-    '
-    NumDec.Text = 2
     '
     AddDocEvents()
     ' This fills the grid from whatever is already selected when the panel opens.
@@ -202,5 +204,6 @@ Public Class AttEvaluation
     If PrcGrd.Columns.Contains("_Block") Then
       PrcGrd.Columns("_Block").Visible = TogByb.Checked
     End If
+    DisplayData()
   End Sub
 End Class
