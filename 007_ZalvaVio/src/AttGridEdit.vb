@@ -132,7 +132,7 @@ Public Class AttGridEdit
 
   End Sub
 
-  Private Sub DefSrt_Click(sender As Object, e As EventArgs) Handles DefSrt.Click
+  Private Sub DefSrt_Click(sender As Object, e As EventArgs) Handles DefSrt.SelectedIndexChanged
 
     ' Reloads the grid so the headers are rebuilt for the new sort mode.
     BlkNam_SelectedIndexChanged(Nothing, Nothing)
@@ -167,7 +167,7 @@ Public Class AttGridEdit
   Private Sub PrcGrd_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles PrcGrd.CellEndEdit
     ' Red text is the edit marker that Accept looks for.
     PrcGrd.Item(e.ColumnIndex, e.RowIndex).Style.ForeColor = Drawing.Color.Red
-    StaLab.Text = "Cell R:" & e.RowIndex - 1 & " C:" & e.ColumnIndex - 1 & " Marked as Edited!"
+    StaLab.Text = "Cell R:" & e.RowIndex & " C:" & e.ColumnIndex & " Marked as Edited!"
   End Sub
   Private Sub PrcGrd_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles PrcGrd.CurrentCellDirtyStateChanged
     If PrcGrd.IsCurrentCellDirty Then
@@ -199,7 +199,7 @@ Public Class AttGridEdit
           If cBlo.AttributeCollection.Count > 0 Then
             GenStrings.CheckAdd(BlkNamCol, cBlo.Name)
             ' OidCol is never cleared, so each pick adds to the earlier ones.
-            OidCol.Add(objID)
+            If Not OidCol.Contains(objID) Then OidCol.Add(objID)
           End If
         Next
         Tr.Commit()
