@@ -42,7 +42,9 @@ Public Class AttMultiline
                                             ' must be set after it, because Width goes on the
                                             ' MText that the update produces.
                                             AttDef.UpdateMTextAttributeDefinition()
-                                            AttDef.MTextAttributeDefinition.Width = Wid
+                                            Dim MTxt As MText = AttDef.MTextAttributeDefinition
+                                            MTxt.Width = Wid
+                                            AttDef.MTextAttributeDefinition = MTxt
                                         End If
                                     Else
                                         If MulLst.SelectedItems.Contains(Ent) Then
@@ -192,7 +194,7 @@ Public Class AttMultiline
             Next
             If Ism.Count > 0 Then
                 For Each Itm As String In Ism
-                    BlkLst.SetSelected(BlkLst.Items.IndexOf(Itm), True)
+                    If BlkLst.Items.IndexOf(Itm) >= 0 Then BlkLst.SetSelected(BlkLst.Items.IndexOf(Itm), True)
                 Next
             End If
         End If
@@ -234,6 +236,6 @@ Public Class AttMultiline
         Dim Wid As Double = Val(WidVal.Text)
         ' The current text is passed as the starting value, and the box changes only if the prompt
         ' succeeds.
-        If PmtGetDistance("DS> Horizontal Distance: ", Nothing, Wid, False) Then WidVal.Text = Wid.ToString
+        If PmtGetDistance("DS> Horizontal Distance: ", Nothing, Wid, False) Then WidVal.Text = Wid.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Sub
 End Class
