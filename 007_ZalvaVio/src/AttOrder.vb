@@ -104,6 +104,7 @@ Public Class AttOrder
     End Sub
     Private Sub BlkLst_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BlkLst.SelectedIndexChanged
         AttGrd.Rows.Clear()
+        OidLst.Clear()
         ' The name keys come from Load, so every listed name is present in both dictionaries.
         BlkDes.Text = DesDic(BlkLst.Text)
         Using Trans As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
