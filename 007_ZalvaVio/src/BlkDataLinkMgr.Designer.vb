@@ -63,7 +63,7 @@ Partial Class BlkDataLinkMgr
         '
         Me.MainLayout.ColumnCount = 1
         Me.MainLayout.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.MainLayout.Controls.Add(Me.PrcGrd, 0, 0)
+        Me.MainLayout.Controls.Add(Me.PrcGrd, 0, 1)
         Me.MainLayout.Controls.Add(Me.TooBar, 0, 0)
         Me.MainLayout.Controls.Add(Me.BtnLyo, 0, 2)
         Me.MainLayout.Dock = System.Windows.Forms.DockStyle.Fill
