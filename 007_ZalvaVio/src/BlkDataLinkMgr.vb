@@ -60,6 +60,8 @@ Public Class BlkDataLinkMgr
                             DataPrf = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source='" : DataSuf = "';"
                         Case ".XLS"
                             DataPrf = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source='" : DataSuf = "'; Extended Properties=Excel 8.0;"
+                        Case Else
+                            MsgBox("Unsupported File Type!", MsgBoxStyle.Exclamation, Me.Text) : Exit Sub
                     End Select
                     Dim connstr As String = DataPrf & .FileName & DataSuf
                     ' Any file already at the chosen path is removed; File.Delete does nothing
@@ -70,7 +72,7 @@ Public Class BlkDataLinkMgr
                     Dim TagNames As List(Of String) = BlockAttrTagsX(tmpBlock)
                     ' The column list for every INSERT, in the same order as the CREATE TABLE
                     ' columns.
-                    Dim TagLstr As String = Join(TagNames.ToArray, ",")
+                    Dim TagLstr As String = "[" & Join(TagNames.ToArray, "],[") & "]"
                     '========================================================
                     Using connection As OleDbConnection = New OleDbConnection(connstr)
                         Dim cmd As New OleDbCommand
@@ -112,14 +114,17 @@ Public Class BlkDataLinkMgr
                                         For Each TmpChk In TagNames
                                             TulVal += IIf(IsValid(TulVal), ", ", "")
                                             If InsDic.ContainsKey(TmpChk.ToUpper) Then
-                                                ' Numeric values go into the SQL text as they are,
+                                                ' Plain numeric values go into the SQL text as they are,
                                                 ' all others become parameters.
-                                                If IsNumeric(InsDic(TmpChk.ToUpper)) Then
+                                                Dim NumVal As Double
+                                                If Double.TryParse(InsDic(TmpChk.ToUpper), System.Globalization.NumberStyles.AllowLeadingSign Or System.Globalization.NumberStyles.AllowDecimalPoint, System.Globalization.CultureInfo.InvariantCulture, NumVal) Then
                                                     TulVal += InsDic(TmpChk.ToUpper)
                                                 Else
                                                     TulVal += "?"
                                                     cmd.Parameters.AddWithValue("@p" & cmd.Parameters.Count, InsDic(TmpChk.ToUpper))
                                                 End If
+                                            Else
+                                                TulVal += "NULL"
                                             End If
                                         Next
                                         CmdStr += TulVal & ")"
