@@ -63,7 +63,7 @@ Public Class BlkDefManager
         RegPutValue("ZalvaVio", ObjKey, "ClnWgt", ClnWgt.Text)
 
         TrnAct.Dispose()
-        DatBas.Dispose()
+        DatBas = Nothing
 
     End Sub
 
@@ -114,6 +114,7 @@ Public Class BlkDefManager
 
                     MsgBox("Error Renaming Block",
                            MsgBoxStyle.Exclamation, Text)
+                    PrcGrd(e.ColumnIndex, e.RowIndex).Value = BlkRcd.Name
 
                 End If
 
@@ -233,13 +234,13 @@ Public Class BlkDefManager
 
             Dim BlkRcd As BlockTableRecord = TrnAct.GetObject(BlkTblId, OpenMode.ForRead)
 
-            ' Skips layouts, externally referenced blocks (paths containing a backslash) and names
+            ' Skips layouts, externally referenced blocks and names
             ' starting with "*", such as model space, paper space and anonymous blocks.
             If BlkRcd.IsLayout Then
 
                 'Ignore Layouts
 
-            ElseIf BlkRcd.PathName.Contains("\") Then
+            ElseIf BlkRcd.IsFromExternalReference OrElse BlkRcd.PathName.Contains("\") Then
 
                 'Ignore Remote Blocks
 
@@ -475,6 +476,7 @@ Public Class BlkDefManager
                         ' without regard to case, only the first matching row is updated, and
                         ' names not in the grid are skipped.
                         Dim Arr() As String = Rdr.ReadLine.Split(",")
+                        If Arr.Length < 2 Then Continue While
                         Dim BlkNam As String = Arr(0)
                         Dim BlkDes As String = Arr(1)
 
@@ -581,7 +583,7 @@ Public Class BlkDefManager
 
         If PrcGrd.SelectedRows.Count > 0 Then
 
-            Dim FbrDlg As New System.Windows.Forms.FolderBrowserDialog
+            Using FbrDlg As New System.Windows.Forms.FolderBrowserDialog
 
             FbrDlg.Description = "Output Folder"
             FbrDlg.ShowNewFolderButton = False
@@ -612,6 +614,8 @@ Public Class BlkDefManager
 
             End If
 
+            End Using
+
         Else
 
             SelectionError()
@@ -622,7 +626,7 @@ Public Class BlkDefManager
 
     Private Sub TbrImp_Click(sender As Object, e As EventArgs) Handles TbrImp.Click
 
-        Dim OpnDlg As New System.Windows.Forms.OpenFileDialog
+        Using OpnDlg As New System.Windows.Forms.OpenFileDialog
 
         OpnDlg.Filter = "Drawing Files (*.dwg)|*.dwg"
         OpnDlg.Title = "Select Files"
@@ -655,6 +659,8 @@ Public Class BlkDefManager
             IsInit = False
 
         End If
+
+        End Using
 
     End Sub
 
