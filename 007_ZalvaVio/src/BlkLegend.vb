@@ -67,12 +67,10 @@ Public Class BlkLegend
 
                 Dim ModFlt As New SelectionFilter(FltBlk.ToArray)
                 Dim ModSel As PromptSelectionResult = SupExtEditor.ActEdt.SelectAll(ModFlt)
-                ' When this selection does not succeed, no rows are added, not even the zero-count
-                ' ones, and the table receives only headers.
-                If ModSel.Status = 5100 Then
-
+                ' When this selection does not succeed, only the seeded zero-count rows are added.
                     Using Trans As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
 
+                        If ModSel.Status = 5100 Then
                         For Each ObjId In ModSel.Value.GetObjectIds
 
                             ' This local shadows the class-level ObjKey. It is reset to empty for
@@ -87,10 +85,11 @@ Public Class BlkLegend
                                 Dim DynBtr As BlockTableRecord = PosBlkRef.DynamicBlockTableRecord.GetObject(OpenMode.ForRead)
                                 If BlkLst.SelectedItems.Contains(DynBtr.Name) = True Then
                                     PosBlkRef.BlockTableRecord.GetObject(OpenMode.ForRead)
+                                    ObjKey = DynBtr.Name
                                     For Each DynPrp As DynamicBlockReferenceProperty In PosBlkRef.DynamicBlockReferencePropertyCollection
                                         ' The property name is matched case-insensitively. A
-                                        ' dynamic reference without a visibility property leaves
-                                        ' ObjKey empty and is not counted.
+                                        ' dynamic reference without a visibility property is
+                                        ' counted under its plain name.
                                         If DynPrp.PropertyName.ToUpper = "VISIBILITY" Then
                                             ' For example, a "Door" reference in state "Open" is
                                             ' counted under "Door|Open". The row code splits this
@@ -107,8 +106,7 @@ Public Class BlkLegend
                                 End If
                             End If
 
-                            ' An empty key means the reference is not a selected block, or is a
-                            ' dynamic one without a visibility state.
+                            ' An empty key means the reference is not a selected block.
                             If DotNetSupp.GenStrings.IsValid(ObjKey) = True Then
                                 If BlkCntDic.ContainsKey(ObjKey) = False Then BlkCntDic.Add(ObjKey, 1) Else BlkCntDic(ObjKey) += 1
                                 ' Only the first reference's comments are kept for each key.
@@ -117,6 +115,7 @@ Public Class BlkLegend
 
 
                         Next
+                        End If
 
                         '--- load data grid with keys and count and comments ---
 
@@ -149,8 +148,6 @@ Public Class BlkLegend
 
                         Trans.Commit()
                     End Using
-
-                End If
 
                 DatGrd.Tag = "Block Legend"
                 SupExtDataGrid.SendToTable(DatGrd)
