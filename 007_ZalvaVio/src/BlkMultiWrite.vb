@@ -22,6 +22,7 @@ Public Class BlkMultiWrite
                     ' The name comes from the list filled at load, so it indexes the block table
                     ' directly.
                     Dim objBlk As BlockTableRecord = CType(objTbl.GetObject(OpenMode.ForRead), BlockTable)(ObjRec).GetObject(OpenMode.ForRead)
+                    If BakFil.Checked Then GenSystem.BackupFile(strFil, True)
                     SupExtBlockRec.WriteToFile(objBlk, strFil, True)
                 Next
             End Using
