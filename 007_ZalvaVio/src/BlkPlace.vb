@@ -17,8 +17,8 @@ Public Class BlkPlace
                 Dim objids As New List(Of ObjectId)
                 Dim rcd As Integer = UBound(tmpDat, 1)
                 Dim Cnt As Integer = UBound(tmpDat, 2)
-                ' tmpDat.Length counts every cell, header included: 11 rows of 4 columns gives 44.
-                ProgressInit(ActEdt, "Processing: ", tmpDat.Length)
+                ' rcd counts the data rows, header excluded: 11 rows of 4 columns gives 10.
+                ProgressInit(ActEdt, "Processing: ", rcd)
                 ' Every insert happens in this one transaction and is committed only after the
                 ' last row, so an exception part-way leaves none of the rows placed.
                 Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction()
@@ -216,7 +216,7 @@ Public Class BlkPlace
             BlkCol.Items.Clear()
             Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction()
                 BlkNam.Items.AddRange(BlockList(ActDbs, False, False).ToArray)
-                BlkNam.SelectedIndex = 0
+                If BlkNam.Items.Count > 0 Then BlkNam.SelectedIndex = 0
                 BlkLay.Items.AddRange(LayerList(ActDbs, False).ToArray)
                 BlkLay.SelectedIndex = 0
                 BlkCol.Text = "BYLAYER"
