@@ -15,8 +15,8 @@ Public Class BlkRedefine
                 For _rec = 0 To PrcGrd.RowCount - 2
                     ' Trimming drops stray spaces picked up from editing or pasting before the
                     ' name and path are used.
-                    Dim _Blk As String = PrcGrd.Item(0, _rec).Value.ToString.Trim
-                    Dim _Dwg As String = PrcGrd.Item(1, _rec).Value.ToString.Trim
+                    Dim _Blk As String = System.Convert.ToString(PrcGrd.Item(0, _rec).Value).Trim
+                    Dim _Dwg As String = System.Convert.ToString(PrcGrd.Item(1, _rec).Value).Trim
                     If IO.File.Exists(_Dwg) Then
                         If Not BlockRedefine.RedefineBlock(_Db, _Blk, _Dwg, RedAtt.Checked, RedPos.Checked, RedWid.Checked) Then
                             SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Error Redefining [" & _Blk & "] in current drawing !!", True)
@@ -141,7 +141,7 @@ Public Class BlkRedefine
     End Sub
 
     Private Sub TbrLod_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TbrLod.Click
-        Dim _FBox As New OpenFileDialog
+        Using _FBox As New OpenFileDialog
         With _FBox
 
             .Filter = "Block Redefine File (*.red)|*.red"
@@ -159,13 +159,16 @@ Public Class BlkRedefine
                         ' Each line is a block name, a comma and a drawing path; only the first
                         ' two fields are used.
                         Dim _Lst As New List(Of String)(_Line.Split(","c))
-                        PrcGrd.Rows.Add(_Lst.Item(0), _Lst.Item(1))
+                        If _Lst.Count > 1 Then
+                            PrcGrd.Rows.Add(_Lst.Item(0), _Lst.Item(1))
+                        End If
                     End While
                     sR.Close()
                 End Using
             End If
 
         End With
+        End Using
         Accept.Focus()
 
     End Sub
@@ -195,6 +198,7 @@ Public Class BlkRedefine
                     Using sW As New IO.StreamWriter(_FBox.FileName, False, System.Text.Encoding.Default)
 
                         For _rec = 0 To PrcGrd.RowCount - 1
+                            If PrcGrd.Rows(_rec).IsNewRow Then Continue For
                             sW.WriteLine(PrcGrd.Item(0, _rec).Value & "," & PrcGrd.Item(1, _rec).Value)
                         Next
 
