@@ -17,8 +17,10 @@ Public Class BlkReview
             Using TmpBmp As Bitmap = ImageCapture(BlockRecByName(ActDbs, BlkLst.Text, OpenMode.ForRead), PicBox.Width, PicBox.Height, ToDouble(BufFac.Text))
                 ' The capture is disposed when the Using ends, so the picture box gets a clone
                 ' that outlives it.
+                Dim OldBmp As Bitmap = DisBmp
                 DisBmp = TmpBmp.Clone
                 PicBox.Image = DisBmp
+                If OldBmp IsNot Nothing Then OldBmp.Dispose()
                 DoEvents()
             End Using
             AcTrans.Commit()
