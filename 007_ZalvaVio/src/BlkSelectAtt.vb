@@ -67,7 +67,7 @@ Public Class BlkSelectAtt
       Next
       If BlkLst.Count > 0 Then
         For Each Nam As String In BlkLst
-          Me.BlkLst.SetSelected(Me.BlkLst.Items.IndexOf(Nam), True)
+          If Me.BlkLst.Items.IndexOf(Nam) >= 0 Then Me.BlkLst.SetSelected(Me.BlkLst.Items.IndexOf(Nam), True)
         Next
       End If
     End If
