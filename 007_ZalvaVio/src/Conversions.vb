@@ -153,15 +153,15 @@ Public Module Conversions
                     Dim ArrObjMtext As New MText
                     ArrObjMtext.SetDatabaseDefaults()
                     ' The text is placed on the side the object runs toward. Rightward objects get
-                    ' left-attached text offset along angle 0; otherwise the text is
-                    ' right-attached and offset along angle π/2. The offset is half the text
-                    ' height, e.g. 0.1 for a height of 0.2.
+                    ' left-attached text offset along azimuth 90 (rightward); otherwise the text is
+                    ' right-attached and offset along azimuth 270 (leftward). The offset is half the
+                    ' text height, e.g. 0.1 for a height of 0.2.
                     If EndPnt.X > StartPnt.X Then
                         ArrObjMtext.Attachment = AttachmentPoint.MiddleLeft
-                        ArrObjMtext.Location = PntPolar(EndPnt, 0, ArrObjMtext.TextHeight * 0.5, Double.MinValue)
+                        ArrObjMtext.Location = PntPolar(EndPnt, 90, ArrObjMtext.TextHeight * 0.5, Double.MinValue)
                     Else
                         ArrObjMtext.Attachment = AttachmentPoint.MiddleRight
-                        ArrObjMtext.Location = PntPolar(EndPnt, Math.PI / 2, ArrObjMtext.TextHeight * 0.5, Double.MinValue)
+                        ArrObjMtext.Location = PntPolar(EndPnt, 270, ArrObjMtext.TextHeight * 0.5, Double.MinValue)
                     End If
                     ArrObjMtext.SetContents(LdrRes.StringResult)
                     ' A width of zero means no wrapping, so the text stays on one line unless it
