@@ -10,7 +10,7 @@ Public Class DimOverride
 
     Private Sub Accept_Click(sender As Object, e As EventArgs) Handles Accept.Click ' Accept Button
         If OidCol.Count > 0 Then ' If Something Selected
-            Using Trans As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
+            Using DocLck As DocumentLock = Application.DocumentManager.MdiActiveDocument.LockDocument(), Trans As Transaction = Application.DocumentManager.MdiActiveDocument.Database.TransactionManager.StartTransaction
                 For Each Oid As ObjectId In OidCol
                     Using Dim_ As Dimension = Trans.GetObject(Oid, OpenMode.ForWrite)
                         Dim DimTxt As String = ""
