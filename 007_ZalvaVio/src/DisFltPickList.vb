@@ -26,6 +26,15 @@ Public Class DisFltPickList
 
     End Sub
 
+    Private Sub HookDoc(ByVal Doc As Document)
+
+        AddHandler Doc.CommandEnded, AddressOf AppCommandEnded
+        AddHandler Doc.LispWillStart, AddressOf LspStarted
+        AddHandler Doc.LispCancelled, AddressOf LspEnded
+        AddHandler Doc.LispEnded, AddressOf LspEnded
+
+    End Sub
+
     Private Sub AppCommandEnded(ByVal sender As Object,
      ByVal e As Bricscad.ApplicationServices.CommandEventArgs)
 
@@ -71,20 +80,18 @@ Public Class DisFltPickList
                                 Case "Layer Freeze"
 
                                     If Not NewChk Then
-                                        acLyrTblRcd.IsFrozen = True
+                                        If acLyrTblRcd.ObjectId = acCurDb.Clayer Then
+                                            e.NewValue = e.CurrentValue
+                                        Else
+                                            acLyrTblRcd.IsFrozen = True
+                                        End If
                                     Else
                                         acLyrTblRcd.IsFrozen = False
                                     End If
 
-                                    ' Regen so the viewports reflect the changed freeze or on/off
-                                    ' state.
-                                    ActEdt.Regen()
-
                                 Case "Layer On/Off"
 
                                     acLyrTblRcd.IsOff = Not NewChk
-
-                                    ActEdt.Regen()
 
                             End Select
 
@@ -96,6 +103,10 @@ Public Class DisFltPickList
                 Trn.Commit()
 
             End Using
+
+            ' Regen so the viewports reflect the changed freeze or on/off
+            ' state.
+            ActEdt.Regen()
 
         End If
 
@@ -120,12 +131,12 @@ Public Class DisFltPickList
 
         ListFill()
         ' Hooks command and LISP events on the newly created document.
-        AddDocEvents()
+        HookDoc(e.Document)
 
     End Sub
 
     ''' <summary>
-    ''' Removes the document manager handlers added in MainForm_Load so they do not call into a
+    ''' Removes the application handlers added in MainForm_Load so they do not call into a
     ''' disposed control.
     ''' </summary>
     Private Sub MainForm_Disposed(ByVal sender As System.Object,
@@ -138,6 +149,13 @@ Public Class DisFltPickList
          AddressOf Me.DocActivated
         RemoveHandler Application.DocumentManager.DocumentToBeDestroyed,
          AddressOf Me.DocDestroyed
+        RemoveHandler Application.SystemVariableChanged, AddressOf SysVarChanged
+        For Each Doc As Document In Application.DocumentManager
+            RemoveHandler Doc.CommandEnded, AddressOf AppCommandEnded
+            RemoveHandler Doc.LispWillStart, AddressOf LspStarted
+            RemoveHandler Doc.LispCancelled, AddressOf LspEnded
+            RemoveHandler Doc.LispEnded, AddressOf LspEnded
+        Next
 
     End Sub
 
@@ -154,6 +172,10 @@ Public Class DisFltPickList
          AddressOf Me.DocDestroyed
 
         AddHandler Application.SystemVariableChanged, AddressOf SysVarChanged
+
+        For Each Doc As Document In Application.DocumentManager
+            HookDoc(Doc)
+        Next
 
         ' These texts must match the Case labels in ListFill and LstBox_SelectedIndexChanged
         ' exactly.
