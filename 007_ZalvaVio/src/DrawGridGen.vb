@@ -63,6 +63,7 @@ Public Class DrawGridGen
             ' Vertical lines run from the low easting in steps of the horizontal interval, up to
             ' the high easting. For example, 5000 to 5300 step 100 gives 5000, 5100, 5200 and
             ' 5300.
+            If HorDrw.Checked Then
             For Lower = Limit To Upper Step HorStp
 
                 ' Geometry is stored relative to the lower-left corner, because the block is
@@ -102,8 +103,10 @@ Public Class DrawGridGen
                     NewObjs.Add(TxtEnt)
                 End If
             Next Lower
+            End If
             Limit = BotOrg
             Upper = TopOrg
+            If VerDrw.Checked Then
             For Lower = Limit To Upper Step VerStp
                 SftEnt.BegPnt.Y = Lower - BotOrg
                 SftEnt.EndPnt.Y = Lower - BotOrg
@@ -136,6 +139,7 @@ Public Class DrawGridGen
                     NewObjs.Add(TxtEnt)
                 End If
             Next Lower
+            End If
             ' Tic mode adds the window border as four lines, going (0,0) to (0,H) to (W,H) to
             ' (W,0) and back to (0,0). Each segment starts where the previous one ended.
             If IntTic.Checked Then
