@@ -21,6 +21,16 @@ Public Class DrawTextOutline
   Private Sub Accept_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Accept.Click
     ' Get Data From GUI
     If IsValid(FntTxt.Text) = True Then
+      ' Check numeric fields before use
+      Dim ChkVal As Double
+      If Not (Double.TryParse(FntSiz.Text, ChkVal) _
+              AndAlso Double.TryParse(FntRes.Text, ChkVal) _
+              AndAlso Double.TryParse(InsHor.Text, ChkVal) _
+              AndAlso Double.TryParse(InsVer.Text, ChkVal) _
+              AndAlso (OutSol.Checked = False OrElse Double.TryParse(SolHgt.Text, ChkVal))) Then
+        MsgBox("Invalid numeric value !!!", MsgBoxStyle.Exclamation, Text)
+        Exit Sub
+      End If
       ' Generate GraphicsPath for Height of Text
       Dim OutHgt As Double = 0.0
       ' The height of a capital "H" at the Res em size is measured first, so the typed Size
@@ -127,11 +137,10 @@ Public Class DrawTextOutline
               ' Extrude to Required Height to generate Solid3D
 
               ' Start by checking for Polyline within Polyline 
-              ' All Inside Polylines are Holes.
+              ' Inside Polylines at odd depth are Holes.
               Dim Hols As New List(Of ObjectId)
-              ' A contour counts as a hole when its first vertex lies inside any other contour. A
-              ' contour inside several others is added more than once, and the Contains test below
-              ' tolerates those duplicates.
+              ' A contour is added once for each other contour containing its first vertex, so its
+              ' count of entries is its depth.
               For Each ResObj As KeyValuePair(Of ObjectId, List(Of PointXYZ)) In Res
                 Dim PntLst As List(Of PointXYZ) = Res.Item(ResObj.Key)
                 For Each TstObj As KeyValuePair(Of ObjectId, List(Of PointXYZ)) In Res
@@ -143,27 +152,18 @@ Public Class DrawTextOutline
                 Next
               Next
 
-              ' Now Create List of Exterior & List of Interior
-              Dim Ext As New ObjectIdCollection
-              Dim Int As New ObjectIdCollection
-              For Each ObjId As ObjectId In Lst
-                If Hols.Contains(ObjId) = False Then
-                  ' Exterior
-                  Call Ext.Add(ObjId)
+              ' Now create Region: contours in order of depth, exteriors united and holes subtracted,
+              ' so an island inside a hole is filled again.
+              Dim Reg As Region = Nothing
+              For Each ObjId As ObjectId In Lst.Cast(Of ObjectId).OrderBy(Function(Oid) Hols.FindAll(Function(HolId) HolId = Oid).Count)
+                Dim CurReg As Region = ActSpc.AddRegion({ObjId})
+                If Reg Is Nothing Then
+                  Reg = CurReg
                 Else
-                  ' Interior
-                  Call Int.Add(ObjId)
+                  Reg.BooleanOperation(If(Hols.FindAll(Function(HolId) HolId = ObjId).Count Mod 2 = 0, BooleanOperationType.BoolUnite, BooleanOperationType.BoolSubtract), CurReg)
+                  Call CurReg.Erase()
                 End If
               Next
-
-              ' Now create Region
-              Dim Reg As Region = Nothing
-              ' When there are no holes, the overload without an interior list is used.
-              If Int.Count = 0 Then
-                Reg = ActSpc.AddRegion(Ext.ToList())
-              Else
-                Reg = ActSpc.AddRegion(Ext.ToList(), Int.ToList())
-              End If
 
               ' Delete Polylines
               For Each ObjId As ObjectId In Lst
