@@ -353,7 +353,7 @@ Public Class DwgCatalog
          Dim Bth As String = "<th>" & Bef
          Dim Ath As String = Aft & "</th>"
          Dim Btd As String = "<td align='center'><img border='0' src='"
-         Dim Atd As String = "'</td>"
+         Dim Atd As String = "'></td>"
          Dim Btt As String = "<td align='right' valign='top'>" & Bef
          Dim Btl As String = "<td valign='top'>" & Bef
          Dim Atd2 As String = Aft & "</td>"
