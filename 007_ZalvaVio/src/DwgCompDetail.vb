@@ -170,7 +170,7 @@ Public Class DwgCompDetail
                                 Next
                                 For Each IdtNew As DictionaryEntry In RecNew
                                     Using RecTmp As Group = TraNew.GetObject(IdtNew.Value, OpenMode.ForRead)
-                                        If Not RecOld.Contains(RecTmp.Name) Then Me.ResGrd.Rows.Add("Groups", "", RecTmp.Name, "", "Added")
+                                        If Not RecOld.Contains(RecTmp.Name) Then Me.ResGrd.Rows.Add("Groups", "", "", RecTmp.Name, "Added")
                                     End Using
                                 Next
                             End Using
@@ -282,7 +282,7 @@ Public Class DwgCompDetail
                                                         End If
                                                     End Using
                                                 Next
-                                                If Not LayFnd Then Me.ResGrd.Rows.Add("Layouts", "", LayTst.LayoutName, "", "Added")
+                                                If Not LayFnd Then Me.ResGrd.Rows.Add("Layouts", "", "", LayTst.LayoutName, "Added")
                                             End Using
                                         End If
                                     End Using
@@ -311,20 +311,20 @@ Public Class DwgCompDetail
                             Using RecOld As DBDictionary = TraOld.GetObject(DbsOld.PlotSettingsDictionaryId, OpenMode.ForRead), RecNew As DBDictionary = TraNew.GetObject(DbsNew.PlotSettingsDictionaryId, OpenMode.ForRead)
                                 For Each IdtOld As DictionaryEntry In RecOld
                                     Using RecTmp As PlotSettings = TraOld.GetObject(IdtOld.Value, OpenMode.ForRead)
-                                        If Not RecNew.Contains(RecTmp.PlotConfigurationName) Then
+                                        If Not RecNew.Contains(RecTmp.PlotSettingsName) Then
                                             Me.ResGrd.Rows.Add("PlotConfigs", "", RecTmp.PlotConfigurationName, "", "Not Found")
                                         Else
-                                            Using RecTst As PlotSettings = TraNew.GetObject(RecNew(RecTmp.PlotConfigurationName), OpenMode.ForRead)
-                                                If RecTmp.CanonicalMediaName.ToUpper <> RecTst.CanonicalMediaName.ToUpper Then ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.CanonicalMediaName, RecTst.CanonicalMediaName, "Media Varies")
-                                                If RecTmp.PlotCentered <> RecTst.PlotCentered Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotCentered.ToString, RecTst.PlotCentered.ToString, "Centered Varies")
-                                                If RecTmp.PlotConfigurationName.ToUpper <> RecTst.PlotConfigurationName.ToUpper Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotConfigurationName, RecTst.PlotConfigurationName, "Config Varies")
-                                                If RecTmp.PlotHidden <> RecTst.PlotHidden Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotHidden.ToString, RecTst.PlotHidden.ToString, "Hidden Varies")
-                                                If RecTmp.PlotOrigin <> RecTst.PlotOrigin Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotOrigin.ToString, RecTst.PlotOrigin.ToString, "Origin Varies")
-                                                If RecTmp.PlotPaperUnits <> RecTst.PlotPaperUnits Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotPaperUnits.ToString, RecTst.PlotPaperUnits.ToString, "Units Varies")
-                                                If RecTmp.PlotRotation <> RecTst.PlotRotation Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotRotation.ToString, RecTst.PlotRotation.ToString, "Rotation Varies")
-                                                If RecTmp.PlotType <> RecTst.PlotType Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotType.ToString, RecTst.PlotType.ToString, "Type Varies")
-                                                If RecTmp.PlotViewportBorders <> RecTst.PlotViewportBorders Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.PlotViewportBorders.ToString, RecTst.PlotViewportBorders.ToString, "VpBorders Varies")
-                                                If RecTmp.StdScale <> RecTst.StdScale Then Me.ResGrd.Rows.Add("Layouts", RecTmp.PlotConfigurationName, RecTmp.StdScale.ToString, RecTst.StdScale.ToString, "StdScale Varies")
+                                            Using RecTst As PlotSettings = TraNew.GetObject(RecNew(RecTmp.PlotSettingsName), OpenMode.ForRead)
+                                                If RecTmp.CanonicalMediaName.ToUpper <> RecTst.CanonicalMediaName.ToUpper Then ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.CanonicalMediaName, RecTst.CanonicalMediaName, "Media Varies")
+                                                If RecTmp.PlotCentered <> RecTst.PlotCentered Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotCentered.ToString, RecTst.PlotCentered.ToString, "Centered Varies")
+                                                If RecTmp.PlotConfigurationName.ToUpper <> RecTst.PlotConfigurationName.ToUpper Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotConfigurationName, RecTst.PlotConfigurationName, "Config Varies")
+                                                If RecTmp.PlotHidden <> RecTst.PlotHidden Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotHidden.ToString, RecTst.PlotHidden.ToString, "Hidden Varies")
+                                                If RecTmp.PlotOrigin <> RecTst.PlotOrigin Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotOrigin.ToString, RecTst.PlotOrigin.ToString, "Origin Varies")
+                                                If RecTmp.PlotPaperUnits <> RecTst.PlotPaperUnits Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotPaperUnits.ToString, RecTst.PlotPaperUnits.ToString, "Units Varies")
+                                                If RecTmp.PlotRotation <> RecTst.PlotRotation Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotRotation.ToString, RecTst.PlotRotation.ToString, "Rotation Varies")
+                                                If RecTmp.PlotType <> RecTst.PlotType Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotType.ToString, RecTst.PlotType.ToString, "Type Varies")
+                                                If RecTmp.PlotViewportBorders <> RecTst.PlotViewportBorders Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.PlotViewportBorders.ToString, RecTst.PlotViewportBorders.ToString, "VpBorders Varies")
+                                                If RecTmp.StdScale <> RecTst.StdScale Then Me.ResGrd.Rows.Add("PlotConfigs", RecTmp.PlotConfigurationName, RecTmp.StdScale.ToString, RecTst.StdScale.ToString, "StdScale Varies")
 
                                             End Using
                                         End If
@@ -501,11 +501,11 @@ Public Class DwgCompDetail
                                                     Catch ex As Exception
                                                     End Try
 
-                                                    ' Equal handles mean an object with that handle
-                                                    ' exists in the new file, live or erased. Anything
-                                                    ' else, including a failed lookup, is treated as
-                                                    ' removed.
-                                                    If IdtNew.Handle = EntTmp.Handle Then
+                                                    ' Equal handles on a live object mean it still
+                                                    ' exists in the new file. Anything else, including
+                                                    ' an erased object or a failed lookup, is treated
+                                                    ' as removed.
+                                                    If IdtNew.Handle = EntTmp.Handle AndAlso Not IdtNew.IsErased Then
 
                                                         ' When DbsNew.GetObjectId(False, EntOld.Handle, 0) finds an erased object it returns the erased object
                                                         ' When Transaction.GetObject(IdtNew, OpenMode.ForRead, False) encounters an erased missing object it returns NULL
@@ -692,7 +692,6 @@ Public Class DwgCompDetail
                     ' Otherwise the renamed placeholder stays in the drawing.
                     If SupExtEditor.LayoutList(SupExtEditor.ActEdt).Count > 2 Then
                         SupExtEditor.LayoutDelete(SupExtEditor.ActEdt, ".")
-                        TraAct.Commit()
                     End If
 
                     TraAct.Commit()
