@@ -673,6 +673,9 @@ Public Class DwgEditor
                                 Dim tmpName As String = System.IO.Path.GetDirectoryName(fleNme) & "\" & System.IO.Path.GetFileNameWithoutExtension(fleNme) & ".tmp"
                                 ' Current writes the host's current format whatever the drawing's
                                 ' own version, which the status line warns about at load.
+                                ' Loads the rest of the drawing into memory and releases the
+                                ' source file so it can be replaced below.
+                                ildDeb.CloseInput(True)
                                 ildDeb.SaveAs(tmpName, Teigha.DatabaseServices.DwgVersion.Current)
                                 File.Delete(fleNme)
                                 File.Move(tmpName, fleNme)
