@@ -82,6 +82,7 @@ Public Class DwgInsMulti
                                 Using insRef As BlockReference = New BlockReference(insPt, insBlk)
                                     insRef.SetDatabaseDefaults(actDbs)
                                     insRef.ScaleFactors = New Scale3d(CDbl(SclHor.Text), CDbl(SclVer.Text), insScl)
+                                    insRef.Rotation = CDbl(RotAng.Text) * Math.PI / 180.0
                                     curSpc.AppendEntity(insRef)
                                     actTrn.AddNewlyCreatedDBObject(insRef, True)
                                     insId = insRef.ObjectId
@@ -97,9 +98,9 @@ Public Class DwgInsMulti
                                     ' renamed definition in one run a distinct name.
                                     insRec.Name = "ERASED-" & CStr(dblIdx)
                                     Dim blkIdx As New ObjectIdCollection
-                                    blkIdx.Add(insRef.ObjectId)
+                                    blkIdx.Add(insBlk)
                                     actDbs.Purge(blkIdx)
-                                    If blkIdx.Count = 1 Then insRef.Erase()
+                                    If blkIdx.Count = 1 Then insRec.Erase()
                                     dblIdx += 1
                                 End If
                             End Using
