@@ -63,8 +63,8 @@ Partial Public Class DwgOpen
         Dim TmrAct As DateTime = Now
         Dim ObjDir As New IO.DirectoryInfo(CStr(DirTre.Path))
         ' Patterns carry a "*" prefix so they compare with "*" & Extension; the comparison is
-        ' case-sensitive.
-        Dim LstExt As New List(Of String) From {"*.dwg", "*.dwt", "*.dxf"}
+        ' case-insensitive.
+        Dim LstExt As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"*.dwg", "*.dwt", "*.dxf"}
         Select Case OptTab.SelectedTab.Text
             Case "List"
                 LstVue.Items.Clear()
@@ -119,7 +119,7 @@ Partial Public Class DwgOpen
                     Me.FilGrd.Columns.Item("_Custom").Visible = Me.CusTog.Checked
                     ' The scale is a factor from the PrvScl list; at 0.3 a 180x120 thumbnail
                     ' becomes 54x36, and 1 stores an unscaled copy.
-                    Dim CurScl As Single = CSng(PrvScl.Text)
+                    Dim CurScl As Single = Single.Parse(PrvScl.Text, System.Globalization.CultureInfo.InvariantCulture)
                     ' Computed once per fill so drawing properties are read only when at least one
                     ' property column is shown.
                     Dim LetChk As Boolean = DoPropCheck()
@@ -210,9 +210,13 @@ Partial Public Class DwgOpen
                         ' BmpImg is disposed.
                         Dim NewImg As New Bitmap(BmpImg)
                         Dim TmpImg As New Bitmap(NewImg.Width, NewImg.Height)
-                        Call System.Drawing.Graphics.FromImage(TmpImg).DrawImage(NewImg, 0, 0)
+                        Using G As Graphics = System.Drawing.Graphics.FromImage(TmpImg)
+                            G.DrawImage(NewImg, 0, 0)
+                        End Using
                         NewImg.Dispose()
+                        Dim OldImg As Image = Me.PreImg.Image
                         Me.PreImg.Image = TmpImg
+                        If OldImg IsNot Nothing Then OldImg.Dispose()
                         Me.PreImg.Visible = True
                         Me.NopLbl.Visible = False
                     Else
@@ -353,7 +357,7 @@ Partial Public Class DwgOpen
         ShowHelp(ActEdt(), ObjKey)
     End Sub
     Private Sub PrvCpy_Click(sender As Object, e As EventArgs) Handles PrvCpy.Click
-        If Me.PreImg.Image Is Nothing Then Exit Sub
+        If Me.PreImg.Image Is Nothing OrElse Me.LstVue.SelectedItems.Count = 0 Then Exit Sub
         ' Copy always follows the List view selection, not the Details grid.
         Dim FilNam As String = CStr(Me.DirTre.Path & "\" & Me.LstVue.SelectedItems.Item(0).Text)
         If IO.File.Exists(FilNam) Then
