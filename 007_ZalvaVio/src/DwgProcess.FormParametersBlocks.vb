@@ -74,6 +74,11 @@ Partial Public Class DwgProcess
             ' The tab is looked up by Name, so each tab page's Name must be "_" plus its Text for
             ' the lookup to find the kept tab.
             TabCon.SelectedTab = TabCon.TabPages("_" & FrmOpt)
+            ' The kept tab is already selected, so Selecting does not fire for it. It is raised
+            ' here so the SetVar variable list is filled.
+            If FrmOpt = "SetVar" Then
+                TabCon_Selecting(TabCon, New System.Windows.Forms.TabControlCancelEventArgs(TabCon.SelectedTab, TabCon.SelectedIndex, False, System.Windows.Forms.TabControlAction.Selecting))
+            End If
             Me.Text &= FrmOpt
             CmdFrm.Enabled = False
             ' CmdFrm is disabled above, so FrmOpt stays the only command in the list.
