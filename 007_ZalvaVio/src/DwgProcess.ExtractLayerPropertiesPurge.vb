@@ -102,7 +102,7 @@ Partial Public Class DwgProcess
                 ' before any data is read, so the count must match the lines that follow.
                 Dim LinCnt As Integer = LayFil.ReadLine
                 LayerPrcGrd.Rows.Clear()
-                LayerPrcGrd.Rows.Add(LinCnt)
+                If LinCnt > 0 Then LayerPrcGrd.Rows.Add(LinCnt)
                 For LinIdx As Integer = 0 To LinCnt - 1
                     Dim LinStr As String = LayFil.ReadLine
                     ' Fields are split on "¦"; a line with fewer fields than the indexes read
@@ -143,8 +143,8 @@ Partial Public Class DwgProcess
             For RowIdx As Int16 = 0 To CShort(LayerPrcGrd.RowCount - 1)
                 Dim PrpStr As String = ""
                 For ColIdx As Int16 = 0 To CShort(LayerPrcGrd.ColumnCount - 1)
-                    ' The "¦" separator goes in only after PrpStr has some text.
-                    PrpStr &= IIf(GenStrings.IsValid(PrpStr), "¦", "")
+                    ' The "¦" separator goes in before every column but the first.
+                    PrpStr &= IIf(ColIdx > 0, "¦", "")
                     PrpStr &= LayerPrcGrd.Item(ColIdx, RowIdx).Value
                 Next
                 PrintLine(1, PrpStr)
