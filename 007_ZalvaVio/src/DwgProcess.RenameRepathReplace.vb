@@ -136,6 +136,7 @@ Partial Public Class DwgProcess
          Case "TextStyle" : LstSrt = RenameTxtLst
          Case "UCS" : LstSrt = RenameUcsLst
          Case "View" : LstSrt = RenameVueLst
+         Case Else : Exit Sub
       End Select
       ' This sorts the cached list itself, so the list stays sorted for later picks.
       LstSrt.Sort()
@@ -156,10 +157,11 @@ Partial Public Class DwgProcess
             ' File format: the first line is the row count. Each later line is one row, with three
             ' fields joined by "¦". RenSav writes the same layout.
             FileOpen(1, .FileName, Microsoft.VisualBasic.OpenMode.Input)
+            Try
             ' The count is held in a Short, so it must be 32767 or less.
             RowCnt = LineInput(1)
             RenGrd.Rows.Clear()
-            RenGrd.Rows.Add(RowCnt)
+            If RowCnt > 0 Then RenGrd.Rows.Add(RowCnt)
             For RowIdx As Short = 0 To RowCnt - 1
                ' Each line must hold at least three "¦"-separated fields, or the index into DatAry
                ' fails.
@@ -168,7 +170,9 @@ Partial Public Class DwgProcess
                   RenGrd(ColIdx, RowIdx).Value = DatAry(ColIdx)
                Next
             Next
+            Finally
             FileClose(1)
+            End Try
             ReplaceListUpdate()
          End If
       End With
@@ -214,16 +218,19 @@ Partial Public Class DwgProcess
             ' by row and column by column. The column count is not stored, so the file only loads
             ' correctly into a grid with the same columns it was saved from.
             FileOpen(1, .FileName, Microsoft.VisualBasic.OpenMode.Input)
+            Try
             ' The count is held in a Short, so it must be 32767 or less.
             RowCnt = LineInput(1)
             RepathPrcGrd.Rows.Clear()
-            RepathPrcGrd.Rows.Add(RowCnt)
+            If RowCnt > 0 Then RepathPrcGrd.Rows.Add(RowCnt)
             For RowIdx As Short = 0 To RowCnt - 1
                For ColIdx As Short = 0 To RepathPrcGrd.ColumnCount - 1
                   RepathPrcGrd(ColIdx, RowIdx).Value = LineInput(1)
                Next
             Next
+            Finally
             FileClose(1)
+            End Try
             ReplaceListUpdate()
          End If
       End With
@@ -283,10 +290,11 @@ Partial Public Class DwgProcess
       RepObjTyp.Text = "*"
       ReplaceFndGrd.Rows.Clear()
       ReplaceRepGrd.Rows.Clear()
+      ReplaceListUpdate()
    End Sub
 
    Private Sub ReplaceDelete_Click(sender As System.Object, e As System.EventArgs) Handles ReplaceDelete.Click
-      If ReplacePrcLst.Items.Count > 0 Then
+      If ReplacePrcLst.SelectedIndex >= 0 Then
          ' The list box index is used directly as the ReplaceData index. This relies on
          ' ReplacePrcLst listing the entries in the same order as ReplaceData.
          ReplaceData.RemoveAt(ReplacePrcLst.SelectedIndex)
