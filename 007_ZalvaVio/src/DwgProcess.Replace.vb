@@ -25,6 +25,7 @@ Partial Public Class DwgProcess
         For Each RULSTR As String In PrcRul.FndDat.Split("¦"c)                                        'eval set of find expressions
 
             Dim FndRec As Boolean = False
+            FndVal = Nothing
             Dim FndEle() As String = RULSTR.Split("»"c)
 
             ' BlockName always counts as a match; no property is read for it.
@@ -183,7 +184,7 @@ Partial Public Class DwgProcess
         ' ("ColorIndex",">","2") give "Layer»=»0¦ColorIndex»>»2".
         For GrdRowIdx As Int16 = 0 To CInt(GrdObj.RowCount - 2)
             ' A row with an empty property cell is left out.
-            If IsValid(GrdObj.Item(0, GrdRowIdx).Value.ToString) Then       'aggregate items in row
+            If Not GrdObj.Item(0, GrdRowIdx).Value Is Nothing AndAlso IsValid(GrdObj.Item(0, GrdRowIdx).Value.ToString) Then       'aggregate items in row
                 StrPrt = GrdObj.Item(0, GrdRowIdx).Value & "»" & GrdObj.Item(1, GrdRowIdx).Value & "»" & GrdObj.Item(2, GrdRowIdx).Value
                 ReplaceGrd2Str &= IIf(IsValid(ReplaceGrd2Str), "¦", "")
                 ReplaceGrd2Str &= StrPrt
@@ -400,6 +401,11 @@ Partial Public Class DwgProcess
             ' The changed record is put back into the list by index.
             ReplaceData(ReplaceLast) = ReplaceTemp
             ReplaceEdit = False
+            ReplaceTemp = ReplaceData(ReplacePrcLst.SelectedIndex)
+            RepObjTyp.Text = ReplaceTemp.ObjTyp
+            ReplaceStr2Grd(ReplaceFndGrd, ReplaceTemp.FndDat)
+            ReplaceStr2Grd(ReplaceRepGrd, ReplaceTemp.RepDat)
+            ReplaceLast = ReplacePrcLst.SelectedIndex
         End If
 
     End Sub
