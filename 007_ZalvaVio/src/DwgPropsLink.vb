@@ -51,7 +51,7 @@ Public Class DwgPropsLink
                         Dim Fnd As Boolean = False                              ' Drawing Found (in Database)
 
                         ' The side database starts empty, which ReadDwgFile needs.
-                        Dim PrcDwg As New Database(False, True)
+                        Using PrcDwg As New Database(False, True)
                         ' The write time is read before the save so it can be restored afterwards
                         ' when Preserve File Date/Time is checked.
                         Dim DwgTim = Directory.GetLastWriteTime(DwgNam)
@@ -94,6 +94,7 @@ Public Class DwgPropsLink
                                 Ste = "Processed, Drawing File Updated!"
                             End If
 
+                        End Using
                         End Using
 
                     End If
