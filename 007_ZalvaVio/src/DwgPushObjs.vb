@@ -98,7 +98,7 @@ Public Class DwgPushObjs
                     ' save last write date/time
                     Dim dwgdat As Date = Directory.GetLastWriteTime(dwgfnm)
                     ' get database
-                    Dim trgdwg As New Database(False, True)
+                    Using trgdwg As New Database(False, True)
                     ' read it
                     trgdwg.ReadDwgFile(dwgfnm, IO.FileShare.ReadWrite, False, Nothing)
                     ' point at db table records
@@ -206,6 +206,8 @@ Public Class DwgPushObjs
                         trgdwg.RetainOriginalThumbnailBitmap = True
                         ' set temp file name
                         Dim tmpfnm As String = System.IO.Path.GetDirectoryName(dwgfnm) & "\" & System.IO.Path.GetFileNameWithoutExtension(dwgfnm) & ".tmp"
+                        ' load it all and release the original file so it can be replaced
+                        trgdwg.CloseInput(True)
                         ' save it
                         trgdwg.SaveAs(tmpfnm, DwgVersion.Current)
                         ' delete existing file
@@ -219,6 +221,7 @@ Public Class DwgPushObjs
                         End If
                         ' set result
                         sta = "Processed, Drawing File Updated!"
+                    End Using
                     End Using
                 End If
                 ' write result to drawing list
