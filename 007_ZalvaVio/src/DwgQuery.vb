@@ -61,6 +61,8 @@ Public Class DwgQuery
                                     Dim DBPnt As DBPoint = CType(Ent, DBPoint)
                                     P1 = P3D2XYZ(DBPnt.Position)
                                     P2 = P3D2XYZ(DBPnt.Position)
+                                Else
+                                    Inc = Not (BndAct OrElse IsValid(ElvMin.Text) OrElse IsValid(ElvMax.Text))
                                 End If
                             End Try
 
