@@ -162,7 +162,7 @@ Partial Public Module FldCmdUtils
 							' object id value.
 							Dim tx As String = fds.Substring(i + s.Length, ii - i - s.Length)
 							Dim id As Teigha.DatabaseServices.ObjectId = Teigha.DatabaseServices.ObjectId.Null
-							id = New Teigha.DatabaseServices.ObjectId(New IntPtr(CInt(tx)))
+							id = New Teigha.DatabaseServices.ObjectId(New IntPtr(CLng(tx)))
 							Dim ent As Teigha.DatabaseServices.Entity = tans.GetObject(id, OpenMode.ForRead, False, True)
 							uex.AddExtents(ent.GeometricExtents)
 							lex.Add(ent.GeometricExtents)
@@ -235,7 +235,8 @@ Partial Public Module FldCmdUtils
 									is1 = es.GetAt("TEXT")
 									Dim fad As Teigha.DatabaseServices.Field = is1.GetObject(OpenMode.ForWrite)
 									' The entity is hidden while its field is checked and
-									' re-evaluated, and shown again afterwards.
+									' re-evaluated, and its visibility restored afterwards.
+									Dim wasVisible As Boolean = ent.Visible
 									ent.Visible = False
 									Dim fs As Teigha.DatabaseServices.Field() = fad.GetChildren
 									For r As Integer = 0 To fs.Length - 1
@@ -253,7 +254,7 @@ Partial Public Module FldCmdUtils
 									If Not err Then
 										fad.Evaluate()
 									End If
-									ent.Visible = True
+									ent.Visible = wasVisible
 									Count += 1
 								End If
 							End If
