@@ -124,24 +124,23 @@ Public Class FldLabelObj
  
     Private Sub CnvFac_Validated(sender As Object, e As EventArgs) Handles CnvFac.Validated
         ' Only one operator is applied, tested in the order * / + -, and only the first two
-        ' operands are used, so "25.4*2*3" gives 50.8. The "n" format adds the culture's group
-        ' separators, so "1000*2" becomes "2,000.0000000000000000".
+        ' operands are used, so "25.4*2*3" gives 50.8.
         If CnvFac.Text.Contains("*") Then
             Dim Arg As New List(Of String)(CnvFac.Text.Split("*"c))
             Dim Num As Double = CDbl(Arg(0)) * CDbl(Arg(1))
-            CnvFac.Text = Num.ToString("n16")
+            CnvFac.Text = Num.ToString("F16")
         ElseIf CnvFac.Text.Contains("/") Then
             Dim Arg As New List(Of String)(CnvFac.Text.Split("/"c))
             Dim Num As Double = CDbl(Arg(0)) / CDbl(Arg(1))
-            CnvFac.Text = Num.ToString("n16")
+            CnvFac.Text = Num.ToString("F16")
         ElseIf CnvFac.Text.Contains("+") Then
             Dim Arg As New List(Of String)(CnvFac.Text.Split("+"c))
             Dim Num As Double = CDbl(Arg(0)) + CDbl(Arg(1))
-            CnvFac.Text = Num.ToString("n8")
-        ElseIf CnvFac.Text.Contains("-") Then
+            CnvFac.Text = Num.ToString("F8")
+        ElseIf CnvFac.Text.Contains("-") AndAlso Not CnvFac.Text.StartsWith("-") Then
             Dim Arg As New List(Of String)(CnvFac.Text.Split("-"c))
             Dim Num As Double = CDbl(Arg(0)) - CDbl(Arg(1))
-            CnvFac.Text = Num.ToString("n8")
+            CnvFac.Text = Num.ToString("F8")
         End If
         ExpressionUpdate()
     End Sub
@@ -158,6 +157,10 @@ Public Class FldLabelObj
                 Select Case FldFmt.Text
                     Case "Current"
                         Txt &= "%lu6" '-- Current Format
+                    Case "Architectural"
+                        Txt &= "%lu4" '-- Architectural Format
+                    Case "Engineering"
+                        Txt &= "%lu3" '-- Engineering Format
                     Case "Fractional"
                         Txt &= "%lu5" '-- Fractional Format
                     Case "Scientific"
@@ -245,6 +248,7 @@ Public Class FldLabelObj
             FldFmt.Items.Add("Lower")
             FldFmt.Items.Add("Sentence")
             FldFmt.Items.Add("Title")
+            FldFmt.Text = "(none)"
             FldDec.Enabled = False
             CnvFac.Enabled = False
             PreStr.Enabled = False
