@@ -188,16 +188,20 @@ Public Module GenMath
           SecCrv.EndPnt = SecEnd
           SecCrv.SolvePoints()
           ' Candidates lie on the full line through PriBeg and PriEnd, not only between them. The
-          ' radius is narrowed to Single here.
-          Dim IsecPts As List(Of PointXYZ) = PntIntRadDirX(SecCrv.CenPnt, CType(SecCrv.Radius, Single), PriBeg, PriEnd)
+          ' radius is kept in Double here.
+          Dim IsecPts As List(Of PointXYZ) = PntIntRadDirX(SecCrv.CenPnt, SecCrv.Radius, PriBeg, PriEnd)
           ' The middle slot is replaced by each candidate in turn.
           Dim TestPts As List(Of PointXYZ) = New List(Of PointXYZ) From {SecCrv.BegPnt, Nothing, SecCrv.EndPnt}
 
           For Each NewPnt In IsecPts
             TestPts(1) = NewPnt
             ' A candidate is kept only if begin, candidate and end turn the same way as the arc,
-            ' which rejects points on the rest of the circle.
-            If ClockwiseX(TestPts.ToArray) = SecCrv.ClkWis Then
+            ' which rejects points on the rest of the circle, and if it lies on the straight segment.
+            Dim SegDot As Double = (NewPnt.X - PriBeg.X) * (PriEnd.X - PriBeg.X) + (NewPnt.Y - PriBeg.Y) * (PriEnd.Y - PriBeg.Y)
+            Dim SegSqr As Double = (PriEnd.X - PriBeg.X) * (PriEnd.X - PriBeg.X) + (PriEnd.Y - PriBeg.Y) * (PriEnd.Y - PriBeg.Y)
+            If ClockwiseX(TestPts.ToArray) = SecCrv.ClkWis AndAlso
+               ((SegDot >= 0.0 AndAlso SegDot <= SegSqr) OrElse
+                PntEqualX(NewPnt, PriBeg, False) OrElse PntEqualX(NewPnt, PriEnd, False)) Then
               ' Line/arc results take the primary's start elevation.
               NewPnt.Z = PriBeg.Z
               If Not PntSet.Contains(NewPnt) Then PntSet.Add(NewPnt)
@@ -234,9 +238,8 @@ Public Module GenMath
     If PreSrt = True Then
       ' 0 for ascending order, -1 for descending.
       Dim SrtDir As Long = -CType(IIf(ChkPts(BegIdx).X > ChkPts(EndIdx).X, 1, 0), Long)
-      ' If no X lies within tolerance, the result stays one below the starting index, which is -1
-      ' for a whole-array search.
-      RetIdx = BegIdx - 1
+      ' If no X lies within tolerance, the result stays -1.
+      RetIdx = -1
       Do
         Dim AvgPos As Long = (BegIdx + EndIdx) \ 2
         If System.Math.Abs(ChkPts(CInt(AvgPos)).X - ChkPnt.X) < 0.00000001 Then
@@ -479,7 +482,7 @@ Public Module GenMath
   ''' with the larger t comes first.
   ''' </summary>
   Public Function PntIntRadDirX(ByVal CenPnt As PointXYZ,
-                                ByVal UseRad As Single,
+                                ByVal UseRad As Double,
                                 ByVal BegPnt As PointXYZ,
                                 ByVal EndPnt As PointXYZ) As List(Of PointXYZ)
 
@@ -580,9 +583,12 @@ Public Module GenMath
                                      CopBnd(CInt(PntIdx)),
                                      CopBnd(CInt(PntIdx + 1)),
                                      IntPnt), UInteger)
-        ' Code 4 counts a hit at an edge's end vertex but not at its start (code 3), so a ray
-        ' through a shared vertex is counted once.
-        If IntChk = 1 Or IntChk = 4 Then
+        ' A hit at an edge's start (code 3) or end vertex (code 4) counts only when the edge's
+        ' other vertex lies above the ray, so a vertex the ray passes through is counted once and
+        ' a peak or dip vertex is counted zero or two times.
+        If IntChk = 1 _
+           OrElse (IntChk = 3 AndAlso CopBnd(CInt(PntIdx + 1)).Y > ChkPnt.Y) _
+           OrElse (IntChk = 4 AndAlso CopBnd(CInt(PntIdx)).Y > ChkPnt.Y) Then
           IntCnt += 1
         End If
       Next
