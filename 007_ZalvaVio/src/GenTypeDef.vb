@@ -48,7 +48,7 @@ Public Module GenTypeDef
         Dim CnvPnt As New PointXYZ
         PntStr = PntStr.Trim
         PntStr = PntStr.Replace("(", "")
-        PntStr = PntStr.Replace(")", "")
+        PntStr = PntStr.Replace(")", "").Trim
         ' Collapses runs of spaces to a single space so a split on space yields no empty entries.
         ' For example, "10   20" becomes "10 20".
         Do Until PntStr.Contains("  ") = False
