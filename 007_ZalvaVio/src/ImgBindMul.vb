@@ -78,7 +78,10 @@ Public Class ImgBindMul
                         End If
                     Next
                     EchoString(ActEdt, "DS> Processing [" & bName & "] ...", False)
-                    Dim Bmp As New Bitmap(IsSelIFile)
+                    Dim Bmp As Bitmap
+                    Using SrcBmp As New Bitmap(IsSelIFile)
+                        Bmp = New Bitmap(SrcBmp)
+                    End Using
                     ' Pixel (ix, iy) is drawn at (ix, -iy), so the picture spans y from 0 down to
                     ' -Height. Putting the base point at (0, -Height) makes it the lower-left
                     ' corner, where the raster image is inserted. For a 100x50 image the content
@@ -86,7 +89,7 @@ Public Class ImgBindMul
                     ToBP.Origin = New Point3d(0, 0 - Bmp.Height, 0)
                     For iy As Integer = 0 To Bmp.Height - 1
                         For ix As Integer = 0 To Bmp.Width - 1
-                            If Bmp.GetPixel(ix, iy) = System.Drawing.Color.Transparent Then Bmp.SetPixel(ix, iy, System.Drawing.Color.White)
+                            If Bmp.GetPixel(ix, iy).A = 0 Then Bmp.SetPixel(ix, iy, System.Drawing.Color.White)
                         Next
                     Next
                     For iy As Integer = 0 To Bmp.Height - 1
@@ -153,14 +156,13 @@ Public Class ImgBindMul
                                 End If
                             End If
                         Next
-                        ProgressBump(ActEdt)
                     Next
-                    ' Every layout is searched for placed images of this definition. Each one is
+                    ' Every block, layouts included, is searched for placed images of this definition. Each one is
                     ' replaced by the new block at the same point, on the same layer and in the
                     ' same colour.
                     For Each btrid As ObjectId In BlkTbl
                         Dim btr As BlockTableRecord = AcTrans.GetObject(btrid, OpenMode.ForWrite)
-                        If btr.IsLayout Then
+                        If btr.ObjectId <> ToBP.ObjectId Then
                             For Each BtRctEnt As ObjectId In btr
                                 Dim ent As Entity = AcTrans.GetObject(BtRctEnt, OpenMode.ForWrite)
                                 If ent.GetType.Name = "RasterImage" Then
@@ -169,7 +171,7 @@ Public Class ImgBindMul
                                         Dim IsrtPnt As Point3d = RstIEnt.Orientation.Origin
                                         Dim URadius As Double = RstIEnt.Orientation.Xaxis.Length
                                         Dim VRadius As Double = RstIEnt.Orientation.Yaxis.Length
-                                        Dim Rotation As Double = RstIEnt.Orientation.Xaxis.GetAngleTo(New Vector3d(1, 0, 0))
+                                        Dim Rotation As Double = New Vector3d(1, 0, 0).GetAngleTo(RstIEnt.Orientation.Xaxis, Vector3d.ZAxis)
                                         ' Drawing units per pixel. Example: an image 200 units
                                         ' wide at 100 px gives an X scale of 2.
                                         Dim Urot As Double = URadius / Bmp.Width
