@@ -79,11 +79,11 @@ Public Class ImgBindSng
 
                         ' Works on a copy because merged pixels are blanked to white; the copy
                         ' keeps WrkBmp and the preview untouched.
-                        Dim curBmp As New Bitmap(WrkBmp)
+                        Using curBmp As New Bitmap(WrkBmp)
 
                         For y As Integer = 0 To curBmp.Height - 1
                             For x As Integer = 0 To curBmp.Width - 1
-                                If curBmp.GetPixel(x, y) = System.Drawing.Color.Transparent Then curBmp.SetPixel(x, y, System.Drawing.Color.White)
+                                If curBmp.GetPixel(x, y).A = 0 Then curBmp.SetPixel(x, y, System.Drawing.Color.White)
                             Next
                         Next
 
@@ -168,6 +168,7 @@ Public Class ImgBindSng
                             ' ProgressInit.
                             ProgressBump(ActEdt)
                         Next
+                        End Using
                         ProgressStop(ActEdt)
                         ' Set only after a block is built; a name clash leaves the dialog open for
                         ' a new name.
@@ -295,22 +296,33 @@ Public Class ImgBindSng
             PicBox.Image = Nothing
         End If
         ' FileShare.ReadWrite lets a file that another program holds open still be read.
-        Dim werr As New FileStream(FilNam, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-        WrkBmp = Bitmap.FromStream(werr)
-        werr.Close()
+        Try
+            Using werr As New FileStream(FilNam, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+                Using srcImg As Image = Image.FromStream(werr)
+                    WrkBmp = New Bitmap(srcImg)
+                End Using
+            End Using
+        Catch
+            Me.Cursor = Cursors.Default
+            Throw
+        End Try
         ' The file name becomes the default block name.
         BlkFld.Text = Path.GetFileNameWithoutExtension(FilNam)
         PicBox.Image = WrkBmp
         ViewPrep()
         Me.Cursor = Cursors.Default
         GenSystem.DoEvents()
-        Accept.Enabled = True
+        Accept.Enabled = WrkBmp IsNot Nothing
     End Sub
 
     Private Sub ViewClip()
         If My.Computer.Clipboard.ContainsImage Then
             Me.Cursor = Cursors.WaitCursor
             GenSystem.DoEvents()
+            If PicBox.Image IsNot Nothing Then
+                PicBox.Image.Dispose()
+                PicBox.Image = Nothing
+            End If
             WrkBmp = My.Computer.Clipboard.GetImage
             ' A date-time key keeps successive clipboard block names apart.
             BlkFld.Text = "CLIP" & GenDateTime.DateTimeKey(Nothing)
@@ -345,6 +357,7 @@ Public Class ImgBindSng
                 PicBox.Dock = DockStyle.Fill
                 PicPan.AutoScroll = False
             Else
+                PicBox.Dock = DockStyle.None
                 PicBox.SizeMode = PictureBoxSizeMode.AutoSize
                 PicPan.AutoScroll = True
             End If
