@@ -148,21 +148,23 @@ Public Class ImgCatalog
                 Dim smlBmp As Bitmap = CType(fulBmp.GetThumbnailImage(newWid, newHgt, Nothing, IntPtr.Zero), Bitmap)
                 ImgIfo.PngFil = Path.GetTempPath & pngRoo & i.ToString("0000") & ".png"
                 smlBmp.Save(ImgIfo.PngFil, ImageFormat.Png)
+                smlBmp.Dispose()
             End If
             ImgIfo.ShoNam = Path.GetFileName(fileNam)
             ' The size is shown in whole kilobytes. For example, 2,560,000 bytes / 1024 = 2500,
             ' shown as "2,500KB".
             ImgIfo.FilSiz = Format(FileLen(fileNam) / 1024, "###,###,###") & "KB"
-            ' Only the first two space-separated parts are kept. Where the culture writes AM/PM
-            ' after the time, that part is not included.
-            Dim filDtm() As String = FileDateTime(fileNam).ToString.Split(CChar(" "))
-            ImgIfo.FilDat = filDtm(0)
-            ImgIfo.FilTim = filDtm(1)
+            ' The culture's short date and long time, AM/PM included where it writes one.
+            ImgIfo.FilDat = FileDateTime(fileNam).ToShortDateString
+            ImgIfo.FilTim = FileDateTime(fileNam).ToLongTimeString
             ImgIfo.WidHgt = fulBmp.Width.ToString & "x" & fulBmp.Height.ToString
             ' Pixel formats whose names match none of the depths below are shown as "?bit".
             Dim bitDep As String = fulBmp.PixelFormat.ToString
+            fulBmp.Dispose()
             If bitDep.Contains("1bpp") Then
                 ImgIfo.BitDep &= "1bit"
+            ElseIf bitDep.Contains("24bpp") Then
+                ImgIfo.BitDep &= "24bit"
             ElseIf bitDep.Contains("4bpp") Then
                 ImgIfo.BitDep &= "4bit"
             ElseIf bitDep.Contains("8bpp") Then
@@ -176,9 +178,8 @@ Public Class ImgCatalog
             Else
                 ImgIfo.BitDep &= "?bit"
             End If
-            ' The key is the full path. Listing the same file twice makes Add throw on the
-            ' duplicate key.
-            ImgDic.Add(fileNam, ImgIfo)
+            ' The key is the full path. A file listed twice is added only once.
+            If Not ImgDic.ContainsKey(fileNam) Then ImgDic.Add(fileNam, ImgIfo)
             SupExtEditor.ProgressBump(SupExtEditor.ActEdt)
             i += 1
         Next
@@ -193,7 +194,7 @@ Public Class ImgCatalog
         Dim hedIni As String = "<th>" & fntIni & "&nbsp;"
         Dim hedTrm As String = "&nbsp;" & fntTrm & "</th>"
         Dim bmpIni As String = "<td align='center'>&nbsp;<img border='0' src='"
-        Dim bmpTrm As String = "'&nbsp;</td>"
+        Dim bmpTrm As String = "'>&nbsp;</td>"
         Dim rgtIni As String = "<td align='right' valign='top'>" & fntIni & "&nbsp;"
         Dim lftIni As String = "<td valign='top'>" & fntIni & "&nbsp;"
         Dim lftTrm As String = "&nbsp;" & fntTrm & "</td>"
