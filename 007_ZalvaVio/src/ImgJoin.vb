@@ -15,8 +15,8 @@ Public Class ImgJoin
         Using Ofd As New OpenFileDialog
             Ofd.Filter = GenImage.ImageFilters
             Ofd.Title = "Select Image File"
-            If Ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
-                ' Writes into the selected cell, so the grid must have a current cell.
+            If Ofd.ShowDialog = Windows.Forms.DialogResult.OK AndAlso PrcGrd.CurrentCell IsNot Nothing Then
+                ' Writes into the selected cell, so nothing is written when the grid has no current cell.
                 PrcGrd(PrcGrd.CurrentCell.ColumnIndex, PrcGrd.CurrentCell.RowIndex).Value = Ofd.FileName
                 PrcGrd.EndEdit()
             End If
@@ -78,6 +78,7 @@ Public Class ImgJoin
         For C As Int16 = 0 To PrcGrd.ColumnCount - 1
             TgtWdt += ColWdt(C)
         Next
+        If TgtWdt = 0 OrElse TgtHgt = 0 Then Exit Sub
         TmpBmp = New Bitmap(TgtWdt, TgtHgt)
         Using TmpGrp As Graphics = Graphics.FromImage(TmpBmp)
             TmpGrp.Clear(Color.White)
@@ -88,6 +89,7 @@ Public Class ImgJoin
                 For C As Int16 = 0 To PrcGrd.ColumnCount - 1
                     If SrcBmp(R, C) IsNot Nothing Then
                         TmpGrp.DrawImage(SrcBmp(R, C), New Point(Lf, Tp))
+                        SrcBmp(R, C).Dispose()
                     End If
                     ' The offset advances even for empty cells, so later columns stay aligned.
                     Lf += ColWdt(C)
@@ -108,7 +110,7 @@ Public Class ImgJoin
 
     Private Sub ResSav_Click(sender As Object, e As EventArgs) Handles ResSav.Click
         If TmpBmp Is Nothing Then Exit Sub
-        Dim Sfd As New SaveFileDialog
+        Using Sfd As New SaveFileDialog
         Sfd.Filter = GenImage.ImageFilters
         Sfd.Title = "Create Image File"
         If Sfd.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -118,6 +120,7 @@ Public Class ImgJoin
             ' "png".
             TmpBmp.Save(TmpNme, GenImage.FormatByExt(TmpNme.Substring(TmpNme.Length - 3)))
         End If
+        End Using
     End Sub
 
     Private Sub RotImg_Click(sender As Object, e As EventArgs) Handles RotImg.Click
@@ -148,7 +151,7 @@ Public Class ImgJoin
     End Sub
 
     Private Sub TilAdd_Click(sender As Object, e As EventArgs) Handles TilAdd.Click
-        Dim Ofd As New OpenFileDialog
+        Using Ofd As New OpenFileDialog
         Ofd.Filter = GenImage.ImageFilters
         Ofd.Title = "Select Image Files"
         Ofd.Multiselect = True
@@ -161,6 +164,7 @@ Public Class ImgJoin
             Next
             GenSystem.DoEvents()
         End If
+        End Using
     End Sub
 
 End Class
