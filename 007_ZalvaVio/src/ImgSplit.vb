@@ -87,7 +87,7 @@ Public Class ImgSplit
                         ' Tiles get two-digit row and column numbers, which fits the 1-99 choices
                         ' in the combos.
                         NewNam = IO.Path.Combine(FilDir, FilNamBase & " (R" & Format(ihb + 1, "00") & "-C" & Format(ivb + 1, "00") & ")" & FilNamExt.ToLower)
-                        WrkImg.Save(NewNam)
+                        WrkImg.Save(NewNam, WrkBmp.RawFormat)
                     End Using
 
                     ProgressBump(ActEdt)
@@ -107,8 +107,8 @@ Public Class ImgSplit
         SplLst.Items.Clear()
         ' CInt rounds the division. For example, 1000 px over 3 rows gives 333, with cuts at 333,
         ' 666 and 999.
-        Dim Increment As Integer = CInt(WrkBmp.Height / CDbl(RowPop.Text))
-        Dim ColStep As Integer = CInt(WrkBmp.Width / CDbl(ColPop.Text))
+        Dim Increment As Integer = Math.Max(1, CInt(WrkBmp.Height / CDbl(RowPop.Text)))
+        Dim ColStep As Integer = Math.Max(1, CInt(WrkBmp.Width / CDbl(ColPop.Text)))
         Dim SplitPoint As Integer
         For SplitPoint = Increment To WrkBmp.Height Step Increment
             ' Cuts within 2 px of the far edge are dropped so there is no sliver tile. The 999 in
@@ -142,7 +142,7 @@ Public Class ImgSplit
             Using G As Graphics = Graphics.FromImage(TmpBmp)
                 ' Repaint the untouched image first so that lines from the previous layout are
                 ' erased.
-                G.DrawImage(WrkBmp, 0, 0)
+                G.DrawImage(WrkBmp, 0, 0, WrkBmp.Width, WrkBmp.Height)
                 For Each lItm As Object In SplLst.Items
                     TmpLst = lItm.ToString.Split(CChar(":"))
                     If TmpLst(0) = "H" Then
@@ -155,6 +155,7 @@ Public Class ImgSplit
                 Next
 
             End Using
+            RedLin.Dispose()
         End If
 
         PreImg.Refresh()
@@ -169,7 +170,12 @@ Public Class ImgSplit
 
             If FilDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                 FilNam = FilDlg.FileName
+                If WrkBmp IsNot Nothing Then
+                    WrkBmp.Dispose()
+                    WrkBmp = Nothing
+                End If
                 WrkBmp = New Bitmap(FilNam)
+                SplLst.Items.Clear()
                 If PreImg.Image IsNot Nothing Then
                     PreImg.Image.Dispose()
                     PreImg.Image = Nothing
@@ -178,7 +184,7 @@ Public Class ImgSplit
                 ' what the tiles are cut from.
                 TmpBmp = New Bitmap(WrkBmp.Width, WrkBmp.Height)
                 Using G As Graphics = Graphics.FromImage(TmpBmp)
-                    G.DrawImage(WrkBmp, 0, 0)
+                    G.DrawImage(WrkBmp, 0, 0, WrkBmp.Width, WrkBmp.Height)
                 End Using
                 PreImg.Image = TmpBmp
                 PreFrm.Text = " " + IO.Path.GetFileNameWithoutExtension(FilNam) + " (" + WrkBmp.Width.ToString + "x" + WrkBmp.Height.ToString + ")"
