@@ -22,8 +22,8 @@ Imports Microsoft.VisualBasic.FileIO.FileSystem
 Module ImpCmdUtils
 
     ''' <summary>
-    ''' Holds the text of the last SVG desc element read. Nothing in this module resets it, so a
-    ''' file without a desc gives its block the previous description.
+    ''' Holds the text of the last SVG desc element read. LoadFileData clears it for each file, so
+    ''' a file without a desc gives its block an empty description.
     ''' </summary>
     Private BlkSpcDes As Object = ""
     Private BlkObjCnt As Integer = 0
@@ -123,6 +123,7 @@ Module ImpCmdUtils
     Public Function LoadFileData(ByVal BlkSpc As BlockTableRecord, ByVal FilNam As String) As Boolean
 
         LoadFileData = False
+        BlkSpcDes = ""
 
         Dim ActTrn As Transaction = ActDbs.TransactionManager.TopTransaction
         Dim FilTyp As String = IO.Path.GetExtension(FilNam).ToUpper
@@ -131,7 +132,7 @@ Module ImpCmdUtils
                 Dim CgmTyp As Integer = 32
                 Dim CurTyp As Integer = 1
                 Dim CurPos As Double = 0.01
-                Dim IntFrm As New FileStream(FilNam, FileMode.Open, FileAccess.Read)
+                Using IntFrm As New FileStream(FilNam, FileMode.Open, FileAccess.Read)
                 While IntFrm.Position < IntFrm.Length
                     Dim CgmCmd As New CgmDriver.Command
                     CgmCmd.LoadRecord(IntFrm)
@@ -174,7 +175,7 @@ Module ImpCmdUtils
                                             PntLst.Add(New Point2d(PntX, PntY))
                                         End If
                                     Next
-                                    ' Codes 1 and 7 both become an open polyline. Points skipped
+                                    ' Code 1 becomes an open polyline and code 7 a closed one. Points skipped
                                     ' above make the list shorter than PntCnt, so the polyline is
                                     ' sized from the list.
                                     Dim plnElm As New Polyline(PntLst.Count)
@@ -182,6 +183,7 @@ Module ImpCmdUtils
                                     For VrtIdx As Integer = 0 To PntLst.Count - 1
                                         plnElm.AddVertexAt(VrtIdx, PntLst(VrtIdx), 0, 0, 0)
                                     Next
+                                    plnElm.Closed = (CgmCmd.ElementID = 7)
                                     BlkSpc.AppendEntity(plnElm)
                                     ActTrn.AddNewlyCreatedDBObject(plnElm, True)
                                 Case 4, 5   '     TEXT
@@ -254,10 +256,19 @@ Module ImpCmdUtils
                                     Dim CrcArc = New CircularArc2d(New Point2d(celBgx, celBgy), New Point2d(celInx, celIny), New Point2d(celEnd, celEny))
                                     Dim arcElm As New Arc
                                     CType(arcElm, Entity).SetDatabaseDefaults(ActDbs)
-                                    ' Only the centre and radius are taken from the circle fitted
-                                    ' through the three points.
+                                    ' The centre and radius are taken from the circle fitted
+                                    ' through the three points, and the angles from its end points.
                                     arcElm.Center = New Point3d(CrcArc.Center.X, CrcArc.Center.Y, 0)
                                     arcElm.Radius = CrcArc.Radius
+                                    Dim angBeg As Double = (New Point2d(celBgx, celBgy) - CrcArc.Center).Angle
+                                    Dim angEnd As Double = (New Point2d(celEnd, celEny) - CrcArc.Center).Angle
+                                    If CrcArc.IsClockWise Then
+                                        arcElm.StartAngle = angEnd
+                                        arcElm.EndAngle = angBeg
+                                    Else
+                                        arcElm.StartAngle = angBeg
+                                        arcElm.EndAngle = angEnd
+                                    End If
                                     BlkSpc.AppendEntity(arcElm)
                                     ActTrn.AddNewlyCreatedDBObject(arcElm, True)
                                 Case 17
@@ -282,12 +293,14 @@ Module ImpCmdUtils
 
                 LoadFileData = True
                 IntFrm.Close()
+                End Using
 
             Case ".SHP"     '     Process File with Extention SHP
 
                 Dim BlkNam As String = IO.Path.GetFileNameWithoutExtension(FilNam)
                 Dim BinRed As New BinaryReader(File.Open(FilNam, FileMode.Open, FileAccess.Read))
                 Call SupExtEditor.ProgressInit(SupExtEditor.ActEdt, "Processing: ", 100)
+                Try
 
                 ' The shapefile header is big-endian except for the version and shape type, and
                 ' 9994 is the file code that identifies a shapefile. If it does not match, nothing
@@ -470,8 +483,10 @@ Module ImpCmdUtils
 
                 End If
 
+                Finally
                 Call BinRed.Close()
                 Call SupExtEditor.ProgressStop(SupExtEditor.ActEdt)
+                End Try
 
                 LoadFileData = True
 
@@ -571,15 +586,15 @@ Module ImpCmdUtils
 
                                         ElseIf nbrDat = "FD" Then
 
-                                            ' FD carries one fill vertex per record. A y above 0
-                                            ' adds the vertex; a y of 0 or less alternately opens
+                                            ' FD carries one fill vertex per record. A y of 0 or
+                                            ' above adds the vertex; a negative y alternately opens
                                             ' and closes the polygon.
                                             Dim vrtX As Short = sldStr.ReadInt16
                                             Dim vrtY As Short = sldStr.ReadInt16
 
                                             '   If the "FD" contains a Vertex create a list.
 
-                                            If vrtY > 0 Then
+                                            If vrtY >= 0 Then
                                                 chdCnt += 1
                                                 ' Vertices are stored from index 1, so the arrays
                                                 ' hold at most 256 of them; index 0 is not used.
@@ -862,6 +877,7 @@ Module ImpCmdUtils
 
                 Dim curPos As GenTypeDef.PointXYZ = New GenTypeDef.PointXYZ
                 Dim curCtl As GenTypeDef.PointXYZ = New GenTypeDef.PointXYZ
+                Dim subBeg As GenTypeDef.PointXYZ = New GenTypeDef.PointXYZ
                 Dim clsPth As Boolean = False
                 Dim PntLst As New List(Of Point3d)
                 Dim cmdWrk, cmdStr As String
@@ -895,10 +911,10 @@ Module ImpCmdUtils
                                     cmdStr = cmdTkn(cnNbr)
                                     If CmdLst.Contains(cmdStr) Then
                                         lstCmd = cmdStr
-                                        ' Z takes no numbers. Once a Z appears, clsPth stays True
-                                        ' for the rest of this path, so every later subpath is
-                                        ' closed too.
-                                        If lstCmd.ToUpper = "Z" Then clsPth = True
+                                        ' Z takes no numbers. It sets clsPth for the current
+                                        ' subpath and moves the current point back to its start;
+                                        ' the next move clears clsPth again.
+                                        If lstCmd.ToUpper = "Z" Then clsPth = True : curPos = subBeg
                                         cnNbr += 1
                                     Else
                                         Select Case lstCmd
@@ -1066,6 +1082,11 @@ Module ImpCmdUtils
                                                 End If
                                                 PntLst.Add(XYZ2P3D(curPos))
                                                 cnNbr += 2
+                                                ' The move starts a new subpath, and further pairs
+                                                ' after it are line segments.
+                                                subBeg = curPos
+                                                clsPth = False
+                                                lstCmd = If(lstCmd = "M", "L", "l")
 
                                             Case "Q", "q", "T", "t" : '^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^^
                                                 Dim quadCrv, quadEnd As GenTypeDef.PointXYZ
@@ -1120,6 +1141,8 @@ Module ImpCmdUtils
                                                 End If
                                                 PntLst.Add(XYZ2P3D(curPos))
                                                 cnNbr += 1
+                                            Case Else
+                                                cnNbr += 1
                                         End Select
                                     End If
                                 Loop
@@ -1149,19 +1172,20 @@ Module ImpCmdUtils
                         Case "POINTS"
                             Dim pntTxt As String = atrObj.Value
                             pntTxt = pntTxt.Replace(vbCr, " ").Replace(vbLf, " ").Replace(vbTab, " ")
-                            pntTxt = GenStrings.StripDouble(pntTxt).Trim
+                            pntTxt = GenStrings.StripDouble(pntTxt.Replace(",", " ")).Trim
                             Dim pntSet As New List(Of String)(pntTxt.Split(" "))
-                            For Each pntStr As String In pntSet
-                                Dim pntApr As New List(Of String)(pntStr.Split(","))
-                                PntLst.Add(New Point3d(CDbl(pntApr(0)), -CDbl(pntApr(1)), 0))
+                            For pntIdx As Integer = 0 To pntSet.Count - 2 Step 2
+                                PntLst.Add(New Point3d(CDbl(pntSet(pntIdx)), -CDbl(pntSet(pntIdx + 1)), 0))
                             Next
                     End Select
                 Next
+                Dim polCls As Boolean = False
                 If ObjNod.Name.ToUpper.StartsWith("POLYGON") Then
+                    polCls = True
                 End If
 
                 If PntLst.Count > 1 Then
-                    MakePolyFill(BlkSpc, PntLst, True, FilCol, LinCol, LinWid)
+                    MakePolyFill(BlkSpc, PntLst, polCls, FilCol, LinCol, LinWid)
                     PntLst.Clear()
                 End If
 
@@ -1183,8 +1207,9 @@ Module ImpCmdUtils
                         Case "WIDTH" : bseWdt = GenStrings.ToDouble(atrObj.Value)
                         Case "HEIGHT" : bseHgt = GenStrings.ToDouble(atrObj.Value)
                         Case "TRANSFORM"
-                            ' Only the text inside MATRIX( ) is used, split on single spaces.
+                            ' Only the text inside MATRIX( ) is used, split on spaces and commas.
                             Dim trnStr = GenStrings.Extract(atrObj.Value.ToUpper, "MATRIX(", ")")
+                            trnStr = GenStrings.StripDouble(trnStr.Replace(",", " ")).Trim
                             Dim trnMtx As New List(Of String)(trnStr.Split(" "))
                             For Each trnSet As String In trnMtx
                                 bseTrn.Add(CSng(GenStrings.ToDouble(trnSet)))
@@ -1204,7 +1229,7 @@ Module ImpCmdUtils
 
                 ' The matrix needs six values and is applied in SVG axes. Abs gives back the
                 ' original y only when it was 0 or more, and Y is negated again afterwards.
-                If bseTrn.Count > 0 Then
+                If bseTrn.Count >= 6 Then
                     Dim Dm2 As New System.Drawing.Drawing2D.Matrix(bseTrn(0), bseTrn(1), bseTrn(2), bseTrn(3), bseTrn(4), bseTrn(5))
                     Dim gdpPnt(3) As System.Drawing.PointF
                     For gdpStk = 0 To 3
@@ -1233,13 +1258,16 @@ Module ImpCmdUtils
                         Case "FONT-SIZE" : txtHgt = CSng(atrObj.Value.Replace("px", ""))
                         Case "X" : txtOrg.X = GenStrings.ToDouble(atrObj.Value)
                         Case "Y" : txtOrg.Y = -GenStrings.ToDouble(atrObj.Value)
-                        ' Only a style holding a single property is recognised: the text before
-                        ' the first colon is the name and the text after it is the value.
-                        Case "STYLE" : txtSpl = atrObj.Value.Split(":")
-                            Select Case UCase(Replace(txtSpl(0), """", ""))
-                                Case "FONT-FAMILY" : txtTyp = txtSpl(1) : If txtTyp.EndsWith(";") Then txtTyp = Mid(txtTyp, 1, Len(txtTyp) - 1)
-                                Case "FONT-SIZE" : txtHgt = CSng(txtSpl(1).Replace("""", "").Replace("px", ""))
-                            End Select
+                        ' Each semicolon-separated property of the style is read: the text before
+                        ' its colon is the name and the text after it is the value.
+                        Case "STYLE"
+                            For Each stlPrp As String In atrObj.Value.Split(";"c)
+                                txtSpl = stlPrp.Split(":"c)
+                                Select Case UCase(Replace(txtSpl(0), """", "").Trim)
+                                    Case "FONT-FAMILY" : txtTyp = txtSpl(1) : If txtTyp.EndsWith(";") Then txtTyp = Mid(txtTyp, 1, Len(txtTyp) - 1)
+                                    Case "FONT-SIZE" : txtHgt = CSng(txtSpl(1).Replace("""", "").Replace("px", ""))
+                                End Select
+                            Next
                     End Select
                 Next
 
@@ -1248,7 +1276,7 @@ Module ImpCmdUtils
                 Dim ObjStr As String = ObjNod.InnerText
                 Dim ObjPos As Point3d = XYZ2P3D(txtOrg)
                 Dim ObjFnd As ObjectId = AddMtext(BlkSpc, ObjPos, 0, AttachmentPoint.BottomLeft, mtxStr & ObjStr)
-                CType(ObjFnd.GetObject(OpenMode.ForWrite), MText).Height = txtHgt * 0.69
+                CType(ObjFnd.GetObject(OpenMode.ForWrite), MText).TextHeight = txtHgt * 0.69
                 BlkObjCnt += 1
 
             Case "title"
