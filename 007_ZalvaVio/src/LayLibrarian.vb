@@ -481,9 +481,9 @@ Handles MyBase.FormClosing
 
         End If
 
-        'No matter what we must still dispose each drawing database in memory
+        'No matter what we must still dispose the transaction; the document database stays with the host
         TrnAct.Dispose()
-        DatBas.Dispose()
+        DatBas = Nothing
 
     End Sub
 
@@ -826,12 +826,12 @@ Handles MyBase.Load
         If GrpNam = "*" Then
             ' "*" shows every row. Any other name shows only rows whose group matches exactly,
             ' with case counted. Rows with an empty group are hidden.
-            For X As Integer = 0 To PrcGrd.RowCount - 2
-                PrcGrd.Rows(X).Visible = True
+            For X As Integer = 0 To PrcGrd.RowCount - 1
+                If Not PrcGrd.Rows(X).IsNewRow Then PrcGrd.Rows(X).Visible = True
             Next
         Else
             ProgressInit(ActEdt, "Applying Filter", PrcGrd.RowCount)
-            For X As Integer = 0 To PrcGrd.RowCount - 2
+            For X As Integer = 0 To PrcGrd.RowCount - 1
                 Dim UseRec As Boolean = False
                 Dim CurVal As String = PrcGrd.Item("LayGrp", X).Value
                 If CurVal IsNot Nothing Then
@@ -839,7 +839,7 @@ Handles MyBase.Load
                         If CurVal = GrpNam Then UseRec = True
                     End If
                 End If
-                PrcGrd.Rows(X).Visible = UseRec
+                If Not PrcGrd.Rows(X).IsNewRow Then PrcGrd.Rows(X).Visible = UseRec
                 ProgressBump(ActEdt)
             Next
             ProgressStop(ActEdt)
