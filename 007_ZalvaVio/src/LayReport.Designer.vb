@@ -511,7 +511,7 @@ Partial Class LayReport
         'IncXrf
         '
         Me.IncXrf.CheckOnClick = True
-        Me.IncXrf.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.IncXrf.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.IncXrf.Image = Global.ZalvaVio.My.Resources.Resources.HELP_DK
         Me.IncXrf.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.IncXrf.Name = "IncXrf"
