@@ -263,7 +263,7 @@ Public Class LayReport
                     End If
                 End If
 
-                Rst.Append(Tdl & HtmTxt(LayView.Item(intIdx).Item("Name")) & Tde)
+                If FieldStatus("Name") Then Rst.Append(Tdl & HtmTxt(LayView.Item(intIdx).Item("Name")) & Tde)
 
                 If FieldStatus("Off") Then
                     If Not UseTxt.Checked Then
