@@ -460,7 +460,7 @@ Public Module MtxCmdUtils
                     Case "TopLeft"
                       curtxt.Attachment = AttachmentPoint.TopLeft
                     Case "TopCenter"
-                      curtxt.Attachment = AttachmentPoint.TopMid
+                      curtxt.Attachment = AttachmentPoint.TopCenter
                     Case "TopRight"
                       curtxt.Attachment = AttachmentPoint.TopRight
                     Case "MidLeft"
