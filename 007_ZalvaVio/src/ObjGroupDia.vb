@@ -451,7 +451,7 @@ Public Class ObjGroupDia
         ' opened in is disposed.
         If Not CurEnt Is Nothing Then CurEnt.Unhighlight() : CurEnt.Dispose()
         TrnAct.Dispose()
-        DatBas.Dispose()
+        DatBas = Nothing
 
     End Sub
 
