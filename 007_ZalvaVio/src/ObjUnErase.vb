@@ -66,8 +66,12 @@ Public Class ObjUnErase
                                         ErsHdL = CType(ErsObj.Handle.Value.ToString, Long)
                                         ObjLay = ErsObj.Layer
                                         ObjCol = ErsObj.Color.ColorNameForDisplay
-                                        ObjExt = ErsObj.GeometricExtents.MinPoint.ToString & " " &
-                                            ErsObj.GeometricExtents.MaxPoint.ToString
+                                        Try
+                                            ObjExt = ErsObj.GeometricExtents.MinPoint.ToString & " " &
+                                                ErsObj.GeometricExtents.MaxPoint.ToString
+                                        Catch ex As System.Exception
+                                            ObjExt = ""
+                                        End Try
                                         ' New rows start checked, so restoring straight after a
                                         ' scan restores everything found.
                                         ResGrd.Rows.Add(New Object() {True, ErsHdL, ErsTyp, ErsLay, ObjLay, ObjCol, ObjExt})
