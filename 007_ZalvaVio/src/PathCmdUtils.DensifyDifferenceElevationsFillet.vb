@@ -32,7 +32,7 @@ Partial Public Module PathCmdUtils
 			For Each Id As ObjectId In PmtSSRes.Value.GetObjectIds
 				' The same object is opened twice: Crv answers distance queries, while Ent is what
 				' GetData and SetData work on.
-				Dim Crv As Curve = DirectCast(Id.GetObject(OpenMode.ForRead), Curve)
+				Dim Crv As Curve = TryCast(Id.GetObject(OpenMode.ForRead), Curve) : If Crv Is Nothing Then Continue For
 				Dim Ent As Entity = DirectCast(Id.GetObject(OpenMode.ForWrite), Entity)
 				Dim Vtcs As New SortedDictionary(Of Double, Vertex3d)
 				For Each Pnt In GetData(Ent)
@@ -59,10 +59,12 @@ Partial Public Module PathCmdUtils
 		Dim PmtEntO1 As New PromptEntityOptions(ControlChars.CrLf + "DS> Select Primary Figure:")
 		Dim SlcFilt As New List(Of TypedValue)
 		SlcFilt.Add(New TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+		PmtEntO1.SetRejectMessage(ControlChars.CrLf + "DS> Select a curve.") : PmtEntO1.AddAllowedClass(GetType(Curve), False)
 		Dim PmtEntR1 As PromptEntityResult = ActEdt.GetEntity(PmtEntO1) : If PmtEntR1.Status <> PromptStatus.OK Then Exit Sub
 		Dim PmtEntO2 As New PromptEntityOptions(ControlChars.CrLf + "DS> Select Secondary Figure:")
 		Dim SlcFilt2 As New List(Of TypedValue)
 		SlcFilt2.Add(New TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+		PmtEntO2.SetRejectMessage(ControlChars.CrLf + "DS> Select a curve.") : PmtEntO2.AddAllowedClass(GetType(Curve), False)
 		Dim PmtEntR2 As PromptEntityResult = ActEdt.GetEntity(PmtEntO2) : If PmtEntR2.Status <> PromptStatus.OK Then Exit Sub
 		Dim HzDf2, VlDf2, Elev As New List(Of Double)
 		Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
@@ -108,7 +110,7 @@ Partial Public Module PathCmdUtils
 		Dim PmtDstOpt As New PromptDoubleOptions(ControlChars.CrLf + "DS> Value:")
 		' Enter gives 0: Flatten then puts every vertex at elevation 0, while Lower and Raise
 		' leave it unchanged.
-		PmtDstOpt.AllowZero = True : PmtDstOpt.AllowNegative = True : PmtDstOpt.AllowNone = True : PmtDstOpt.DefaultValue = 0.0
+		PmtDstOpt.AllowZero = True : PmtDstOpt.AllowNegative = True : PmtDstOpt.AllowNone = True : PmtDstOpt.DefaultValue = 0.0 : PmtDstOpt.UseDefaultValue = True
 		Dim PmtDstRes As PromptDoubleResult = ActEdt.GetDouble(PmtDstOpt) : If PmtDstRes.Status <> PromptStatus.OK Then Exit Sub
 		' The method is saved only after a value is accepted, so cancelling keeps the previous
 		' default.
@@ -139,9 +141,9 @@ Partial Public Module PathCmdUtils
 		Dim PmtSS As New SelectionFilter(Filt.ToArray)
 		Dim PmtSSRes As PromptSelectionResult = ActEdt.GetSelection(PmtSS) : If PmtSSRes.Status <> PromptStatus.OK Then Exit Sub
 		Dim Lyls As New List(Of ObjectId)(PmtSSRes.Value.GetObjectIds)
-		Dim PmtRad As New PromptDoubleOptions(ControlChars.CrLf + "DS> Fillet Radius:") : PmtRad.AllowNone = True : PmtRad.DefaultValue = RegGetValue("ZalvaVio", RegKeyD, "FilRad", 1.0)
+		Dim PmtRad As New PromptDoubleOptions(ControlChars.CrLf + "DS> Fillet Radius:") : PmtRad.AllowNone = True : PmtRad.DefaultValue = RegGetValue("ZalvaVio", RegKeyD, "FilRad", 1.0) : PmtRad.UseDefaultValue = True
 		Dim PmtRadRes As PromptDoubleResult = ActEdt.GetDouble(PmtRad) : If PmtRadRes.Status <> PromptStatus.OK Then Exit Sub
-		Dim PmtOrd As New PromptDoubleOptions(ControlChars.CrLf + "DS> Middle Ordinate:") : PmtOrd.AllowNone = True : PmtOrd.DefaultValue = RegGetValue("ZalvaVio", RegKeyD, "MidOrd", 0.1)
+		Dim PmtOrd As New PromptDoubleOptions(ControlChars.CrLf + "DS> Middle Ordinate:") : PmtOrd.AllowNone = True : PmtOrd.DefaultValue = RegGetValue("ZalvaVio", RegKeyD, "MidOrd", 0.1) : PmtOrd.UseDefaultValue = True
 		Dim PmtOrdRes As PromptDoubleResult = ActEdt.GetDouble(PmtOrd) : If PmtOrdRes.Status <> PromptStatus.OK Then Exit Sub
 		RegPutValue("ZalvaVio", RegKeyD, "FilRad", PmtRadRes.Value) : RegPutValue("ZalvaVio", RegKeyD, "MidOrd", PmtOrdRes.Value)
 		' The FILLET command run below reads its radius from FILLETRAD, not from this prompt.
@@ -219,10 +221,12 @@ Partial Public Module PathCmdUtils
 					Using Trans As Transaction = ActDbs.TransactionManager.StartTransaction
 						Dim Ent As Entity = KVP.Key.GetObject(OpenMode.ForRead)
 						Dim VtxLs As New List(Of Vertex3d)
-						For Each Seg As Line In LnLs
+						For Each SegO As Line In LnLs
+							Dim Seg As Line = DirectCast(Trans.GetObject(SegO.ObjectId, OpenMode.ForRead), Line)
 							VtxLs.Add(New Vertex3d(Seg.StartPoint))
 							VtxLs.Add(New Vertex3d(Seg.EndPoint))
-							For Each Arc As Arc In ArcLs
+							For Each ArcO As Arc In ArcLs
+								Dim Arc As Arc = DirectCast(Trans.GetObject(ArcO.ObjectId, OpenMode.ForRead), Arc)
 								' FILLET trims each line to its arc, so an arc touching this
 								' segment's end is the corner that follows it; an arc starting
 								' there is added as is, one ending there is reversed so vertices
@@ -239,11 +243,11 @@ Partial Public Module PathCmdUtils
 									For Each Pnt As Point3d In CirArc.Points(PmtOrdRes.Value).Reversed : VtxLs.Add(New Vertex3d(Pnt)) : Next Pnt
 									DlLy.Add(Arc.ObjectId) : GoTo Nxt
 								End If
-							Next Arc
+							Next ArcO
 ' Every temporary segment is erased after its points are copied, whether or not an arc followed
 ' it.
 Nxt:						DlLy.Add(Seg.ObjectId)
-						Next Seg : SetData(Ent, VtxLs) : ObjectErase(ActDbs, DlLy) : Trans.Commit()
+						Next SegO : SetData(Ent, VtxLs) : ObjectErase(ActDbs, DlLy) : Trans.Commit()
 					End Using
 			End Select
 			ActEdt.ProgressBump()
