@@ -23,7 +23,7 @@ Partial Public Module PathCmdUtils
 
         Dim promOptPt As New PromptPointOptions(vbCrLf & "DS> Figure Entry Point:")
         Dim promResPt As PromptPointResult = SupExtEditor.ActEdt.GetPoint(promOptPt)
-        If promResPt.Status <> PromptStatus.OK Then Exit Sub
+        If promResPt.Status <> PromptStatus.OK Then BricscadApp.SetSystemVariable("OSMODE", sngOsNaS) : Exit Sub
         Call SupExtEditor.DrawTriangle(SupExtEditor.ActEdt, promResPt.Value, 10)
 
         Dim promOptEnd As New PromptPointOptions(vbCrLf & "DS> Figure Exit Point:")
@@ -93,6 +93,7 @@ Partial Public Module PathCmdUtils
             End If
         End If
 
+        BricscadApp.SetSystemVariable("OSMODE", sngOsNaS)
         ' Removes the triangle markers drawn at the picks.
         Call SupExtEditor.DrawClear(SupExtEditor.ActEdt)
 
@@ -363,6 +364,7 @@ Partial Public Module PathCmdUtils
 
                                                 Dim intVertBegIdx As Integer = Vertex3dList.IndexOf(lstVert3d, pnt3dBeg)
                                                 Dim intVertEndIdx As Integer = Vertex3dList.IndexOf(lstVert3d, pnt3dEnd)
+                                                If intVertBegIdx > -1 And intVertEndIdx > -1 Then
                                                 If intVertBegIdx > intVertEndIdx Then
                                                     Call GenSystem.SwapWith(pnt3dBeg, pnt3dEnd)
                                                     Call GenSystem.SwapWith(intVertBegIdx, intVertEndIdx)
@@ -381,6 +383,9 @@ Partial Public Module PathCmdUtils
                                                 Next
 
                                                 Call GenFigures.SetElevList(oEntBas, Vertex3dList.Elevations(lstVert3d))
+                                                Else
+                                                    Call SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> One or more picks were not on figure vertices !!!", True)
+                                                End If
                                             End If
                                         End If
                                     End If
@@ -441,7 +446,7 @@ Partial Public Module PathCmdUtils
                             Dim dblGrd As Double = IIf(dblDifSta > 0, GenConvert.Rad2Deg(Math.Atan(dblDifElv / dblDifSta)), 0)
                             ' Ratio is run over rise. Example: 20 across and 0.5 up gives 40:1,
                             ' 2.5% and about 1.43 degrees; values from 9999 up print as INF:1.
-                            Dim dblRat As Double = IIf(Not dblDifElv = 0, Math.Abs(dblDifSta) / Math.Abs(dblDifElv), 0)
+                            Dim dblRat As Double = IIf(Not dblDifElv = 0, Math.Abs(dblDifSta) / Math.Abs(dblDifElv), Double.PositiveInfinity)
                             strGrd = Format(dblSlp, "0.0") & "%"
                             strSlp = Format(dblGrd, "0.00") & ChrW(176)
                             strRat = IIf(dblRat < 9999, Format(dblRat, "0") & ":1", "INF:1")
