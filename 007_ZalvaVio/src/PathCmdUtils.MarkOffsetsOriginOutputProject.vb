@@ -306,7 +306,8 @@ ErrorPoint:
             Dim SelObjIdeCol() As ObjectId = SelRes.Value.GetObjectIds
             For Each SelObjIde As ObjectId In SelObjIdeCol
 
-                Dim SelCrv As Curve = CType(SelObjIde.GetObject(OpenMode.ForRead), Curve)
+                Dim SelCrv As Curve = TryCast(SelObjIde.GetObject(OpenMode.ForRead), Curve)
+                If SelCrv Is Nothing Then Continue For
 
                 ' Both runs the offset once in each direction, passing "N" and "R".
                 If FloDirRes.StringResult = "Both" Then
@@ -454,6 +455,7 @@ ErrorPoint:
             Dim PrjCrvObj As Curve = Nothing
             Dim PrjCrvPrm As PromptEntityOptions = New PromptEntityOptions(vbLf & "DS> Base Object:")
             PrjCrvPrm.SetRejectMessage(vbLf & "DS> Selection Error !")
+            PrjCrvPrm.AddAllowedClass(GetType(Curve), False)
             PrjCrvPrm.Keywords.Add("Point")
             Dim PrjCrvRes As PromptEntityResult = ActEdt.GetEntity(PrjCrvPrm)
             If PrjCrvRes.Status = PromptStatus.OK Then
@@ -462,10 +464,10 @@ ErrorPoint:
                 Dim PrjRefPnt As PromptPointOptions = New PromptPointOptions(vbCrLf & "DS> Base Point:")
                 Dim PrjRefRes As PromptPointResult = ActEdt.GetPoint(PrjRefPnt)
                 If PrjRefRes.Status = PromptStatus.OK Then
-                    Using PrjCrvWrk As Line = New Line
-                        PrjCrvWrk.StartPoint = PrjRefRes.Value
-                        PrjCrvWrk.EndPoint = PrjRefRes.Value
-                    End Using
+                    Dim PrjCrvWrk As Line = New Line
+                    PrjCrvWrk.StartPoint = PrjRefRes.Value
+                    PrjCrvWrk.EndPoint = PrjRefRes.Value
+                    PrjCrvObj = PrjCrvWrk
                 End If
             Else
                 GoTo ExitPoint
@@ -513,6 +515,8 @@ ErrorPoint:
                 LinEdt.Dispose()
 
             End While
+
+            If PrjCrvObj.ObjectId.IsNull Then PrjCrvObj.Dispose()
 
             SupExtEditor.DrawClear(SupExtEditor.ActEdt)
 
