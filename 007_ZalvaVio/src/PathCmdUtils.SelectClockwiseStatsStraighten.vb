@@ -239,13 +239,13 @@ ExitSub:
                     Dim aryL2 As New List(Of Double)
                     Dim aryL3 As New List(Of Double)
                     For Each oId As Teigha.DatabaseServices.ObjectId In rpRes.Value.GetObjectIds
-                        Dim enFg As Teigha.DatabaseServices.Entity = myT.GetObject(oId, Teigha.DatabaseServices.OpenMode.ForWrite)
+                        Dim enFg As Teigha.DatabaseServices.Entity = myT.GetObject(oId, Teigha.DatabaseServices.OpenMode.ForRead)
                         Dim vXdats As List(Of Vertex3d) = GenFigures.GetData(enFg)
                         ' Area is collected only for closed figures. The Area2D rows are omitted
                         ' when no closed figure was selected.
                         If enFg.IsClosed Then aryA.Add(enFg.Area2D)
-                        Using enF2 As Teigha.DatabaseServices.Curve = enFg
-                            aryL2.Add(enF2.Length2D) : aryL3.Add(enF2.Length3D)
+                        Using enF2 As Teigha.DatabaseServices.Curve = TryCast(enFg, Teigha.DatabaseServices.Curve)
+                            If enF2 IsNot Nothing Then aryL2.Add(enF2.Length2D) : aryL3.Add(enF2.Length3D)
                         End Using
                         Dim aryV As List(Of Double) = Vertex3dList.Elevations(vXdats)
                         ' A flat figure adds its single elevation once, while a sloped figure adds
