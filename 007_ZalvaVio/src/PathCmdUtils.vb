@@ -147,6 +147,7 @@ Partial Public Module PathCmdUtils
         Select Case PrRes.StringResult
             Case "Distance"
                 Dim Pdos As New PromptDoubleOptions(vbCrLf & "DS> Break Distance:")
+                Pdos.AllowZero = False
                 Dim Pdor As PromptDoubleResult = SupExtEditor.ActEdt.GetDouble(Pdos)
                 If Pdor.Status <> PromptStatus.OK Then Exit Select
                 For Each SelID As ObjectId In PrSelRes.Value.GetObjectIds
@@ -156,7 +157,8 @@ Partial Public Module PathCmdUtils
                     ' if a later one fails.
                     Using Tx As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
                         Dim Enti As Entity = SelID.GetObject(OpenMode.ForRead)
-                        Dim Crv As Curve = Enti
+                        Dim Crv As Curve = TryCast(Enti, Curve)
+                        If Crv Is Nothing Then Continue For
                         ' Break points fall every entered distance along the figure up to its 2D
                         ' length, e.g. length 25 and distance 10 give points at 10 and 20.
                         For TmpDst As Double = Pdor.Value To SupExtCurve.Length2D(Crv) Step Pdor.Value
@@ -209,6 +211,7 @@ Partial Public Module PathCmdUtils
                     Dim Sfc As String = Surfaces.EditorSelect()
                     If DotNetSupp.GenStrings.IsValid(Sfc) Then
                         For Each SelID As ObjectId In PrSelRes.Value.GetObjectIds
+                            Lstins.Clear()
                             Dim Enti As Entity = SelID.GetObject(OpenMode.ForRead)
                             Dim LstPos As List(Of Point3d) = Vertex3dList.Points(GenFigures.GetData(Enti))
                             For I1 = 0 To LstPos.Count - 2
@@ -306,7 +309,7 @@ Partial Public Module PathCmdUtils
                 ' The keyword is upper-cased so matching does not depend on the keyword's case.
                 Select Case PrRes.StringResult.ToUpper
                     Case "2DPOLY"
-                        If Entity.GetType.ToString.ToUpper = "POLYLINE" Then Continue For
+                        If Entity.GetType.Name.ToUpper = "POLYLINE" Then Continue For
                         ' Disposing the wrapper after AddNewlyCreatedDBObject does not remove the
                         ' entity; the database holds it once the transaction commits.
                         Using Plnn As New Polyline(LstVrt.Count)
@@ -327,7 +330,7 @@ Partial Public Module PathCmdUtils
                         ' because it is the list of originals to erase at the end.
                         LstNew.Add(Sid)
                     Case "3DPOLY"
-                        If Entity.GetType.ToString.ToUpper = "POLYLINE3D" Then Continue For
+                        If Entity.GetType.Name.ToUpper = "POLYLINE3D" Then Continue For
                         Using Plnn3d As New Polyline3d(Poly3dType.SimplePoly, Vertex3dList.ToCollection(LstVrt), Closed)
                             Plnn3d.SetPropertiesFrom(Entity)
                             Btr.AppendEntity(Plnn3d)
@@ -338,7 +341,7 @@ Partial Public Module PathCmdUtils
                         End Using
                         LstNew.Add(Sid)
                     Case "MLINE"
-                        If Entity.GetType.ToString.ToUpper = "MLINE" Then Continue For
+                        If Entity.GetType.Name.ToUpper = "MLINE" Then Continue For
                         Using Mlin As New Mline
                             Mlin.SetPropertiesFrom(Entity)
                             ' The multiline takes the current multiline style and CMLSCALE rather
@@ -357,7 +360,7 @@ Partial Public Module PathCmdUtils
                         End Using
                         LstNew.Add(Sid)
                     Case "SPLINE"
-                        If Not Entity.GetType.ToString.ToUpper = "SPLINE" Then
+                        If Not Entity.GetType.Name.ToUpper = "SPLINE" Then
                             Using Sple As New Spline(Vertex3dList.ToCollection(LstVrt), 4, 0)
                                 Sple.SetPropertiesFrom(Entity)
                                 Btr.AppendEntity(Sple)
