@@ -74,12 +74,11 @@ Partial Public Module PathCmdUtils
     Using Trs As Transaction = ActDbs.TransactionManager.StartTransaction
       For Each Oid As ObjectId In Pmr.Value.GetObjectIds
         Dim Ent As Entity = Trs.GetObject(Oid, OpenMode.ForRead)
-        Dim Crv As Curve = Ent
 
         Dim Lis As List(Of Point3d) = SupExtEntity.Points(Ent, 0.0)
         ' Repeats the second point after the last, so a run of short segments ending at the close
         ' can still be followed by a longer one.
-        If IsClosed(Crv) Then Lis.Add(Lis(1))
+        If IsClosed(Ent) Then Lis.Add(Lis(1))
 
         Dim Dst As Double = 0.0
         Dim Ppt As Point3d = Lis(0)
@@ -103,7 +102,10 @@ Partial Public Module PathCmdUtils
 
           ' A vertex already kept at Pnt - 1 means the previous segment was long too, so there is
           ' no run to rebuild.
-          If Not Iid.Contains(Pnt - 1) Then
+          If Not Iid.Contains(Pnt - 1) AndAlso Pnt - 1 - Pni < 2 Then
+            ' A run of a single segment has no middle point, so its end vertex is kept as is.
+            Vts.Add(New Vertex3d(Lis(Pnt - 1)))
+          ElseIf Not Iid.Contains(Pnt - 1) Then
             Dim Si As Integer = Pnt - 1
             Dim Ps As Point3d = Lis(Pni)
             Dim Pe As Point3d = Lis(Si)
