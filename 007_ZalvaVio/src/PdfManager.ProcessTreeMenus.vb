@@ -199,7 +199,7 @@ Partial Public Class PdfManager
             ' InputBox returns an empty string on Cancel.
             SclTxt = InputBox(ScpTxt, "Export Layouts", SclTxt)
 
-            If IsValid(SclTxt) Then
+            If IsValid(SclTxt) AndAlso IsNumeric(SclTxt) Then
                 Cursor = Cursors.WaitCursor
                 DoEvents()
 
