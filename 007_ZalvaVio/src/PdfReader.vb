@@ -193,7 +193,7 @@ Public Module PdfReader
                             ElseIf PthObj = PDFPathPageObjectOperatorType.ClosePath Then
                                 CurPts.Add(CurPts(0))
                             ElseIf PthObj = PDFPathPageObjectOperatorType.LineTo Then
-                                If PthInd = 0 AndAlso CurPts Is Nothing Then
+                                If AllPts.Count = 0 Then
                                     AllPts.Add(New List(Of PointXYZ)) : CurPts = AllPts(AllPts.Count - 1)
                                     CurPts.Add(Pdf2Pnt(pthPag.PathPoints(PthInd)(0)))
                                 Else
@@ -205,17 +205,15 @@ Public Module PdfReader
                                 AllPts.Add(New List(Of PointXYZ)) : CurPts = AllPts(AllPts.Count - 1)
                                 CurPts.Add(Pdf2Pnt(pthPag.PathPoints(PthInd)(0)))
                             ElseIf PthObj = PDFPathPageObjectOperatorType.Rectangle Then
-                                If CurPts Is Nothing Then
-                                    AllPts.Add(New List(Of PointXYZ))
-                                    CurPts = AllPts(AllPts.Count - 1)
-                                End If
+                                ' A rectangle is a subpath of its own.
+                                AllPts.Add(New List(Of PointXYZ)) : CurPts = AllPts(AllPts.Count - 1)
                                 ' Five points from two opposite corners, ending on the first so
                                 ' the figure closes.
-                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(0).X, pthPag.PathPoints(PthInd)(0).Y))
-                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(0).X, pthPag.PathPoints(PthInd)(1).Y))
-                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(1).X, pthPag.PathPoints(PthInd)(1).Y))
-                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(1).X, pthPag.PathPoints(PthInd)(0).Y))
-                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(0).X, pthPag.PathPoints(PthInd)(0).Y))
+                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(0).X, 0.0 - pthPag.PathPoints(PthInd)(0).Y))
+                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(0).X, 0.0 - pthPag.PathPoints(PthInd)(1).Y))
+                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(1).X, 0.0 - pthPag.PathPoints(PthInd)(1).Y))
+                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(1).X, 0.0 - pthPag.PathPoints(PthInd)(0).Y))
+                                CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(0).X, 0.0 - pthPag.PathPoints(PthInd)(0).Y))
                             ElseIf PthObj = PDFPathPageObjectOperatorType.CubicBezierCurve2 Then
                                 Dim Pt1 As PointXYZ = CurPts(CurPts.Count - 1)
                                 ' The first control point coincides with the current point, so the
@@ -413,7 +411,8 @@ Public Module PdfReader
                             ' Only tiles of equal drawing height whose insertion Y agrees within
                             ' 0.1 are tried. Their pixel heights are checked again below, and a
                             ' mismatch leaves the pair alone.
-                            If ImgTmp.Height = ImgNxt.Height AndAlso GenDouble.FuzzEqual(ImgTmp.InsPnt.Y, ImgNxt.InsPnt.Y, HedNum) Then
+                            If ImgTmp.Height = ImgNxt.Height AndAlso GenDouble.FuzzEqual(ImgTmp.InsPnt.Y, ImgNxt.InsPnt.Y, HedNum) AndAlso
+                                GenDouble.FuzzEqual(ImgTmp.InsPnt.X + ImgTmp.Width, ImgNxt.InsPnt.X, HedNum) Then
                                 Using ImgOne As Bitmap = DotNetSupp.GenImage.LoadByStream(ImgTmp.ImgFil)
                                     Using ImgTwo As Bitmap = DotNetSupp.GenImage.LoadByStream(ImgNxt.ImgFil)
                                         If ImgOne.Height = ImgTwo.Height Then
@@ -470,7 +469,8 @@ Public Module PdfReader
                                 Dim ImgAdd As Boolean = False
                                 Dim ImgTmp As DsImageX = FldAry(FstImg(TmpNum).ArrInd)
                                 Dim ImgNxt As DsImageX = FldAry(FstImg(NxtNum).ArrInd)
-                                If ImgTmp.Width = ImgNxt.Width AndAlso GenDouble.FuzzEqual(ImgTmp.InsPnt.X, ImgNxt.InsPnt.X, HedNum) Then
+                                If ImgTmp.Width = ImgNxt.Width AndAlso GenDouble.FuzzEqual(ImgTmp.InsPnt.X, ImgNxt.InsPnt.X, HedNum) AndAlso
+                                    GenDouble.FuzzEqual(ImgNxt.InsPnt.Y + ImgNxt.Height, ImgTmp.InsPnt.Y, HedNum) Then
                                     Using ImgOne As Bitmap = DotNetSupp.GenImage.LoadByStream(ImgTmp.ImgFil)
                                         Using ImgTwo As Bitmap = DotNetSupp.GenImage.LoadByStream(ImgNxt.ImgFil)
                                             If ImgOne.Width = ImgTwo.Width Then
@@ -533,9 +533,9 @@ Public Module PdfReader
                                     For TpInd = 0 To BakBmp.Height - 1
                                         For RgInd = 0 To BakBmp.Width - 1
                                             Dim CurClr As Color = BakBmp.GetPixel(RgInd, TpInd)
-                                            ' Fully transparent pixels become black and all others
-                                            ' white.
-                                            If CurClr.A = 0 Then
+                                            ' Fully transparent and light pixels become black and
+                                            ' all others white.
+                                            If CurClr.A = 0 OrElse CurClr.GetBrightness() > 0.5F Then
                                                 BakBmp.SetPixel(RgInd, TpInd, Color.Black)
                                             Else : BakBmp.SetPixel(RgInd, TpInd, Color.White) : End If
                                         Next
@@ -637,6 +637,7 @@ Public Module PdfReader
                                                     TxtPut.InsPnt.Y -= (Math.Abs(DspImg.InsPnt.Y) - DspImg.Height)
                                                     ReadFile.Add(TxtPut)
                                                     TxtPut.InsPnt = TxtLst(TdxInd).TopLft
+                                                    TxtPut.Height = TxtLst(TdxInd).BoxHgt
                                                     TxtPut.Text = TxtLst(TdxInd).TxtStr
                                                     SavWid = TxtLst(TdxInd).BoxWid
                                                 End If
@@ -645,6 +646,7 @@ Public Module PdfReader
                                                 TxtPut.InsPnt.Y -= (Math.Abs(DspImg.InsPnt.Y) - DspImg.Height)
                                                 ReadFile.Add(TxtPut)
                                                 TxtPut.InsPnt = TxtLst(TdxInd).TopLft
+                                                TxtPut.Height = TxtLst(TdxInd).BoxHgt
                                                 TxtPut.Text = TxtLst(TdxInd).TxtStr
                                                 SavWid = TxtLst(TdxInd).BoxWid
                                             End If
@@ -702,8 +704,8 @@ Public Module PdfReader
                                 InsObj.Scale.Z = (InsObj.Scale.X + InsObj.Scale.Y) / 2.0
                                 ' Replacing in place keeps the other ArrInd values valid.
                                 ReadFile.Item(ImgOne.ArrInd) = InsObj
+                                GenStrings.CheckAdd(FilVecs, DspImg.ImgFil)
                             End If
-                            GenStrings.CheckAdd(FilVecs, DspImg.ImgFil)
                             System.IO.File.Delete(OutFil)
                             SupExtEditor.ProgressBump(SupExtEditor.ActEdt)
                         Next
