@@ -88,6 +88,7 @@ Public Class PlotFileMgr
                 lpItem = New IntPtr(lpItem.ToInt64 + Marshal.SizeOf(GetType(PortInfo))) 'get next data
             Next
         End If
+        Marshal.FreeHGlobal(prcTities)
     End Sub
 
     Public Structure PortInfo
@@ -161,6 +162,7 @@ Public Class PlotFileMgr
         If FleNam.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim PathName As String = FleNam.FileName
             FileOpen(1, PathName, OpenMode.Input)
+            Try
             Dim Head As String = LineInput(1)         'read header record
             If Head = "ZalvaVio Plot File Data 1.0" Then
                 Dim RowNum As Int16
@@ -170,7 +172,9 @@ Public Class PlotFileMgr
                     PrcGrd.Rows.Add(InpRow(0), InpRow(1), InpRow(2), InpRow(3))
                 Next
             End If
+            Finally
             FileClose(1)
+            End Try
         End If
     End Sub
 
