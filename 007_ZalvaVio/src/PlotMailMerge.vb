@@ -160,6 +160,7 @@ Class PlotMailMerge
       EchoString(ActEdt, "DS> Obtaining Tables ... Done.", True)
       If LstTbl.Count > 0 Then
         TblLst.Items.Clear()
+        TblLst.Enabled = True
         TblLst.Items.AddRange(LstTbl.ToArray)
         ' Clear leaves no selection, so setting index 0 always raises SelectedIndexChanged, which
         ' loads the first table into the grid.
