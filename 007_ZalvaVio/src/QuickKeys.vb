@@ -49,9 +49,9 @@ Public Class QuickKeys
             Dim Command As String = CType(PrcGrd(1, I).Value, String)
             Dim Descript As String = CType(PrcGrd(2, I).Value, String)
             Dim TstCmd As String = GenStrings.SplitFirst(Command, " ")
-            ' A command whose first word is not one of those names is emitted as a LISP call, so
-            ' "FOO 1" becomes "(c:FOO 1)".
-            If Not GenStrings.Contains(ValLst, TstCmd, True) Then
+            ' A command whose first word is not one of those names, and which does not start with
+            ' "(", is emitted as a LISP call, so "FOO 1" becomes "(c:FOO 1)".
+            If Not GenStrings.Contains(ValLst, TstCmd, True) AndAlso Mid(Command, 1, 1) <> "(" Then
                 Command = "(c:" & Command & ")"
             End If
 
@@ -249,6 +249,7 @@ Public Class QuickKeys
         If ImpDlg.ShowDialog() = DialogResult.OK Then
             Dim FilNam As String = ImpDlg.FileName
             FileOpen(1, FilNam, OpenMode.Input)
+            Try
             Acad = LineInput(1)
             LineInput(1)
             LineInput(1)
@@ -265,7 +266,7 @@ Public Class QuickKeys
                 For Count = 0 To PrcGrd.RowCount - 1
                     ' Aliases match regardless of case. Style 4 is Yes/No and result 6 is Yes. A
                     ' declined overwrite still counts as found, so no duplicate row is added.
-                    Dim CurNam As String = PrcGrd(0, Count).Value.ToString.ToUpper
+                    Dim CurNam As String = System.Convert.ToString(PrcGrd(0, Count).Value).ToUpper
                     If CurNam = [Alias].ToUpper Then
                         If MsgBox("Overwrite Alias [" & [Alias] & "]", 4, "QuickKeys Alias Found") = 6 Then
                             PrcGrd(0, Count).Value = [Alias]
@@ -278,7 +279,9 @@ Public Class QuickKeys
                 Next
                 If Not Flag Then PrcGrd.Rows.Add([Alias], Comand, Descrip)
             Next
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
         End If
         Accept.Focus()
 
