@@ -33,6 +33,8 @@ Partial Module SurCmdUtils
 
             For Each Obj As ObjectId In PmtResSel.Value.GetObjectIds
 
+                Points = New List(Of Point3d)
+
                 Dim Ent As Entity = Obj.GetObject(OpenMode.ForRead)
                 Dim Pts As List(Of Point3d) = Vertex3dList.Points(Ent.GetData)
                 ' Each pair of consecutive vertices is tested as one segment; a figure with fewer
