@@ -66,6 +66,8 @@ Public Class TblConvBlock
 
     Private Sub BlkFlt_SelectedIndexChanged(sender As Object, e As EventArgs) Handles BlkFlt.SelectedIndexChanged
         TblTit.Text = BlkFlt.Text & " Table"
+        HndCol = New List(Of Long)
+        Accept.Enabled = False
     End Sub
 
     Private Sub BlkSel_Click(sender As Object, e As EventArgs) Handles BlkSel.Click
