@@ -22,7 +22,7 @@ Public Class TblConvMtext
         Using DG As New DataGridView()
             DG.AllowUserToAddRows = False
             DG.ColumnHeadersVisible = False
-            Dim StrLsp As New List(Of String)(TxtBox.Text.Split(vbCr))
+            Dim StrLsp As New List(Of String)(TxtBox.Text.Replace(vbLf, "").Split(vbCr))
             For Line As Integer = 0 To StrLsp.Count - 1
                 ' A line without the separator has only its first ". " split, so "1. Bolt" becomes
                 ' the cells "1." and "Bolt".
@@ -75,7 +75,7 @@ Public Class TblConvMtext
         If Ent.Status = PromptStatus.OK Then
             Using ActTrans As Teigha.DatabaseServices.Transaction = SupExtDatabase.ActDbs().TransactionManager.StartTransaction()
                 Dim EntObj As Teigha.DatabaseServices.MText = Ent.ObjectId.GetObject(Teigha.DatabaseServices.OpenMode.ForRead)
-                TotStr = EntObj.Text
+                TotStr = EntObj.Text.Replace(vbCrLf, "\P")
                 UpdateTextBox()
                 ActTrans.Commit()
             End Using
@@ -96,10 +96,13 @@ Public Class TblConvMtext
         If TitFst.Checked Then
             Dim P As Integer = TotStr.IndexOf("\P")
             ' \P is the mtext paragraph break. With no \P, or one at position 0, both boxes keep
-            ' their previous text.
+            ' their previous text and OK is disabled.
             If P > 0 Then
                 TblTit.Text = TotStr.Substring(0, P).Trim
                 TxtBox.Text = TotStr.Substring(P + 2).Trim.Replace("\P", vbCrLf)
+            Else
+                Accept.Enabled = False
+                Return
             End If
         Else
             TblTit.Text = "Table Title"
