@@ -69,9 +69,9 @@ Public Class TblConvText
             End If
         End If
         If WrkGrd Is Nothing = False Then
-            ' & binds looser than +, so each count is summed before joining; a grid of 3 rows and
-            ' 2 columns shows "(4) Rows x (3) Columns".
-            ObjRes.Text = "(" & WrkGrd.RowCount + 1 & ") Rows x (" & WrkGrd.ColumnCount + 1 & ") Columns Selected"
+            ' Each count is shown as the grid holds it; a grid of 3 rows and 2 columns shows
+            ' "(3) Rows x (2) Columns".
+            ObjRes.Text = "(" & WrkGrd.RowCount & ") Rows x (" & WrkGrd.ColumnCount & ") Columns Selected"
             Accept.Enabled = True
         End If
         SupExtEditor.FormShow(SupExtEditor.ActEdt, Me, False)
