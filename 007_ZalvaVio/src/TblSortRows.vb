@@ -45,8 +45,8 @@ Public Class TblSortRows
             Dim CurTbl As Table = TblOid.GetObject(OpenMode.ForWrite, False, True)
             Dim NumRws As Integer = CurTbl.Rows.Count
             Dim NumCol As Integer = CurTbl.Columns.Count
-            ' Row 0 is taken as the title, so headers sit in row 1, or row 0 when suppressed.
-            Dim HdrRow As Integer = IIf(CType(CurTrs.GetObject(CurTbl.TableStyle, OpenMode.ForRead), TableStyle).IsHeaderSuppressed, 0, 1)
+            ' Row 0 is taken as the title, so headers sit in row 1, or row 0 when the title is suppressed.
+            Dim HdrRow As Integer = IIf(CType(CurTrs.GetObject(CurTbl.TableStyle, OpenMode.ForRead), TableStyle).IsTitleSuppressed, 0, 1)
 
             Using dgv As New DataGridView
                 For c As Long = 0 To NumCol - 1
@@ -57,10 +57,11 @@ Public Class TblSortRows
                 dgv.Columns(DtFld).Tag = "Integer"
                 Dim cnt As Integer = 0
                 dgv.AllowUserToAddRows = False
+                If NumRws - HdrRow - 1 <= 0 Then Exit Sub
                 dgv.Rows.Add(NumRws - HdrRow - 1)
                 ' Example: 10 rows gives data rows 2 to 9, which fills the 8 grid rows added
                 ' above.
-                For rw As Integer = HdrRow + 1 To NumRws - HdrRow
+                For rw As Integer = HdrRow + 1 To NumRws - 1
                     For c As Integer = 0 To NumCol - 1
                         Dim cl As String = CurTbl.TextString(rw, c, FormatOption.FormatOptionNone)
                         dgv.Item(c, cnt).Value = cl
@@ -124,8 +125,8 @@ Public Class TblSortRows
             Dim CurTbl As Table = TblOid.GetObject(OpenMode.ForRead)
             TblRes.Text = "(" & CurTbl.Rows.Count.ToString & ") Rows x ((" & CurTbl.Columns.Count.ToString & ") Columns"
 
-            ' Suppressed headers are refused and OK stays off, so the sort always runs with HdrRow
-            ' 1.
+            ' Suppressed headers are refused and OK stays off, so the header always sits in row 1,
+            ' or row 0 when the title is suppressed.
             If CType(CurTrs.GetObject(CurTbl.TableStyle, OpenMode.ForRead), TableStyle).IsHeaderSuppressed Then
                 MsgBox("Table Header Suppressed", vbExclamation, Me.Text)
                 Accept.Enabled = False
@@ -134,8 +135,9 @@ Public Class TblSortRows
             Sp1Val.Items.Clear()
             Sp2Val.Items.Clear()
             Sp3Val.Items.Clear()
+            Dim HdrRow As Integer = IIf(CType(CurTrs.GetObject(CurTbl.TableStyle, OpenMode.ForRead), TableStyle).IsTitleSuppressed, 0, 1)
             For c As Long = 0 To CurTbl.Columns.Count - 1
-                Dim hd As String = CurTbl.TextString(1, c, FormatOption.FormatOptionNone)
+                Dim hd As String = CurTbl.TextString(HdrRow, c, FormatOption.FormatOptionNone)
                 Sp1Val.Items.Add(hd)
                 Sp2Val.Items.Add(hd)
                 Sp3Val.Items.Add(hd)
