@@ -56,11 +56,11 @@ Public Class TblSubSelection
                                                         ColWth = Math.Max(ColWth, TmpMtx.ActualWidth)
                                                     End Using
                                                 Next
-                                                ' Takes the larger of the measured width and FitMax,
-                                                ' so every fitted column ends up at least FitMax
-                                                ' wide. For example, a measured 0.8 with FitMax 1.00
+                                                ' Takes the smaller of the measured width and FitMax,
+                                                ' so no fitted column ends up wider than FitMax.
+                                                ' For example, a measured 1.2 with FitMax 1.00
                                                 ' gives a width of 1.00.
-                                                ColWth = Math.Max(ColWth, FitMax.Value)
+                                                ColWth = Math.Min(ColWth, FitMax.Value)
                                                 TmpTbl.Columns(ColIdx).Width = ColWth
                                             Next
                                         End If
@@ -234,9 +234,9 @@ Public Class TblSubSelection
             End With
             Dim ResPrpVtx As PromptPointResult = SupExtEditor.ActEdt.GetPoint(PtOptVtx)
             If ResPrpVtx.Status = PromptStatus.OK Then
-                ' FitMax keeps the default NumericUpDown range of 0 to 100, so the assigned
-                ' distance has to fall inside that range.
-                FitMax.Value = SupExtMath.Distance(ResPrpBas.Value, ResPrpVtx.Value, False)
+                ' FitMax keeps the default NumericUpDown range of 0 to 100, so the picked
+                ' distance is capped at the control's maximum.
+                FitMax.Value = Math.Min(FitMax.Maximum, CDec(SupExtMath.Distance(ResPrpBas.Value, ResPrpVtx.Value, False)))
             End If
         End If
         ' Restores the command prompt after the picks, whether or not they succeeded.
