@@ -49,7 +49,7 @@ Public Class VariableEdit
         End If
         VarSysFill()
         Dim Vers As Single = VersionNum(ActEdt)
-        For VarNum As Short = 0 To VarArr.GetUpperBound(0) - 1
+        For VarNum As Short = 0 To VarArr.GetUpperBound(0)
             ' Columns 0 and 1 are the lowest and highest version, both inclusive.
             If Vers >= CSng(VarArr(VarNum, 0)) AndAlso Vers <= CSng(VarArr(VarNum, 1)) Then
                 VarLst.Items.Add(VarArr(VarNum, 3))
@@ -90,7 +90,7 @@ Public Class VariableEdit
                 Case VariantType.Short
                     Bricscad.ApplicationServices.Application.SetSystemVariable(VarNam, CShort(VarSet))
                 Case VariantType.Single
-                    Bricscad.ApplicationServices.Application.SetSystemVariable(VarNam, VarSet)
+                    Bricscad.ApplicationServices.Application.SetSystemVariable(VarNam, CSng(VarSet))
                 Case VariantType.Double
                     Bricscad.ApplicationServices.Application.SetSystemVariable(VarNam, CDbl(VarSet))
                 ' 8197 is VariantType.Array plus VariantType.Double (8192 + 5), so the value is a
@@ -122,6 +122,7 @@ Public Class VariableEdit
             If .ShowDialog = DialogResult.OK Then
                 Cursor = Cursors.WaitCursor
                 FileOpen(1, .FileName, OpenMode.Input)
+                Try
                 ' The first line selects the format, and the next two header lines are skipped.
                 ' This matches the three lines written by VarSav_Click.
                 CheStr = LineInput(1)
@@ -154,8 +155,10 @@ Public Class VariableEdit
                             VarDoChange(VarNam, VarStr)
                         Loop Until EOF(1)
                 End Select
+                Finally
                 FileClose(1)
                 Cursor = Cursors.Default
+                End Try
             End If
         End With
     End Sub
@@ -164,7 +167,7 @@ Public Class VariableEdit
         Dim Var As Object
         VarNam = VarLst.Text
         AcdHlp.DocumentText = "Bricscad currently does not contain detailed help on system variables."
-        For Num As Integer = 0 To UBound(VarArr) - 1
+        For Num As Integer = 0 To UBound(VarArr)
             If VarArr(Num, 3) = VarNam Then
                 ' A flag other than "Y" or "N" leaves the read-only state from the previous
                 ' selection.
@@ -188,6 +191,7 @@ Public Class VariableEdit
                             VarStr = VarStr & "," & FormatSig(CDbl(Var(2)), 16)
                         End If
                     Case Else
+                        VarStr = ""
                         MsgBox("Unrecognized Variable Type - Contact AlreMex!", MsgBoxStyle.Exclamation)
                 End Select
                 ' Keeps the value as shown on selection so VarRes can put it back.
