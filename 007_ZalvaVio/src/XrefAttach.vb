@@ -76,7 +76,7 @@ Public Class XrefAttach
                         ' Has check above only matches when both names agree.
                         Dim FilNam As String = Path.GetFileNameWithoutExtension(XrfFul)
                         Using XrfDb As New Database(False, False)
-                          XrfDb.ReadDwgFile(XrfFul, IO.FileShare.Read, True, "")
+                          XrfDb.ReadDwgFile(AttGrd.Item(8, Ref).Value, IO.FileShare.Read, True, "")
                           BlkIds = AcDb.Insert(FilNam, XrfDb, False)
                         End Using
                     End Select
@@ -191,6 +191,7 @@ Public Class XrefAttach
               ' The drawing is saved to a temporary file first, so the original is only replaced
               ' after SaveAs has finished.
               Dim TmpFil As String = System.IO.Path.GetDirectoryName(DwgNam) & "\" & System.IO.Path.GetFileNameWithoutExtension(DwgNam) & ".tmp"
+              AcDb.CloseInput(True)
               AcDb.SaveAs(TmpFil, DwgVersion.Current)
               IO.File.Delete(DwgNam)
               IO.File.Move(TmpFil, DwgNam)
@@ -279,7 +280,7 @@ Public Class XrefAttach
   End Sub
 
   Private Sub PrcAdd_Click(sender As Object, e As EventArgs) Handles PrcAdd.Click
-    Dim BseDlg As New OpenFileDialog
+    Using BseDlg As New OpenFileDialog
     BseDlg.Filter = "CAD Drawing Files (*.dwg)|*.dwg"
     BseDlg.Title = "Select Drawings to Process"
     BseDlg.Multiselect = True
@@ -290,6 +291,7 @@ Public Class XrefAttach
         PrcGrd.Rows.Add(Fil, Fol)
       Next
     End If
+    End Using
   End Sub
 
   Private Sub ShoHlp_Click(sender As Object, e As EventArgs) Handles ShoHlp.Click
