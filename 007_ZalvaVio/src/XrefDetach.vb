@@ -180,6 +180,7 @@ Public Class XrefDetach
                         File.Copy(Fnam, BakNam)             ' make backup copy of file
 
                         db.RetainOriginalThumbnailBitmap = True         ' otherwise thumbnail gets whomped
+                        db.CloseInput(True)                             ' load all objects and release the original file
 
                         Dim TmpNam As String = Path.GetDirectoryName(Fnam) & "\" & Path.GetFileNameWithoutExtension(Fnam) & ".tmp"
                         ' The result goes to a temporary file first, so a failed save leaves the
