@@ -31,6 +31,7 @@ Public Class AppCommands
     ''' </summary>
     Private Shared KeyNot As Bricscad.Windows.PaletteSet = Nothing
     Private Shared FldCus As Bricscad.Windows.PaletteSet = Nothing
+    Private Shared AttEva As Bricscad.Windows.PaletteSet = Nothing
     Private Shared DwgStr As Bricscad.Windows.PaletteSet = Nothing
     Private Shared KeyPal As Bricscad.Windows.PaletteSet = Nothing
     Private Shared NumPal As Bricscad.Windows.PaletteSet = Nothing
@@ -636,13 +637,13 @@ Public Class AppCommands
     <CommandMethod("BlkAttEva")>
     Public Shared Sub BlkAttEva()
         If Not SysLicValidate(0) Then Exit Sub
-        If FldCus Is Nothing Then
-            FldCus = New Bricscad.Windows.PaletteSet("BlkAttEva", New Guid("04754E43-85A2-4e7e-A6B8-F51A4097A1D7"))
+        If AttEva Is Nothing Then
+            AttEva = New Bricscad.Windows.PaletteSet("BlkAttEva", New Guid("04754E43-85A2-4e7e-A6B8-F51A4097A1D7"))
             Dim NewFld As New AttEvaluation
-            FldCus.Add("BlkAttEva", NewFld)
-            FldCus.MinimumSize = New Drawing.Size(275, 75)
+            AttEva.Add("BlkAttEva", NewFld)
+            AttEva.MinimumSize = New Drawing.Size(275, 75)
         End If
-        FldCus.Visible = True
+        AttEva.Visible = True
     End Sub
     <CommandMethod("BlkAttGrd")>
     Public Shared Sub BlkAttGrd()
