@@ -74,7 +74,7 @@ Public Module AppSupport
         vbNewLine & "A: <Area>" & vbNewLine & "B: <MinElv>" & vbNewLine & "T: <MaxElv>")
     '---------------------------------------------------------------------
     Public HovPnt As String = RegGetValue(AppKey, "Hover", "PntStr", "T: <ObjType>" &
-        vbNewLine & "C: <NodeX>,<NodY>")
+        vbNewLine & "C: <NodeX>,<NodeY>")
     '---------------------------------------------------------------------
     Public HovSo3 As String = RegGetValue(AppKey, "Hover", "So3Str", "T: <ObjType>" &
         vbNewLine & "A: <Area>" & vbNewLine & "V: <Volume>")
@@ -165,8 +165,14 @@ Public Module AppSupport
             .Text = Title
             For Each ItmLst In StrDic
                 .LstBox.Items.Add(ItmLst.Key)
-                .DesTxt.Text = ItmLst.Value
+                .DesTxt.Text = ""
             Next
+            Dim DesBox = .DesTxt
+            AddHandler .LstBox.SelectedIndexChanged,
+                Sub(Snd As Object, Arg As EventArgs)
+                    Dim SelKey As String = DirectCast(Snd, ListBox).Text
+                    DesBox.Text = If(SelKey IsNot Nothing AndAlso StrDic.ContainsKey(SelKey), StrDic(SelKey), "")
+                End Sub
             If RetMul Then
                 .LstBox.SelectionMode = SelectionMode.MultiExtended
             Else
