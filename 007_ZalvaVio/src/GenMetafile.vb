@@ -310,7 +310,7 @@ Public Module GenMetafile
             Next
             WmfLst.Add(Rec + StPt)
          ' Layout is a polygon count, then one point count per polygon, then every point in order.
-         ' Each polygon becomes its own record without a repeated closing point.
+         ' Each polygon becomes its own record, ending with its first point repeated.
          Case System.Drawing.Imaging.EmfPlusRecordType.WmfPolyPolygon
             Dim Indx As Integer = 0
             Dim Nbr As New List(Of Short)
@@ -323,14 +323,16 @@ Public Module GenMetafile
             Next
             For Lop1 As Integer = 1 To Cod
                Dim Rec As String = "Polyline¦" + WmfCol.ToString + "¦" + WmfWid.ToString
+               Dim StPt As String = ""
                For Lop2 As Integer = 1 To Nbr(Lop1 - 1)
                   Dim Ptx As Integer = BitConverter.ToInt16(Bts, Indx + 0)
                   Dim Pty As Integer = BitConverter.ToInt16(Bts, Indx + 2)
                   WmfExt.AddPoint(New Point3d(Ptx, Pty, 0))
                   Rec += "¦" + Ptx.ToString + "," + Pty.ToString
+                  StPt = If(StPt.Length = 0, "¦" + Ptx.ToString + "," + Pty.ToString, StPt)
                   Indx += 4
                Next
-               WmfLst.Add(Rec)
+               WmfLst.Add(Rec + StPt)
             Next
          Case System.Drawing.Imaging.EmfPlusRecordType.WmfSetPolyFillMode
             Dim WmfPFM As Integer = BitConverter.ToInt16(Bts, 0)
@@ -358,7 +360,7 @@ Public Module GenMetafile
             Dim WmfStr As Integer = IIf(WmfOpt = 0, 8, 16)
             Dim WmfTxt As String = (New System.Text.ASCIIEncoding()).GetString(Bts)
             WmfTxt = WmfTxt.Substring(WmfStr, WmfLen)
-            Dim WmfFrm As String = "\f" + WmfFnt.Name + "|b" & CInt(WmfFnt.Bold) & "|i" & CInt(WmfFnt.Italic) & ";"
+            Dim WmfFrm As String = "\f" + WmfFnt.Name + "|b" & If(WmfFnt.Bold, 1, 0) & "|i" & If(WmfFnt.Italic, 1, 0) & ";"
             ' Field order is colour, size, position, text and alignment. ImportWMF reads them back
             ' as token indexes 0 to 4.
             WmfLst.Add("Text¦" + WmfCol.ToString + "¦" & WmfFnt.Size & "¦" + WmfXco.ToString + "," + WmfYco.ToString + "¦" + WmfFrm + WmfTxt + "¦" + WmfAli)
