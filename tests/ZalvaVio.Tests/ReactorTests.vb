@@ -153,6 +153,7 @@ Public Class ReactorTests
   Public Sub DrawingIsSavedAfterTheCommandCount()
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "AppGenSet", "ReaSavCnt", 2) : Keys.Add("ReaSavCnt")
     Dim Fil As String = SavedFile(New Drawing)
+    Dim Pre As Document = Application.DocumentManager.Open(SavedFile(New Drawing)) 'open before the plug-in loads
     Start("ReaSavDwg")
     Dim Doc As Document = Application.DocumentManager.Open(Fil)
     File.Delete(Doc.Name)
@@ -163,6 +164,12 @@ Public Class ReactorTests
     Assert.Contains("DS> Command Count Reached, Drawing Saved !!!", Out)
     Assert.True(File.Exists(Doc.Name))
     File.Delete(Doc.Name)
+    Application.DocumentManager.MdiActiveDocument = Pre : File.Delete(Pre.Name)
+    For I As Integer = 1 To 3
+      Drawing.Feed("", Sub() Host.Execute("TESTPROBE"))
+    Next
+    Assert.True(File.Exists(Pre.Name))
+    File.Delete(Pre.Name)
   End Sub
 
   ''' <summary>Purge on save: saving sends the host's PURGE, which takes the unused layer out.</summary>
@@ -191,6 +198,11 @@ Public Class ReactorTests
     Try
       Dim Dwg As New Drawing
       Assert.Equal("TESTVALUE", Application.GetSystemVariable("USERS1"))
+      Dispose() 'again with the variables file alone, no reactor on
+      DataFile("zalvavio.vsf", "USERS1¦ALONE" & vbCrLf)
+      Start("LodVar")
+      Dim Dwg2 As New Drawing
+      Assert.Equal("ALONE", Application.GetSystemVariable("USERS1"))
     Finally
       Application.SetSystemVariable("USERS1", "")
     End Try
