@@ -174,14 +174,16 @@ Public Class AppSetTests
                                                                     Assert.Equal("", Drawing.MessageOf(AddressOf Frm.Show))
                                                                     Assert.Contains("quiksrc.dat", Frm.Text)
                                                                     Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("ML", "MOVE L", "Move last")
+                                                                    Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("PH", "(princ 1)", "Lisp")
                                                                     Ctl(Of Button)(Frm, "Accept").PerformClick()
                                                                   End Using
                                                                   CadHost.Host.Execute("(princ)")
                                                                 End Sub)
-                            Assert.Equal(File.ReadAllLines(Src).Skip(1).Concat({"ML", "MOVE L", "Move last"}), File.ReadAllLines(Usr).Skip(1))
+                            Assert.Equal(File.ReadAllLines(Src).Skip(1).Concat({"ML", "MOVE L", "Move last", "PH", "(princ 1)", "Lisp"}), File.ReadAllLines(Usr).Skip(1))
                             Dim Run As String = File.ReadAllText(Lsp).Replace(vbCr, "")
                             Assert.Contains("(defun C:ZS ()" & vbLf & "  (command ""ScaleXYZ"")", Run)
                             Assert.Contains("(defun C:ML ()" & vbLf & "  (c:MOVE L)", Run)
+                            Assert.Contains("(defun C:PH ()" & vbLf & "  (princ 1)", Run)
                             Assert.Contains("Command: (load ""quikrun"")(princ)", Out)
                           End Sub)
   End Sub
