@@ -302,6 +302,13 @@ Public Class TblTests
     Dim Mtx As MText = Dwg.Open(Of MText)(Ldr.Annotation)
     Assert.Equal("Hi", Mtx.Contents)
     Assert.Equal(AttachmentPoint.MiddleLeft, Mtx.Attachment)
+    ' The text sits beside the end, away from the line: right of it here, left of it for a line that runs left.
+    Assert.True(Mtx.Location.IsEqualTo(New Point3d(10 + Mtx.TextHeight / 2, 0, 5)))
+    Dim LftId As ObjectId = Add(Dwg, New Line(New Point3d(10, 20, 0), New Point3d(0, 20, 0)))
+    Drawing.Feed(LftId.Handle.ToString & vbLf & "Lo" & vbLf, AddressOf Conversions.LinearToLeader)
+    Mtx = Dwg.Open(Of MText)(Dwg.Open(Of Leader)(LftId).Annotation)
+    Assert.Equal(AttachmentPoint.MiddleRight, Mtx.Attachment)
+    Assert.True(Mtx.Location.IsEqualTo(New Point3d(-Mtx.TextHeight / 2, 20, 0)))
   End Sub
 
   ''' <summary>CnvLeaMle: a leader with its text becomes a multileader; both are erased.</summary>
