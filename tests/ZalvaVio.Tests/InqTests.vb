@@ -401,6 +401,7 @@ Public Class InqTests
       Using F As New VariableEdit
         Drawing.Queued(Sub() Fire(F, "MainForm_Load"))
         Dim Lst As ListBox = Fld(Of ListBox)(F, "VarLst")
+        Assert.Equal(DwgVariables.AllVarDetails.Where(Function(v) v.Split(","c)(3) <> "D").Select(Function(v) v.Split(","c)(4)), Lst.Items.Cast(Of String))
         Lst.SelectedItem = "LUPREC"
         Assert.Equal(CStr(Old), Fld(Of TextBox)(F, "VarVal").Text)
         Fld(Of TextBox)(F, "VarVal").Text = "6"
