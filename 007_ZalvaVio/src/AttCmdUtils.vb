@@ -220,6 +220,7 @@ Public Module AttCmdUtils
             Done = True
           ElseIf PER.Status = PromptStatus.Keyword Then
             RegPutValue("ZalvaVio", RVT, "MovMod", "Single")
+            AttRefs.Clear()
             EchoString(ActEdt, "DS> Move Mode Set to Single, Restart Command", True)
             Done = True
           End If
@@ -266,7 +267,7 @@ Public Module AttCmdUtils
   Public Sub AttrQuick()
     SetCommandHelp(ActEdt, "")
     Dim Done As Boolean = False
-    ' Repeats until the user presses Enter on an empty pick.
+    ' Repeats until the user presses Enter on an empty pick or cancels.
     Do While Not Done
       Dim PNEO As New PromptNestedEntityOptions(vbCrLf & "DS> Select Attribute:")
       PNEO.AllowNone = True
