@@ -100,8 +100,8 @@ Public Class AttPopulate
     Private Sub SelObj_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SelObj.Click
         Dim FilBlk As Short() = Nothing
         Dim FilVal As String() = Nothing
-        ' The form is hidden so the user can pick in the drawing and is shown again on both exit
-        ' paths.
+        ' The form is hidden so the user can pick in the drawing and is shown again on every exit
+        ' path.
         Me.Hide()
         If FltBlk.Checked Then
             If GenStrings.IsValid(BlkLst.Text) Then
@@ -140,7 +140,7 @@ Public Class AttPopulate
         If GenStrings.IsValid(FilNam.Text) Then
             TblLst.Items.Clear()
             TblLst.Items.AddRange(GenDatabase.DbGetTableList(FilNam.Text).ToArray)
-            TblLst.SelectedIndex = 0
+            If TblLst.Items.Count > 0 Then TblLst.SelectedIndex = 0
         Else
             MsgBox("Specify Filename First", MsgBoxStyle.Exclamation, Text)
         End If
