@@ -286,6 +286,9 @@ Public Class BlkTests
     ' In multiple mode an attribute picked twice moves once.
     Drawing.Feed(AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & vbLf & "30,7" & vbLf, AddressOf AttCmdUtils.AttrMove)
     Assert.Equal(New Point3d(30, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
+    ' The Single keyword after a pick only switches the mode; the attribute picked stays put.
+    Drawing.Feed(AttHandle(Dwg, Dwg.Ref2, "KEY") & vbLf & "Single" & vbLf & "40,7" & vbLf, AddressOf AttCmdUtils.AttrMove)
+    Assert.Equal(New Point3d(30, 7, 0), Dwg.Open(Of AttributeReference)(KeyId).Position)
     DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttMov", "MovMod", "Single")
   End Sub
 
@@ -408,10 +411,12 @@ Public Class BlkTests
                                              Ctl(Of ToolStripButton)(Frm, "RedAtt").Checked = True
                                              Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", SrcFil)
                                              Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG", SrcFil & ".none")
+                                             Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("TAG")
                                              Ctl(Of Button)(Frm, "Accept").PerformClick()
                                            End Using
                                          End Sub)
     Assert.Contains("DS> File [" & SrcFil & ".none] Doesn't Exist !!!", Out)
+    Assert.Contains("DS> File [] Doesn't Exist !!!", Out)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Blk As BlockTableRecord = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)("TAG"), OpenMode.ForRead)
       Dim Kinds = Blk.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead).GetType.Name).OrderBy(Function(n) n).ToList
@@ -446,6 +451,16 @@ Public Class BlkTests
         Assert.Equal(3, Ms.Cast(Of ObjectId).Count)
       End Using
     End Using
+    ' Written again with Backup Existing Files ticked, the drawing there is kept as TAG.bak.
+    Drawing.Feed("", Sub()
+                       Using Frm As New BlkMultiWrite
+                         Frm.Show()
+                         Ctl(Of TextBox)(Frm, "FolNam").Text = Dir
+                         Ctl(Of CheckBox)(Frm, "BakFil").Checked = True
+                         Frm.Accept.PerformClick()
+                       End Using
+                     End Sub)
+    Assert.True(File.Exists(Path.Combine(Dir, "TAG.bak")))
   End Sub
 
   ''' <summary>Runs the action while a timer answers the first modal list dialog that opens: the items named are chosen and OK pressed.</summary>
@@ -664,13 +679,16 @@ Public Class BlkTests
   <Fact>
   Public Sub GridEditWritesEditedRows()
     Dim Dwg As New BlkDrawing
-    Dim Out As String = Drawing.Feed(vbLf & Dwg.Refs & vbLf, Sub()
+    Dim Out As String = Drawing.Feed(vbLf & Dwg.Refs & vbLf & Dwg.Refs & vbLf, Sub()
                                                                Using Frm As New AttGridEdit
                                                                  Frm.Show()
                                                                  Dim Pik As ToolStripButton = Ctl(Of ToolStripButton)(Frm, "SelPik")
                                                                  Pik.PerformClick()
                                                                  Pik.PerformClick()
                                                                  Dim Grd As DataGridView = Ctl(Of DataGridView)(Frm, "PrcGrd")
+                                                                 Assert.Equal(2, Grd.RowCount)
+                                                                 ' The same inserts picked again are not listed twice.
+                                                                 Pik.PerformClick()
                                                                  Assert.Equal(2, Grd.RowCount)
                                                                  Dim Row As DataGridViewRow = Grd.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.Tag, ObjectId) = Dwg.Ref2)
                                                                  Row.Cells("_DESC").Value = "edited"
@@ -875,6 +893,11 @@ Public Class BlkTests
       Drawing.Feed("", Sub() Dwg.Doc.Editor.SetImpliedSelection({Dwg.Ref1, Dwg.Ref2, Dwg.LineId}))
       Dim Row As DataGridViewRow = Ctl(Of DataGridView)(Pnl, "PrcGrd").Rows.Cast(Of DataGridViewRow).Single
       Assert.Equal({"TAG", "DESC", "2", "7.00"}, Row.Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) CStr(c.Value)).ToArray)
+      ' By Block turned off, the rows are grouped by tag alone.
+      Ctl(Of ToolStripButton)(Pnl, "TogByb").Checked = False
+      Row = Ctl(Of DataGridView)(Pnl, "PrcGrd").Rows.Cast(Of DataGridViewRow).Single
+      Assert.Equal({"", "DESC", "2", "7.00"}, Row.Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) CStr(c.Value)).ToArray)
+      Ctl(Of ToolStripButton)(Pnl, "TogByb").Checked = True
     End Using
   End Sub
 
