@@ -878,6 +878,20 @@ Public Class AnnTests
       Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead)
       Assert.Equal("A=125", Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of MText).Single(Function(M) M.Contents.StartsWith("A=")).Contents)
     End Using
+    ' The field code: Architectural units; a factor of 1000 or more, or a plain negative one, as a plain number; no switch for a text property.
+    Using Frm As New FldLabelObj
+      Frm.Show()
+      Dim Fac As Reflection.MethodInfo = GetType(FldLabelObj).GetMethod("CnvFac_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+      Ctl(Frm, "FldPrp").Text = "Radius" : Ctl(Frm, "FldFmt").Text = "Architectural"
+      Assert.Contains("%lu4", Ctl(Frm, "ExpTxt").Text)
+      Ctl(Frm, "CnvFac").Text = "1000*2" : Fac.Invoke(Frm, {Nothing, EventArgs.Empty})
+      Assert.Contains("%ct8[2000.0000000000000000]", Ctl(Frm, "ExpTxt").Text)
+      Ctl(Frm, "CnvFac").Text = "-2" : Fac.Invoke(Frm, {Nothing, EventArgs.Empty})
+      Assert.Contains("%ct8[-2]", Ctl(Frm, "ExpTxt").Text)
+      Ctl(Frm, "FldPrp").Text = "Layer"
+      Assert.DoesNotContain("\f", Ctl(Frm, "ExpTxt").Text)
+      Ctl(Frm, "FldPrp").Text = "Area" : Ctl(Frm, "CnvFac").Text = "1"
+    End Using
   End Sub
 
   ''' <summary>AnnFldCus: the picked text becomes a field of the drawing's custom property chosen, in the case chosen, with prefix and suffix.</summary>
