@@ -881,6 +881,7 @@ Public Class BlkTests
   <Fact>
   Public Sub EvaluationSumsNumericAttributesOfTheSelection()
     Dim Dwg As New BlkDrawing
+    DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", "BlkAttEva", "TogByb", True)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       SupExtBlockRef.SetAttributes(Tr.GetObject(Dwg.Ref1, OpenMode.ForWrite), New Dictionary(Of String, String) From {{"DESC", "2.5"}})
       SupExtBlockRef.SetAttributes(Tr.GetObject(Dwg.Ref2, OpenMode.ForWrite), New Dictionary(Of String, String) From {{"DESC", "4.5"}})
@@ -899,6 +900,8 @@ Public Class BlkTests
       Assert.Equal({"", "DESC", "2", "7.00"}, Row.Cells.Cast(Of DataGridViewCell).Take(4).Select(Function(c) CStr(c.Value)).ToArray)
       Ctl(Of ToolStripButton)(Pnl, "TogByb").Checked = True
     End Using
+    ' Closed, the panel no longer follows the selection.
+    Drawing.Feed("", Sub() Dwg.Doc.Editor.SetImpliedSelection({Dwg.Ref1}))
   End Sub
 
   ''' <summary>
