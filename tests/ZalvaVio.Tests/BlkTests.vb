@@ -973,6 +973,14 @@ Public Class BlkTests
     Dim Cells = LegendCells(New DynDrawing, False)
     Assert.Contains("Door (Open)", Cells)
     Assert.Contains("Door (Closed)", Cells)
+    ' With its visibility parameter named otherwise, the inserts are counted under the block's name.
+    Dim Dwg As New DynDrawing
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dwg.Dyn.ToList.ForEach(Sub(i) CType(Tr.GetObject(i, OpenMode.ForWrite), BlockReference).DynamicBlockReferencePropertyCollection(0).PropertyName = "Visibility1")
+      Tr.Commit()
+    End Using
+    Cells = LegendCells(Dwg, False)
+    Assert.Equal("2", Cells(Cells.IndexOf("Door") - 1))
   End Sub
 
   ''' <summary>BlkSumRep: dynamic inserts are counted under their dynamic block by the value of the property matched.</summary>
