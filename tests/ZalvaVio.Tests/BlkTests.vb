@@ -599,6 +599,14 @@ Public Class BlkTests
     Dim NewRef As BlockReference = Dwg.All(Of BlockReference)().Single(Function(b) b.Position = New Point3d(110, 5, 0))
     Assert.Equal("P2", Dwg.Atts(NewRef.ObjectId)("KEY"))
     Assert.Equal(4, Dwg.All(Of BlockReference)().Count)
+    ' In a drawing with no blocks the table's fields are listed all the same.
+    Dim Bare As New Drawing
+    Using Frm As New BlkPlace
+      Assert.Equal("No Blocks Found!", Drawing.MessageOf(Sub() Frm.Show()))
+      Frm.FilNam.Text = CsvFil
+      Frm.TblRet.PerformClick()
+      Assert.Contains("[X]", Frm.BlkHor.Items.Cast(Of String))
+    End Using
   End Sub
 
   ''' <summary>BlkAttPop: each picked insert takes the row whose key column holds its key text: every column named like one of its tags fills it.</summary>
