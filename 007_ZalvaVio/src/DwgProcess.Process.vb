@@ -1704,6 +1704,9 @@ Partial Public Class DwgProcess
                             ' beside it. The original is replaced only after that save returns, so
                             ' a failed SaveAs leaves the original drawing in place.
                             Dim TmpDwg As String = Path.GetDirectoryName(DwgFil) & "\" & Path.GetFileNameWithoutExtension(DwgFil) & ".tmp"
+                            ' Loads the rest of the drawing into memory and releases the source
+                            ' file so it can be replaced below.
+                            BrxDwg.CloseInput(True)
                             ' The list text selects the saved file format; any text not listed
                             ' saves in the same format as "2018".
                             Select Case DwgVer.Text
