@@ -63,9 +63,11 @@ Public Module DwgCmdUtils
                 For Each CurNam As String In lstDocs
                     ' Same naming rule as BackupCur: open drawings that share a file name
                     ' overwrite each other's backup in this folder.
-                    BakNam = BakFol & "\" & IO.Path.GetFileName(CurNam)
-                    System.IO.File.Delete(BakNam)
-                    System.IO.File.Copy(CurNam, BakNam)
+                    If System.IO.File.Exists(CurNam) Then
+                        BakNam = BakFol & "\" & IO.Path.GetFileName(CurNam)
+                        System.IO.File.Delete(BakNam)
+                        System.IO.File.Copy(CurNam, BakNam)
+                    End If
                     ProgressBump(ActEdt)
                 Next
                 ProgressStop(ActEdt)
@@ -243,7 +245,7 @@ Public Module DwgCmdUtils
     Sub Convert()
 
         Dim FilDlg As New System.Windows.Forms.OpenFileDialog
-        FilDlg.Filter = "All Supported Formats|*.dwg;*.dxf;*.sld;*.stl;*.wmf|CAD Drawing Files (*.dwg)|*.htm|Drawing Exchange Files (*.dxf)|*.dxf|Windows Metafiles (*.wmf)|*.wmf"
+        FilDlg.Filter = "All Supported Formats|*.dwg;*.dxf;*.sld;*.stl;*.wmf|CAD Drawing Files (*.dwg)|*.dwg|Drawing Exchange Files (*.dxf)|*.dxf|Windows Metafiles (*.wmf)|*.wmf"
         FilDlg.Title = "Select Files"
         FilDlg.Multiselect = True
 
