@@ -173,7 +173,7 @@ Public Class DwgPropsEdit
     Dim OldDate As Date = IO.Directory.GetLastWriteTime(DwgNam)
 
     Using db As New Database(False, True)
-      db.ReadDwgFile(DwgNam, IO.FileShare.ReadWrite, False, vbNullString)
+      db.ReadDwgFile(DwgNam, IO.FileShare.ReadWrite, False, vbNullString) : db.CloseInput(True)
 
       Using tr As Transaction = db.TransactionManager.StartTransaction()
         Dim sumInfo As New DatabaseSummaryInfoBuilder(db.SummaryInfo)
@@ -425,9 +425,9 @@ Public Class DwgPropsEdit
 
   Private Function CycleRows() As List(Of Integer)
     Dim Results As New List(Of Integer)
-    ' Runs from the current row to the last data row, then wraps from row 0 to the current row.
-    ' With 5 rows and current row 2: 2, 3, 4, 0, 1, 2.
-    For FndRow As Integer = CusGrd.CurrentCell.RowIndex To CusGrd.RowCount - 2 : Results.Add(FndRow) : Next : For FndRow As Integer = 0 To CusGrd.CurrentCell.RowIndex : Results.Add(FndRow) : Next
+    ' Runs from the row after the current one to the last data row, then wraps from row 0 to the
+    ' current row. With 5 rows and current row 2: 3, 4, 0, 1, 2.
+    For FndRow As Integer = CusGrd.CurrentCell.RowIndex + 1 To CusGrd.RowCount - 2 : Results.Add(FndRow) : Next : For FndRow As Integer = 0 To CusGrd.CurrentCell.RowIndex : Results.Add(FndRow) : Next
     Return Results
   End Function
 
