@@ -162,6 +162,7 @@ Public Class DwgDialogTests
     Dim Old As String = SaveDrawing("old.dwg", Sub(Db, Tr) AddLayer(Db, Tr, "Walls"))
     Dim Nw As String = SaveDrawing("new.dwg", Sub(Db, Tr) AddLayer(Db, Tr, "Doors"))
     Dim Dwg As New Drawing
+    LayoutManager.Current.CreateLayout("Sheet")
     Using Frm As New DwgCompDetail
       Fire(Frm, "MainForm_Load")
       For Each Prp As PropertyInfo In Frm.GetType.GetProperties(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Where(Function(p) p.Name.StartsWith("Chk") AndAlso p.PropertyType Is GetType(CheckBox))
@@ -174,6 +175,8 @@ Public Class DwgDialogTests
       Assert.Contains("Layers||Walls||Not Found", Rows)
       Assert.Contains("Layers|||Doors|Added", Rows)
     End Using
+    ' The active drawing holds a layout of its own, so the placeholder "." is deleted.
+    Assert.False(LayoutManager.Current.GetLayoutId(".").IsValid)
   End Sub
 
   ''' <summary>DwgSrcFil: only the drawing whose text holds the word is found; the selected result is queued to open on exit; a listed file that is no drawing is passed over and the search goes on to the next.</summary>
@@ -257,6 +260,7 @@ Public Class DwgDialogTests
       Grd.Rows.Add("Model", "part2.dwg", Path.GetDirectoryName(Two))
       Fld(Of TextBox)(Frm, "InsHor").Text = "0" : Fld(Of TextBox)(Frm, "InsVer").Text = "0"
       Fld(Of TextBox)(Frm, "SclHor").Text = "2" : Fld(Of TextBox)(Frm, "SclVer").Text = "2"
+      Fld(Of TextBox)(Frm, "RotAng").Text = "90"
       Fld(Of CheckBox)(Frm, "InsExp").Checked = False
       Fld(Of CheckBox)(Frm, "UseArr").Checked = True
       Fld(Of TextBox)(Frm, "ColCnt").Text = "5" : Fld(Of TextBox)(Frm, "ColWid").Text = "100"
@@ -268,6 +272,7 @@ Public Class DwgDialogTests
       Assert.Equal({"part1", "part2"}, Refs.Select(Function(r) r.Name).ToArray)
       Assert.Equal(New Point3d(100, 0, 0), Refs(1).Position)
       Assert.Equal(2.0, Refs(0).ScaleFactors.X)
+      Assert.Equal(Math.PI / 2, Refs(0).Rotation, 9)
     End Using
   End Sub
 
@@ -377,6 +382,10 @@ Public Class DwgDialogTests
       Fire(Frm, "DirTre_PathSelected")
       Dim Grd As DataGridView = Fld(Of DataGridView)(Frm, "FilGrd")
       Assert.Equal({"p1.dwg|Title p1.dwg", "p2.dwg|Title p2.dwg"}, Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("_Name").Value & "|" & r.Cells("_Title").Value).OrderBy(Function(x) x).ToArray)
+      ' A drawing named in upper case is listed too.
+      File.Copy(Path.Combine(Dir, "p1.dwg"), Path.Combine(Dir, "P3.DWG"))
+      Fire(Frm, "DirTre_PathSelected")
+      Assert.Contains("P3.DWG", Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("_Name").Value)))
       Grd.ClearSelection()
       Grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("_Name").Value) = "p2.dwg").Selected = True
       Fire(Frm, "Accept_Click")
