@@ -165,6 +165,7 @@ Public Class DwgProcessTests
     Dim Out As String = Drawing.Feed("", AddressOf DwgCmdUtils.BackupCur)
     Assert.Contains("DS> Backing up current drawing to [" & BakDir & "]", Out)
     Assert.Equal({"bak2.dwg"}, Directory.GetFiles(BakDir).Select(Function(f) Path.GetFileName(f)).ToArray)
+    Dim Unt As New Drawing
     Drawing.Feed("", AddressOf DwgCmdUtils.BackupAll)
     Assert.Equal({"bak1.dwg", "bak2.dwg"}, Directory.GetFiles(BakDir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
   End Sub
@@ -310,6 +311,10 @@ Public Class DwgProcessTests
                                                           Ctl(F, "RenGrd").Rows.Add("Layer", "Used", "Walls")
                                                           Ctl(F, "RenGrd").Rows.Add("Layer", "Unused", "0")
                                                         End Sub)
+    Dim Rda As String = Path.Combine(WrkDir, "empty.rda")
+    File.WriteAllLines(Rda, {"0"})
+    Drawing.AnswerWindows(WrkDir, {Rda}, Sub() Handler(Frm, "RenLod_Click"))
+    Assert.Equal(0, Ctl(Frm, "RenGrd").RowCount)
     Frm.Close()
     Assert.Equal({"0", "Unused", "Walls"}, Layers(Fil).OrderBy(Function(n) n).ToArray)
   End Sub
@@ -359,6 +364,25 @@ Public Class DwgProcessTests
     Finally
       Frm.Close()
     End Try
+  End Sub
+
+  ''' <summary>DwgFndRep: a rule sets the objects that match its find rows (a find row with no property is left out) and no others.</summary>
+  <Fact>
+  Public Sub ReplaceSetsMatchingObjects()
+    Dim Fil As String = DwgFile("replace")
+    RunProcess("Replace", {Fil}, Sub(F)
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add("Layer", "=", "Used")
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add(Nothing, "=", "")
+                                   Ctl(F, "ReplaceRepGrd").Rows.Add("ColorIndex", "=", "1")
+                                   Handler(F, "ReplaceAdd_Click")
+                                 End Sub).Close()
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
+        Assert.Equal({1, 256}, Ms.Cast(Of ObjectId).Take(2).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity).ColorIndex).ToArray)
+      End Using
+    End Using
   End Sub
 
   ''' <summary>DwgSetVar: a drawing setting is set by name; a value that does not convert gives the message.</summary>
@@ -411,6 +435,11 @@ Public Class DwgProcessTests
                                                                                   Ctl(F, "LayerPrcGrd").Rows.Add("Used", "", "N", "Y", "", "1", "", "0.35", "", "N", "walls")
                                                                                   Ctl(F, "LayerPrcGrd").Rows.Add("Unused", "Used")
                                                                                 End Sub))
+    Dim Lpa As String = Path.Combine(WrkDir, "layer.lpa")
+    Ctl(Frm, "LayerPrcGrd").Rows.Add("", "", "Y")
+    Drawing.AnswerWindows(WrkDir, {Lpa}, Sub() Handler(Frm, "LayerFilSav_Click"))
+    Drawing.AnswerWindows(WrkDir, {Lpa}, Sub() Handler(Frm, "LayerFilLod_Click"))
+    Assert.Equal("Y", Ctl(Frm, "LayerPrcGrd")(2, 2).Value)
     Frm.Close()
     Assert.Contains("Layer Rename [Unused] to [Used] Failed", Out)
     Dim Lay As LayerTableRecord = LayerOf(Fil, "Used")
