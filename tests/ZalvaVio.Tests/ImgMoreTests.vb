@@ -196,6 +196,7 @@ Public Class ImgMoreTests
       Dim Htm As String = File.ReadAllText(CStr(Drawing.Ctl(Frm, "TmpHtm")))
       Assert.Contains("(2) Drawings", Htm)
       Assert.Contains("second", Htm)
+      Assert.Contains("'></td>", Htm)
       Assert.Equal(2, Previews(Htm).Length)
       Assert.All(Previews(Htm), Sub(p) Assert.True(File.Exists(p)))
       Drawing.Run(Frm, "MainForm_FormClosing", Frm, New FormClosingEventArgs(CloseReason.UserClosing, False))
