@@ -152,8 +152,9 @@ Public Module DrawCmdUtils
         '
         Dim pts As Point3dCollection = GenOther.ObjPointsGetX(CType(tr.GetObject(objID, OpenMode.ForRead), Entity).Database, tr, objID, -1)
         ' Reset for each object so that rectangles never join the last vertex of one object to the
-        ' first of the next. Origin serves as the marker for no previous vertex.
+        ' first of the next. A flag marks whether a previous vertex exists.
         Dim lastPoint As Point3d = Point3d.Origin
+        Dim hasLast As Boolean = False
         For Each Item As Point3d In pts
           '
           Dim juncPt As Point3d = Item
@@ -168,7 +169,7 @@ Public Module DrawCmdUtils
           tr.AddNewlyCreatedDBObject(ptlA, True)
           ids.Add(ptlA.ObjectId)
           '
-          If lastPoint.Equals(Point3d.Origin) = False Then
+          If hasLast Then
             Dim ptlB As Polyline = New Polyline(4)
             ptlB.SetDatabaseDefaults()
             ' Corners are offset at right angles to the segment by the distance at both ends.
@@ -186,6 +187,7 @@ Public Module DrawCmdUtils
             ids.Add(ptlB.ObjectId)
           End If
           lastPoint = juncPt
+          hasLast = True
         Next
       Next
       ' Create Region
@@ -456,8 +458,8 @@ Public Module DrawCmdUtils
         Dim ent As Entity = DirectCast(id.GetObject(OpenMode.ForRead), Entity)
         If SupExtEntity.IsLinear(ent) Then
           Dim cuv As Curve = CType(ent, Curve)
-          ' With extend true the foot may fall on the curve's extension beyond its ends.
-          Dim prx As Point3d = cuv.GetClosestPointTo(resPnt.Value, True)
+          ' With extend false the foot is kept on the curve between its ends.
+          Dim prx As Point3d = cuv.GetClosestPointTo(resPnt.Value, False)
           Dim prd As Double = cuv.GetDistAtPoint(prx)
           ' "D:" is the distance along the curve to the foot and "\P" is an MText line break. In
           ' "O:<>", the <> shows the dimension's own measured value, which is the offset from the
@@ -515,7 +517,7 @@ Public Module DrawCmdUtils
             pnt = CType(ent, DBPoint).Position
           End If
           If SupExtPoint3d.IsValid(pnt) Then
-            Dim prx As Point3d = cuv.GetClosestPointTo(pnt, True)
+            Dim prx As Point3d = cuv.GetClosestPointTo(pnt, False)
             Dim prd As Double = cuv.GetDistAtPoint(prx)
             Dim dmTxt As String = "D:" & prd.ToString("N3") & "\PO:<>"
             Dim aliDim As AlignedDimension = SupExtBlockRec.AddDimAli(ActSpc, pnt, prx, dmTxt)
@@ -967,7 +969,7 @@ Public Module DrawCmdUtils
                               Dim v1 As New Vertex3d(vPntBeg)
                               vSor.Add(vDstBeg, v1)
                               Dim v2 As New Vertex3d(pntPos, 0, -1)
-                              Dim vDstIcp As Double = jmpCur.GetDistAtPoint(pntPos)
+                              Dim vDstIcp As Double = vDstPos
                               vSor.Add(vDstIcp, v2)
                               Dim v3 As New Vertex3d(vPntEnd, 0)
                               vSor.Add(vDstEnd, v3)
