@@ -332,21 +332,28 @@ Public Class DrwTests
     Dim D As AlignedDimension = Dwg.Added(Of AlignedDimension).Last
     Assert.Equal("D:3.000\PO:<>", D.DimensionText)
     Assert.Equal(2.0, D.Measurement, 6)
+    ' A point beyond the line's start: the foot stays on the line, at its start.
+    Drawing.Feed("-3,0" & vbLf & H(Dwg.LineId) & vbLf, AddressOf DrawCmdUtils.LabelDisObj)
+    Assert.Equal("D:0.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
   End Sub
 
   ''' <summary>DrwLabDso: each picked point labelled with its distance along the curve and its offset; a text as the curve is refused.</summary>
   <Fact>
   Public Sub LabelDisOffLabelsPoints()
     Dim Dwg As New DrwDrawing
-    Dim PntId As ObjectId
+    Dim PntId, BeyId As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       PntId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New DBPoint(New Point3d(4, -3, 0)))
+      BeyId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New DBPoint(New Point3d(-3, 0, 0)))
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(H(Dwg.TextId) & vbLf & H(PntId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
     Assert.Contains("DS> Selected Object Not Linear !!!", Out)
     Drawing.Feed(H(Dwg.SquareId) & vbLf & H(PntId) & " " & H(Dwg.LineId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
     Assert.Equal("D:4.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
+    ' A point beyond the line's start: the foot stays on the line, at its start.
+    Drawing.Feed(H(Dwg.LineId) & vbLf & H(BeyId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
+    Assert.Equal("D:0.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
   End Sub
 
   ''' <summary>DrwPntPer: a point at each percent of the curve's length until Enter.</summary>
@@ -549,6 +556,10 @@ Public Class DrwTests
     Assert.Equal(99.0, Ext.MinPoint.X, 2)
     Assert.Equal(111.0, Ext.MaxPoint.X, 2)
     Assert.Equal(1.0, Ext.MaxPoint.Y, 2)
+    ' A line from the world origin: its segment is covered too, one outline.
+    Before = Dwg.Added(Of Polyline).Count
+    Drawing.Feed(H(Dwg.LineId) & vbLf & "1" & vbLf, AddressOf DrawCmdUtils.Buffer)
+    Assert.Single(Dwg.Added(Of Polyline).Skip(Before))
   End Sub
   ''' <summary>DrwLinJmp with style None: the polyline is cut at the crossing into two pieces that stop half the gap short of it.</summary>
   <Fact>
@@ -569,6 +580,18 @@ Public Class DrwTests
     Assert.Equal(2, Pcs.Count)
     Assert.True(Pcs(0).GetPoint2dAt(1).IsEqualTo(New Point2d(4, 20)))
     Assert.True(Pcs(1).GetPoint2dAt(0).IsEqualTo(New Point2d(6, 20)))
+    ' At an elevation the crossing is measured in plan, and the cut is the same.
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
+      Dim Jmp As New Polyline With {.Elevation = 3}, Crs As New Polyline With {.Elevation = 3}
+      Jmp.AddVertexAt(0, New Point2d(0, 40), 0, 0, 0) : Jmp.AddVertexAt(1, New Point2d(10, 40), 0, 0, 0)
+      Crs.AddVertexAt(0, New Point2d(5, 35), 0, 0, 0) : Crs.AddVertexAt(1, New Point2d(5, 45), 0, 0, 0)
+      JmpId = Ms.AppendEntity(Jmp) : CrsId = Ms.AppendEntity(Crs)
+      Tr.Commit()
+    End Using
+    Before = Dwg.Added(Of Polyline).Count
+    Drawing.Feed("Gap" & vbLf & "2" & vbLf & "Style" & vbLf & "None" & vbLf & "Begin" & vbLf & H(JmpId) & vbLf & H(CrsId) & vbLf, AddressOf DrawCmdUtils.LineJump)
+    Assert.Equal(2, Dwg.Added(Of Polyline).Skip(Before - 1).Count)
   End Sub
   ''' <summary>HatBufOfs goes outward whichever way the loop runs (a clockwise loop as a counter-clockwise one).</summary>
   <Fact>
