@@ -457,6 +457,19 @@ Public Class DrwTests
       Assert.Equal(5, Ents.OfType(Of Line).Count)
       Assert.Equal({"100 E", "110 E", "120 E"}, Ents.OfType(Of MText).Select(Function(m) m.Contents))
     End Using
+    ' The northings' draw box cleared: only the lines at the eastings are drawn.
+    Using Frm As New DrawGridGen
+      Fire(Frm, "MainForm_Load")
+      For Each Nam As String In {"LowEas=100", "HghEas=120", "LowNor=50", "HghNor=60", "HorInt=10", "VerInt=10", "TicSiz=1"}
+        Fld(Of TextBox)(Frm, Nam.Split("="c)(0)).Text = Nam.Split("="c)(1)
+      Next
+      Fld(Of RadioButton)(Frm, "IntLin").Checked = True
+      Fld(Of CheckBox)(Frm, "VerDrw").Checked = False
+      Fire(Frm, "Accept_Click")
+    End Using
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Assert.Equal(3, CType(Tr.GetObject(Dwg.Added(Of BlockReference).Last.BlockTableRecord, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count(Function(i) TypeOf Tr.GetObject(i, OpenMode.ForRead) Is Line))
+    End Using
   End Sub
   ''' <summary>DrwTxtOut: Accept draws the text's outlines as closed polylines (curved letters' too), a capital as tall as the size given.</summary>
   <Fact>
