@@ -481,6 +481,9 @@ Public Class DrwTests
       Dim Fnt As ComboBox = Fld(Of ComboBox)(Frm, "FntNam")
       Fnt.SelectedIndex = Math.Max(0, Fnt.Items.IndexOf("DejaVu Sans"))
       Fld(Of TextBox)(Frm, "FntTxt").Text = "OB"
+      ' A size that is no number is told, and the dialog stays.
+      Fld(Of TextBox)(Frm, "FntSiz").Text = "ten"
+      Assert.Equal("Invalid numeric value !!!", Drawing.MessageOf(Sub() Fire(Frm, "Accept_Click")))
       Fld(Of TextBox)(Frm, "FntSiz").Text = "10"
       Fld(Of TextBox)(Frm, "InsHor").Text = "200"
       Fld(Of TextBox)(Frm, "InsVer").Text = "0"
