@@ -27,10 +27,13 @@ Public Class DwgRenFiles
     '--------------------------------------------
     Private Sub BlkLst_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles BlkLst.SelectedIndexChanged
         AttLst.Items.Clear()
-        ' BlkLst.Text must be a key in BlkDic, which only ScnDwg fills. SelectedIndex 0 needs at
-        ' least one tag.
-        AttLst.Items.AddRange(BlkDic.Item(BlkLst.Text).ToArray)
-        AttLst.SelectedIndex = 0
+        ' Only names that ScnDwg put in BlkDic fill AttLst; other entries leave it empty.
+        ' SelectedIndex 0 needs at least one tag.
+        Dim Tags As List(Of String) = Nothing
+        If BlkDic.TryGetValue(BlkLst.Text, Tags) Then
+            AttLst.Items.AddRange(Tags.ToArray)
+            AttLst.SelectedIndex = 0
+        End If
     End Sub
 
     '--------------------------------------------
@@ -83,6 +86,7 @@ Public Class DwgRenFiles
                         ' it in the editor.
                         Using TgtDwg As New Database(False, True)
 
+                        Try
                         TgtDwg.ReadDwgFile(OldNam, System.IO.FileShare.ReadWrite, False, Nothing)
 
                         Using T As Transaction = TgtDwg.TransactionManager.StartTransaction
@@ -101,7 +105,7 @@ Public Class DwgRenFiles
                                                 Dim BlkDef As BlockReference = AttEnt
                                                 If BlkDef.Name.ToUpper = BlkLst.Text.ToUpper AndAlso BlkDef.AttributeCollection.Count > 0 Then
                                                     For Each AttObj As ObjectId In BlkDef.AttributeCollection
-                                                        Dim AttRef As AttributeReference = AttObj.GetObject(OpenMode.ForWrite)
+                                                        Dim AttRef As AttributeReference = AttObj.GetObject(OpenMode.ForRead)
                                                         If AttRef.Tag.ToUpper = AttLst.Text.ToUpper Then
                                                             NewNam = CType(AttRef, DBText).TextString
                                                             Exit For
@@ -144,15 +148,20 @@ Public Class DwgRenFiles
                             T.Commit()
 
                         End Using
+                        Catch ex As System.Exception
+                            NewNam = ""
+                            FilMsg = "Skipped, Drawing Read Error!"
+                        End Try
 
                         ' Disposed before the copy or move so that the database no longer holds
                         ' the drawing file open.
                         End Using
 
-                        ' An empty name leaves FilMsg empty, so the file gets no report row and a
-                        ' blank status.
+                        ' An empty name from a readable drawing leaves FilMsg empty, so the file
+                        ' gets no report row and a blank status.
                         If IsValid(NewNam) Then
                             If TarCpy.Checked Then
+                                Try
                                 If InFolder(FolNam.Text, FolNam.Text & "\" & NewNam & ".dwg") Then
                                     ' An existing file of the same name in the target folder is
                                     ' overwritten.
@@ -161,6 +170,9 @@ Public Class DwgRenFiles
                                 Else
                                     FilMsg = "Skipped, Target Name Outside Folder!"
                                 End If
+                                Catch ex As System.Exception
+                                    FilMsg = "Skipped, " & ex.Message
+                                End Try
                             ElseIf TarRen.Checked Then
                                 Try
                                 If InFolder(IO.Path.GetDirectoryName(OldNam), IO.Path.GetDirectoryName(OldNam) & "\" & NewNam & ".dwg") Then
@@ -307,6 +319,7 @@ Public Class DwgRenFiles
 
                 If FrmMsg.Length = 0 Then
                     Dim TarDwg As New Database(False, True)
+                    Try
                     TarDwg.ReadDwgFile(DwgNam, IO.FileShare.ReadWrite, False, Nothing)
                     Using T As Transaction = TarDwg.TransactionManager.StartTransaction
                         Using BlkTbl As BlockTable = TarDwg.BlockTableId.GetObject(OpenMode.ForRead)
@@ -325,7 +338,11 @@ Public Class DwgRenFiles
                             If Not PrpLst.Items.Contains(PrpStr) Then PrpLst.Items.Add(PrpStr)
                         Next
                     End Using
-                    TarDwg.Dispose()
+                    Catch ex As System.Exception
+                        FrmMsg = "Skipped, Drawing Read Error!"
+                    Finally
+                        TarDwg.Dispose()
+                    End Try
                 End If
 
                 ' Only failures are written, so a successful scan leaves any earlier status in
