@@ -545,8 +545,14 @@ Public Class DwgDialogTests
     Using Frm As New DwgRenFiles
       Fire(Frm, "MainForm_Load")
       Dim Grd As DataGridView = Fld(Of DataGridView)(Fld(Of CtlDwgProc)(Frm, "DwgLst"), "PrcLst")
+      ' A listed file that is no drawing is passed over, by the scan and the run; a block picked before a scan lists no tags.
+      Dim Bad As String = Temp("renbad.dwg")
+      File.WriteAllText(Bad, "not a drawing")
+      Grd.Rows.Add(Bad)
       Grd.Rows.Add(Path.Combine(Dir, "d1.dwg"))
       Grd.Rows.Add(Path.Combine(Dir, "d2.dwg"))
+      Fld(Of ComboBox)(Frm, "BlkLst").SelectedIndex = 0
+      Fire(Frm, "ScnDwg_Click")
       Fld(Of RadioButton)(Frm, "OptPrp").Checked = True
       Fld(Of RadioButton)(Frm, "TarRen").Checked = True
       Fld(Of TextBox)(Frm, "PrpTxt").Text = "[Title]-[Revision]"
