@@ -74,7 +74,7 @@ Public Class DwgRenLayouts
                           Dim AttCol As Teigha.DatabaseServices.AttributeCollection = BlkRef.AttributeCollection
                           For Each Obj_Id As Teigha.DatabaseServices.ObjectId In AttCol
                             Dim BatRef As Teigha.DatabaseServices.AttributeReference =
-                                Obj_Id.GetObject(Teigha.DatabaseServices.OpenMode.ForWrite)
+                                Obj_Id.GetObject(Teigha.DatabaseServices.OpenMode.ForRead)
                             'This attribute has the selected tag
                             If BatRef.Tag.ToUpper = AttLst.Text.ToUpper Then
                               LayTtl = BatRef.TextString
@@ -119,6 +119,8 @@ Public Class DwgRenLayouts
                 End If
                 ' This keeps the preview; the DwgVer warning says a non-Current format loses it.
                 WkgDwgDB.RetainOriginalThumbnailBitmap = True
+                ' All objects are loaded and the original file released, so it can be replaced.
+                WkgDwgDB.CloseInput(True)
 
                 ' Saves to a .tmp beside the drawing, then swaps it in, because the database was
                 ' read from CurNam.
