@@ -39,6 +39,7 @@ Public Class DwgSearch
 
     Private Sub AddClear_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddClr.Click
 
+        If PrcAct Then Exit Sub
         PrcGrd.Rows.Clear()
         GenSystem.DoEvents()
 
@@ -76,6 +77,7 @@ Public Class DwgSearch
                 Cursor = Cursors.WaitCursor
                 GenSystem.DoEvents()
                 Dim FolInf As New DirectoryInfo(FolPth)
+                FilLst = System.IO.Directory.GetFiles(FolPth, "*.dwg", SearchOption.TopDirectoryOnly)
                 ' Contains compares the whole attribute value, so a subfolder is scanned only if
                 ' its attributes equal one of these values exactly. Any other combination skips
                 ' that subfolder and everything below it.
