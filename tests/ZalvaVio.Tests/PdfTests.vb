@@ -261,6 +261,10 @@ Public Class PdfTests
       Frm.PrtLst.Text = "LPT1:" : Frm.NumCpy.Text = "2" : Frm.PauSec.Text = "0"
       Dim PrcGrd As DataGridView = Frm.Controls.Find("PrcGrd", True).Single
       Assert.Equal({"Select Files"}, Drawing.AnswerWindows(WrkDir, {"""" & PltOne & """ """ & PltTwo & """"}, Sub() Handler(Frm, "AddPlt_Click")))
+      ' A list file with a short line fails, and is closed all the same: the list saves next.
+      Dim Bad As String = Path.Combine(WrkDir, "bad.pfd")
+      File.WriteAllLines(Bad, {"ZalvaVio Plot File Data 1.0", "1", "short"})
+      Assert.ThrowsAny(Of Exception)(Sub() Drawing.AnswerWindows(WrkDir, {Bad}, Sub() Handler(Frm, "OpnLst_Click")))
       Assert.Equal({"Designate Output File"}, Drawing.AnswerWindows(WrkDir, {LstFil}, Sub() Handler(Frm, "SavLst_Click")))
       Handler(Frm, "NewLst_Click")
       Assert.Equal(0, PrcGrd.Rows.Cast(Of DataGridViewRow).Count(Function(Row) Not Row.IsNewRow))
