@@ -548,10 +548,12 @@ Public Class LayTests
       End Using
       Db.SaveAs(XrfFil, DwgVersion.Current)
       Db.SaveAs(TgtFil, DwgVersion.Current)
+      Db.SaveAs(Path.Combine(Dir, "part.dwg"), DwgVersion.Current)
     End Using
     Using Frm As New XrefAttach
       Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("sheet.dwg", Dir)
       Ctl(Of DataGridView)(Frm, "AttGrd").Rows.Add("site", "Attach", "Model,Sheet9", "XREF", "1,2,0", "1,1,1", "0", "Absolute", XrfFil)
+      Ctl(Of DataGridView)(Frm, "AttGrd").Rows.Add("part", "Insert", "Sheet9", "0", "0,0,0", "1,1,1", "0", "Relative", Path.Combine(Dir, "part.dwg"))
       Assert.Contains("Layout [Sheet9] not found in [sheet]", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
     End Using
     Using Db As New Database(False, True)
@@ -561,6 +563,7 @@ Public Class LayTests
         Dim Xrf As BlockTableRecord = Tr.GetObject(Bt("site"), OpenMode.ForRead)
         Assert.True(Xrf.IsFromExternalReference)
         Assert.Single(Xrf.Cast(Of ObjectId))
+        Assert.True(Bt.Has("part"))
         Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForRead)
         Dim Ref As BlockReference = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).Single
         Assert.Equal(New Teigha.Geometry.Point3d(1, 2, 0), Ref.Position)
