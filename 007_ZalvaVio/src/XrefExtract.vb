@@ -294,7 +294,7 @@ Public Class XrefExtract
                     Dim RefTbr = DirectCast(DwgTrn.GetObject(RefRef.BlockTableRecord, OpenMode.ForRead), BlockTableRecord)
                     ' An xref that is already checked is skipped, so its layers are not checked
                     ' again.
-                    If Not XrfLst.CheckedItems.Contains(RefTbr.Name) Then
+                    If Not XrfLst.CheckedItems.Contains(RefTbr.Name) AndAlso XrfLst.Items.Contains(RefTbr.Name) Then
                         Dim Index As Integer = XrfLst.Items.IndexOf(RefTbr.Name)
                         XrfLst.SetItemChecked(Index, True)
                         For Each Layer As String In LayLst.Items
