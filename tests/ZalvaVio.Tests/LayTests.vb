@@ -214,7 +214,7 @@ Public Class LayTests
   <Fact>
   Public Sub XrfExtMul_CopiesCheckedXrefLayersToModelAndDetaches()
     Dim Dwg As New LayDrawing
-    Dim XrfId As ObjectId
+    Dim XrfId, PlnId As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Lt As LayerTable = Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite)
       Lt.Add(New LayerTableRecord With {.Name = "base|Walls"})
@@ -224,10 +224,14 @@ Public Class LayTests
       XrfId = Bt.Add(Xrf)
       Xrf.AppendEntity(New Line(Teigha.Geometry.Point3d.Origin, New Teigha.Geometry.Point3d(5, 5, 0)) With {.Layer = "base|Walls"})
       Xrf.AppendEntity(New Circle(Teigha.Geometry.Point3d.Origin, Teigha.Geometry.Vector3d.ZAxis, 1) With {.Layer = "base|Doors"})
+      Dim Blk As New BlockTableRecord With {.Name = "DOOR"}
+      PlnId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New BlockReference(Teigha.Geometry.Point3d.Origin, Bt.Add(Blk)))
       Tr.Commit()
     End Using
     Using Frm As New XrefExtract
       Fire(Frm, "MainForm_Load")
+      ' A plain block's reference picked as an xref is passed over.
+      Drawing.Feed(PlnId.Handle.ToString & vbLf, Sub() Fire(Frm, "XrfSel_Click"))
       Dim LayLst As CheckedListBox = Ctl(Of CheckedListBox)(Frm, "LayLst")
       LayLst.SetItemChecked(LayLst.Items.IndexOf("base|Doors"), False)
       Ctl(Of CheckBox)(Frm, "DetXrf").Checked = True
