@@ -123,10 +123,12 @@ Public Class XrefManager
                 Using Doc.LockDocument
                     StoNam.Text = Databas.Filename
                     DatOne.Text = Databas.Tdupdate
-                    DatTwo.Text = FileDateTime(StoNam.Text)
-                    ' Gap between the drawing's last update time and the file's disk time, always
-                    ' positive. Example: 10:00 and 10:45 give "45 Min".
-                    DatDif.Text = Math.Abs(DateDiff(DateInterval.Minute, Databas.Tdupdate, FileDateTime(StoNam.Text))) & " Min"
+                    If IO.File.Exists(StoNam.Text) Then
+                        DatTwo.Text = FileDateTime(StoNam.Text)
+                        ' Gap between the drawing's last update time and the file's disk time, always
+                        ' positive. Example: 10:00 and 10:45 give "45 Min".
+                        DatDif.Text = Math.Abs(DateDiff(DateInterval.Minute, Databas.Tdupdate, FileDateTime(StoNam.Text))) & " Min"
+                    End If
                 End Using
 
             End If
@@ -161,7 +163,9 @@ Public Class XrefManager
             If PrcNam = "Resolve" Then
 
                 ' Resolve ignores the tick boxes and runs on every open document.
-                DatBas.ResolveXrefs(False, False)
+                Using Doc.LockDocument
+                    DatBas.ResolveXrefs(False, False)
+                End Using
 
             Else
 
@@ -421,7 +425,8 @@ Public Class XrefManager
 
         Dim BasGfx As XrefGraph = DatBas.GetHostDwgXrefGraph(True)
 
-        For cnt As Integer = 0 To BasGfx.NumNodes - 1
+        ' Node 0 is the host drawing itself, so its xrefs start at node 1.
+        For cnt As Integer = 1 To BasGfx.NumNodes - 1
 
             Dim TmpNod As XrefGraphNode = BasGfx.GetXrefNode(cnt)
 
