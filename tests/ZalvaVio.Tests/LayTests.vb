@@ -604,6 +604,10 @@ Public Class LayTests
     Assert.Equal(XrefStatus.Resolved, Status())
     Using Frm As New XrefManager
       Fire(Frm, "MainForm_Load")
+      ' The drawing's node holds only its xref; a click on it, the drawing never saved, shows no file date.
+      Dim DwgNod As TreeNode = Ctl(Of TreeView)(Frm, "XrfTre").Nodes.Find(Dwg.Doc.Database.FingerprintGuid, True).Single
+      Assert.Equal({"site"}, DwgNod.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+      Frm.GetType.GetMethod("XrfTre_NodeMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {Frm, New TreeNodeMouseClickEventArgs(DwgNod, MouseButtons.Left, 1, 0, 0)})
       Dim Tick As Action = Sub()
                              Dim Tre As TreeView = Ctl(Of TreeView)(Frm, "XrfTre")
                              Tre.Nodes.Find(Dwg.Doc.Database.FingerprintGuid & "|site", True).Single.Checked = True
