@@ -47,11 +47,12 @@ Public Class ImgAttach
 
                     'Image Dimensions (pixel size to mm * scale factor)
                     RasImgDef = AcDBTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForRead)
-                    ' Pixel size is converted using the definition's resolution, then multiplied
-                    ' by the scale. For example, 1000 px at 0.254 mm per pixel gives 25.4 / 0.254
-                    ' = 100, then 1000 / 100 = 10, and at scale 2 that is 20.
-                    ImgWidMM = RasImgDef.Size.X / (25.4 / RasImgDef.ResolutionMMPerPixel.X) * Scale
-                    ImgHgtMM = RasImgDef.Size.Y / (25.4 / RasImgDef.ResolutionMMPerPixel.Y) * Scale
+                    ' Pixel size is converted using the definition's resolution into inches, then
+                    ' into the drawing's units (inches when unitless), and multiplied by the scale.
+                    ' For example, 1000 px at 0.254 mm per pixel gives 25.4 / 0.254 = 100, then
+                    ' 1000 / 100 = 10 inches, 254 in a millimetre drawing, and at scale 2 that is 508.
+                    ImgWidMM = RasImgDef.Size.X / (25.4 / RasImgDef.ResolutionMMPerPixel.X) * SupExtUnits.UnitScale(UnitsValue.Inches, DwgDBs.Insunits) * Scale
+                    ImgHgtMM = RasImgDef.Size.Y / (25.4 / RasImgDef.ResolutionMMPerPixel.Y) * SupExtUnits.UnitScale(UnitsValue.Inches, DwgDBs.Insunits) * Scale
 
                 End If
 
@@ -169,9 +170,9 @@ Public Class ImgAttach
                 ' as "2,500KB".
                 FilSiz.Text = _
                     Format(FileLen(ImgFil) / 1024, "###,###,###") & "KB"
-                ' The first space-separated token is shown as the date and the second as the time.
+                ' The first entry is shown as the date and the second as the time.
                 Dim GetDate() As String = _
-                    Split(FileDateTime(ImgFil), " ")
+                    {FileDateTime(ImgFil).ToShortDateString(), FileDateTime(ImgFil).ToLongTimeString()}
                 FilDat.Text = GetDate(0)
                 FilTim.Text = GetDate(1)
 
