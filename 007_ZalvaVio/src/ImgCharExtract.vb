@@ -300,7 +300,7 @@ Public Class ImgCharExtract
             Dim CrnOpt As PromptCornerOptions = New PromptCornerOptions(Chr(13) & Chr(10) & "DS> Other Corner): ", RetPnt.Value)
             Dim CrnRes As PromptPointResult = SupExtEditor.ActEdt.GetCorner(CrnOpt)
             If CrnRes.Status = Bricscad.EditorInput.PromptStatus.OK Then
-                UseExt = Nothing
+                UseExt = New Extents3d(RetPnt.Value, RetPnt.Value)
                 UseExt.AddPoint(RetPnt.Value)
                 UseExt.AddPoint(CrnRes.Value)
                 If AreRec.Checked Then PrcOcr.Enabled = True
