@@ -42,7 +42,7 @@ Public Class ImgEditorObj : Implements IDisposable
       _GraSys = Graphics.FromImage(_WrkBmp)
       _GraSys.SmoothingMode = SmoothingMode.AntiAlias
       _GraSys.TextRenderingHint = Text.TextRenderingHint.AntiAlias
-      _GraPen = New Pen(_PenCol, _PenWid)
+      _GraPen = New Pen(Color.Black, _PenWid)
       SrcBmp.Dispose()
       ' These are ratios of image pixels to placed size. A 2000 pixel high image placed 100 units
       ' high gives 20, which scales text height into the picture.
@@ -91,8 +91,8 @@ Public Class ImgEditorObj : Implements IDisposable
   Protected Overridable Overloads Sub Dispose(ByVal Disposing As Boolean)
     If Not _Disposed Then
       If Disposing Then
-        _GraPen.Dispose()
-        _GraSys.Dispose()
+        If _GraPen IsNot Nothing Then _GraPen.Dispose()
+        If _GraSys IsNot Nothing Then _GraSys.Dispose()
         _WrkBmp.Dispose()
         ' The reference and definition opened in New are disposed only here.
         _ImgRef.Dispose()
@@ -173,6 +173,7 @@ Public Class ImgEditorObj : Implements IDisposable
   End Sub
   '====================================================================================================
   Public Sub DrawObject(ByVal DrwObj As DBObject)
+    If Not _ValImg Then Exit Sub
     ' For every type but Solid the given object is disposed by its Using block, so callers must
     ' not use it after this call.
     Dim WrkPts As New List(Of Point)
@@ -283,7 +284,7 @@ Public Class ImgEditorObj : Implements IDisposable
         Using NewTxt As DBText = DrwObj
           Dim PrmLst As List(Of Point3d) = SupExtText.Boundary(NewTxt)
           Dim PtAs1 As Point = SupExtRasterRef.PixelCoords(_ImgRef, PrmLst)(1)
-          ' Font takes this size in points, its default unit.
+          ' Font takes this size in pixels.
           Dim SngSiz As Single = NewTxt.Height * _HgtFac
           Using NewRec As TextStyleTableRecord = NewTxt.TextStyleId.GetObject(OpenMode.ForRead)
             Dim StrFam As String = NewRec.Font.TypeFace
@@ -297,7 +298,7 @@ Public Class ImgEditorObj : Implements IDisposable
             ElseIf NewRec.Font.Bold = True And NewRec.Font.Italic = True Then
               FntSty = FontStyle.Bold Or FontStyle.Italic
             End If
-            Dim FntObj As New Font(StrFam, SngSiz, FntSty)
+            Dim FntObj As New Font(StrFam, SngSiz, FntSty, GraphicsUnit.Pixel)
             Dim FntBrs As New SolidBrush(_PenCol)
             ' The nudge is a fixed 7 pixels up and left, whatever the image scale.
             PtAs1 = New Point(PtAs1.X - 7, PtAs1.Y - 7)    '--Nudge
