@@ -476,10 +476,18 @@ Public Class ImgTests
     End Using
   End Sub
 
-  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images are replaced by references scaled to their size.</summary>
+  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images, in any block, are replaced by references scaled and turned to their size and angle.</summary>
   <Fact>
   Public Sub BindMultipleReplacesImagesByBlocks()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction 'the second turned a quarter clockwise; a third in a block
+      Dim Snd As RasterImage = Tr.GetObject(Img.Value(1), OpenMode.ForWrite)
+      Snd.Rotation = 3 * Math.PI / 2
+      Dim Nst As New BlockTableRecord With {.Name = "Nest"}
+      CType(Tr.GetObject(Img.Key.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Nst) : Tr.AddNewlyCreatedDBObject(Nst, True)
+      SupExtBlockRec.AddImage(Nst, Tr.GetObject(Snd.ImageDefId, OpenMode.ForRead), Point3d.Origin, 30, 20)
+      Tr.Commit()
+    End Using
     Dim Frm As Object = Drawing.Dialog("ImgBindMul")
     Frm.CreateControl()
     Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
@@ -491,8 +499,10 @@ Public Class ImgTests
     Dim Refs As List(Of BlockReference) = ModelEntities(Of BlockReference)(Img.Key)
     Assert.Equal(2, Refs.Count)
     Near(New Point3d(100, 0, 0), Refs.Single(Function(r) r.Position.X > 50).Position)
+    Assert.Equal(3 * Math.PI / 2, Refs.Single(Function(r) r.Position.X > 50).Rotation, 6)
     Assert.Equal(10.0, Refs(0).ScaleFactors.X, 6)
     Assert.Equal(2, BlockRefs(Img.Key, Refs(0).Name).Count)
+    Assert.Single(BlockRefs(Img.Key, "Nest"))
   End Sub
 
   ''' <summary>
