@@ -43,6 +43,15 @@ Public Class ImgTests
     Assert.Equal(New Scale3d(2, 2, 1), Red.ScaleFactors)
     Assert.Equal(255, CInt(Red.Color.Red))
     Assert.Equal(New Scale3d(1, 1, 1), Refs.Single(Function(r) r.Position = New Point3d(2, 0, 0)).ScaleFactors)
+    ' A fully transparent pixel (a new bitmap's) is left out, as a white one is.
+    Dim Fil As String = ImageFile("R"), Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), 2, 1)
+    Bmp.SetPixel(0, 0, System.Drawing.Color.Red) : Bmp.Save(Fil) : Bmp.Dispose()
+    Frm = Drawing.Dialog("ImgBindSng")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "OptMth").SelectedIndex = 0 : Drawing.Ctl(Frm, "ColTol").SelectedIndex = 0
+    Drawing.Run(Frm, "ViewLoad", Fil)
+    Assert.Contains("Block Complete: 1 Objects", Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Frm.Dispose()
   End Sub
 
   ''' <summary>A drawing (a line, a circle, a text) with an image of the file at each lower left corner given, 30 by 20 units.</summary>
