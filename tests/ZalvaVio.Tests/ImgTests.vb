@@ -176,7 +176,7 @@ Public Class ImgTests
     Assert.True(Gen.GetPoint3dAt(2).DistanceTo(New Point3d(10, 10, 0)) < 0.000001)
   End Sub
 
-  ''' <summary>ImgEraAre: the picture inside the selected outline turns white, saved to a new file of the definition.</summary>
+  ''' <summary>ImgEraAre: the picture inside the selected outline turns white, saved to a new file of the definition; a picture of a type it doesn't edit stays as it is.</summary>
   <Fact>
   Public Sub ClearAreasWhitensInsideOutline()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
@@ -185,6 +185,11 @@ Public Class ImgTests
     Assert.Contains("Only One Image", Out)
     Assert.Equal(-1, PixelOf(Img.Key, Img.Value(0), 0, 1))
     Assert.Equal(-65536, PixelOf(Img.Key, Img.Value(0), 1, 1))
+    Dim Jpg As String = ImageFile("RRB", "RRW") & ".jpeg" 'a type the editor doesn't take is left as it is
+    File.Move(Jpg.Remove(Jpg.Length - 5), Jpg)
+    Img = ImageDrawing(Jpg, New Point3d(0, 0, 0))
+    Drawing.Feed(Polygon(Img.Key, New Point2d(-1, -1), New Point2d(12, -1), New Point2d(12, 25)).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClearAreas)
+    Assert.Equal(-65536, PixelOf(Img.Key, Img.Value(0), 0, 1))
   End Sub
 
   ''' <summary>ImgOcrChr's outline option (its dialog needs WPF, which Mono lacks) saves the region as PrcOcr_Click does: the whole 100 x 80 picture, so the OCR's pixel boxes (here a red one at 60..70) stay where they are on the image.</summary>
