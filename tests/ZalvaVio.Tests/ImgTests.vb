@@ -348,7 +348,7 @@ Public Class ImgTests
     Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
   End Sub
 
-  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units), a JPEG that gives none at 96 dpi; with no scale given, at its own size (3 / 96).</summary>
+  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units), a JPEG that gives none at 96 dpi; with no scale given, at its own size (3 / 96 inches, in millimetres in a millimetre drawing).</summary>
   <Fact>
   Public Sub AttachPlacesPicture()
     Dim Dwg As New Drawing
@@ -378,6 +378,8 @@ Public Class ImgTests
     Assert.Equal(2, ModelEntities(Of RasterImage)(Dwg).Count)
     Attach("pic.png", "")
     Assert.Equal(3 / 96, ModelEntities(Of RasterImage)(Dwg).Last.Width, 6)
+    Dwg.Doc.Database.Insunits = UnitsValue.Millimeters : Attach("pic.png", "")
+    Assert.Equal(3 / 96 * 25.4, ModelEntities(Of RasterImage)(Dwg).Last.Width, 6)
   End Sub
 
   ''' <summary>ImgSplMul: the picture is cut into row and column tiles saved beside it.</summary>
