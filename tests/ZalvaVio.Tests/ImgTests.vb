@@ -405,11 +405,13 @@ Public Class ImgTests
     Tiles.ForEach(AddressOf File.Delete)
   End Sub
 
-  ''' <summary>ImgJoiMul: the grid's pictures are joined into one, each row as tall and each column as wide as its largest picture.</summary>
+  ''' <summary>ImgJoiMul: the grid's pictures are joined into one, each row as tall and each column as wide as its largest picture; with none, nothing is made.</summary>
   <Fact>
   Public Sub JoinComposesGrid()
     Dim Dwg As New Drawing
     Dim Frm As Object = Drawing.Dialog("ImgJoin")
+    Drawing.Run(Frm, "ResGen_Click", Nothing, EventArgs.Empty) 'no picture yet: nothing is made
+    Assert.Null(Drawing.Ctl(Frm, "TmpBmp"))
     Drawing.Run(Frm, "ColAdd_Click", Nothing, EventArgs.Empty)
     Drawing.Run(Frm, "RowAdd_Click", Nothing, EventArgs.Empty)
     Dim Grd As Object = Drawing.Ctl(Frm, "PrcGrd")
