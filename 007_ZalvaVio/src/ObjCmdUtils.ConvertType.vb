@@ -410,8 +410,8 @@ Partial Public Module ObjCmdUtils
                                 Dim xln As New Xline
                                 xln.SetDatabaseDefaults()
                                 xln.SetPropertiesFrom(lne)
-                                xln.StartPoint = lne.StartPoint
-                                xln.EndPoint = lne.EndPoint
+                                xln.BasePoint = lne.StartPoint
+                                xln.SecondPoint = lne.EndPoint
                                 btr.AppendEntity(xln)
                                 tr.AddNewlyCreatedDBObject(xln, True)
                         End Select
