@@ -396,6 +396,7 @@ Public Class ObjDataEdit
     End Sub
     Private Sub RecDel_Click(sender As Object, e As EventArgs) Handles RecDel.Click
         ' Column 0 of the current grid row holds the field name. This needs a current cell.
+        If RecGrd.CurrentCell Is Nothing Then Exit Sub
         Dim DelNam As String = RecGrd(0, RecGrd.CurrentCell.RowIndex).Value
         ' HANDLE is the row key for every lookup, so it cannot be removed.
         If DelNam.ToUpper.Equals("HANDLE") = False Then
