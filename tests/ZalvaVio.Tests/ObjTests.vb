@@ -333,6 +333,15 @@ Public Class ObjDialogTests
       Ctl(Frm, "ResLay").Text = "BACK"
       Click(Frm, "ObjUne_Click")
       Assert.Equal(1, Grd.RowCount)
+      ' An erased construction line has no extents; the scan still lists it.
+      Dim Xl As New Xline With {.BasePoint = Point3d.Origin, .SecondPoint = New Point3d(1, 1, 0)}
+      Drawing.Add(Dwg, Xl)
+      Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+        Tr.GetObject(Xl.ObjectId, OpenMode.ForWrite).Erase()
+        Tr.Commit()
+      End Using
+      Click(Frm, "ObjScn_Click")
+      Assert.Equal(2, Grd.RowCount)
     End Using
     Dim Ln As Entity = Dwg.Open(Of Entity)(Dwg.LineId)
     Assert.False(Ln.IsErased)
