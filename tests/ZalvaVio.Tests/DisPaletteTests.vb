@@ -107,6 +107,10 @@ Public Class DisPaletteTests
       Assert.Equal("Layout1", LayoutManager.Current.CurrentLayout)
       Lst.SelectedItem = "Model"
       Assert.Equal("Model", LayoutManager.Current.CurrentLayout)
+      ' A LAYOUT command ending in the drawing open at load refills the list.
+      LayoutManager.Current.CreateLayout("Sheet2")
+      GetType(Bricscad.ApplicationServices.Document).GetMethod("OnCommandEnded", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(D.Doc, {"LAYOUT"})
+      Assert.Contains("Sheet2", Lst.Items.Cast(Of String))
     End Using
   End Sub
 
