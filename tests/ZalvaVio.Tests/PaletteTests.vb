@@ -123,6 +123,10 @@ Public Class PaletteTests
                                              Dim Grd As System.Windows.Forms.DataGridView = Member(Pal, "RecGrd")
                                              Assert.Equal({"HANDLE", Dwg.TextId.Handle.ToString, "TEXT", "ABC"},
                                                           Enumerable.Range(0, 2).SelectMany(Function(r) {CStr(Grd(0, r).Value), CStr(Grd(1, r).Value)}).ToArray)
+                                             ' Delete with no field row chosen yet removes nothing.
+                                             Dim Cnt As Integer = Grd.RowCount
+                                             Click(Pal, "RecDel")
+                                             Assert.Equal(Cnt, Grd.RowCount)
                                            End Sub)
   End Sub
 
