@@ -30,7 +30,7 @@ Public Class ImgPdfImport
         Else
             ' This local hides the field of the same name; column 2 holds the name used as the
             ' dictionary key.
-            Dim ObjKey As String = WrkGrd.Item(2, WrkGrd.CurrentCell.RowIndex).Value
+            Dim ObjKey As String = WrkGrd.Item(2, WrkGrd.SelectedRows(0).Index).Value
             If ImgDic.ContainsKey(ObjKey) Then
                 Dim BitImg As Bitmap = ImgDic.Item(ObjKey)
                 ' The PNG is written next to the PDF, named after its key, so the inserted image
@@ -170,8 +170,14 @@ Public Class ImgPdfImport
 
                     Dim ImgInf As String = ImgGrp.Width & "w" & vbCrLf & ImgGrp.Height & "h"
                     ' The key joins file name, page and image tag, with slashes stripped so it can
-                    ' serve as a file name. Two images giving the same key make ImgDic.Add throw.
+                    ' serve as a file name. A repeated key gets a numeric suffix.
                     Dim ImgKey As String = FilBas & "-" & PagCnt & "-" & ImgGrp.Tag.ToString.Replace("\", "").Replace("/", "")
+                    Dim KeyBas As String = ImgKey
+                    Dim DupCnt As Integer = 1
+                    Do While ImgDic.ContainsKey(ImgKey)
+                        DupCnt += 1
+                        ImgKey = KeyBas & "-" & DupCnt
+                    Loop
 
                     WrkGrd.Rows.Add(PagCnt, ImgThu, ImgKey, ImgInf)
                     ImgDic.Add(ImgKey, ImgGrp)
