@@ -226,8 +226,9 @@ Partial Public Class PdfManager
         End Select
         PagLab.Text = PagLst.SelectedIndex + 1
         PagSta.Text = "(1) Page Selected"
+      Else
+        PagSta.Text = "(" & PagLst.SelectedItems.Count & ") Pages Selected"
       End If
-      PagSta.Text = "(" & PagLst.SelectedItems.Count & ") Pages Selected"
     End If
   End Sub
 
