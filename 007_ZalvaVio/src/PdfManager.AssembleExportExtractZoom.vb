@@ -136,8 +136,8 @@ Partial Public Class PdfManager
                                 Dim pgCnt As Integer = img.GetFrameCount(dems)
                                 For ifr = 0 To pgCnt - 1
                                     Dim PdfPag As O2S.Components.PDF4NET.PDFPage = .AddPage()
-                                    PdfPag.Canvas.DrawImage(Src, 0, 0, PdfPag.Width, PdfPag.Height,
-                                           0, PDFKeepAspectRatio.Both, 1, CType(ifr, PDFImageCompression))
+                                    PdfPag.Canvas.DrawImage(New PDFImage(img, ifr), 0, 0, PdfPag.Width, PdfPag.Height,
+                                           0, PDFKeepAspectRatio.Both)
                                     k += 1S : ProBar.Value = k / pgCnt * 100
                                 Next
                             End With
@@ -212,7 +212,9 @@ Partial Public Class PdfManager
                                    " (" & Format((PagNod.Index + 1), "000") & ")." & ImgFmt.ToLower
                 ' ImgFmt sets both the file extension and the encoder, and ImgRes is the render
                 ' resolution.
-                PdfSrc.GetPageImage(PagNod.Index, ImgRes).Save(ImgDst, GenImage.FormatByExt(ImgFmt))
+                Using PagImg As Image = PdfSrc.GetPageImage(PagNod.Index, ImgRes)
+                    PagImg.Save(ImgDst, GenImage.FormatByExt(ImgFmt))
+                End Using
                 PagNod.ImageKey = "PagStd"
                 PagNod.SelectedImageKey = "PagStd"
                 GenSystem.DoEvents()
@@ -246,6 +248,7 @@ Partial Public Class PdfManager
                         ImgDst &= " (" & Format((PagNod.Index + 1), "000") & "-" & ImgTmp.Tag.Replace("/", "") & ")"
                         ImgDst &= "." & ImgFmt.ToLower
                         ImgTmp.Save(ImgDst, GenImage.FormatByExt(ImgFmt))
+                        ImgTmp.Dispose()
                     Next
                     PagNod.ImageKey = "PagStd"
                     PagNod.SelectedImageKey = "PagStd"
@@ -429,8 +432,9 @@ Partial Public Class PdfManager
     End Sub
     Private Sub ZomPer_Click(sender As Object, e As EventArgs) Handles ZomPer.Click
         If GenStrings.IsValid(ZomPer.Text) Then
-            ' Text that is not a number, such as "100%", makes Single.Parse throw.
-            VueWin.Zoom = Single.Parse(ZomPer.Text)
+            ' Text that is not a number, such as "100%", is ignored.
+            Dim ZomVal As Single
+            If Single.TryParse(ZomPer.Text, ZomVal) Then VueWin.Zoom = ZomVal
         End If
     End Sub
     Private Sub ZomInn_Click(sender As Object, e As EventArgs) Handles ZomInn.Click
