@@ -94,6 +94,13 @@ Public Class PathTests
     End Using
   End Function
 
+  ''' <summary>Adds a multiline (0,20)-(10,20): the path jobs' filters take it, though it is no curve.</summary>
+  Private Shared Function AddMline(Dwg As Drawing) As ObjectId
+    Dim Mln As New Mline
+    Mln.AppendSegment(New Point3d(0, 20, 0)) : Mln.AppendSegment(New Point3d(10, 20, 0))
+    Return Drawing.Add(Dwg, Mln)
+  End Function
+
   ''' <summary>PthSetClk: the counter-clockwise square turns clockwise keeping its start, the 3D polyline (counter-clockwise) is reversed, the line (west to east, no area) stays; closed, the 3D polyline turns counter-clockwise with its three vertices (none repeated).</summary>
   <Fact>
   Public Sub SetClockwiseReversesWhatRunsTheOtherWay()
@@ -121,6 +128,13 @@ Public Class PathTests
     Assert.Matches("Area2D Total: +100.000", Out)
     Assert.Matches("Length2D Total: +50.000", Out)
     Assert.Matches("Length3D Maximum: +40.000", Out)
+    ' A multiline and a figure on a locked layer are read too.
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(New LayerTableRecord With {.Name = "LCK", .IsLocked = True})
+      CType(Tr.GetObject(Dwg.SqrId, OpenMode.ForWrite), Entity).Layer = "LCK"
+      Tr.Commit()
+    End Using
+    Assert.Matches("Area2D Total: +100.000", Drawing.Feed(AddMline(Dwg).Handle.ToString & " " & Dwg.SqrId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Stats))
   End Sub
 
   ''' <summary>PthClsOpt: the open 3D polyline picked is closed (the line picked with it is filtered out).</summary>
@@ -312,6 +326,7 @@ Public Class PathTests
     Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & SecId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Difference)
     Assert.Contains("DS> Deviation 2.000 Minimum, 2.000 Maximum", Out)
     Assert.Contains("4.000 Maximum", Out)
+    Assert.Contains("DS> Select a curve.", Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf & Dwg.LineId.Handle.ToString & vbLf & SecId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Difference))
   End Sub
 
   ''' <summary>PthSegStr: the square's vertices between the two picked are dropped.</summary>
@@ -350,6 +365,8 @@ Public Class PathTests
     Assert.Contains("DS> Selection Error !", Out)
     Assert.Equal({0.0, 5.0, 8.0}, PointsOf(Dwg, Dwg.Pl3Id).Select(Function(P) Math.Round(P.Z, 4)))
     Assert.Contains("10.0%", Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Report" & vbLf, AddressOf PathCmdUtils.Grade))
+    ' A level segment runs INF:1.
+    Assert.Contains("INF:1", Drawing.Feed(New PathDrawing().Pl3Id.Handle.ToString & vbLf & "Report" & vbLf, AddressOf PathCmdUtils.Grade))
   End Sub
 
   ''' <summary>PthDrwOfs: Both draws an offset of the line on each side, 3 away in plan and 1 up.</summary>
@@ -363,6 +380,10 @@ Public Class PathTests
     Dim Firsts = NewIds.Select(Function(I) PointsOf(Dwg, I)(0)).OrderBy(Function(P) P.Y).ToList
     Assert.Equal(New Point3d(0, -3, 1), Firsts(0))
     Assert.Equal(New Point3d(0, 3, 1), Firsts(1))
+    ' A multiline gets no offsets.
+    Before = IdsOf(Of Entity)(Dwg).Count + 1
+    Drawing.Feed(AddMline(Dwg).Handle.ToString & vbLf & "3" & vbLf & "1" & vbLf & "Both" & vbLf, AddressOf PathCmdUtils.Offsets)
+    Assert.Equal(Before, IdsOf(Of Entity)(Dwg).Count)
   End Sub
 
   ''' <summary>PthMrkOpt: with the symbol set to Point (Type), Vertices marks the square's corners with drawing points.</summary>
@@ -386,6 +407,9 @@ Public Class PathTests
     Assert.Equal(2, NewIds.Count)
     Assert.Equal(New Point3d(10, 0, 5), PointsOf(Dwg, NewIds(0))(1))
     Assert.True(Dwg.Open(Of Polyline3d)(NewIds(1)).Closed)
+    ' A 3D polyline is already one: it stays.
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "3dPoly" & vbLf, AddressOf PathCmdUtils.Convert)
+    Assert.False(Dwg.Pl3Id.IsErased)
   End Sub
 
   ''' <summary>PthRemArc then PthResArc: a polyline's half circle (bulge 1, 20 across) becomes straight pieces, and the pieces are made one arc again; the closed square's closing half circle (bulge 1 on its last vertex) becomes pieces out to x -5.</summary>
@@ -413,6 +437,9 @@ Public Class PathTests
     Dim Pln2 As Polyline = Dwg.Open(Of Polyline)(ArcId)
     Assert.Equal(3, Pln2.NumberOfVertices)
     Assert.Equal(1.0, Math.Abs(Pln2.GetBulgeAt(0)), 2)
+    ' A multiline, and one short span between two long ones (no arc to make), are left as they are.
+    Dim OneId As ObjectId = Drawing.Add(Dwg, New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection({New Point3d(0, 50, 0), New Point3d(20, 50, 0), New Point3d(21, 50, 0), New Point3d(41, 50, 0)}), False))
+    Assert.Contains("DS> Restored (0) Arcs on (2) Figures.", Drawing.Feed(AddMline(Dwg).Handle.ToString & " " & OneId.Handle.ToString & vbLf & "5" & vbLf, AddressOf PathCmdUtils.RestoreArcs))
   End Sub
 
   ''' <summary>The id of a new lightweight polyline through the points.</summary>
@@ -460,6 +487,10 @@ Public Class PathTests
     Assert.True(Dwg.Pl3Id.IsErased)
     Dim Pcs = IdsOf(Of Polyline3d)(Dwg).Where(Function(I) Not I.IsErased).Select(Function(I) String.Join(" ", PointsOf(Dwg, I).Select(Function(P) P.ToString))).ToList
     Assert.Equal({"(0,0,0) (25,0,1)", "(25,0,1) (50,0,2) (50,30,2)"}, Pcs)
+    ' Distance passes over a multiline.
+    Dim MlnId As ObjectId = AddMline(Dwg)
+    Drawing.Feed(MlnId.Handle.ToString & vbLf & "Distance" & vbLf & "4" & vbLf, AddressOf PathCmdUtils.Break)
+    Assert.False(MlnId.IsErased)
   End Sub
 
   ''' <summary>PthVtxDen: the half circle's arc is cut into vertices no farther apart than the distance.</summary>
@@ -486,6 +517,12 @@ Public Class PathTests
     Dim Dwg As New PathDrawing
     Assert.Contains("DS> Could not find figure entry/exit points !!!", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "5,5" & vbLf, AddressOf PathCmdUtils.Follow))
     Assert.Matches("DS> Following \(.*\) Object \(3\) Total Points\.", Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "10,10" & vbLf, AddressOf PathCmdUtils.Follow))
+    ' The snap mode set before is put back.
+    Dim Osm As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("OSMODE")
+    Bricscad.ApplicationServices.Application.SetSystemVariable("OSMODE", 33)
+    Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "0,0" & vbLf & "10,10" & vbLf, AddressOf PathCmdUtils.Follow)
+    Assert.Equal(33, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("OSMODE")))
+    Bricscad.ApplicationServices.Application.SetSystemVariable("OSMODE", Osm)
   End Sub
 
   ''' <summary>PthPrjSur: a pick that is no surface is refused; from a line 10 high beside the surface a 100 % grade down is drawn to where it meets the surface, until Enter.</summary>
@@ -507,6 +544,9 @@ Public Class PathTests
     Assert.True(Pts(0).DistanceTo(New Point3d(-5, 5, 10)) < 0.000001)
     ' The end lies on the 100 % grade down from the start.
     Assert.Equal(10 - (Pts(1).X + 5), Pts(1).Z, 4)
+    ' Point: the grade starts at the base point picked.
+    Drawing.Feed(SurId.Handle.ToString & vbLf & "Point" & vbLf & "-5,5,10" & vbLf & "100" & vbLf & "5,5" & vbLf & vbLf, AddressOf PathCmdUtils.Project)
+    Assert.Equal(Before + 2, IdsOf(Of Polyline3d)(Dwg).Count)
   End Sub
 
   ''' <summary>PthSegAdj: a circle is refused; picked near the end of its first span, the 3D polyline's second vertex is moved on that span's slope to twice its 3D length.</summary>
