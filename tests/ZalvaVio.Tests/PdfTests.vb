@@ -125,6 +125,9 @@ Public Class PdfTests
                          Drawing.Ctl(Dlg, "ZomPer").Text = "200"
                          Prs("ZomPer")
                          Assert.Equal(200.0, Vue.Zoom)
+                         Drawing.Ctl(Dlg, "ZomPer").Text = "150%"
+                         Prs("ZomPer")
+                         Assert.Equal(200.0, Vue.Zoom)
                          Dlg.Close()
                        End Sub)
   End Sub
@@ -181,6 +184,9 @@ Public Class PdfTests
       Handler(Frm, "TooPagSelAll_Click")
       Assert.Equal({"Layout named 'Source' not found"}, Drawing.AnswerWindows(WrkDir, {}, Sub() Handler(Frm, "PdfExpLyo_Click")))
       LayoutManager.Current.RenameLayout("Layout1", "Source")
+      ' A scale that is no number exports nothing.
+      Drawing.AnswerWindows(WrkDir, {"half"}, Sub() Handler(Frm, "PdfExpLyo_Click"))
+      Assert.Equal("PagAdd", PdfTre.Nodes(0).Nodes(0).Nodes(0).ImageKey)
       Assert.Equal({"Enter the scale factor for placing the block into the paper space sheets, this value is usually a very small number."},
                    Drawing.AnswerWindows(WrkDir, {"0.5"}, Sub() Handler(Frm, "PdfExpLyo_Click")))
       Assert.Equal("PagStd", PdfTre.Nodes(0).Nodes(0).Nodes(0).ImageKey)
@@ -220,6 +226,8 @@ Public Class PdfTests
       Assert.True(Frm.Visible)
       Assert.Empty(ModelObjects(Dwg).OfType(Of RasterImage))
       File.Delete(Path.Combine(WrkDir, "pics-1-Im1.png"))
+      ' The row chosen is placed, with or without a current cell.
+      WrkGrd.CurrentCell = Nothing : WrkGrd.Rows(0).Selected = True
       Drawing.Feed("1,2" & vbLf, Sub() Handler(Frm, "Accept_Click"))
     End Using
     Assert.Single(ModelObjects(Dwg).OfType(Of RasterImage))
@@ -380,6 +388,11 @@ Public Class PdfTests
     Near(72, -192, Img.InsPnt)
     Assert.Equal(100, Img.Width, 3)
     Assert.Equal(100, Img.Height, 3)
+    ' Joining images of a row (ImgCon) keeps two that do not touch apart.
+    PdfFil = MakePdf("apart", {"q 100 0 0 100 72 600 cm /Im1 Do Q q 100 0 0 100 300 600 cm /Im2 Do Q"}, {10, 10})
+    Dim Spc As PdfReader.PdfProcSpecs = Specs() : Spc.ImgCon = True
+    Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Spc))
+    Assert.Equal(2, Objs.OfType(Of GenTypeDef.DsImageX).Count)
   End Sub
 
   ''' <summary>
