@@ -414,7 +414,7 @@ Public Class InqTests
     End Try
   End Sub
 
-  ''' <summary>ImpGraFil and ImpShpFil read the picked file with LoadFileData (after the file dialog): a CGM polyline (32-bit points) becomes a polyline in the block; an SVG small arc from 0,0 to 2,0 (radius 2) rises to 0.268 only; an unknown extension is refused.</summary>
+  ''' <summary>ImpGraFil and ImpShpFil read the picked file with LoadFileData (after the file dialog): a CGM polyline (32-bit points) becomes a polyline in the block; an SVG small arc from 0,0 to 2,0 (radius 2) rises to 0.268 only; an unknown extension is refused; CGM polygons close and arcs keep their angles; SVG paths, polylines, rects and styled text are read as drawn.</summary>
   <Fact>
   Public Sub LoadFileDataReadsCgmPolyline()
     Dim D As New Drawing
@@ -437,6 +437,33 @@ Public Class InqTests
       Dim Arc As Polyline = Blk.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Polyline).Last
       Assert.Equal({0.0, 0.268}, {Arc.GeometricExtents.MinPoint.Y, Arc.GeometricExtents.MaxPoint.Y}.Select(Function(Y) Math.Round(Y, 3)))
       Assert.False(LoadFileData(Blk, Path.ChangeExtension(FilNam, ".xyz")))
+      ' A CGM polygon is closed; the arc through (10,0), (0,10) and (-10,0) runs from 0 to pi.
+      Byts.Clear()
+      Wrd((4 << 12) Or (7 << 5) Or 24) : Int(0) : Int(0) : Int(10) : Int(0) : Int(10) : Int(10)
+      Wrd((4 << 12) Or (13 << 5) Or 24) : Int(10) : Int(0) : Int(0) : Int(10) : Int(-10) : Int(0)
+      Wrd(2 << 5)
+      File.WriteAllBytes(FilNam, Byts.ToArray)
+      Dim Blk2 As New BlockTableRecord With {.Name = "IMPORTED2"}
+      CType(Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk2)
+      Tr.AddNewlyCreatedDBObject(Blk2, True)
+      Assert.True(LoadFileData(Blk2, FilNam))
+      Dim Ents As List(Of DBObject) = Blk2.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).ToList
+      Assert.True(Ents.OfType(Of Polyline).Single.Closed)
+      Assert.Equal({0.0, Math.Round(Math.PI, 6)}, {Ents.OfType(Of Arc).Single.StartAngle, Ents.OfType(Of Arc).Single.EndAngle}.Select(Function(A) Math.Round(A, 6)))
+      ' SVG: pairs after a move are lines and Z goes back to the subpath's start; polyline points split
+      ' by spaces alone stay open; a style of several properties sets the text height; a rect with a
+      ' translate is read; an empty path ends.
+      File.WriteAllText(Path.ChangeExtension(FilNam, ".svg"), "<svg><path d=""M 0 0 10 0 10 10 Z m 0 -20 l 5 0""/><polyline points=""0 0 4 0 4 4""/>" &
+        "<text style=""font-size:10px;font-family:Arial"">Hi</text><rect width=""2"" height=""1"" transform=""translate(5,5)""/><path d=""""/></svg>")
+      Dim Blk3 As New BlockTableRecord With {.Name = "IMPORTED3"}
+      CType(Tr.GetObject(D.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Blk3)
+      Tr.AddNewlyCreatedDBObject(Blk3, True)
+      Dim Run As Threading.Tasks.Task(Of Boolean) = Threading.Tasks.Task.Run(Function() LoadFileData(Blk3, Path.ChangeExtension(FilNam, ".svg")))
+      Assert.True(Run.Wait(20000) AndAlso Run.Result)
+      Ents = Blk3.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).ToList
+      Assert.Equal({"3 True", "2 False", "3 False", "4 True"}, Ents.OfType(Of Polyline).Select(Function(P) P.NumberOfVertices & " " & P.Closed))
+      Assert.Equal(New Point2d(0, 20), Ents.OfType(Of Polyline).ElementAt(1).GetPoint2dAt(0))
+      Assert.Equal(6.9, Math.Round(Ents.OfType(Of MText).Single.TextHeight, 3))
     End Using
   End Sub
 
