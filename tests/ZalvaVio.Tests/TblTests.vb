@@ -110,6 +110,19 @@ Public Class TblTests
     End Try
     Assert.Equal("Parts|/Name|Qty/Axle|7/Bolt|12/Nut|3", Dwg.Cells(Dwg.TableId))
     Assert.Equal(0.5, Dwg.Open(Of Table)(Dwg.TableId).TextHeight(3, 0))
+    ' With the style's title suppressed the header is row 0 and every row below it is sorted.
+    Dim NoTit As ObjectId = Dwg.AddTable(New Point3d(0, -80, 0), 2, "Name", "Qty", "Nut", "3", "Bolt", "12")
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(Dwg.StyleId, OpenMode.ForWrite), TableStyle).IsTitleSuppressed = True
+      Tr.Commit()
+    End Using
+    Frm = NewForm("TblSortRows")
+    Drawing.Feed(NoTit.Handle.ToString & vbLf, Sub() Raise(Frm, "TblSel_Click"))
+    Ctl(Frm, "Sp1Val").SelectedIndex = 0
+    Ctl(Frm, "Sp1Asc").Checked = True
+    Raise(Frm, "Accept_Click")
+    Frm.Dispose()
+    Assert.Equal("Name|Qty/Bolt|12/Nut|3", Dwg.Cells(NoTit))
   End Sub
 
   ''' <summary>TblCnvMtx: each line of the picked multiline text becomes a row, split at spaces, under the title.</summary>
@@ -136,6 +149,19 @@ Public Class TblTests
     Dim NewTbl As ObjectId = Dwg.All(Of Table).Last
     Assert.Equal("Table Title|/Stock|/Bolt|12/Nut|3", Dwg.Cells(NewTbl))
     Assert.Equal(New Point3d(0, -30, 0), Dwg.Open(Of Table)(NewTbl).Position)
+    ' Title first: the first paragraph, as plain text, is the title and the others are the rows.
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(MtxId, OpenMode.ForWrite), MText).Contents = "{\fArial|b1;Stock}\PBolt 12\PNut 3"
+      Tr.Commit()
+    End Using
+    Frm = NewForm("TblConvMtext")
+    Frm.Show()
+    Ctl(Frm, "TitFst").Checked = True
+    Drawing.Feed(MtxId.Handle.ToString & vbLf, Sub() Raise(Frm, "ObjSel_Click"))
+    Ctl(Frm, "SplChr").Text = "(Space)"
+    Drawing.Feed("0,-60" & vbLf, Sub() Raise(Frm, "Accept_Click"))
+    Frm.Dispose()
+    Assert.Equal("Stock|/Bolt|12/Nut|3", Dwg.Cells(Dwg.All(Of Table).Last))
   End Sub
 
   ''' <summary>TblMakNew: the grid typed in the dialog, a column added, saved as CSV and loaded again into a new 3 by 3 grid (Save As, Load File), goes to the drawing under its title (the grid shows no headers).</summary>
@@ -452,6 +478,15 @@ Public Class TblTests
     Raise(Pal, "AppPrc_Click")
     Pal.Dispose()
     Assert.Equal("Parts|/Name|Qty/NUT|3.00/BOLT|12.00/Axle|7", Dwg.Cells(Dwg.TableId))
+    ' Auto-fit with a maximum width of 99 fits the column to its text.
+    Pal = NewForm("TblSubSelection")
+    Raise(Pal, "MainForm_Load")
+    Ctl(Pal, "CmdLst").SelectedIndex = 0
+    Ctl(Pal, "FitCol").Checked = True
+    Ctl(Pal, "FitMax").Value = 99
+    Raise(Pal, "AppPrc_Click")
+    Pal.Dispose()
+    Assert.InRange(Dwg.Open(Of Table)(Dwg.TableId).Columns(1).Width, 0.1, 98)
   End Sub
 
   Private Shared ReadOnly Clp As Type = Type.GetType("System.Windows.Forms.Clipboard, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
