@@ -205,6 +205,12 @@ Public Class LayTests
       Assert.Contains("Walls", Htm)
       Assert.Contains("Layer Report", Htm)
       SetFld(Frm, "IsInit", False)
+      ' With the Name field off, no row writes a name cell.
+      Dim NamFld As DataGridViewRow = Ctl(Of DataGridView)(Frm, "FldGrd").Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells(0).Value) = "Name:")
+      NamFld.Cells(1).Value = False
+      Assert.Throws(Of TargetInvocationException)(Sub() Fire(Frm, "TooBar_Event"))
+      Assert.DoesNotContain("Walls", File.ReadAllText(TmpHtm))
+      NamFld.Cells(1).Value = True
       Ctl(Of ToolStripButton)(Frm, "IncVis").Checked = True
       Assert.Throws(Of TargetInvocationException)(Sub() Fire(Frm, "TooBar_Event"))
       Assert.DoesNotContain("Walls", File.ReadAllText(TmpHtm))
@@ -656,6 +662,11 @@ Public Class LayTests
       Grd.ClearSelection()
       Grd.Rows(RowIdx).Selected = True
       Fire(Frm, "CreSel_Click")
+      ' On a read-only library (no new-row line) the group filter reaches the last row too.
+      Grd.AllowUserToAddRows = False
+      Grd.Rows.Add("Wall", True, False, False, "1", "Continuous", "0.25", "0", True, "", "H")
+      Frm.GetType.GetMethod("UpdateGrid", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {"G"})
+      Assert.Equal({True, False}, Grd.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Visible))
     End Using
     Dim Roof As LayerTableRecord = Dwg.Layer("Roof")
     Assert.True(Roof.IsLocked)
