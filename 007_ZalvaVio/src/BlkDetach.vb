@@ -68,6 +68,7 @@ Public Class BlkDetach
                             Dim BakNam As String = Path.ChangeExtension(Fnam, ".bak")
                             File.Delete(BakNam)
                             File.Copy(Fnam, BakNam)
+                            db.CloseInput(True)
                             ' The result goes to a temporary file first, so a failed save leaves
                             ' the original drawing untouched.
                             Dim TmpNam As String = Path.ChangeExtension(Fnam, ".tmp")
