@@ -141,7 +141,7 @@ Partial Public Class DwgProcess
                                                     Dim Atts As String = ""
                                                     Dim AttCol As AttributeCollection = BlkRef.AttributeCollection
                                                     For Each BlkAttID As ObjectId In AttCol
-                                                        Dim AttRef As AttributeReference = BlkAttID.GetObject(OpenMode.ForWrite)
+                                                        Dim AttRef As AttributeReference = BlkAttID.GetObject(OpenMode.ForRead)
                                                         ' One entry per insert with attributes, as
                                                         ' "NAME¦TAG§value¦TAG§value". A DOOR insert with
                                                         ' W=900 and H=2100 gives "DOOR¦W§900¦H§2100".
@@ -249,7 +249,7 @@ Partial Public Class DwgProcess
                                                             If BlkAtt.AttributeCollection.Count > 0 Then
                                                                 Dim AttCol As AttributeCollection = BlkAtt.AttributeCollection
                                                                 For Each BlkAttID As ObjectId In AttCol
-                                                                    Dim AttRef As AttributeReference = BlkAttID.GetObject(OpenMode.ForWrite)
+                                                                    Dim AttRef As AttributeReference = BlkAttID.GetObject(OpenMode.ForRead)
                                                                     ExtractResults.Text &= AttRef.TextString & vbCrLf
                                                                 Next
                                                             End If
