@@ -14,8 +14,8 @@ Public Class DwgProcessTests
     Directory.CreateDirectory(WrkDir)
   End Sub
 
-  ''' <summary>A drawing file with a line on layer "Used", a circle and the text "Hello" on "0", an unused layer "Unused", and an insert of the block "Door" (one line), and the table style Standard.</summary>
-  Private Shared Function DwgFile(Name As String) As String
+  ''' <summary>A drawing file with a line on layer "Used", a circle and the text "Hello" on "0", an unused layer "Unused", and an insert of the block "Door" (one line), and the table style Standard; with LckAtt the insert has the attribute W=900 on the locked layer "LCK".</summary>
+  Private Shared Function DwgFile(Name As String, Optional LckAtt As Boolean = False) As String
     Dim Fil As String = Path.Combine(WrkDir, Name & ".dwg")
     Using Db As New Database(True, True)
       Using Tr As Transaction = Db.TransactionManager.StartTransaction
@@ -38,6 +38,12 @@ Public Class DwgProcessTests
         Door.AppendEntity(Jamb) : Tr.AddNewlyCreatedDBObject(Jamb, True)
         Dim Ins As New BlockReference(New Point3d(20, 20, 0), DoorId)
         Ms.AppendEntity(Ins) : Tr.AddNewlyCreatedDBObject(Ins, True)
+        If LckAtt Then
+          Dim Lck As New LayerTableRecord With {.Name = "LCK", .IsLocked = True}
+          Lt.Add(Lck) : Tr.AddNewlyCreatedDBObject(Lck, True)
+          Dim Ar As New AttributeReference With {.Tag = "W", .TextString = "900", .Layer = "LCK"}
+          Ins.AttributeCollection.AppendAttribute(Ar) : Tr.AddNewlyCreatedDBObject(Ar, True)
+        End If
         Dim Nod As DBDictionary = Tr.GetObject(Db.NamedObjectsDictionaryId, OpenMode.ForWrite)
         Dim Tsd As New DBDictionary
         Nod.SetAt("ACAD_TABLESTYLE", Tsd) : Tr.AddNewlyCreatedDBObject(Tsd, True)
@@ -301,6 +307,13 @@ Public Class DwgProcessTests
     Finally
       Frm.Close()
     End Try
+    ' An attribute on a locked layer is read all the same.
+    Frm = RunProcess("Extract", {DwgFile("extract2", True)}, Sub(F) Ctl(F, "ExtAtt").Checked = True)
+    Try
+      Assert.Contains("900" & vbCrLf, CStr(Ctl(Frm, "ExtractResults").Text))
+    Finally
+      Frm.Close()
+    End Try
   End Sub
 
   ''' <summary>DwgRenSym: a layer is renamed; a rename to a name already taken is left alone.</summary>
@@ -458,6 +471,14 @@ Public Class DwgProcessTests
       Dim Grd As Object = Ctl(Frm, "BlocksCntGrd")
       Assert.Equal("DOOR", Grd.Rows(0).Cells(0).Value)
       Assert.Equal(2, CInt(Grd.Rows(0).Cells(1).Value))
+    Finally
+      Frm.Close()
+    End Try
+    ' An insert whose attribute is on a locked layer is counted all the same.
+    Frm = RunProcess("Blocks", {DwgFile("blocks3", True)}, Sub(F)
+                                                          End Sub)
+    Try
+      Assert.Equal(1, CInt(Ctl(Frm, "BlocksCntGrd").Rows(0).Cells(1).Value))
     Finally
       Frm.Close()
     End Try
