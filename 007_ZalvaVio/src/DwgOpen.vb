@@ -226,11 +226,8 @@ Partial Public Class DwgOpen
                 End Using
                 Me.FilVer.Text = DwgVersStr(CurFil)
                 Me.FilSiz.Text = Format(FileSystem.FileLen(CurFil) / 1024, "###,###,###") & "KB"
-                ' Date and time are the first two space-separated parts of the culture's default
-                ' date-time string.
-                Dim DatTim() As String = FileSystem.FileDateTime(CurFil).ToString.Split(" "c)
-                Me.FilDat.Text = DatTim(0)
-                Me.FilTim.Text = DatTim(1)
+                Me.FilDat.Text = FileSystem.FileDateTime(CurFil).ToShortDateString
+                Me.FilTim.Text = FileSystem.FileDateTime(CurFil).ToLongTimeString
                 Me.CusLst.Rows.Clear()
                 Dim DwgPrp As New DsProps
                 If DwgPropDirect(CurFil, DwgPrp) Then
