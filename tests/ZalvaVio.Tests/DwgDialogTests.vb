@@ -386,6 +386,20 @@ Public Class DwgDialogTests
       File.Copy(Path.Combine(Dir, "p1.dwg"), Path.Combine(Dir, "P3.DWG"))
       Fire(Frm, "DirTre_PathSelected")
       Assert.Contains("P3.DWG", Grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("_Name").Value)))
+      ' In a 12-hour culture the List page's file time keeps its AM/PM.
+      Dim Cul As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+      Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+      Try
+        File.SetLastWriteTime(Path.Combine(Dir, "p1.dwg"), New Date(2024, 5, 6, 15, 4, 5))
+        Tab.SelectedTab = Tab.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "List")
+        Fire(Frm, "DirTre_PathSelected")
+        Dim Lst As ListView = Fld(Of ListView)(Frm, "LstVue") : Dim Hnd As IntPtr = Lst.Handle
+        Lst.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "p1.dwg").Selected = True
+        Assert.Equal("3:04:05 PM", Fld(Of Label)(Frm, "FilTim").Text)
+      Finally
+        Threading.Thread.CurrentThread.CurrentCulture = Cul
+      End Try
+      Tab.SelectedTab = Tab.TabPages.Cast(Of TabPage).First(Function(p) p.Text = "Details")
       Grd.ClearSelection()
       Grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("_Name").Value) = "p2.dwg").Selected = True
       Fire(Frm, "Accept_Click")
