@@ -119,7 +119,7 @@ Public Class QuickKeys
             PrcGrd.Columns("DesCol").AutoSizeMode = DataGridViewAutoSizeColumnMode.None
             Using reader As New IO.StreamReader(KeyFil, System.Text.Encoding.Default)
                 Dim Cnt As Integer = GenStrings.ToInteger(reader.ReadLine)
-                PrcGrd.Rows.Add(Cnt)
+                If Cnt > 0 Then PrcGrd.Rows.Add(Cnt)
                 For I As Integer = 0 To Cnt - 1
                     PrcGrd(0, I).Value = reader.ReadLine
                     PrcGrd(1, I).Value = reader.ReadLine
