@@ -188,7 +188,7 @@ Public Class AppSetTests
                           End Sub)
   End Sub
 
-  ''' <summary>With neither alias file beside the plug-in the editor says so and OK is off.</summary>
+  ''' <summary>With neither alias file beside the plug-in the editor says so and OK is off; a user file of no aliases loads.</summary>
   <Fact>
   Public Sub GenQuiKeyWithoutSourceFile()
     Dim Dwg As New Drawing
@@ -198,6 +198,12 @@ Public Class AppSetTests
                        Using Frm As New QuickKeys
                          Assert.Equal("Quick Keys Source File Not Found! ", Drawing.MessageOf(AddressOf Frm.Show))
                          Assert.False(Ctl(Of Button)(Frm, "Accept").Enabled)
+                       End Using
+                       ' A user list saved with every row deleted loads as an empty list.
+                       File.WriteAllText(Usr, "0" & vbCrLf)
+                       Using Frm As New QuickKeys
+                         Assert.Equal("", Drawing.MessageOf(AddressOf Frm.Show))
+                         Assert.Equal(0, Ctl(Of DataGridView)(Frm, "PrcGrd").RowCount)
                        End Using
                      End Sub)
   End Sub
