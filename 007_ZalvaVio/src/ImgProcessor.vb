@@ -242,7 +242,13 @@ Public Class ImgProcessor
                 Else
                     ' load the source file to a bitmap object
                     Dim fs As New FileStream(Fle, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                    ActImg = Bitmap.FromStream(fs)
+                    Try
+                        ActImg = Bitmap.FromStream(fs)
+                    Catch
+                        fs.Dispose()
+                        Cursor = Cursors.Default
+                        Throw
+                    End Try
 
                     ' The clone keeps an image to save when no scaling happens, because ActImg is
                     ' disposed before the rotate and colour steps.
