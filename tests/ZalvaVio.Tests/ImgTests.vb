@@ -450,6 +450,16 @@ Public Class ImgTests
     Drawing.Feed("", Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Assert.NotEqual(Old, File.ReadAllBytes(Fil))
+    ' A listed file that is no picture stops the run with the cursor put back.
+    File.WriteAllText(Fil, "no picture")
+    Frm = Drawing.Dialog("ImgProcessor")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "PrcLst").Items.Add(Fil)
+    Drawing.Ctl(Frm, "ColInv").Checked = True
+    Assert.ThrowsAny(Of Exception)(Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
+    Assert.Equal(System.Windows.Forms.Cursors.Default, Frm.Cursor)
+    Frm.Dispose()
+    File.Delete(Fil)
   End Sub
 
   ''' <summary>ImgLnkBro: the palette lists the drawing's image files, found or missing; a missing one is relinked to another file.</summary>
