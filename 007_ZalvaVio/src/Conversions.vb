@@ -396,7 +396,7 @@ Public Module Conversions
                                 '
                                 For Each MtxEnt As ObjectId In MtxClust
                                     Dim MtxObj As Entity = MtxEnt.GetObject(OpenMode.ForRead)
-                                    BlkExt.AddExtents(MtxObj.GeometricExtents)
+                                    If MtxEnt = MtxClust(0) Then BlkExt = MtxObj.GeometricExtents Else BlkExt.AddExtents(MtxObj.GeometricExtents)
                                     TxtVlu.Add(GetText(MtxObj, False))
                                     If TxtLay.IsNull Then TxtLay = MtxObj.LayerId
                                 Next
@@ -543,7 +543,7 @@ Public Module Conversions
                         '
                         For Each MtxEnt As ObjectId In MtxClust
                             Dim MtxObj As Entity = MtxEnt.GetObject(OpenMode.ForRead)
-                            BlkExt.AddExtents(MtxObj.GeometricExtents)
+                            If MtxEnt = MtxClust(0) Then BlkExt = MtxObj.GeometricExtents Else BlkExt.AddExtents(MtxObj.GeometricExtents)
                             '
                             Dim EntTxt As String = GetText(MtxObj, True)
                             '
