@@ -132,7 +132,7 @@ Partial Public Module MiscCmdUtils
                                 ' MaxWid is the widest page so far and is never reset, so each column
                                 ' step uses the widest page of all earlier columns. ZomExt collects
                                 ' the extents used for the final zoom.
-                                MaxWid = Math.Max(MaxWid, SupExtExtents3d.Width(PagExt)) : ZomExt.AddExtents(PagExt)
+                                MaxWid = Math.Max(MaxWid, SupExtExtents3d.Width(PagExt)) : If SupExtExtents3d.IsValid(ZomExt) Then ZomExt.AddExtents(PagExt) Else ZomExt = PagExt
                                 GoTo NI01
                             End If
                         End If
@@ -313,7 +313,7 @@ X99:
                     SelExt = New Extents3d() : OidArr = SelRes.Value.GetObjectIds()
                     For OidIdx = 0 To OidArr.Length - 1 : SelOid = OidArr(OidIdx)
                         SelEnt = CType(CurTrn.GetObject(SelOid, OpenMode.ForWrite, False), Entity)
-                        SelExt.AddExtents(SelEnt.GeometricExtents)
+                        If OidIdx = 0 Then SelExt = SelEnt.GeometricExtents Else SelExt.AddExtents(SelEnt.GeometricExtents)
                     Next
                     ' Scaling changes the entities in place. Extents are then recomputed from the
                     ' scaled objects, and all later output is measured against this SelExt.
@@ -323,7 +323,7 @@ X99:
                         For OidIdx = 0 To OidArr.Length - 1 : SelOid = OidArr(OidIdx)
                             SelEnt = CType(CurTrn.GetObject(SelOid, OpenMode.ForWrite, True), Entity)
                             SelEnt.TransformBy(Teigha.Geometry.Matrix3d.Scaling(SclRes.Value, BasPnt))
-                            SelExt.AddExtents(SelEnt.GeometricExtents)
+                            If OidIdx = 0 Then SelExt = SelEnt.GeometricExtents Else SelExt.AddExtents(SelEnt.GeometricExtents)
                         Next
                     End If
                     BoxStr = "viewbox='" : BoxExt = SupExtExtents3d.ScaledBy(SelExt, 1)
