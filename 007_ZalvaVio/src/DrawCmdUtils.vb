@@ -1206,7 +1206,7 @@ Public Module DrawCmdUtils
       If resCnr.Status = PromptStatus.OK Then
         ' The extents sort the two picks into minimum and maximum corners, so either diagonal
         ' order gives the same rectangle parallel to the axes.
-        Dim extSqr As New Extents3d
+        Dim extSqr As New Extents3d(resPnt.Value, resPnt.Value)
         extSqr.AddPoint(resPnt.Value)
         extSqr.AddPoint(resCnr.Value)
         If resKeys.StringResult = "Rounded" Then
