@@ -32,7 +32,7 @@ Partial Public Module FldCmdUtils
 				Dim pco As PromptCornerOptions = New PromptCornerOptions(vbCrLf & "DS> Other Corner:", ppr1.Value)
 				Dim pcr2 As PromptPointResult = SupExtEditor.ActEdt.GetCorner(pco)
 				If pcr2.Status = PromptStatus.OK Then
-					Dim uex As New Teigha.DatabaseServices.Extents3d
+					Dim uex As New Teigha.DatabaseServices.Extents3d(ppr1.Value, ppr1.Value)
 					uex.AddPoint(ppr1.Value)
 					uex.AddPoint(pcr2.Value)
 					' build dictionary of all linked cells (those with cell references in the text)
