@@ -30,7 +30,7 @@ Public Module InqCmdUtils
             If Pnt2Res.Status = PromptStatus.OK Then
                 ' Extents take the min and max of both corners, so the corners can be picked in
                 ' any order.
-                Dim recExt As New Extents3d
+                Dim recExt As New Extents3d(Pnt1Res.Value, Pnt1Res.Value)
                 recExt.AddPoint(Pnt1Res.Value)
                 recExt.AddPoint(Pnt2Res.Value)
                 If intLun = 4 Then
