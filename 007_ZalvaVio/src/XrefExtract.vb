@@ -155,7 +155,7 @@ Public Class XrefExtract
                         Dim PrpIn2 = New PromptCornerOptions(vbNewLine + "DS> Other Corner: ", PrpOt1.Value)
                         Dim PrpOt2 = SupExtEditor.ActEdt().GetCorner(PrpIn2)
                         If PrpOt2.Status = PromptStatus.OK Then
-                            Dim Bnd As Extents3d = New Extents3d()
+                            Dim Bnd As Extents3d = New Extents3d(PrpOt1.Value, PrpOt1.Value)
                             Bnd.AddPoint(PrpOt1.Value)
                             Bnd.AddPoint(PrpOt2.Value)
                             BndLst = SupExtExtents3d.Points2D(Bnd)
