@@ -177,7 +177,7 @@ Partial Public Module ImgCmdUtils
 
     'Setup for extraction
     Dim UseScl As Double = 0
-    Dim CnrExt As New Extents3d
+    Dim CnrExt As New Extents3d(CrnPt1.Value, CrnPt1.Value)
     CnrExt.AddPoint(CrnPt1.Value)
     CnrExt.AddPoint(CrnPt2.Value)
 
@@ -965,7 +965,7 @@ Partial Public Module ImgCmdUtils
       Exit Sub
     End If
 
-    Dim CnrExt As New Extents3d
+    Dim CnrExt As New Extents3d(CrnPt1.Value, CrnPt1.Value)
     CnrExt.AddPoint(CrnPt1.Value)
     CnrExt.AddPoint(CrnPt2.Value)
 
