@@ -174,19 +174,21 @@ Public Class AppSetTests
                                                                     Assert.Equal("", Drawing.MessageOf(AddressOf Frm.Show))
                                                                     Assert.Contains("quiksrc.dat", Frm.Text)
                                                                     Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("ML", "MOVE L", "Move last")
+                                                                    Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("PH", "(princ 1)", "Lisp")
                                                                     Ctl(Of Button)(Frm, "Accept").PerformClick()
                                                                   End Using
                                                                   CadHost.Host.Execute("(princ)")
                                                                 End Sub)
-                            Assert.Equal(File.ReadAllLines(Src).Skip(1).Concat({"ML", "MOVE L", "Move last"}), File.ReadAllLines(Usr).Skip(1))
+                            Assert.Equal(File.ReadAllLines(Src).Skip(1).Concat({"ML", "MOVE L", "Move last", "PH", "(princ 1)", "Lisp"}), File.ReadAllLines(Usr).Skip(1))
                             Dim Run As String = File.ReadAllText(Lsp).Replace(vbCr, "")
                             Assert.Contains("(defun C:ZS ()" & vbLf & "  (command ""ScaleXYZ"")", Run)
                             Assert.Contains("(defun C:ML ()" & vbLf & "  (c:MOVE L)", Run)
+                            Assert.Contains("(defun C:PH ()" & vbLf & "  (princ 1)", Run)
                             Assert.Contains("Command: (load ""quikrun"")(princ)", Out)
                           End Sub)
   End Sub
 
-  ''' <summary>With neither alias file beside the plug-in the editor says so and OK is off.</summary>
+  ''' <summary>With neither alias file beside the plug-in the editor says so and OK is off; a user file of no aliases loads.</summary>
   <Fact>
   Public Sub GenQuiKeyWithoutSourceFile()
     Dim Dwg As New Drawing
@@ -196,6 +198,12 @@ Public Class AppSetTests
                        Using Frm As New QuickKeys
                          Assert.Equal("Quick Keys Source File Not Found! ", Drawing.MessageOf(AddressOf Frm.Show))
                          Assert.False(Ctl(Of Button)(Frm, "Accept").Enabled)
+                       End Using
+                       ' A user list saved with every row deleted loads as an empty list.
+                       File.WriteAllText(Usr, "0" & vbCrLf)
+                       Using Frm As New QuickKeys
+                         Assert.Equal("", Drawing.MessageOf(AddressOf Frm.Show))
+                         Assert.Equal(0, Ctl(Of DataGridView)(Frm, "PrcGrd").RowCount)
                        End Using
                      End Sub)
   End Sub

@@ -14,8 +14,8 @@ Public Class DwgProcessTests
     Directory.CreateDirectory(WrkDir)
   End Sub
 
-  ''' <summary>A drawing file with a line on layer "Used", a circle and the text "Hello" on "0", an unused layer "Unused", and an insert of the block "Door" (one line), and the table style Standard.</summary>
-  Private Shared Function DwgFile(Name As String) As String
+  ''' <summary>A drawing file with a line on layer "Used", a circle and the text "Hello" on "0", an unused layer "Unused", and an insert of the block "Door" (one line), and the table style Standard; with LckAtt the insert has the attribute W=900 on the locked layer "LCK".</summary>
+  Private Shared Function DwgFile(Name As String, Optional LckAtt As Boolean = False) As String
     Dim Fil As String = Path.Combine(WrkDir, Name & ".dwg")
     Using Db As New Database(True, True)
       Using Tr As Transaction = Db.TransactionManager.StartTransaction
@@ -38,6 +38,12 @@ Public Class DwgProcessTests
         Door.AppendEntity(Jamb) : Tr.AddNewlyCreatedDBObject(Jamb, True)
         Dim Ins As New BlockReference(New Point3d(20, 20, 0), DoorId)
         Ms.AppendEntity(Ins) : Tr.AddNewlyCreatedDBObject(Ins, True)
+        If LckAtt Then
+          Dim Lck As New LayerTableRecord With {.Name = "LCK", .IsLocked = True}
+          Lt.Add(Lck) : Tr.AddNewlyCreatedDBObject(Lck, True)
+          Dim Ar As New AttributeReference With {.Tag = "W", .TextString = "900", .Layer = "LCK"}
+          Ins.AttributeCollection.AppendAttribute(Ar) : Tr.AddNewlyCreatedDBObject(Ar, True)
+        End If
         Dim Nod As DBDictionary = Tr.GetObject(Db.NamedObjectsDictionaryId, OpenMode.ForWrite)
         Dim Tsd As New DBDictionary
         Nod.SetAt("ACAD_TABLESTYLE", Tsd) : Tr.AddNewlyCreatedDBObject(Tsd, True)
@@ -165,6 +171,7 @@ Public Class DwgProcessTests
     Dim Out As String = Drawing.Feed("", AddressOf DwgCmdUtils.BackupCur)
     Assert.Contains("DS> Backing up current drawing to [" & BakDir & "]", Out)
     Assert.Equal({"bak2.dwg"}, Directory.GetFiles(BakDir).Select(Function(f) Path.GetFileName(f)).ToArray)
+    Dim Unt As New Drawing
     Drawing.Feed("", AddressOf DwgCmdUtils.BackupAll)
     Assert.Equal({"bak1.dwg", "bak2.dwg"}, Directory.GetFiles(BakDir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
   End Sub
@@ -300,6 +307,13 @@ Public Class DwgProcessTests
     Finally
       Frm.Close()
     End Try
+    ' An attribute on a locked layer is read all the same.
+    Frm = RunProcess("Extract", {DwgFile("extract2", True)}, Sub(F) Ctl(F, "ExtAtt").Checked = True)
+    Try
+      Assert.Contains("900" & vbCrLf, CStr(Ctl(Frm, "ExtractResults").Text))
+    Finally
+      Frm.Close()
+    End Try
   End Sub
 
   ''' <summary>DwgRenSym: a layer is renamed; a rename to a name already taken is left alone.</summary>
@@ -310,6 +324,10 @@ Public Class DwgProcessTests
                                                           Ctl(F, "RenGrd").Rows.Add("Layer", "Used", "Walls")
                                                           Ctl(F, "RenGrd").Rows.Add("Layer", "Unused", "0")
                                                         End Sub)
+    Dim Rda As String = Path.Combine(WrkDir, "empty.rda")
+    File.WriteAllLines(Rda, {"0"})
+    Drawing.AnswerWindows(WrkDir, {Rda}, Sub() Handler(Frm, "RenLod_Click"))
+    Assert.Equal(0, Ctl(Frm, "RenGrd").RowCount)
     Frm.Close()
     Assert.Equal({"0", "Unused", "Walls"}, Layers(Fil).OrderBy(Function(n) n).ToArray)
   End Sub
@@ -359,6 +377,25 @@ Public Class DwgProcessTests
     Finally
       Frm.Close()
     End Try
+  End Sub
+
+  ''' <summary>DwgFndRep: a rule sets the objects that match its find rows (a find row with no property is left out) and no others.</summary>
+  <Fact>
+  Public Sub ReplaceSetsMatchingObjects()
+    Dim Fil As String = DwgFile("replace")
+    RunProcess("Replace", {Fil}, Sub(F)
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add("Layer", "=", "Used")
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add(Nothing, "=", "")
+                                   Ctl(F, "ReplaceRepGrd").Rows.Add("ColorIndex", "=", "1")
+                                   Handler(F, "ReplaceAdd_Click")
+                                 End Sub).Close()
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
+        Assert.Equal({1, 256}, Ms.Cast(Of ObjectId).Take(2).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity).ColorIndex).ToArray)
+      End Using
+    End Using
   End Sub
 
   ''' <summary>DwgSetVar: a drawing setting is set by name; a value that does not convert gives the message.</summary>
@@ -411,6 +448,11 @@ Public Class DwgProcessTests
                                                                                   Ctl(F, "LayerPrcGrd").Rows.Add("Used", "", "N", "Y", "", "1", "", "0.35", "", "N", "walls")
                                                                                   Ctl(F, "LayerPrcGrd").Rows.Add("Unused", "Used")
                                                                                 End Sub))
+    Dim Lpa As String = Path.Combine(WrkDir, "layer.lpa")
+    Ctl(Frm, "LayerPrcGrd").Rows.Add("", "", "Y")
+    Drawing.AnswerWindows(WrkDir, {Lpa}, Sub() Handler(Frm, "LayerFilSav_Click"))
+    Drawing.AnswerWindows(WrkDir, {Lpa}, Sub() Handler(Frm, "LayerFilLod_Click"))
+    Assert.Equal("Y", Ctl(Frm, "LayerPrcGrd")(2, 2).Value)
     Frm.Close()
     Assert.Contains("Layer Rename [Unused] to [Used] Failed", Out)
     Dim Lay As LayerTableRecord = LayerOf(Fil, "Used")
@@ -429,6 +471,14 @@ Public Class DwgProcessTests
       Dim Grd As Object = Ctl(Frm, "BlocksCntGrd")
       Assert.Equal("DOOR", Grd.Rows(0).Cells(0).Value)
       Assert.Equal(2, CInt(Grd.Rows(0).Cells(1).Value))
+    Finally
+      Frm.Close()
+    End Try
+    ' An insert whose attribute is on a locked layer is counted all the same.
+    Frm = RunProcess("Blocks", {DwgFile("blocks3", True)}, Sub(F)
+                                                          End Sub)
+    Try
+      Assert.Equal(1, CInt(Ctl(Frm, "BlocksCntGrd").Rows(0).Cells(1).Value))
     Finally
       Frm.Close()
     End Try

@@ -43,6 +43,15 @@ Public Class ImgTests
     Assert.Equal(New Scale3d(2, 2, 1), Red.ScaleFactors)
     Assert.Equal(255, CInt(Red.Color.Red))
     Assert.Equal(New Scale3d(1, 1, 1), Refs.Single(Function(r) r.Position = New Point3d(2, 0, 0)).ScaleFactors)
+    ' A fully transparent pixel (a new bitmap's) is left out, as a white one is.
+    Dim Fil As String = ImageFile("R"), Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), 2, 1)
+    Bmp.SetPixel(0, 0, System.Drawing.Color.Red) : Bmp.Save(Fil) : Bmp.Dispose()
+    Frm = Drawing.Dialog("ImgBindSng")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "OptMth").SelectedIndex = 0 : Drawing.Ctl(Frm, "ColTol").SelectedIndex = 0
+    Drawing.Run(Frm, "ViewLoad", Fil)
+    Assert.Contains("Block Complete: 1 Objects", Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty)))
+    Frm.Dispose()
   End Sub
 
   ''' <summary>A drawing (a line, a circle, a text) with an image of the file at each lower left corner given, 30 by 20 units.</summary>
@@ -167,7 +176,7 @@ Public Class ImgTests
     Assert.True(Gen.GetPoint3dAt(2).DistanceTo(New Point3d(10, 10, 0)) < 0.000001)
   End Sub
 
-  ''' <summary>ImgEraAre: the picture inside the selected outline turns white, saved to a new file of the definition.</summary>
+  ''' <summary>ImgEraAre: the picture inside the selected outline turns white, saved to a new file of the definition; a picture of a type it doesn't edit stays as it is.</summary>
   <Fact>
   Public Sub ClearAreasWhitensInsideOutline()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0))
@@ -176,6 +185,11 @@ Public Class ImgTests
     Assert.Contains("Only One Image", Out)
     Assert.Equal(-1, PixelOf(Img.Key, Img.Value(0), 0, 1))
     Assert.Equal(-65536, PixelOf(Img.Key, Img.Value(0), 1, 1))
+    Dim Jpg As String = ImageFile("RRB", "RRW") & ".jpeg" 'a type the editor doesn't take is left as it is
+    File.Move(Jpg.Remove(Jpg.Length - 5), Jpg)
+    Img = ImageDrawing(Jpg, New Point3d(0, 0, 0))
+    Drawing.Feed(Polygon(Img.Key, New Point2d(-1, -1), New Point2d(12, -1), New Point2d(12, 25)).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClearAreas)
+    Assert.Equal(-65536, PixelOf(Img.Key, Img.Value(0), 0, 1))
   End Sub
 
   ''' <summary>ImgOcrChr's outline option (its dialog needs WPF, which Mono lacks) saves the region as PrcOcr_Click does: the whole 100 x 80 picture, so the OCR's pixel boxes (here a red one at 60..70) stay where they are on the image.</summary>
@@ -334,7 +348,7 @@ Public Class ImgTests
     Assert.Contains("Selected Image Copied to Clipboard", Drawing.Feed(Img.Value(0).Handle.ToString & vbLf, AddressOf ImgCmdUtils.ClipCopy))
   End Sub
 
-  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units), a JPEG that gives none at 96 dpi; with no scale given, at its own size (3 / 96).</summary>
+  ''' <summary>ImgAttFil: the folder chosen lists its pictures; the one chosen is placed at the point, scale and angle given, sized by its resolution (3 pixels at 96 dpi, scale 96: 3 units), a JPEG that gives none at 96 dpi; with no scale given, at its own size (3 / 96 inches, in millimetres in a millimetre drawing).</summary>
   <Fact>
   Public Sub AttachPlacesPicture()
     Dim Dwg As New Drawing
@@ -364,6 +378,8 @@ Public Class ImgTests
     Assert.Equal(2, ModelEntities(Of RasterImage)(Dwg).Count)
     Attach("pic.png", "")
     Assert.Equal(3 / 96, ModelEntities(Of RasterImage)(Dwg).Last.Width, 6)
+    Dwg.Doc.Database.Insunits = UnitsValue.Millimeters : Attach("pic.png", "")
+    Assert.Equal(3 / 96 * 25.4, ModelEntities(Of RasterImage)(Dwg).Last.Width, 6)
   End Sub
 
   ''' <summary>ImgSplMul: the picture is cut into row and column tiles saved beside it.</summary>
@@ -389,11 +405,13 @@ Public Class ImgTests
     Tiles.ForEach(AddressOf File.Delete)
   End Sub
 
-  ''' <summary>ImgJoiMul: the grid's pictures are joined into one, each row as tall and each column as wide as its largest picture.</summary>
+  ''' <summary>ImgJoiMul: the grid's pictures are joined into one, each row as tall and each column as wide as its largest picture; with none, nothing is made.</summary>
   <Fact>
   Public Sub JoinComposesGrid()
     Dim Dwg As New Drawing
     Dim Frm As Object = Drawing.Dialog("ImgJoin")
+    Drawing.Run(Frm, "ResGen_Click", Nothing, EventArgs.Empty) 'no picture yet: nothing is made
+    Assert.Null(Drawing.Ctl(Frm, "TmpBmp"))
     Drawing.Run(Frm, "ColAdd_Click", Nothing, EventArgs.Empty)
     Drawing.Run(Frm, "RowAdd_Click", Nothing, EventArgs.Empty)
     Dim Grd As Object = Drawing.Ctl(Frm, "PrcGrd")
@@ -432,6 +450,16 @@ Public Class ImgTests
     Drawing.Feed("", Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Assert.NotEqual(Old, File.ReadAllBytes(Fil))
+    ' A listed file that is no picture stops the run with the cursor put back.
+    File.WriteAllText(Fil, "no picture")
+    Frm = Drawing.Dialog("ImgProcessor")
+    Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
+    Drawing.Ctl(Frm, "PrcLst").Items.Add(Fil)
+    Drawing.Ctl(Frm, "ColInv").Checked = True
+    Assert.ThrowsAny(Of Exception)(Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
+    Assert.Equal(System.Windows.Forms.Cursors.Default, Frm.Cursor)
+    Frm.Dispose()
+    File.Delete(Fil)
   End Sub
 
   ''' <summary>ImgLnkBro: the palette lists the drawing's image files, found or missing; a missing one is relinked to another file.</summary>
@@ -476,10 +504,18 @@ Public Class ImgTests
     End Using
   End Sub
 
-  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images are replaced by references scaled to their size.</summary>
+  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images, in any block, are replaced by references scaled and turned to their size and angle.</summary>
   <Fact>
   Public Sub BindMultipleReplacesImagesByBlocks()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
+    Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction 'the second turned a quarter clockwise; a third in a block
+      Dim Snd As RasterImage = Tr.GetObject(Img.Value(1), OpenMode.ForWrite)
+      Snd.Rotation = 3 * Math.PI / 2
+      Dim Nst As New BlockTableRecord With {.Name = "Nest"}
+      CType(Tr.GetObject(Img.Key.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Nst) : Tr.AddNewlyCreatedDBObject(Nst, True)
+      SupExtBlockRec.AddImage(Nst, Tr.GetObject(Snd.ImageDefId, OpenMode.ForRead), Point3d.Origin, 30, 20)
+      Tr.Commit()
+    End Using
     Dim Frm As Object = Drawing.Dialog("ImgBindMul")
     Frm.CreateControl()
     Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
@@ -491,8 +527,10 @@ Public Class ImgTests
     Dim Refs As List(Of BlockReference) = ModelEntities(Of BlockReference)(Img.Key)
     Assert.Equal(2, Refs.Count)
     Near(New Point3d(100, 0, 0), Refs.Single(Function(r) r.Position.X > 50).Position)
+    Assert.Equal(3 * Math.PI / 2, Refs.Single(Function(r) r.Position.X > 50).Rotation, 6)
     Assert.Equal(10.0, Refs(0).ScaleFactors.X, 6)
     Assert.Equal(2, BlockRefs(Img.Key, Refs(0).Name).Count)
+    Assert.Single(BlockRefs(Img.Key, "Nest"))
   End Sub
 
   ''' <summary>

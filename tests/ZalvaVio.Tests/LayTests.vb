@@ -205,6 +205,12 @@ Public Class LayTests
       Assert.Contains("Walls", Htm)
       Assert.Contains("Layer Report", Htm)
       SetFld(Frm, "IsInit", False)
+      ' With the Name field off, no row writes a name cell.
+      Dim NamFld As DataGridViewRow = Ctl(Of DataGridView)(Frm, "FldGrd").Rows.Cast(Of DataGridViewRow).Single(Function(R) CStr(R.Cells(0).Value) = "Name:")
+      NamFld.Cells(1).Value = False
+      Assert.Throws(Of TargetInvocationException)(Sub() Fire(Frm, "TooBar_Event"))
+      Assert.DoesNotContain("Walls", File.ReadAllText(TmpHtm))
+      NamFld.Cells(1).Value = True
       Ctl(Of ToolStripButton)(Frm, "IncVis").Checked = True
       Assert.Throws(Of TargetInvocationException)(Sub() Fire(Frm, "TooBar_Event"))
       Assert.DoesNotContain("Walls", File.ReadAllText(TmpHtm))
@@ -214,7 +220,7 @@ Public Class LayTests
   <Fact>
   Public Sub XrfExtMul_CopiesCheckedXrefLayersToModelAndDetaches()
     Dim Dwg As New LayDrawing
-    Dim XrfId As ObjectId
+    Dim XrfId, PlnId As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Dim Lt As LayerTable = Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite)
       Lt.Add(New LayerTableRecord With {.Name = "base|Walls"})
@@ -224,10 +230,14 @@ Public Class LayTests
       XrfId = Bt.Add(Xrf)
       Xrf.AppendEntity(New Line(Teigha.Geometry.Point3d.Origin, New Teigha.Geometry.Point3d(5, 5, 0)) With {.Layer = "base|Walls"})
       Xrf.AppendEntity(New Circle(Teigha.Geometry.Point3d.Origin, Teigha.Geometry.Vector3d.ZAxis, 1) With {.Layer = "base|Doors"})
+      Dim Blk As New BlockTableRecord With {.Name = "DOOR"}
+      PlnId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New BlockReference(Teigha.Geometry.Point3d.Origin, Bt.Add(Blk)))
       Tr.Commit()
     End Using
     Using Frm As New XrefExtract
       Fire(Frm, "MainForm_Load")
+      ' A plain block's reference picked as an xref is passed over.
+      Drawing.Feed(PlnId.Handle.ToString & vbLf, Sub() Fire(Frm, "XrfSel_Click"))
       Dim LayLst As CheckedListBox = Ctl(Of CheckedListBox)(Frm, "LayLst")
       LayLst.SetItemChecked(LayLst.Items.IndexOf("base|Doors"), False)
       Ctl(Of CheckBox)(Frm, "DetXrf").Checked = True
@@ -548,10 +558,12 @@ Public Class LayTests
       End Using
       Db.SaveAs(XrfFil, DwgVersion.Current)
       Db.SaveAs(TgtFil, DwgVersion.Current)
+      Db.SaveAs(Path.Combine(Dir, "part.dwg"), DwgVersion.Current)
     End Using
     Using Frm As New XrefAttach
       Ctl(Of DataGridView)(Frm, "PrcGrd").Rows.Add("sheet.dwg", Dir)
       Ctl(Of DataGridView)(Frm, "AttGrd").Rows.Add("site", "Attach", "Model,Sheet9", "XREF", "1,2,0", "1,1,1", "0", "Absolute", XrfFil)
+      Ctl(Of DataGridView)(Frm, "AttGrd").Rows.Add("part", "Insert", "Sheet9", "0", "0,0,0", "1,1,1", "0", "Relative", Path.Combine(Dir, "part.dwg"))
       Assert.Contains("Layout [Sheet9] not found in [sheet]", Drawing.Feed("", Sub() Fire(Frm, "Accept_Click")))
     End Using
     Using Db As New Database(False, True)
@@ -561,6 +573,7 @@ Public Class LayTests
         Dim Xrf As BlockTableRecord = Tr.GetObject(Bt("site"), OpenMode.ForRead)
         Assert.True(Xrf.IsFromExternalReference)
         Assert.Single(Xrf.Cast(Of ObjectId))
+        Assert.True(Bt.Has("part"))
         Dim Ms As BlockTableRecord = Tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Db), OpenMode.ForRead)
         Dim Ref As BlockReference = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).Single
         Assert.Equal(New Teigha.Geometry.Point3d(1, 2, 0), Ref.Position)
@@ -597,6 +610,10 @@ Public Class LayTests
     Assert.Equal(XrefStatus.Resolved, Status())
     Using Frm As New XrefManager
       Fire(Frm, "MainForm_Load")
+      ' The drawing's node holds only its xref; a click on it, the drawing never saved, shows no file date.
+      Dim DwgNod As TreeNode = Ctl(Of TreeView)(Frm, "XrfTre").Nodes.Find(Dwg.Doc.Database.FingerprintGuid, True).Single
+      Assert.Equal({"site"}, DwgNod.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+      Frm.GetType.GetMethod("XrfTre_NodeMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {Frm, New TreeNodeMouseClickEventArgs(DwgNod, MouseButtons.Left, 1, 0, 0)})
       Dim Tick As Action = Sub()
                              Dim Tre As TreeView = Ctl(Of TreeView)(Frm, "XrfTre")
                              Tre.Nodes.Find(Dwg.Doc.Database.FingerprintGuid & "|site", True).Single.Checked = True
@@ -645,6 +662,11 @@ Public Class LayTests
       Grd.ClearSelection()
       Grd.Rows(RowIdx).Selected = True
       Fire(Frm, "CreSel_Click")
+      ' On a read-only library (no new-row line) the group filter reaches the last row too.
+      Grd.AllowUserToAddRows = False
+      Grd.Rows.Add("Wall", True, False, False, "1", "Continuous", "0.25", "0", True, "", "H")
+      Frm.GetType.GetMethod("UpdateGrid", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {"G"})
+      Assert.Equal({True, False}, Grd.Rows.Cast(Of DataGridViewRow).Select(Function(R) R.Visible))
     End Using
     Dim Roof As LayerTableRecord = Dwg.Layer("Roof")
     Assert.True(Roof.IsLocked)
