@@ -393,6 +393,8 @@ Public Class PdfTests
     Dim Spc As PdfReader.PdfProcSpecs = Specs() : Spc.ImgCon = True
     Drawing.Feed("", Sub() Objs = PdfReader.ReadFile(PdfFil, 1, Spc))
     Assert.Equal(2, Objs.OfType(Of GenTypeDef.DsImageX).Count)
+    ' Its files go again, so that the image dialogs of the other tests list no more pictures than before.
+    For Each Fil As String In Directory.GetFiles(WrkDir, "apart*") : File.Delete(Fil) : Next
   End Sub
 
   ''' <summary>
