@@ -17,16 +17,7 @@ Public Class DisFltPickList
     Dim LspAct As Boolean = False
     Dim FilAct As Boolean
 
-    Private Sub AddDocEvents()
-
-        AddHandler Application.DocumentManager.MdiActiveDocument.CommandEnded, AddressOf AppCommandEnded
-        AddHandler Application.DocumentManager.MdiActiveDocument.LispWillStart, AddressOf LspStarted
-        AddHandler Application.DocumentManager.MdiActiveDocument.LispCancelled, AddressOf LspEnded
-        AddHandler Application.DocumentManager.MdiActiveDocument.LispEnded, AddressOf LspEnded
-
-    End Sub
-
-    Private Sub HookDoc(ByVal Doc As Document)
+    Private Sub AddDocEvents(ByVal Doc As Document)
 
         AddHandler Doc.CommandEnded, AddressOf AppCommandEnded
         AddHandler Doc.LispWillStart, AddressOf LspStarted
@@ -131,7 +122,7 @@ Public Class DisFltPickList
 
         ListFill()
         ' Hooks command and LISP events on the newly created document.
-        HookDoc(e.Document)
+        AddDocEvents(e.Document)
 
     End Sub
 
@@ -174,7 +165,7 @@ Public Class DisFltPickList
         AddHandler Application.SystemVariableChanged, AddressOf SysVarChanged
 
         For Each Doc As Document In Application.DocumentManager
-            HookDoc(Doc)
+            AddDocEvents(Doc)
         Next
 
         ' These texts must match the Case labels in ListFill and LstBox_SelectedIndexChanged

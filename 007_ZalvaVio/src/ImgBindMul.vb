@@ -78,10 +78,7 @@ Public Class ImgBindMul
                         End If
                     Next
                     EchoString(ActEdt, "DS> Processing [" & bName & "] ...", False)
-                    Dim Bmp As Bitmap
-                    Using SrcBmp As New Bitmap(IsSelIFile)
-                        Bmp = New Bitmap(SrcBmp)
-                    End Using
+                    Dim Bmp As Bitmap = DotNetSupp.GenImage.LoadByStream(IsSelIFile)
                     ' Pixel (ix, iy) is drawn at (ix, -iy), so the picture spans y from 0 down to
                     ' -Height. Putting the base point at (0, -Height) makes it the lower-left
                     ' corner, where the raster image is inserted. For a 100x50 image the content

@@ -297,11 +297,7 @@ Public Class ImgBindSng
         End If
         ' FileShare.ReadWrite lets a file that another program holds open still be read.
         Try
-            Using werr As New FileStream(FilNam, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                Using srcImg As Image = Image.FromStream(werr)
-                    WrkBmp = New Bitmap(srcImg)
-                End Using
-            End Using
+            WrkBmp = GenImage.LoadByStream(FilNam)
         Catch
             Me.Cursor = Cursors.Default
             Throw
