@@ -45,6 +45,7 @@ Public Class ImgEditorObj
                     ' picture.
                     Case "O" : _PenCol = SupGenEntity.TrueColor(CurObj) : If _PenCol.R = 255 AndAlso _PenCol.G = 255 AndAlso _PenCol.B = 255 Then _PenCol = Color.Black
                 End Select
+                If _GraPen IsNot Nothing Then _GraPen.Dispose()
                 _GraPen = New Drawing.Pen(_PenCol, _PenWid)
 
                 Select Case CurObj.GetType.Name
@@ -187,6 +188,7 @@ Public Class ImgEditorObj
                         _GraSys.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                         _GraSys.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
                         _GraSys.DrawImage(InsBmp, TgtRect, SrcRect, GraphicsUnit.Pixel)
+                        InsBmp.Dispose()
                     End If
                 End Using
 
@@ -235,7 +237,7 @@ Public Class ImgEditorObj
                         ElseIf TxtSty.Font.Bold And TxtSty.Font.Italic Then
                             DrwFSt = FontStyle.Bold Or FontStyle.Italic
                         End If
-                        Dim DrwFnt As Font = New Font(FamNam, DrwHgt, DrwFSt)
+                        Using DrwFnt As Font = New Font(FamNam, DrwHgt, DrwFSt, GraphicsUnit.Pixel), TxtBsh As New SolidBrush(_PenCol)
                         ' The anchor is moved a fixed 7 pixels up and left at any scale.
                         DrwPnt = New Point(DrwPnt.X - 7, DrwPnt.Y - 7)
                         Dim TxtAzm As Double = SupExtMath.Azimuth(TxtPnts.Item(1), TxtPnts.Item(2))
@@ -246,12 +248,13 @@ Public Class ImgEditorObj
                             Dim ObjRot As Double = TxtAzm + 270
                             _GraSys.TranslateTransform(DrwPnt.X.ToSingle, DrwPnt.Y.ToSingle)
                             _GraSys.RotateTransform(ObjRot.ToSingle)
-                            _GraSys.DrawString(CurTxt.TextString, DrwFnt, New SolidBrush(_PenCol), 0.0F, 0.0F)
+                            _GraSys.DrawString(CurTxt.TextString, DrwFnt, TxtBsh, 0.0F, 0.0F)
                             ' Reset so later objects are not drawn rotated.
                             _GraSys.ResetTransform()
                         Else
-                            _GraSys.DrawString(CurTxt.TextString, DrwFnt, New SolidBrush(_PenCol), DrwPnt)
+                            _GraSys.DrawString(CurTxt.TextString, DrwFnt, TxtBsh, DrwPnt)
                         End If
+                        End Using
                     End Using
                 End Using
         End Select
@@ -263,7 +266,9 @@ Public Class ImgEditorObj
                 _GraSys.DrawLine(_GraPen, DrwVecs.Item(CntrPrt + 0), DrwVecs.Item(CntrPrt + 1))
             Next
         ElseIf SolCrns.Count > 0 Then
-            _GraSys.FillPolygon(New SolidBrush(_PenCol), SolCrns.ToArray)
+            Using SolBsh As New SolidBrush(_PenCol)
+                _GraSys.FillPolygon(SolBsh, SolCrns.ToArray)
+            End Using
         End If
 
 
@@ -316,6 +321,7 @@ Public Class ImgEditorObj
 
 
             _GraSys.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+            _PenCol = Color.Black
             _GraPen = New Pen(_PenCol, _PenWid)
             ImgBmp.Dispose()
             ' Pixels per drawing unit, from the image's pixel size over its placed size.
