@@ -5,4 +5,12 @@ Public Partial Class ColumnWidthDialog
     ''' </summary>
     Public WithEvents AcceptButton As System.Windows.Forms.Button
     Public WithEvents CancelButton As System.Windows.Forms.Button
+
+    ''' <summary>
+    ''' Passes the buttons held in the fields above to the form's own properties.
+    ''' </summary>
+    Private Sub ApplyDialogButtons(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Me.AcceptButton IsNot Nothing Then MyBase.AcceptButton = Me.AcceptButton
+        If Me.CancelButton IsNot Nothing Then MyBase.CancelButton = Me.CancelButton
+    End Sub
 End Class
