@@ -76,7 +76,7 @@ Module SolCmdUtils
             Next
             ' Erasing happens inside the same transaction as the new faces, so an exception before
             ' Commit discards both.
-            If IsDel Then SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, SelIds)
+            If IsDel Then SupExtDatabase.ObjectErase(SupExtDatabase.ActDbs, Solids)
             Trans.Commit()
         End Using
     End Sub
@@ -102,6 +102,7 @@ Module SolCmdUtils
         SupGenRegistry.RegPutValue("ZalvaVio", lRegKey, "PriOpt", ShapeRes.StringResult)
         Using Trans As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
             For Each ObjId As ObjectId In SelSet.Value.GetObjectIds
+                DBColl.Clear()
                 Dim Pline As Curve = ObjId.GetObject(OpenMode.ForRead)
                 ' For a polyline, parameter 0 is the first vertex and parameter 1 is the second.
                 ' The profile therefore sits perpendicular to the first segment at the start of
@@ -143,13 +144,16 @@ Module SolCmdUtils
                         SupGenRegistry.RegPutValue("ZalvaVio", lRegKey, "EllWid", EllWid.Value)
                         SupGenRegistry.RegPutValue("ZalvaVio", lRegKey, "EllHgt", EllHgt.Value)
                         SupGenRegistry.RegPutValue("ZalvaVio", lRegKey, "EllRot", EllRot.Value)
-                        Dim MajAxis As Vector3d = New Vector3d(EllWid.Value, EllHgt.Value, 0.0)
-                        Dim Ratio As Double = EllWid.Value / EllHgt.Value
-                        Dim Ellips As Ellipse = New Ellipse(Point3d.Origin, SPnt.GetVectorTo(EPnt), MajAxis, Ratio, 0, 2 * PI)
+                        Dim EllNrm As Vector3d = SPnt.GetVectorTo(EPnt).GetNormal()
+                        Dim WidDir As Vector3d = EllNrm.GetPerpendicularVector().GetNormal()
+                        Dim HgtDir As Vector3d = EllNrm.CrossProduct(WidDir).GetNormal()
+                        Dim MajAxis As Vector3d = If(EllWid.Value >= EllHgt.Value, WidDir.MultiplyBy(EllWid.Value * 0.5), HgtDir.MultiplyBy(EllHgt.Value * 0.5))
+                        Dim Ratio As Double = Min(EllWid.Value, EllHgt.Value) / Max(EllWid.Value, EllHgt.Value)
+                        Dim Ellips As Ellipse = New Ellipse(SPnt, EllNrm, MajAxis, Ratio, 0, 2 * PI)
                         If Not EllRot.Value.Equals(0.0) Then
                             ' The angle is entered in degrees and turns the profile about its own
-                            ' normal through the origin.
-                            Ellips.TransformBy(Matrix3d.Rotation(SupGenDouble.ToRadians(EllRot.Value), Ellips.Normal, Point3d.Origin))
+                            ' normal through its centre.
+                            Ellips.TransformBy(Matrix3d.Rotation(SupGenDouble.ToRadians(EllRot.Value), Ellips.Normal, Ellips.Center))
                         End If
                         DBColl.Add(Ellips)
                     Case "Polygon"
@@ -174,7 +178,7 @@ Module SolCmdUtils
                         ' This is the angular step between vertices in degrees; six sides give 60.
                         Dim Angle As Double = 360 / PriSids.Value
                         Dim PriPln As Polyline = New Polyline(PriSids.Value)
-                        For Angl As Double = 0 To 360 Step Angle
+                        For Angl As Double = 0 To 360 - Angle / 2 Step Angle
                             ' Vertices lie on a circle whose diameter is the entered value, so 1.0
                             ' puts them 0.5 from the origin.
                             Dim PriPnt As Point3d = SupGenPoint3d.PointPolar(Point3d.Origin, Angl, PriDias.Value * 0.5)
@@ -206,10 +210,10 @@ Module SolCmdUtils
                         SupGenRegistry.RegPutValue("ZalvaVio", lRegKey, "RecHgt", RecHgt.Value)
                         SupGenRegistry.RegPutValue("ZalvaVio", lRegKey, "RecRot", RotAng.Value)
                         Dim PriPln As Polyline = New Polyline(4)
-                        PriPln.AddVertexAt(0, New Point2d(-RecWid.Value, -RecHgt.Value), 0.0, 0.0, 0.0)
-                        PriPln.AddVertexAt(1, New Point2d(-RecWid.Value, +RecHgt.Value), 0.0, 0.0, 0.0)
-                        PriPln.AddVertexAt(2, New Point2d(+RecWid.Value, +RecHgt.Value), 0.0, 0.0, 0.0)
-                        PriPln.AddVertexAt(3, New Point2d(+RecWid.Value, -RecHgt.Value), 0.0, 0.0, 0.0)
+                        PriPln.AddVertexAt(0, New Point2d(-RecWid.Value * 0.5, -RecHgt.Value * 0.5), 0.0, 0.0, 0.0)
+                        PriPln.AddVertexAt(1, New Point2d(-RecWid.Value * 0.5, +RecHgt.Value * 0.5), 0.0, 0.0, 0.0)
+                        PriPln.AddVertexAt(2, New Point2d(+RecWid.Value * 0.5, +RecHgt.Value * 0.5), 0.0, 0.0, 0.0)
+                        PriPln.AddVertexAt(3, New Point2d(+RecWid.Value * 0.5, -RecHgt.Value * 0.5), 0.0, 0.0, 0.0)
                         PriPln.Closed = True
                         PriPln.Normal = SPnt.GetVectorTo(EPnt)
                         If Not RotAng.Value.Equals(0.0) Then
