@@ -60,10 +60,10 @@ Public Class TblSubSelection
 														ColWid = Math.Max(ColWid, TxtNew.ActualWidth)
 													End Using
 												Next
-												' FitMax is applied with Math.Max, so it is a floor.
-												' A column whose widest text measures 0.8 with
+												' FitMax is applied with Math.Min, so it is a cap.
+												' A column whose widest text measures 1.2 with
 												' FitMax at 1.0 gets width 1.0.
-												ColWid = Math.Max(ColWid, CDbl(FitMax.Value))
+												ColWid = Math.Min(ColWid, CDbl(FitMax.Value))
 												.Columns.Item(ObjRng.LeftColumn + ColIdx).Width = ColWid
 											Next
 										End If
@@ -178,6 +178,7 @@ Public Class TblSubSelection
 												' multiplying by 12 before formatting and dividing
 												' by 12 after. For example, 2.5 feet becomes 30
 												' inches, and 30 inches becomes 2.5 feet.
+												Try
 												If Uni001.Checked Then
 													'decimal to fractional
 													UniTxt = IntelliCAD.Runtime.Converter.DistanceToString(
@@ -209,6 +210,9 @@ Public Class TblSubSelection
 													   IntelliCAD.Runtime.Converter.StringToDistance(CelTxt, IntelliCAD.Runtime.DistanceUnitFormat.Architectural) / 12,
 													   IntelliCAD.Runtime.DistanceUnitFormat.Decimal, UniPlc)
 												End If
+												Catch ex As System.Exception
+													UniTxt = CelTxt
+												End Try
 												.Cells(RowIdx, ColIdx).TextString = UniTxt
 											Next
 										Next
