@@ -877,6 +877,7 @@ Partial Public Module ImgCmdUtils
           'Remove any references not used
           For Each RstRef As RasterImage In RasImg
             Dim CurRdf As RasterImageDef = RstRef.ImageDefId.GetObject(OpenMode.ForWrite)
+            RstRef.UpgradeOpen()
 
             'No update necessary
             If Not BakLst.Contains(RstRef.ObjectId) Then
@@ -904,10 +905,17 @@ Partial Public Module ImgCmdUtils
               End If
             End If
           Next
+        Else
+          For Each RstRef As RasterImage In RasImg
+            Call CType(RstRef.ImageDefId.GetObject(OpenMode.ForWrite), RasterImageDef).Load()
+          Next
         End If
 
         'Identify error
       Else
+        For Each RstRef As RasterImage In RasImg
+          Call CType(RstRef.ImageDefId.GetObject(OpenMode.ForWrite), RasterImageDef).Load()
+        Next
         EchoString(ActEdt, "DS> Rotation or File Type Error Occurred !!!", True)
       End If
 
@@ -1504,7 +1512,7 @@ Partial Public Module ImgCmdUtils
         Dim ModBlk As ObjectId = ActDbs.BlockTableId
         Dim ModTbl As BlockTable = ModBlk.GetObject(OpenMode.ForWrite)
         For Each RecOid As ObjectId In ModTbl
-          Dim BtrRec As BlockTableRecord = CurTrn.GetObject(RecOid, OpenMode.ForWrite)
+          Dim BtrRec As BlockTableRecord = CurTrn.GetObject(RecOid, OpenMode.ForRead)
           For Each BtrOid As ObjectId In BtrRec
             Dim CurEnt As Entity = CurTrn.GetObject(BtrOid, OpenMode.ForRead)
 
@@ -1821,8 +1829,8 @@ Partial Public Module ImgCmdUtils
             Else
               ModRdf = New RasterImageDef
               ModRdf.SourceFileName = ImgFil
+              ModRdf.Load()
               ModKey = InpDic.SetAt(ImgNam, ModRdf)
-              If ImgOpt = "Yes" Then ModRdf.Load()
               CurTrn.AddNewlyCreatedDBObject(ModRdf, True)
             End If
 
@@ -1918,7 +1926,7 @@ Partial Public Module ImgCmdUtils
       rkApp1.Close()
 
       'Clean the path information and return
-      FullPath = FullPath.Replace(Chr(34) & " " & Chr(34), Chr(34) & "|" & Chr(34))
+      FullPath = FullPath.Replace(Chr(34) & " ", Chr(34) & "|")
       FullPath = FullPath.Replace(Chr(34), Nothing)
       FullPath = FullPath.Substring(0, FullPath.IndexOf("|"))
       AppPth = FullPath.Trim
