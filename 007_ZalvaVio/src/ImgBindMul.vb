@@ -161,7 +161,7 @@ Public Class ImgBindMul
                         Dim btr As BlockTableRecord = AcTrans.GetObject(btrid, OpenMode.ForWrite)
                         If btr.ObjectId <> ToBP.ObjectId Then
                             For Each BtRctEnt As ObjectId In btr
-                                Dim ent As Entity = AcTrans.GetObject(BtRctEnt, OpenMode.ForWrite)
+                                Dim ent As Entity = AcTrans.GetObject(BtRctEnt, OpenMode.ForRead)
                                 If ent.GetType.Name = "RasterImage" Then
                                     Dim RstIEnt As RasterImage = ent
                                     If IsSelIId = RstIEnt.ImageDefId Then
@@ -182,6 +182,7 @@ Public Class ImgBindMul
                                             btr.AppendEntity(bref)
                                             AcTrans.AddNewlyCreatedDBObject(bref, True)
                                         End Using
+                                        RstIEnt.UpgradeOpen()
                                         RstIEnt.Erase()
                                     End If
                                 End If
