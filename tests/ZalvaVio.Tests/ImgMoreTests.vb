@@ -33,7 +33,7 @@ Public Class ImgMoreTests
     Return Fil
   End Function
 
-  ''' <summary>ImgWldIns: the chosen picture is placed where its world file says; a picture without one is named.</summary>
+  ''' <summary>ImgWldIns: the chosen picture is placed where its world file says, answering No too (its definition left unloaded); a picture without one is named.</summary>
   <Fact>
   Public Sub WorldInsertPlacesPictureByWorldFile()
     Dim Dwg As New Drawing
@@ -44,6 +44,14 @@ Public Class ImgMoreTests
     Dim Img As RasterImage = ModelEntities(Of RasterImage)(Dwg.Doc.Database).Single
     Assert.True(Img.Orientation.Origin.DistanceTo(New Point3d(0, 12, 0)) < 0.000001, Img.Orientation.Origin.ToString)
     Assert.Equal(New Vector3d(30, 0, 0), Img.Orientation.Xaxis)
+    Dim Nod As New Drawing
+    Drawing.AnswerWindows(WrkDir, {Fil}, Sub() Out = Drawing.Feed("No" & vbLf, AddressOf ImgCmdUtils.WorldInsert))
+    Assert.Contains("Total of (1) images inserted", Out)
+    Img = ModelEntities(Of RasterImage)(Nod.Doc.Database).Single
+    Assert.Equal(New Vector3d(30, 0, 0), Img.Orientation.Xaxis)
+    Using Tr As Transaction = Nod.Doc.Database.TransactionManager.StartTransaction
+      Assert.False(CType(Tr.GetObject(Img.ImageDefId, OpenMode.ForRead), RasterImageDef).IsLoaded)
+    End Using
     Dim Bare As String = Drawing.PngFile(Path.Combine(Path.GetDirectoryName(Fil), "bare.png"), "R")
     Drawing.AnswerWindows(WrkDir, {Bare}, Sub() Out = Drawing.Feed("Yes" & vbLf, AddressOf ImgCmdUtils.WorldInsert))
     Assert.Contains("DS> [bare] World File Not Found !!!", Out)
