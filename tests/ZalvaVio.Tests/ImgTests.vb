@@ -303,7 +303,7 @@ Public Class ImgTests
     Assert.Equal({10.0, 0.0, 0.0, -10.0, 5.0, 27.0}, Lines)
   End Sub
 
-  ''' <summary>ImgConMul: two tiles side by side become one image of both pictures; the absorbed tile is erased.</summary>
+  ''' <summary>ImgConMul: two tiles side by side become one image of both pictures; the absorbed tile is erased; a lone tile is left with its definition loaded.</summary>
   <Fact>
   Public Sub ConsolidateJoinsTiles()
     Dim Img = ImageDrawing(ImageFile("RRR", "RRR"), New Point3d(0, 0, 0))
@@ -313,6 +313,10 @@ Public Class ImgTests
     Assert.Equal(6, Left.ImageWidth)
     Assert.Equal(60.0, Left.Width, 6)
     Assert.Equal(-16776961, PixelOf(Img.Key, Left.ObjectId, 4, 1))
+    Drawing.Feed(Left.Handle.ToString & vbLf & "0.001" & vbLf, AddressOf ImgCmdUtils.Consolidate)
+    Using Tr As Transaction = Img.Key.Doc.Database.TransactionManager.StartTransaction
+      Assert.True(CType(Tr.GetObject(Left.ImageDefId, OpenMode.ForRead), RasterImageDef).IsLoaded)
+    End Using
   End Sub
 
   ''' <summary>ImgMulPrc: the chosen filter runs over each selected image's picture, saved to a new file of its definition; Esc at the second option leaves the files as they are.</summary>
@@ -504,7 +508,7 @@ Public Class ImgTests
     End Using
   End Sub
 
-  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images, in any block, are replaced by references scaled and turned to their size and angle.</summary>
+  ''' <summary>ImgBndMul: each chosen definition becomes a block of pixel squares; its images, in any block, are replaced by references scaled and turned to their size and angle; an object on a locked layer does not stop it.</summary>
   <Fact>
   Public Sub BindMultipleReplacesImagesByBlocks()
     Dim Img = ImageDrawing(ImageFile("RRB", "RRW"), New Point3d(0, 0, 0), New Point3d(100, 0, 0))
@@ -514,6 +518,9 @@ Public Class ImgTests
       Dim Nst As New BlockTableRecord With {.Name = "Nest"}
       CType(Tr.GetObject(Img.Key.Doc.Database.BlockTableId, OpenMode.ForWrite), BlockTable).Add(Nst) : Tr.AddNewlyCreatedDBObject(Nst, True)
       SupExtBlockRec.AddImage(Nst, Tr.GetObject(Snd.ImageDefId, OpenMode.ForRead), Point3d.Origin, 30, 20)
+      Dim Lr As New LayerTableRecord With {.Name = "Locked"}
+      CType(Tr.GetObject(Img.Key.Doc.Database.LayerTableId, OpenMode.ForWrite), LayerTable).Add(Lr) : Tr.AddNewlyCreatedDBObject(Lr, True)
+      CType(Tr.GetObject(Img.Key.LineId, OpenMode.ForWrite), Entity).Layer = "Locked" : Lr.IsLocked = True
       Tr.Commit()
     End Using
     Dim Frm As Object = Drawing.Dialog("ImgBindMul")
