@@ -412,9 +412,8 @@ Public Class ImgEditorObj
 
                         End If
 
-                        ' This Font constructor takes the size in points, so the drawn pixel
-                        ' height depends on the bitmap's resolution.
-                        Dim drwFont As New Font(sName, FntHgt, sStyle)
+                        ' The size is given in pixels, whatever the bitmap's resolution.
+                        Dim drwFont As New Font(sName, FntHgt, sStyle, GraphicsUnit.Pixel)
                         Dim drwBrush As New SolidBrush(Me._PenCol)
                         ' This fixed 7 pixel shift up and left ignores text size and rotation.
                         PxlOrg = New Point(PxlOrg.X - 7, PxlOrg.Y - 7)
@@ -566,7 +565,7 @@ Public Class ImgEditorObj
             Me._GraSys = Graphics.FromImage(Me._WrkBmp)
             Me._GraSys.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
             Me._GraSys.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-            Me._GraPen = New Pen(Me._PenCol, Me._PenWid)
+            Me._GraPen = New Pen(Color.Black, Me._PenWid)
             ' Working on a copy lets the source file be released here. The copy is 32-bit ARGB, so
             ' Graphics.FromImage works even for indexed GIF or BMP sources.
             FilImg.Dispose()
