@@ -204,10 +204,10 @@ Module SolCmdUtils
                         Dim eldMjr As Vector3d = If(douWid.Value >= douHgt.Value, eldWid * (douWid.Value * 0.5), eldNrm.CrossProduct(eldWid) * (douHgt.Value * 0.5))
                         ' Width 2 and height 4 give a ratio of 0.5.
                         Dim eldRat As Double = Math.Min(douWid.Value, douHgt.Value) / Math.Max(douWid.Value, douHgt.Value)
-                        Dim dbEll As Teigha.DatabaseServices.Ellipse = New Teigha.DatabaseServices.Ellipse(Point3d.Origin, eldNrm, eldMjr, eldRat, 0, 2 * Math.PI)
+                        Dim dbEll As Teigha.DatabaseServices.Ellipse = New Teigha.DatabaseServices.Ellipse(crvSpt, eldNrm, eldMjr, eldRat, 0, 2 * Math.PI)
                         ' The angle is entered in degrees and turns the profile about its own
-                        ' normal through the origin. It is skipped when zero.
-                        If Not douRot.Value.Equals(0) Then dbEll.TransformBy(Matrix3d.Rotation(GenDouble.ToRadians(douRot.Value), dbEll.Normal, Point3d.Origin))
+                        ' normal through its centre. It is skipped when zero.
+                        If Not douRot.Value.Equals(0) Then dbEll.TransformBy(Matrix3d.Rotation(GenDouble.ToRadians(douRot.Value), dbEll.Normal, dbEll.Center))
                         dbsColl.Add(dbEll)
                     Case "Polygon"
                         Dim prmInt As PromptIntegerOptions = New PromptIntegerOptions(vbCrLf & "DS> Number of Sides:")
