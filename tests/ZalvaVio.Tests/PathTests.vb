@@ -292,7 +292,7 @@ Public Class PathTests
     Assert.False(EmpId.IsErased)
   End Sub
 
-  ''' <summary>SolExtPth: a square profile 1 x 1, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end; the square and the 1 x 2 ellipse reach 0.5 to the side of the path's first segment.</summary>
+  ''' <summary>SolExtPth: a square profile 1 x 1, then an ellipse, then the ellipse turned by 30 degrees, swept along the 3D polyline makes a solid reaching its far end; the square and the 1 x 2 ellipse reach 0.5 to the side of the path's first segment. A square (polygon) has four sides, so two spans give ten faces; a 1 x 2 ellipse on a second path picked in the same run sits at that path's start (100,0).</summary>
   <Fact>
   Public Sub ExtrudePathSweepsTheProfile()
     Dim Dwg As New PathDrawing
@@ -303,6 +303,15 @@ Public Class PathTests
     Assert.Equal(3, Sols.Count)
     Assert.All(Sols, Sub(S) Assert.True(Dwg.Open(Of Solid3d)(S).GeometricExtents.MaxPoint.Y >= 30, Out))
     Assert.All({Sols(0), Sols(1)}, Sub(S) Assert.Equal(-0.5, Dwg.Open(Of Solid3d)(S).GeometricExtents.MinPoint.Y, 3))
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Polygon" & vbLf & "4" & vbLf & "1" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Assert.Equal(10, Dwg.Open(Of Solid3d)(IdsOf(Of Solid3d)(Dwg).Last).GetFaces.Count)
+    Dim Pln As New Polyline
+    For Each P As Point2d In {New Point2d(100, 0), New Point2d(100, 20), New Point2d(120, 20)}
+      Pln.AddVertexAt(Pln.NumberOfVertices, P, 0, 0, 0)
+    Next
+    Dim PlnId As ObjectId = Drawing.Add(Dwg, Pln)
+    Drawing.Feed(Dwg.Pl3Id.Handle.ToString & " " & PlnId.Handle.ToString & vbLf & "Ellipse" & vbLf & "1" & vbLf & "2" & vbLf & "0" & vbLf & "1" & vbLf & "2" & vbLf & "0" & vbLf, Sol("ExtrudePath"))
+    Assert.Equal(99.5, Dwg.Open(Of Solid3d)(IdsOf(Of Solid3d)(Dwg).Last).GeometricExtents.MinPoint.X, 3)
   End Sub
 
   ''' <summary>PthElvOpt: Raise lifts the line's and the 3D polyline's vertices by the value.</summary>
