@@ -98,10 +98,10 @@ Public Class TblSubSelection
                                                         ColWid = Max(ColWid, ActTxt.ActualWidth)
                                                     End Using
                                                 Next
-                                                ' FitMax sets a floor, not a ceiling: a column is
-                                                ' never narrower than it. For example, a measured
-                                                ' width of 40 with FitMax at 99 gives 99.
-                                                ColWid = Max(ColWid, FitMax.Value)
+                                                ' FitMax sets a ceiling, not a floor: a column is
+                                                ' never wider than it. For example, a measured
+                                                ' width of 120 with FitMax at 99 gives 99.
+                                                ColWid = Min(ColWid, FitMax.Value)
                                                 ActTbl.Columns(ColLop).Width = ColWid
                                             Next
                                         End If
@@ -230,6 +230,7 @@ Public Class TblSubSelection
                                         For RowLop = SubSel.TopRow To SubSel.BottomRow
                                             For ColLop = SubSel.LeftColumn To SubSel.RightColumn
                                                 Dim ChkStr As String = ActTbl.Cells(RowLop, ColLop).TextString
+                                                Try
                                                 If Uni001.Checked Then
                                                     RetDbl = Converter.StringToDistance(ChkStr, DistanceUnitFormat.Decimal)
                                                     RetStr = Converter.DistanceToString(RetDbl, DistanceUnitFormat.Fractional, EntDec)
@@ -255,6 +256,9 @@ Public Class TblSubSelection
                                                     RetDbl = RetDbl / 12
                                                     RetStr = Converter.DistanceToString(RetDbl, DistanceUnitFormat.Decimal, EntDec)
                                                 End If
+                                                Catch ex As System.Exception
+                                                    Continue For
+                                                End Try
                                                 ActTbl.Cells(RowLop, ColLop).TextString = RetStr
                                             Next
                                         Next
