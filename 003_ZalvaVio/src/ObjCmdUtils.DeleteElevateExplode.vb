@@ -288,15 +288,9 @@ Partial Public Module ObjCmdUtils
                     IdColl = GenMetafile.ImportWMF(ActSpc, tempfile)
                     If IdColl.Count > 0 Then Replaced.Add(Objid)
                     Dim InsExtents As New Extents3d
-                    Dim FirstExt = True
                     For Each Id3 In IdColl
                         Dim Ent2 As Entity = Id3.GetObject(OpenMode.ForRead)
-                        If FirstExt Then
-                            InsExtents = Ent2.GeometricExtents
-                            FirstExt = False
-                        Else
-                            InsExtents.AddExtents(Ent2.GeometricExtents)
-                        End If
+                        If Id3 = IdColl(0) Then InsExtents = Ent2.GeometricExtents Else InsExtents.AddExtents(Ent2.GeometricExtents)
                     Next
                     ' The scale is the mean of the height and width ratios of original to imported
                     ' extents. A 10x20 original imported as 100x200 gives 0.1 and 0.1, so 0.1;

@@ -512,7 +512,6 @@ Public Module SupGenCircularArc
                 ZSum = ZSum + CirA.Center.Z * WgtLst.Item(IncPrm)
                 RadLst.Add(CirA.Radius)
             Next
-            Dim PntCnt As Double = CirArcLst.Count.ToDouble
             YAvg = YSum
             XAvg = XSum
             ZAvg = ZSum

@@ -25,27 +25,24 @@ Partial Public Class AnnStyleMerge
                 Dim StrTim As Date = Now
                 Me.Cursor = Cursors.WaitCursor
                 Try
-                    EchoString(ActEdt, "DS> Processing Drawings ... ", False)
-                    ' Lets the command line show the message before the long loop blocks the UI
-                    ' thread.
-                    DotNetSupp.GenSystem.DoEvents()
+                EchoString(ActEdt, "DS> Processing Drawings ... ", False)
+                ' Lets the command line show the message before the long loop blocks the UI
+                ' thread.
+                DotNetSupp.GenSystem.DoEvents()
 
-                    For Each FileTyp As String In FilLst.Items
-                        ' An empty database with no document attached. Each file is read into it, so
-                        ' edits never touch the open drawing.
-                        Dim DatBas As New Database(False, True)
-                        Try
-                            DatBas.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
-                            ProcessDatabase(DatBas, FileTyp)
-                        Finally
-                            DatBas.Dispose()
-                        End Try
-                    Next
+                For Each FileTyp As String In FilLst.Items
+                    ' An empty database with no document attached. Each file is read into it, so
+                    ' edits never touch the open drawing.
+                    Using DatBas As New Database(False, True)
+                    DatBas.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
+                    ProcessDatabase(DatBas, FileTyp)
+                    End Using
+                Next
 
-                    EchoString(ActEdt, "DS> Processing Drawings ... " & Now.Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds"), True)
-                    DotNetSupp.GenSystem.DoEvents()
+                EchoString(ActEdt, "DS> Processing Drawings ... " & Now.Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds"), True)
+                DotNetSupp.GenSystem.DoEvents()
                 Finally
-                    Me.Cursor = Cursors.Default
+                Me.Cursor = Cursors.Default
                 End Try
             End If
 
@@ -78,22 +75,22 @@ Partial Public Class AnnStyleMerge
                     If Not FilLst.Items.Contains(FileTyp) Then
                         FilLst.Items.Add(FileTyp)
                         Using CurDat As New Database(False, True)
-                            CurDat.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
+                        CurDat.ReadDwgFile(FileTyp, IO.FileShare.ReadWrite, False, Nothing)
 
-                            Using Trn As Transaction = CurDat.TransactionManager.StartTransaction
-                                Dim TxtSty As TextStyleTable = CurDat.TextStyleTableId.GetObject(OpenMode.ForRead, False)
-                                For Each TxtId As ObjectId In TxtSty
-                                    Using CurTxtSty As TextStyleTableRecord = Trn.GetObject(TxtId, OpenMode.ForRead)
-                                        ' Collects the union of style names across all chosen files. A
-                                        ' name is added only once, and shape-file and xref-dependent
-                                        ' styles are left out.
-                                        If Not CurTxtSty.IsErased AndAlso Not CurTxtSty.IsShapeFile AndAlso Not CurTxtSty.IsDependent AndAlso Not SrcLst.Items.Contains(CurTxtSty.Name) AndAlso CurTxtSty.Name.ToUpper <> "STANDARD" Then
-                                            SrcLst.Items.Add(CurTxtSty.Name)
-                                        End If
-                                    End Using
-                                Next
-                                Trn.Commit()
-                            End Using
+                        Using Trn As Transaction = CurDat.TransactionManager.StartTransaction
+                            Dim TxtSty As TextStyleTable = CurDat.TextStyleTableId.GetObject(OpenMode.ForRead, False)
+                            For Each TxtId As ObjectId In TxtSty
+                                Using CurTxtSty As TextStyleTableRecord = Trn.GetObject(TxtId, OpenMode.ForRead)
+                                    ' Collects the union of style names across all chosen files. A
+                                    ' name is added only once, and shape-file and xref-dependent
+                                    ' styles are left out.
+                                    If Not CurTxtSty.IsErased AndAlso Not CurTxtSty.IsShapeFile AndAlso Not CurTxtSty.IsDependent AndAlso Not SrcLst.Items.Contains(CurTxtSty.Name) AndAlso CurTxtSty.Name.ToUpper <> "STANDARD" Then
+                                        SrcLst.Items.Add(CurTxtSty.Name)
+                                    End If
+                                End Using
+                            Next
+                            Trn.Commit()
+                        End Using
                         End Using
                     End If
                 Next
@@ -170,10 +167,9 @@ Partial Public Class AnnStyleMerge
             Using TxtSty As TextStyleTable = Trn.GetObject(DatBas.TextStyleTableId, OpenMode.ForRead, False)
                 For Each TxtTyp As String In SrcLst.SelectedItems
                     ' Selected names missing from this database are skipped.
-                    If TxtSty.Has(TxtTyp) Then
-                        Dim CurTxtRec As TextStyleTableRecord = Trn.GetObject(TxtSty.Item(TxtTyp), OpenMode.ForRead)
-                        SrcCol.Add(CurTxtRec.ObjectId)
-                    End If
+                    If Not TxtSty.Has(TxtTyp) Then Continue For
+                    Dim CurTxtRec As TextStyleTableRecord = Trn.GetObject(TxtSty.Item(TxtTyp), OpenMode.ForRead)
+                    SrcCol.Add(CurTxtRec.ObjectId)
                 Next
 
                 If Not TxtSty.Has(TarLst.Text) Then Exit Sub

@@ -1321,9 +1321,7 @@ Public Module DrawCmdUtils
                                 Dim angRes As PromptDoubleResult = SupExtEditor.ActEdt.GetAngle(angPnt)
                                 ' The picked angle is converted to the clockwise-from-north
                                 ' azimuth used by the other keywords.
-                                If angRes.Status = PromptStatus.OK Then
-                                    curAzi = DotNetSupp.GenMath.Math2Azimuth(angRes.Value)
-                                End If
+                                If angRes.Status = PromptStatus.OK Then curAzi = DotNetSupp.GenMath.Math2Azimuth(angRes.Value)
                             Case "CLOSE"
                                 endFlg = True
                                 bolRes = 1

@@ -158,14 +158,14 @@ Public Class DwgRenFiles
                             ElseIf TarRen.Checked Then
                                 Dim TarPth As String = IO.Path.GetDirectoryName(FnmTxt) & "\" & NewNam & ".dwg"
                                 Try
-                                    If IsInsideFolder(IO.Path.GetDirectoryName(FnmTxt), TarPth) Then
-                                        ' File.Move throws if a file with the new name already exists,
-                                        ' whereas the copy above overwrites.
-                                        System.IO.File.Move(FnmTxt, TarPth)
-                                        Rpt.Rows.Add(FnmTxt, "Renamed To", TarPth)
-                                    Else
-                                        ErrTxt = "Skipped, Target Outside Folder!"
-                                    End If
+                                If IsInsideFolder(IO.Path.GetDirectoryName(FnmTxt), TarPth) Then
+                                    ' File.Move throws if a file with the new name already exists,
+                                    ' whereas the copy above overwrites.
+                                    System.IO.File.Move(FnmTxt, TarPth)
+                                    Rpt.Rows.Add(FnmTxt, "Renamed To", TarPth)
+                                Else
+                                    ErrTxt = "Skipped, Target Outside Folder!"
+                                End If
                                 Catch ex As Exception
                                     ErrTxt = "Skipped, " & ex.Message
                                 End Try

@@ -62,12 +62,12 @@ Public Class ImgAttach
                 RasImg.SetDatabaseDefaults(ActDbs)
                 RasImg.ImageDefId = RasImgDef.ObjectId
 
-                RasImgDef = AcdTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForRead)
+                    RasImgDef = AcdTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForRead)
 
-                ' Pixel count divided by pixels per inch gives inches, e.g. 1000 px at 0.254
-                ' mm/px is 100 px/in, so 10 units before scaling.
-                xSclVal = RasImgDef.Size.X / (25.4 / RasImgDef.ResolutionMMPerPixel.X)
-                ySclVal = RasImgDef.Size.Y / (25.4 / RasImgDef.ResolutionMMPerPixel.Y)
+                    ' Pixel count divided by pixels per inch gives inches, e.g. 1000 px at 0.254
+                    ' mm/px is 100 px/in, so 10 units before scaling.
+                    xSclVal = RasImgDef.Size.X / (25.4 / RasImgDef.ResolutionMMPerPixel.X)
+                    ySclVal = RasImgDef.Size.Y / (25.4 / RasImgDef.ResolutionMMPerPixel.Y)
 
                 If SclVal > 0 Then
                     xSclVal = xSclVal * SclVal

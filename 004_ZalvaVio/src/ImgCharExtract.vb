@@ -496,10 +496,9 @@ Partial Public Class ImgCharExtract
 
     Private Sub SplTxt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SplTxt.TextChanged
 
-        If PrcAct = False AndAlso SplGrd.CurrentCell IsNot Nothing Then
-            SplGrd.Item(0, SplGrd.CurrentCell.RowIndex).Value = True
-            SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value = SplTxt.Text
-        End If
+        If PrcAct OrElse SplGrd.CurrentCell Is Nothing Then Exit Sub
+        SplGrd.Item(0, SplGrd.CurrentCell.RowIndex).Value = True
+        SplGrd.Item(1, SplGrd.CurrentCell.RowIndex).Value = SplTxt.Text
 
     End Sub
 

@@ -116,8 +116,8 @@ Public Class ImgFax
                 Next
             Finally
                 If bitMAP IsNot Nothing Then bitMAP.Dispose()
-                ProgressStop(ActEdt)
-                Me.Cursor = Cursors.Default
+            ProgressStop(ActEdt)
+            Me.Cursor = Cursors.Default
             End Try
             EchoString(ActEdt, "DS> Fax pages inserted, zoom extents may be necessary.", True)
         End If

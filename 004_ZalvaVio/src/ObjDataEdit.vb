@@ -286,9 +286,7 @@ Public Class ObjDataEdit
                                     Dim Mtexed As MText = ObjEnt
                                     If MtxCon.Checked Then
                                         If ActDatSet.Tables(TabNam).Columns.Contains("TEXT") Then
-                                            If CStr(DatRow("TEXT")) <> Mtexed.Text Then
-                                                Mtexed.Contents = CStr(DatRow("TEXT"))
-                                            End If
+                                            If CStr(DatRow("TEXT")) <> Mtexed.Text Then Mtexed.Contents = CStr(DatRow("TEXT"))
                                         End If
                                     End If
                                 ElseIf TypeOf ObjEnt Is Polyline Then
@@ -383,10 +381,10 @@ Public Class ObjDataEdit
                                     ' No cell starts out current, so RecDel does nothing until the
                                     ' user picks a row.
                                     RecGrd.CurrentCell = Nothing
-                                    ' RecLab holds the table name. RecAdd, RecDel and RecSav use it as
-                                    ' the key into ActDatSet.Tables.
-                                    RecLab.Text = TabNam
-                                    RecButtons(True)
+                                ' RecLab holds the table name. RecAdd, RecDel and RecSav use it as
+                                ' the key into ActDatSet.Tables.
+                                RecLab.Text = TabNam
+                                RecButtons(True)
                                 End If
                             End If
                         End Using

@@ -128,10 +128,6 @@ Public Module PdfReader
                     BluVal = (255 - YVal) * (255 - KVal) \ 255
                     ColNum = RGB(RedVal, GrnVal, BluVal)
                 Else
-                    Dim BluVal, GrnVal As Integer
-                    Dim RedVal As Integer = 255 - CVal
-                    GrnVal = 255 - MVal
-                    BluVal = 255 - YVal
                     ColNum = RGB(0, 0, 0)
                 End If
             ElseIf PdfCol.ColorSpace.Type = PDFColorSpaceType.ICC Then

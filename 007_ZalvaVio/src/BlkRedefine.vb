@@ -160,7 +160,7 @@ Public Class BlkRedefine
                         ' two fields are used.
                         Dim _Lst As New List(Of String)(_Line.Split(","c))
                         If _Lst.Count > 1 Then
-                            PrcGrd.Rows.Add(_Lst.Item(0), _Lst.Item(1))
+                        PrcGrd.Rows.Add(_Lst.Item(0), _Lst.Item(1))
                         End If
                     End While
                     sR.Close()

@@ -75,17 +75,11 @@ Public Module DisCmdUtils
                     Dim ThePickLst As New List(Of ObjectId)(ThePickedSet.GetObjectIds)
                     Using ActTrans As Transaction = ActDbs.TransactionManager.StartTransaction()
                         Dim ObjExt As New Extents3d
-                        Dim HasExt As Boolean = False
                         For Each MyId As ObjectId In ThePickLst
                             Dim Cur_Obj As Entity = ActTrans.GetObject(MyId, OpenMode.ForRead)
                             ' The loop grows one box until it encloses the extents of every picked
                             ' entity.
-                            If HasExt Then
-                                ObjExt.AddExtents(Cur_Obj.GeometricExtents)
-                            Else
-                                ObjExt = Cur_Obj.GeometricExtents
-                                HasExt = True
-                            End If
+                            If MyId = ThePickLst(0) Then ObjExt = Cur_Obj.GeometricExtents Else ObjExt.AddExtents(Cur_Obj.GeometricExtents)
                         Next
                         ZoomWindow(ActEdt, ObjExt.MinPoint, ObjExt.MaxPoint, 0.05)
                         ' Nothing is written here; Commit only ends the read transaction.

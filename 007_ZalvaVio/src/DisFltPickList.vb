@@ -74,7 +74,7 @@ Public Class DisFltPickList
                                         If acLyrTblRcd.ObjectId = acCurDb.Clayer Then
                                             e.NewValue = e.CurrentValue
                                         Else
-                                            acLyrTblRcd.IsFrozen = True
+                                        acLyrTblRcd.IsFrozen = True
                                         End If
                                     Else
                                         acLyrTblRcd.IsFrozen = False

@@ -64,9 +64,9 @@ Public Module DwgCmdUtils
                     ' Same naming rule as BackupCur: open drawings that share a file name
                     ' overwrite each other's backup in this folder.
                     If System.IO.File.Exists(CurNam) Then
-                        BakNam = BakFol & "\" & IO.Path.GetFileName(CurNam)
-                        System.IO.File.Delete(BakNam)
-                        System.IO.File.Copy(CurNam, BakNam)
+                    BakNam = BakFol & "\" & IO.Path.GetFileName(CurNam)
+                    System.IO.File.Delete(BakNam)
+                    System.IO.File.Copy(CurNam, BakNam)
                     End If
                     ProgressBump(ActEdt)
                 Next

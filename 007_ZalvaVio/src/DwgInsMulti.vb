@@ -82,7 +82,7 @@ Public Class DwgInsMulti
                                 Using insRef As BlockReference = New BlockReference(insPt, insBlk)
                                     insRef.SetDatabaseDefaults(actDbs)
                                     insRef.ScaleFactors = New Scale3d(CDbl(SclHor.Text), CDbl(SclVer.Text), insScl)
-                                    insRef.Rotation = CDbl(RotAng.Text) * Math.PI / 180.0
+                                    insRef.Rotation = Deg2Rad(CDbl(RotAng.Text))
                                     curSpc.AppendEntity(insRef)
                                     actTrn.AddNewlyCreatedDBObject(insRef, True)
                                     insId = insRef.ObjectId

@@ -32,7 +32,7 @@ Public Class DwgRenFiles
         Dim Tags As List(Of String) = Nothing
         If BlkDic.TryGetValue(BlkLst.Text, Tags) Then
             AttLst.Items.AddRange(Tags.ToArray)
-            AttLst.SelectedIndex = 0
+        AttLst.SelectedIndex = 0
         End If
     End Sub
 

@@ -197,10 +197,8 @@ Public Module GenMath
             TestPts(1) = NewPnt
             ' A candidate is kept only if begin, candidate and end turn the same way as the arc,
             ' which rejects points on the rest of the circle, and if it lies on the straight segment.
-            Dim SegDot As Double = (NewPnt.X - PriBeg.X) * (PriEnd.X - PriBeg.X) + (NewPnt.Y - PriBeg.Y) * (PriEnd.Y - PriBeg.Y)
-            Dim SegSqr As Double = (PriEnd.X - PriBeg.X) * (PriEnd.X - PriBeg.X) + (PriEnd.Y - PriBeg.Y) * (PriEnd.Y - PriBeg.Y)
             If ClockwiseX(TestPts.ToArray) = SecCrv.ClkWis AndAlso
-               ((SegDot >= 0.0 AndAlso SegDot <= SegSqr) OrElse
+               (PntIsOnLineX(PriBeg, PriEnd, NewPnt) OrElse
                 PntEqualX(NewPnt, PriBeg, False) OrElse PntEqualX(NewPnt, PriEnd, False)) Then
               ' Line/arc results take the primary's start elevation.
               NewPnt.Z = PriBeg.Z

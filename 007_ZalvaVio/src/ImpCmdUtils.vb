@@ -1262,11 +1262,11 @@ Module ImpCmdUtils
                         ' its colon is the name and the text after it is the value.
                         Case "STYLE"
                             For Each stlPrp As String In atrObj.Value.Split(";"c)
-                                txtSpl = stlPrp.Split(":"c)
-                                Select Case UCase(Replace(txtSpl(0), """", "").Trim)
-                                    Case "FONT-FAMILY" : txtTyp = txtSpl(1) : If txtTyp.EndsWith(";") Then txtTyp = Mid(txtTyp, 1, Len(txtTyp) - 1)
-                                    Case "FONT-SIZE" : txtHgt = CSng(txtSpl(1).Replace("""", "").Replace("px", ""))
-                                End Select
+                            txtSpl = stlPrp.Split(":"c)
+                            Select Case UCase(Replace(txtSpl(0), """", "").Trim)
+                                Case "FONT-FAMILY" : txtTyp = txtSpl(1) : If txtTyp.EndsWith(";") Then txtTyp = Mid(txtTyp, 1, Len(txtTyp) - 1)
+                                Case "FONT-SIZE" : txtHgt = CSng(txtSpl(1).Replace("""", "").Replace("px", ""))
+                            End Select
                             Next
                     End Select
                 Next

@@ -331,8 +331,8 @@ Partial Public Module ObjCmdUtils
                      False).Count = 0 Then
                 EchoString(ActEdt, "DS> Error Breaking Selected Object !!!", True)
             Else
-                ' erase the original object from the database
-                ObjectErase(ActDbs, PrmEntRes.ObjectId)
+            ' erase the original object from the database
+            ObjectErase(ActDbs, PrmEntRes.ObjectId)
             End If
             ' terminate the active transaction
             Trans.Commit()

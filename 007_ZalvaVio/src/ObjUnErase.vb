@@ -67,8 +67,8 @@ Public Class ObjUnErase
                                         ObjLay = ErsObj.Layer
                                         ObjCol = ErsObj.Color.ColorNameForDisplay
                                         Try
-                                            ObjExt = ErsObj.GeometricExtents.MinPoint.ToString & " " &
-                                                ErsObj.GeometricExtents.MaxPoint.ToString
+                                        ObjExt = ErsObj.GeometricExtents.MinPoint.ToString & " " &
+                                            ErsObj.GeometricExtents.MaxPoint.ToString
                                         Catch ex As System.Exception
                                             ObjExt = ""
                                         End Try

@@ -817,9 +817,6 @@ Public Module PdfReader
                     Dim BlbVal As Integer = ((255 - BluVal) * (255 - BlkVal)) \ 255
                     ColorNumber = RGB(RlbVal, GlbVal, BlbVal)
                 Else
-                    Dim RlbVal As Integer = 255 - RedVal
-                    Dim GlbVal As Integer = 255 - GrnVal
-                    Dim BlbVal As Integer = 255 - BluVal
                     ColorNumber = RGB(0, 0, 0)
                 End If
             ElseIf PdfCol.ColorSpace.Type = O2S.Components.PDF4NET.Graphics.ColorSpaces.PDFColorSpaceType.ICC Then

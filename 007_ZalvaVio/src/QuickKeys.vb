@@ -280,7 +280,7 @@ Public Class QuickKeys
                 If Not Flag Then PrcGrd.Rows.Add([Alias], Comand, Descrip)
             Next
             Finally
-                FileClose(1)
+            FileClose(1)
             End Try
         End If
         Accept.Focus()

@@ -124,10 +124,10 @@ Public Class XrefManager
                     StoNam.Text = Databas.Filename
                     DatOne.Text = Databas.Tdupdate
                     If IO.File.Exists(StoNam.Text) Then
-                        DatTwo.Text = FileDateTime(StoNam.Text)
-                        ' Gap between the drawing's last update time and the file's disk time, always
-                        ' positive. Example: 10:00 and 10:45 give "45 Min".
-                        DatDif.Text = Math.Abs(DateDiff(DateInterval.Minute, Databas.Tdupdate, FileDateTime(StoNam.Text))) & " Min"
+                    DatTwo.Text = FileDateTime(StoNam.Text)
+                    ' Gap between the drawing's last update time and the file's disk time, always
+                    ' positive. Example: 10:00 and 10:45 give "45 Min".
+                    DatDif.Text = Math.Abs(DateDiff(DateInterval.Minute, Databas.Tdupdate, FileDateTime(StoNam.Text))) & " Min"
                     End If
                 End Using
 
@@ -164,7 +164,7 @@ Public Class XrefManager
 
                 ' Resolve ignores the tick boxes and runs on every open document.
                 Using Doc.LockDocument
-                    DatBas.ResolveXrefs(False, False)
+                DatBas.ResolveXrefs(False, False)
                 End Using
 
             Else

@@ -10,7 +10,7 @@ Public Partial Class ColumnWidthDialog
     ''' Passes the buttons held in the fields above to the form's own properties.
     ''' </summary>
     Private Sub ApplyDialogButtons(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Me.AcceptButton IsNot Nothing Then MyBase.AcceptButton = Me.AcceptButton
-        If Me.CancelButton IsNot Nothing Then MyBase.CancelButton = Me.CancelButton
+        MyBase.AcceptButton = Me.AcceptButton
+        MyBase.CancelButton = Me.CancelButton
     End Sub
 End Class
