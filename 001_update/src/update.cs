@@ -156,8 +156,7 @@ namespace update
                 {
                     Dialog.SelectedPath = SrcLoc.Text;
                 }
-                var rc = Dialog.ShowDialog();
-                if (rc == System.Windows.Forms.DialogResult.OK)
+                if (Dialog.ShowDialog() == System.Windows.Forms.DialogResult.OK)
                 {
                     SrcLoc.Text = Dialog.SelectedPath + "\\";
                     SrcFol = SrcLoc.Text;
@@ -286,7 +285,7 @@ namespace update
                         {
                             if (File.Exists(FilRec.TarFil))
                             {
-                                DateTime TarDat = Conversions.ToDate(FileSystem.FileDateTime(FilRec.TarFil));
+                                DateTime TarDat = FileSystem.FileDateTime(FilRec.TarFil);
                                 int DifScd = (int)DateAndTime.DateDiff("s", TarDat, FilRec.SrcDat, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1);
                                 if (DifScd <= 5)
                                 {
@@ -498,8 +497,7 @@ namespace update
                 try
                 {
                     IsDone = false;
-                    Uri Uri = new Uri(SrcFil);
-                    WebCli.DownloadFileAsync(Uri, TmpFil);
+                    WebCli.DownloadFileAsync(new Uri(SrcFil), TmpFil);
                     while (IsDone == false)
                         DoEvents();
                     RetVal = !DlErr;
@@ -682,7 +680,7 @@ namespace update
             {
                 Cursor = Cursors.WaitCursor;
                 DoEvents();
-                for (int I = 0, loopTo = WrkGrd.RowCount - 1; I <= loopTo && PrcAct; I++)
+                for (int I = 0; I < WrkGrd.RowCount && PrcAct; I++)
                 {
                     if (Operators.ConditionalCompareObjectEqual(WrkGrd[0, I].Value, true, false))
                     {
