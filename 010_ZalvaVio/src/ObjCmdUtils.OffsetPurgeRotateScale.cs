@@ -101,8 +101,8 @@ namespace ZalvaVio
                     // Besides xrefs, the named object dictionary can hold definition dictionaries
                     // for DGN, DWF and PDF underlays and for raster images. Each listed dictionary
                     // that is present is emptied and then erased.
-                    DBDictionary dbDictionary = (DBDictionary)transaction.GetObject(database.NamedObjectsDictionaryId, OpenMode.ForWrite);
-                    List<string> list = new List<string>(new string[]
+                    DBDictionary namedObjects = (DBDictionary)transaction.GetObject(database.NamedObjectsDictionaryId, OpenMode.ForWrite);
+                    List<string> dictionaryNames = new List<string>(new string[]
                     {
                 "ACAD_DGNDEFINITIONS",
                 "ACAD_DWFDEFINITIONS",
@@ -110,27 +110,27 @@ namespace ZalvaVio
                 "ACAD_IMAGE_DICT"
                     });
 
-                    foreach (string text in list)
+                    foreach (string dictionaryName in dictionaryNames)
                     {
-                        if (dbDictionary.Contains(text))
+                        if (namedObjects.Contains(dictionaryName))
                         {
-                            ObjectId at = dbDictionary.GetAt(text);
-                            DBDictionary dbDictionary2 = (DBDictionary)transaction.GetObject(at, OpenMode.ForWrite);
-                            using (var enumerator2 = dbDictionary2.GetEnumerator())
+                            ObjectId dictionaryId = namedObjects.GetAt(dictionaryName);
+                            DBDictionary definitions = (DBDictionary)transaction.GetObject(dictionaryId, OpenMode.ForWrite);
+                            using (var enumerator = definitions.GetEnumerator())
                             {
-                                while (enumerator2.MoveNext())
+                                while (enumerator.MoveNext())
                                 {
-                                    DBDictionaryEntry dbdictionaryEntry2 = enumerator2.Current;
+                                    DBDictionaryEntry entry = enumerator.Current;
                                     // Each entry is erased through a late-bound call, so the
                                     // object only needs an Erase method at run time. Its type does
                                     // not have to be known here.
-                                    NewLateBinding.LateCall(transaction.GetObject(dbdictionaryEntry2.Value, OpenMode.ForWrite), null, "Erase", new object[0], null, null, null, true);
+                                    NewLateBinding.LateCall(transaction.GetObject(entry.Value, OpenMode.ForWrite), null, "Erase", new object[0], null, null, null, true);
                                 }
                             }
                             // The container dictionary is erased only after the loop over its
                             // entries has finished, so the enumerator is not walking an erased
                             // dictionary.
-                            dbDictionary2.Erase();
+                            definitions.Erase();
                         }
                     }
                     transaction.Commit();
@@ -251,12 +251,12 @@ namespace ZalvaVio
                 }
                 else
                 {
-                    var promptAngleOptions2 = new PromptAngleOptions("\r\nDS> Absolute Angle: ");
-                    promptAngleOptions2.DefaultValue = 0.0;
-                    PromptDoubleResult promptDoubleResult2 = SupExtEditor.ActEdt().GetAngle(promptAngleOptions2);
-                    if (promptDoubleResult2.Status == PromptStatus.OK)
+                    var promptAngleOptions = new PromptAngleOptions("\r\nDS> Absolute Angle: ");
+                    promptAngleOptions.DefaultValue = 0.0;
+                    PromptDoubleResult promptDoubleResult = SupExtEditor.ActEdt().GetAngle(promptAngleOptions);
+                    if (promptDoubleResult.Status == PromptStatus.OK)
                     {
-                        rotation = promptDoubleResult2.Value;
+                        rotation = promptDoubleResult.Value;
                     }
                 }
                 if (!double.IsNaN(rotation))
@@ -286,37 +286,37 @@ namespace ZalvaVio
                                 }
                                 else if (Operators.CompareString(objectId.ObjectClass.Name, "AcDbText", false) == 0)
                                 {
-                                    using (var text2 = (DBText)objectId.GetObject(OpenMode.ForWrite))
+                                    using (var dbText = (DBText)objectId.GetObject(OpenMode.ForWrite))
                                     {
                                         // For text, relative mode subtracts the angle from the
                                         // current rotation, while the block branch adds it. With
                                         // angle 0.2, a text at 1.0 ends at 0.8, but a block at 1.0
                                         // ends at 1.2.
-                                        rotvalue = Conversions.ToDouble(Interaction.IIf(Operators.CompareString(rotopt, "R", false) == 0, text2.Rotation - angle, rotation));
-                                        text2.Rotation = rotvalue;
+                                        rotvalue = Conversions.ToDouble(Interaction.IIf(Operators.CompareString(rotopt, "R", false) == 0, dbText.Rotation - angle, rotation));
+                                        dbText.Rotation = rotvalue;
                                     }
                                 }
                                 else if (Operators.CompareString(objectId.ObjectClass.Name, "AcDbMLeader", false) == 0)
                                 {
                                     using (var mleader = (MLeader)objectId.GetObject(OpenMode.ForWrite))
                                     {
-                                        using (var mtext3 = mleader.MText)
+                                        using (var leaderText = mleader.MText)
                                         {
-                                            rotvalue = Conversions.ToDouble(Interaction.IIf(Operators.CompareString(rotopt, "R", false) == 0, mtext3.Rotation - angle, rotation));
-                                            mtext3.Rotation = rotvalue;
+                                            rotvalue = Conversions.ToDouble(Interaction.IIf(Operators.CompareString(rotopt, "R", false) == 0, leaderText.Rotation - angle, rotation));
+                                            leaderText.Rotation = rotvalue;
                                             // The MText taken from the multileader is changed and
                                             // then assigned back, so the new rotation is written
                                             // into the leader.
-                                            mleader.MText = mtext3;
+                                            mleader.MText = leaderText;
                                         }
                                     }
                                 }
                                 else if (Operators.CompareString(objectId.ObjectClass.Name, "AcDbMText", false) == 0)
                                 {
-                                    using (var mtext4 = (MText)objectId.GetObject(OpenMode.ForWrite))
+                                    using (var mtext = (MText)objectId.GetObject(OpenMode.ForWrite))
                                     {
-                                        rotvalue = Conversions.ToDouble(Interaction.IIf(Operators.CompareString(rotopt, "R", false) == 0, mtext4.Rotation - angle, rotation));
-                                        mtext4.Rotation = rotvalue;
+                                        rotvalue = Conversions.ToDouble(Interaction.IIf(Operators.CompareString(rotopt, "R", false) == 0, mtext.Rotation - angle, rotation));
+                                        mtext.Rotation = rotvalue;
                                     }
                                 }
                                 else if (objectId.ObjectClass.Name.EndsWith("Dimension"))
@@ -389,30 +389,30 @@ namespace ZalvaVio
         public static void ScaleUnits()
         {
             SupExtEditor.ShowTextScreen(SupExtEditor.ActEdt());
-            foreach (int num in SupExtUnits.UnitList())
+            foreach (int unitCode in SupExtUnits.UnitList())
             {
                 // The unit codes are right-aligned in three characters so the printed list lines
                 // up before the user types a number.
-                SupExtEditor.EchoString(SupExtEditor.ActEdt(), GenStrings.RightChars(num.ToString(), 3, " ") + ". " + SupExtUnits.UnitName((SupExtUnits.UnitEnum)num), true);
+                SupExtEditor.EchoString(SupExtEditor.ActEdt(), GenStrings.RightChars(unitCode.ToString(), 3, " ") + ". " + SupExtUnits.UnitName((SupExtUnits.UnitEnum)unitCode), true);
             }
 
-            var promptIntegerOptions = new PromptIntegerOptions("DS> Current Units:");
-            promptIntegerOptions.DefaultValue = SupExtEditor.InsUnits(SupExtEditor.ActEdt());
-            PromptIntegerResult promptIntegerResult = SupExtEditor.ActEdt().GetInteger(promptIntegerOptions);
-            if (promptIntegerResult.Status == PromptStatus.OK)
+            var currentUnitsOptions = new PromptIntegerOptions("DS> Current Units:");
+            currentUnitsOptions.DefaultValue = SupExtEditor.InsUnits(SupExtEditor.ActEdt());
+            PromptIntegerResult currentUnitsResult = SupExtEditor.ActEdt().GetInteger(currentUnitsOptions);
+            if (currentUnitsResult.Status == PromptStatus.OK)
             {
-                var promptIntegerOptions2 = new PromptIntegerOptions("DS> Target Units:");
-                promptIntegerOptions2.DefaultValue = SupExtEditor.InsUnits(SupExtEditor.ActEdt());
-                PromptIntegerResult promptIntegerResult2 = SupExtEditor.ActEdt().GetInteger(promptIntegerOptions2);
-                if (promptIntegerResult2.Status == PromptStatus.OK)
+                var targetUnitsOptions = new PromptIntegerOptions("DS> Target Units:");
+                targetUnitsOptions.DefaultValue = SupExtEditor.InsUnits(SupExtEditor.ActEdt());
+                PromptIntegerResult targetUnitsResult = SupExtEditor.ActEdt().GetInteger(targetUnitsOptions);
+                if (targetUnitsResult.Status == PromptStatus.OK)
                 {
                     // The factor comes from the two unit codes. When both prompts keep the default
                     // drawing units, the factor is 1.0 and the command aborts before asking for a
                     // selection.
-                    double num2 = SupExtUnits.UnitScale(promptIntegerResult.Value, promptIntegerResult2.Value);
-                    if (!num2.Equals(1.0))
+                    double scaleFactor = SupExtUnits.UnitScale(currentUnitsResult.Value, targetUnitsResult.Value);
+                    if (!scaleFactor.Equals(1.0))
                     {
-                        SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Resulting Scale Factor: " + num2.ToString(), true);
+                        SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Resulting Scale Factor: " + scaleFactor.ToString(), true);
                         PromptSelectionResult promptSelectionResult = SupExtEditor.ActEdt().GetSelection();
 
                         if (promptSelectionResult.Status == PromptStatus.OK)
@@ -426,7 +426,7 @@ namespace ZalvaVio
                                 {
                                     foreach (var objectId in promptSelectionResult.Value.GetObjectIds())
                                     {
-                                        ((Entity)transaction.GetObject(objectId, OpenMode.ForWrite, false, true)).TransformBy(Matrix3d.Scaling(num2, promptPointResult.Value));
+                                        ((Entity)transaction.GetObject(objectId, OpenMode.ForWrite, false, true)).TransformBy(Matrix3d.Scaling(scaleFactor, promptPointResult.Value));
                                     }
                                     transaction.Commit();
                                 }
