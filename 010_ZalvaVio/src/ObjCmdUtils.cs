@@ -182,8 +182,7 @@ namespace ZalvaVio
 						var ObjTxt = new StringBuilder();
 						foreach (ObjectId ObjPtr in SelRes.Value.GetObjectIds())
 						{
-							string TmpTxt = ObjPtr.Handle.Value.ToString("X");
-							ObjTxt.AppendLine(TmpTxt);
+							ObjTxt.AppendLine(ObjPtr.Handle.Value.ToString("X"));
 						}
 
 						Clipboard.Clear();
