@@ -256,12 +256,12 @@ namespace ZalvaVio
 					}
 					case "Swap":
 					{
-						var EntOpt = new PromptEntityOptions("\r\nDS> First Object:");
-						var FirstRes = SupExtEditor.ActEdt().GetEntity(EntOpt);
+						var FirstOpt = new PromptEntityOptions("\r\nDS> First Object:");
+						var FirstRes = SupExtEditor.ActEdt().GetEntity(FirstOpt);
 						if (FirstRes.Status != PromptStatus.OK)
 							break;
-						var EntOpt1 = new PromptEntityOptions("\r\nDS> Second Object:");
-						var SecondRes = SupExtEditor.ActEdt().GetEntity(EntOpt1);
+						var SecondOpt = new PromptEntityOptions("\r\nDS> Second Object:");
+						var SecondRes = SupExtEditor.ActEdt().GetEntity(SecondOpt);
 						if (SecondRes.Status != PromptStatus.OK)
 							break;
 						SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Handles: " + FirstRes.ObjectId.Handle.Value.ToString("X") + " <> " + SecondRes.ObjectId.Handle.Value.ToString("X"), true);
