@@ -258,7 +258,7 @@ Namespace Teigha.DatabaseServices
     Inherits DBObject
     Friend _Order As New List(Of ObjectId)
     Private Function Btr() As BlockTableRecord
-      Return CType(Database.RawObject(CType(Database.RawObject(OwnerId), DBObject).OwnerId), BlockTableRecord)
+      Return CType(Database.RawObject(Database.RawObject(OwnerId).OwnerId), BlockTableRecord)
     End Function
     Public Function GetFullDrawOrder(honorSortentsMask As Byte) As ObjectIdCollection
       Dim own As List(Of ObjectId) = Btr().ToList
