@@ -375,7 +375,7 @@ Namespace Bricscad.EditorInput
             If ent.ColorIndex <> CInt(tv.Value) Then Return False
           Case DxfCode.ExtendedDataRegAppName
             If Not CStr(tv.Value).Split(","c).Any(Function(a) ent.GetXDataForApplication(a.Trim) IsNot Nothing) Then Return False
-          Case 66 ' attributes follow: 1 (or True) takes block references with attributes, 0 those without
+          Case DxfCode.HasSubentities ' attributes follow: 1 (or True) takes block references with attributes, 0 those without
             Dim ar As BlockReference = TryCast(ent, BlockReference)
             If ar Is Nothing OrElse (ar.AttributeCollection.Count > 0) <> (Convert.ToInt32(tv.Value) = 1) Then Return False
           Case Else
