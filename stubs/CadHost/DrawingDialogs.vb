@@ -505,7 +505,7 @@ Namespace Teigha.DatabaseServices
         ext.SetAt("ACAD_LAYERFILTERS", d)
         For Each f As Teigha.LayerManager.LayerFilter In value.Root.NestedFilters
           Dim x As New Xrecord
-          x._Data.Add(New TypedValue(1, f.FilterExpression))
+          x._Data.Add(New TypedValue(DxfCode.Text, f.FilterExpression))
           d.SetAt(f.Name, x)
         Next
       End Set
