@@ -120,12 +120,12 @@ Public Module GenDataTable
     ''' Fills the table from an XML file written by SaveXML (its schema inline) or any table XML.
     ''' </summary>
     Public Sub LoadXML(ByVal Tbl As DataTable, ByVal FileName As String)
-        Dim Set1 As New DataSet
-        Set1.ReadXml(FileName)
-        If Set1.Tables.Count = 0 Then Exit Sub
+        Dim DatSet As New DataSet
+        DatSet.ReadXml(FileName)
+        If DatSet.Tables.Count = 0 Then Exit Sub
         Tbl.Rows.Clear() : Tbl.Columns.Clear()
-        Tbl.Merge(Set1.Tables(0), False, MissingSchemaAction.Add)
-        Tbl.TableName = Set1.Tables(0).TableName
+        Tbl.Merge(DatSet.Tables(0), False, MissingSchemaAction.Add)
+        Tbl.TableName = DatSet.Tables(0).TableName
     End Sub
 
     ''' <summary>
@@ -139,18 +139,18 @@ Public Module GenDataTable
     ''' <summary>
     ''' Loads a data set written by SaveData: its XML with schema, packed with gzip.
     ''' </summary>
-    Public Sub LoadData(ByVal Set1 As DataSet, ByVal FileName As String)
+    Public Sub LoadData(ByVal DatSet As DataSet, ByVal FileName As String)
         Using Fil As FileStream = File.OpenRead(FileName), Zip As New GZipStream(Fil, CompressionMode.Decompress)
-            Set1.ReadXml(Zip, XmlReadMode.ReadSchema)
+            DatSet.ReadXml(Zip, XmlReadMode.ReadSchema)
         End Using
     End Sub
 
     ''' <summary>
     ''' Writes the data set as XML with its schema, packed with gzip.
     ''' </summary>
-    Public Sub SaveData(ByVal Set1 As DataSet, ByVal FileName As String)
+    Public Sub SaveData(ByVal DatSet As DataSet, ByVal FileName As String)
         Using Fil As FileStream = File.Create(FileName), Zip As New GZipStream(Fil, CompressionMode.Compress)
-            Set1.WriteXml(Zip, XmlWriteMode.WriteSchema)
+            DatSet.WriteXml(Zip, XmlWriteMode.WriteSchema)
         End Using
     End Sub
 
@@ -173,13 +173,13 @@ Public Module GenDataTable
     ''' Adds one table per sheet of an Excel workbook to the data set, named after the sheet (a
     ''' table of that name is replaced), the first used row giving the column names.
     ''' </summary>
-    Public Sub LoadXLSx(ByVal Set1 As DataSet, ByVal FileName As String)
+    Public Sub LoadXLSx(ByVal DatSet As DataSet, ByVal FileName As String)
         Using Wbk As New XLWorkbook(FileName)
             For Each Sht As IXLWorksheet In Wbk.Worksheets
-                If Set1.Tables.Contains(Sht.Name) Then Set1.Tables.Remove(Sht.Name)
+                If DatSet.Tables.Contains(Sht.Name) Then DatSet.Tables.Remove(Sht.Name)
                 Dim Tbl As New DataTable(Sht.Name)
                 SheetToTable(Sht, Tbl, True)
-                Set1.Tables.Add(Tbl)
+                DatSet.Tables.Add(Tbl)
             Next
         End Using
     End Sub
@@ -209,9 +209,9 @@ Public Module GenDataTable
     ''' Writes every table of the data set to a sheet of its own, with the column names on the
     ''' first row when Headers is on.
     ''' </summary>
-    Public Sub SaveXLSx(ByVal Set1 As DataSet, ByVal FileName As String, ByVal Headers As Boolean)
+    Public Sub SaveXLSx(ByVal DatSet As DataSet, ByVal FileName As String, ByVal Headers As Boolean)
         Using Wbk As New XLWorkbook
-            For Each Tbl As DataTable In Set1.Tables
+            For Each Tbl As DataTable In DatSet.Tables
                 TableToSheet(Wbk, Tbl, Headers)
             Next
             If Wbk.Worksheets.Count = 0 Then Wbk.Worksheets.Add("Sheet1")
@@ -341,9 +341,9 @@ Public Module GenDataTable
         Dim RecLen As Integer = 1 + Flds.Sum(Function(F) F.Item3)
         Dim HdrLen As Integer = 32 + 32 * Flds.Count + 1
         Using Wrt As New BinaryWriter(File.Create(FileName))
-            Dim Now1 As DateTime = DateTime.Now
+            Dim Tim As DateTime = DateTime.Now
             Wrt.Write(CByte(3))
-            Wrt.Write(CByte(Now1.Year - 1900)) : Wrt.Write(CByte(Now1.Month)) : Wrt.Write(CByte(Now1.Day))
+            Wrt.Write(CByte(Tim.Year - 1900)) : Wrt.Write(CByte(Tim.Month)) : Wrt.Write(CByte(Tim.Day))
             Wrt.Write(Tbl.Rows.Count)
             Wrt.Write(CShort(HdrLen))
             Wrt.Write(CShort(RecLen))
