@@ -34,10 +34,10 @@ Public Module GenForms
                 Ctl.BackColor = BoxCol
                 Ctl.ForeColor = TxtCol
             Case TypeOf Ctl Is ToolStrip
-                Dim Str As ToolStrip = CType(Ctl, ToolStrip)
-                Str.BackColor = BckCol
-                Str.ForeColor = TxtCol
-                For Each Itm As ToolStripItem In Str.Items
+                Dim TooStr As ToolStrip = CType(Ctl, ToolStrip)
+                TooStr.BackColor = BckCol
+                TooStr.ForeColor = TxtCol
+                For Each Itm As ToolStripItem In TooStr.Items
                     DarkItem(Itm, BckCol, TxtCol)
                 Next
             Case Else
@@ -53,8 +53,8 @@ Public Module GenForms
         Itm.BackColor = BckCol
         Itm.ForeColor = TxtCol
         If TypeOf Itm Is ToolStripDropDownItem Then
-            For Each Sub1 As ToolStripItem In CType(Itm, ToolStripDropDownItem).DropDownItems
-                DarkItem(Sub1, BckCol, TxtCol)
+            For Each SubItm As ToolStripItem In CType(Itm, ToolStripDropDownItem).DropDownItems
+                DarkItem(SubItm, BckCol, TxtCol)
             Next
         End If
     End Sub
