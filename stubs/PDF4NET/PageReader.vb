@@ -183,10 +183,10 @@ Namespace O2S.Components.PDF4NET
                 ' The painting operators (a form's own where the form is drawn) meet the painted paths in order.
                 Dim sclLst As New List(Of Double)
                 PaintScales(ContentReader.ReadContent(sharpPage), sharpPage.Elements.GetDictionary("/Resources"), 1.0, sclLst, 0)
-                Dim pntLst = Page.Paths.Where(Function(p) p.IsFilled OrElse p.IsStroked).ToList
+                Dim pthLst = Page.Paths.Where(Function(p) p.IsFilled OrElse p.IsStroked).ToList
                 SclDic = New Dictionary(Of Pig.Graphics.PdfPath, Double)
-                For pthIdx As Integer = 0 To Math.Min(pntLst.Count, sclLst.Count) - 1
-                    SclDic(pntLst(pthIdx)) = sclLst(pthIdx)
+                For pthIdx As Integer = 0 To Math.Min(pthLst.Count, sclLst.Count) - 1
+                    SclDic(pthLst(pthIdx)) = sclLst(pthIdx)
                 Next
             End If
             Dim pthScl As Double
