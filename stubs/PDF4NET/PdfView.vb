@@ -99,8 +99,7 @@ Namespace O2S.Components.PDFView4NET
 
         ''' <summary>Reads a PDF file whole into memory (the file is not kept open).</summary>
         Public Sub Load(fileName As String)
-            Dim filDat As Byte() = File.ReadAllBytes(fileName)
-            Dim newDoc = Pig.PdfDocument.Open(filDat)
+            Dim newDoc = Pig.PdfDocument.Open(File.ReadAllBytes(fileName))
             CloseDoc()
             PigDoc = newDoc
             For pagNum As Integer = 1 To PigDoc.NumberOfPages
