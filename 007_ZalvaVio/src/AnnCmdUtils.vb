@@ -210,7 +210,7 @@ Public Module AnnCmdUtils
                             If TypeOf objEnt Is BlockReference Then
                                 Dim locAnn As BlockReference = objEnt
                                 For Each objatt In locAnn.AttributeCollection
-                                    Dim objRef As DBObject = DirectCast(objatt, ObjectId).GetObject(OpenMode.ForRead)
+                                    Dim objRef As DBObject = objatt.GetObject(OpenMode.ForRead)
                                     Dim attref As AttributeReference = objRef
                                     textList.Add(attref.TextString)
                                 Next
@@ -1059,7 +1059,7 @@ Public Module AnnCmdUtils
                     If TypeOf objEnt Is BlockReference Then
                         Dim blkRef As BlockReference = objEnt
                         For Each att In blkRef.AttributeCollection
-                            Dim objRef As DBObject = DirectCast(att, ObjectId).GetObject(OpenMode.ForRead)
+                            Dim objRef As DBObject = att.GetObject(OpenMode.ForRead)
                             Dim attref As AttributeReference = objRef
                             info &= attref.TextString & vbCrLf
                         Next
