@@ -312,7 +312,7 @@ Public Class AnnFindReplace
         Dim Prp5100 As Bricscad.EditorInput.PromptSelectionResult = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.GetSelection(Fil5100)
 
         ' On a failed or cancelled pick, OidCol and TagLst keep the previous selection.
-        If Prp5100.Status = 5100 Then
+        If Prp5100.Status = PromptStatus.OK Then
             Dim IdSet5100() As ObjectId = Prp5100.Value.GetObjectIds
             OidCol = New List(Of ObjectId)(IdSet5100)
 

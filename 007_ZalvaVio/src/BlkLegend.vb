@@ -70,7 +70,7 @@ Public Class BlkLegend
                 ' When this selection does not succeed, only the seeded zero-count rows are added.
                     Using Trans As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
 
-                        If ModSel.Status = 5100 Then
+                        If ModSel.Status = PromptStatus.OK Then
                         For Each ObjId In ModSel.Value.GetObjectIds
 
                             ' This local shadows the class-level ObjKey. It is reset to empty for
@@ -214,7 +214,7 @@ Public Class BlkLegend
 
             Dim ModFlt As New SelectionFilter(FltBlk.ToArray)
             Dim ModSel As PromptSelectionResult = SupExtEditor.ActEdt.SelectAll(ModFlt)
-            If ModSel.Status = 5100 Then
+            If ModSel.Status = PromptStatus.OK Then
                 For Each ObjId As ObjectId In ModSel.Value.GetObjectIds
                     Dim BlkPrf As BlockReference = ObjId.GetObject(OpenMode.ForRead)
                     If BlkPrf.IsDynamicBlock = True Then
