@@ -355,7 +355,7 @@ Partial Public Module ImgCmdUtils
             Next
 
           End Using
-          EchoString(ActEdt, "DS> Building Block Definition ... " & CStr(Now.Subtract(DatNow).TotalSeconds.ToString("0.00 Seconds")), True)
+          EchoString(ActEdt, "DS> Building Block Definition ... " & Now.Subtract(DatNow).TotalSeconds.ToString("0.00 Seconds"), True)
           DoEvents()
 
           'Calculate scale compensation
@@ -1287,7 +1287,7 @@ Partial Public Module ImgCmdUtils
             Next
 
             PdfDoc.Save(SfdPdf.FileName)
-            EchoString(ActEdt, "DS> Building PDF File ... " & CStr(Now().Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds")), True)
+            EchoString(ActEdt, "DS> Building PDF File ... " & Now().Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds"), True)
             DoEvents()
 
             ' Opens the new PDF with the program associated with .pdf files.
@@ -1332,7 +1332,7 @@ Partial Public Module ImgCmdUtils
             Next
             PdfDoc.Save(SfdPdf.FileName)
             TifImg.Dispose()
-            EchoString(ActEdt, "DS> Building PDF File ... " & CStr(Now().Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds")), True)
+            EchoString(ActEdt, "DS> Building PDF File ... " & Now().Subtract(StrTim).TotalSeconds.ToString("0.0000 Seconds"), True)
             DoEvents()
             Process.Start(SfdPdf.FileName)
           End Using
@@ -1460,7 +1460,7 @@ Partial Public Module ImgCmdUtils
       CurTrn.Commit()
     End Using
     End If
-    EchoString(ActEdt, "DS> Applying Process ... " & CStr(Now.Subtract(StrTim).TotalSeconds.ToString("0.00 Seconds")), True)
+    EchoString(ActEdt, "DS> Applying Process ... " & Now.Subtract(StrTim).TotalSeconds.ToString("0.00 Seconds"), True)
     DoEvents()
 
   End Sub
