@@ -334,7 +334,7 @@ Public Module AcdApp
         Dim Edt As Editor = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor
         Edt.WriteMessage(vbCrLf & Prompt & vbCr)
 
-        Dim TypVal(CType(UBound(SelTyp), Integer)) As TypedValue
+        Dim TypVal(UBound(SelTyp)) As TypedValue
         For Inx As Long = 0 To CType(UBound(SelTyp), Long)
             TypVal(CType(Inx, Integer)) = New TypedValue(SelTyp(Inx), SelDat(Inx))
         Next
