@@ -256,7 +256,7 @@ Public Class AnnSurround
         ' final Else in Accept_Click treats anything unmatched as an MLeader, so this list and
         ' that chain must change together.
         Fltr.SetValue(New TypedValue(DxfCode.Start,
-                                    CStr("DIMENSION,INSERT,MTEXT,TEXT,MULTILEADER")), 0)
+                                    "DIMENSION,INSERT,MTEXT,TEXT,MULTILEADER"), 0)
         Dim Flt As New SelectionFilter(Fltr)
         Dim PmtSel As PromptSelectionResult =
             Application.DocumentManager.MdiActiveDocument.Editor.GetSelection(Flt)
