@@ -359,7 +359,7 @@ Public Module AcdApp
     Public Function GetSelectSetX(ByVal TypKey As Array, ByVal TypVal As Array, Optional ByVal PntMth As String = "", Optional ByVal PntCol As GenTypeDef.PointXYZ() = Nothing) As List(Of Long)
         GetSelectSetX = New List(Of Long)
         Dim SelRes As PromptSelectionResult = Nothing
-        Dim TypDat(CType(TypKey.Length - 1, Integer)) As TypedValue
+        Dim TypDat(TypKey.Length - 1) As TypedValue
         For Inx As Long = 0 To TypKey.Length - 1
             TypDat(CType(Inx, Integer)) = New TypedValue(CType(TypKey(Inx), Integer), TypVal(Inx))
         Next
