@@ -126,7 +126,7 @@ Public Module AnnCmdUtils
                             If Not sortList.ContainsKey(word) Then
                                 sortList.Add(word, 1)
                             Else
-                                Dim count As Integer = CInt(sortList(word))
+                                Dim count As Integer = sortList(word)
                                 count += 1
                                 sortList(word) = count
                             End If
