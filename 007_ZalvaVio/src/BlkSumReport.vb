@@ -76,7 +76,7 @@ Public Class BlkSumReport
     Private Sub MainForm_FormClosing(sender As System.Object,
                                      e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '-----------------------------------------------------------------------------SUPPORT
-        DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", ObjKey, "PrpMth", CObj(PrpMth.Text))
+        DotNetSupp.GenRegistry.RegPutValue("ZalvaVio", ObjKey, "PrpMth", PrpMth.Text)
     End Sub
 
     '==========================================================================BLOCK
@@ -113,13 +113,13 @@ Public Class BlkSumReport
                         ' Edited dynamic blocks point to anonymous "*U" definitions, so the name
                         ' is taken from the dynamic definition and all variants count under one
                         ' block name.
-                        If CType(BlkRec, Teigha.DatabaseServices.SymbolTableRecord).Name.StartsWith("*U") Then
+                        If BlkRec.Name.StartsWith("*U") Then
                             Dim BlkNamID As Teigha.DatabaseServices.ObjectId = BlkIns.DynamicBlockTableRecord
                             'Do not close, opened BTR was opened for read
                             Dim BtrDyn As Teigha.DatabaseServices.BlockTableRecord = CType(tr.GetObject(BlkNamID, Teigha.DatabaseServices.OpenMode.ForRead, False), Teigha.DatabaseServices.BlockTableRecord)
-                            BlkNam = CType(BtrDyn, Teigha.DatabaseServices.SymbolTableRecord).Name
+                            BlkNam = BtrDyn.Name
                         Else
-                            BlkNam = CType(BlkRec, Teigha.DatabaseServices.SymbolTableRecord).Name
+                            BlkNam = BlkRec.Name
                         End If
                         If PrpLst.Count > 0 Then
                             Dim IDyIns As Teigha.DatabaseServices.DynamicBlockReferencePropertyCollection = BlkIns.DynamicBlockReferencePropertyCollection
@@ -140,7 +140,7 @@ Public Class BlkSumReport
                             Next
                         End If
                     Else
-                        BlkNam = CType(BlkRec, Teigha.DatabaseServices.SymbolTableRecord).Name
+                        BlkNam = BlkRec.Name
                     End If
                     '---------------------------------------Counts-----------------
                     If DotNetSupp.GenStrings.IsValid(BlkNam) Then
@@ -169,7 +169,7 @@ Public Class BlkSumReport
                     End If
                     ' The description is looked up by the block name alone, without the property
                     ' value.
-                    PrcGrd.Rows.Add(CObj(BlkItm.Value), CObj(BlkNam), CObj(BlkPrp), CObj(GenOther.BlockDescGetX(BlkNam)))
+                    PrcGrd.Rows.Add(BlkItm.Value, BlkNam, BlkPrp, GenOther.BlockDescGetX(BlkNam))
                 Next
                 ' The Property column is shown only if at least one key carried a property value.
                 PrcGrd.Columns.Item("BlkPrp").Visible = HavePrp
