@@ -169,7 +169,7 @@ Public Class AttOrder
         If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        If DarkTheme(ActEdt) Then SetDark(CType(Me, System.Windows.Forms.Control), AppUseBlu)
+        If DarkTheme(ActEdt) Then SetDark(Me, AppUseBlu)
         ' First-run defaults are Redefine on and All inserts.
         RedBlk.Checked = CBool(RegGetValue("ZalvaVio", ObjKey, "RedBlk", True))
         AttAll.Checked = CBool(RegGetValue("ZalvaVio", ObjKey, "AttAll", True))

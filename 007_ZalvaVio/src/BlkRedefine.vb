@@ -45,7 +45,7 @@ Public Class BlkRedefine
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If SupExtEditor.DarkTheme(SupExtEditor.ActEdt) Then
-            GenForms.SetDark(CType(Me, Control), AppSupport.AppUseBlu)
+            GenForms.SetDark(Me, AppSupport.AppUseBlu)
         End If
     End Sub
 
