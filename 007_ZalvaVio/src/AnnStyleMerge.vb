@@ -244,7 +244,7 @@ Partial Public Class AnnStyleMerge
                                 ' block table record, so they are reached only from here.
                                 For Each AttrCol As ObjectId In CType(ObjEnt, BlockReference).AttributeCollection
                                     Dim AttRef As AttributeReference = AttrCol.GetObject(OpenMode.ForWrite)
-                                    If SrcIds.Contains(CType(AttRef, DBText).TextStyleId) Then CType(AttRef, DBText).TextStyleId = TarId
+                                    If SrcIds.Contains(AttRef.TextStyleId) Then AttRef.TextStyleId = TarId
                                 Next
                             Case "FeatureControlFrame"
                                 Using FetCtrFrm As FeatureControlFrame = ObjEnt
