@@ -304,17 +304,16 @@ Public Class AnnFindReplace
         ' selection result.
         Me.Hide()
 
-        Dim Eve5100(0) As TypedValue
+        Dim TypVal(0) As TypedValue
         ' Restricts picking to the five annotation types this dialog edits.
-        Eve5100.SetValue(New TypedValue(DxfCode.Start, "DIMENSION" & "," & "INSERT" & "," & "MTEXT" & "," & "TEXT" & "," & "MULTILEADER"), 0)
+        TypVal.SetValue(New TypedValue(DxfCode.Start, "DIMENSION" & "," & "INSERT" & "," & "MTEXT" & "," & "TEXT" & "," & "MULTILEADER"), 0)
 
-        Dim Fil5100 As New Bricscad.EditorInput.SelectionFilter(Eve5100)
-        Dim Prp5100 As Bricscad.EditorInput.PromptSelectionResult = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.GetSelection(Fil5100)
+        Dim SelFlt As New Bricscad.EditorInput.SelectionFilter(TypVal)
+        Dim SelRes As Bricscad.EditorInput.PromptSelectionResult = Bricscad.ApplicationServices.Application.DocumentManager.MdiActiveDocument.Editor.GetSelection(SelFlt)
 
         ' On a failed or cancelled pick, OidCol and TagLst keep the previous selection.
-        If Prp5100.Status = PromptStatus.OK Then
-            Dim IdSet5100() As ObjectId = Prp5100.Value.GetObjectIds
-            OidCol = New List(Of ObjectId)(IdSet5100)
+        If SelRes.Status = PromptStatus.OK Then
+            OidCol = New List(Of ObjectId)(SelRes.Value.GetObjectIds)
 
             ' Each attribute tag is listed once across all selected blocks. The list box sorts
             ' them.
