@@ -969,8 +969,7 @@ Public Module DrawCmdUtils
                               Dim v1 As New Vertex3d(vPntBeg)
                               vSor.Add(vDstBeg, v1)
                               Dim v2 As New Vertex3d(pntPos, 0, -1)
-                              Dim vDstIcp As Double = vDstPos
-                              vSor.Add(vDstIcp, v2)
+                              vSor.Add(vDstPos, v2)
                               Dim v3 As New Vertex3d(vPntEnd, 0)
                               vSor.Add(vDstEnd, v3)
                             ' Round: a bulge of 1 on the begin vertex makes a half circle to the
