@@ -26,9 +26,9 @@ Public Class DisFltNumPad
     End Sub
 
     Private Sub NB_Click(sender As Object, e As EventArgs) Handles NB.Click
-        ' Chr(8) is the backspace control character, so the "B" button removes the last typed
+        ' vbBack is the backspace control character, so the "B" button removes the last typed
         ' character instead of inserting text.
-        SupExtEditor.SendCommand(SupExtEditor.ActEdt(), Chr(8), True, False, True)
+        SupExtEditor.SendCommand(SupExtEditor.ActEdt(), vbBack, True, False, True)
     End Sub
 
     Private Sub NF_Click(sender As Object, e As EventArgs) Handles NF.Click
@@ -92,8 +92,8 @@ Public Class DisFltNumPad
     End Sub
 
     Private Sub NE_Click(sender As Object, e As EventArgs) Handles NE.Click
-        ' Chr(13) is a carriage return, so the "E" button acts as Enter and submits whatever has
+        ' vbCr is a carriage return, so the "E" button acts as Enter and submits whatever has
         ' been typed so far.
-        SupExtEditor.SendCommand(SupExtEditor.ActEdt(), Chr(13), True, False, True)
+        SupExtEditor.SendCommand(SupExtEditor.ActEdt(), vbCr, True, False, True)
     End Sub
 End Class
