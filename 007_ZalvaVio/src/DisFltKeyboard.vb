@@ -11,8 +11,8 @@ Public Class DisFltKeyboard
             AddKey(KeyChr.ToString, KeyChr.ToString)
         Next
         AddKey("Space", " ")
-        ' Chr(8) is the backspace control character, as on the number pad.
-        AddKey("Back", Chr(8))
+        ' vbBack is the backspace control character, as on the number pad.
+        AddKey("Back", vbBack)
         AddKey("Enter", vbCr)
     End Sub
 
