@@ -204,7 +204,7 @@ Public Class DwgRenFiles
             End Using
 
         Else
-            MsgBox(FrmMsg, 48, Me.Text)
+            MsgBox(FrmMsg, vbExclamation, Me.Text)
         End If
 
         ' The dialog closes only after a run, so a failed check leaves it open for a correction.
@@ -368,7 +368,7 @@ Public Class DwgRenFiles
             DwgLst.PrcLst.CurrentCell = Nothing
 
         Else
-            MsgBox("No Files Selected!", 48, Me.Text)
+            MsgBox("No Files Selected!", vbExclamation, Me.Text)
         End If
 
     End Sub
