@@ -19,11 +19,11 @@ Public Class ClipboardMetafileHelper
         ' Once GetHenhmetafile has been called, mf can no longer be used for drawing. The returned
         ' handle belongs to this method.
         Dim hEMF = mf.GetHenhmetafile
-        If Not hEMF.Equals(New IntPtr(0)) Then
+        If Not hEMF.Equals(IntPtr.Zero) Then
             ' The copy is made in memory (no file name). After SetClipboardData succeeds, the
             ' clipboard owns it.
-            Dim hEMF2 = CopyEnhMetaFile(hEMF, New IntPtr(0))
-            If Not hEMF2.Equals(New IntPtr(0)) Then
+            Dim hEMF2 = CopyEnhMetaFile(hEMF, IntPtr.Zero)
+            If Not hEMF2.Equals(IntPtr.Zero) Then
                 If OpenClipboard(hWnd) Then
                     ' EmptyClipboard makes this window the clipboard owner, which SetClipboardData
                     ' requires.
@@ -78,9 +78,9 @@ Public Class ClipboardMetafileHelper
         If OpenClipboard(GetActiveWindow) Then
             If IsClipboardFormatAvailable(CF_ENHMETAFILE) Then
                 Dim hEMF As IntPtr = CopyEnhMetaFile(GetClipboardData(CF_ENHMETAFILE), IntPtr.Zero)
-                If Not hEMF.Equals(New IntPtr(0)) Then
+                If Not hEMF.Equals(IntPtr.Zero) Then
                     Dim hEMF2 = CopyEnhMetaFileToFile(hEMF, FilNam)
-                    If Not hEMF2.Equals(New IntPtr(0)) Then
+                    If Not hEMF2.Equals(IntPtr.Zero) Then
                         DeleteEnhMetaFile(hEMF2)
                         bRet = True
                     End If
