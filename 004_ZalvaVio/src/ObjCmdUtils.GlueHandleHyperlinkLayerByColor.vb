@@ -167,8 +167,8 @@ Partial Public Module ObjCmdUtils
                                     Pe2 = usrEntSec.EndPoint
                                 End If
 
-                                usrEntPrm.StartPoint = CType(Ps1, Point3d)
-                                usrEntPrm.EndPoint = CType(Pe2, Point3d)
+                                usrEntPrm.StartPoint = Ps1
+                                usrEntPrm.EndPoint = Pe2
                                 usrEntSec.Erase()
 
                                 tansaction.Commit()
@@ -470,7 +470,7 @@ Partial Public Module ObjCmdUtils
                         Dim uDbsLay As Db.LayerTable = SupExtDatabase.ActDbs.LayerTableId.GetObject(OpenMode.ForRead)
                         For Each ltbId As ObjectId In uDbsLay
                             Dim uDbsLtr As LayerTableRecord = ltbId.GetObject(OpenMode.ForRead)
-                            dicLay.Add(CStr(uDbsLtr.Name), CType(uDbsLtr.ObjectId, ObjectId))
+                            dicLay.Add(uDbsLtr.Name, uDbsLtr.ObjectId)
                         Next
 
                         For Each uOid As Db.ObjectId In lstSSt
