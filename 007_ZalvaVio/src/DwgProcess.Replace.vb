@@ -182,7 +182,7 @@ Partial Public Class DwgProcess
         ReplaceGrd2Str = ""
         ' RowCount - 2 skips the grid's trailing new row. Rows ("Layer","=","0") and
         ' ("ColorIndex",">","2") give "Layer»=»0¦ColorIndex»>»2".
-        For GrdRowIdx As Int16 = 0 To CInt(GrdObj.RowCount - 2)
+        For GrdRowIdx As Int16 = 0 To GrdObj.RowCount - 2
             ' A row with an empty property cell is left out.
             If Not GrdObj.Item(0, GrdRowIdx).Value Is Nothing AndAlso IsValid(GrdObj.Item(0, GrdRowIdx).Value.ToString) Then       'aggregate items in row
                 StrPrt = GrdObj.Item(0, GrdRowIdx).Value & "»" & GrdObj.Item(1, GrdRowIdx).Value & "»" & GrdObj.Item(2, GrdRowIdx).Value
