@@ -30,7 +30,7 @@ Public Class QuickKeys
             Next
             FileClose(1)
         Else
-            MsgBox("Source List Not Saved!", 48)
+            MsgBox("Source List Not Saved!", MsgBoxStyle.Exclamation)
         End If
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
         ' Collects the GlobalName of every command method in this assembly. Only the first word of
@@ -233,7 +233,7 @@ Public Class QuickKeys
                 End If
             Next
             If FndFlg Then Exit Sub
-            MsgBox("String Not Found", 48, Me.Text)
+            MsgBox("String Not Found", MsgBoxStyle.Exclamation, Me.Text)
         End If
 
     End Sub
@@ -241,7 +241,7 @@ Public Class QuickKeys
     Private Sub TbrImp_Click(sender As Object, e As EventArgs) Handles TbrImp.Click
 
         Dim Acad As String, [Alias] As String, Comand As String, Descrip As String
-        Dim Flag As Boolean
+        Dim FndFlg As Boolean
         Dim ImpDlg As New OpenFileDialog()
         ImpDlg.Filter = "QuickKeys Import File (*.qk?)|*.qk?"
         ImpDlg.Title = "Select File to Import"
@@ -262,22 +262,22 @@ Public Class QuickKeys
                 Else
                     Descrip = ""
                 End If
-                Flag = False
+                FndFlg = False
                 For Count = 0 To PrcGrd.RowCount - 1
-                    ' Aliases match regardless of case. Style 4 is Yes/No and result 6 is Yes. A
+                    ' Aliases match regardless of case. A
                     ' declined overwrite still counts as found, so no duplicate row is added.
                     Dim CurNam As String = System.Convert.ToString(PrcGrd(0, Count).Value).ToUpper
                     If CurNam = [Alias].ToUpper Then
-                        If MsgBox("Overwrite Alias [" & [Alias] & "]", 4, "QuickKeys Alias Found") = 6 Then
+                        If MsgBox("Overwrite Alias [" & [Alias] & "]", MsgBoxStyle.YesNo, "QuickKeys Alias Found") = MsgBoxResult.Yes Then
                             PrcGrd(0, Count).Value = [Alias]
                             PrcGrd(1, Count).Value = Comand
                             PrcGrd(2, Count).Value = Descrip
                         End If
-                        Flag = True
+                        FndFlg = True
                         Exit For
                     End If
                 Next
-                If Not Flag Then PrcGrd.Rows.Add([Alias], Comand, Descrip)
+                If Not FndFlg Then PrcGrd.Rows.Add([Alias], Comand, Descrip)
             Next
             Finally
             FileClose(1)
