@@ -2,7 +2,7 @@ Imports Bricscad.EditorInput
 Imports Teigha.Geometry
 Imports Teigha.DatabaseServices
 
-''' <summary>Polyline commands (Pln*) that AppCommands calls; written from their callers, as no part held them.</summary>
+''' <summary>Polyline commands (Pln*) that AppCommands calls.</summary>
 Public Module PolyCmdUtils
     ''' <summary>PlnClsChk: open polylines whose last vertex lies on the first lose that vertex and are closed.</summary>
     Public Sub FixClose()

@@ -1,6 +1,5 @@
 ''' <summary>
 ''' PlnEdtElv: the elevations of a picked polyline's vertices in a grid; OK writes the edited ones back.
-''' Written from its caller, as no part held it.
 ''' </summary>
 Public Class PolyEditElev
     Private PlnDat As New GenTypeDef.DsPolylineX
