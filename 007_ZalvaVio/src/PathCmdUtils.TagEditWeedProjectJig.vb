@@ -427,17 +427,16 @@ Partial Public Module PathCmdUtils
 
         Case ("Spline")
 
-          ' The spline is dropped to read so the SPLINEDIT command can open it itself. 5005 and
-          ' 5006 are the result types for a string and an entity name. The empty string ends the
-          ' command.
+          ' The spline is dropped to read so the SPLINEDIT command can open it itself. The empty
+          ' string ends the command.
           FigObj.DowngradeOpen()
 
           Using ARB As New BD.ResultBuffer
 
-            ARB.Add(New BD.TypedValue(5005, "_SPLINEDIT"))
-            ARB.Add(New BD.TypedValue(5006, FigOid))
-            ARB.Add(New BD.TypedValue(5005, "_C"))
-            ARB.Add(New BD.TypedValue(5005, ""))
+            ARB.Add(New BD.TypedValue(LispDataType.Text, "_SPLINEDIT"))
+            ARB.Add(New BD.TypedValue(LispDataType.ObjectId, FigOid))
+            ARB.Add(New BD.TypedValue(LispDataType.Text, "_C"))
+            ARB.Add(New BD.TypedValue(LispDataType.Text, ""))
 
             Call RunCommand(ARB)
 
