@@ -18,7 +18,7 @@ Partial Public Module PathCmdUtils
     ActEdt.WriteMessage(vbLf & "DS> Select Figures ...")
 
     Dim Tvs As New List(Of TypedValue)
-    Tvs.Add(New TypedValue(0, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+    Tvs.Add(New TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
     Dim Sfl As New SelectionFilter(Tvs.ToArray)
     Dim Pmr As PromptSelectionResult = ActEdt.GetSelection(Sfl)
     If Pmr.Status <> PromptStatus.OK Then Exit Sub
@@ -53,7 +53,7 @@ Partial Public Module PathCmdUtils
     ActEdt.WriteMessage(vbLf & "DS> Select Figures ...")
 
     Dim Tvs As New List(Of TypedValue)
-    Tvs.Add(New TypedValue(0, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+    Tvs.Add(New TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
     Dim Sfl As New SelectionFilter(Tvs.ToArray)
     Dim Pmr As PromptSelectionResult = ActEdt.GetSelection(Sfl)
     If Pmr.Status <> PromptStatus.OK Then Exit Sub
@@ -164,7 +164,7 @@ Partial Public Module PathCmdUtils
     ActEdt.WriteMessage(vbLf & "DS> Select Figures ...")
 
     Dim Tvs As New List(Of TypedValue)
-    Tvs.Add(New TypedValue(0, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+    Tvs.Add(New TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
     Dim Sfl As New SelectionFilter(Tvs.ToArray)
     Dim Pmr As PromptSelectionResult = ActEdt.GetSelection(Sfl)
     If Pmr.Status <> PromptStatus.OK Then Exit Sub
