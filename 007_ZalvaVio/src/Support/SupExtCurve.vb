@@ -289,7 +289,7 @@ Namespace SupExt
     ''' ("0.25", "0.25 mm", "ByLayer" ...); unreadable text gives ByLayer (-1).
     ''' </summary>
     Public Function WeightIndex(ByVal WgtTxt As String) As Integer
-      Dim CurTxt As String = CStr(WgtTxt).Replace("mm", "").Trim
+      Dim CurTxt As String = WgtTxt.Replace("mm", "").Trim
       Select Case CurTxt.ToUpper
         Case "BYLAYER" : Return -1
         Case "BYBLOCK" : Return -2
