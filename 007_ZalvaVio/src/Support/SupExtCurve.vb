@@ -276,9 +276,9 @@ Namespace SupExt
     ''' </summary>
     Public Function WeightToString(ByVal CurWgt As LineWeight, ByVal Dec As Integer, ByVal AddUnt As Boolean) As String
       Select Case CInt(CurWgt)
-        Case -1 : Return "ByLayer"
-        Case -2 : Return "ByBlock"
-        Case -3 : Return "Default"
+        Case LineWeight.ByLayer : Return "ByLayer"
+        Case LineWeight.ByBlock : Return "ByBlock"
+        Case LineWeight.ByLineWeightDefault : Return "Default"
       End Select
       Dim WgtTxt As String = (CInt(CurWgt) / 100.0).ToString("F" & If(Dec < 0, 2, Dec))
       Return If(AddUnt, WgtTxt & " mm", WgtTxt)
@@ -291,12 +291,12 @@ Namespace SupExt
     Public Function WeightIndex(ByVal WgtTxt As String) As Integer
       Dim CurTxt As String = WgtTxt.Replace("mm", "").Trim
       Select Case CurTxt.ToUpper
-        Case "BYLAYER" : Return -1
-        Case "BYBLOCK" : Return -2
-        Case "DEFAULT" : Return -3
+        Case "BYLAYER" : Return LineWeight.ByLayer
+        Case "BYBLOCK" : Return LineWeight.ByBlock
+        Case "DEFAULT" : Return LineWeight.ByLineWeightDefault
       End Select
       Dim MmVal As Double
-      If Not Double.TryParse(CurTxt, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, MmVal) Then Return -1
+      If Not Double.TryParse(CurTxt, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, MmVal) Then Return LineWeight.ByLayer
       Return CInt(Math.Round(MmVal * 100))
     End Function
   End Module

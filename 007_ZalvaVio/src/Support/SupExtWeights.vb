@@ -8,13 +8,13 @@ Public Module SupExtWeights
   Public Function WeightIndex(ByVal LwtStr As String) As Integer
     Dim LwtTxt As String = LwtStr.Trim.ToUpper
     Select Case LwtTxt
-      Case "BYLAYER" : Return -1
-      Case "BYBLOCK" : Return -2
-      Case "DEFAULT", "" : Return -3
+      Case "BYLAYER" : Return LineWeight.ByLayer
+      Case "BYBLOCK" : Return LineWeight.ByBlock
+      Case "DEFAULT", "" : Return LineWeight.ByLineWeightDefault
     End Select
     Dim LwtInc As Boolean = LwtTxt.EndsWith("""") OrElse LwtTxt.EndsWith("IN")
     Dim LwtVal As Double
-    If Not Double.TryParse(LwtTxt.Replace("MM", "").Replace("""", "").Replace("IN", "").Trim, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, LwtVal) Then Return -3
+    If Not Double.TryParse(LwtTxt.Replace("MM", "").Replace("""", "").Replace("IN", "").Trim, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, LwtVal) Then Return LineWeight.ByLineWeightDefault
     If LwtInc Then LwtVal *= 25.4
     Return CInt(Math.Round(LwtVal * 100))
   End Function
@@ -22,9 +22,9 @@ Public Module SupExtWeights
   ''' <summary>The text of a weight: LwtUni 0 in inches, other values in millimetres; with LwtSfx the unit follows ("mm" or """").</summary>
   Public Function WeightToString(ByVal LwtVal As Integer, ByVal LwtUni As Integer, ByVal LwtSfx As Boolean) As String
     Select Case LwtVal
-      Case -1 : Return "ByLayer"
-      Case -2 : Return "ByBlock"
-      Case -3 : Return "Default"
+      Case LineWeight.ByLayer : Return "ByLayer"
+      Case LineWeight.ByBlock : Return "ByBlock"
+      Case LineWeight.ByLineWeightDefault : Return "Default"
     End Select
     If LwtUni = 0 Then
       Return (LwtVal / 2540).ToString("0.000", Globalization.CultureInfo.InvariantCulture) & If(LwtSfx, """", "")
