@@ -104,7 +104,7 @@ Public Module SupExtEditor
   ''' <summary>Loads a lisp file into the host when it exists.</summary>
   Public Sub LoadLisp(ByVal LspFil As String)
     If IO.File.Exists(LspFil) Then
-      SendCommand(ActEdt, "(load " & Chr(34) & LspFil.Replace("\", "/") & Chr(34) & ")" & vbCr, False, True, False)
+      SendCommand(ActEdt, "(load " & ControlChars.Quote & LspFil.Replace("\", "/") & ControlChars.Quote & ")" & vbCr, False, True, False)
     End If
   End Sub
 
@@ -898,7 +898,7 @@ Public Module SupExtEditor
   Public Function RunCommand(ByVal CmdArg As Object) As PromptStatus
     Dim CmdLst() As Object
     If TypeOf CmdArg Is String Then
-      CmdLst = {CStr(CmdArg).TrimEnd(ChrW(13))}
+      CmdLst = {CStr(CmdArg).TrimEnd(ControlChars.Cr)}
     ElseIf TypeOf CmdArg Is ResultBuffer Then
       CmdLst = CType(CmdArg, ResultBuffer).AsArray.Select(Function(T) T.Value).ToArray
     Else
