@@ -128,9 +128,9 @@ Public Class Drawing
   End Function
   Public Shared Function AllControls(Ctl As System.Windows.Forms.Control) As List(Of System.Windows.Forms.Control)
     Dim Res As New List(Of System.Windows.Forms.Control)
-    For Each Sub1 As System.Windows.Forms.Control In Ctl.Controls
-      Res.Add(Sub1)
-      Res.AddRange(AllControls(Sub1))
+    For Each SubCtl As System.Windows.Forms.Control In Ctl.Controls
+      Res.Add(SubCtl)
+      Res.AddRange(AllControls(SubCtl))
     Next
     Return Res
   End Function
