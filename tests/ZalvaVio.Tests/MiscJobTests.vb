@@ -74,7 +74,7 @@ Public Class MiscJobTests
     System.Windows.Forms.Clipboard.Clear()
     Dim Out As String = Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & TblId.Handle.ToString & vbLf, Sub() TblCmdUtils.ExportTo(TblCmdUtils.TblPrcFmt.Clip))
     Assert.Contains("DS> Selection Error !", Out)
-    Assert.Equal("A1" & vbTab & "B1" & vbLf & "A2" & vbTab & "B2", System.Windows.Forms.Clipboard.GetText.Replace(vbCr, "").TrimEnd(ChrW(10)))
+    Assert.Equal("A1" & vbTab & "B1" & vbLf & "A2" & vbTab & "B2", System.Windows.Forms.Clipboard.GetText.Replace(vbCr, "").TrimEnd(ControlChars.Lf))
   End Sub
 
   ''' <summary>The folder of this class's drawing files, and an empty drawing file in it.</summary>
