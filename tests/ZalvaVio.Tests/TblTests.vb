@@ -213,7 +213,7 @@ Public Class TblTests
   Private Shared Function PickItem(Item As String) As Action(Of Object)
     Return Sub(Frm)
              Ctl(Frm, "LstBox").SelectedItem = Item
-             Frm.DialogResult = 1
+             Frm.DialogResult = System.Windows.Forms.DialogResult.OK
            End Sub
   End Function
 
