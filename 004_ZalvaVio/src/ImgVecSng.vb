@@ -82,7 +82,7 @@ Public Class ImgVecSng
         OpnDlg.Title = "Select Image File"
 
         ' show open dialog
-        If OpnDlg.ShowDialog() = 1 Then
+        If OpnDlg.ShowDialog() = DialogResult.OK Then
 
             ' get file name
             FilTxt.Text = OpnDlg.FileName
@@ -248,7 +248,7 @@ Public Class ImgVecSng
         OpnDlg.RestoreDirectory = True
 
         ' show open dialog
-        If OpnDlg.ShowDialog() = 1 Then ParamLoad(OpnDlg.FileName)
+        If OpnDlg.ShowDialog() = DialogResult.OK Then ParamLoad(OpnDlg.FileName)
 
     End Sub
 
@@ -262,7 +262,7 @@ Public Class ImgVecSng
         SavDlg.RestoreDirectory = True
 
         ' show save dialog
-        If SavDlg.ShowDialog = 1 Then ParamSave(SavDlg.FileName)
+        If SavDlg.ShowDialog = DialogResult.OK Then ParamSave(SavDlg.FileName)
 
     End Sub
 
