@@ -4,7 +4,6 @@ Imports Teigha.DatabaseServices
 
 ''' <summary>
 ''' SurFacCon: contour lines through selected 3D faces, as SurDrwCon (MesCmdUtils.Contour) draws them on a mesh.
-''' Written from its caller and the mesh contour command beside it, as no part held it.
 ''' </summary>
 Public Module FacCmdUtils
     Public Sub FaceCmds()
