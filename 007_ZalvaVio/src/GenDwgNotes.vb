@@ -1,5 +1,5 @@
-' GenDwgNotes: the dialog of GenDwgNot. Written for the plug-in (no part holds it) from its caller
-' and name: the drawing's notes, kept as the comments of its drawing properties, shown and edited.
+' GenDwgNotes: the dialog of GenDwgNot: the drawing's notes, kept as the comments of its drawing
+' properties, shown and edited.
 
 Imports Teigha.DatabaseServices
 
