@@ -3,7 +3,7 @@ Imports Teigha.Geometry
 
 ''' <summary>
 ''' Numbered point markers: the number (and an optional note below it) placed as text at a point in
-''' model space. Written for the plug-in (no part holds it) from its caller, InqCmdUtils.CollectPoints.
+''' model space, as InqCmdUtils.CollectPoints places them.
 ''' </summary>
 Public NotInheritable Class GeoMarker
 
