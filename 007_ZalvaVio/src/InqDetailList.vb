@@ -1,5 +1,5 @@
-' InqDetailList: the dialog of InqDetLst. Written for the plug-in (no part holds it) from its
-' caller and name: the details of a picked object, each readable property with its value.
+' InqDetailList: the dialog of InqDetLst: the details of a picked object, each readable property
+' with its value.
 
 Imports Teigha.DatabaseServices
 Imports Bricscad.EditorInput
