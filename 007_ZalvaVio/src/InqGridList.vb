@@ -1,6 +1,5 @@
-' InqGridList: the dialog of InqGrdLst. Written for the plug-in (no part holds it) from its caller
-' and name: the selected objects in a grid, one row each (handle, type, layer, colour, line type),
-' which can be written to the command line.
+' InqGridList: the dialog of InqGrdLst: the selected objects in a grid, one row each (handle, type,
+' layer, colour, line type), which can be written to the command line.
 
 Imports Teigha.DatabaseServices
 Imports Bricscad.EditorInput
