@@ -1,5 +1,5 @@
-' InqPstComp: the dialog of InqPstCmp. Written for the plug-in (no part holds it) from its caller
-' and name: two plot style tables (.ctb/.stb) are read and the lines in which they differ listed.
+' InqPstComp: the dialog of InqPstCmp: two plot style tables (.ctb/.stb) are read and the lines in
+' which they differ listed.
 ' A table file is a 48-byte header (the version line, then "pmzlibcodec" with no line break),
 ' twelve bytes (checksum and sizes), then its text packed by zlib.
 
