@@ -1,5 +1,5 @@
-' InqPstList: the dialog of InqPstLst. Written for the plug-in (no part holds it) from its caller
-' and name: the drawing's layouts, each with the plot style table it plots with.
+' InqPstList: the dialog of InqPstLst: the drawing's layouts, each with the plot style table it
+' plots with.
 
 Imports Teigha.DatabaseServices
 
