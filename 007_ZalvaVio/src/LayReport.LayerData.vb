@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports DotNetSupp
 Imports Teigha.DatabaseServices
 
-' The layer data that LayReport's report is built from (a member no copy of the form holds).
+' The layer data that LayReport's report is built from.
 Partial Public Class LayReport
 
     ''' <summary>
