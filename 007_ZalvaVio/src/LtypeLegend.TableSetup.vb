@@ -1,6 +1,6 @@
 Imports Teigha.DatabaseServices
 
-' The table set-up that LtypeLegend calls (a member no copy of the form holds).
+' The table set-up that LtypeLegend calls.
 Partial Public Class LtypeLegend
 
   ''' <summary>
