@@ -323,9 +323,8 @@ Partial Public Class PdfManager
     End Sub
 
     Private Sub PdfTre_Click(sender As Object, e As EventArgs) Handles PdfTre.Click
-        ' Click carries no button, so the button and
-        ' position saved in MouseDown decide whether a context menu opens. The clicked node's
-        ' image key prefix picks the menu.
+        ' Click carries no button, so the button and position saved in MouseDown decide whether a
+        ' context menu opens. The clicked node's image key prefix picks the menu.
         If LstBtn = MouseButtons.Right Then
             Dim ClkNod As TreeNode = PdfTre.GetNodeAt(LstPnt)
             If ClkNod IsNot Nothing Then

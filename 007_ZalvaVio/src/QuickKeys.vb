@@ -264,8 +264,8 @@ Public Class QuickKeys
                 End If
                 FndFlg = False
                 For Count = 0 To PrcGrd.RowCount - 1
-                    ' Aliases match regardless of case. A
-                    ' declined overwrite still counts as found, so no duplicate row is added.
+                    ' Aliases match regardless of case. A declined overwrite still counts as found, so
+                    ' no duplicate row is added.
                     Dim CurNam As String = System.Convert.ToString(PrcGrd(0, Count).Value).ToUpper
                     If CurNam = [Alias].ToUpper Then
                         If MsgBox("Overwrite Alias [" & [Alias] & "]", MsgBoxStyle.YesNo, "QuickKeys Alias Found") = MsgBoxResult.Yes Then
