@@ -1,6 +1,5 @@
-' AppIdDelete: the dialog of GenAidDel. Written for the plug-in (no part holds it) from its caller
-' and name: lists the drawing's registered applications and deletes the checked ones that no
-' object's extended data uses.
+' AppIdDelete: the dialog of GenAidDel: lists the drawing's registered applications and deletes
+' the checked ones that no object's extended data uses.
 
 Imports Teigha.DatabaseServices
 

@@ -1,5 +1,4 @@
-' AppIdRename: the dialog of GenAidRen. Written for the plug-in (no part holds it) from its caller
-' and name: renames one of the drawing's registered applications.
+' AppIdRename: the dialog of GenAidRen: renames one of the drawing's registered applications.
 
 Imports Teigha.DatabaseServices
 

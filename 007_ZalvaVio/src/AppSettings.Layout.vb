@@ -1,7 +1,7 @@
 Imports DotNetSupp
 
 ''' <summary>
-''' The settings dialog's controls, made and laid out (no part holds this method): one tab page per
+''' The settings dialog's controls, made and laid out: one tab page per
 ''' section, each a table of group boxes, and the OK, Cancel and Help buttons below. The compiler's
 ''' constructor of this DesignerGenerated form calls it.
 ''' </summary>

@@ -1,6 +1,6 @@
-' CgmDriver: reading of binary CGM (Computer Graphics Metafile, ISO 8632-3) records. Written for
-' the plug-in (no part holds it) from its caller, ImpCmdUtils.LoadFileData: a record's class, id
-' and parameter bytes, and the big-endian numbers that the parameters hold.
+' CgmDriver: reading of binary CGM (Computer Graphics Metafile, ISO 8632-3) records for
+' ImpCmdUtils.LoadFileData: a record's class, id and parameter bytes, and the big-endian numbers
+' that the parameters hold.
 
 Imports System.IO
 

@@ -1,6 +1,5 @@
-' DisFltDwgStrip: the palette of DisFltDwg. Written for the plug-in (no part holds it) from its
-' caller and name: a strip with one button per open drawing; a button makes its drawing the
-' active one. The strip follows drawings opened and closed.
+' DisFltDwgStrip: the palette of DisFltDwg: a strip with one button per open drawing; a button
+' makes its drawing the active one. The strip follows drawings opened and closed.
 
 Imports Bricscad.ApplicationServices
 

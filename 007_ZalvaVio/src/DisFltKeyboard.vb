@@ -1,6 +1,5 @@
-' DisFltKeyboard: the palette of DisFltKey. Written for the plug-in (no part holds it) from its
-' caller, its name and DisFltNumPad beside it: an on-screen keyboard whose keys each send their
-' character to the command line, as the number pad's do.
+' DisFltKeyboard: the palette of DisFltKey: an on-screen keyboard whose keys each send their
+' character to the command line, as the number pad's (DisFltNumPad) do.
 
 Public Class DisFltKeyboard
 

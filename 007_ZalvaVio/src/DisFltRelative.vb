@@ -1,5 +1,4 @@
-' DisFltRelative: the palette of DisFltRel. Written for the plug-in (no part holds it) from its
-' caller, its name and DisFltNumPad beside it: relative point entry, the distance typed and a
+' DisFltRelative: the palette of DisFltRel: relative point entry, the distance typed and a
 ' direction button sending "@distance<angle" to the command line.
 
 Public Class DisFltRelative

@@ -1,6 +1,5 @@
-' DisOrderByLayer: the dialog of DisOrdLay. Written for the plug-in (no part holds it) from its
-' caller and name: the drawing's layers in a list that is put in order (top of the list drawn on
-' top); Accept sets the draw order of the current space by it.
+' DisOrderByLayer: the dialog of DisOrdLay: the drawing's layers in a list that is put in order
+' (top of the list drawn on top); Accept sets the draw order of the current space by it.
 
 Imports Teigha.DatabaseServices
 

@@ -1,6 +1,5 @@
-' DisVueSetLayout: the dialog of DisVueLyo. Written for the plug-in (no part holds it) from its
-' caller and name: a named view and a layout are picked; OK makes the layout current and shows
-' the view in it.
+' DisVueSetLayout: the dialog of DisVueLyo: a named view and a layout are picked; OK makes the
+' layout current and shows the view in it.
 
 Imports Teigha.DatabaseServices
 Imports Bricscad.ApplicationServices

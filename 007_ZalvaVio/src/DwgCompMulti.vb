@@ -4,8 +4,6 @@ Imports Teigha.DatabaseServices
 ''' <summary>
 ''' Compares several drawings with the first one listed: the layers, blocks, layouts, line types
 ''' and text styles that each lacks ("Not Found") or adds ("Added"), one grid row per name.
-''' Written for the plug-in (no part holds it) beside DwgCompDetail, which compares two drawings
-''' in detail.
 ''' </summary>
 Public Class DwgCompMulti
 

@@ -3,7 +3,6 @@ Imports Bricscad.ApplicationServices
 ''' <summary>
 ''' The DwgHisDia palette: the drawings opened or made current in this session, the latest at
 ''' the top. A double-click opens the drawing, or makes it current when it is open already.
-''' Written for the plug-in (no part holds it) from its caller, AppCommands.DwgHisDia.
 ''' </summary>
 Public Class DwgHistory
 

@@ -4,7 +4,7 @@ Imports Bricscad.ApplicationServices
 
 ''' <summary>
 ''' Lists the layer filters saved in a chosen drawing file and copies the selected ones into the
-''' active drawing. Written for the plug-in (no part holds it) beside DwgImpUCS and DwgImpView.
+''' active drawing.
 ''' </summary>
 Public Class DwgImpFilter
     ''' <summary>

@@ -1,6 +1,5 @@
 ' DwgVariables: the drawing variables (system variables that a drawing saves), by name with their
-' properties. Written for the plug-in (no part holds it) from its callers: DwgCompDetail reads
-' each name as a Database property of the same name.
+' properties. DwgCompDetail reads each name as a Database property of the same name.
 
 Public Module DwgVariables
 

@@ -3,8 +3,7 @@ Imports DotNetSupp
 
 ''' <summary>
 ''' Object manager (ObjMgrDia): the objects of the current space counted by type. Select makes the
-''' objects of the types picked in the list the pick set and closes; Erase erases them. Written from
-''' its caller, as no part held it.
+''' objects of the types picked in the list the pick set and closes; Erase erases them.
 ''' </summary>
 Public Class ObjManager
 

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The plug-in's in-memory defaults that the settings dialog sets for this session (no part holds
-''' it; written from its callers, AppSettings' load and accept).
+''' The plug-in's in-memory defaults that the settings dialog (its load and accept) sets for this
+''' session.
 ''' </summary>
 Public Module AppDefault
 

@@ -2,8 +2,8 @@ Imports System.Runtime.CompilerServices
 Imports Teigha.Geometry
 Imports Teigha.DatabaseServices
 
-' In namespace SupExt (imported project-wide) so that names shared with the first commit's modules in
-' ZalvaVio (To2D of SupGenCircularArc ...) leave those bare calls to them instead of making them ambiguous.
+' In namespace SupExt (imported project-wide) so that names shared with the modules in ZalvaVio
+' (To2D of SupGenCircularArc ...) leave those bare calls to them instead of making them ambiguous.
 Namespace SupExt
   ''' <summary>Point helpers of the plug-in (SupGenPoint3d points here).</summary>
   Public Module SupExtPoint3d
