@@ -1,7 +1,7 @@
 ' Stand-in for the maker's support library DotNetSupp (not to be had): GenImage, the bitmap
-' helpers that ZalvaVio calls, with System.Drawing. The filters work on the bitmap given; one in
-' an indexed pixel format (a 1 bit TIFF, a GIF) is first replaced by a 32 bit copy, so they take
-' the bitmap by reference.
+' helpers that ZalvaVio calls, with System.Drawing. The filters work on the bitmap given; the
+' colour filters change one in an indexed pixel format (a 1 bit TIFF, a GIF) through its palette.
+' AutoCrop replaces the bitmap by a new one, so they take the bitmap by reference.
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
