@@ -323,8 +323,8 @@ Public Module SupGenFigures
                         Dim Dbs As Database = ActDbs()
                         SupExtDatabase.RegAppAdd(Dbs, BulApp)
                         Dim ResBuf As New ResultBuffer
-                        ResBuf.Add(New TypedValue(1001, BulApp))
-                        ResBuf.Add(New TypedValue(1000, "1.0"))
+                        ResBuf.Add(New TypedValue(DxfCode.ExtendedDataRegAppName, BulApp))
+                        ResBuf.Add(New TypedValue(DxfCode.ExtendedDataAsciiString, "1.0"))
                         PrcEnt.XData = ResBuf
                     End If
 
@@ -344,8 +344,8 @@ Public Module SupGenFigures
                             New3d.Color = PrcEnt.Color
                             If Vertex3dList.HasBulges(VtxLst) Then
                                 Dim ResBuf As New ResultBuffer
-                                ResBuf.Add(New TypedValue(1001, BulApp))
-                                ResBuf.Add(New TypedValue(1040, Vtx.Bulge))
+                                ResBuf.Add(New TypedValue(DxfCode.ExtendedDataRegAppName, BulApp))
+                                ResBuf.Add(New TypedValue(DxfCode.ExtendedDataReal, Vtx.Bulge))
                                 New3d.XData = ResBuf
                             End If
                             .AppendVertex(New3d)
@@ -499,10 +499,10 @@ Public Module SupGenFigures
                         ' the command line. The empty string ends the command.
                         FigEnt.DowngradeOpen()
                         Using ResBuf As New ResultBuffer()
-                            ResBuf.Add(New TypedValue(CType(LispDataType.Text, Integer), "_SPLINEDIT"))
-                            ResBuf.Add(New TypedValue(CType(LispDataType.ObjectId, Integer), FigOid))
-                            ResBuf.Add(New TypedValue(CType(LispDataType.Text, Integer), "_C"))
-                            ResBuf.Add(New TypedValue(CType(LispDataType.Text, Integer), ""))
+                            ResBuf.Add(New TypedValue(LispDataType.Text, "_SPLINEDIT"))
+                            ResBuf.Add(New TypedValue(LispDataType.ObjectId, FigOid))
+                            ResBuf.Add(New TypedValue(LispDataType.Text, "_C"))
+                            ResBuf.Add(New TypedValue(LispDataType.Text, ""))
                             SupGenEditor.RunCommand(ResBuf)
                         End Using
 

@@ -48,7 +48,7 @@ Partial Public Module ObjCmdUtils
                 Case "Grid"
 
                     Dim typValLst As New List(Of TypedValue)
-                    typValLst.Add(New TypedValue(0, "LINE"))
+                    typValLst.Add(New TypedValue(DxfCode.Start, "LINE"))
 
                     SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Line Objects ...")
                     Dim slcFil As New SelectionFilter(typValLst.ToArray)

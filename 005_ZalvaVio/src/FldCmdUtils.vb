@@ -184,7 +184,7 @@ Partial Public Module FldCmdUtils
         SetCommandHelp(ActEdt, "")
 
         ' Group code 0 filters by entity type name; each name maps to one Case below.
-        Dim ThisFilter(0) As TypedValue : ThisFilter.SetValue(New TypedValue(0, "DIMENSION,INSERT,MTEXT,ACAD_TABLE,TEXT,MULTILEADER"), 0)
+        Dim ThisFilter(0) As TypedValue : ThisFilter.SetValue(New TypedValue(DxfCode.Start, "DIMENSION,INSERT,MTEXT,ACAD_TABLE,TEXT,MULTILEADER"), 0)
         Dim FilterList As New SelectionFilter(ThisFilter)
 
         Dim ObjectSSet As PromptSelectionResult = Application.DocumentManager.MdiActiveDocument.Editor.GetSelection(FilterList)

@@ -245,7 +245,7 @@ Public Class AnnBackMask
         Dim fTyp(0) As TypedValue
         ' The start-code filter takes a comma list, so any of these entity types can be selected.
         Dim fTxt As String = "DIMENSION,INSERT,MTEXT,MULTILEADER"
-        fTyp.SetValue(New TypedValue(CInt(DxfCode.Start), fTxt), 0)
+        fTyp.SetValue(New TypedValue(DxfCode.Start, fTxt), 0)
         Dim sFtr As New BEI.SelectionFilter(fTyp)
         Dim SelRes As BEI.PromptSelectionResult = TAT.DocumentManager.MdiActiveDocument.Editor.GetSelection(sFtr)
         If SelRes.Status = BEI.PromptStatus.OK Then

@@ -710,7 +710,7 @@ Private Sub PrcCol_Click(ByVal sender As System.Object, ByVal e As System.EventA
     Dim FltLst As New List(Of TypedValue)()
     ' Group code 0 matches entity type names, so block references, mtext and multileaders in the
     ' drawing are scanned.
-    FltLst.Add(New TypedValue(0, "INSERT,MTEXT,MULTILEADER"))
+    FltLst.Add(New TypedValue(DxfCode.Start, "INSERT,MTEXT,MULTILEADER"))
     Dim SelFlt As New SelectionFilter(FltLst.ToArray())
     Dim Selres As PromptSelectionResult = ActEdt.SelectAll(SelFlt)
     '

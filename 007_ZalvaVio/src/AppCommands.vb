@@ -696,8 +696,8 @@ Public Class AppCommands
         Dim Flt As New List(Of TypedValue)
         ' Filters for block references (entity type INSERT) with DXF 66 = 1, the attributes-follow
         ' flag. Only inserts that carry attributes can be selected.
-        Flt.Add(New TypedValue(CType(DxfCode.Start, Integer), "INSERT"))
-        Flt.Add(New TypedValue(66, 1))
+        Flt.Add(New TypedValue(DxfCode.Start, "INSERT"))
+        Flt.Add(New TypedValue(DxfCode.HasSubentities, 1))
         Dim SLR As PromptSelectionResult = ActEdt.GetSelection(New SelectionFilter(Flt.ToArray))
         ' Cancel or an empty selection ends the command before the dialog opens.
         If SLR.Status <> PromptStatus.OK Then Exit Sub

@@ -52,11 +52,11 @@ Public Class AttOrder
                 ' when nothing was picked.
                 If AttAll.Checked And OidLst.Count = 0 Then
                     Dim TypVal As New List(Of TypedValue)
-                    TypVal.Add(New TypedValue(0, "INSERT"))
-                    TypVal.Add(New TypedValue(2, BlockNames(BlkLst.Text)))
+                    TypVal.Add(New TypedValue(DxfCode.Start, "INSERT"))
+                    TypVal.Add(New TypedValue(DxfCode.BlockName, BlockNames(BlkLst.Text)))
                     ' DXF group 0 is the entity type, 2 the block name, and 66 = 1 keeps only
                     ' inserts that carry attributes.
-                    TypVal.Add(New TypedValue(66, 1))
+                    TypVal.Add(New TypedValue(DxfCode.HasSubentities, 1))
                     Dim SelFltr As New SelectionFilter(TypVal.ToArray)
                     Dim SelRes As PromptSelectionResult = ActEdt.SelectAll(SelFltr)
                     If SelRes.Status = PromptStatus.OK Then
@@ -150,8 +150,8 @@ Public Class AttOrder
     Private Sub InsSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsSel.Click
         FormHide(ActEdt, Me, False)
         Dim TypVal As New List(Of TypedValue)
-        TypVal.Add(New TypedValue(0, "INSERT"))
-        TypVal.Add(New TypedValue(2, BlockNames(BlkLst.Text)))
+        TypVal.Add(New TypedValue(DxfCode.Start, "INSERT"))
+        TypVal.Add(New TypedValue(DxfCode.BlockName, BlockNames(BlkLst.Text)))
         Dim SelFltr As New SelectionFilter(TypVal.ToArray)
         Dim SelRes As PromptSelectionResult = ActEdt.GetSelection(SelFltr)
         If SelRes.Status = PromptStatus.OK Then

@@ -17,7 +17,7 @@ Public Module Conversions
         Dim SelRes = ActEdt.GetSelection(SelFilter)
         If SelRes.Status <> PromptStatus.OK Then Exit Sub
         Dim FltrLstMtext(0) As TypedValue
-        FltrLstMtext(0) = New TypedValue(0, "MTEXT")
+        FltrLstMtext(0) = New TypedValue(DxfCode.Start, "MTEXT")
         Dim SelFilterMtext As New SelectionFilter(FltrLstMtext)
         ' Every MText in the drawing is a candidate label, not just the selected ones. If the
         ' drawing has none, the status is not OK and the pool stays empty.

@@ -572,7 +572,7 @@ Partial Public Class DwgProcess
                                         ' layer.
                                         If RegTbl.Has("RAK") Then
                                             Dim XDatCol As New ResultBuffer
-                                            XDatCol.Add(New TypedValue(1001, "RAK"))
+                                            XDatCol.Add(New TypedValue(DxfCode.ExtendedDataRegAppName, "RAK"))
                                             Dim LaySym As LayerTable = BrxDwg.LayerTableId.GetObject(0)
                                             For Each LayId As ObjectId In LaySym
                                                 Dim LayTblRec As LayerTableRecord = Trn.GetObject(LayId, OpenMode.ForWrite)

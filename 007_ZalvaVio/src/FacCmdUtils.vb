@@ -11,7 +11,7 @@ Public Module FacCmdUtils
         Dim StrKey As String = "SurFacCon"
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select 3D Faces ...")
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "3DFACE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "3DFACE"))
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
         Dim StrDou As PromptDoubleOptions = New PromptDoubleOptions(vbCrLf & "DS> Contour Interval:")

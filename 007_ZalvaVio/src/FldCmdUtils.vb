@@ -350,7 +350,7 @@ Partial Public Module FldCmdUtils
 					End If
 				Case "Total"
 					Dim lst As New List(Of Teigha.DatabaseServices.TypedValue)
-					lst.Add(New Teigha.DatabaseServices.TypedValue(0, "MTEXT,MULTILEADER,TEXT"))
+					lst.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "MTEXT,MULTILEADER,TEXT"))
 					SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Annotation Objects ...")
 					Dim sf As SelectionFilter = New SelectionFilter(lst.ToArray)
 					Dim ssr As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(sf)
@@ -368,7 +368,7 @@ Partial Public Module FldCmdUtils
 					End If
 				Case "Join"
 					Dim lst As New List(Of Teigha.DatabaseServices.TypedValue)
-					lst.Add(New Teigha.DatabaseServices.TypedValue(0, "MTEXT,MULTILEADER,TEXT"))
+					lst.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "MTEXT,MULTILEADER,TEXT"))
 					SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Annotation Objects ...")
 					Dim sf As SelectionFilter = New SelectionFilter(lst.ToArray)
 					Dim ssr As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(sf)

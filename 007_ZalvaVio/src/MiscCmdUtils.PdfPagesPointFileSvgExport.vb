@@ -259,7 +259,7 @@ X99:
         Dim EntPnt As [Point3d]
         ' These are DXF type names, while the Select below switches on .NET class names. As a
         ' result, MLINE and 2D/3D POLYLINE objects end in Case Else.
-        Dim TypVal As New TypedValue(0, "ARC,CIRCLE,ELLIPSE,INSERT,LINE,LWPOLYLINE,MLINE,MTEXT,POINT,POLYLINE,SOLID,SPLINE,TEXT")
+        Dim TypVal As New TypedValue(DxfCode.Start, "ARC,CIRCLE,ELLIPSE,INSERT,LINE,LWPOLYLINE,MLINE,MTEXT,POINT,POLYLINE,SOLID,SPLINE,TEXT")
         Dim SelFlt As New SelectionFilter({TypVal})
         Dim BasPnt As [Point3d]
         Dim OidArr As ObjectId() : Dim OidIdx As Integer : Dim SelOid As ObjectId

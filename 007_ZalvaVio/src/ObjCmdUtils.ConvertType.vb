@@ -131,7 +131,7 @@ Partial Public Module ObjCmdUtils
                         Dim sfb As New List(Of TypedValue)
                         ' The DXF type filter limits the selection to arcs, and the cast to Arc
                         ' below depends on it.
-                        sfb.Add(New TypedValue(CInt(DxfCode.Start), "ARC"))
+                        sfb.Add(New TypedValue(DxfCode.Start, "ARC"))
                         Dim sft As New SelectionFilter(sfb.ToArray)
                         Dim pselRes As PromptSelectionResult = ActEdt.GetSelection(sft)
                         If pselRes.Status <> PromptStatus.OK Then Return
@@ -209,7 +209,7 @@ Partial Public Module ObjCmdUtils
                 If pKwRes1.Status <> PromptStatus.OK Then Exit Sub
                 RegPutValue("ZalvaVio", section, "CirOpt", pKwRes1.StringResult)
                 Dim sfb As New List(Of TypedValue)
-                sfb.Add(New TypedValue(CInt(DxfCode.Start), "CIRCLE"))
+                sfb.Add(New TypedValue(DxfCode.Start, "CIRCLE"))
                 Dim sft As New SelectionFilter(sfb.ToArray)
                 Dim pselRes As PromptSelectionResult = ActEdt.GetSelection(sft)
                 If pselRes.Status <> PromptStatus.OK Then Return
@@ -264,7 +264,7 @@ Partial Public Module ObjCmdUtils
                 Dim sfb As New List(Of TypedValue)
                 ' Type code 0 is DxfCode.Start, so this is the same object-type filter that the
                 ' other branches use.
-                sfb.Add(New TypedValue(0, "ELLIPSE"))
+                sfb.Add(New TypedValue(DxfCode.Start, "ELLIPSE"))
                 Dim sft As New SelectionFilter(sfb.ToArray)
                 Dim pselRes As PromptSelectionResult = ActEdt.GetSelection(sft)
                 If pselRes.Status <> PromptStatus.OK Then Return
@@ -300,7 +300,7 @@ Partial Public Module ObjCmdUtils
                 If pKwRes1.Status <> PromptStatus.OK Then Exit Sub
                 RegPutValue("ZalvaVio", section, "FacOpt", pKwRes1.StringResult)
                 Dim sfb As New List(Of TypedValue)
-                sfb.Add(New TypedValue(CInt(DxfCode.Start), "3DFACE"))
+                sfb.Add(New TypedValue(DxfCode.Start, "3DFACE"))
                 Dim sft As New SelectionFilter(sfb.ToArray)
                 Dim pselRes As PromptSelectionResult = ActEdt.GetSelection(sft)
                 If pselRes.Status <> PromptStatus.OK Then Return
@@ -366,7 +366,7 @@ Partial Public Module ObjCmdUtils
                 If pKwRes1.Status <> PromptStatus.OK Then Exit Sub
                 RegPutValue("ZalvaVio", section, "LinOpt", pKwRes1.StringResult)
                 Dim sfb As New List(Of TypedValue)
-                sfb.Add(New TypedValue(CInt(DxfCode.Start), "LINE"))
+                sfb.Add(New TypedValue(DxfCode.Start, "LINE"))
                 Dim sft As New SelectionFilter(sfb.ToArray)
                 Dim pselRes As PromptSelectionResult = ActEdt.GetSelection(sft)
                 If pselRes.Status <> PromptStatus.OK Then Return
@@ -439,7 +439,7 @@ Partial Public Module ObjCmdUtils
                 If pKwRes1.Status <> PromptStatus.OK Then Exit Sub
                 RegPutValue("ZalvaVio", section, "PlnOpt", pKwRes1.StringResult)
                 Dim sfb As New List(Of TypedValue)
-                sfb.Add(New TypedValue(CInt(DxfCode.Start), "LWPOLYLINE"))
+                sfb.Add(New TypedValue(DxfCode.Start, "LWPOLYLINE"))
                 Dim sft As New SelectionFilter(sfb.ToArray)
                 Dim pselRes As PromptSelectionResult = ActEdt.GetSelection(sft)
                 If pselRes.Status <> PromptStatus.OK Then Return
@@ -545,7 +545,7 @@ Partial Public Module ObjCmdUtils
                 If pKwRes1.Status <> PromptStatus.OK Then Exit Sub
                 RegPutValue("ZalvaVio", section, "SplOpt", pKwRes1.StringResult)
                 Dim sfb As New List(Of TypedValue)
-                sfb.Add(New TypedValue(CInt(DxfCode.Start), "SPLINE"))
+                sfb.Add(New TypedValue(DxfCode.Start, "SPLINE"))
                 Dim sft As New SelectionFilter(sfb.ToArray)
                 Dim pselRes As PromptSelectionResult = ActEdt.GetSelection(sft)
                 If pselRes.Status <> PromptStatus.OK Then Return

@@ -13,7 +13,7 @@ Partial Public Module ObjCmdUtils
 		Dim selectionFilter As ArrayList = New ArrayList
 		' Group code 0 filters by entity type. POLYLINE also selects 3D polylines, which match no
 		' branch and are left unchanged and uncounted.
-		selectionFilter.Add(New TypedValue(0, "ARC,CIRCLE,INSERT,LINE,LWPOLYLINE,POINT,POLYLINE,SOLID,TEXT"))
+		selectionFilter.Add(New TypedValue(DxfCode.Start, "ARC,CIRCLE,INSERT,LINE,LWPOLYLINE,POINT,POLYLINE,SOLID,TEXT"))
 		Dim selFilter As SelectionFilter = New SelectionFilter(CType(selectionFilter.ToArray(GetType(TypedValue)), TypedValue()))
 		Dim selectedItems As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(selFilter)
 

@@ -259,9 +259,9 @@ Partial Public Module ObjCmdUtils
             Dim vPos As ObjectId = LastObjectId(ActDbs)
             Bricscad.ApplicationServices.Application.SetSystemVariable("CMDECHO", 0)
             Using vBuf As New ResultBuffer
-                vBuf.Add(New TypedValue(5005, "_-BOUNDARY"))
-                vBuf.Add(New TypedValue(5009, vIns))
-                vBuf.Add(New TypedValue(5005, ""))
+                vBuf.Add(New TypedValue(LispDataType.Text, "_-BOUNDARY"))
+                vBuf.Add(New TypedValue(LispDataType.Point3d, vIns))
+                vBuf.Add(New TypedValue(LispDataType.Text, ""))
                 RunCommand(vBuf)
             End Using
             Bricscad.ApplicationServices.Application.SetSystemVariable("CMDECHO", 1)

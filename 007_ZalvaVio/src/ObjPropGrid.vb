@@ -250,7 +250,7 @@ Public Class ObjPropGrid
         FormHide(ActEdt, Me, False)
         Dim TypVal As New List(Of TypedValue)
         ' A start code of "*" accepts every entity type.
-        TypVal.Add(New TypedValue(CInt(DxfCode.Start), "*"))
+        TypVal.Add(New TypedValue(DxfCode.Start, "*"))
         Dim SelFlt As New SelectionFilter(TypVal.ToArray)
         Dim PmtSel As PromptSelectionResult = ActEdt.GetSelection(SelFlt)
         ' A cancelled pick keeps the previous data set.

@@ -294,7 +294,7 @@ Partial Public Module PathCmdUtils
                                            "DS> Select Figures ...")
 
         Dim FigFltrLst1 As New List(Of TypedValue)()
-        FigFltrLst1.Add(New TypedValue(CInt(DxfCode.Start), "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+        FigFltrLst1.Add(New TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
         Dim SelectionFilter1 As New SelectionFilter(FigFltrLst1.ToArray)
 
         Dim SelectionResult1 As PromptSelectionResult

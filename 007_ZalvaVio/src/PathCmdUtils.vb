@@ -13,7 +13,7 @@ Partial Public Module PathCmdUtils
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Figures ...")
 
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
         Dim FilObj As New SelectionFilter(Filtlist.ToArray)
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(FilObj)
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
@@ -128,7 +128,7 @@ Partial Public Module PathCmdUtils
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Figures ...")
 
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
         Dim FilObj As New SelectionFilter(Filtlist.ToArray)
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(FilObj)
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
@@ -245,7 +245,7 @@ Partial Public Module PathCmdUtils
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Figures ...")
 
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
         Dim FilObj As New SelectionFilter(Filtlist.ToArray)
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(FilObj)
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
@@ -271,7 +271,7 @@ Partial Public Module PathCmdUtils
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Figures ...")
 
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "ARC,LINE,MLINE,POLYLINE,LWPOLYLINE,SPLINE"))
         Dim FilObj As New SelectionFilter(Filtlist.ToArray)
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(FilObj)
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub

@@ -10,7 +10,7 @@ Public Module PolyCmdUtils
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines ...")
 
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "POLYLINE,LWPOLYLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "POLYLINE,LWPOLYLINE"))
         Dim FilObj As New SelectionFilter(Filtlist.ToArray)
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(FilObj)
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
@@ -148,7 +148,7 @@ Public Module PolyCmdUtils
         SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines and Nodes ...")
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "POINT,POLYLINE,LWPOLYLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "POINT,POLYLINE,LWPOLYLINE"))
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
         Dim Nodes As New List(Of Point3d)
@@ -211,7 +211,7 @@ Public Module PolyCmdUtils
         SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines ...")
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "LWPOLYLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "LWPOLYLINE"))
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
         Dim FilRad As Double = DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", "PlnFilMul", "FilRad", 1.0)
@@ -295,11 +295,11 @@ Public Module PolyCmdUtils
     Public Sub ConvTo3dByIsect()
         SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "POLYLINE,LWPOLYLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "POLYLINE,LWPOLYLINE"))
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines to convert ...")
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
-        Filtlist(0) = New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "LINE,POLYLINE,LWPOLYLINE")
+        Filtlist(0) = New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "LINE,POLYLINE,LWPOLYLINE")
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Contours ...")
         Dim PrConRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
         If PrConRes.Status <> PromptStatus.OK Then Exit Sub
@@ -382,7 +382,7 @@ Public Module PolyCmdUtils
         SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines ...")
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "LWPOLYLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "LWPOLYLINE"))
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
         Dim WidBeg As Double = 0, WidEnd As Double = 1
@@ -460,7 +460,7 @@ Public Module PolyCmdUtils
         SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         SupExtEditor.ActEdt.WriteMessage(vbLf & "DS> Select Polylines ...")
         Dim Filtlist As New List(Of Teigha.DatabaseServices.TypedValue)
-        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(CInt(DxfCode.Start), "POLYLINE"))
+        Filtlist.Add(New Teigha.DatabaseServices.TypedValue(DxfCode.Start, "POLYLINE"))
         Dim PrSelRes As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(New SelectionFilter(Filtlist.ToArray))
         If PrSelRes.Status <> PromptStatus.OK Then Exit Sub
         Dim ComCnt As Integer = 0

@@ -45,7 +45,7 @@ Public Class TblConvText
         SupExtEditor.FormHide(SupExtEditor.ActEdt, Me, False)
         If MthFre.Checked = True Then
             Dim Values As New List(Of TypedValue)()
-            Values.Add(New TypedValue(CInt(DxfCode.Start), "TEXT,MTEXT"))
+            Values.Add(New TypedValue(DxfCode.Start, "TEXT,MTEXT"))
             SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Select a Rectangular Array of Text/Mtext ...", True)
             Dim Filter As New SelectionFilter(Values.ToArray())
             Dim ObjSelSet As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(Filter)
@@ -57,7 +57,7 @@ Public Class TblConvText
             End If
         Else
             Dim Values As New List(Of TypedValue)()
-            Values.Add(New TypedValue(CInt(DxfCode.Start), "LINE,LWPOLYLINE"))
+            Values.Add(New TypedValue(DxfCode.Start, "LINE,LWPOLYLINE"))
             SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Select Linear Objects Surrounding Text/Mtext ...", True)
             Dim Filter As New SelectionFilter(Values.ToArray())
             Dim ObjSelSet As PromptSelectionResult = SupExtEditor.ActEdt.GetSelection(Filter)

@@ -279,7 +279,7 @@ Public Class XrefExtract
         Dim Typs(0) As Short
         Dim Vals(0) As String
         ' The filter limits the selection to block references.
-        Typs(0) = CShort(DxfCode.Start)
+        Typs(0) = DxfCode.Start
         Vals(0) = "INSERT"
         Dim RefLst = AcdApp.PmtGetSelection("DS> Select Xrefs ...", Typs, Vals)
         If RefLst.Count > 0 Then
