@@ -52,11 +52,11 @@ Public Class AttOrder
                 ' when nothing was picked.
                 If AttAll.Checked And OidLst.Count = 0 Then
                     Dim TypVal As New List(Of TypedValue)
-                    TypVal.Add(New TypedValue(0, "INSERT"))
-                    TypVal.Add(New TypedValue(2, BlockNames(BlkLst.Text)))
+                    TypVal.Add(New TypedValue(DxfCode.Start, "INSERT"))
+                    TypVal.Add(New TypedValue(DxfCode.BlockName, BlockNames(BlkLst.Text)))
                     ' DXF group 0 is the entity type, 2 the block name, and 66 = 1 keeps only
                     ' inserts that carry attributes.
-                    TypVal.Add(New TypedValue(66, 1))
+                    TypVal.Add(New TypedValue(DxfCode.HasSubentities, 1))
                     Dim SelFltr As New SelectionFilter(TypVal.ToArray)
                     Dim SelRes As PromptSelectionResult = ActEdt.SelectAll(SelFltr)
                     If SelRes.Status = PromptStatus.OK Then
@@ -150,8 +150,8 @@ Public Class AttOrder
     Private Sub InsSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsSel.Click
         FormHide(ActEdt, Me, False)
         Dim TypVal As New List(Of TypedValue)
-        TypVal.Add(New TypedValue(0, "INSERT"))
-        TypVal.Add(New TypedValue(2, BlockNames(BlkLst.Text)))
+        TypVal.Add(New TypedValue(DxfCode.Start, "INSERT"))
+        TypVal.Add(New TypedValue(DxfCode.BlockName, BlockNames(BlkLst.Text)))
         Dim SelFltr As New SelectionFilter(TypVal.ToArray)
         Dim SelRes As PromptSelectionResult = ActEdt.GetSelection(SelFltr)
         If SelRes.Status = PromptStatus.OK Then
@@ -169,7 +169,7 @@ Public Class AttOrder
         If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
     Private Sub MainForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        If DarkTheme(ActEdt) Then SetDark(CType(Me, System.Windows.Forms.Control), AppUseBlu)
+        If DarkTheme(ActEdt) Then SetDark(Me, AppUseBlu)
         ' First-run defaults are Redefine on and All inserts.
         RedBlk.Checked = CBool(RegGetValue("ZalvaVio", ObjKey, "RedBlk", True))
         AttAll.Checked = CBool(RegGetValue("ZalvaVio", ObjKey, "AttAll", True))

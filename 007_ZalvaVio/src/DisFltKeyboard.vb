@@ -1,6 +1,5 @@
-' DisFltKeyboard: the palette of DisFltKey. Written for the plug-in (no part holds it) from its
-' caller, its name and DisFltNumPad beside it: an on-screen keyboard whose keys each send their
-' character to the command line, as the number pad's do.
+' DisFltKeyboard: the palette of DisFltKey: an on-screen keyboard whose keys each send their
+' character to the command line, as the number pad's (DisFltNumPad) do.
 
 Public Class DisFltKeyboard
 
@@ -11,8 +10,8 @@ Public Class DisFltKeyboard
             AddKey(KeyChr.ToString, KeyChr.ToString)
         Next
         AddKey("Space", " ")
-        ' Chr(8) is the backspace control character, as on the number pad.
-        AddKey("Back", Chr(8))
+        ' vbBack is the backspace control character, as on the number pad.
+        AddKey("Back", vbBack)
         AddKey("Enter", vbCr)
     End Sub
 
