@@ -21,14 +21,14 @@ Partial Public Module MiscCmdUtils
         SupExtEditor.SetCommandHelp(SupExtEditor.ActEdt, "")
         FU = SupExtDatabase.ActDbs.Insunits
         ' A unitless drawing has no unit to convert into, so the command only reports it and ends.
-        If FU = 0 Then
+        If FU = UnitsValue.Undefined Then
             SupExtEditor.EchoString(SupExtEditor.ActEdt, vbLf & "DS> Current Drawing is Unitless (INSUNITS=0) !!!", True)
             GoTo X99
         End If
         ' The default alternate is meters when the drawing unit code is 2 and feet otherwise. A
         ' unit already stored in the registry through the Change option takes precedence over this
         ' default.
-        UniCod = IIf(FU = 2, UnitsValue.Meters, UnitsValue.Feet)
+        UniCod = IIf(FU = UnitsValue.Feet, UnitsValue.Meters, UnitsValue.Feet)
         AU = GenRegistry.RegGetValue("ZalvaVio", "GenAltUni", "AltSys", UniCod)
         UniScl = SupExtUnits.UnitScale(AU, FU)
         SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> " &
@@ -50,7 +50,7 @@ Partial Public Module MiscCmdUtils
             ' Unitless (0) and the current unit are left out. Each key starts with its unit code
             ' and a dot, which is parsed back below.
             For UniCod = SupExtUnits.UnitMin To SupExtUnits.UnitMax
-                If UniCod = 0 Then GoTo X02
+                If UniCod = UnitsValue.Undefined Then GoTo X02
                 If UniCod = FU Then GoTo X02
                 UniDic.Add(UniCod.ToString & ". " & SupExtUnits.UnitName(UniCod), "")
 X02:
