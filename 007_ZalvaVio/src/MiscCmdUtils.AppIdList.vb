@@ -14,7 +14,7 @@ Partial Public Module MiscCmdUtils
         ReDim SelDat(0)
 
         ' Group code 0 with "*" filters on entity type and accepts every type.
-        SelTyp(0) = 0
+        SelTyp(0) = DxfCode.Start
         SelDat(0) = "*"
 
         HndLst = AcdApp.PmtGetSelection("DS> Select Objects ...", SelTyp, SelDat)
