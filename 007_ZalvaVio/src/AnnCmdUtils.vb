@@ -181,10 +181,10 @@ Public Module AnnCmdUtils
     ''' </remarks>
     Public Sub FindWithLine()
         SetCommandHelp(ActEdt, "")
-        ' Group code 0 selects by entity type, the same filter as DxfCode.Start elsewhere.
+        ' Group code 0 selects by entity type.
         Dim filterType(0) As Short
         Dim filterValue(0) As String
-        filterType(0) = 0
+        filterType(0) = DxfCode.Start
         filterValue(0) = "DIMENSION,INSERT,MLEADER,MTEXT,TEXT"
         Dim framEntity As List(Of Long) = AcdApp.PmtGetSelection(vbLf & "DS> Select Annotation Objects ...", filterType, filterValue)
         If framEntity.Count > 0 Then

@@ -69,7 +69,7 @@ Public Class AnnNumWords
         Me.Hide()
         Dim SelTyp(0) As Short
         Dim SelStr(0) As String
-        SelTyp(0) = 0
+        SelTyp(0) = DxfCode.Start
         ' Group code 0 filters by entity type, so only MTEXT and TEXT can be picked.
         SelStr(0) = "MTEXT,TEXT"
         ' Each pick replaces the previous handle list.

@@ -87,7 +87,7 @@ Public Class BlkSumReport
         Dim Types(0) As Int16
         Dim Arguments(0) As String
         ' Entity type filter on group code 0, so only INSERT objects can be picked.
-        Types(0) = 0
+        Types(0) = DxfCode.Start
         Arguments(0) = "INSERT"
         ' Each entry is an entity handle as a Long, turned back into an ObjectId below.
         Dim ssList As List(Of Long) = AcdApp.PmtGetSelection("DS> Select Inserts ...", Types, Arguments)

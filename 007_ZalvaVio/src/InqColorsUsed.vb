@@ -44,7 +44,7 @@ Public Class InqColorsUsed
         Dim Val(0) As String
         ' Group code 0 with the wildcard "*" matches objects of any entity type, so the filter
         ' keeps everything the user picks.
-        Typ(0) = 0
+        Typ(0) = DxfCode.Start
         Val(0) = "*"
         Dim CurSelSet As List(Of Long)
         CurSelSet = New List(Of Long)

@@ -162,9 +162,9 @@ Public Module MtxCmdUtils
 
     ' Group 0 filters on entity type and 1001 on the xdata app name, so only MTEXT carrying a link
     ' can be picked.
-    FltTyp(0) = 0
+    FltTyp(0) = DxfCode.Start
     FltDat(0) = "MTEXT"
-    FltTyp(1) = 1001
+    FltTyp(1) = DxfCode.ExtendedDataRegAppName
     FltDat(1) = ExtApp
     Dim SelObjLst As List(Of Long) = PmtGetSelection("DS> Select Mtext Objects to Remove Links ...", FltTyp, FltDat)
 
@@ -185,9 +185,9 @@ Public Module MtxCmdUtils
     SetCommandHelp(ActEdt, "")
     Dim FltTyp(0 To 1) As Short
     Dim FltDat(0 To 1) As String
-    FltTyp(0) = 0
+    FltTyp(0) = DxfCode.Start
     FltDat(0) = "MTEXT"
-    FltTyp(1) = 1001
+    FltTyp(1) = DxfCode.ExtendedDataRegAppName
     FltDat(1) = ExtApp
     Dim SelObjLst As List(Of Long) = PmtGetSelection("DS> Select Mtext Objects to Evaluate ...", FltTyp, FltDat)
 
@@ -228,9 +228,9 @@ Public Module MtxCmdUtils
     Dim FltTyp(0 To 1) As Short
     Dim FltDat(0 To 1) As String
 
-    FltTyp(0) = 0
+    FltTyp(0) = DxfCode.Start
     FltDat(0) = "MTEXT"
-    FltTyp(1) = 1001
+    FltTyp(1) = DxfCode.ExtendedDataRegAppName
     FltDat(1) = ExtApp
     ' Collects every linked MTEXT without prompting; failed updates are not reported here.
     Dim SelObjLst As List(Of Long) = GetSelectSetX(FltTyp, FltDat, "", Nothing)
@@ -249,9 +249,9 @@ Public Module MtxCmdUtils
 
     Dim FltTyp(0 To 1) As Short
     Dim FltDat(0 To 1) As String
-    FltTyp(0) = 0
+    FltTyp(0) = DxfCode.Start
     FltDat(0) = "MTEXT"
-    FltTyp(1) = 1001
+    FltTyp(1) = DxfCode.ExtendedDataRegAppName
     FltDat(1) = ExtApp
     Dim SelObjLst As List(Of Long) = PmtGetSelection("DS> Select MTEXT Objects to update ...", FltTyp, FltDat)
 

@@ -166,7 +166,7 @@ Public Class ObjNudge
         Dim Codes(0) As Short   'Valori per trovare solo dei [ tipi di ] oggetti
         Dim Values(0) As String
         ' Group code 0 with "*" accepts any object type.
-        Codes(0) = 0
+        Codes(0) = DxfCode.Start
         Values(0) = "*"
         HndCol = AcdApp.PmtGetSelection("DS> Select Objects ...", Codes, Values)
         ' An empty pick still replaces HndCol but leaves the buttons as they were. Process then

@@ -187,7 +187,7 @@ Public Module TblCmdUtils
     Public Sub StripCodes()
         Dim xType(0) As Short
         Dim xNames(0) As String
-        xType(0) = 0
+        xType(0) = DxfCode.Start
         xNames(0) = "ACAD_TABLE"
         Const TopMost As Integer = 16383
         Dim SelTbls As List(Of Long) = PmtGetSelection("DS> Select Tables ...", xType, xNames)
