@@ -254,21 +254,12 @@ Module ImpCmdUtils
                                     Dim celEnd As Double = CgmDriver.BinaryUtil.ReadFX(CgmStr, CgmTyp)
                                     Dim celEny As Double = CgmDriver.BinaryUtil.ReadFX(CgmStr, CgmTyp)
                                     Dim CrcArc = New CircularArc2d(New Point2d(celBgx, celBgy), New Point2d(celInx, celIny), New Point2d(celEnd, celEny))
-                                    Dim arcElm As New Arc
+                                    Dim arcElm As Arc = CrcArc.ToArc
                                     CType(arcElm, Entity).SetDatabaseDefaults(ActDbs)
                                     ' The centre and radius are taken from the circle fitted
                                     ' through the three points, and the angles from its end points.
                                     arcElm.Center = New Point3d(CrcArc.Center.X, CrcArc.Center.Y, 0)
                                     arcElm.Radius = CrcArc.Radius
-                                    Dim angBeg As Double = (New Point2d(celBgx, celBgy) - CrcArc.Center).Angle
-                                    Dim angEnd As Double = (New Point2d(celEnd, celEny) - CrcArc.Center).Angle
-                                    If CrcArc.IsClockWise Then
-                                        arcElm.StartAngle = angEnd
-                                        arcElm.EndAngle = angBeg
-                                    Else
-                                        arcElm.StartAngle = angBeg
-                                        arcElm.EndAngle = angEnd
-                                    End If
                                     BlkSpc.AppendEntity(arcElm)
                                     ActTrn.AddNewlyCreatedDBObject(arcElm, True)
                                 Case 17
