@@ -40,9 +40,6 @@ Namespace Teigha.Geometry
     Public Function GetVectorTo(p As Point2d) As Vector2d
       Return New Vector2d(p.X - X, p.Y - Y)
     End Function
-    Public Shared Operator -(a As Point2d, b As Point2d) As Vector2d
-      Return b.GetVectorTo(a)
-    End Operator
     Public Overrides Function ToString() As String
       Return "(" & X.ToString(CultureInfo.InvariantCulture) & "," & Y.ToString(CultureInfo.InvariantCulture) & ")"
     End Function
