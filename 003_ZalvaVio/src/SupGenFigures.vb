@@ -110,7 +110,7 @@ Public Module SupGenFigures
                             End If
                         Next
                         Finally
-                            If NewTran Then Tran.Dispose()
+                        If NewTran Then Tran.Dispose()
                         End Try
                     End If
                 End With
