@@ -253,11 +253,8 @@ Partial Public Module ObjCmdUtils
                     End Select
                     Dim objEnt As Entity = rstSelObj.ObjectId.GetObject(OpenMode.ForWrite)
                     Dim lstNewObj As List(Of ObjectId) = SupGenEntity.Break(objEnt, lstTrgPnt, False)
-                    If lstNewObj.Count = 0 Then
-                        EchoString(ActEdt, "DS> Error Breaking Selected Object !!!", True)
-                    Else
-                        ObjectErase(ActDbs, rstSelObj.ObjectId)
-                    End If
+                    If lstNewObj.Count = 0 Then EchoString(ActEdt, "DS> Error Breaking Selected Object !!!", True)
+                    If lstNewObj.Count > 0 Then ObjectErase(ActDbs, rstSelObj.ObjectId)
                     objTrn.Commit()
                 End Using
                 ' The portion prompt comes after the commit, so the pieces Break created exist and
