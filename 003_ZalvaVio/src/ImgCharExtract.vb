@@ -22,7 +22,6 @@ Public Class ImgCharExtract
 
     Dim UseExt As New Extents3d
     Dim PrcAct As Boolean = False
-    Dim TxtSet As Boolean = False
     Dim ObjKey As String = "ImgOcrChr"
     Dim UseBnd As New List(Of Point3d)
     Dim ImgDic As New Dictionary(Of String, ObjectId)
@@ -467,9 +466,9 @@ Public Class ImgCharExtract
     Private Sub SplGrd_SelectionChanged(sender As Object, e As EventArgs) Handles SplGrd.SelectionChanged
 
         If Not PrcAct AndAlso SplGrd.CurrentCell IsNot Nothing Then
-            TxtSet = True
+            PrcAct = True
             SplTxt.Text = SplGrd(1, SplGrd.CurrentCell.RowIndex).Value
-            TxtSet = False
+            PrcAct = False
         End If
 
     End Sub
@@ -491,7 +490,7 @@ Public Class ImgCharExtract
     End Sub
 
     Private Sub SplTxt_TextChanged(sender As Object, e As EventArgs) Handles SplTxt.TextChanged
-        If TxtSet OrElse SplGrd.CurrentCell Is Nothing Then Exit Sub
+        If PrcAct OrElse SplGrd.CurrentCell Is Nothing Then Exit Sub
         SplGrd(0, SplGrd.CurrentCell.RowIndex).Value = True
         SplGrd(1, SplGrd.CurrentCell.RowIndex).Value = SplTxt.Text
     End Sub
