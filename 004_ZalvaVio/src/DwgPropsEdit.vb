@@ -483,10 +483,7 @@ Public Class DwgPropsEdit
         For X As Integer = 0 To CusGrd.RowCount - 2
             Dim strNam As String = CStr(CusGrd.Item(0, X).Value)
             Dim strVal As String = CStr(CusGrd.Item(1, X).Value)
-            If strNam IsNot Nothing AndAlso Not CusDic.ContainsKey(strNam) Then
-                CusDic.Add(strNam, strVal)
-                TagDic.Add(strNam, CusGrd.Rows(X).Tag)
-            End If
+            If strNam IsNot Nothing AndAlso Not CusDic.ContainsKey(strNam) Then CusDic.Add(strNam, strVal) : TagDic.Add(strNam, CusGrd.Rows(X).Tag)
         Next
     End Sub
 
