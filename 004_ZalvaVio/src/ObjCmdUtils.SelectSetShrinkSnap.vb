@@ -290,12 +290,7 @@ Partial Public Module ObjCmdUtils
                 ' Only objects owned by model space add to the extents. Objects from other spaces
                 ' are ignored.
                 If EntObj.OwnerId = BtrAct.ObjectId Then
-                    If HasExt Then
-                        ExtGrp.AddExtents(EntObj.GeometricExtents)
-                    Else
-                        ExtGrp = EntObj.GeometricExtents
-                        HasExt = True
-                    End If
+                    If HasExt Then ExtGrp.AddExtents(EntObj.GeometricExtents) Else ExtGrp = EntObj.GeometricExtents : HasExt = True
                 End If
             Next
             ' The extents are enlarged so that the outline stands clear of the objects.
