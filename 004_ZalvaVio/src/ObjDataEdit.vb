@@ -584,12 +584,9 @@ Public Class ObjDataEdit
         ShowPrompt(ActEdt)
         Using Tra As Transaction = ActDbs.TransactionManager.StartTransaction
             Using Loc As DocumentLock = ActDoc.LockDocument
-                If IsValid(LstSho) Then
-                    Dim LstOid As ObjectId = ObjMix2Oid(LstSho)
-                    If Not LstOid.IsNull AndAlso Not LstOid.IsErased Then
-                        Dim LstEnt As Entity = LstOid.GetObject(OpenMode.ForRead)
-                        LstEnt.Unhighlight()
-                    End If
+                If IsValid(LstSho) AndAlso Not ObjMix2Oid(LstSho).IsNull AndAlso Not ObjMix2Oid(LstSho).IsErased Then
+                    Dim LstEnt As Entity = ObjMix2Oid(LstSho).GetObject(OpenMode.ForRead)
+                    LstEnt.Unhighlight()
                 End If
                 Dim ActOid As ObjectId = ObjMix2Oid(HndStr)
                 Dim ActEnt As Entity = ActOid.GetObject(OpenMode.ForRead)
