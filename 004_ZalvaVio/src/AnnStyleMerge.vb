@@ -113,11 +113,7 @@ Partial Public Class AnnStyleMerge
         If DarkTheme(ActEdt) Then DotNetSupp.GenForms.SetDark(Me, AppSupport.AppUseBlu)
 
         PurSty.Checked = DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "PurSty", True)
-        If DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "PrcSng", True) Then
-            PrcSng.Checked = True
-        Else
-            PrcMul.Checked = True
-        End If
+        If DotNetSupp.GenRegistry.RegGetValue("ZalvaVio", ObjKey, "PrcSng", True) Then PrcSng.Checked = True Else PrcMul.Checked = True
 
         Dim DatBas As Database = HostApplicationServices.WorkingDatabase
 
