@@ -51,9 +51,7 @@ Public Class DwgImpUCS
                 PrcFil.Text = PrtDlg.FileName()
                 ' This side database belongs to the form and has no document. It stays open so the
                 ' list and Accept can read from it, and FormClosing disposes it.
-                If DatBas IsNot Nothing Then
-                    DatBas.Dispose()
-                End If
+                If DatBas IsNot Nothing Then DatBas.Dispose()
                 DatBas = New Database(False, False)
                 ' FileShare.ReadWrite lets the file be read even while another process has it
                 ' open.
