@@ -178,7 +178,7 @@ Partial Public Module ObjCmdUtils
                             KPolyline.SetPointAt(IV, SupExtPoint3d.To2D(VertPoint))
                         Next
                         ' Elevation is scaled about the base point's Z, as every other point is.
-                        KPolyline.Elevation = InsertionPickPoint.Value.Z + (KPolyline.Elevation - InsertionPickPoint.Value.Z) * NdElev.Value
+                        KPolyline.Elevation = SupExtPoint3d.ScaleBy(New Point3d(0, 0, KPolyline.Elevation), InsertionPickPoint.Value, ScalXYZ).Z
                     Case "Polyline2d"
                         Dim KPolyline2d As Polyline2d = CType(Ent, Polyline2d)
                         ' Vertices are separate database objects and must each be opened for write
@@ -188,7 +188,7 @@ Partial Public Module ObjCmdUtils
                             KVertex.Position = SupExtPoint3d.ScaleBy(KVertex.Position, InsertionPickPoint.Value, ScalXYZ)
                         Next
                         ' This scales elevation about the base point's Z, like the lightweight polyline above.
-                        KPolyline2d.Elevation = InsertionPickPoint.Value.Z + (KPolyline2d.Elevation - InsertionPickPoint.Value.Z) * NdElev.Value
+                        KPolyline2d.Elevation = SupExtPoint3d.ScaleBy(New Point3d(0, 0, KPolyline2d.Elevation), InsertionPickPoint.Value, ScalXYZ).Z
                     Case "Polyline3d"
                         Dim KPolyline3d As Polyline3d = CType(Ent, Polyline3d)
                         ' There is no elevation here; Z changes only through each vertex position.
