@@ -224,14 +224,10 @@ Partial Public Module ObjCmdUtils
             Dim vFst As Boolean = True
             For Each vId As ObjectId In Result.Value.GetObjectIds
                 Dim vEnt As Entity = vId.GetObject(OpenMode.ForRead)
-                ' Only objects owned by model space add to the extents; the first one starts them.
+                ' Only objects owned by model space add to the extents.
                 If vEnt.OwnerId = vBtr.ObjectId Then
-                    If vFst Then
-                        vExt = vEnt.GeometricExtents
-                        vFst = False
-                    Else
-                        vExt.AddExtents(vEnt.GeometricExtents)
-                    End If
+                    If vFst Then vExt = vEnt.GeometricExtents : vFst = False
+                    vExt.AddExtents(vEnt.GeometricExtents)
                 End If
             Next
             vExt = vExt.ExpandBy(1.1)
