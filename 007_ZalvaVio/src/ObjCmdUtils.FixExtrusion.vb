@@ -117,7 +117,7 @@ Partial Public Module ObjCmdUtils
 							selLine.StartPoint = pt1
 							selLine.EndPoint = pt2
 						Else
-							' Convert LINE to 3dPOLYLINE: a straight line needs only its end points
+							' Convert LINE to 3dPOLYLINE
 							newPoints.Insert(0, selLine.StartPoint)
 							newPoints.Add(selLine.EndPoint)
 						End If
