@@ -206,7 +206,8 @@ Public Module PdfReader
                                 CurPts.Add(Pdf2Pnt(pthPag.PathPoints(PthInd)(0)))
                             ElseIf PthObj = PDFPathPageObjectOperatorType.Rectangle Then
                                 ' A rectangle is a subpath of its own.
-                                AllPts.Add(New List(Of PointXYZ)) : CurPts = AllPts(AllPts.Count - 1)
+                                    AllPts.Add(New List(Of PointXYZ))
+                                    CurPts = AllPts(AllPts.Count - 1)
                                 ' Five points from two opposite corners, ending on the first so
                                 ' the figure closes.
                                 CurPts.Add(New PointXYZ(pthPag.PathPoints(PthInd)(0).X, 0.0 - pthPag.PathPoints(PthInd)(0).Y))
