@@ -243,7 +243,7 @@ Public Class ImgProcessor
                     ' load the source file to a bitmap object
                     Dim fs As New FileStream(Fle, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                     Try
-                        ActImg = Bitmap.FromStream(fs)
+                    ActImg = Bitmap.FromStream(fs)
                     Catch
                         fs.Dispose()
                         Cursor = Cursors.Default
