@@ -465,8 +465,8 @@ ErrorPoint:
                 Dim PrjRefRes As PromptPointResult = ActEdt.GetPoint(PrjRefPnt)
                 If PrjRefRes.Status = PromptStatus.OK Then
                     Dim PrjCrvWrk As Line = New Line
-                    PrjCrvWrk.StartPoint = PrjRefRes.Value
-                    PrjCrvWrk.EndPoint = PrjRefRes.Value
+                        PrjCrvWrk.StartPoint = PrjRefRes.Value
+                        PrjCrvWrk.EndPoint = PrjRefRes.Value
                     PrjCrvObj = PrjCrvWrk
                 End If
             Else
