@@ -593,8 +593,8 @@ Public Class ObjDataEdit
                     ' highlighted. Highlighting changes only the display, not the drawing.
                     Dim LstOid As ObjectId = SupExtObjectId.ObjMix2Oid(LstSho)
                     If Not LstOid.IsNull AndAlso Not LstOid.IsErased Then
-                        Dim LstEnt As Entity = LstOid.GetObject(OpenMode.ForRead)
-                        LstEnt.Unhighlight()
+                    Dim LstEnt As Entity = SupExtObjectId.ObjMix2Oid(LstSho).GetObject(OpenMode.ForRead)
+                    LstEnt.Unhighlight()
                     End If
                 End If
                 '/// get actual
