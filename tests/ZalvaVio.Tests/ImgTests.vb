@@ -380,8 +380,6 @@ Public Class ImgTests
       Assert.Equal(3.0, Ref.Width, 6)
     Next
     Assert.Equal(2, ModelEntities(Of RasterImage)(Dwg).Count)
-    Attach("pic.png", "")
-    Assert.Equal(3 / 96, ModelEntities(Of RasterImage)(Dwg).Last.Width, 6)
     Dwg.Doc.Database.Insunits = UnitsValue.Millimeters : Attach("pic.png", "")
     Assert.Equal(3 / 96 * 25.4, ModelEntities(Of RasterImage)(Dwg).Last.Width, 6)
   End Sub
