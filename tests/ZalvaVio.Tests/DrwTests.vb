@@ -341,10 +341,9 @@ Public Class DrwTests
   <Fact>
   Public Sub LabelDisOffLabelsPoints()
     Dim Dwg As New DrwDrawing
-    Dim PntId, BeyId As ObjectId
+    Dim PntId As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       PntId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New DBPoint(New Point3d(4, -3, 0)))
-      BeyId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New DBPoint(New Point3d(-3, 0, 0)))
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(H(Dwg.TextId) & vbLf & H(PntId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
@@ -352,6 +351,7 @@ Public Class DrwTests
     Drawing.Feed(H(Dwg.SquareId) & vbLf & H(PntId) & " " & H(Dwg.LineId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
     Assert.Equal("D:4.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
     ' A point beyond the line's start: the foot stays on the line, at its start.
+    Dim BeyId As ObjectId = Drawing.Add(Dwg, New DBPoint(New Point3d(-3, 0, 0)))
     Drawing.Feed(H(Dwg.LineId) & vbLf & H(BeyId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
     Assert.Equal("D:0.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
   End Sub
