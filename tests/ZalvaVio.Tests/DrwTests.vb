@@ -597,14 +597,10 @@ Public Class DrwTests
     Assert.True(Pcs(0).GetPoint2dAt(1).IsEqualTo(New Point2d(4, 20)))
     Assert.True(Pcs(1).GetPoint2dAt(0).IsEqualTo(New Point2d(6, 20)))
     ' At an elevation the crossing is measured in plan, and the cut is the same.
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      Dim Jmp As New Polyline With {.Elevation = 3}, Crs As New Polyline With {.Elevation = 3}
-      Jmp.AddVertexAt(0, New Point2d(0, 40), 0, 0, 0) : Jmp.AddVertexAt(1, New Point2d(10, 40), 0, 0, 0)
-      Crs.AddVertexAt(0, New Point2d(5, 35), 0, 0, 0) : Crs.AddVertexAt(1, New Point2d(5, 45), 0, 0, 0)
-      JmpId = Ms.AppendEntity(Jmp) : CrsId = Ms.AppendEntity(Crs)
-      Tr.Commit()
-    End Using
+    Dim ElvJmp As New Polyline With {.Elevation = 3}, ElvCrs As New Polyline With {.Elevation = 3}
+    ElvJmp.AddVertexAt(0, New Point2d(0, 40), 0, 0, 0) : ElvJmp.AddVertexAt(1, New Point2d(10, 40), 0, 0, 0)
+    ElvCrs.AddVertexAt(0, New Point2d(5, 35), 0, 0, 0) : ElvCrs.AddVertexAt(1, New Point2d(5, 45), 0, 0, 0)
+    JmpId = Drawing.Add(Dwg, ElvJmp) : CrsId = Drawing.Add(Dwg, ElvCrs)
     Before = Dwg.Added(Of Polyline).Count
     Drawing.Feed("Gap" & vbLf & "2" & vbLf & "Style" & vbLf & "None" & vbLf & "Begin" & vbLf & H(JmpId) & vbLf & H(CrsId) & vbLf, AddressOf DrawCmdUtils.LineJump)
     Assert.Equal(2, Dwg.Added(Of Polyline).Skip(Before - 1).Count)
