@@ -127,7 +127,7 @@ Public Class DisFltPickList
     End Sub
 
     ''' <summary>
-    ''' Removes the application handlers added in MainForm_Load so they do not call into a
+    ''' Removes the document manager handlers added in MainForm_Load so they do not call into a
     ''' disposed control.
     ''' </summary>
     Private Sub MainForm_Disposed(ByVal sender As System.Object,
