@@ -401,11 +401,8 @@ Partial Public Class DwgProcess
             ' The changed record is put back into the list by index.
             ReplaceData(ReplaceLast) = ReplaceTemp
             ReplaceEdit = False
-            ReplaceTemp = ReplaceData(ReplacePrcLst.SelectedIndex)
-            RepObjTyp.Text = ReplaceTemp.ObjTyp
-            ReplaceStr2Grd(ReplaceFndGrd, ReplaceTemp.FndDat)
-            ReplaceStr2Grd(ReplaceRepGrd, ReplaceTemp.RepDat)
-            ReplaceLast = ReplacePrcLst.SelectedIndex
+            ' With no edit pending now, the newly selected rule is loaded as above.
+            ReplacePrcLst_SelectedIndexChanged(sender, e)
         End If
 
     End Sub
