@@ -267,37 +267,4 @@ Namespace SupExt
       Return NewPly
     End Function
   End Module
-
-  ''' <summary>Lineweight helpers of the plug-in: the text shown for a lineweight and back.</summary>
-  Public Module SupExtWeights
-    ''' <summary>
-    ''' The lineweight as text: "ByLayer", "ByBlock", "Default", or millimetres with Dec decimals (2
-    ''' for a negative Dec), " mm" added with AddUnt: 25 gives "0.25 mm".
-    ''' </summary>
-    Public Function WeightToString(ByVal CurWgt As LineWeight, ByVal Dec As Integer, ByVal AddUnt As Boolean) As String
-      Select Case CInt(CurWgt)
-        Case LineWeight.ByLayer : Return "ByLayer"
-        Case LineWeight.ByBlock : Return "ByBlock"
-        Case LineWeight.ByLineWeightDefault : Return "Default"
-      End Select
-      Dim WgtTxt As String = (CInt(CurWgt) / 100.0).ToString("F" & If(Dec < 0, 2, Dec))
-      Return If(AddUnt, WgtTxt & " mm", WgtTxt)
-    End Function
-
-    ''' <summary>
-    ''' The lineweight value (hundredths of a millimetre) for its text as WeightToString gives it
-    ''' ("0.25", "0.25 mm", "ByLayer" ...); unreadable text gives ByLayer (-1).
-    ''' </summary>
-    Public Function WeightIndex(ByVal WgtTxt As String) As Integer
-      Dim CurTxt As String = WgtTxt.Replace("mm", "").Trim
-      Select Case CurTxt.ToUpper
-        Case "BYLAYER" : Return LineWeight.ByLayer
-        Case "BYBLOCK" : Return LineWeight.ByBlock
-        Case "DEFAULT" : Return LineWeight.ByLineWeightDefault
-      End Select
-      Dim MmVal As Double
-      If Not Double.TryParse(CurTxt, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, MmVal) Then Return LineWeight.ByLayer
-      Return CInt(Math.Round(MmVal * 100))
-    End Function
-  End Module
 End Namespace
