@@ -341,10 +341,9 @@ Public Class DrwTests
   <Fact>
   Public Sub LabelDisOffLabelsPoints()
     Dim Dwg As New DrwDrawing
-    Dim PntId, BeyId As ObjectId
+    Dim PntId As ObjectId
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       PntId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New DBPoint(New Point3d(4, -3, 0)))
-      BeyId = CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(New DBPoint(New Point3d(-3, 0, 0)))
       Tr.Commit()
     End Using
     Dim Out As String = Drawing.Feed(H(Dwg.TextId) & vbLf & H(PntId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
@@ -352,6 +351,7 @@ Public Class DrwTests
     Drawing.Feed(H(Dwg.SquareId) & vbLf & H(PntId) & " " & H(Dwg.LineId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
     Assert.Equal("D:4.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
     ' A point beyond the line's start: the foot stays on the line, at its start.
+    Dim BeyId As ObjectId = Drawing.Add(Dwg, New DBPoint(New Point3d(-3, 0, 0)))
     Drawing.Feed(H(Dwg.LineId) & vbLf & H(BeyId) & vbLf, AddressOf DrawCmdUtils.LabelDisOff)
     Assert.Equal("D:0.000\PO:<>", Dwg.Added(Of AlignedDimension).Last.DimensionText)
   End Sub
@@ -597,14 +597,10 @@ Public Class DrwTests
     Assert.True(Pcs(0).GetPoint2dAt(1).IsEqualTo(New Point2d(4, 20)))
     Assert.True(Pcs(1).GetPoint2dAt(0).IsEqualTo(New Point2d(6, 20)))
     ' At an elevation the crossing is measured in plan, and the cut is the same.
-    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Dim Ms As BlockTableRecord = Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForWrite)
-      Dim Jmp As New Polyline With {.Elevation = 3}, Crs As New Polyline With {.Elevation = 3}
-      Jmp.AddVertexAt(0, New Point2d(0, 40), 0, 0, 0) : Jmp.AddVertexAt(1, New Point2d(10, 40), 0, 0, 0)
-      Crs.AddVertexAt(0, New Point2d(5, 35), 0, 0, 0) : Crs.AddVertexAt(1, New Point2d(5, 45), 0, 0, 0)
-      JmpId = Ms.AppendEntity(Jmp) : CrsId = Ms.AppendEntity(Crs)
-      Tr.Commit()
-    End Using
+    Dim ElvJmp As New Polyline With {.Elevation = 3}, ElvCrs As New Polyline With {.Elevation = 3}
+    ElvJmp.AddVertexAt(0, New Point2d(0, 40), 0, 0, 0) : ElvJmp.AddVertexAt(1, New Point2d(10, 40), 0, 0, 0)
+    ElvCrs.AddVertexAt(0, New Point2d(5, 35), 0, 0, 0) : ElvCrs.AddVertexAt(1, New Point2d(5, 45), 0, 0, 0)
+    JmpId = Drawing.Add(Dwg, ElvJmp) : CrsId = Drawing.Add(Dwg, ElvCrs)
     Before = Dwg.Added(Of Polyline).Count
     Drawing.Feed("Gap" & vbLf & "2" & vbLf & "Style" & vbLf & "None" & vbLf & "Begin" & vbLf & H(JmpId) & vbLf & H(CrsId) & vbLf, AddressOf DrawCmdUtils.LineJump)
     Assert.Equal(2, Dwg.Added(Of Polyline).Skip(Before - 1).Count)
