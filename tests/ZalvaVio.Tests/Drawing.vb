@@ -208,6 +208,12 @@ Public Class Drawing
             If TxtFld IsNot Nothing Then
               Done.Add(Frm) : Seen.Add(CStr(TxtFld.GetValue(Frm))) : Frm.Close()
             ElseIf FilDlg IsNot Nothing Then
+              ' Mono's file view makes the pictures' thumbnails on a thread that waits for this one while
+              ' it holds the lock that closing the dialog takes: it is stopped a tick before the answer.
+              Dim FilVue As Object = GetType(System.Windows.Forms.FileDialog).GetField("mwfFileView", Inst)?.GetValue(FilDlg)
+              Dim ThmMak As Object = FilVue?.GetType.GetField("thumbCreator", Inst)?.GetValue(FilVue)
+              Dim ThmStp As Reflection.FieldInfo = ThmMak?.GetType.GetField("stopped", Inst)
+              If ThmStp IsNot Nothing AndAlso Not CBool(ThmStp.GetValue(ThmMak)) Then ThmStp.SetValue(ThmMak, True) : Continue For
               Done.Add(Frm) : Seen.Add(FilDlg.Title)
               If Nxt < Replies.Length Then
                 CType(GetType(System.Windows.Forms.FileDialog).GetField("fileNameComboBox", Inst).GetValue(FilDlg), System.Windows.Forms.ComboBox).Text = Replies(Nxt) : Nxt += 1
