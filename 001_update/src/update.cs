@@ -565,7 +565,7 @@ namespace update
             {
                 if (SrcLoc.Text == "server.alremex.com")
                 {
-                    string Url = "http://www.alremex.com/patches/";
+                    string Url = "https://www.alremex.com/patches/";
                     string Typ = LicStr.Substring(0, 2);
                     if (Typ == "CT")
                     {
