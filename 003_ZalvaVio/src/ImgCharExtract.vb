@@ -140,7 +140,7 @@ Public Class ImgCharExtract
 
             If DlgRes = MsgBoxResult.Ok Then
 
-                Dim TemUrl As String = "http://www.vendor.example/patches/zalvavio/" + "tesseract.zip"
+                Dim TemUrl As String = "https://www.vendor.example/patches/zalvavio/" + "tesseract.zip"
                 Dim TemFil As String = IO.Path.GetTempPath + "tesseract.zip"
                 Dim CurTim As Date
                 Dim TimSpn As TimeSpan

@@ -152,7 +152,7 @@ Partial Public Class ImgCharExtract
             Select Case MsgBox("This will download additional files to your ZalvaVio program folder necessary for optical character recognition.   These files are 17.5mb zipped and require a (non firewalled) internet connection to download." & vbCrLf & vbCrLf & "Do you want to continue?", MsgBoxStyle.OkCancel, "Download OCR Support")
                 Case MsgBoxResult.Ok
 
-                    Dim FilLoc As String = "http://downloads.vendor.example/patches/zalvavio/tesseract.zip"
+                    Dim FilLoc As String = "https://downloads.vendor.example/patches/zalvavio/tesseract.zip"
                     Dim NewFil As String = Path.GetTempPath & "tesseract.zip"
                     File.Delete(NewFil)
 

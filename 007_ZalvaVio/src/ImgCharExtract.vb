@@ -89,7 +89,7 @@ Public Class ImgCharExtract
             If MsgBox("This will download additional files to your ZalvaVio program folder necessary for optical character recognition.   These files are 17.5mb zipped and require a (non firewalled) internet connection to download." & vbNewLine &
                       vbNewLine &
                       "Do you want to continue?", vbOKCancel, "Download OCR Support") = vbOK Then
-                Dim TrgUrl As String = "http://www.cadtools.example/patches/zalvavio/tesseract.zip"
+                Dim TrgUrl As String = "https://www.cadtools.example/patches/zalvavio/tesseract.zip"
                 Dim TrgZip As String = Path.GetTempPath & "tesseract.zip"
                 File.Delete(TrgZip)
                 Dim BgnTim As Date = Now
