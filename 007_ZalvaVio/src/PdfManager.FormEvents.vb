@@ -140,7 +140,7 @@ Partial Public Class PdfManager
     If dlRuslt = MsgBoxResult.Ok Then
       Dim dlUrl As String
       Dim dlPth As String
-      dlUrl = "http://downloads.example/patches/zalvavio/tesseract.zip"
+      dlUrl = "https://downloads.example/patches/zalvavio/tesseract.zip"
       dlPth = IO.Path.GetTempPath & "tesseract.zip"
       Try
       IO.File.Delete(dlPth)
