@@ -374,7 +374,13 @@ Public Module SupGenFigures
         Select Case TypStr
             Case "Face"
                 Dim Face As Face = CType(PrcEnt, Face)
-                SetElevList(Face, ElvLst)
+                ' ElvLst follows GetData's unique corners, so a repeated corner takes the
+                ' elevation of its first match.
+                Dim PntLst As List(Of Point3d) = SupGenFace.UniquePoints(Face)
+                For Ind As Short = 0 To 3
+                    Dim Vtx As Point3d = Face.GetVertexAt(Ind)
+                    Face.SetVertexAt(Ind, New Point3d(Vtx.X, Vtx.Y, ElvLst(PntLst.FindIndex(Function(Pnt) Pnt.IsEqualTo(Vtx)))))
+                Next
             Case "Line"
                 With CType(PrcEnt, Line)
                     SupGenPoint3d.SetElevAbsolute(.StartPoint, ElvLst(0))
