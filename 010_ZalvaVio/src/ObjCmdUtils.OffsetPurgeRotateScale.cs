@@ -48,7 +48,8 @@ namespace ZalvaVio
                         {
                             foreach (var objectId in promptSelectionResult.Value.GetObjectIds())
                             {
-                                var curve = (Curve)objectId.GetObject(OpenMode.ForRead);
+                                var curve = objectId.GetObject(OpenMode.ForRead) as Curve;
+                                if (curve == null) continue;
                                 // Each source curve is offset to both sides, "N" and "R", by the
                                 // same distance. All new object ids are collected so the layer
                                 // rule can be applied to them afterwards.
