@@ -62,7 +62,7 @@ Public Class ImgAttach
                 RasImg.SetDatabaseDefaults(ActDbs)
                 RasImg.ImageDefId = RasImgDef.ObjectId
 
-                    RasImgDef = AcdTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForRead)
+                    RasImgDef = AcdTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForWrite)
 
                     ' Pixel count divided by pixels per inch gives inches, e.g. 1000 px at 0.254
                     ' mm/px is 100 px/in, so 10 units before scaling.

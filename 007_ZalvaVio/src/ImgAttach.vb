@@ -46,7 +46,7 @@ Public Class ImgAttach
                 If Scale > 0 Then
 
                     'Image Dimensions (pixel size to mm * scale factor)
-                    RasImgDef = AcDBTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForRead)
+                    RasImgDef = AcDBTrn.GetObject(RasImgDef.ObjectId, OpenMode.ForWrite)
                     ' Pixel size is converted using the definition's resolution into inches, then
                     ' into the drawing's units (inches when unitless), and multiplied by the scale.
                     ' For example, 1000 px at 0.254 mm per pixel gives 25.4 / 0.254 = 100, then
