@@ -604,6 +604,8 @@ Public Module InqCmdUtils
                         Dim filList As New List(Of TypedValue)
                         filList.Add(New TypedValue(DxfCode.Start, "LWPOLYLINE"))
                         Dim PT2 As New PromptEntityOptions(vbLf & "DS> Select Polyline Segment to " & sRegApp & ":")
+                        PT2.SetRejectMessage(vbLf & "Select only polylines !!!")
+                        PT2.AddAllowedClass(GetType(Polyline), True)
                         Dim PR2 As PromptEntityResult = ActEdt.GetEntity(PT2)
                         If PR2.Status = PromptStatus.OK Then
                             Using LT As Transaction = ActDbs.TransactionManager.StartTransaction()

@@ -551,6 +551,8 @@ Public Module InqCmdUtils
                         Dim acTypValAr As New List(Of TypedValue)
                         acTypValAr.Add(New TypedValue(DxfCode.Start, "LWPOLYLINE"))
                         Dim acEntOpt As New PromptEntityOptions(vbLf & "DS> Select Polyline Segment to " & cDef & ":")
+                        acEntOpt.SetRejectMessage(vbCrLf & "Select only polylines !!!")
+                        acEntOpt.AddAllowedClass(GetType(Polyline), True)
                         Dim acEntRes As PromptEntityResult = ActEdt.GetEntity(acEntOpt)
                         If acEntRes.Status = PromptStatus.OK Then
                             Dim acPoly As Polyline
