@@ -597,7 +597,7 @@ Public Class InqTests
     Return FilNam
   End Function
 
-  ''' <summary>InqDisCal: distances picked are added to the running value, and after Subtract taken from it, until eXit; an object adds its length (a heavy polyline's arcs measured along).</summary>
+  ''' <summary>InqDisCal: distances picked are added to the running value, and after Subtract taken from it, until eXit; an object adds its length (a heavy polyline's arcs measured along); a fragment adds the picked segment of a lightweight polyline, a line picked for it is refused.</summary>
   <Fact>
   Public Sub DistCalculatorKeepsRunningValue()
     Dim D As New Drawing
@@ -609,11 +609,16 @@ Public Class InqTests
       Next
       Tr.Commit()
     End Using
-    Dim Ans As String = String.Join(vbLf, {"Points", "0,0", "3,4", "", "Subtract", "Points", "0,0", "1,0", "", "Add", "Objects", Pl.Handle.ToString, "eXit"}) & vbLf
+    Dim Lw As New Polyline
+    Lw.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Lw.AddVertexAt(1, New Point2d(4, 0), 0, 0, 0)
+    Drawing.Add(D, Lw)
+    Dim Ans As String = String.Join(vbLf, {"Points", "0,0", "3,4", "", "Subtract", "Points", "0,0", "1,0", "", "Add", "Objects", Pl.Handle.ToString, "Fragment", D.LineId.Handle.ToString, Lw.Handle.ToString & " 2,0", "eXit"}) & vbLf
     Dim Out As String = Drawing.Feed(Ans, Sub() InqCmdUtils.DistCalculator())
     Assert.Contains("DS> Running Distance Value: 5.0000", Out)
     Assert.Contains("DS> Running Distance Value: 4.0000", Out)
     Assert.Contains("DS> Running Distance Value: 19.7080", Out)
+    Assert.Contains("Select only polylines !!!", Out)
+    Assert.Contains("DS> Running Distance Value: 23.7080", Out)
   End Sub
 
   ''' <summary>InqPntClo: the picked inserts by their ID attribute with their distance to the line (its extension beyond its ends too).</summary>
