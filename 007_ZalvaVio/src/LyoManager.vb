@@ -509,7 +509,7 @@ Public Class LyoManager
 
   Private Sub PrcGrd_CellMouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles PrcGrd.CellMouseUp
 
-    If e.ColumnIndex = 0 Then
+    If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
 
       SelCnt = 0
       ' Commits the pending checkbox edit first; until then the clicked cell still holds its old
