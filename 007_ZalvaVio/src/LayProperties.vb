@@ -90,8 +90,8 @@ Public Class LayProperties
     End Sub
 
     Private Sub LayCol_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles LayCol.Validating
-        ' The swatch only follows valid text. Validation is never cancelled here.
-        If DotNetSupp.GenStrings.IsValid(LayCol.Text) Then ColSwt.BackColor = String2System(LayCol.Text)
+        ' The swatch only follows valid text. Text that Accept cannot read as numbers cancels validation.
+        If LayCol.Text.Split(",").All(Function(Prt) IsNumeric(Prt)) Then ColSwt.BackColor = String2System(LayCol.Text) Else e.Cancel = True
     End Sub
 
     Private Sub LayNam_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles LayNam.Validating
