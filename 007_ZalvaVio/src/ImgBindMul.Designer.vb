@@ -197,7 +197,6 @@ Partial Class ImgBindMul
         Me.ColTol.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ColTol.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ColTol.FormattingEnabled = True
-        Me.ColTol.Items.AddRange(New Object() {"Inserts Optimized", "Inserts No Optimization", "Solids No Optimization"})
         Me.ColTol.Location = New System.Drawing.Point(76, 30)
         Me.ColTol.Name = "ColTol"
         Me.ColTol.Size = New System.Drawing.Size(126, 21)
