@@ -525,6 +525,7 @@ Public Class ImgTests
     Frm.CreateControl()
     Drawing.Run(Frm, "MainForm_Load", Nothing, EventArgs.Empty)
     Drawing.Ctl(Frm, "ColTol").Text = "0"
+    Assert.Equal(0, CInt(Drawing.Ctl(Frm, "ColTol").SelectedIndex)) 'the list holds the tolerances 0 to 128 only
     Drawing.Ctl(Frm, "OptMth").SelectedIndex = 0
     Drawing.Feed("", Sub() Drawing.Run(Frm, "Accept_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
