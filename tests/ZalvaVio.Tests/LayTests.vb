@@ -374,6 +374,13 @@ Public Class LayTests
       Assert.Contains("Invalid Layer Name [OUT<ER]", Drawing.Feed("", Sub() Frm.GetType.GetMethod("LayNam_Validating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {Frm, Chk})))
       Assert.True(Chk.Cancel)
       Ctl(Of TextBox)(Frm, "LayNam").Text = "Outer"
+      ' A colour text that Accept cannot read (here none) keeps the focus, as a bad name does.
+      Dim OldCol As String = Ctl(Of TextBox)(Frm, "LayCol").Text
+      Ctl(Of TextBox)(Frm, "LayCol").Text = ""
+      Dim ColChk As New System.ComponentModel.CancelEventArgs
+      Frm.GetType.GetMethod("LayCol_Validating", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Frm, {Frm, ColChk})
+      Assert.True(ColChk.Cancel)
+      Ctl(Of TextBox)(Frm, "LayCol").Text = OldCol
       Ctl(Of TextBox)(Frm, "LayDes").Text = "Outer walls"
       Ctl(Of CheckBox)(Frm, "LayLok").Checked = True
       Drawing.Feed("", Sub() Fire(Frm, "Accept_Click"))
