@@ -693,6 +693,8 @@ Public Class LayTests
       For Each Row As DataGridViewRow In Grd.Rows
         Row.Cells(0).Value = (CStr(Row.Cells(2).Value) = "Sheet2")
       Next
+      ' A click on the tick column's header ticks no layout.
+      Mgr.GetType.GetMethod("PrcGrd_CellMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mgr, {Grd, New DataGridViewCellMouseEventArgs(0, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
       Fire(Mgr, "EdtCau_Click")
       Assert.Contains("SHEET2", SupExtEditor.LayoutList(SupExtEditor.ActEdt))
       Assert.Contains("Layout1", SupExtEditor.LayoutList(SupExtEditor.ActEdt))
