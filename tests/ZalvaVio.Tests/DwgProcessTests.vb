@@ -328,6 +328,10 @@ Public Class DwgProcessTests
     File.WriteAllLines(Rda, {"0"})
     Drawing.AnswerWindows(WrkDir, {Rda}, Sub() Handler(Frm, "RenLod_Click"))
     Assert.Equal(0, Ctl(Frm, "RenGrd").RowCount)
+    ' Select on a freshly added row, whose type cell is empty, offers nothing and leaves the row as it is.
+    Handler(Frm, "RenAdd_Click")
+    Handler(Frm, "RenSel_Click")
+    Assert.Null(Ctl(Frm, "RenGrd").Item(1, 0).Value)
     Frm.Close()
     Assert.Equal({"0", "Unused", "Walls"}, Layers(Fil).OrderBy(Function(n) n).ToArray)
   End Sub
@@ -394,6 +398,23 @@ Public Class DwgProcessTests
       Using Tr As Transaction = Db.TransactionManager.StartTransaction
         Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
         Assert.Equal({1, 256}, Ms.Cast(Of ObjectId).Take(2).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity).ColorIndex).ToArray)
+      End Using
+    End Using
+    ' An attribute rule's BlockName find row, after another find row, counts as a match.
+    Fil = DwgFile("replace2", True)
+    RunProcess("Replace", {Fil}, Sub(F)
+                                   Ctl(F, "RepObjTyp").Text = "ObjAttribute"
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add("Tag", "=", "W")
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add("BlockName", "=", "Door")
+                                   Ctl(F, "ReplaceRepGrd").Rows.Add("TextString", "=", "1000")
+                                   Handler(F, "ReplaceAdd_Click")
+                                 End Sub).Close()
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
+        Dim Ins As BlockReference = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).Single
+        Assert.Equal("1000", CType(Tr.GetObject(Ins.AttributeCollection(0), OpenMode.ForRead), AttributeReference).TextString)
       End Using
     End Using
   End Sub
