@@ -125,7 +125,7 @@ Public Module GenMetafile
                         Dim Stp As Point3d
                         Dim x1, x2, y1, y2 As Double
 
-                        ' A Line record after "Line " is colour¦width¦x,y, with the colour as an
+                        ' A Line record after "Line " is colour¦width¦x1,y1,x2,y2, with the colour as an
                         ' OLE colour value.
                         StaLin = LinStr.Substring(5)
                         FldLst = New List(Of String)(StaLin.Split("¦"c))
@@ -136,8 +136,8 @@ Public Module GenMetafile
                         ' example, with minY 100, a metafile y of 140 becomes -40.
                         x1 = ToDouble(CrdLst(0)) - Ext.MinPoint.X
                         y1 = Ext.MinPoint.Y - CDbl(CrdLst(1))
-                        x2 = ToDouble(CrdLst(0)) - Ext.MinPoint.X
-                        y2 = Ext.MinPoint.Y - CDbl(CrdLst(1))
+                        x2 = ToDouble(CrdLst(2)) - Ext.MinPoint.X
+                        y2 = Ext.MinPoint.Y - CDbl(CrdLst(3))
                         Sta = New Point3d(x1, y1, 0)
                         Stp = New Point3d(x2, y2, 0)
                         LinOid = AddLine(BlkDef, Sta, Stp)
