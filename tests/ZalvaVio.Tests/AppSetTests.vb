@@ -140,6 +140,16 @@ Public Class AppSetTests
                      End Using
                      Assert.Equal("1", CStr(Reg("AppGenSet", "LodVar")))
                      Assert.Equal({"ORTHOMODE¦0"}, File.ReadAllLines(VsfFil, Text.Encoding.Default))
+                     ' Get on a fresh row (added, then picked) with no name yet does nothing.
+                     AppSupport.FrmOpt = "PagVariables"
+                     Using Frm As New AppSettings
+                       Frm.Show()
+                       Dim VarGrd As DataGridView = Ctl(Of DataGridView)(Frm, "VarGrd")
+                       CType(Drawing.Ctl(Frm, "VarAdd"), ToolStripButton).PerformClick()
+                       VarGrd.CurrentCell = VarGrd(0, 1)
+                       CType(Drawing.Ctl(Frm, "VarGet"), ToolStripButton).PerformClick()
+                       Assert.Null(VarGrd(1, 1).Value)
+                     End Using
                    End Sub)
   End Sub
 
