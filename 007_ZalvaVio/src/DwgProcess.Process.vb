@@ -1159,7 +1159,7 @@ Partial Public Class DwgProcess
                                                 If AttLst.Count > 0 Then
                                                     Dim AttOBK As Boolean = True
                                                     For Each RplRec As RepRec In AttLst
-                                                        Dim AttOpr As String() = RplRec.RepDat.Split("¦")
+                                                        Dim AttOpr As String() = RplRec.FndDat.Split("¦")
                                                         For Each AttInf As String In AttOpr
                                                             Dim AttFld As String() = AttInf.Split("»")
                                                             ' Attribute rules apply to an insert only if every
