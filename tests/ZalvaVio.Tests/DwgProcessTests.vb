@@ -400,23 +400,25 @@ Public Class DwgProcessTests
         Assert.Equal({1, 256}, Ms.Cast(Of ObjectId).Take(2).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity).ColorIndex).ToArray)
       End Using
     End Using
-    ' An attribute rule's BlockName find row, after another find row, counts as a match.
-    Fil = DwgFile("replace2", True)
-    RunProcess("Replace", {Fil}, Sub(F)
-                                   Ctl(F, "RepObjTyp").Text = "ObjAttribute"
-                                   Ctl(F, "ReplaceFndGrd").Rows.Add("Tag", "=", "W")
-                                   Ctl(F, "ReplaceFndGrd").Rows.Add("BlockName", "=", "Door")
-                                   Ctl(F, "ReplaceRepGrd").Rows.Add("TextString", "=", "1000")
-                                   Handler(F, "ReplaceAdd_Click")
-                                 End Sub).Close()
-    Using Db As New Database(False, True)
-      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
-      Using Tr As Transaction = Db.TransactionManager.StartTransaction
-        Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
-        Dim Ins As BlockReference = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).Single
-        Assert.Equal("1000", CType(Tr.GetObject(Ins.AttributeCollection(0), OpenMode.ForRead), AttributeReference).TextString)
+    ' An attribute rule's BlockName find row, after another find row, counts as a match, and limits the rule to inserts of that block.
+    For Each Blk As String() In {({"Door", "1000"}), ({"Window", "900"})}
+      Fil = DwgFile("replace" & Blk(0), True)
+      RunProcess("Replace", {Fil}, Sub(F)
+                                     Ctl(F, "RepObjTyp").Text = "ObjAttribute"
+                                     Ctl(F, "ReplaceFndGrd").Rows.Add("Tag", "=", "W")
+                                     Ctl(F, "ReplaceFndGrd").Rows.Add("BlockName", "=", Blk(0))
+                                     Ctl(F, "ReplaceRepGrd").Rows.Add("TextString", "=", "1000")
+                                     Handler(F, "ReplaceAdd_Click")
+                                   End Sub).Close()
+      Using Db As New Database(False, True)
+        Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+        Using Tr As Transaction = Db.TransactionManager.StartTransaction
+          Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead)
+          Dim Ins As BlockReference = Ms.Cast(Of ObjectId).Select(Function(i) Tr.GetObject(i, OpenMode.ForRead)).OfType(Of BlockReference).Single
+          Assert.Equal(Blk(1), CType(Tr.GetObject(Ins.AttributeCollection(0), OpenMode.ForRead), AttributeReference).TextString)
+        End Using
       End Using
-    End Using
+    Next
   End Sub
 
   ''' <summary>DwgSetVar: a drawing setting is set by name; a value that does not convert gives the message.</summary>
