@@ -53,7 +53,7 @@ Public Class DwgMoreTests
       Tr.Commit()
     End Using
     Using Frm As New BlkInsertOnObj
-      Frm.Show()
+      Frm.Show() : System.Windows.Forms.Application.DoEvents()
       Assert.Equal("No Objects Selected", Drawing.MessageOf(Sub() Fire(Frm, "Accept_Click")))
       Drawing.Feed(Dwg.LineId.Handle.ToString & " " & LdrId.Handle.ToString & vbLf, Sub() Fire(Frm, "ObjSel_Click"))
       Ctl(Of RadioButton)(Frm, "InsBlk").Checked = True
