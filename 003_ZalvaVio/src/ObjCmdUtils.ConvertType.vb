@@ -506,8 +506,8 @@ Partial Public Module ObjCmdUtils
                                 Dim tmp As New Teigha.DatabaseServices.Xline
                                 tmp.SetDatabaseDefaults()
                                 tmp.SetPropertiesFrom(line)
-                                tmp.StartPoint = line.StartPoint
-                                tmp.EndPoint = line.EndPoint
+                                tmp.BasePoint = line.StartPoint
+                                tmp.SecondPoint = line.EndPoint
                                 btr.AppendEntity(tmp)
                                 tr.AddNewlyCreatedDBObject(tmp, True)
                         End Select
