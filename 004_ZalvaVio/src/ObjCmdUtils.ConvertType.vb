@@ -635,8 +635,8 @@ Public Sub ConvertType()
 						Dim lineXline As Xline = New Xline
 						lineXline.SetDatabaseDefaults()
 						lineXline.SetPropertiesFrom( lineLine )
-						lineXline.StartPoint = lineLine.StartPoint
-						lineXline.EndPoint = lineLine.EndPoint
+						lineXline.BasePoint = lineLine.StartPoint
+						lineXline.SecondPoint = lineLine.EndPoint
 						blkrec.AppendEntity( lineXline )
 						trnsction.AddNewlyCreatedDBObject( lineXline, True )
 					
