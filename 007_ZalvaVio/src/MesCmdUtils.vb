@@ -160,6 +160,9 @@ Module MesCmdUtils
                 ElseIf TypeOf (tmpMesh) Is SubDMesh Then
                     Dim tmpSDM As SubDMesh = CType(tmpMesh, SubDMesh)
                     trngle = Triangles(tmpSDM)
+                Else
+                    ' Other entities the POLYLINE filter admits (2D/3D polylines, polygon meshes) stay.
+                    Continue For
                 End If
                 For Each item As Triangle In trngle
                     Dim tmpFace As New Polyline(3)
