@@ -89,7 +89,7 @@ Public Class MesTests
     Assert.Equal(4, Pl3.Cast(Of ObjectId).Count)
   End Sub
 
-  ''' <summary>SurMesFrg: the mesh and a polyface mesh picked with the line: each triangle becomes a closed outline in plan, the meshes go, the line stays.</summary>
+  ''' <summary>SurMesFrg: the mesh and a polyface mesh picked with the line and a 3D polyline: each triangle becomes a closed outline in plan, the meshes go, the line and the 3D polyline stay.</summary>
   <Fact>
   Public Sub ExplodeMeshTurnsTrianglesIntoOutlines()
     Dim Dwg As New MeshDrawing
@@ -103,7 +103,8 @@ Public Class MesTests
       Pfm.AppendFaceRecord(New FaceRecord(1, 2, 3, 0))
       Tr.Commit()
     End Using
-    Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.MeshId.Handle.ToString & " " & PfmId.Handle.ToString & vbLf, Mes("ExplodeMesh"))
+    Dim Pl3Id As ObjectId = Drawing.Add(Dwg, New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection({New Point3d(0, 0, 0), New Point3d(5, 0, 1)}), False))
+    Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.MeshId.Handle.ToString & " " & PfmId.Handle.ToString & " " & Pl3Id.Handle.ToString & vbLf, Mes("ExplodeMesh"))
     Dim Pls As List(Of Polyline) = Dwg.All(Of Polyline)
     Assert.Equal(3, Pls.Count)
     Assert.True(Pls.All(Function(P) P.Closed AndAlso P.NumberOfVertices = 3))
@@ -111,6 +112,7 @@ Public Class MesTests
     Assert.Empty(Dwg.All(Of SubDMesh))
     Assert.Empty(Dwg.All(Of PolyFaceMesh))
     Assert.Single(Dwg.All(Of Line))
+    Assert.Single(Dwg.All(Of Polyline3d))
   End Sub
 
   ''' <summary>SurMesSta: a line is refused; a 10 x 10 polygon mesh of 2 x 2 vertices gives two triangles of 100 in plan; a polyface mesh of one face, one triangle.</summary>
