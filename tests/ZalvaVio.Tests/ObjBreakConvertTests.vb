@@ -130,7 +130,7 @@ Public Class ObjBreakConvertTests
     Assert.Equal(New Point3d(4, 3, 0), Assert.Single(Ents(Of Solid)(Dwg)).GetPointAt(2))
   End Sub
 
-  ''' <summary>ObjCnvTyp: a polyline becomes a multiline through its vertices, its width as the scale; one of three vertices, too few for a face, stays.</summary>
+  ''' <summary>ObjCnvTyp: a polyline becomes a multiline through its vertices, its width as the scale; one of three vertices, too few for a face or a solid, stays.</summary>
   <Fact>
   Public Sub ConvertTypePolylineToMline()
     Dim Dwg As New Drawing
@@ -150,6 +150,8 @@ Public Class ObjBreakConvertTests
     Sht.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0) : Sht.AddVertexAt(1, New Point2d(5, 0), 0, 0, 0) : Sht.AddVertexAt(2, New Point2d(5, 5), 0, 0, 0)
     Drawing.Add(Dwg, Sht)
     Drawing.Feed("Polyline" & vbLf & "Face" & vbLf & Sht.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
+    Assert.Single(Ents(Of Polyline)(Dwg))
+    Drawing.Feed("Polyline" & vbLf & "sOlid" & vbLf & Sht.ObjectId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.ConvertType)
     Assert.Single(Ents(Of Polyline)(Dwg))
   End Sub
 End Class
