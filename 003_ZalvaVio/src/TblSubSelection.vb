@@ -219,8 +219,9 @@ Public Class TblSubSelection
          SecPtOpt.UseBasePoint = True
          Dim SecPtPmt As PromptPointResult = ActEdt.GetPoint(SecPtOpt)
          If SecPtPmt.Status = PromptStatus.OK Then
-            ' The picked span between the two points becomes the maximum column width for AutoFit.
-            FitMax.Value = Distance(BasPtPmt.Value, SecPtPmt.Value, False)
+            ' The picked span between the two points becomes the maximum column width for AutoFit,
+            ' capped at the control's maximum.
+            FitMax.Value = Math.Min(FitMax.Maximum, CDec(Distance(BasPtPmt.Value, SecPtPmt.Value, False)))
          End If
       End If
       'Restore blinking cursors
