@@ -306,9 +306,9 @@ Public Class TblSubSelection
             SecOpt.UseBasePoint = True
             SecPnt = ActEdt.GetPoint(SecOpt)
             If SecPnt.Status = PromptStatus.OK Then
-                ' FitMax keeps the NumericUpDown default range of 0 to 100, and any value assigned
-                ' must lie inside it.
-                FitMax.Value = CDec(Distance(FirPnt.Value, SecPnt.Value, False))
+                ' FitMax keeps the NumericUpDown default range of 0 to 100, so the picked
+                ' distance is capped at the control's maximum.
+                FitMax.Value = Min(FitMax.Maximum, CDec(Distance(FirPnt.Value, SecPnt.Value, False)))
             End If
         End If
         ' This hands the command line back to the user after the picks.
