@@ -246,9 +246,9 @@ Public Class TblSubSelection
 			ObjOpt2.UseBasePoint = True
 			Dim ObjRes2 As Editor.PromptPointResult = SupGenEditor.ActEdt.GetPoint(ObjOpt2)
 			If ObjRes2.Status = Editor.PromptStatus.OK Then
-				' The picked distance must fit FitMax's Minimum and Maximum, because setting Value
-				' outside that range throws.
-				FitMax.Value = CDec(SupExtMath.Distance(ObjRes1.Value, ObjRes2.Value))
+				' Setting Value outside FitMax's Minimum and Maximum throws, so the picked
+				' distance is capped at the maximum.
+				FitMax.Value = Math.Min(FitMax.Maximum, CDec(SupExtMath.Distance(ObjRes1.Value, ObjRes2.Value)))
 			End If
 		End If
 
