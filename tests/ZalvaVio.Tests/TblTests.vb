@@ -487,6 +487,11 @@ Public Class TblTests
     Raise(Pal, "AppPrc_Click")
     Pal.Dispose()
     Assert.InRange(Dwg.Open(Of Table)(Dwg.TableId).Columns(1).Width, 0.1, 98)
+    ' Two points picked 150 apart set the maximum width to the control's top of 100.
+    Pal = NewForm("TblSubSelection")
+    Drawing.Feed("0,0" & vbLf & "150,0" & vbLf, Sub() Raise(Pal, "FitPik_Click"))
+    Assert.Equal(100D, Ctl(Pal, "FitMax").Value)
+    Pal.Dispose()
   End Sub
 
   Private Shared ReadOnly Clp As Type = Type.GetType("System.Windows.Forms.Clipboard, System.Windows.Forms, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
