@@ -508,9 +508,9 @@ Public Module InqCmdUtils
                 Dim dblHor As Double = SupExtPoint3d.DistanceTo(PR1.Value, PR2.Value, False)
                 Dim dblVrt As Double = DotNetSupp.GenDouble.Subtract(PR2.Value.Z, PR1.Value.Z)
                 Dim dblSlp As Double = PR1.Value.DistanceTo(PR2.Value)
-                ' When LUNITS is 4 every value is divided by 12 before formatting, so a 120-unit
-                ' horizontal distance is passed as 10.
-                dblDiv = IIf(iRes = 4, 12, 1)
+                ' DistanceToString formats in the drawing's units (LUNITS), architectural too, so
+                ' every value is passed as it is: 30 units show as 2'-6" with LUNITS 4.
+                dblDiv = 1
                 EchoString(ActEdt, "DS> Horz: " & Autodesk.AutoCAD.Runtime.Converter.DistanceToString(DotNetSupp.GenDouble.DivideBy(dblHor, dblDiv)), True)
                 EchoString(ActEdt, "DS> Vert: " & Autodesk.AutoCAD.Runtime.Converter.DistanceToString(DotNetSupp.GenDouble.DivideBy(dblVrt, dblDiv)), True)
                 EchoString(ActEdt, "DS> Slope: " & Autodesk.AutoCAD.Runtime.Converter.DistanceToString(DotNetSupp.GenDouble.DivideBy(dblSlp, dblDiv)), True)
@@ -687,9 +687,9 @@ Public Module InqCmdUtils
                                     ' chain. Radial below measures every pick from the same hub.
                                     dPtsTot += SupExtPoint3d.DistanceTo(ptLast, PR4.Value, False)
                                     ptLast = PR4.Value
-                                ElseIf PR4.Status = PromptStatus.None Then
-                                    ' Ending with Enter zeroes the picked sum, so the total is
-                                    ' unchanged. Only ending with another status keeps the sum.
+                                ElseIf PR4.Status = PromptStatus.Cancel Then
+                                    ' Ending with Esc zeroes the picked sum, so the total is
+                                    ' unchanged. Ending with Enter keeps the sum.
                                     dPtsTot = 0
                                     bExit = True
                                 Else
@@ -697,7 +697,7 @@ Public Module InqCmdUtils
                                 End If   'Test PR4.Status
                             End While
                         End If
-                        ' A zero sum, from no legs or an Enter ending, leaves the total unchanged
+                        ' A zero sum, from no legs or an Esc ending, leaves the total unchanged
                         ' and shows the warning.
                         If dPtsTot > 0 Then
                             EchoString(ActEdt, "DS> Sum of Picked Distances: " & _
@@ -725,7 +725,7 @@ Public Module InqCmdUtils
                                     ' previous pick.
                                     dPtsTot += SupExtPoint3d.DistanceTo(PR3.Value, PR4.Value, False)
 
-                                ElseIf PR4.Status = PromptStatus.None Then
+                                ElseIf PR4.Status = PromptStatus.Cancel Then
                                     dPtsTot = 0
                                     bExit = True
                                 Else
