@@ -462,9 +462,9 @@ Public Module InqCmdUtils
                 Dim dblVer As Double = DotNetSupp.GenDouble.Subtract(Pnt2Res.Value.Z, Pnt1Res.Value.Z)
                 ' Slope is the full 3D distance between the two points.
                 Dim dblSlp As Double = Pnt1Res.Value.DistanceTo(Pnt2Res.Value)
-                ' With LUNITS 4 all three values are divided by 12 before formatting. With any
-                ' other setting they pass unchanged: 30 becomes 2.5 or stays 30.
-                Dim dblFac As Double = IIf(intLun = 4, 12.0, 1.0)
+                ' DistanceToString formats in the drawing's units (LUNITS), architectural too, so
+                ' all three values pass unchanged: 30 shows as 2'-6" with LUNITS 4.
+                Dim dblFac As Double = 1.0
                 EchoString(ActEdt, "DS> Horz: " & Converter.DistanceToString(DotNetSupp.GenDouble.DivideBy(dblHor, dblFac)), True)
                 EchoString(ActEdt, "DS> Vert: " & Converter.DistanceToString(DotNetSupp.GenDouble.DivideBy(dblVer, dblFac)), True)
                 EchoString(ActEdt, "DS> Slope: " & Converter.DistanceToString(DotNetSupp.GenDouble.DivideBy(dblSlp, dblFac)), True)
