@@ -25,6 +25,14 @@ Public Class InqTests
     Assert.Contains("DS> Horz: 5.0000", Out)
     Assert.Contains("DS> Vert: -2.0000", Out)
     Assert.Contains("DS> Slope: 5.3852", Out)
+    ' Architectural units: 30 units show as feet and inches.
+    Dim Old As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("LUNITS")
+    Bricscad.ApplicationServices.Application.SetSystemVariable("LUNITS", 4)
+    Try
+      Assert.Contains("DS> Horz: 2'-6""", Drawing.Feed("0,0" & vbLf & "30,0" & vbLf, Sub() InqCmdUtils.Dist2Point()))
+    Finally
+      Bricscad.ApplicationServices.Application.SetSystemVariable("LUNITS", Old)
+    End Try
   End Sub
 
   ''' <summary>InqCntLay: model space counted by layer and type.</summary>
