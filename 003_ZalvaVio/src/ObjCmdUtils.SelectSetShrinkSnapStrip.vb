@@ -89,14 +89,17 @@ Partial Public Module ObjCmdUtils
 		If psr.Status <> PromptStatus.OK Then Exit Sub
 
 		Dim modExt As New Extents3d()
+		Dim hasExt As Boolean = False
 		Dim srcID As ObjectId = ObjectId.Null
 		Using tRans As Transaction = ActDbs.TransactionManager.StartTransaction
 			Dim ms As BlockTableRecord = ModelSpace(ActDbs, OpenMode.ForWrite)
 			For Each id As ObjectId In psr.Value.GetObjectIds
-				Dim ent As Entity = id.GetObject(OpenMode.ForWrite)
+				Dim ent As Entity = id.GetObject(OpenMode.ForRead)
 				' Only objects owned by model space add to the extents; the others in the
-				' selection are ignored.
-				If ent.OwnerId = ms.ObjectId Then modExt.AddExtents(ent.GeometricExtents)
+				' selection are ignored. The first one starts them.
+				If ent.OwnerId = ms.ObjectId Then
+					If hasExt Then modExt.AddExtents(ent.GeometricExtents) Else modExt = ent.GeometricExtents : hasExt = True
+				End If
 			Next id
 			modExt = ExpandBy(modExt, 1.1)
 			Dim pntAry As List(Of Point3d) = modExt.Points2D
