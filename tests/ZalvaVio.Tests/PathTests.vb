@@ -376,6 +376,13 @@ Public Class PathTests
     Assert.Contains("10.0%", Drawing.Feed(Dwg.Pl3Id.Handle.ToString & vbLf & "Report" & vbLf, AddressOf PathCmdUtils.Grade))
     ' A level segment runs INF:1.
     Assert.Contains("INF:1", Drawing.Feed(New PathDrawing().Pl3Id.Handle.ToString & vbLf & "Report" & vbLf, AddressOf PathCmdUtils.Grade))
+    ' A span stored with a bulge is measured along its arc: a half circle on a chord of 10 puts the next station at 15.71.
+    Dim ArcDwg As New PathDrawing
+    Using Tr As Transaction = ArcDwg.Doc.Database.TransactionManager.StartTransaction
+      SupGenFigures.SetData(Tr.GetObject(ArcDwg.Pl3Id, OpenMode.ForWrite), New List(Of Vertex3d) From {New Vertex3d(New Point3d(0, 0, 0), 1), New Vertex3d(New Point3d(10, 0, 0)), New Vertex3d(New Point3d(10, 10, 0))})
+      Tr.Commit()
+    End Using
+    Assert.Contains("15.71", Drawing.Feed(ArcDwg.Pl3Id.Handle.ToString & vbLf & "Report" & vbLf, AddressOf PathCmdUtils.Grade))
   End Sub
 
   ''' <summary>PthDrwOfs: Both draws an offset of the line on each side, 3 away in plan and 1 up.</summary>
