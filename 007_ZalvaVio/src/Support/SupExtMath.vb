@@ -33,6 +33,11 @@ Public Module SupExtMath
     Return DistanceX(P3D2XYZ(BegPnt), P3D2XYZ(EndPnt), Use3D)
   End Function
 
+  ''' <summary>The plan length of the span from BegPnt to EndPnt, along its arc where Bulge isn't 0.</summary>
+  Public Function Distance(ByVal BegPnt As Point3d, ByVal EndPnt As Point3d, ByVal Bulge As Double) As Double
+    Return Vertex3dList.Length(New List(Of Vertex3d) From {New Vertex3d(BegPnt, Bulge), New Vertex3d(EndPnt)})
+  End Function
+
   ''' <summary>The distance between two points, in plan or (Use3D) in space.</summary>
   Public Function DistanceTo(ByVal BegPnt As Point3d, ByVal EndPnt As Point3d, ByVal Use3D As Boolean) As Double
     Return Distance(BegPnt, EndPnt, Use3D)
