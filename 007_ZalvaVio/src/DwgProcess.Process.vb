@@ -539,7 +539,7 @@ Partial Public Class DwgProcess
                                         ' Walks backwards, so removing a filter does not shift the
                                         ' indexes still to be visited. Only filters with
                                         ' AllowDelete set are removed.
-                                        For Ptr As Integer = LyrFilTot.Count - 2 To 0 Step -1
+                                        For Ptr As Integer = LyrFilTot.Count - 1 To 0 Step -1
                                             LyrFil = LyrFilTot.Item(Ptr)
                                             If LyrFil.AllowDelete Then
                                                 LyrFilTot.Remove(LyrFil)
