@@ -302,9 +302,9 @@ Public Class ImgProcessor
                             NewBmp = New Bitmap(NewImg.Width, NewImg.Height)
                             ' find 3 points of reference for the rotated image
                             TPnt = New Point(NewImg.Width / 2, NewImg.Height / 2)
-                            LPnt = RotatePoint(New Point(-NewImg.Width / 2, NewImg.Height / 2), Ang)
-                            RPnt = RotatePoint(New Point(NewImg.Width / 2, NewImg.Height / 2), Ang)
-                            BPnt = RotatePoint(New Point(-NewImg.Width / 2, -NewImg.Height / 2), Ang)
+                            LPnt = RotatePoint(New Point(-NewImg.Width / 2, -NewImg.Height / 2), Ang)
+                            RPnt = RotatePoint(New Point(NewImg.Width / 2, -NewImg.Height / 2), Ang)
+                            BPnt = RotatePoint(New Point(-NewImg.Width / 2, NewImg.Height / 2), Ang)
                             ' DrawImage with three points maps the source's upper-left,
                             ' upper-right and lower-left corners to these points in order. Each is
                             ' offset by the image centre.
