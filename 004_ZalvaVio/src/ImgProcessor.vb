@@ -490,9 +490,9 @@ Public Class ImgProcessor
 
           rotPnt = New Point(newImg.Width / 2, newImg.Height / 2)
 
-          corPt0 = RotatePoint(New Point(-newImg.Width / 2, newImg.Height / 2), mAng)
-          corPt1 = RotatePoint(New Point(newImg.Width / 2, newImg.Height / 2), mAng)
-          corPt2 = RotatePoint(New Point(-newImg.Width / 2, -newImg.Height / 2), mAng)
+          corPt0 = RotatePoint(New Point(-newImg.Width / 2, -newImg.Height / 2), mAng)
+          corPt1 = RotatePoint(New Point(newImg.Width / 2, -newImg.Height / 2), mAng)
+          corPt2 = RotatePoint(New Point(-newImg.Width / 2, newImg.Height / 2), mAng)
 
           deskewedImageCorners = New Point() {corPt0 + rotPnt, corPt1 + rotPnt, corPt2 + rotPnt}
 
