@@ -135,6 +135,7 @@ Public Class AnnSurround
                             JobHat.ColorIndex = SupExtColor.String2Index(IntCol.Text)
                             Hat = JobHat
                         End If
+                        If IntLst.Text <> "" Then Hat.Layer = IntLst.Text
                     End If
                     ' Draw order is set bottom-up: fill first, then frame, then the original
                     ' entity. The text ends up on top and the frame sits above its fill.
