@@ -169,6 +169,7 @@ Public Class AnnSurround
                             MyHat.ColorIndex = SupExtColor.String2Index(IntCol.Text)
                             MyHip = MyHat
                         End If
+                        If IntLst.Text <> "" Then MyHip.Layer = IntLst.Text
                     End If
 
                     ' Draw order is set fill first, then frame, then the annotation, so each later
