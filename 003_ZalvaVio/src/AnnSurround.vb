@@ -103,6 +103,9 @@ Public Class AnnSurround
                         ActSpc.AppendEntity(Plys) : ActTrn.AddNewlyCreatedDBObject(Plys, True)
                         JigEmt = Plys
                     End If
+                    If Not JigEmt.IsWriteEnabled Then JigEmt.UpgradeOpen()
+                    JigEmt.ColorIndex = String2Index(ColTxt.Text)
+                    If LayLst.Text <> "" Then JigEmt.Layer = LayLst.Text
                     If IntTog.Checked = True Then
                         If IntWip.Checked = True Then
                             Dim ActWip As Wipeout : ActWip = New Wipeout
@@ -120,6 +123,7 @@ Public Class AnnSurround
                             ActHat.ColorIndex = String2Index(IntCol.Text)
                             ActEmt = ActHat
                         End If
+                        If IntLst.Text <> "" Then ActEmt.Layer = IntLst.Text
                     End If
                     ' Draw order is set fill first, then outline, then annotation. Each MoveToTop
                     ' lifts its object above the last, so the annotation ends up on top.
