@@ -124,9 +124,24 @@ Public Class DwgProcessTests
   <Fact>
   Public Sub PurgeRemovesUnusedLayers()
     Dim Fil1 As String = DwgFile("purge1"), Fil2 As String = DwgFile("purge2")
+    ' Fil1 holds one deletable layer filter, which the filter option removes.
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil1, FileShare.ReadWrite, False, "")
+      Dim Tre = Db.LayerFilters
+      Tre.Root.NestedFilters.Add(New Teigha.LayerManager.LayerFilter With {.Name = "Walls", .FilterExpression = "NAME==""A-WALL*"""})
+      Db.LayerFilters = Tre
+      Db.SaveAs(Fil1, DwgVersion.Current)
+    End Using
     Dim Frm As DwgProcess = RunProcess("Purge", {Fil1, Fil2, Path.Combine(WrkDir, "none.dwg")},
-                                       Sub(F) Ctl(F, "PurLay").Checked = True)
+                                       Sub(F)
+                                         Ctl(F, "PurLay").Checked = True
+                                         Ctl(F, "PurFlt").Checked = True
+                                       End Sub)
     Try
+      Using Db As New Database(False, True)
+        Db.ReadDwgFile(Fil1, FileShare.Read, False, "")
+        Assert.Empty(Db.LayerFilters.Root.NestedFilters)
+      End Using
       Assert.DoesNotContain("Unused", Layers(Fil1))
       Assert.Equal("Line", BlockTypes(Fil1, "Door"))
       Assert.Contains("Used", Layers(Fil2))
