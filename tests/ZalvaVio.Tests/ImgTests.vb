@@ -452,6 +452,12 @@ Public Class ImgTests
     Drawing.Feed("", Sub() Drawing.Run(Frm, "StartStop_Click", Nothing, EventArgs.Empty))
     Frm.Dispose()
     Assert.NotEqual(Old, File.ReadAllBytes(Fil))
+    Using Fs As New FileStream(Fil, FileMode.Open, FileAccess.Read)
+      Dim Bmp As Object = Activator.CreateInstance(Type.GetType("System.Drawing.Bitmap" & Drw), Fs)
+      ' Turned half a turn, the upper-left pixel is the former lower-right one (white inverted to black), not a mirror's yellow.
+      Assert.Equal(0, CInt(Bmp.GetPixel(0, 0).ToArgb) And &HFFFFFF)
+      Bmp.Dispose()
+    End Using
     ' A listed file that is no picture stops the run with the cursor put back.
     File.WriteAllText(Fil, "no picture")
     Frm = Drawing.Dialog("ImgProcessor")
