@@ -643,12 +643,21 @@ Public Class AnnTests
   Public Sub SurroundFramesText()
     Dim Dwg As New AnnDrawing
     Dim TxtExt As Extents3d = Dwg.Open(Of DBText)(Dwg.TextId).GeometricExtents
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      Dim Lt As LayerTable = Tr.GetObject(Dwg.Doc.Database.LayerTableId, OpenMode.ForWrite)
+      Dim Lay As New LayerTableRecord With {.Name = "Fill"}
+      Lt.Add(Lay) : Tr.AddNewlyCreatedDBObject(Lay, True)
+      Tr.Commit()
+    End Using
     For Each Opt As String In {"BasRec", "EllSur"}
       Using Frm As New AnnSurround
         Drawing.Feed(Dwg.TextId.Handle.ToString & vbLf, Sub() Frm.Show())
         CType(Ctl(Frm, Opt), System.Windows.Forms.RadioButton).Checked = True
         CType(Ctl(Frm, "BufDis"), System.Windows.Forms.NumericUpDown).Value = 0.5D
-        CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = False
+        ' The rectangle gets a solid fill on the chosen fill layer.
+        CType(Ctl(Frm, "IntTog"), System.Windows.Forms.CheckBox).Checked = (Opt = "BasRec")
+        CType(Ctl(Frm, "IntWip"), System.Windows.Forms.CheckBox).Checked = False
+        Ctl(Frm, "IntLst").Text = "Fill"
         CType(Ctl(Frm, "GrpRes"), System.Windows.Forms.CheckBox).Checked = False
         Ctl(Frm, "ColTxt").Text = "Red"
         Click(Frm, "Accept")
@@ -667,6 +676,7 @@ Public Class AnnTests
       Assert.Equal(TxtSiz.X / 2 + 0.5, Ell.MajorAxis.X, 6)
       Assert.Equal(0, Ell.MajorAxis.Y, 6)
       Assert.Equal(TxtSiz.Y / TxtSiz.X, Ell.RadiusRatio, 6)
+      Assert.Equal("Fill", Ms.Cast(Of ObjectId).Select(Function(I) Tr.GetObject(I, OpenMode.ForRead)).OfType(Of Hatch).Single.Layer)
     End Using
   End Sub
 
