@@ -145,6 +145,7 @@ Public Class ImgCharExtract
                 Dim CurTim As Date
                 Dim TimSpn As TimeSpan
 
+                Try
                 IO.File.Delete(TemFil)
 
                 CurTim = Now
@@ -169,6 +170,9 @@ Public Class ImgCharExtract
                     DidDwn = True
 
                 End If
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Download OCR Support")
+                End Try
 
             End If
 

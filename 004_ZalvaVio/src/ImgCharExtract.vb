@@ -154,6 +154,7 @@ Partial Public Class ImgCharExtract
 
                     Dim FilLoc As String = "https://downloads.vendor.example/patches/zalvavio/tesseract.zip"
                     Dim NewFil As String = Path.GetTempPath & "tesseract.zip"
+                    Try
                     File.Delete(NewFil)
 
                     Dim SrtTim As Date = Now
@@ -174,6 +175,9 @@ Partial Public Class ImgCharExtract
                         GenSystem.DoEvents()
                         ResExt = True
                     End If
+                    Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Download OCR Support")
+                    End Try
 
             End Select
 

@@ -91,6 +91,7 @@ Public Class ImgCharExtract
                       "Do you want to continue?", vbOKCancel, "Download OCR Support") = vbOK Then
                 Dim TrgUrl As String = "https://www.cadtools.example/patches/zalvavio/tesseract.zip"
                 Dim TrgZip As String = Path.GetTempPath & "tesseract.zip"
+                Try
                 File.Delete(TrgZip)
                 Dim BgnTim As Date = Now
                 SupExtEditor.EchoString(SupExtEditor.ActEdt, "DS> Downloading OCR Support ... ", False)
@@ -108,6 +109,9 @@ Public Class ImgCharExtract
                     GenSystem.DoEvents()
                     FilOcr = True
                 End If
+                Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Download OCR Support")
+                End Try
             End If
         End If
         If FilOcr = True Then
