@@ -192,7 +192,13 @@ Public Class VariableEdit
                         End If
                     Case Else
                         VarStr = ""
-                        MsgBox("Unrecognized Variable Type - Contact AlreMex!", MsgBoxStyle.Exclamation)
+                        If TypeOf Var Is Point3d Then
+                            VarStr = FormatSig(Var.X, 16) & "," & FormatSig(Var.Y, 16) & "," & FormatSig(Var.Z, 16)
+                        ElseIf TypeOf Var Is Point2d Then
+                            VarStr = FormatSig(Var.X, 16) & "," & FormatSig(Var.Y, 16)
+                        Else
+                            MsgBox("Unrecognized Variable Type - Contact AlreMex!", MsgBoxStyle.Exclamation)
+                        End If
                 End Select
                 ' Keeps the value as shown on selection so VarRes can put it back.
                 VarBak = VarStr
@@ -227,11 +233,14 @@ Public Class VariableEdit
                     Case 8197
                         VarStr = FormatSig(CDbl(SysVar(0)), 16) & "," & FormatSig(CDbl(SysVar(1)), 16)
                         If UBound(SysVar) = 2 Then VarStr = VarStr & "," & FormatSig(CDbl(SysVar(2)), 16)
-                    ' Single, Currency, Date and any unknown type are written with an empty value.
-                    ' Unlike the selection handler, no message is shown here.
+                    ' Single, Currency, Date and any unknown type are written with an empty value,
+                    ' a point structure as x,y[,z]. Unlike the selection handler, no message is shown here.
                     Case VariantType.Single
                     Case VariantType.Currency
                     Case VariantType.Date
+                    Case Else
+                        If TypeOf SysVar Is Point3d Then VarStr = FormatSig(SysVar.X, 16) & "," & FormatSig(SysVar.Y, 16) & "," & FormatSig(SysVar.Z, 16)
+                        If TypeOf SysVar Is Point2d Then VarStr = FormatSig(SysVar.X, 16) & "," & FormatSig(SysVar.Y, 16)
                 End Select
                 .Rows.Add(VarNam, VarStr)
             Next Num
@@ -268,6 +277,9 @@ Public Class VariableEdit
                         Case VariantType.Single
                         Case VariantType.Currency
                         Case VariantType.Date
+                        Case Else
+                            If TypeOf SysVar Is Point3d Then VarStr = FormatSig(SysVar.X, 16) & "," & FormatSig(SysVar.Y, 16) & "," & FormatSig(SysVar.Z, 16)
+                            If TypeOf SysVar Is Point2d Then VarStr = FormatSig(SysVar.X, 16) & "," & FormatSig(SysVar.Y, 16)
                     End Select
                     PrintLine(1, VarNam & "¦" & VarStr)
                 Next Num
