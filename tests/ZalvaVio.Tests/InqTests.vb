@@ -400,7 +400,7 @@ Public Class InqTests
     Assert.Matches("Command: 3(\.0+\d*)?,(18|22)(\.0+\d*|\.9+\d*|,)", Out)
   End Sub
 
-  ''' <summary>GenVarEdt: the picked variable's value is shown, and Change sets the typed one.</summary>
+  ''' <summary>GenVarEdt: the picked variable's value is shown (a point's as x,y,z), and Change sets the typed one.</summary>
   <Fact>
   Public Sub VariableEditChangesValue()
     Dim D As New Drawing
@@ -415,6 +415,9 @@ Public Class InqTests
         Fld(Of TextBox)(F, "VarVal").Text = "6"
         Fire(F, "VarChg_Click")
         Assert.Equal(6, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC")))
+        Assert.Empty(Drawing.AnswerWindows(IO.Path.Combine(IO.Path.GetTempPath, "zalvavio-tests-varedit"), {}, Sub() Lst.SelectedItem = "EXTMIN"))
+        Dim Ext As Point3d = Bricscad.ApplicationServices.Application.GetSystemVariable("EXTMIN")
+        Assert.Equal({Ext.X, Ext.Y, Ext.Z}, Fld(Of TextBox)(F, "VarVal").Text.Split(","c).Select(Function(v) CDbl(v)))
         Drawing.Queued(Sub() Fire(F, "Accept_Click"))
       End Using
     Finally
