@@ -1025,6 +1025,7 @@ Public Class LyoManager
   Private Sub SetTabControl()
 
 #Disable Warning BC42016 ' Conversion from 'Object' to 'String' may be null.
+    Using Application.DocumentManager.MdiActiveDocument.LockDocument
     Using myT As Transaction = ActDbs.TransactionManager.StartTransaction
       Dim LayDic As DBDictionary = ActDbs.LayoutDictionaryId.GetObject(OpenMode.ForRead)
       For Each dicEnt As DictionaryEntry In LayDic
@@ -1043,6 +1044,7 @@ Public Class LyoManager
         End If
       Next
       myT.Commit()
+    End Using
     End Using
 #Enable Warning BC42016 ' Conversion from 'Object' to 'String' may be null.
     ActEdt.Regen()
