@@ -25,6 +25,14 @@ Public Class InqTests
     Assert.Contains("DS> Horz: 5.0000", Out)
     Assert.Contains("DS> Vert: -2.0000", Out)
     Assert.Contains("DS> Slope: 5.3852", Out)
+    ' Architectural units: 30 units show as feet and inches.
+    Dim Old As Object = Bricscad.ApplicationServices.Application.GetSystemVariable("LUNITS")
+    Bricscad.ApplicationServices.Application.SetSystemVariable("LUNITS", 4)
+    Try
+      Assert.Contains("DS> Horz: 2'-6""", Drawing.Feed("0,0" & vbLf & "30,0" & vbLf, Sub() InqCmdUtils.Dist2Point()))
+    Finally
+      Bricscad.ApplicationServices.Application.SetSystemVariable("LUNITS", Old)
+    End Try
   End Sub
 
   ''' <summary>InqCntLay: model space counted by layer and type.</summary>
@@ -392,7 +400,7 @@ Public Class InqTests
     Assert.Matches("Command: 3(\.0+\d*)?,(18|22)(\.0+\d*|\.9+\d*|,)", Out)
   End Sub
 
-  ''' <summary>GenVarEdt: the picked variable's value is shown, and Change sets the typed one.</summary>
+  ''' <summary>GenVarEdt: the picked variable's value is shown (a point's as x,y,z), and Change sets the typed one.</summary>
   <Fact>
   Public Sub VariableEditChangesValue()
     Dim D As New Drawing
@@ -407,6 +415,9 @@ Public Class InqTests
         Fld(Of TextBox)(F, "VarVal").Text = "6"
         Fire(F, "VarChg_Click")
         Assert.Equal(6, CInt(Bricscad.ApplicationServices.Application.GetSystemVariable("LUPREC")))
+        Assert.Empty(Drawing.AnswerWindows(IO.Path.Combine(IO.Path.GetTempPath, "zalvavio-tests-varedit"), {}, Sub() Lst.SelectedItem = "EXTMIN"))
+        Dim Ext As Point3d = Bricscad.ApplicationServices.Application.GetSystemVariable("EXTMIN")
+        Assert.Equal({Ext.X, Ext.Y, Ext.Z}, Fld(Of TextBox)(F, "VarVal").Text.Split(","c).Select(Function(v) CDbl(v)))
         Drawing.Queued(Sub() Fire(F, "Accept_Click"))
       End Using
     Finally
