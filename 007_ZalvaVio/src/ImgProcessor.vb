@@ -250,9 +250,10 @@ Public Class ImgProcessor
                         Throw
                     End Try
 
-                    ' The clone keeps an image to save when no scaling happens, because ActImg is
-                    ' disposed before the rotate and colour steps.
-                    NewImg = ActImg.Clone
+                    ' The copy keeps an image to save when no scaling happens, because ActImg is
+                    ' disposed before the rotate and colour steps. It is drawn in full here, while
+                    ' the stream is open, since a clone would still read the stream once it is shut.
+                    NewImg = New Bitmap(ActImg)
                     If SclApp.Checked Then
                         If SclRel.Checked Then
                             ' For a 640x480 image at 0.5, this gives 320x240. CDbl and CInt throw
@@ -265,7 +266,7 @@ Public Class ImgProcessor
                         End If
 
                         ' Redrawing happens only on a real size change, so a scale of 1.0 keeps
-                        ' the unaltered clone.
+                        ' the unaltered copy.
                         If NewWid <> ActImg.Width Or NewHgt <> ActImg.Height Then
                             ' create a new bitmap at the desired size
                             NewImg.Dispose()
