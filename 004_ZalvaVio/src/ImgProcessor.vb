@@ -392,8 +392,8 @@ Public Class ImgProcessor
         Throw
       End Try
       ' newImg starts as a copy so it is still usable after objImg is disposed when no rescale
-      ' happens.
-      Dim newImg As Drawing.Bitmap = objImg.Clone
+      ' happens. It is drawn in full while the stream is open: a clone would still read the stream.
+      Dim newImg As Drawing.Bitmap = New Drawing.Bitmap(objImg)
 
       'CHECK SCALE
 
