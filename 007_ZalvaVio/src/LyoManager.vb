@@ -675,11 +675,12 @@ Public Class LyoManager
             LyoObj = myT.GetObject(CType(LayDic(OldNam), ObjectId), OpenMode.ForRead)
             Dim OldBtr As BlockTableRecord = myT.GetObject(LyoObj.BlockTableRecordId, OpenMode.ForRead)
             For Each objId As ObjectId In OldBtr
-              Dim objEnt As Entity = myT.GetObject(objId, OpenMode.ForWrite)
+              Dim objEnt As Entity = myT.GetObject(objId, OpenMode.ForRead)
               ' Only the field stored under ACAD_FIELD then "TEXT" in the extension dictionary is
               ' evaluated. Visible is set back to True afterwards even if the entity was hidden
               ' before.
               If objEnt.HasFields Then
+                objEnt.UpgradeOpen()
                 Dim xten As DBDictionary = myT.GetObject(objEnt.ExtensionDictionary, OpenMode.ForRead)
                 Dim xfld As DBDictionary = myT.GetObject(xten.GetAt("ACAD_FIELD"), OpenMode.ForRead)
                 Dim newFld As Field = myT.GetObject(xfld.GetAt("TEXT"), OpenMode.ForWrite)
@@ -921,6 +922,8 @@ Public Class LyoManager
           LyoObj = myT.GetObject(CType(LayDic(OldNam), ObjectId), OpenMode.ForWrite)
           LyoObj.TabOrder = i + 1
         Next
+        SelCnt = 0
+        SetButtons()
         IsInit = False
         myT.Commit()
         ActEdt.Regen()
@@ -1066,12 +1069,13 @@ Public Class LyoManager
             LyoObj = myT.GetObject(CType(LayDic(OldNam), ObjectId), OpenMode.ForRead)
             Dim OldBtr As BlockTableRecord = myT.GetObject(LyoObj.BlockTableRecordId, OpenMode.ForRead)
             For Each ObjId As ObjectId In OldBtr
-              Dim objEnt As Entity = myT.GetObject(ObjId, OpenMode.ForWrite)
+              Dim objEnt As Entity = myT.GetObject(ObjId, OpenMode.ForRead)
               If TypeOf (objEnt) Is Viewport Then
                 Dim ObjVpt As Viewport = objEnt
                 ' Viewports on layers that LayerLockedX reports as locked are left as they are and
                 ' listed on the command line.
                 If Not LayerLockedX(ObjVpt.Layer) Then
+                  ObjVpt.UpgradeOpen()
                   ObjVpt.Locked = LokVal
                 Else
                   EchoString(ActEdt, "DS> Cannot change viewport, layer " & ObjVpt.Layer & " is locked!", True)
