@@ -686,6 +686,12 @@ Public Class LayTests
   Public Sub LyoMgrDia_UppercasesTickedLayoutNames()
     Dim Dwg As New LayDrawing
     LayoutManager.Current.CreateLayout("Sheet2")
+    ' Sheet2's paper space holds a viewport and one on the locked layer Walls.
+    Dim VpId As ObjectId = AddViewport(Dwg, "Sheet2"), LckId As ObjectId = AddViewport(Dwg, "Sheet2")
+    Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
+      CType(Tr.GetObject(LckId, OpenMode.ForWrite), Entity).Layer = "Walls" : CType(Tr.GetObject(Dwg.WallsId, OpenMode.ForWrite), LayerTableRecord).IsLocked = True
+      Tr.Commit()
+    End Using
     Dim Mgr As New LyoManager
     Try
       Fire(Mgr, "MainForm_Load")
@@ -695,9 +701,16 @@ Public Class LayTests
       Next
       ' A click on the tick column's header ticks no layout.
       Mgr.GetType.GetMethod("PrcGrd_CellMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mgr, {Grd, New DataGridViewCellMouseEventArgs(0, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
+      Fire(Mgr, "UpdFld_Click")
+      Fire(Mgr, "VptLok_Click")
+      Assert.True(Dwg.Open(Of Viewport)(VpId).Locked)
       Fire(Mgr, "EdtCau_Click")
       Assert.Contains("SHEET2", SupExtEditor.LayoutList(SupExtEditor.ActEdt))
       Assert.Contains("Layout1", SupExtEditor.LayoutList(SupExtEditor.ActEdt))
+      ' A reorder clears the ticks, and Create Copy goes off with them.
+      Mgr.GetType.GetMethod("PrcGrd_CellMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Mgr, {Grd, New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))})
+      Fire(Mgr, "OrdRev_Click")
+      Assert.False(Ctl(Of ToolStripMenuItem)(Mgr, "CreCpy").Enabled)
     Finally
       Mgr.Dispose()
       Drawing.Unhook(LayoutManager.Current, Mgr)
