@@ -326,11 +326,11 @@ X99:
                             If OidIdx = 0 Then SelExt = SelEnt.GeometricExtents Else SelExt.AddExtents(SelEnt.GeometricExtents)
                         Next
                     End If
-                    BoxStr = "viewbox='" : BoxExt = SupExtExtents3d.ScaledBy(SelExt, 1)
-                    BoxStr &= BoxExt.MinPoint.X.ToString("F3") & " "
-                    BoxStr &= BoxExt.MinPoint.Y.ToString("F3") & " "
-                    BoxStr &= BoxExt.MaxPoint.X.ToString("F3") & " "
-                    BoxStr &= BoxExt.MaxPoint.Y.ToString("F3") & "'"
+                    BoxStr = "viewBox='" : BoxExt = SupExtExtents3d.ScaledBy(SelExt, 1)
+                    BoxStr &= "0.000 "
+                    BoxStr &= "0.000 "
+                    BoxStr &= SupExtExtents3d.Width(BoxExt).ToString("F3") & " "
+                    BoxStr &= SupExtExtents3d.Height(BoxExt).ToString("F3") & "'"
                     OidLst = New List(Of ObjectId)
                     '=======================================================
                     OidArr = SelRes.Value.GetObjectIds()
@@ -364,7 +364,7 @@ X99:
                                 CrvStr &= "A "
                                 CrvStr &= CurArc.Radius.ToString("F3") & " "
                                 CrvStr &= CurArc.Radius.ToString("F3") & " "
-                                CrvStr &= "0 0 0" & " "
+                                CrvStr &= "0 " & CStr(IIf(CurArc.TotalAngle > Math.PI, "1", "0")) & " 0" & " "
                                 CrvStr &= SupExtExtents3d.RelativeX(SelExt, CurArc.EndPoint, False).ToString("F3") & " "
                                 CrvStr &= SupExtExtents3d.RelativeY(SelExt, CurArc.EndPoint, True).ToString("F3")
                                 CrvStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='none' />"
@@ -400,6 +400,7 @@ X99:
                                 CrvStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, CurEll.Center, True).ToString("F3") & "' "
                                 CrvStr &= "rx='" & CurEll.MajorRadius.ToString("F3") & "' "
                                 CrvStr &= "ry='" & CurEll.MinorRadius.ToString("F3") & "' "
+                                CrvStr &= "transform='rotate(" & (-Math.Atan2(CurEll.MajorAxis.Y, CurEll.MajorAxis.X) * 180 / Math.PI).ToString("F3") & " " & SupExtExtents3d.RelativeX(SelExt, CurEll.Center, False).ToString("F3") & " " & SupExtExtents3d.RelativeY(SelExt, CurEll.Center, True).ToString("F3") & ")' "
                                 CrvStr &= "stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & CrvStr.Replace("'", """"))
                             Case "Line"
@@ -444,7 +445,7 @@ X99:
                                     ' For a closed polyline, repeating the first vertex makes the
                                     ' loop emit the segment back to the start, and Z is added.
                                     If CurPln.Closed Then VtxLst.Add(VtxLst(0))
-                                    PrvBlg = 0 : PthStr = "<path d='"
+                                    PrvBlg = VtxLst(0).Bulge : PthStr = "<path d='"
                                     ' Stroke width is a tenth of the scaled constant width, with a
                                     ' minimum of 1. Width 50 at scale 1 gives 5, and width 0 gives
                                     ' 1.
@@ -465,7 +466,7 @@ X99:
                                             ' 1 on a chord of 10 gives r 5, a half circle.
                                             ArcRad = Math.Abs(SupExtPoint3d.DistanceTo(VtxLst(I - 1).Point, VtxLst(I).Point, False) / 2 / Math.Sin(Math.Atan(Math.Abs(PrvBlg)) * 2))
                                             PthStr &= "A " & ArcRad.ToString("F3") & " " & ArcRad.ToString("F3") & " "
-                                            PthStr &= "0 0 " & CStr(IIf(PrvBlg > 0, "0 ", "1 "))
+                                            PthStr &= "0 " & CStr(IIf(Math.Abs(PrvBlg) > 1, "1 ", "0 ")) & CStr(IIf(PrvBlg > 0, "0 ", "1 "))
                                             PthStr &= SupExtExtents3d.RelativeX(SelExt, CurVtx.Point, False).ToString("F3") & " "
                                             PthStr &= SupExtExtents3d.RelativeY(SelExt, CurVtx.Point, True).ToString("F3")
                                         End If
