@@ -648,12 +648,12 @@ Module MiscCmdUtils
                 End If
 
                 ' Define The ViewBox
-                Dim sVwb As String = "viewbox='"
+                Dim sVwb As String = "viewBox='"
                 Dim oExt As AcDb.Extents3d = SupExtExtents3d.ScaledBy(oMex, 1.0)
-                sVwb &= oExt.MinPoint.X.ToString("F3") & " "
-                sVwb &= oExt.MinPoint.Y.ToString("F3") & " "
-                sVwb &= oExt.MaxPoint.X.ToString("F3") & " "
-                sVwb &= oExt.MaxPoint.Y.ToString("F3") & "'"
+                sVwb &= "0.000 "
+                sVwb &= "0.000 "
+                sVwb &= SupExtExtents3d.Width(oExt).ToString("F3") & " "
+                sVwb &= SupExtExtents3d.Height(oExt).ToString("F3") & "'"
 
                 ' Define The Order Of Objects To Render
                 Dim arOid As New List(Of AcDb.ObjectId)
@@ -693,7 +693,7 @@ Module MiscCmdUtils
                       sStr &= "A "
                       sStr &= oArc.Radius.ToString("F3") & " "
                       sStr &= oArc.Radius.ToString("F3") & " "
-                      sStr &= "0 0 0 "
+                      sStr &= "0 " & IIf(oArc.TotalAngle > Math.PI, "1", "0") & " 0 "
                       sStr &= SupExtExtents3d.RelativeX(oMex, oArc.EndPoint, False).ToString("F3") & " "
                       sStr &= SupExtExtents3d.RelativeY(oMex, oArc.EndPoint, True).ToString("F3") & "' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' fill='none' />"
@@ -755,6 +755,7 @@ Module MiscCmdUtils
                       sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oElp.Center, True).ToString("F3") & "' "
                       sStr &= "rx='" & oElp.MajorRadius.ToString("F3") & "' "
                       sStr &= "ry='" & oElp.MinorRadius.ToString("F3") & "' "
+                      sStr &= "transform='rotate(" & (-Math.Atan2(oElp.MajorAxis.Y, oElp.MajorAxis.X) * 180 / Math.PI).ToString("F3") & " " & SupExtExtents3d.RelativeX(oMex, oElp.Center, False).ToString("F3") & " " & SupExtExtents3d.RelativeY(oMex, oElp.Center, True).ToString("F3") & ")' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       sRdr.WriteLine(StrDup(2, " ") & sStr.Replace("'", Chr(34)))
 
@@ -837,7 +838,7 @@ Module MiscCmdUtils
                         Dim dWth As Double = Math.Max(oPly.ConstantWidth * oPdr.Value * 0.1, 1)
 
                         ' Define Bulge And Path
-                        Dim dBlg As Double = 0
+                        Dim dBlg As Double = arVrt.Item(0).Bulge
                         ' Path width is a tenth of the constant width times the scale, with a
                         ' floor of 1. For example, width 20 at scale 2 gives 4.0, and width 0
                         ' gives 1.
@@ -872,7 +873,7 @@ Module MiscCmdUtils
                             ' Define Arc To Path
                             sStr &= "A " & dRad.ToString("F3") & " " & dRad.ToString("F3") & " "
                             ' A positive bulge writes sweep flag 0, and any other value writes 1.
-                            sStr &= "0 0 " & IIf(dBlg > 0, "0 ", "1 ")
+                            sStr &= "0 " & IIf(Math.Abs(dBlg) > 1, "1 ", "0 ") & IIf(dBlg > 0, "0 ", "1 ")
                             sStr &= SupExtExtents3d.RelativeX(oMex, avVrt.Point, False).ToString("F3") & " "
                             sStr &= SupExtExtents3d.RelativeY(oMex, avVrt.Point, True).ToString("F3")
 
