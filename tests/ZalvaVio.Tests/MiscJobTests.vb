@@ -170,7 +170,7 @@ Public Class MiscJobTests
     Drawing.AnswerFiles({FilNam}, Sub() Out = Drawing.Feed(Dwg.LineId.Handle.ToString & " " & Dwg.CircleId.Handle.ToString & " " & RefHnd & vbLf & "2" & vbLf, AddressOf MiscCmdUtils.SvgExport))
     Assert.True(File.Exists(FilNam), Out)
     Dim Svg As String = File.ReadAllText(FilNam)
-    Assert.Contains("<svg xmlns='http://www.w3.org/2000/svg' version='1.1' viewbox=", Svg)
+    Assert.Contains("<svg xmlns='http://www.w3.org/2000/svg' version='1.1' viewBox='0.000 0.000 24.000 24.000'>", Svg)
     ' Scaled by 2 about the lower left corner (0,0): the circle's radius is 4, y counts down from the top (24).
     Assert.Contains("<circle cx=""20.000"" cy=""4.000"" r=""4.000""", Svg)
     Assert.Contains("<line x1=""0.000"" y1=""24.000"" x2=""20.000"" y2=""24.000""", Svg)
@@ -188,6 +188,15 @@ Public Class MiscJobTests
     File.Delete(FilNam)
     Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(PlnHnd & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.SvgExport))
     Assert.Contains("<path d=""M 0.000 10.000 L 10.000 10.000 A 5.000 5.000 0 0 0 10.000 0.000"" ", File.ReadAllText(FilNam))
+    ' A 270 degree arc and a 270 degree bulge take the large arc, and the view box is the frame of the extents (5,5)-(15,15).
+    Pln = New Polyline : Pln.AddVertexAt(0, New Point2d(10, 15), Math.Tan(3 * Math.PI / 8), 0, 0) : Pln.AddVertexAt(1, New Point2d(15, 10), 0, 0, 0)
+    PlnHnd = Drawing.Add(Dwg, Pln).Handle.ToString & " " & Drawing.Add(Dwg, New Arc(New Point3d(10, 10, 0), 5, 0, 1.5 * Math.PI)).Handle.ToString
+    File.Delete(FilNam)
+    Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(PlnHnd & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Svg = File.ReadAllText(FilNam)
+    Assert.Contains("viewBox='0.000 0.000 10.000 10.000'>", Svg)
+    Assert.Contains("""M 5.000 0.000 A 5.000 5.000 0 1 0 10.000 5.000""", Svg)
+    Assert.Contains("""M 10.000 5.000 A 5.000 5.000 0 1 0 5.000 10.000""", Svg)
   End Sub
 
 End Class
