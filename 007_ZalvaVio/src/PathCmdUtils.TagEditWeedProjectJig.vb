@@ -95,7 +95,7 @@ Partial Public Module PathCmdUtils
 
           Dim XD_Type() As Short = Nothing
           Dim XD_Data() As Object = Nothing
-          XdataGet(TagObj, TagApp, XD_Type, XD_Data)
+          If Not XdataGet(TagObj, TagApp, XD_Type, XD_Data) Then ActEdt.WriteMessage(vbLf & "DS> Selected Object Was Not a Tag !!!") : Continue While
 
           Dim FigHnd As Long = Integer.Parse(CType(XD_Data(1), String), Globalization.NumberStyles.HexNumber)
           Dim FigOid As BD.ObjectId = ActDbs.GetObjectId(False, New BD.Handle(FigHnd), 0)
