@@ -177,7 +177,7 @@ Partial Public Module PathCmdUtils
                                         ' The new point goes directly after the matched vertex in
                                         ' list order, not in distance order.
                                         Dim Index As Integer = Vertex3dList.IndexOf(PtColn, PromptPointResult2.Value)
-                                        PtColn.Insert(Index + 1, New Vertex3d(PromptPointResult1.Value))
+                                        If Index > -1 Then PtColn.Insert(Index + 1, New Vertex3d(PromptPointResult1.Value)) Else SupExtEditor.EchoString(SupExtEditor.ActEdt(), "DS> Picked Point Is Not a Vertex !", True)
                                         SupExtEditor.DrawDot(SupExtEditor.ActEdt(), PromptPointResult1.Value, 8)
                                         GenFigures.SetData(Figure, PtColn)
 
