@@ -384,7 +384,7 @@ Public Module BlkCmdUtils
                 If (BasePref.IsDynamicBlock) Then
                     Dim BtrCxt As BlockTableRecord = TrMaster.GetObject(BasePref.DynamicBlockTableRecord, OpenMode.ForRead, False)
                     ' BtrBase is the definition the reference used before conversion; its entities
-                    ' are later moved into the new named block.
+                    ' are later copied into the new named block.
                     Dim BtrBase As BlockTableRecord = TrMaster.GetObject(BasePref.BlockTableRecord, OpenMode.ForRead, False)
                     ' The default name is the dynamic definition's name plus a date-time key. When
                     ' a property named VISIBILITY exists (checked case-insensitively), the name
@@ -409,9 +409,9 @@ Public Module BlkCmdUtils
                                         For Each Eid As ObjectId In BtrBase
                                             Otrain.Add(Eid)
                                         Next
-                                        ' AssumeOwnershipOf moves the entities rather than copying
-                                        ' them, which leaves BtrBase without them.
-                                        NewBtr.AssumeOwnershipOf(Otrain)
+                                        ' The entities are copied, not moved: BtrBase may be shared
+                                        ' with other inserts, which keep their geometry.
+                                        BaseDwg.WblockCloneObjects(Otrain, NewBtr.ObjectId, IdMr, DuplicateRecordCloning.Ignore, False)
                                     End Using
                                 End Using
                             End Using
