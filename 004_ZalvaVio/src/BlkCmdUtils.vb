@@ -386,7 +386,7 @@ Public Module BlkCmdUtils
             If FBlkRef.IsDynamicBlock Then
                 Dim FOldTblRec As BlockTableRecord = FTx.GetObject(FBlkRef.DynamicBlockTableRecord, OpenMode.ForRead, False)
                 ' Read before the conversion, this is the record the reference displays, and its
-                ' entities are moved into the new named definition below.
+                ' entities are copied into the new named definition below.
                 Dim FNewTblRec As BlockTableRecord = FTx.GetObject(FBlkRef.BlockTableRecord, OpenMode.ForRead, False)
                 ' The default name is the dynamic definition name plus a time key. If a Visibility
                 ' property exists, the name plus its current state replaces that default.
@@ -410,9 +410,9 @@ Public Module BlkCmdUtils
                                     For Each FObjId As ObjectId In FNewTblRec
                                         FObjIdC.Add(FObjId)
                                     Next
-                                    ' Ownership of the existing entities moves into the new record
-                                    ' instead of copying them.
-                                    FBlkTblRec.AssumeOwnershipOf(FObjIdC)
+                                    ' The entities are copied into the new record, not moved: the
+                                    ' old record may be shared with other inserts.
+                                    FDb.WblockCloneObjects(FObjIdC, FBlkTblRec.ObjectId, FMap, DuplicateRecordCloning.Ignore, False)
                                 End Using
                             End Using
                         End Using
