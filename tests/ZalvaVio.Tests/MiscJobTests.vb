@@ -54,8 +54,11 @@ Public Class MiscJobTests
     Dim Ln As Line = Dwg.Open(Of Line)(Dwg.LineId)
     Assert.Equal(New Point3d(10, 0, 7), Ln.EndPoint)
     Assert.Equal(New Point3d(0, 0, 0), Ln.StartPoint)
+    ' An MText that is no tag is refused and the command goes on; on exit the tags go, the MText stays.
+    Dim MtxId As ObjectId = Drawing.Add(Dwg, New MText With {.Contents = "NOTE"})
+    Assert.Contains("DS> Selected Object Was Not a Tag !!!", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf & MtxId.Handle.ToString & vbLf & "eXit" & vbLf, AddressOf PathCmdUtils.TagEdit))
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
-      Assert.Equal(3, CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
+      Assert.Equal(4, CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Count)
     End Using
   End Sub
 
