@@ -584,5 +584,9 @@ Public Class PathTests
     Dim Out As String = Drawing.Feed(Dwg.CircleId.Handle.ToString & vbLf & Dwg.SqrId.Handle.ToString & vbLf & "Picked" & vbLf & "5,-2" & vbLf & "0,0" & vbLf & vbLf, AddressOf PathCmdUtils.Insert)
     Assert.Contains("DS> Selection Error !", Out)
     Assert.Equal({New Point3d(0, 0, 0), New Point3d(5, -2, 0), New Point3d(10, 0, 0), New Point3d(10, 10, 0), New Point3d(0, 10, 0)}, PointsOf(Dwg, Dwg.SqrId))
+    ' A second pick on no vertex inserts nothing.
+    Out = Drawing.Feed(Dwg.SqrId.Handle.ToString & vbLf & "Picked" & vbLf & "5,12" & vbLf & "3,3" & vbLf & vbLf, AddressOf PathCmdUtils.Insert)
+    Assert.Contains("DS> Picked Point Is Not a Vertex !", Out)
+    Assert.Equal(5, PointsOf(Dwg, Dwg.SqrId).Count)
   End Sub
 End Class
