@@ -955,7 +955,10 @@ Public Class BlkTests
   <Fact>
   Public Sub VisibilityToStandardMakesTheStatesBlock()
     Dim Dwg As New DynDrawing
+    ' Another insert shares the picked insert's block, and keeps its geometry.
+    Dim Shr As ObjectId = Drawing.Add(Dwg, New BlockReference(New Point3d(0, 300, 0), Dwg.Open(Of BlockReference)(Dwg.Dyn(0)).BlockTableRecord))
     Drawing.AnswerWindows(Scratch(), {Nothing}, Sub() Drawing.Feed(Dwg.Dyn(0).Handle.ToString & vbLf, AddressOf BlkCmdUtils.DynVisToStd))
+    Assert.Equal(900.0, Dwg.Open(Of BlockReference)(Shr).GeometricExtents.MaxPoint.X, 6)
     Dim NewRef As BlockReference = Dwg.All(Of BlockReference)().Single(Function(b) b.Name = "DoorOpen")
     Assert.Equal(New Point3d(0, 100, 0), NewRef.Position)
     Assert.Equal(900.0, NewRef.GeometricExtents.MaxPoint.X, 6)
