@@ -124,6 +124,9 @@ Public Module SupGenFigures
                         For Ind = 0 To .NumControlPoints - 1
                             GetData.Add(New Vertex3d(.GetControlPointAt(Ind)))
                         Next
+                        ' Control points lie off the curve, where no parameter is found, so the
+                        ' control polygon's straight segments keep bulge 0.
+                        Exit Select
                     End If
                     For Ind = 0 To GetData.Count - 2
                         Dim Vtx1 As Point3d = GetData.Item(Ind + 0).Point
