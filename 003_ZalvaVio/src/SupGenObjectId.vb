@@ -157,7 +157,7 @@ Public Module SupGenObjectId
 
             Case "AcDbMLeader"
                 Using SelObj As MLeader = ChkOid.GetObject(Open.ForRead)
-                    If SelObj.GetLeaderIndexes()(0) > 0 Then
+                    If SelObj.GetLeaderIndexes().Count > 0 Then
                         RtnLst.Add(SelObj.GetVertex(0, 0))
                     End If
                 End Using
