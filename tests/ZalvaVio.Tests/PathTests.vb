@@ -163,7 +163,7 @@ Public Class PathTests
     Assert.Equal({New Point3d(10, 10, 0), New Point3d(0, 10, 0), New Point3d(0, 0, 0), New Point3d(10, 0, 0)}, PointsOf(Dwg, Dwg.SqrId))
   End Sub
 
-  ''' <summary>PthDatOut: each figure's handle, then its vertices as northing, easting, elevation.</summary>
+  ''' <summary>PthDatOut: each figure's handle, then its vertices as northing, easting, elevation; a spline without fit points by its control points.</summary>
   <Fact>
   Public Sub OutputListsTheVertices()
     Dim Dwg As New PathDrawing
@@ -171,6 +171,8 @@ Public Class PathTests
     Assert.Contains(Dwg.SqrId.Handle.ToString, Out)
     Assert.Matches("\n +0 +10 +5\s*\n", Out)
     Assert.Matches("\n +10 +10 +0\s*\n", Out)
+    Dim SplId As ObjectId = Drawing.Add(Dwg, New Spline(3, False, False, False, New Point3dCollection({New Point3d(0, 0, 0), New Point3d(2, 3, 0), New Point3d(8, 3, 0), New Point3d(10, 0, 0)}), New DoubleCollection({0.0, 0, 0, 0, 1, 1, 1, 1}), New DoubleCollection, 0, 0))
+    Assert.Matches("\n +3 +8 +0\s*\n", Drawing.Feed(SplId.Handle.ToString & vbLf, AddressOf PathCmdUtils.Output))
   End Sub
 
   ''' <summary>PthGeoAud: the square has no duplicate vertices; a polyline with one repeated is marked; a closed square 3D polyline makes a region.</summary>
