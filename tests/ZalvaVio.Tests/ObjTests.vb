@@ -233,7 +233,7 @@ Public Class ObjMoreTests
     Assert.Equal(15.0, Lns(0).EndPoint.X, 6)
   End Sub
 
-  ''' <summary>ObjSnpOpt Ends: only the line's end nearer the pick moves onto it.</summary>
+  ''' <summary>ObjSnpOpt Ends: only the line's end nearer the pick moves onto it. Grid: a multileader's arrow goes to the grid.</summary>
   <Fact>
   Public Sub SnapOptionsEndsMovesNearerEnd()
     Dim Dwg As New Drawing
@@ -241,6 +241,11 @@ Public Class ObjMoreTests
     Dim Ln As Line = Dwg.Open(Of Line)(Dwg.LineId)
     Assert.True(New Point3d(-1, 1, 0).DistanceTo(Ln.StartPoint) < 0.000001, Ln.StartPoint.ToString)
     Assert.True(New Point3d(10, 0, 5).DistanceTo(Ln.EndPoint) < 0.000001, Ln.EndPoint.ToString)
+    Dim Ldr As New MLeader
+    Ldr.AddLeaderLine(New Point3d(1.2, 0.9, 0))
+    Dim LdrId As ObjectId = Drawing.Add(Dwg, Ldr)
+    Drawing.Feed("Grid" & vbLf & LdrId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.SnapOptions)
+    Assert.Equal(New Point3d(1, 1, 0), Dwg.Open(Of MLeader)(LdrId).GetFirstVertex(0))
   End Sub
 
   ''' <summary>ObjHypOpn: each link of the object picked is named on the command line and started.</summary>
