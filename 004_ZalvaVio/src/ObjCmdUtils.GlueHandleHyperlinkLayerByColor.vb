@@ -277,8 +277,8 @@ Partial Public Module ObjCmdUtils
                         Try
 
                             Dim idn As ObjectId = SupExtObjectId.ObjMix2Oid(intInp)
-                            Dim ent As Entity = idn.GetObject(OpenMode.ForWrite)
-                            ent.Highlight()
+                            Dim ent As Entity = If(idn.IsValid, TryCast(idn.GetObject(OpenMode.ForRead), Entity), Nothing)
+                            If ent IsNot Nothing Then ent.Highlight()
                             tra.Commit()
 
                         Finally
@@ -300,8 +300,8 @@ Partial Public Module ObjCmdUtils
                         Try
 
                             Dim idn As ObjectId = SupExtObjectId.ObjMix2Oid(intInp)
-                            Dim ent As Entity = idn.GetObject(OpenMode.ForWrite)
-                            ent.List()
+                            Dim ent As Entity = If(idn.IsValid, TryCast(idn.GetObject(OpenMode.ForRead), Entity), Nothing)
+                            If ent IsNot Nothing Then ent.List()
                             tra.Commit()
 
                         Finally
