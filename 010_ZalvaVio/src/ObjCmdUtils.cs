@@ -221,7 +221,9 @@ namespace ZalvaVio
 						using (var EntTrans = SupExtDatabase.ActDbs().TransactionManager.StartTransaction())
 						{
 							var TmpPtr = SupExtObjectId.ObjMix2Oid(TmpHndl);
-							((Entity) TmpPtr.GetObject(OpenMode.ForWrite)).Highlight();
+							var TmpEnt = TmpPtr.IsValid ? TmpPtr.GetObject(OpenMode.ForRead) as Entity : null;
+							if (TmpEnt != null)
+								TmpEnt.Highlight();
 							EntTrans.Commit();
 						}
 
@@ -238,7 +240,9 @@ namespace ZalvaVio
 						using (var EntTrans = SupExtDatabase.ActDbs().TransactionManager.StartTransaction())
 						{
 							var TmpPtr = SupExtObjectId.ObjMix2Oid(TmpHndl);
-							((Entity) TmpPtr.GetObject(OpenMode.ForWrite)).List();
+							var TmpEnt = TmpPtr.IsValid ? TmpPtr.GetObject(OpenMode.ForRead) as Entity : null;
+							if (TmpEnt != null)
+								TmpEnt.List();
 							EntTrans.Commit();
 						}
 
