@@ -541,10 +541,10 @@ Public Module DwgCmdUtils
                 Try
                     Using SrcDb As New Database(False, False)
                         SrcDb.ReadDwgFile(DwgNam, System.IO.FileShare.Read, False, Nothing)
-                        ' Insert creates a block definition named with the file path from the read
+                        ' Insert creates a block definition named with the file's name from the read
                         ' database. Only the reference is erased further down; the definition
                         ' stays in the drawing.
-                        Dim ObjId As ObjectId = HstDbs.Insert(DwgNam, SrcDb, False)
+                        Dim ObjId As ObjectId = HstDbs.Insert(IO.Path.GetFileName(DwgNam), SrcDb, False)
                         Dim Btr As BlockTableRecord = DirectCast _
                             (HstTrn.GetObject(HstDbs.CurrentSpaceId, OpenMode.ForWrite, True), BlockTableRecord)
                         ' Origin, unit scale and zero rotation keep the exploded geometry at the
