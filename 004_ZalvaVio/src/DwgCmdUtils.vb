@@ -965,7 +965,7 @@ Public Module DwgCmdUtils
             
             ' The whole chosen drawing becomes a block definition in the working database. That
             ' definition stays in the drawing after the reference below is exploded and erased.
-            Dim blockId As ObjectId = ActDbs.Insert(OpnFilNam, InsDbs, False)
+            Dim blockId As ObjectId = ActDbs.Insert(Path.GetFileName(OpnFilNam), InsDbs, False)
             
             Dim btr As BlockTableRecord = trans.GetObject(ActDbs.CurrentSpaceId, OpenMode.ForWrite, True)
             
