@@ -199,12 +199,15 @@ Public Class ObjMoreTests
     Assert.Equal(Math.PI / 6, Dwg.Open(Of DBText)(Dwg.TextId).Rotation, 9)
   End Sub
 
-  ''' <summary>ObjOidCmd: Obtain prints the handle of the object picked.</summary>
+  ''' <summary>ObjOidCmd: Obtain prints the handle of the object picked; List lists the object of the id given; List and Highlight pass over an id of no object or of no entity (no crash).</summary>
   <Fact>
   Public Sub HandleCmdsObtainPrintsHandle()
     Dim Dwg As New Drawing
     Dim Out As String = Drawing.Feed("Obtain" & vbLf & Dwg.CircleId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HandleCmds)
     Assert.Contains("DS> Handle: " & Dwg.CircleId.Handle.ToString & ", ObjectId: ", Out)
+    Assert.Contains("Handle = " & Dwg.CircleId.Handle.ToString, Drawing.Feed("List" & vbLf & Dwg.CircleId.Handle.Value & vbLf, AddressOf ObjCmdUtils.HandleCmds))
+    Drawing.Feed("List" & vbLf & "99999" & vbLf, AddressOf ObjCmdUtils.HandleCmds)
+    Drawing.Feed("Highlight" & vbLf & Dwg.Doc.Database.LayerTableId.Handle.Value & vbLf, AddressOf ObjCmdUtils.HandleCmds)
   End Sub
 
   ''' <summary>ObjGluLin Grid: overlapping lines on one horizontal become one line from the lowest to the highest X; a slanted line stays.</summary>
