@@ -199,7 +199,7 @@ Public Class DwgCmdTests
     Assert.Equal("B", Inf.CustomPropertyTable("Rev"))
   End Sub
 
-  ''' <summary>DwgRecFil: the chosen drawing's objects come into the current drawing at their own places and on their own layers (0, not the current L2), its inserts with the blocks they use (nested ones too); a file that is no drawing gives the error on the command line.</summary>
+  ''' <summary>DwgRecFil: the chosen drawing's objects come into the current drawing at their own places and on their own layers (0, not the current L2), its inserts with the blocks they use (nested ones too), the drawing's block named by the file's name (a path is no valid block name); a file that is no drawing gives the error on the command line.</summary>
   <Fact>
   Public Sub RecoverBringsInTheDrawing()
     Dim Dwg As New Drawing
@@ -216,6 +216,7 @@ Public Class DwgCmdTests
       Assert.Equal("0", CType(Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).ElementAt(4), OpenMode.ForRead), Entity).Layer)
       Dim Bt As BlockTable = Tr.GetObject(Dwg.Doc.Database.BlockTableId, OpenMode.ForRead)
       Dim Ref As BlockReference = Tr.GetObject(CType(Tr.GetObject(Dwg.Doc.Database.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Last, OpenMode.ForRead)
+      Assert.True(Bt.Has("rec.dwg"))
       Assert.Equal(Bt("B1"), Ref.BlockTableRecord)
       Dim B1 As BlockTableRecord = Tr.GetObject(Bt("B1"), OpenMode.ForRead)
       Assert.Equal(Bt("B2"), CType(Tr.GetObject(B1.Cast(Of ObjectId).Single, OpenMode.ForRead), BlockReference).BlockTableRecord)
