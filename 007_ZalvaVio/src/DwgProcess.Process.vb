@@ -1200,12 +1200,12 @@ Partial Public Class DwgProcess
                                                 If MleLst.Count > 0 Then
                                                     Dim McLObj As MLeader = AdsObj
                                                     For Each RplRec As RepRec In MleLst
-                                                        ' Rules whose find text starts with "MText." are
+                                                        ' Rules whose find or replace text holds "MText." are
                                                         ' aimed at the leader's text, not at the leader. The
                                                         ' prefix is removed from both fields, the rule runs
                                                         ' on the MText, and the edited text is assigned back
                                                         ' to the leader.
-                                                        If RplRec.FndDat.StartsWith("MText.") Then
+                                                        If (RplRec.FndDat & RplRec.RepDat).Contains("MText.") Then
                                                             Dim BtrFnd As MText = McLObj.MText
                                                             RplRec.FndDat = RplRec.FndDat.Replace("MText.", "")
                                                             RplRec.RepDat = RplRec.RepDat.Replace("MText.", "")
@@ -1226,22 +1226,26 @@ Partial Public Class DwgProcess
                                                 Select Case AdsObj.GetType().Name
                                                     Case "Arc" : RepRul = ArcLst
                                                     Case "Circle" : RepRul = CirLst
-                                                    Case "Face" : RepRul = ReplLst
+                                                    Case "Ellipse" : RepRul = EllLst
+                                                    Case "Face" : RepRul = FacLst
+                                                    Case "Hatch" : RepRul = HatLst
+                                                    Case "Leader" : RepRul = LeaLst
                                                     Case "Line" : RepRul = LinLst
-                                                    Case "Mline" : RepRul = ReplLst
+                                                    Case "Mline" : RepRul = McLLst
                                                     Case "MText" : RepRul = MtxLst
                                                     Case "DBPoint" : RepRul = PntLst
                                                     Case "Polyline" : RepRul = PlyLst
                                                     Case "Polyline2d" : RepRul = Pl2Lst
                                                     Case "Polyline3d" : RepRul = Pl3Lst
                                                     Case "RasterImage" : RepRul = Im1Lst
-                                                    Case "Ray" : RepRul = ReplLst
+                                                    Case "Ray" : RepRul = RayLst
+                                                    Case "Region" : RepRul = RgnLst
                                                     Case "Solid" : RepRul = ShLLst
                                                     Case "Solid3d" : RepRul = SlDLst
                                                     Case "Spline" : RepRul = SplLst
                                                     Case "Table" : RepRul = TblLst
                                                     Case "DBText" : RepRul = TxtLst
-                                                    Case "Xline" : RepRul = ReplLst
+                                                    Case "Xline" : RepRul = xlnLst
                                                     Case Else
                                                         ' Every dimension class shares the ObjDimension
                                                         ' rules, since only the part "Dimension" of the type
@@ -1288,8 +1292,8 @@ Partial Public Class DwgProcess
                                             ' converted. For a Double property "2.5" becomes 2.5,
                                             ' for a Point2d "10,20" becomes (10,20), and a Point3d
                                             ' needs three parts.
-                                            Dim TmpFld As Object = CallByName(BrxDwg, VarFld, CallType.Get)
                                             Try
+                                                Dim TmpFld As Object = CallByName(BrxDwg, VarFld, CallType.Get)
                                                 If TypeOf TmpFld Is Double Then
                                                     CallByName(BrxDwg, VarFld, CallType.Set, CDbl(VarVal))
                                                 ElseIf TypeOf TmpFld Is Integer Then
