@@ -434,6 +434,32 @@ Public Class DwgProcessTests
         End Using
       End Using
     Next
+    ' An xline takes its own type's rules; a multileader rule may name an "MText." property after a leader's one.
+    Fil = Path.Combine(WrkDir, "replaceXline.dwg")
+    Using Db As New Database(True, True)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ms As BlockTableRecord = Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForWrite)
+        Ms.AppendEntity(New Xline) : Ms.AppendEntity(New MLeader With {.MText = New MText With {.Contents = "Old"}}) : Tr.Commit()
+      End Using
+      Db.SaveAs(Fil, DwgVersion.Current)
+    End Using
+    RunProcess("Replace", {Fil}, Sub(F)
+                                   Ctl(F, "RepObjTyp").Text = "ObjXline"
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add("Layer", "=", "0")
+                                   Ctl(F, "ReplaceRepGrd").Rows.Add("ColorIndex", "=", "2")
+                                   Handler(F, "ReplaceAdd_Click")
+                                   Ctl(F, "RepObjTyp").Text = "ObjMLeader"
+                                   Ctl(F, "ReplaceFndGrd").Rows.Add("Layer", "=", "0")
+                                   Ctl(F, "ReplaceRepGrd").Rows.Add("MText.Contents", "=", "New")
+                                   Handler(F, "ReplaceAdd_Click")
+                                 End Sub).Close()
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fil, FileShare.Read, False, "")
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Dim Ents As Entity() = CType(Tr.GetObject(Db.CurrentSpaceId, OpenMode.ForRead), BlockTableRecord).Cast(Of ObjectId).Select(Function(i) CType(Tr.GetObject(i, OpenMode.ForRead), Entity)).ToArray
+        Assert.Equal(2, Ents(0).ColorIndex) : Assert.Equal("New", CType(Ents(1), MLeader).MText.Contents)
+      End Using
+    End Using
   End Sub
 
   ''' <summary>DwgSetVar: a drawing setting is set by name; a value that does not convert gives the message.</summary>
