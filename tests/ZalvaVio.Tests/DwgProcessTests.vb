@@ -468,10 +468,12 @@ Public Class DwgProcessTests
     Dim Fil As String = DwgFile("setvar")
     Dim Frm As DwgProcess = Nothing
     Dim Out As String = Drawing.Feed("", Sub() Frm = RunProcess("SetVar", {Fil}, Sub(F)
+                                                                     Ctl(F, "VarGrd").Rows.Add("Nosuch", "1")
                                                                      Ctl(F, "VarGrd").Rows.Add("Insunits", "x")
                                                                      Ctl(F, "VarGrd").Rows.Add("Insunits", "4")
                                                                    End Sub))
     Frm.Close()
+    Assert.Contains("DS> Unable to set variable Nosuch to 1 in [" & Fil & "]", Out)
     Assert.Contains("DS> Unable to set variable Insunits to x in [" & Fil & "]", Out)
     Using Db As New Database(False, True)
       Db.ReadDwgFile(Fil, FileShare.Read, False, "")
