@@ -548,6 +548,7 @@ Namespace Teigha.DatabaseServices
       Header("Clayer") = lay.Add(New LayerTableRecord With {.Name = "0"})
       Dim ts As TextStyleTable = RawObject(TextStyleTableId)
       Header("Textstyle") = ts.Add(New TextStyleTableRecord With {.Name = "Standard", .FileName = "txt"})
+      Header("Dimtxsty") = Header("Textstyle")
       CType(RawObject(RegAppTableId), RegAppTable).Add(New RegAppTableRecord With {.Name = "ACAD"})
       Dim bt As BlockTable = RawObject(BlockTableId)
       Dim ms As ObjectId = bt.Add(New BlockTableRecord With {.Name = BlockTableRecord.ModelSpace})
@@ -642,6 +643,16 @@ Namespace Teigha.DatabaseServices
       Set(value As ObjectId)
         If value.Database IsNot Me OrElse Not TypeOf RawObject(value) Is TextStyleTableRecord Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
         Header("Textstyle") = value
+      End Set
+    End Property
+    ''' <summary>The drawing's own DIMTXSTY (the text style of new dimensions); the host's variable of that name stands for the active drawing's.</summary>
+    Public Property Dimtxsty As ObjectId
+      Get
+        Return HeaderId("Dimtxsty")
+      End Get
+      Set(value As ObjectId)
+        If value.Database IsNot Me OrElse Not TypeOf RawObject(value) Is TextStyleTableRecord Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
+        Header("Dimtxsty") = value
       End Set
     End Property
     Public ReadOnly Property CurrentSpaceId As ObjectId

@@ -1114,7 +1114,7 @@ Namespace Teigha.DatabaseServices
           used.Add(CType(o, LayerTableRecord).LinetypeObjectId)
         End If
       Next
-      used.Add(Textstyle)
+      used.Add(Textstyle) : used.Add(Dimtxsty)
       For Each id As ObjectId In ids.Cast(Of ObjectId).ToList
         Dim o As DBObject = id.Slot?.Obj
         Dim keep As Boolean = used.Contains(id)
