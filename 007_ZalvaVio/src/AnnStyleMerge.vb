@@ -212,10 +212,13 @@ Partial Public Class AnnStyleMerge
                 Fndflg = True
             End If
 
-            ' 4. Update the Text Style the system variable DimTxSty points to (the active drawing's
-            '    only, so only when that drawing is the one processed)
+            ' 4. Update the Text Style DimTxSty points to: the system variable for the active
+            '    drawing, the database's own for a drawing read from a file
             If Not IsValid(DwgFil) AndAlso SrcLst.SelectedItems.Contains(Bricscad.ApplicationServices.Application.GetSystemVariable("DIMTXSTY").ToString) Then
                 Bricscad.ApplicationServices.Application.SetSystemVariable("DIMTXSTY", TarLst.Text)
+                Fndflg = True
+            ElseIf IsValid(DwgFil) AndAlso SrcIds.Contains(DatBas.Dimtxsty) Then
+                DatBas.Dimtxsty = TarId
                 Fndflg = True
             End If
 
