@@ -723,6 +723,14 @@ Public Class AnnTests
     End Using
     ' Drawing files, the first without Old: Old is merged and purged in each of the others.
     Dwg.Doc.Database.SaveAs(Fils(0), DwgVersion.Current)
+    ' The last file's own DIMTXSTY is Old: it is moved to Standard, so Old is purged there too.
+    Using Db As New Database(False, True)
+      Db.ReadDwgFile(Fils(2), IO.FileShare.ReadWrite, False, Nothing)
+      Using Tr As Transaction = Db.TransactionManager.StartTransaction
+        Db.Dimtxsty = CType(Tr.GetObject(Db.TextStyleTableId, OpenMode.ForRead), TextStyleTable)("Old")
+      End Using
+      Db.SaveAs(Fils(2), DwgVersion.Current)
+    End Using
     Using Frm As New AnnStyleMerge
       Frm.Show()
       Dim Src As System.Windows.Forms.ListBox = Ctl(Frm, "SrcLst")
