@@ -76,16 +76,6 @@ Namespace Teigha.DatabaseServices
   Partial Public Class BlockTableRecord
     ''' <summary>Marks a dynamic (parametric) definition; the stand-in keeps the mark only.</summary>
     Public Property IsDynamicBlock As Boolean
-    ''' <summary>Moves the entities into this block: their former block no longer holds them.</summary>
-    Public Sub AssumeOwnershipOf(entitiesToMove As ObjectIdCollection)
-      For Each id As ObjectId In entitiesToMove
-        Dim ent As DBObject = id.Slot.Obj
-        Dim own As BlockTableRecord = TryCast(Database.RawObject(ent.OwnerId), BlockTableRecord)
-        If own IsNot Nothing Then own._Entities.Remove(id)
-        ent._OwnerHandle = Slot.Handle
-        _Entities.Add(id)
-      Next
-    End Sub
   End Class
 
   Partial Public Class AttributeReference
