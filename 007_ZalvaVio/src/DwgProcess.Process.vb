@@ -156,7 +156,7 @@ Partial Public Class DwgProcess
                                     Next
 
                                 Case "Delete"
-                                    Dim BlkDelLst As New List(Of String)(DelBlkFld.Text.ToUpper.Split(vbCrLf))
+                                    Dim BlkDelLst As New List(Of String)(DelBlkFld.Text.ToUpper.Split({vbCrLf}, StringSplitOptions.None))
                                     For Each BlkTblRec As ObjectId In BlkTbl
                                         Dim BtrBlk As BlockTableRecord = Trn.GetObject(BlkTblRec, OpenMode.ForWrite)
                                         For Each Obj As ObjectId In BtrBlk
