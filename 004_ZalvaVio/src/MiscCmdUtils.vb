@@ -652,8 +652,8 @@ Module MiscCmdUtils
                 Dim oExt As AcDb.Extents3d = SupExtExtents3d.ScaledBy(oMex, 1.0)
                 sVwb &= "0.000 "
                 sVwb &= "0.000 "
-                sVwb &= SupExtExtents3d.Width(oExt).ToString("F3") & " "
-                sVwb &= SupExtExtents3d.Height(oExt).ToString("F3") & "'"
+                sVwb &= SupExtExtents3d.Width(oExt).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                sVwb &= SupExtExtents3d.Height(oExt).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "'"
 
                 ' Define The Order Of Objects To Render
                 Dim arOid As New List(Of AcDb.ObjectId)
@@ -688,14 +688,14 @@ Module MiscCmdUtils
                     Case "Arc"
                       Dim oArc As AcDb.Arc = sEnt
                       Dim sStr As String = "<path d='"
-                      sStr &= "M " & SupExtExtents3d.RelativeX(oMex, oArc.StartPoint, False).ToString("F3") & " "
-                      sStr &= SupExtExtents3d.RelativeY(oMex, oArc.StartPoint, True).ToString("F3") & " "
+                      sStr &= "M " & SupExtExtents3d.RelativeX(oMex, oArc.StartPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                      sStr &= SupExtExtents3d.RelativeY(oMex, oArc.StartPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                       sStr &= "A "
-                      sStr &= oArc.Radius.ToString("F3") & " "
-                      sStr &= oArc.Radius.ToString("F3") & " "
+                      sStr &= oArc.Radius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                      sStr &= oArc.Radius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                       sStr &= "0 " & IIf(oArc.TotalAngle > Math.PI, "1", "0") & " 0 "
-                      sStr &= SupExtExtents3d.RelativeX(oMex, oArc.EndPoint, False).ToString("F3") & " "
-                      sStr &= SupExtExtents3d.RelativeY(oMex, oArc.EndPoint, True).ToString("F3") & "' "
+                      sStr &= SupExtExtents3d.RelativeX(oMex, oArc.EndPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                      sStr &= SupExtExtents3d.RelativeY(oMex, oArc.EndPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       ' Attributes are built with apostrophes and switched to double quotes when
                       ' the line is written. The header lines keep apostrophes, which XML allows
@@ -726,8 +726,8 @@ Module MiscCmdUtils
                           ' The first point gets no leading space and every later one does, so the
                           ' list reads "x1 y1 x2 y2 ...".
                           sPtr &= IIf(iPtr > 0 And iPtr < arPts.Count, " ", "")
-                          sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3") & " "
-                          sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3")
+                          sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                          sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                         Next
                         sPtr &= "' stroke='" & sClr & "' stroke-width='1' fill='none' />"
                         sRdr.WriteLine(StrDup(4, " ") & sPtr.Replace("'", Chr(34)))
@@ -740,32 +740,32 @@ Module MiscCmdUtils
                     Case "Circle"
                       Dim oCir As AcDb.Circle = sEnt
                       Dim sStr As String = "<circle "
-                      sStr &= "cx='" & SupExtExtents3d.RelativeX(oMex, oCir.Center, False).ToString("F3") & "' "
-                      sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oCir.Center, True).ToString("F3") & "' "
+                      sStr &= "cx='" & SupExtExtents3d.RelativeX(oMex, oCir.Center, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oCir.Center, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                       ' The radius is already scaled, because the entity was transformed before
                       ' this point.
-                      sStr &= "r='" & oCir.Radius.ToString("F3") & "' "
+                      sStr &= "r='" & oCir.Radius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       sRdr.WriteLine(StrDup(2, " ") & sStr.Replace("'", Chr(34)))
 
                     Case "Ellipse"
                       Dim oElp As AcDb.Ellipse = sEnt
                       Dim sStr As String = "<ellipse "
-                      sStr &= "cx='" & SupExtExtents3d.RelativeX(oMex, oElp.Center, False).ToString("F3") & "' "
-                      sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oElp.Center, True).ToString("F3") & "' "
-                      sStr &= "rx='" & oElp.MajorRadius.ToString("F3") & "' "
-                      sStr &= "ry='" & oElp.MinorRadius.ToString("F3") & "' "
-                      sStr &= "transform='rotate(" & (-Math.Atan2(oElp.MajorAxis.Y, oElp.MajorAxis.X) * 180 / Math.PI).ToString("F3") & " " & SupExtExtents3d.RelativeX(oMex, oElp.Center, False).ToString("F3") & " " & SupExtExtents3d.RelativeY(oMex, oElp.Center, True).ToString("F3") & ")' "
+                      sStr &= "cx='" & SupExtExtents3d.RelativeX(oMex, oElp.Center, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oElp.Center, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "rx='" & oElp.MajorRadius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "ry='" & oElp.MinorRadius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "transform='rotate(" & (-Math.Atan2(oElp.MajorAxis.Y, oElp.MajorAxis.X) * 180 / Math.PI).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " " & SupExtExtents3d.RelativeX(oMex, oElp.Center, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " " & SupExtExtents3d.RelativeY(oMex, oElp.Center, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & ")' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       sRdr.WriteLine(StrDup(2, " ") & sStr.Replace("'", Chr(34)))
 
                     Case "Line"
                       Dim oLin As AcDb.Line = sEnt
                       Dim sStr As String = "<line "
-                      sStr &= "x1='" & SupExtExtents3d.RelativeX(oMex, oLin.StartPoint, False).ToString("F3") & "' "
-                      sStr &= "y1='" & SupExtExtents3d.RelativeY(oMex, oLin.StartPoint, True).ToString("F3") & "' "
-                      sStr &= "x2='" & SupExtExtents3d.RelativeX(oMex, oLin.EndPoint, False).ToString("F3") & "' "
-                      sStr &= "y2='" & SupExtExtents3d.RelativeY(oMex, oLin.EndPoint, True).ToString("F3") & "' "
+                      sStr &= "x1='" & SupExtExtents3d.RelativeX(oMex, oLin.StartPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "y1='" & SupExtExtents3d.RelativeY(oMex, oLin.StartPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "x2='" & SupExtExtents3d.RelativeX(oMex, oLin.EndPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "y2='" & SupExtExtents3d.RelativeY(oMex, oLin.EndPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' />"
                       sRdr.WriteLine(StrDup(2, " ") & sStr.Replace("'", Chr(34)))
 
@@ -797,8 +797,8 @@ Module MiscCmdUtils
                         For iPtr As Integer = 0 To arPts.Count - 1
                           Dim sPnt As Point3d = arPts.Item(iPtr)
                           sPtr &= IIf(iPtr > 0 And iPtr < arPts.Count, " ", "")
-                          sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3") & " "
-                          sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3")
+                          sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                          sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                         Next
                         sPtr &= "' stroke='" & sClr & "' stroke-width='1' fill='none' />"
                         sRdr.WriteLine(StrDup(4, " ") & sPtr.Replace("'", Chr(34)))
@@ -813,9 +813,9 @@ Module MiscCmdUtils
                     Case "DBPoint"
                       Dim oDbp As AcDb.DBPoint = sEnt
                       Dim sStr As String = "<circle "
-                      sStr &= "cx='" & SupExtExtents3d.RelativeX(oMex, oDbp.Position, False).ToString("F3") & "' "
-                      sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oDbp.Position, True).ToString("F3") & "' "
-                      sStr &= "r='" & dFac.ToString("F3") & "' "
+                      sStr &= "cx='" & SupExtExtents3d.RelativeX(oMex, oDbp.Position, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "cy='" & SupExtExtents3d.RelativeY(oMex, oDbp.Position, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                      sStr &= "r='" & dFac.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                       sStr &= "stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       sRdr.WriteLine(StrDup(2, " ") & sStr.Replace("'", Chr(34)))
 
@@ -846,8 +846,8 @@ Module MiscCmdUtils
 
                         ' Process Each Vertex
                         sStr &= "M "
-                        sStr &= SupExtExtents3d.RelativeX(oMex, arVrt.Item(0).Point, False).ToString("F3") & " "
-                        sStr &= SupExtExtents3d.RelativeY(oMex, arVrt.Item(0).Point, True).ToString("F3") & " "
+                        sStr &= SupExtExtents3d.RelativeX(oMex, arVrt.Item(0).Point, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                        sStr &= SupExtExtents3d.RelativeY(oMex, arVrt.Item(0).Point, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                         ' Vertex 0 is the move-to point, so segments start from vertex 1.
                         For iVrt As Integer = 1 To arVrt.Count - 1
                           Dim avVrt As Vertex3d = arVrt.Item(iVrt)
@@ -858,8 +858,8 @@ Module MiscCmdUtils
 
                             ' Define This Vertex
                             sStr &= "L "
-                            sStr &= SupExtExtents3d.RelativeX(oMex, avVrt.Point, False).ToString("F3") & " "
-                            sStr &= SupExtExtents3d.RelativeY(oMex, avVrt.Point, True).ToString("F3")
+                            sStr &= SupExtExtents3d.RelativeX(oMex, avVrt.Point, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                            sStr &= SupExtExtents3d.RelativeY(oMex, avVrt.Point, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
 
                           Else
 
@@ -871,11 +871,11 @@ Module MiscCmdUtils
                             dRad = Math.Abs((dDst / 2) / Math.Sin(Math.Atan(Math.Abs(dBlg)) * 2))
 
                             ' Define Arc To Path
-                            sStr &= "A " & dRad.ToString("F3") & " " & dRad.ToString("F3") & " "
+                            sStr &= "A " & dRad.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " " & dRad.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                             ' A positive bulge writes sweep flag 0, and any other value writes 1.
                             sStr &= "0 " & IIf(Math.Abs(dBlg) > 1, "1 ", "0 ") & IIf(dBlg > 0, "0 ", "1 ")
-                            sStr &= SupExtExtents3d.RelativeX(oMex, avVrt.Point, False).ToString("F3") & " "
-                            sStr &= SupExtExtents3d.RelativeY(oMex, avVrt.Point, True).ToString("F3")
+                            sStr &= SupExtExtents3d.RelativeX(oMex, avVrt.Point, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                            sStr &= SupExtExtents3d.RelativeY(oMex, avVrt.Point, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
 
                           End If
 
@@ -891,7 +891,7 @@ Module MiscCmdUtils
                         sStr &= IIf(oPly.Closed, " Z", "")
 
                         ' Close The Tag
-                        sStr &= "' " & "stroke='" & sClr & "' stroke-width='" & dWth.ToString("F1") & "' fill='none' />"
+                        sStr &= "' " & "stroke='" & sClr & "' stroke-width='" & dWth.ToString("F1", Globalization.CultureInfo.InvariantCulture) & "' fill='none' />"
 
                         ' Write This Entry
                         sRdr.WriteLine(StrDup(2, " ") & sStr.Replace("'", Chr(34)))
@@ -908,8 +908,8 @@ Module MiscCmdUtils
                         For iPtr As Integer = 0 To arPts.Count - 1
                           Dim sPnt As Point3d = arPts.Item(iPtr)
                           sPtr &= IIf(iPtr > 0 And iPtr < arPts.Count, " ", "")
-                          sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3") & " "
-                          sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3")
+                          sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                          sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                         Next
                         sPtr &= "' stroke='" & sClr & "' stroke-width='1' fill='none' />"
                         sRdr.WriteLine(StrDup(2, " ") & sPtr.Replace("'", Chr(34)))
@@ -923,8 +923,8 @@ Module MiscCmdUtils
                       For iPtr As Integer = 0 To arPts.Count - 1
                         Dim sPnt As Point3d = arPts.Item(iPtr)
                         sPtr &= IIf(iPtr > 0 And iPtr < arPts.Count, " ", "")
-                        sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3") & " "
-                        sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3")
+                        sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                        sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                       Next
                       sPtr &= "' stroke='" & sClr & "' stroke-width='1' fill='" & sClr & "' />"
                       sRdr.WriteLine(StrDup(2, " ") & sPtr.Replace("'", Chr(34)))
@@ -938,8 +938,8 @@ Module MiscCmdUtils
                       For iPtr As Integer = 0 To arPts.Count - 1
                         Dim sPnt As Point3d = arPts.Item(iPtr)
                         sPtr &= IIf(iPtr > 0 And iPtr < arPts.Count, " ", "")
-                        sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3") & " "
-                        sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3")
+                        sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                        sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                       Next
                       sPtr &= "' stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       sRdr.WriteLine(StrDup(2, " ") & sPtr.Replace("'", Chr(34)))
@@ -954,8 +954,8 @@ Module MiscCmdUtils
                       For iPtr As Integer = 0 To arPts.Count - 1
                         Dim sPnt As Point3d = arPts.Item(iPtr)
                         sPtr &= IIf(iPtr > 0 And iPtr < arPts.Count, " ", "")
-                        sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3") & " "
-                        sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3")
+                        sPtr &= SupExtExtents3d.RelativeX(oMex, sPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                        sPtr &= SupExtExtents3d.RelativeY(oMex, sPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                       Next
                       sPtr &= "' stroke='" & sClr & "' stroke-width='1' fill='none' />"
                       sRdr.WriteLine(StrDup(2, " ") & sPtr.Replace("'", Chr(34)))

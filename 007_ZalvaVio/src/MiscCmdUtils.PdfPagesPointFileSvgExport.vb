@@ -329,8 +329,8 @@ X99:
                     BoxStr = "viewBox='" : BoxExt = SupExtExtents3d.ScaledBy(SelExt, 1)
                     BoxStr &= "0.000 "
                     BoxStr &= "0.000 "
-                    BoxStr &= SupExtExtents3d.Width(BoxExt).ToString("F3") & " "
-                    BoxStr &= SupExtExtents3d.Height(BoxExt).ToString("F3") & "'"
+                    BoxStr &= SupExtExtents3d.Width(BoxExt).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                    BoxStr &= SupExtExtents3d.Height(BoxExt).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "'"
                     OidLst = New List(Of ObjectId)
                     '=======================================================
                     OidArr = SelRes.Value.GetObjectIds()
@@ -359,14 +359,14 @@ X99:
                                 ' Every coordinate goes through RelativeX/RelativeY against SelExt, so
                                 ' all elements share the frame of the scaled extents. Radii are
                                 ' written as they are.
-                                CrvStr &= "M " & SupExtExtents3d.RelativeX(SelExt, CurArc.StartPoint, False).ToString("F3") & " "
-                                CrvStr &= SupExtExtents3d.RelativeY(SelExt, CurArc.StartPoint, True).ToString("F3") & " "
+                                CrvStr &= "M " & SupExtExtents3d.RelativeX(SelExt, CurArc.StartPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                CrvStr &= SupExtExtents3d.RelativeY(SelExt, CurArc.StartPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                                 CrvStr &= "A "
-                                CrvStr &= CurArc.Radius.ToString("F3") & " "
-                                CrvStr &= CurArc.Radius.ToString("F3") & " "
+                                CrvStr &= CurArc.Radius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                CrvStr &= CurArc.Radius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                                 CrvStr &= "0 " & CStr(IIf(CurArc.TotalAngle > Math.PI, "1", "0")) & " 0" & " "
-                                CrvStr &= SupExtExtents3d.RelativeX(SelExt, CurArc.EndPoint, False).ToString("F3") & " "
-                                CrvStr &= SupExtExtents3d.RelativeY(SelExt, CurArc.EndPoint, True).ToString("F3")
+                                CrvStr &= SupExtExtents3d.RelativeX(SelExt, CurArc.EndPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                CrvStr &= SupExtExtents3d.RelativeY(SelExt, CurArc.EndPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                 CrvStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & CrvStr.Replace("'", """"))
                             Case "BlockReference"
@@ -378,8 +378,8 @@ X99:
                                     PlyStr &= " points='"
                                     For I = 0 To SubPts.Count - 1 : CurPnt = SubPts(I)
                                         PlyStr &= CStr(IIf(I > 0 And I < SubPts.Count, " ", ""))
-                                        PlyStr &= SupExtExtents3d.RelativeX(SelExt, CurPnt, False).ToString("F3") & " "
-                                        PlyStr &= SupExtExtents3d.RelativeY(SelExt, CurPnt, True).ToString("F3")
+                                        PlyStr &= SupExtExtents3d.RelativeX(SelExt, CurPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                        PlyStr &= SupExtExtents3d.RelativeY(SelExt, CurPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                     Next
                                     PlyStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                     SvgWrt.WriteLine(StrDup(4, " ") & PlyStr.Replace("'", """"))
@@ -388,28 +388,28 @@ X99:
                             Case "Circle"
                                 CurCir = CType(CurEnt, Teigha.DatabaseServices.Circle)
                                 CirStr = "<circle "
-                                CirStr &= "cx='" & SupExtExtents3d.RelativeX(SelExt, CurCir.Center, False).ToString("F3") & "' "
-                                CirStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, CurCir.Center, True).ToString("F3") & "' "
-                                CirStr &= "r='" & CurCir.Radius.ToString("F3") & "' "
+                                CirStr &= "cx='" & SupExtExtents3d.RelativeX(SelExt, CurCir.Center, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CirStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, CurCir.Center, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CirStr &= "r='" & CurCir.Radius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                                 CirStr &= "stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & CirStr.Replace("'", """"))
                             Case "Ellipse"
                                 CurEll = CType(CurEnt, Teigha.DatabaseServices.Ellipse)
                                 CrvStr = "<ellipse "
-                                CrvStr &= "cx='" & SupExtExtents3d.RelativeX(SelExt, CurEll.Center, False).ToString("F3") & "' "
-                                CrvStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, CurEll.Center, True).ToString("F3") & "' "
-                                CrvStr &= "rx='" & CurEll.MajorRadius.ToString("F3") & "' "
-                                CrvStr &= "ry='" & CurEll.MinorRadius.ToString("F3") & "' "
-                                CrvStr &= "transform='rotate(" & (-Math.Atan2(CurEll.MajorAxis.Y, CurEll.MajorAxis.X) * 180 / Math.PI).ToString("F3") & " " & SupExtExtents3d.RelativeX(SelExt, CurEll.Center, False).ToString("F3") & " " & SupExtExtents3d.RelativeY(SelExt, CurEll.Center, True).ToString("F3") & ")' "
+                                CrvStr &= "cx='" & SupExtExtents3d.RelativeX(SelExt, CurEll.Center, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CrvStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, CurEll.Center, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CrvStr &= "rx='" & CurEll.MajorRadius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CrvStr &= "ry='" & CurEll.MinorRadius.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CrvStr &= "transform='rotate(" & (-Math.Atan2(CurEll.MajorAxis.Y, CurEll.MajorAxis.X) * 180 / Math.PI).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " " & SupExtExtents3d.RelativeX(SelExt, CurEll.Center, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " " & SupExtExtents3d.RelativeY(SelExt, CurEll.Center, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & ")' "
                                 CrvStr &= "stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & CrvStr.Replace("'", """"))
                             Case "Line"
                                 CurLin = CType(CurEnt, Teigha.DatabaseServices.Line)
                                 LinStr = "<line "
-                                LinStr &= "x1='" & SupExtExtents3d.RelativeX(SelExt, CurLin.StartPoint, False).ToString("F3") & "' "
-                                LinStr &= "y1='" & SupExtExtents3d.RelativeY(SelExt, CurLin.StartPoint, True).ToString("F3") & "' "
-                                LinStr &= "x2='" & SupExtExtents3d.RelativeX(SelExt, CurLin.EndPoint, False).ToString("F3") & "' "
-                                LinStr &= "y2='" & SupExtExtents3d.RelativeY(SelExt, CurLin.EndPoint, True).ToString("F3") & "' "
+                                LinStr &= "x1='" & SupExtExtents3d.RelativeX(SelExt, CurLin.StartPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                LinStr &= "y1='" & SupExtExtents3d.RelativeY(SelExt, CurLin.StartPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                LinStr &= "x2='" & SupExtExtents3d.RelativeX(SelExt, CurLin.EndPoint, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                LinStr &= "y2='" & SupExtExtents3d.RelativeY(SelExt, CurLin.EndPoint, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                                 LinStr &= "stroke='" & ColStr & "' stroke-width='1' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & LinStr.Replace("'", """"))
                             Case "DBText", "MText"
@@ -423,8 +423,8 @@ X99:
                                     PlyStr &= " points='"
                                     For I = 0 To SubPts.Count - 1 : CurPnt = SubPts(I)
                                         PlyStr &= CStr(IIf(I > 0 And I < SubPts.Count, " ", ""))
-                                        PlyStr &= SupExtExtents3d.RelativeX(SelExt, CurPnt, False).ToString("F3") & " "
-                                        PlyStr &= SupExtExtents3d.RelativeY(SelExt, CurPnt, True).ToString("F3")
+                                        PlyStr &= SupExtExtents3d.RelativeX(SelExt, CurPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                        PlyStr &= SupExtExtents3d.RelativeY(SelExt, CurPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                     Next
                                     PlyStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                     SvgWrt.WriteLine(StrDup(4, " ") & PlyStr.Replace("'", """"))
@@ -433,9 +433,9 @@ X99:
                             Case "DBPoint"
                                 PntEnt = CType(CurEnt, DBPoint)
                                 CirStr = "<circle "
-                                CirStr &= "cx='" & SupExtExtents3d.RelativeX(SelExt, PntEnt.Position, False).ToString("F3") & "' "
-                                CirStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, PntEnt.Position, True).ToString("F3") & "' "
-                                CirStr &= "r='" & PntRad.ToString("F3") & "' "
+                                CirStr &= "cx='" & SupExtExtents3d.RelativeX(SelExt, PntEnt.Position, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CirStr &= "cy='" & SupExtExtents3d.RelativeY(SelExt, PntEnt.Position, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
+                                CirStr &= "r='" & PntRad.ToString("F3", Globalization.CultureInfo.InvariantCulture) & "' "
                                 CirStr &= "stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & CirStr.Replace("'", """"))
                             Case "Polyline"
@@ -450,31 +450,31 @@ X99:
                                     ' minimum of 1. Width 50 at scale 1 gives 5, and width 0 gives
                                     ' 1.
                                     StkWid = Math.Max(CurPln.ConstantWidth * SclRes.Value * 0.1, 1)
-                                    PthStr &= "M " & SupExtExtents3d.RelativeX(SelExt, VtxLst(0).Point, False).ToString("F3") & " "
-                                    PthStr &= SupExtExtents3d.RelativeY(SelExt, VtxLst(0).Point, True).ToString("F3") & " "
+                                    PthStr &= "M " & SupExtExtents3d.RelativeX(SelExt, VtxLst(0).Point, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                    PthStr &= SupExtExtents3d.RelativeY(SelExt, VtxLst(0).Point, True).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                                     For I = 1 To VtxLst.Count - 1 : CurVtx = VtxLst(I)
                                         ' A bulge belongs to the segment leaving its vertex, so PrvBlg
                                         ' holds the previous vertex's bulge; 0 means a straight
                                         ' segment.
                                         If PrvBlg = 0 Then
                                             PthStr &= "L "
-                                            PthStr &= SupExtExtents3d.RelativeX(SelExt, CurVtx.Point, False).ToString("F3") & " "
-                                            PthStr &= SupExtExtents3d.RelativeY(SelExt, CurVtx.Point, True).ToString("F3")
+                                            PthStr &= SupExtExtents3d.RelativeX(SelExt, CurVtx.Point, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                            PthStr &= SupExtExtents3d.RelativeY(SelExt, CurVtx.Point, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                         Else
                                             ' With bulge b = tan(θ/4) for included angle θ,
                                             ' atan(|b|)·2 is θ/2 and r = (chord/2)/sin(θ/2). Bulge
                                             ' 1 on a chord of 10 gives r 5, a half circle.
                                             ArcRad = Math.Abs(SupExtPoint3d.DistanceTo(VtxLst(I - 1).Point, VtxLst(I).Point, False) / 2 / Math.Sin(Math.Atan(Math.Abs(PrvBlg)) * 2))
-                                            PthStr &= "A " & ArcRad.ToString("F3") & " " & ArcRad.ToString("F3") & " "
+                                            PthStr &= "A " & ArcRad.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " " & ArcRad.ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
                                             PthStr &= "0 " & CStr(IIf(Math.Abs(PrvBlg) > 1, "1 ", "0 ")) & CStr(IIf(PrvBlg > 0, "0 ", "1 "))
-                                            PthStr &= SupExtExtents3d.RelativeX(SelExt, CurVtx.Point, False).ToString("F3") & " "
-                                            PthStr &= SupExtExtents3d.RelativeY(SelExt, CurVtx.Point, True).ToString("F3")
+                                            PthStr &= SupExtExtents3d.RelativeX(SelExt, CurVtx.Point, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                            PthStr &= SupExtExtents3d.RelativeY(SelExt, CurVtx.Point, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                         End If
                                         PthStr &= CStr(IIf(I < VtxLst.Count - 1, " ", ""))
                                         PrvBlg = CurVtx.Bulge
                                     Next
                                     PthStr &= CStr(IIf(CurPln.Closed, " Z", ""))
-                                    PthStr &= "' stroke='" & ColStr & "' stroke-width='" & StkWid.ToString("F1") & "' fill='none' />"
+                                    PthStr &= "' stroke='" & ColStr & "' stroke-width='" & StkWid.ToString("F1", Globalization.CultureInfo.InvariantCulture) & "' fill='none' />"
                                     SvgWrt.WriteLine(StrDup(2, " ") & PthStr.Replace("'", """"))
                                     ' Bulged polylines skip the plain point-list output below.
                                     GoTo NI00
@@ -484,8 +484,8 @@ X99:
                                 PlyStr &= " points='"
                                 For I = 0 To PlnPts.Count - 1 : PlnPnt = PlnPts(I)
                                     PlyStr &= CStr(IIf(I > 0 And I < PlnPts.Count, " ", ""))
-                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, PlnPnt, False).ToString("F3") & " "
-                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, PlnPnt, True).ToString("F3")
+                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, PlnPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, PlnPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                 Next
                                 PlyStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & PlyStr.Replace("'", """"))
@@ -494,8 +494,8 @@ X99:
                                 PlyStr = "<polygon points='"
                                 For I = 0 To EntPts.Count - 1 : EntPnt = EntPts(I)
                                     PlyStr &= CStr(IIf(I > 0 And I < EntPts.Count, " ", ""))
-                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, EntPnt, False).ToString("F3") & " "
-                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, EntPnt, True).ToString("F3")
+                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, EntPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, EntPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                 Next
                                 ' Solids are filled with their own color.
                                 PlyStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='" & ColStr & "' />"
@@ -506,8 +506,8 @@ X99:
                                 PlyStr &= " points='"
                                 For I = 0 To SplPts.Count - 1 : CurPnt = SplPts(I)
                                     PlyStr &= CStr(IIf(I > 0 And I < SplPts.Count, " ", ""))
-                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, CurPnt, False).ToString("F3") & " "
-                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, CurPnt, True).ToString("F3")
+                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, CurPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, CurPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                 Next
                                 PlyStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & PlyStr.Replace("'", """"))
@@ -517,8 +517,8 @@ X99:
                                 PlyStr &= " points='"
                                 For I = 0 To EntPts.Count - 1 : EntPnt = EntPts(I)
                                     PlyStr &= CStr(IIf(I > 0 And I < EntPts.Count, " ", ""))
-                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, EntPnt, False).ToString("F3") & " "
-                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, EntPnt, True).ToString("F3")
+                                    PlyStr &= SupExtExtents3d.RelativeX(SelExt, EntPnt, False).ToString("F3", Globalization.CultureInfo.InvariantCulture) & " "
+                                    PlyStr &= SupExtExtents3d.RelativeY(SelExt, EntPnt, True).ToString("F3", Globalization.CultureInfo.InvariantCulture)
                                 Next
                                 PlyStr &= "' stroke='" & ColStr & "' stroke-width='1' fill='none' />"
                                 SvgWrt.WriteLine(StrDup(2, " ") & PlyStr.Replace("'", """"))
