@@ -247,6 +247,7 @@ Partial Public Module ObjCmdUtils
 						Dim polyline As Polyline = SupExtBlockRec.AddLwPolyline(
 							db, newPoints, bulges)
 						polyline.Closed = isPolyClosed
+						polyline.SetPropertiesFrom(selObj)
 						' The new entity takes over the original ObjectId, along with its extended
 						' data and extension dictionary.
 						polyline.SwapIdWith(selObj.ObjectId, True, True)
