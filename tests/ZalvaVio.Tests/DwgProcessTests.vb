@@ -351,12 +351,12 @@ Public Class DwgProcessTests
     Assert.Equal({"0", "Unused", "Walls"}, Layers(Fil).OrderBy(Function(n) n).ToArray)
   End Sub
 
-  ''' <summary>DwgDelObj: the inserts of the listed block and its definition go.</summary>
+  ''' <summary>DwgDelObj: the inserts of the blocks listed one a line and their definitions go.</summary>
   <Fact>
   Public Sub DeleteRemovesBlock()
     Dim Fil As String = DwgFile("delete")
     Dim Frm As DwgProcess = RunProcess("Delete", {Fil}, Sub(F)
-                                                          Ctl(F, "DelBlkFld").Text = "door"
+                                                          Ctl(F, "DelBlkFld").Text = "window" & vbCrLf & "door"
                                                           Ctl(F, "DelBlkTog").Checked = True
                                                         End Sub)
     Frm.Close()

@@ -191,11 +191,17 @@ Public Class MiscJobTests
     File.Delete(FilNam)
     Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(PlnHnd & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.SvgExport))
     Assert.Contains("<path d=""M 0.000 10.000 L 10.000 10.000 A 5.000 5.000 0 0 0 10.000 0.000"" ", File.ReadAllText(FilNam))
-    ' A 270 degree arc and a 270 degree bulge take the large arc, and the view box is the frame of the extents (5,5)-(15,15).
+    ' A 270 degree arc and a 270 degree bulge take the large arc, and the view box is the frame of the extents (5,5)-(15,15), written with points where the culture writes commas.
     Pln = New Polyline : Pln.AddVertexAt(0, New Point2d(10, 15), Math.Tan(3 * Math.PI / 8), 0, 0) : Pln.AddVertexAt(1, New Point2d(15, 10), 0, 0, 0)
     PlnHnd = Drawing.Add(Dwg, Pln).Handle.ToString & " " & Drawing.Add(Dwg, New Arc(New Point3d(10, 10, 0), 5, 0, 1.5 * Math.PI)).Handle.ToString
     File.Delete(FilNam)
-    Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(PlnHnd & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Dim Cul As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+    Try
+      Drawing.AnswerFiles({FilNam}, Sub() Drawing.Feed(PlnHnd & vbLf & "1" & vbLf, AddressOf MiscCmdUtils.SvgExport))
+    Finally
+      Threading.Thread.CurrentThread.CurrentCulture = Cul
+    End Try
     Svg = File.ReadAllText(FilNam)
     Assert.Contains("viewBox='0.000 0.000 10.000 10.000'>", Svg)
     Assert.Contains("""M 5.000 0.000 A 5.000 5.000 0 1 0 10.000 5.000""", Svg)

@@ -264,7 +264,7 @@ Public Class ObjMoreTests
     Assert.DoesNotContain("DS> [", Drawing.Feed(Dwg.LineId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.HyperLaunch))
   End Sub
 
-  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a closed 3D polyline through its start under its own id, with its xdata; a tilted line and a tilted polyline with an arc become 3D polylines that keep their ends in place.</summary>
+  ''' <summary>ObjUcsFix: an upside-down circle gets the +Z normal in place, an upside-down arc and polyline keep their place in the world (the polyline's arcs bowing the same way); a tilted circle becomes a closed 3D polyline through its start under its own id, with its xdata; a tilted line and a tilted polyline with an arc become 3D polylines that keep their ends in place, and a tilted line that lies flat becomes a polyline with its colour.</summary>
   <Fact>
   Public Sub FixExtrusionFlipsAndConverts()
     Dim Dwg As New Drawing
@@ -302,8 +302,10 @@ Public Class ObjMoreTests
     Dim Pl2 As New Polyline With {.Normal = Vector3d.XAxis}
     Pl2.AddVertexAt(0, New Point2d(0, 0), 1, 0, 0) : Pl2.AddVertexAt(1, New Point2d(2, 2), 0, 0, 0)
     Dim Pl2Id As ObjectId = Drawing.Add(Dwg, Pl2)
-    Out = Drawing.Feed(LnId.Handle.ToString & " " & Pl2Id.Handle.ToString & vbLf, AddressOf ObjCmdUtils.FixExtrusion)
-    Assert.Contains("Total of (2) Objects Processed, (2) Objects Converted to 3dPolylines.", Out)
+    Dim FlId As ObjectId = Drawing.Add(Dwg, New Line(New Point3d(0, 0, 1), New Point3d(10, 0, 1)) With {.Normal = Vector3d.XAxis, .ColorIndex = 1})
+    Out = Drawing.Feed(LnId.Handle.ToString & " " & Pl2Id.Handle.ToString & " " & FlId.Handle.ToString & vbLf, AddressOf ObjCmdUtils.FixExtrusion)
+    Assert.Contains("Total of (3) Objects Processed, (2) Objects Converted to 3dPolylines.", Out)
+    Assert.Equal(1, Dwg.Open(Of Polyline)(FlId).ColorIndex)
     Using Tr As Transaction = Dwg.Doc.Database.TransactionManager.StartTransaction
       Assert.Equal(New Point3d(10, 0, 5), SupExtEntity.Points(Tr.GetObject(LnId, OpenMode.ForRead), 0).Last)
       Assert.True(New Point3d(0, 2, 2).DistanceTo(SupExtEntity.Points(Tr.GetObject(Pl2Id, OpenMode.ForRead), 0).Last) < 0.000001)
